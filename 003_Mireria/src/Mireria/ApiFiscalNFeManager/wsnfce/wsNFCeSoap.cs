@@ -1,0 +1,29 @@
+namespace Mireria.ApiFiscalNFeManager.wsnfce
+{
+    using System;
+    using System.CodeDom.Compiler;
+    using System.ServiceModel;
+
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
+    [System.ServiceModel.ServiceContractAttribute(ConfigurationName="wsnfce.wsNFCeSoap")]
+    public interface wsNFCeSoap
+    {
+        
+        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/getDataHora", ReplyAction="*")]
+        [System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults=true)]
+        string getDataHora();
+        
+        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/getDataHoraByUF", ReplyAction="*")]
+        [System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults=true)]
+        string getDataHoraByUF(string UF, string cUF);
+        
+        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/getDataHoraUtcByUF", ReplyAction="*")]
+        [System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults=true)]
+        string getDataHoraUtcByUF(string UF, string cUF);
+        
+        [System.ServiceModel.OperationContractAttribute(Action="http://tempuri.org/getFusoByUF", ReplyAction="*")]
+        [System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults=true)]
+        string getFusoByUF(string UF, string cUF);
+    }
+}

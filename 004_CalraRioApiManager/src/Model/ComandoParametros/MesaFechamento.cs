@@ -1,0 +1,48 @@
+using System;
+
+namespace CalraRio.ApiManager.Model.ComandoParametros
+{
+    /// <summary>
+    /// Comando de Mesa Fechamento.
+    /// </summary>
+    public class MesaFechamento : IComandoParamentro
+    {
+        /// <summary>
+        /// Parameters of a table closing.
+        /// </summary>
+        public string operador_id { get; set; }
+        public string operador { get; set; }
+        public string mesa { get; set; }
+        public string codigo_atendente { get; set; }
+        /// <summary>
+        /// Tipo de origem do comando, podendo ser: Mesa, Totem, Delivery, PDV, AppVendas e IntegracaoAPI
+        /// </summary>
+        public string tipo_origem { get; set; }
+
+        /// <summary>
+        /// Requires comando.parametros to be set. comando_origem maps to tipo_origem.
+        /// </summary>
+        public void Convert(IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData comando)
+        {
+            operador_id = comando.parametros.operador_id;
+            operador = comando.parametros.operador;
+            mesa = comando.parametros.mesa;
+            codigo_atendente = comando.parametros.codigo_atendente;
+            tipo_origem = comando.parametros.comando_origem;
+        }
+
+        /// <summary>
+        /// Returns a fresh parameter object holding the same fields that Convert reads.
+        /// </summary>
+        public IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro ToApiParametros()
+        {
+            IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro parametro = new IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro();
+            parametro.operador_id = operador_id;
+            parametro.operador = operador;
+            parametro.mesa = mesa;
+            parametro.codigo_atendente = codigo_atendente;
+            parametro.comando_origem = tipo_origem;
+            return parametro;
+        }
+    }
+}

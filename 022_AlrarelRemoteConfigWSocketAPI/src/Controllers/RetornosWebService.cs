@@ -1,0 +1,55 @@
+using System.Net;
+using System.Text.RegularExpressions;
+
+namespace Alrarel.RemoteConfigWSocket.API.Controllers
+{
+  internal static class RetornosWebService
+  {
+    #region **** Captura o Retorno do HTTP status codes ****
+    /// <summary>
+    /// Only a couple of codes have text; every other code becomes "Erro Web Service: &lt;name&gt;",
+    /// which WebController checks for.
+    /// </summary>
+    internal static string TraduzirHttpStatusCode(HttpStatusCode httpStatus)
+    {
+      switch (httpStatus)
+      {
+        // 1xx - Informational
+        case HttpStatusCode.Continue: return "Continue";
+        case HttpStatusCode.SwitchingProtocols: return "The protocol that is being switched to.";
+        default:
+          return $"Erro Web Service: {httpStatus.ToString()}";
+      }
+    }
+
+    /// <summary>
+    /// Reads the value of the first key in a flat JSON body. Example: {"code":"404","msg":"x"}
+    /// gives 404, which translates to "Erro Web Service: NotFound"; a non-numeric value is returned
+    /// as-is.
+    /// </summary>
+    internal static string TraduzirHttpStatusCode(string ReturnJson)
+    {
+      string retForm;
+      try
+      {
+        // Strips braces, pipes and quotes, so values containing commas or colons split wrongly.
+        var temp = Regex.Replace(ReturnJson, "[{|}|\"]", "");
+        var temp2 = temp.Split(',');
+        retForm = temp2[0].Split(':')[1];
+        HttpStatusCode code;
+        if (int.TryParse(retForm, out int y))
+          code = (HttpStatusCode)y;
+        else
+          return temp2[0].Split(':')[1];
+        string mensagem = TraduzirHttpStatusCode(code);
+        return mensagem;
+      }
+      catch (System.Exception)
+      {
+        // Any parse failure, such as a body with no colon, yields an empty string.
+        return "";
+      }
+    }
+    #endregion
+  }
+}

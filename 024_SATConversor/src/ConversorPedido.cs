@@ -1,0 +1,200 @@
+using SAT.Api.Controller;
+using SAT.Api.Models;
+using SAT.Api.TabelasUteis;
+using Mireria.DataManager.Modelo;
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Linq;
+
+namespace SAT.Conversor
+{
+    /// <summary>
+    /// Builds a fiscal receipt sale request from one order; the order and the signing value are
+    /// fixed at construction and reused on every conversion.
+    /// </summary>
+    public class ConversorPedido
+    {
+
+        private string Assinatura { get; set; }
+
+        Pedido ped = new Pedido();
+        public ConversorPedido(Pedido pedido, string AssinaturaAC) {
+            ped = pedido;
+            Assinatura = AssinaturaAC;
+        }
+
+        public SATReqVenda ConverterEnvio(int NumeroCaixa, string CNPJ, string InscricaoEstadual, string InscricaoMunicipal = null)
+        {
+            SATReqVenda Venda = new SATReqVenda();
+
+            Venda.Emitente_CNPJ = CNPJ;
+            Venda.Emitente_InscricaoEstadual = InscricaoEstadual;
+            Venda.Emitente_InscricaoMunicipal = InscricaoMunicipal;
+            Venda.AssinaturaAC = Assinatura;
+            Venda.NumeroDoCaixa = NumeroCaixa;
+            Venda.DescontoDoSubTotalAfetaServico = true;
+            // The buyer is sent only when a document number is present and does not contain a run
+            // of eleven zeros; otherwise the receipt goes out with no buyer.
+            if (ped.Cliente != null && !string.IsNullOrEmpty(ped.Cliente.CNPJ) && !ped.Cliente.CNPJ.Contains("00000000000"))
+            {
+                Venda.Destinatario_CPF_CNPJ = ped.Cliente.CNPJ.SomenteNumeros();
+                // Null characters are stripped before trimming so the name holds only printable
+                // text.
+                Venda.Destinatario_Nome = ped.Cliente.NomeFantasia == null? null:ped.Cliente.NomeFantasia.Replace("\0", "").Trim();
+            }
+            Venda.AcrescimoSubTotal = ped.Acrescimo;
+            Venda.DescontoSubTotal = ped.DescontoValor;
+            Venda.InformacoesAdicionais = ped.Mensagem;
+
+            Venda.Itens = new List<SATReqVenda_Itens>();
+            // Cancelled items are left out and the rest keep their Indice order, so item numbering
+            // on the receipt follows the order's sequence.
+            foreach (PedidoItem item in ped.Itens.Where(w => w.Cancelado == false).OrderBy(o=>o.Indice))
+            {
+                SATReqVenda_Itens SETIten = new SATReqVenda_Itens();
+                SETIten.ProdutoServico_Codigo = item.MercadoriaID.ToString();
+                SETIten.ProdutoServico_Descricao = item.DescricaoItem;
+                SETIten.Produto_EAN = item.CodigoBarras;
+                SETIten.Produto_CEST = item.Mercadoria.CCEST;
+                SETIten.ProdutoServico_CFOP = Convert.ToInt32(item.NFCe_CFOPItem);
+                SETIten.ProdutoServico_NCM = item.Mercadoria.NCM;
+                SETIten.ProdutoServico_QuantidadeComercial = item.Quantidade;
+                SETIten.ProdutoServico_UnidadeMedidaComercial = item.Mercadoria.Unidade;
+                SETIten.ProdutoServico_ValorDeOlhoNoImposto = item.ValorTributos;
+                SETIten.ProdutoServico_ValorUnidadeComercial = item.Preco;
+                // A positive DescontoItem is a discount on the gross unit price; a zero or
+                // negative value is sent as a surcharge of its absolute size, e.g. -2.50 becomes a
+                // 2.50 surcharge.
+                if(item.DescontoItem > 0)
+                {
+                    SETIten.ProdutoServico_ValorUnidadeComercial = item.PrecoBruto;
+                    SETIten.ProdutoServico_Desconto = item.DescontoItem;
+                }
+                else {
+                    SETIten.ProdutoServico_Acrescimo = Math.Abs(item.DescontoItem);
+                    // Outside a table or pre-sale order the gross price is sent as the unit price;
+                    // with either set, the net Preco stays the unit price.
+                    if (item.IDMesa == 0 && ped.PreVendaNumero == 0)
+                    {
+                        SETIten.ProdutoServico_ValorUnidadeComercial = item.PrecoBruto;
+                    }
+                }
+                // Goods carry ICMS origin, CST and rate; services carry the service list code and
+                // rate instead.
+                if (item.Mercadoria.IsServico == false)
+                {
+                    SETIten.Produto_ICMS_Origem = (Enum_SAT_Origem_ICMS)(int)item.Mercadoria.Origem;
+                    SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)Convert.ToInt32(CST_ICMS.getCST(item.NFCe_CST));
+                    SETIten.Produto_ICMS_Aliquota = item.NFCe_AliquotaItem;
+                }
+                else
+                {
+                    // -1 is written into the ICMS CST field for services, in place of a real CST
+                    // value.
+                    SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)(-1);
+                    SETIten.Servico_CodigoListaServico = item.Mercadoria.ItemListaServico;
+                    SETIten.Servico_Aliquota = item.Mercadoria.NFCe_Aliquota;
+                    SETIten.Servico_NaturezaOperacao = Enum_SAT_ServicoNaturezaOperacao.PrestacaoServicoMunicipioBrasil;
+                }
+                // PIS and COFINS share the same base value and differ only in CST and rate.
+                SETIten.ProdutoServico_PIS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoPIS));
+                SETIten.ProdutoServico_PIS_Base = item.NFCe_ValorBasePisCofins;
+                SETIten.ProdutoServico_PIS_Aliquota = item.Mercadoria.PISAliq;
+
+                SETIten.ProdutoServico_COFINS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoCOFINS));
+                SETIten.ProdutoServico_COFINS_Base = item.NFCe_ValorBasePisCofins;
+                SETIten.ProdutoServico_COFINS_Aliquota = item.Mercadoria.COFINSAliq;
+
+                SETIten.ProdutoServico_ValorDeOlhoNoImposto = (item.ValorTributos);
+
+                SETIten.Produto_InformacoesAdicionais = item.NFCe_infAdprod;
+                Venda.Itens.Add(SETIten);
+                SETIten = new SATReqVenda_Itens();
+            }
+            Venda.Pagamentos = new List<SATReqVenda_Pagamentos>();
+            if (ped.Pagamentos != null)
+            {
+                // Payments of zero or less are skipped; the amount typed by the operator, when
+                // positive, is sent in place of the amount paid.
+                foreach (Pagamento pag in ped.Pagamentos.Where(w => w.ValorPago > 0))
+                {
+                    SATReqVenda_Pagamentos pagamentoSAT = new SATReqVenda_Pagamentos();
+                    if (pag.ValorDigitado > 0)
+                    {
+                        pagamentoSAT.ValorPagamento = pag.ValorDigitado;
+                    }
+                    else
+                    {
+                        pagamentoSAT.ValorPagamento = pag.ValorPago;
+                    }
+                    // The method is mapped only when a description is present; otherwise no method
+                    // is set. Tag must then hold a FormaPagamento, or the cast throws.
+                    if (!String.IsNullOrEmpty(pag.Descricao))
+                    {
+                        FormaPagamento FormaPag = (FormaPagamento)pag.Tag;
+                        if (FormaPag.NFCe_tPag == "01")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.Dinheiro;
+                        }
+                        else if (FormaPag.NFCe_tPag == "02")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.Cheque;
+                        }
+                        else if (FormaPag.NFCe_tPag == "03" || FormaPag.NFCe_tPag == "04")
+                        {
+                            pagamentoSAT.MeioDePagamento = (Enum_SAT_MeioPagamento)Convert.ToInt32(FormaPag.NFCe_tPag);
+                            pagamentoSAT.CodigoCredenciadoraCartao = Convert.ToInt32(SATCredenciadoraCartao.getCodigoCredenciadora(pag.CNPJRedeAutorizadoraCartao));
+                        }
+                        else if (FormaPag.NFCe_tPag == "05")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.CarteiraDigital;
+                        }
+                        else if (FormaPag.NFCe_tPag == "10")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValeAlimentacao;
+                        }
+                        else if (FormaPag.NFCe_tPag == "11")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValeRefeicao;
+                        }
+
+                        else if (FormaPag.NFCe_tPag == "12")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValePresente;
+                        }
+                        else if (FormaPag.NFCe_tPag == "13")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValeCombustivel;
+                        }
+                        else if (FormaPag.NFCe_tPag == "17")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.PixEstatico;
+                        }
+                        else if (FormaPag.NFCe_tPag == "15")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.BoletoBancario;
+                        }
+                        else if (FormaPag.NFCe_tPag == "16")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.DepositoBancario;
+                        }
+                        else if (FormaPag.NFCe_tPag == "18")
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.TransferenciaCartCard;
+                        }
+                        else
+                        {
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.Outros;
+                        }
+                    }
+
+                    Venda.Pagamentos.Add(pagamentoSAT);
+                    pagamentoSAT = new SATReqVenda_Pagamentos();
+                }
+            }
+            return Venda;
+        }
+
+    }
+}

@@ -1,0 +1,275 @@
+Option Compare Text
+
+Imports Mireria
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+
+Namespace Bar.Util
+    ''' <summary>
+    ''' Shared helpers for table items. The data controllers are created on first use and cached for
+    ''' the life of the process.
+    ''' </summary>
+    Public Class Util_RotinasBar
+
+#Region "Variaveis"
+        Private Shared mControleMesa As ControleMesa
+        Private Shared mControleMesaItem As ControleMesaItem
+        Private Shared mControleMesaItemAcomp As ControleMesaItemAcomp
+
+
+#End Region
+
+
+
+#Region "Métodos Públicos"
+
+        ''' <summary>
+        ''' Does nothing for Nothing. Every side dish of the item gets the item's sold quantity.
+        ''' CInt rounds to the nearest integer with ties to even, so 2.5 becomes 2 and 1.5 becomes
+        ''' 2.
+        ''' </summary>
+        Public Shared Sub CancelarAcompanhamentosItem(ByVal mItemCacelado As MesaItem)
+            If mItemCacelado IsNot Nothing Then
+                Dim mLista = GetControleMesaItemAcomp().BuscarByWhere($"MesaItemID = {mItemCacelado.ID}").ToList
+                For Each acompanhamento In mLista
+                    acompanhamento.Quantidade = CInt(mItemCacelado.QuantidadeVendida)
+                    GetControleMesaItemAcomp().Atualizar(acompanhamento)
+                Next
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Extras are MesaItem rows whose AdicionalMesaItemID points at this item. They copy the
+        ''' parent's cancellation fields and quantities so they stay in step with it.
+        ''' </summary>
+        Public Shared Sub CancelarAdicionaisItem(ByVal mItemCacelado As MesaItem)
+            If mItemCacelado IsNot Nothing Then
+                Dim mListaAdicionais = GetAdicionaisItem(mItemCacelado)
+                For Each adicional In mListaAdicionais
+                    adicional.Cancelado = mItemCacelado.Cancelado
+                    adicional.CancelamentoDataHora = mItemCacelado.CancelamentoDataHora
+                    adicional.CancelamentoMotivo = mItemCacelado.CancelamentoMotivo
+                    adicional.CancelamentoUsuario = mItemCacelado.CancelamentoUsuario
+                    adicional.QuantidadeCancelada = mItemCacelado.QuantidadeCancelada
+                    adicional.QuantidadeVendida = mItemCacelado.QuantidadeVendida
+                    GetControleMesaItem().Atualizar(adicional)
+                Next
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' mItem must not be Nothing.
+        ''' </summary>
+        Public Shared Function GetAdicionaisItem(ByVal mItem As MesaItem) As List(Of MesaItem)
+            Return GetControleMesaItem().BuscarByField("AdicionalMesaItemID", mItem.ID)
+        End Function
+
+        Public Shared Function GetAcompanhamentosItem(ByVal mItem As MesaItem) As List(Of MesaItemAcomp)
+            Return GetControleMesaItemAcomp().BuscarByWhere($"MesaItemID = {mItem.ID}").ToList
+        End Function
+
+
+        ''' <summary>
+        ''' Adds the prefix and pads with zeros to the configured width. With prefix "C" and 4
+        ''' digits, "37" gives "C0037". Longer numbers are kept whole.
+        ''' </summary>
+        Public Shared Function GetNumeroCatracaFormatado(ByVal numero As String) As String
+
+            Return $"{Configuracao.MireriaConfig.Modulos_CatracaEletronicaPrefixo}{numero.ToString.PadLeft(Configuracao.MireriaConfig.Modulos_CatracaComandaQuantidadeDigitos, "0"c)}"
+        End Function
+
+        ''' <summary>
+        ''' Items from the same launch (same lancamento_guid) share one order number. A new launch
+        ''' takes the last number plus one, so 41 becomes 42.
+        ''' </summary>
+        Public Shared Function SetProximaSequencia(ByVal item As MesaItem, Optional ByVal listaItens As List(Of MesaItem) = Nothing) As MesaItem
+
+            If IsNothing(item) Then Return item
+            'pegar configuracao
+            Dim controleConfig = DataManager.Util.ControleFactory(Of MesaConfig).GetMesas
+            ' Needs at least one MesaConfig row, and only the first row is used.
+            Dim config = controleConfig.BuscarTodos.FirstOrDefault
+            Dim numeroPedido As Integer = config.pedido_sequencia_ultimo_numero + 1
+            ' Starts as a blank item so the sequence check below can run when no lookup replaces
+            ' it.
+            Dim mItemExistente As MesaItem = New MesaItem()
+
+            If IsNothing(listaItens) Then
+                Dim controleItem = DataManager.Util.ControleFactory(Of MesaItem).GetMesas
+                Dim itemDistinct = controleItem.BuscarByField("lancamento_guid", item.lancamento_guid)
+                If Not IsNothing(itemDistinct) Then
+                    mItemExistente = controleItem.BuscarByField("lancamento_guid", item.lancamento_guid).FirstOrDefault
+                End If
+            End If
+
+            ' A list supplied by the caller is searched in memory instead of the database. This
+            ' lets items of the same launch that are not saved yet share a number.
+            If Not IsNothing(listaItens) Then
+                mItemExistente = listaItens.FirstOrDefault(Function(i) i.lancamento_guid = item.lancamento_guid)
+            End If
+
+            ' At database version 28 or lower, the item is returned without a sequence and the
+            ' config is left unchanged.
+            If KDS.Service.GetVersaoBancoMesasConfig() > 28 Then
+
+                If Not IsNothing(mItemExistente) Then
+                    If mItemExistente.pedido_sequencia > 0 Then numeroPedido = mItemExistente.pedido_sequencia
+                End If
+                item.pedido_sequencia = numeroPedido
+                ' The stored last number is always set to the item's number, including a reused
+                ' one.
+                config.pedido_sequencia_ultimo_numero = item.pedido_sequencia
+                controleConfig.Atualizar(config)
+            End If
+
+            Return item
+        End Function
+
+        ''' <summary>
+        ''' Prints items that match the guid (all items when the guid is empty), are not cancelled,
+        ''' have a print sector, are not extras and were never printed. Because the filter uses And,
+        ''' GetSetor runs for every item, including cancelled ones.
+        ''' </summary>
+        Public Shared Sub ImprimirItensTanoMenu(ByVal mesaSelecionada As Mesa, ByVal guidItem As String)
+
+            Dim mItens = (From f In mesaSelecionada.Itens
+                          Where (String.IsNullOrEmpty(guidItem) OrElse f.lancamento_guid = guidItem) And
+                                Not f.Cancelado And
+                                CalraRio.Mireria.Bar.Impressoes.GerenciadorSetoresImpressao.GetSetor(f.CodigoMercadoria).Count > 0 And
+                                f.AdicionalMesaItemID = 0 And
+                                f.DataHoraImpressao = DateTime.MinValue).ToList
+
+            If mItens.Count > 0 Then
+                ' The first item's attendant name is used for the whole batch.
+                Using mFrm = New frmImpressao(mItens.ToList, mItens.FirstOrDefault.AtendenteItemNome, True,
+                                              False, True, mesaSelecionada)
+                    mFrm.mOrigemImpressao = "BAR"
+                    mFrm.ShowDialog()
+                End Using
+            End If
+
+            mItens = Nothing
+
+        End Sub
+
+        ''' <summary>
+        ''' Checks for online menu items not yet confirmed. Exceptions are swallowed, so a failed
+        ''' check does nothing and can simply be run again.
+        ''' </summary>
+        Public Shared Sub VerificarNotificacoes(ByVal form As Form)
+
+            Try
+                ' The Boolean is written into the filter as the text False.
+                Dim mFiltro = $" lancamento_confirmado = {False} And lancamento_origem = '{CalraRio.Mireria.Enumeradores.Util.GetEnumDescription(Configuracao.Enuns.Origem_Pedido.Itens_Pendentes)}'"
+                Dim mNotificacoes = GetControleMesaItem().BuscarByWhere(mFiltro).ToList
+                Dim mQtItens = mNotificacoes.Count
+
+                If mQtItens > 0 Then
+
+                    Dim mLista = mNotificacoes.GroupBy(Function(p) p.IDMesa).Select(Function(g) New With {.IdMesa = g.Key}).ToList
+
+                    If Configuracao.MireriaConfig.BAR_TaNoMenuAceiteAutomatico Then
+
+                        'Marca todos itens como visualizados
+                        For Each item In mNotificacoes
+
+                            ' Items are confirmed before printing. The next check filters on
+                            ' unconfirmed items, so a failed print is not retried there.
+                            item.lancamento_confirmado = True
+                            GetControleMesaItem().Atualizar(item)
+
+                        Next
+
+                        'imprime os itens
+                        If Not Configuracao.MireriaConfig.BAR_GerenciadorImpressao Then
+                            ' Items already printed are skipped by the DataHoraImpressao filter
+                            ' inside ImprimirItensTanoMenu.
+                            For Each item In mLista
+                                Dim Mesa = GetControleMesa().BuscarById(item.IdMesa)
+                                ImprimirItensTanoMenu(Mesa, String.Empty)
+
+                            Next
+                        End If
+
+                    Else
+                        If Configuracao.MireriaConfig.Modulos_AlertarMesas Then
+                            My.Computer.Audio.Play(My.Resources.NovoAlertaSonoro, Microsoft.VisualBasic.AudioPlayMode.Background)
+                        End If
+
+                        Dim mIdMesaAutomatica As Integer
+                        Dim mItemAutomatico As String
+
+                        ' With one table, the first pending item's guid is passed even when that
+                        ' table has several items. With more tables, both values stay at 0 and
+                        ' Nothing.
+                        If mLista.Count = 1 Then
+                            Dim item = mNotificacoes.FirstOrDefault
+                            mIdMesaAutomatica = item.IDMesa
+                            mItemAutomatico = item.lancamento_guid
+                        End If
+                        Dim mAcaoNotificacao As Action = Sub()
+                                                             VerificarPedidoTaNoMenu(mIdMesaAutomatica, mItemAutomatico)
+                                                         End Sub
+                        ' Invoke runs the notification on the form's thread, so this method can be
+                        ' called from a background thread. The form's handle must already exist.
+                        form.Invoke(Sub()
+                                        Visao.UtilVisao.CriarNotificacao("Tá no menu", "Atenção!",
+                                                              "Existem novas notificações dos seus clientes!",
+                                                              My.Resources.delivery_origem_alrarel, 5,
+                                                              mAcaoNotificacao)
+
+                                    End Sub)
+
+                    End If
+
+                End If
+            Catch e As Exception
+            End Try
+        End Sub
+
+
+#End Region
+
+#Region "Metodos Privados"
+
+        Private Shared Sub VerificarPedidoTaNoMenu(ByVal idMesa As Integer, ByVal guidItem As String)
+            Using Frm = New frmTanoMenuGerenciadorPedidos(idMesa, guidItem)
+                Frm.ShowDialog()
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Built once from the bar database type read at first call. Later changes to the config do
+        ''' not reach the cached controller.
+        ''' </summary>
+        Private Shared Function GetControleMesa() As ControleMesa
+            If mControleMesa Is Nothing Then
+                mControleMesa = New ControleMesa(DataManager.Util.StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.TipoLocal_Bar))
+                mControleMesa.Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
+                mControleMesa.Local = Configuracao.Enuns.TipoLocal.TipoLocal_Bar
+            End If
+            Return mControleMesa
+        End Function
+
+        Private Shared Function GetControleMesaItem() As ControleMesaItem
+            If mControleMesaItem Is Nothing Then
+                mControleMesaItem = New ControleMesaItem(DataManager.Util.StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.TipoLocal_Bar))
+                mControleMesaItem.Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
+                mControleMesaItem.Local = Configuracao.Enuns.TipoLocal.TipoLocal_Bar
+            End If
+            Return mControleMesaItem
+        End Function
+
+        Private Shared Function GetControleMesaItemAcomp() As ControleMesaItemAcomp
+            If mControleMesaItemAcomp Is Nothing Then
+                mControleMesaItemAcomp = New ControleMesaItemAcomp(DataManager.Util.StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.TipoLocal_Bar))
+                mControleMesaItemAcomp.Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
+                mControleMesaItemAcomp.Local = Configuracao.Enuns.TipoLocal.TipoLocal_Bar
+            End If
+            Return mControleMesaItemAcomp
+        End Function
+
+#End Region
+
+    End Class
+End Namespace

@@ -1,0 +1,27 @@
+Imports DorvoTia.Lib.Core
+Imports DorvoTia.Lib.Core.ApiProviders
+Imports Mireria
+Imports Mireria.Configuracao
+Imports Mireria.DataManager
+
+Namespace BriveVo.Requests
+Public Class ApiVendedores
+
+    Public Shared Function GetVendedores(Optional nome As String = Nothing) As List(Of DataManager.Modelo.Vendedor)
+        Dim manager = DorvoTia.Lib.Core.ApiManager.Create()
+        Dim provider As BriveVoProvider = manager.UseProvider(Of BriveVoProvider)(MireriaConfig.BRIVEVO_Config, MireriaConfig.BrivevoTimeout)
+
+        ' A timestamp is sent only when a local seller is already linked (BriveVoUsuarioID >
+        ' 0). Otherwise it is empty.
+        Dim vendedoresIntegrados = Util.ControleFactory(Of Modelo.Vendedor).GetLocal().BuscarByWhere("[BriveVoUsuarioID]>0")
+        Dim newtimestamp As String = If(vendedoresIntegrados.Count() > 0, MireriaConfig.BRIVEVO_FuncionariosTimeStamp, String.Empty)
+        Dim vendedores As List(Of DataManager.Modelo.Vendedor) = provider.Employees.GetEmployees(newtimestamp, Nothing, Nothing, nome)
+        ' The stored timestamp is the one just sent, not one from the response. With no linked
+        ' sellers it is cleared.
+        MireriaConfig.BRIVEVO_FuncionariosTimeStamp = newtimestamp
+
+        Return vendedores
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,62 @@
+Option Compare Text
+
+Imports System.IO
+
+Namespace Util.AcessoRemoto
+''' <summary>
+'''     Módulo para acesso remoto
+''' </summary>
+Public Class AcessoRemoto
+
+
+    Public Shared Sub AbrirRemoto()
+
+        Dim url = "http://downloads.example/downloads/remoto.exe"
+        Dim SaveToPath = "\ACESSO REMOTO.exe"
+        Dim caminho As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), SaveToPath)
+
+        If (File.Exists(caminho)) Then
+            If (MsgBox("Deseja atualizar o aplicativo remoto?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + vbDefaultButton2, "Aviso") = MsgBoxResult.Yes) Then
+                Util_DownloadFileUrl(url, caminho)
+                Process.Start(caminho)
+            Else
+                Process.Start(caminho)
+            End If
+
+        Else
+            Util_DownloadFileUrl(url, caminho)
+            Process.Start(caminho)
+        End If
+
+    End Sub
+
+
+    Private Shared Sub Util_DownloadFileUrl(url As String, SaveToPath As String)
+
+        url = "http://" & Replace(url, "http://", "", Compare:=vbTextCompare)
+
+        Dim objXmlHttpReq = CreateObject("Microsoft.XMLHTTP") 'Object    
+        Dim objADOStream  'Object    
+
+        With objXmlHttpReq
+            .Open("GET", url, False)
+            .setRequestHeader("If-None-Match", "\doesnt-match-anything\")
+            .Send
+        End With
+
+        url = objXmlHttpReq.responseBody.ToString()
+
+        If objXmlHttpReq.Status = 200 Then
+            objADOStream = CreateObject("ADODB.Stream")
+            objADOStream.Open
+            objADOStream.Type = 1
+            objADOStream.Write(objXmlHttpReq.responseBody)
+            objADOStream.SaveToFile(SaveToPath, 2)
+            objADOStream.Close
+
+        End If
+
+    End Sub
+
+End Class
+End Namespace

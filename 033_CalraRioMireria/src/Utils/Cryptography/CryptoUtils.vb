@@ -1,0 +1,89 @@
+Imports System.IO
+Imports System.Security.Cryptography
+
+Namespace Utils.Cryptography
+    Public Class CryptoUtils
+        Public Shared Function Crypt(ByVal original As String) As Byte()
+            ' Empty or Nothing input returns here, because the helper's guard would throw
+            ' ArgumentNullException for it.
+            If String.IsNullOrEmpty(original) Then Return New Byte(0) {}
+            Using aes As Aes = System.Security.Cryptography.Aes.Create()
+                Dim encrypted As Byte() = EncryptStringToBytes_Aes(original, aes.Key, aes.IV)
+                Return encrypted
+            End Using
+        End Function
+
+        Public Shared Function Decrypt(ByVal encrypted As Byte()) As String
+            ' Only Nothing is caught here. An empty array still reaches the helper and throws
+            ' ArgumentNullException.
+            If encrypted Is Nothing Then Return String.Empty
+            Using aes As Aes = System.Security.Cryptography.Aes.Create()
+                Dim roundtrip As String = DecryptStringFromBytes_Aes(encrypted, aes.Key, aes.IV)
+                Return roundtrip
+            End Using
+        End Function
+
+        Private Shared Function EncryptStringToBytes_Aes(ByVal plainText As String, ByVal Key As Byte(), ByVal IV As Byte()) As Byte()
+            ' These guards treat an empty value like Nothing and report both as
+            ' ArgumentNullException.
+            If plainText Is Nothing OrElse plainText.Length <= 0 Then Throw New ArgumentNullException("plainText")
+            If Key Is Nothing OrElse Key.Length <= 0 Then Throw New ArgumentNullException("Key")
+            If IV Is Nothing OrElse IV.Length <= 0 Then Throw New ArgumentNullException("IV")
+            Dim encrypted As Byte()
+            Using aesAlg As Aes = System.Security.Cryptography.Aes.Create()
+                aesAlg.Key = Key
+                aesAlg.IV = IV
+                Dim encryptor As ICryptoTransform = aesAlg.CreateEncryptor(aesAlg.Key, aesAlg.IV)
+                Using msEncrypt As New MemoryStream()
+                    Using csEncrypt As New CryptoStream(msEncrypt, encryptor, CryptoStreamMode.Write)
+                        Using swEncrypt As New StreamWriter(csEncrypt)
+                            ' StreamWriter encodes as UTF-8 by default, and the StreamReader below
+                            ' decodes the same way.
+                            swEncrypt.Write(plainText)
+                        End Using
+                        ' Read only after the writer is disposed. Disposing closes the
+                        ' CryptoStream, which writes the final padded block; reading earlier would
+                        ' return truncated ciphertext.
+                        encrypted = msEncrypt.ToArray()
+                    End Using
+                End Using
+            End Using
+            Return encrypted
+        End Function
+
+        Private Shared Function DecryptStringFromBytes_Aes(ByVal cipherText As Byte(), ByVal Key As Byte(), ByVal IV As Byte()) As String
+            If cipherText Is Nothing OrElse cipherText.Length <= 0 Then Throw New ArgumentNullException("cipherText")
+            If Key Is Nothing OrElse Key.Length <= 0 Then Throw New ArgumentNullException("Key")
+            If IV Is Nothing OrElse IV.Length <= 0 Then Throw New ArgumentNullException("IV")
+            Dim plaintext As String = Nothing
+            Using aesAlg As Aes = System.Security.Cryptography.Aes.Create()
+                aesAlg.Key = Key
+                aesAlg.IV = IV
+                Dim decryptor As ICryptoTransform = aesAlg.CreateDecryptor(aesAlg.Key, aesAlg.IV)
+                ' Bytes not produced with this Key and IV normally fail the padding check and
+                ' throw CryptographicException.
+                Using msDecrypt As New MemoryStream(cipherText)
+                    Using csDecrypt As New CryptoStream(msDecrypt, decryptor, CryptoStreamMode.Read)
+                        Using srDecrypt As New StreamReader(csDecrypt)
+                            plaintext = srDecrypt.ReadToEnd()
+                        End Using
+                    End Using
+                End Using
+            End Using
+            Return plaintext
+        End Function
+
+        Public Overrides Function ToString() As String
+            Return MyBase.ToString()
+        End Function
+
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Return MyBase.Equals(obj)
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return MyBase.GetHashCode()
+        End Function
+
+    End Class
+End Namespace

@@ -1,0 +1,561 @@
+Option Compare Text
+
+Imports System.Security.Principal
+Imports MensagensAjuda.Tasks
+Imports Newtonsoft
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.Configuracao.Modelos
+Imports Mireria.Configuracao.Modelos.Tipos
+Imports Mireria.DataManager
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports Mireria.PrintManager
+Imports CalraRio.Mireria.CertificateCloud
+Imports CalraRio.Mireria.Comunicacao
+Imports CalraRio.Mireria.Modelos.InterfaceRetonoDll
+Imports CalraRio.Mireria.Serializacao.Binaria
+Imports CalraRio.Mireria.Util
+Imports CalraRio.Mireria.AcoesUsuario
+Imports CalraRio.Mireria.Modelos
+Imports CalraRio.Mireria.Vendas
+Imports CalraRio.Mireria.Util.Propaganda
+Imports CalraRio.Mireria.Util.Controles
+
+Partial Public Class frmPrincipal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tblLayoutDadosCertificado As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblCertificadoExpirandoDias As System.Windows.Forms.Label
+
+    Private codigoBarra As String
+    ''' <summary>
+    ''' Barcode lengths that start a sale; the 8-character length is written inline.
+    ''' </summary>
+    Private Const TAMANHO_CODIGO As Integer = 13
+    Private Const TAMANHO_CODIGO12 As Integer = 12
+    Private Const TAMANHO_CODIGO14 As Integer = 14
+
+    ''' <summary>
+    ''' Reopens the sale kept by the serializer after an interrupted sale. Goods are enqueued before
+    ''' the client, and the sale form receives them in that order.
+    ''' </summary>
+    Private Sub TesteHouveTravamentoVenda()
+        If MireriaConfig.NFCe_Ativado Then
+            CheckForIllegalCrossThreadCalls = False
+            If Serializador.Validou Then
+                Try
+                    Dim f As New Queue(Of Object)
+                    f.Enqueue(Serializador.GetMercadorias)
+                    f.Enqueue(Serializador.GetCliente)
+                    Dim frmVendasCaixa As New frmVendasCaixa(f)
+                    frmVendasCaixa.ShowDialog(Me)
+                Catch ex As Exception
+                    LogException.Main(ex)
+                    MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End Try
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' When the CSC or its order is missing, registers help message CSC-9999 once per session,
+    ''' shows it, and opens the NFC-e settings. A CNPJ that differs from the logged-in company's
+    ''' shows CSC-9991.
+    ''' </summary>
+    Private Sub ValidarInformacoesNFCe()
+        If Not MireriaConfig.NFCe_Ativado Then
+            Exit Sub
+        End If
+
+        If String.IsNullOrEmpty(MireriaConfig.NFCe_CSC) Or String.IsNullOrEmpty(MireriaConfig.NFCe_OrdemCSC) Then
+            If Sessao.MensagemAjudaHelper().Mensagens IsNot Nothing Then
+                If Sessao.MensagemAjudaHelper().Mensagens.Mensagens.Where(Function(c) c.CodigoErro.Equals("CSC-9999", StringComparison.OrdinalIgnoreCase)).Count = 0 Then
+                    Dim item As New ItemMensagem
+                    item.CodigoErro = "CSC-9999"
+
+                    item.CodigoFaq = "1"
+                    item.CodigoProduto = Tipos.Produto.Mireria
+                    item.Mensagem = MireriaConfig.NFCe_MensagemCSC
+                    Sessao.MensagemAjudaHelper().Mensagens.Mensagens.Add(item)
+                End If
+            End If
+            Using frmMensagem As Form = Sessao.MensagemAjudaHelper().ExibirFormularioMensagem("CSC-9999")
+                frmMensagem.ShowDialog()
+            End Using
+
+            AbrirFormConfigNFCe()
+        End If
+
+        ' With no logged-in company the right side is Nothing, which VB compares as an empty
+        ' string. Option Compare Text makes the match case-insensitive.
+        If Not MireriaConfig.NFCe_CNPJ = Sessao.EmpresaLogada?.CNPJ Then
+            If Not IsNothing(Sessao.MensagemAjudaHelper().Mensagens) AndAlso Sessao.MensagemAjudaHelper().Mensagens.Mensagens.Where(Function(c) c.CodigoErro.Equals("CSC-9991", StringComparison.OrdinalIgnoreCase)).Count = 0 Then
+                Dim item As New ItemMensagem
+                item.CodigoErro = "CSC-9991"
+                item.CodigoFaq = ""
+                item.CodigoProduto = Tipos.Produto.Mireria
+                item.Mensagem = MireriaConfig.NFCe_MensagemCNPJ
+                Sessao.MensagemAjudaHelper().Mensagens.Mensagens.Add(item)
+            End If
+
+            If Not IsNothing(Sessao.MensagemAjudaHelper().Mensagens) Then
+                Using frmMensagem As Form = Sessao.MensagemAjudaHelper().ExibirFormularioMensagem("CSC-9991")
+                    frmMensagem.ShowDialog()
+                End Using
+            End If
+
+            Exit Sub
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Skips entirely on database schema versions below 57. The cloud certificate counts as
+    ''' configured only when the flag is set and both client id and client secret are non-empty.
+    ''' Otherwise the store record's flag decides.
+    ''' </summary>
+    Private Sub CertificateCloudUpdate()
+        If SQLCreator.VersaoBanco < 57 Then
+            Return
+        End If
+        Dim is_certificateCloud = MireriaConfig.NFCe_IsCertificateCloud
+        If is_certificateCloud Then
+            is_certificateCloud = Not String.IsNullOrEmpty(MireriaConfig.NFCe_CertificateCloudClientId)
+            is_certificateCloud = is_certificateCloud And Not String.IsNullOrEmpty(MireriaConfig.NFCe_CertificateCloudClientSecret)
+        End If
+        Dim compra As Empresa = Me.GetIntegrarLojasAtual()
+        If (Not is_certificateCloud) And (Not IsNothing(compra)) Then
+            is_certificateCloud = compra.CertificadoDigital_NuvemAtivada
+            ' Adopts the store record's cloud credentials into the local configuration, marks the
+            ' installed certificate as not in use, and persists them before any certificate is
+            ' fetched.
+            If is_certificateCloud Then
+                MireriaConfig.NFCe_IsCertificateCloud = is_certificateCloud
+                MireriaConfig.NFCe_CertificadoInstalado = Not is_certificateCloud
+
+                MireriaConfig.NFCe_CertificateCloudClientId = compra.CertificadoDigital_ID
+                MireriaConfig.NFCe_CertificateCloudClientSecret = compra.CertificadoDigital_Secret
+                MireriaConfig.NFCe_CertificadoArquivo = compra.CertificadoDigital_Arquivo
+
+                SalvarConfiguracaoBase()
+            End If
+        End If
+        If Not is_certificateCloud Then
+            Return
+        End If
+
+        ' On a cloud server the local credentials overwrite the store record in memory. They reach
+        ' the database only if the certificate download below succeeds and the record is saved.
+        If MireriaConfig.ServidorTipo = TipoServidor.Nuvem AndAlso Not IsNothing(compra) Then
+            compra.CertificadoDigital_ID = MireriaConfig.NFCe_CertificateCloudClientId
+            compra.CertificadoDigital_Secret = MireriaConfig.NFCe_CertificateCloudClientSecret
+            compra.CertificadoDigital_Arquivo = MireriaConfig.NFCe_CertificadoArquivo
+        End If
+
+        If IsNothing(compra) Then
+            compra = Sessao.EmpresaLogada
+        End If
+        ' Falls back to the logged-in company when no store record was found.
+        Dim certificateItem = CertificateCloudInfoController.GetCertificateCorrect(compra)
+
+        If (IsNothing(certificateItem)) Then
+            MessageBox.Show(Me, "O Certificado Digital não está configurado corretamente!", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Return
+        End If
+
+        If (Not IsNothing(compra)) Then
+            ' Without a certificate file nothing is saved, neither the store record nor the local
+            ' configuration.
+            If IsNothing(certificateItem.CertificadoArquivoBase64) Then
+                Return
+            End If
+            compra.CertificadoDigital_Arquivo = certificateItem.CertificadoArquivoBase64
+            compra.CertificadoDigital_Senha = certificateItem.CertificadoSenha
+            Try
+                ' Local and server records are updated in separate Try blocks, so a failure on one
+                ' is logged and does not stop the other.
+                Dim controle = ControleFactory(Of Empresa).GetLocal
+                controle.Atualizar(compra)
+            Catch ex As Exception
+                LogException.Main(ex)
+            End Try
+            Try
+                Dim controle = ControleFactory(Of Empresa).GetServer
+                controle.Atualizar(compra)
+            Catch ex As Exception
+                LogException.Main(ex)
+            End Try
+        End If
+        Try
+            MireriaConfig.NFCe_Certificado = certificateItem.CertificadoSubject
+            MireriaConfig.NFCe_CertificadoArquivo = certificateItem.CertificadoArquivoBase64
+            MireriaConfig.NFCe_CertificadoSenha = certificateItem.CertificadoSenha
+            MireriaConfig.NFCe_X509Certificado = certificateItem.CertificadoX509
+            MireriaConfig.NFCe_X509CertificadoValidade = certificateItem.CertificateCloudValidaty
+            SalvarConfiguracaoBase()
+        Catch ex As Exception
+            LogException.Main(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes the whole configuration as JSON into the first active ECFConfig row for this
+    ''' terminal's MAC. When no active row exists, nothing is saved and no error is raised.
+    ''' </summary>
+    Private Sub SalvarConfiguracaoBase()
+        Dim stringConexao As String = StringConexaoFactory.GetDefaultStringConnectionRemoto
+        Dim controleECFConfig As New ControleECFConfig(stringConexao)
+        Dim configuracao As MireriaConfig = New MireriaConfig
+        Dim jsonString As String = JsonConvert.SerializeObject(configuracao)
+        Dim end_mac As String = GetEnderecoMAC()
+        Dim listaBase As List(Of ECFConfig) = controleECFConfig.BuscarByField("EnderecoMAC", end_mac).Where(Function(f) f.Desativar = False).ToList
+        If listaBase.Count > 0 Then
+            listaBase.FirstOrDefault.PDVConfig = jsonString
+            controleECFConfig.Atualizar(listaBase.FirstOrDefault)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns the MAC of the first adapter whose PNPDeviceID contains "PCI" or "USB" in any case,
+    ''' which excludes virtual adapters without such an id. The result depends on the enumeration
+    ''' order of adapters. When none matches, the computer name is returned instead, so ECFConfig
+    ''' rows may be keyed by either.
+    ''' </summary>
+    Private Function GetEnderecoMAC() As String
+        Try
+            Dim possuiEnderecoMAC As Boolean = False
+            For Each adaptadorRede As System.Net.NetworkInformation.NetworkInterface In Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
+                For Each propertyData As Management.PropertyData In GetPropriedadesPlacadeRede(adaptadorRede.Description)
+                    If "PNPDeviceID" = propertyData.Name Then
+                        Dim nomePCI As String = String.Empty
+                        If Not String.IsNullOrEmpty(CStr(propertyData.Value)) Then
+                            nomePCI = CStr(propertyData.Value)
+                        End If
+                        possuiEnderecoMAC = InStr(nomePCI, "PCI", CompareMethod.Text) > 0 Or InStr(nomePCI, "USB", CompareMethod.Text) > 0
+                        If possuiEnderecoMAC Then
+                            Return adaptadorRede.GetPhysicalAddress.ToString
+                        End If
+                    End If
+                Next
+            Next
+
+            Return My.Computer.Name
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Collects every property of each adapter whose Name or Description occurs inside the given
+    ''' adapter description, compared case-insensitively.
+    ''' </summary>
+    Private Function GetPropriedadesPlacadeRede(NomePlacadeRede As String) As List(Of Management.PropertyData)
+        Dim propertyDatas As New List(Of Management.PropertyData)
+        Dim QueryBD As String = String.Format("select * from Win32_NetworkAdapter ", NomePlacadeRede)
+        Dim mWmi As New Management.ManagementObjectSearcher(QueryBD)
+        For Each d As Management.ManagementObject In mWmi.Get
+            If InStr(NomePlacadeRede, CStr(d.Item("Name")), CompareMethod.Text) > 0 Or InStr(NomePlacadeRede, CStr(d.Item("Description")), CompareMethod.Text) > 0 Then
+                For Each propertyData As Management.PropertyData In d.Properties
+                    propertyDatas.Add(propertyData)
+                Next
+            End If
+        Next
+        Return propertyDatas
+    End Function
+
+
+    Private Function GetIntegrarLojasAtual() As Empresa
+        Dim compra As Empresa
+
+        Try
+            ' The CNPJ is embedded in the LIKE filter with single quotes doubled. On any error the
+            ' failure is logged and Nothing is returned.
+            compra = GetControleIntegrarLojasRede.BuscarByWhere($"[CNPJ] LIKE '{Replace(Sessao.EmpresaLogada.CNPJ, "'", "''")}'").FirstOrDefault
+        Catch ex As Exception
+            LogException.Main(ex)
+        End Try
+
+        Return compra
+    End Function
+
+    Private Function GetControleIntegrarLojasLocal() As ControleEmpresa
+        GetControleIntegrarLojasLocal = ControleFactory(Of Empresa).GetLocal
+    End Function
+
+    Private Function GetControleIntegrarLojasRede() As ControleEmpresa
+        GetControleIntegrarLojasRede = ControleFactory(Of Empresa).GetServer
+    End Function
+
+    Public Function ValidarCertificado(Optional exibirForm As Boolean = True)
+
+        ' Hidden first so the banner stays visible only while the certificate is inside the
+        ' warning window.
+        tblLayoutDadosCertificado.Visible = False
+        If Not MireriaConfig.NFCe_Ativado Then
+            Return Nothing
+        End If
+
+        ' Whole days until the certificate expires, negative once it has expired. For example, a
+        ' validity 5 days ahead with a 30-day threshold shows the warning and "05 DIAS.".
+        Dim data_cert As Integer = DateDiff(DateInterval.Day, DateTime.Now, MireriaConfig.NFCe_X509CertificadoValidade)
+
+        If data_cert < CInt(MireriaConfig.NFCe_CertificadoDiasParaExpirar) Then
+            If exibirForm Then
+                Dim frm As New frmCertificadoValidacao(data_cert)
+                frm.ShowDialog(Me)
+            End If
+            lblCertificadoExpirandoDias.Text = String.Format("{0} DIAS.", Format(data_cert, "00"))
+            tblLayoutDadosCertificado.Visible = True
+        End If
+
+        ' Runs whether or not the certificate is near expiry.
+        VerificarNovosCertificados()
+
+        ' Returns Nothing when NFC-e is disabled and True otherwise.
+        Return True
+    End Function
+
+    Private Sub ConfigurarQueroBonus()
+        Dim compra As Empresa = GetIntegrarLojasAtual()
+
+        If compra Is Nothing Then
+            Exit Sub
+        End If
+
+        If String.IsNullOrEmpty(compra.QueroBonus_JsonConfig) Then
+            Exit Sub
+        End If
+
+        ' Parse throws on malformed JSON, and nothing in this method catches it.
+        Dim jsonConfig As JObject = JObject.Parse(compra.QueroBonus_JsonConfig)
+
+        MireriaConfig.QueroBonus_ClientId = CStr(jsonConfig("client_id"))
+        MireriaConfig.QueroBonus_ClientSecret = CStr(jsonConfig("client_secret"))
+
+    End Sub
+
+#Region "CODIGO DE BARRAS"
+
+    ''' <summary>
+    ''' Lengths are checked one after another, not as alternatives. A sale that finds its product
+    ''' clears codigoBarra, so the later checks see an empty code. Lengths other than 14, 13, 12 and
+    ''' 8 are ignored.
+    ''' </summary>
+    Public Sub ProcessarLeituraCodigoBarras()
+        If Me.codigoBarra.Length = TAMANHO_CODIGO14 Then
+            IniciarVendaPorLeitura14Caracteres()
+        End If
+
+        If Me.codigoBarra.Length = TAMANHO_CODIGO Then
+            IniciarVendaPorLeitura()
+        End If
+
+        If codigoBarra.Length = TAMANHO_CODIGO12 Then
+            IniciarVendaPorLeitura12Caracteres()
+        End If
+
+        If codigoBarra.Length = 8 Then
+            IniciarVendaPorLeitura8Caracteres()
+        End If
+
+
+    End Sub
+
+    Private Sub IniciarVendaPorLeitura8Caracteres()
+        If Not MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem Then
+            Exit Sub
+        End If
+
+        Dim tipoPesquisa As String
+        Try
+
+            If Not codigoBarra.Length = 8 Then
+                Exit Sub
+            End If
+
+            Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
+            Select Case MireriaConfig.Vendas_TipoPesquisa
+                Case TipoPesquisa.ID
+                    tipoPesquisa = "ID"
+                Case TipoPesquisa.CodigoBarra
+                    tipoPesquisa = "CodigoBarra"
+                Case TipoPesquisa.Referencia
+                    tipoPesquisa = "Referencia"
+            End Select
+
+            ' Only the first match is sold, as one unit at its sale price.
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+
+            If ids.Count < 1 Then
+                Exit Sub
+            End If
+            ' Cleared only after a product is found, so an unmatched code is kept in codigoBarra.
+            codigoBarra = String.Empty
+            Dim item As New PedidoItem
+            item.Mercadoria = ids(0)
+            item.Preco = ids(0).PrecoVenda
+            item.PrecoBruto = ids(0).PrecoVenda
+            item.Indice = 1
+            item.Quantidade = 1
+            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
+            f.Add(item)
+            ' The sale form receives a queue holding a single list of items.
+            Dim q As Queue(Of Object) = New Queue(Of Object)
+            q.Enqueue(f)
+
+            Dim vendas_caixa As New frmVendasCaixa(q)
+            vendas_caixa.ShowDialog(Me)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub IniciarVendaPorLeitura()
+        If Not MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem Then
+            Exit Sub
+        End If
+
+        Dim tipoPesquisa As String
+        Try
+
+            If Not codigoBarra.Length = TAMANHO_CODIGO Then
+                Exit Sub
+            End If
+
+            Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
+            Select Case MireriaConfig.Vendas_TipoPesquisa
+                Case TipoPesquisa.ID
+                    tipoPesquisa = "ID"
+                Case TipoPesquisa.CodigoBarra
+                    tipoPesquisa = "CodigoBarra"
+                Case TipoPesquisa.Referencia
+                    tipoPesquisa = "Referencia"
+            End Select
+
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+
+            If ids.Count < 1 Then
+                Exit Sub
+            End If
+            codigoBarra = String.Empty
+            Dim item As New PedidoItem
+            item.Mercadoria = ids(0)
+            item.Preco = ids(0).PrecoVenda
+            item.PrecoBruto = ids(0).PrecoVenda
+            item.Indice = 1
+            item.Quantidade = 1
+            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
+            f.Add(item)
+            Dim q As Queue(Of Object) = New Queue(Of Object)
+            q.Enqueue(f)
+
+            Dim vendas_caixa As New frmVendasCaixa(q)
+            vendas_caixa.ShowDialog(Me)
+            ' Only the 13-character path hands focus back to this form and the fiscal menu button
+            ' after the sale closes.
+            Me.Focus()
+            btnMenuFiscal.Focus()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+
+    Private Sub IniciarVendaPorLeitura12Caracteres()
+        If Not MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem Then
+            Exit Sub
+        End If
+
+        ' If the configured search type matches no case, this variant searches by Referencia.
+        Dim tipoPesquisa As String = "Referencia"
+        Try
+
+            If Not codigoBarra.Length = TAMANHO_CODIGO12 Then
+                Exit Sub
+            End If
+
+            Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
+            Select Case MireriaConfig.Vendas_TipoPesquisa
+                Case TipoPesquisa.ID
+                    tipoPesquisa = "ID"
+                Case TipoPesquisa.CodigoBarra
+                    tipoPesquisa = "CodigoBarra"
+                Case TipoPesquisa.Referencia
+                    tipoPesquisa = "Referencia"
+            End Select
+
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+
+            If ids.Count < 1 Then
+                Exit Sub
+            End If
+            codigoBarra = String.Empty
+            Dim item As New PedidoItem
+            item.Mercadoria = ids(0)
+            item.Preco = ids(0).PrecoVenda
+            item.PrecoBruto = ids(0).PrecoVenda
+            item.Indice = 1
+            item.Quantidade = 1
+            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
+            f.Add(item)
+            Dim q As Queue(Of Object) = New Queue(Of Object)
+            q.Enqueue(f)
+
+            Dim vendas_caixa As New frmVendasCaixa(q)
+            vendas_caixa.ShowDialog(Me)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+
+    Private Sub IniciarVendaPorLeitura14Caracteres()
+        If Not MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem Then
+            Exit Sub
+        End If
+
+        ' If the configured search type matches no case, this variant searches by Referencia.
+        Dim tipoPesquisa As String = "Referencia"
+        Try
+
+            If (Not codigoBarra.Length = TAMANHO_CODIGO14) Then
+                Exit Sub
+            End If
+
+            Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
+            Select Case MireriaConfig.Vendas_TipoPesquisa
+                Case TipoPesquisa.ID
+                    tipoPesquisa = "ID"
+                Case TipoPesquisa.CodigoBarra
+                    tipoPesquisa = "CodigoBarra"
+                Case TipoPesquisa.Referencia
+                    tipoPesquisa = "Referencia"
+            End Select
+
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+
+            If ids.Count < 1 Then
+                Exit Sub
+            End If
+            codigoBarra = String.Empty
+            Dim item As New PedidoItem
+            item.Mercadoria = ids(0)
+            item.Preco = ids(0).PrecoVenda
+            item.PrecoBruto = ids(0).PrecoVenda
+            item.Indice = 1
+            item.Quantidade = 1
+            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
+            f.Add(item)
+            Dim q As Queue(Of Object) = New Queue(Of Object)
+            q.Enqueue(f)
+
+            Dim vendas_caixa As New frmVendasCaixa(q)
+            vendas_caixa.ShowDialog(Me)
+        Catch ex As Exception
+        End Try
+    End Sub
+#End Region
+
+End Class

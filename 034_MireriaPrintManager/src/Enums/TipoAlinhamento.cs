@@ -1,0 +1,13 @@
+namespace Mireria.PrintManager.Enums
+{
+    /// <summary>
+    /// The spooler only distinguishes ESQUERDA/PADRAO (x=5) from the rest (x=60).
+    /// </summary>
+    public enum TipoAlinhamento
+    {
+        ESQUERDA = 0,
+        PADRAO = 1,
+        DIREITA = 2,
+        CENTRALIZADO = 3
+    }
+}

@@ -1,0 +1,101 @@
+using LiteDB;
+using System;
+using System.Collections.Generic;
+using System.Linq;
+
+namespace XmlAzureBackup.DataBase
+{
+    class BancoDadosLocal
+    {
+
+        LiteCollection<ModelDataBase> dadosAEnviar { get; set; }
+        public BancoDadosLocal(string caminhoParaSalvarBancoDeDadosXMLBackupTemp = "")
+        {
+            if (!string.IsNullOrEmpty(caminhoParaSalvarBancoDeDadosXMLBackupTemp))
+            {
+                // A non-empty folder gets a trailing backslash; an empty one puts the database
+                // file in the working directory.
+                caminhoParaSalvarBancoDeDadosXMLBackupTemp = caminhoParaSalvarBancoDeDadosXMLBackupTemp + @"\";
+            }
+
+            // Open database (or create if doesn't exist)
+            var db = new LiteDatabase(caminhoParaSalvarBancoDeDadosXMLBackupTemp + "XMLBackupTemp.db");
+            // Every instance opens the same file, so all of them share the one queue collection.
+            dadosAEnviar = db.GetCollection<ModelDataBase>("DadosAEnviar");
+
+        }
+
+
+
+        public bool GravarRegistro(string LocalArquivo)
+        {
+            try
+            {
+                ModelDataBase b = new ModelDataBase
+                {
+                    LocalArquivo = LocalArquivo,
+                    DataHoraAdicao = DateTime.Now
+                };
+                dadosAEnviar.Insert(b);
+
+                return true;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+        }
+        public bool InformarErro(string LocalArquivo, string Erro)
+        {
+            try
+            {
+                // FindOne matches on path alone, so with duplicate entries only the first found is
+                // updated.
+                ModelDataBase b = dadosAEnviar.FindOne(w => w.LocalArquivo == LocalArquivo);
+
+                if (b != null)
+                {
+                    b.MotivoErro = Erro;
+                    return dadosAEnviar.Update(b);
+                }
+
+                return false;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+        }
+
+        public bool ApagarRegistro(string LocalArquivo)
+        {
+            try
+            {
+                ModelDataBase b = dadosAEnviar.FindOne(x => x.LocalArquivo == LocalArquivo);
+
+                if (b != null)
+                {
+                    // Deletes one entry; a file queued twice leaves its other entry behind for the
+                    // timer to send again.
+                    dadosAEnviar.Delete(b.Id);
+
+                    return true;
+                }
+
+                return false;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+        }
+
+        public List<ModelDataBase> LerRegistros()
+        {
+            // Returns every record, failed ones included; nothing filters by MotivoErro.
+            return dadosAEnviar.FindAll().ToList();
+
+        }
+
+    }
+}

@@ -217,7 +217,7 @@ namespace MensagensAjuda
             
         }
 
-        public Form ExibirFormularioMensagem(string codigoErro, Dictionary<string, string> informacoesNota)
+        public Form ExibirFormularioMensagem(string codigoErro, Dictionary<string, string> informacoesNota = null)
         {
             if (mMenssagemPesquisada != null)
             {
@@ -369,6 +369,8 @@ namespace MensagensAjuda
         }
         #endregion
 
+        public static string UrlWsAjuda { get; set; } = @"http://www.servicos-ajuda.example/servicos/wsMsgAjuda.asmx";
+
         public wsMsgAjudaSoapClient getWsAjuda()
         {
             try
@@ -399,7 +401,7 @@ namespace MensagensAjuda
                 binding.ReaderQuotas.MaxNameTableCharCount = 16384;
                 binding.Security.Mode = BasicHttpSecurityMode.None;
                 binding.Security.Transport.ClientCredentialType = HttpClientCredentialType.None;
-                string url = @"http://www.servicos-ajuda.example/servicos/wsMsgAjuda.asmx";
+                string url = UrlWsAjuda;
                 EndpointAddress address = new EndpointAddress(url);
                 var ws = new wsMsgAjudaSoapClient(binding, address);
 

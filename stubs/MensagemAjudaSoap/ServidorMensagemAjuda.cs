@@ -1,0 +1,121 @@
+// Stand-in for the help-message SOAP web service (wsMsgAjuda.asmx, operation getMsgAjuda) that
+// MensagensAjuda.Tasks (014_Alrarel) calls. It answers SOAP 1.1 on 127.0.0.1 from a JSON data
+// file (mensagens.json beside it): all the messages the file holds for the asked application.
+using System;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Text;
+using System.Threading;
+using System.Xml.Linq;
+using Newtonsoft.Json;
+using Newtonsoft.Json.Linq;
+
+namespace MensagemAjudaSoap
+{
+    public class ServidorMensagemAjuda : IDisposable
+    {
+        private static readonly XNamespace Soap = "http://schemas.xmlsoap.org/soap/envelope/";
+        private static readonly XNamespace Ns = "http://tempuri.org/";
+
+        private readonly HttpListener listener = new HttpListener();
+        private readonly string arquivoDados;
+        private Thread thread;
+
+        public ServidorMensagemAjuda(int porta, string arquivoDados = null)
+        {
+            this.arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "mensagens.json");
+            Url = "http://127.0.0.1:" + porta + "/servicos/wsMsgAjuda.asmx";
+            listener.Prefixes.Add("http://127.0.0.1:" + porta + "/");
+        }
+
+        public string Url { get; private set; }
+
+        public void Start()
+        {
+            listener.Start();
+            thread = new Thread(Atender) { IsBackground = true };
+            thread.Start();
+        }
+
+        public void Dispose()
+        {
+            listener.Close();
+        }
+
+        private void Atender()
+        {
+            while (listener.IsListening)
+            {
+                HttpListenerContext ctx;
+                try { ctx = listener.GetContext(); }
+                catch (Exception) { return; }
+                try { Responder(ctx); }
+                catch (Exception) { }
+            }
+        }
+
+        private void Responder(HttpListenerContext ctx)
+        {
+            XElement corpo;
+            int status = 200;
+            try
+            {
+                string pedido;
+                using (var rd = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
+                    pedido = rd.ReadToEnd();
+                XElement operacao = XDocument.Parse(pedido).Descendants().FirstOrDefault(e => e.Name.LocalName == "getMsgAjuda");
+                if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
+                string parametros = operacao.Elements().Select(e => e.Value).FirstOrDefault() ?? "";
+                corpo = new XElement(Ns + "getMsgAjudaResponse",
+                    new XElement(Ns + "getMsgAjudaResult", GetMsgAjuda(parametros)));
+            }
+            catch (Exception e)
+            {
+                status = 500;
+                corpo = new XElement(Soap + "Fault",
+                    new XElement("faultcode", "soap:Server"),
+                    new XElement("faultstring", e.Message));
+            }
+
+            var envelope = new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", Soap.NamespaceName),
+                new XElement(Soap + "Body", corpo));
+            byte[] bytes = Encoding.UTF8.GetBytes("<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting));
+            ctx.Response.StatusCode = status;
+            ctx.Response.ContentType = "text/xml; charset=utf-8";
+            ctx.Response.ContentLength64 = bytes.Length;
+            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
+            ctx.Response.Close();
+        }
+
+        /// <summary>
+        /// parametrosJson: {CodigoApp, DataAt, Token}; only CodigoApp picks the answer. The answer
+        /// is a ListaMensagens: Status (0 = ok), DataAt of the data, Mensagens and MensagensCount.
+        /// </summary>
+        private string GetMsgAjuda(string parametrosJson)
+        {
+            JObject parametros = JObject.Parse(parametrosJson);
+            int codigoApp = (int)parametros["CodigoApp"];
+
+            JObject dados = JsonConvert.DeserializeObject<JObject>(File.ReadAllText(arquivoDados, Encoding.UTF8),
+                new JsonSerializerSettings { DateParseHandling = DateParseHandling.None });
+            JObject app = dados["Aplicativos"].Children<JObject>().FirstOrDefault(a => (int)a["CodigoApp"] == codigoApp);
+            if (app == null)
+                return Resposta(1, "Aplicativo " + codigoApp + " não encontrado.", null, new JArray());
+
+            return Resposta(0, "OK", (string)app["DataAt"], (JArray)app["Mensagens"]);
+        }
+
+        private static string Resposta(int codigo, string descricao, string dataAt, JArray mensagens)
+        {
+            var resposta = new JObject
+            {
+                ["Status"] = new JObject { ["Codigo"] = codigo, ["Descricao"] = descricao },
+                ["DataAt"] = dataAt,
+                ["Mensagens"] = mensagens,
+                ["MensagensCount"] = mensagens.Count
+            };
+            return resposta.ToString(Formatting.None);
+        }
+    }
+}

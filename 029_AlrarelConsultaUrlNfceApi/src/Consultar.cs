@@ -16,7 +16,7 @@ namespace Alrarel.ConsultaUrlNfce.Api
     /// </summary>
     public class Consultar
     {
-        private const string UrlWebService = "https://nfce-urls.example/";
+        public static string UrlWebService { get; set; } = "https://nfce-urls.example/";
         private const string WebServiceApiKey = "YOUR_API_KEY";
 
         public static void BuscarURls(bool ignoreTimeout = true)

@@ -2,9 +2,6 @@ Imports Newtonsoft.Json
 
 Partial Public Class MireriaConfig
 
-    <JsonProperty>
-    Public Const SENHA_BD_CACHE As String = "YOUR_CACHE_DB_PASSWORD"
-    Private Const SENHA_BD_MESAS As String = "YOUR_TABLES_DB_PASSWORD"
 
 #Region "Servidor Banco de Dados"
 

@@ -15,6 +15,8 @@ Namespace Enuns
     ''' </summary>
     Public Enum TipoAtualizacaoCadastro
         PADRAO = 1
+        ' Names that other parts of the program use for these members, and members they add.
+        BaseCopia = 2
     End Enum
 
     Public Enum BalancaModelo
@@ -54,6 +56,16 @@ Namespace Enuns
         ''' NOTSELECTED carries no Description, unlike the other members.
         ''' </summary>
         NOTSELECTED = 3
+        ' Names the program also uses for the members above: NAO_IMPRIMIR does nothing,
+        ' VISUALIZAR asks, and ATENDIMENTO_AUTOMATICO (the default 3) is resolved on read.
+        <Description("Nenhuma ação")>
+        NAO_IMPRIMIR = NONE
+        <Description("Perguntar")>
+        VISUALIZAR = PERGUNTAR
+        ATENDIMENTO_AUTOMATICO = NOTSELECTED
+        <Description("Nenhuma ação")>
+        GerenciadorTEF = NONE
+        TransacoesCartaoCredito = 4
     End Enum
 
     Public Enum KDS_TipoHabilitado
@@ -70,6 +82,13 @@ Namespace Enuns
         IMPRIMIR_EMAIL = 3
         SELECIONAR = 4
         PERGUNTAR = 5
+        ' Names the program also uses: the DANFE goes by e-mail and is not printed, or the
+        ' user is asked.
+        ENVIAR_EMAIL = EMAIL
+        SEM_IMPRESSAO = EMAIL
+        NFCe_TipoEmissao_VESTIBULAR = EMAIL
+        QUESTIONA = PERGUNTAR
+        NFCe_TipoEmissao_MfeCe = PERGUNTAR
     End Enum
 
     Public Enum Origem_Pedido
@@ -79,6 +98,13 @@ Namespace Enuns
         TA_NO_MENU = 1
         <Description("comanda")>
         COMANDA = 2
+        ' Names that other parts of the program use for these members, and members they add.
+        <Description("ta_no_menu")>
+        Itens_Pendentes = TA_NO_MENU
+        <Description("ta_no_menu")>
+        LivreAtendimento_Restaurante = TA_NO_MENU
+        <Description("ta_no_menu")>
+        MIRERIA_LITE = TA_NO_MENU
     End Enum
 
     Public Enum PMDLLFabricante
@@ -110,6 +136,13 @@ Namespace Enuns
         BLOQUEADA = 3
         <Description("Possui Notificação")>
         NOTIFICACAO = 4
+        ' Names that other parts of the program use for these members, and members they add.
+        <Description("Consumo")>
+        Livre = CONSUMO
+        <Description("Conta Solicitada")>
+        Lacrada = BLOQUEADA
+        <Description("Possui Notificação")>
+        Incomum = NOTIFICACAO
     End Enum
 
     Public Enum TEF_POSWIFI_TIPO
@@ -135,12 +168,47 @@ Namespace Enuns
         CEGO = 1
         SISTEMA = 2
         COMPOSTO = 3
+        ' Names that other parts of the program use for these members, and members they add.
+        Pedido = 4
+        Apontamento = 5
+        CaixaUnico = 6
+        CaixaDuploLanchonete = 7
     End Enum
 
     Public Enum TipoLocal
         Remoto = 0
         Local = 1
         LocalMesa = 2
+        ' Names that other parts of the program use for these members, and members they add.
+        Loca = Local
+        Remota = Remoto
+        Mesas = LocalMesa
+        Vendas = Local
+        Retaguarda = Remoto
+        Cloud = Remoto
+        Nuvem = Remoto
+        Bar = LocalMesa
+        LocalBAR = LocalMesa
+        LocalServidor = LocalMesa
+        PDV = LocalMesa
+        Restaurante = LocalMesa
+        TipoLocal_Bar = LocalMesa
+        Transacao = LocalMesa
+        Cache = 3
+        Cliente = 4
+        Desenvolvimento = 5
+        Desktop = 6
+        ECF = 7
+        Empresa = 8
+        Filial = 9
+        LocalDAT = 10
+        LocalNoServidor = 11
+        Loja = 12
+        Online = 13
+        Principal = 14
+        Server = 15
+        Servidor = 16
+        Web = 17
     End Enum
 
     Public Enum TipoNumeroChamada
@@ -160,6 +228,32 @@ Namespace Enuns
         ''' </summary>
         NONE = 4
         ALRAREL_SHOP = 5
+        ' Names that other parts of the program use for these members, and members they add.
+        SQAZure = SQLSERVER
+        MSSQL = SQLSERVER
+        SqlCe = SQLSERVERCOMPACT
+        SQLExpress = 6
+        SqlCe_Reduzido = 7
+        Alrarel_ONLINE = 8
+        APP = 9
+        ApiFiscal = 10
+        BDDistribuido = 11
+        BriveVo = 12
+        BriveVoBR = 13
+        Cliente = 14
+        MED = 15
+        MireriaWebServer = 16
+        Nuvem = 17
+        Online = 18
+        Prevenda = 19
+        Restaurante = 20
+        SHOPINTEGRATION = 21
+        ServidorWeb = 22
+        sqlite = 23
+        TEF = 24
+        WEB_API = 25
+        WebServer = 26
+        WebService = 27
     End Enum
 
 End Namespace
@@ -183,6 +277,8 @@ Namespace Modelos.Tipos
     Public Enum FormaPesquisa
         Aleatoria
         Exata
+        ' Names that other parts of the program use for these members, and members they add.
+        CONTEM = Aleatoria
     End Enum
 
     Public Enum CancelarPor
@@ -198,11 +294,17 @@ Namespace Modelos.Tipos
     Public Enum TipoEtiquetaBalanca
         Preco
         Quantidade
+        ' Names that other parts of the program use for these members, and members they add.
+        VALOR = Preco
+        KG = Quantidade
+        Peso = Quantidade
     End Enum
 
     Public Enum TipoCodigo
         Numerico
         Alfanumerico
+        ' Names that other parts of the program use for these members, and members they add.
+        DescricaoAlfaNumerico = Alfanumerico
     End Enum
 
     Public Enum ModelosCatracaEletronica
@@ -229,12 +331,31 @@ Namespace Modelos.Tipos
         PrecoD
         <Description("E")>
         PrecoE
+        ' Names that other parts of the program use for these members, and members they add.
+        <Description("PADRAO")>
+        Normal = PrecoVenda
+        <Description("PADRAO")>
+        Padrão = PrecoVenda
+        <Description("A")>
+        A = PrecoA
+        <Description("B")>
+        B = PrecoB
+        <Description("C")>
+        C = PrecoC
+        <Description("D")>
+        D = PrecoD
+        <Description("E")>
+        E = PrecoE
     End Enum
 
     Public Enum TipoPesquisa
         Codigo
         Referencia
         EAN
+        ' Names that other parts of the program use for these members, and members they add.
+        Interno = Codigo
+        CodigoBarra = EAN
+        CodigoBarras = EAN
     End Enum
 
     Public Enum TipoAberturaRestaurante
@@ -250,6 +371,9 @@ Namespace Modelos.Tipos
         CodigoBarras
         Referencia
         Descricao
+        ' Names that other parts of the program use for these members, and members they add.
+        CODIGO_MERCADORIA = Codigo
+        PRODUTO = Descricao
     End Enum
 
 End Namespace
@@ -260,6 +384,20 @@ Namespace Enuns
         DLL
         Spooler
         PADRAO
+        ' Names that other parts of the program use for these members, and members they add.
+        APIDLLv2 = 3
+        Bar = 4
+        Bobina = 5
+        Escpos = 6
+        Grafico = 7
+        Matricial = 8
+        NENHUM = 9
+        NFCe = 10
+        Nao_Fiscal = 11
+        NotaVenda = 12
+        Texto = 13
+        Ticket = 14
+        nfcesat = 15
     End Enum
 
     ''' <summary>
@@ -321,6 +459,11 @@ Namespace Fiscal.Modelos
         RESTAURANTE_GENERICA
 
         NFCeImpressora
+        ' Names that other parts of the program use for these members, and members they add.
+        MODELO_ECF_BEMATECH = BEMATECH
+        MODELO_ECF_PATY = 14
+        DarumaMFD_A02_RS232 = 15
+        DarumaMFD_A02_USB = 16
 
     End Enum
 

@@ -1,0 +1,40 @@
+Imports System.Reflection
+
+''' <summary>
+''' Fixed facts about the running program: its folder, name, version and the INI files of the
+''' fiscal printer libraries that sit beside the executable.
+''' </summary>
+Public Class Informacoes
+
+    Public Const NomeComercial As String = "Mireria"
+
+    Public Const ElginArquivoConfig As String = "Elgin.ini"
+
+    Public Const SwedaArquivoConfig As String = "Sweda.ini"
+
+    ''' <summary>
+    ''' The folder of the program's files, without a trailing separator, so callers append
+    ''' "\Cache\cache.mdb" and the like.
+    ''' </summary>
+    Public Shared Function PastaExecutavel() As String
+        Return My.Application.Info.DirectoryPath
+    End Function
+
+    ''' <summary>
+    ''' Version of the program that is running (the entry assembly), or of this library when
+    ''' there is none.
+    ''' </summary>
+    Public Shared ReadOnly Property Versao As String
+        Get
+            Dim programa As Assembly = If(Assembly.GetEntryAssembly(), Assembly.GetExecutingAssembly())
+            Return programa.GetName().Version.ToString()
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property BematechArquivoConfigIni As String
+        Get
+            Return IO.Path.Combine(PastaExecutavel(), "BemaFI32.ini")
+        End Get
+    End Property
+
+End Class

@@ -14,7 +14,7 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
   /// </summary>
   public class RemoteConfigFunctions
   {
-    private const string WEBSERVICE_FUNCTIONS = "https://webservice.example";
+    public static string WEBSERVICE_FUNCTIONS { get; set; } = "https://webservice.example";
 
     public RemoteConfigAcoes Login(string Usuario, string Senha, string IP)
     {

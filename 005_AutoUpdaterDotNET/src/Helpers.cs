@@ -585,7 +585,7 @@ namespace AutoUpdaterDotNET
                 #region get downloadUrl and tempPath
                 Uri uri = new Uri(_downloadURL);
                 _tempPath = Path.Combine(Path.GetTempPath(), Uteis.GetFileName(_downloadURL));
-                string driveName = _tempPath.Left(3);
+                string driveName = Path.GetPathRoot(_tempPath);
                 #endregion
 
                 #region download

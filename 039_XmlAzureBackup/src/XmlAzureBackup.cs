@@ -12,7 +12,7 @@ namespace XmlAzureBackup
 {
     public class XmlAzureBackup
     {
-        const string AZURE_SERVIDOR = "https://xmlbackup.example/";
+        public static string AZURE_SERVIDOR { get; set; } = "https://xmlbackup.example/";
         const string AZURE_API = @"api/TokenGenerator";
 
 

@@ -8,7 +8,7 @@ namespace XmlAzureBackup.DataBase
     class BancoDadosLocal
     {
 
-        LiteCollection<ModelDataBase> dadosAEnviar { get; set; }
+        ILiteCollection<ModelDataBase> dadosAEnviar { get; set; }
         public BancoDadosLocal(string caminhoParaSalvarBancoDeDadosXMLBackupTemp = "")
         {
             if (!string.IsNullOrEmpty(caminhoParaSalvarBancoDeDadosXMLBackupTemp))
@@ -19,7 +19,8 @@ namespace XmlAzureBackup.DataBase
             }
 
             // Open database (or create if doesn't exist)
-            var db = new LiteDatabase(caminhoParaSalvarBancoDeDadosXMLBackupTemp + "XMLBackupTemp.db");
+            // Shared (LiteDB 4's default) lets the many instances open the one file at once.
+            var db = new LiteDatabase(new ConnectionString { Filename = caminhoParaSalvarBancoDeDadosXMLBackupTemp + "XMLBackupTemp.db", Connection = ConnectionType.Shared });
             // Every instance opens the same file, so all of them share the one queue collection.
             dadosAEnviar = db.GetCollection<ModelDataBase>("DadosAEnviar");
 

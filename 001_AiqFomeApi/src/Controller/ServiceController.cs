@@ -66,8 +66,8 @@ namespace AiqFome.Api.Controller
         /// o valor dessa propriedade vai depender do valor da propriedade _configModel.AmbienteHomologacao que altera se a api passa a bater no ambiente de teste ou de produção.
         /// </summary>
         private string _urlBase { get; set; } = "0123456789";
-        private const string UrlHomologacao = "https://homolog-alfredo.aiqfome.com/alfredo/";
-        private const string UrlProducao = "https://purple-box.aiqfome.com/alfredo/";
+        public static string UrlHomologacao { get; set; } = "https://homolog-alfredo.aiqfome.com/alfredo/";
+        public static string UrlProducao { get; set; } = "https://purple-box.aiqfome.com/alfredo/";
 
         /// <summary>
         /// Modelo base para os parametros de configuração do controle, os parametros vão ser utilizados para pegar o token, dados de loja, pedidos, itens e etc

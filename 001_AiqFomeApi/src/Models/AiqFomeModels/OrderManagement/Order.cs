@@ -53,7 +53,7 @@ namespace AiqFome.Api.Models.AiqFomeModels.OrderManagement
 
             if (this.is_ready)
             {
-                return OrderStatus.READ;
+                return OrderStatus.READY;
             }
 
             return OrderStatus.READ;

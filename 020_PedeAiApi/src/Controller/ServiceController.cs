@@ -21,8 +21,8 @@ namespace PedeAi.Api.Controller
     /// </summary>
     public class ServiceController
     {
-        private const string UrlHomologacao = "https://pdv.sandbox.pede.ai";
-        private const string UrlProducao = "https://pdv.pede.ai";
+        public static string UrlHomologacao { get; set; } = "https://pdv.sandbox.pede.ai";
+        public static string UrlProducao { get; set; } = "https://pdv.pede.ai";
         
         private string _webserviceUrl;
 
@@ -220,7 +220,7 @@ namespace PedeAi.Api.Controller
                         request = new RestRequest($"api/v1/orders/{{id}}/statuses/advance", Method.PUT);
                         if (driverCall)
                         {
-                            request.AddBody("{\"drive_call\" : true}");
+                            request.AddParameter("application/json", "{\"drive_call\" : true}", ParameterType.RequestBody);
                         }
                     }
                     // Added after the branch so it applies to whichever request was built.

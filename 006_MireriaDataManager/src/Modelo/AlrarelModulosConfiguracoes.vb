@@ -79,7 +79,7 @@ Namespace Modelo
                 Dim formatter As New BinaryFormatter()
                 formatter.Serialize(stream, Me)
                 stream.Position = 0
-                Return CType(formatter.Deserialize(stream), Auditoria)
+                Return CType(formatter.Deserialize(stream), AlrarelModulosConfiguracoes)
             End Using
         End Function
 

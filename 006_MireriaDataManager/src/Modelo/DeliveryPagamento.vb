@@ -10,9 +10,10 @@ Namespace Modelo
 ''' </summary>
 <Serializable()>
 Public Class DeliveryPagamento
-    Implements ModeloBase, ICloneable
+    Inherits ModeloBase
+    Implements ICloneable
 
-    Public Property Uuid As String Implements ModeloBase.Uuid
+    Public Property Uuid As String
     Public Property DeliveryUuid As String
 
 

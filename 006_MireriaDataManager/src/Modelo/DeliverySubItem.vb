@@ -10,9 +10,10 @@ Namespace Modelo
 <Serializable()>
 <BaseRestaurante()>
 Public Class DeliverySubItem
-    Implements ModeloBase, ICloneable
+    Inherits ModeloBase
+    Implements ICloneable
 
-    Public Property Uuid As String Implements ModeloBase.Uuid
+    Public Property Uuid As String
     Public Property ItemUuid As String
 
     Public Property Codigo As Long

@@ -28,7 +28,7 @@ Namespace Modelo
                 Dim formatter As New BinaryFormatter()
                 formatter.Serialize(stream, Me)
                 stream.Position = 0
-                Return CType(formatter.Deserialize(stream), Grupo)
+                Return CType(formatter.Deserialize(stream), GrupoAdicional)
             End Using
         End Function
     End Class

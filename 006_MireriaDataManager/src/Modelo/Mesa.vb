@@ -259,7 +259,7 @@ Namespace Modelo
 
         Private Function IsOnSelection(ByVal id As String, ByVal lista As List(Of String)) As Boolean
             Dim temp As Boolean
-            For Each selecionado In lista
+            For Each selecionado As String In lista
                 If id = selecionado Then temp = True : Exit For
             Next
             Return temp

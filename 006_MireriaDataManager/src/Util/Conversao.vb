@@ -661,11 +661,11 @@ Public Class Conversao
     ''' </summary>
     Public Shared Function GetCodigoPesquisa(mMercadoria As Mercadoria) As String
         Select Case Vendas_TipoPesquisa
-            Case Modelos.Tipos.TipoPesquisa.Interno
+            Case Configuracao.Modelos.Tipos.TipoPesquisa.Interno
                 Return CStr(mMercadoria.ID)
-            Case Modelos.Tipos.TipoPesquisa.CodigoBarra
+            Case Configuracao.Modelos.Tipos.TipoPesquisa.CodigoBarra
                 Return mMercadoria.CodigoBarra
-            Case Modelos.Tipos.TipoPesquisa.Referencia
+            Case Configuracao.Modelos.Tipos.TipoPesquisa.Referencia
                 Return mMercadoria.Referencia
             Case Else
                 Return CStr(mMercadoria.ID)

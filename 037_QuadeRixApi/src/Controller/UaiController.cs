@@ -246,7 +246,7 @@ namespace QuadeRix.Api.Controller
         public ResultModel SetUpdateCategoryById(int idCategoria, CategoryModel jsonCategory)
         {
             // The path id and the body are passed separately, and nothing here checks that
-            // jsonCategory.id_categoria matches idCategoria.
+            // jsonCategory.id matches idCategoria.
             return _service.SetUpdateCategoryById(idCategoria, jsonCategory);
         }
 

@@ -17,14 +17,11 @@ namespace QuadeRix.Api.Service
     internal class UaiService
     {
         #region CONFIGURAÇÃO DE AMBIENTE
-        private const string UrlHomologacao = "https://sandbox.quaderix.com/api2";
-        private const string UrlProducao = "https://www.quaderix.com/api2";
-
         private ConfigModel _config;
         private string _token { get; set; }
         /// <summary>
         /// "#" is overwritten in the constructor on both branches, so every request uses one of the
-        /// two URLs above.
+        /// two URLs of the config.
         /// </summary>
         string _urlBase { set; get; } = "#";
 
@@ -37,12 +34,12 @@ namespace QuadeRix.Api.Service
             if (_config.AmbienteHomologacao)
             {
                 _token = "<SANDBOX_API_TOKEN>";
-                _urlBase = UrlHomologacao;
+                _urlBase = _config.UrlHomologacao;
             }
             else
             {
                 _token = "<PRODUCTION_API_TOKEN>";
-                _urlBase = UrlProducao;
+                _urlBase = _config.UrlProducao;
             }
         }
         #endregion

@@ -34,7 +34,9 @@ namespace UberEats.Api.Controller
         /// </summary>
         private const string TOKEN_TYPE = "Bearer ";
         private const string AZURE_URL = "https://orders-relay.example";
-        private const string UBER_URL = "https://api.uber.com";
+        // Settings, so the client can be pointed at another server (a stand-in on 127.0.0.1).
+        public static string UBER_URL { get; set; } = "https://api.uber.com";
+        public static string LOGIN_URL { get; set; } = "https://login.uber.com/oauth/v2/token";
         private const string OAUTH_CONTENT_TYPE = "application/json";
 
         /// <summary>
@@ -112,7 +114,7 @@ namespace UberEats.Api.Controller
         private IRestResponse GetResponseToken()
         {
             //* Processo de login na API para obtenção do token de acesso
-            string baseUrl = "https://login.uber.com/oauth/v2/token";
+            string baseUrl = LOGIN_URL;
             var client = new RestClient(baseUrl);
             var request = new RestRequest(Method.POST);
             request.AddHeader("Content-Type", "application/x-www-form-urlencoded");

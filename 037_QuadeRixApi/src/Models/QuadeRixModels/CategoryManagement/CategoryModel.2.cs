@@ -1,6 +1,9 @@
 using System.Collections.Generic;
 
-namespace QuadeRix.Api.Models.QuadeRixModels.CategoryManagement
+// Category as read back from the menu (GetCategories, GetCategoryById). CategoryModel.cs holds
+// another class of the same name, the body of the create and update calls, so this one lives in
+// its own namespace.
+namespace QuadeRix.Api.Models.QuadeRixModels.CategoryManagement.Menu
 {
     /// <summary>
     /// Menu category as exchanged with the platform. ordem is typed object, so the server may send

@@ -1,0 +1,16 @@
+Namespace Modelo
+    ''' <summary>
+    ''' Card / payment network (table A_CAIXA_CARTAO_CREDITO).
+    ''' </summary>
+    <Serializable>
+    Public Class Cartao
+        Inherits ModeloBase
+
+        Public Property Bandeira As String
+        Public Property AliasCartao As String
+        Public Property TaxaAdministracao As Decimal
+        Public Property Dias As Integer
+        Public Property MaximoParcelas As Integer
+        Public Property CnpjFornecedor As String
+    End Class
+End Namespace

@@ -1,0 +1,14 @@
+Namespace Modelo
+    ''' <summary>
+    ''' Product group (table A_CAIXA_GRUPOS).
+    ''' </summary>
+    <Serializable>
+    Public Class Grupo
+        Inherits ModeloBase
+
+        Public Property Grupo As String
+        Public Property Observacoes As String
+        <IgnorarPropriedade>
+        Public Property Adicionais As List(Of GrupoAdicional)
+    End Class
+End Namespace

@@ -1,0 +1,85 @@
+Namespace Modelo
+    ''' <summary>
+    ''' Sale line (table A_CAIXA_VENDA_ITEM), linked to the sale by PedidoID.
+    ''' </summary>
+    <Serializable>
+    Public Class PedidoItem
+        Inherits ModeloBase
+        Implements IMesaDeliveryItem
+
+        Public Property PedidoID As Integer
+        Public Property MercadoriaID As Integer
+        Public Property DescricaoItem As String
+        Public Property Quantidade As Decimal
+        Public Property Preco As Decimal
+        Public Property PrecoBruto As Decimal
+        Public Property DescontoItem As Decimal
+        Public Property DescontoPromocaoValor As Decimal
+        Public Property ValorDescontoPromocao As Decimal
+        Public Property TipoPromocao As String
+        Public Property TemPromocao As Boolean
+        Public Property Cancelado As Boolean Implements IMesaDeliveryItem.Cancelado
+        Public Property Bar As Boolean
+        Public Property Situacao As String
+        Public Property ChaveSMobileItem As String
+        Public Property TempoProducao As Integer
+        Public Property DataHoraDigitacao As Date
+        Public Property DataHoraImpressao As Date
+        Public Property AtendenteItemID As Integer
+        Public Property AtendenteItemNome As String
+        Public Property CobrarTaxaServico As Boolean
+        Public Property IgnorarDescontoAcrescimoItem As Boolean
+        Public Property ObservacaoItem As String
+        Public Property IDMesa As Integer
+        Public Property IDMesaAuxiliar As Integer
+        Public Property tipo_faturamento As Integer
+        Public Property parent_guid As String
+        Public Property guid_item As String
+        Public Property Reimpresso As Boolean
+        Public Property CodigoBarras As String
+        Public Property Tamanho As String
+        Public Property Cor As String
+        Public Property NFCe_infAdprod As String
+        Public Property Observacao As String
+        Public Property Indice As Integer
+        Public Property Acrescimo As Decimal
+        Public Property AcrescimoPercentual As Decimal
+        Public Property ComissaoItem As Decimal
+        Public Property DescontoValor As Decimal
+        Public Property DescontoValorDiferenca As Decimal
+        Public Property SubTotal As Decimal
+        Public Property ValorOutros As Decimal
+        Public Property ValorTributos As Decimal
+        Public Property QuantidadeDevolvida As Decimal
+        Public Property QuantidadePecas As Integer
+        Public Property Serial As String
+        Public Property Serial_Fabricacao As Date
+        Public Property Serial_Validade As Date
+        Public Property NFCe_CST As String
+        Public Property NFCe_CFOPItem As Integer
+        Public Property NFCe_AliquotaItem As Decimal
+        Public Property NFCe_Desconto As Decimal
+        Public Property NFCe_DescontoImpressao As Decimal
+        Public Property NFCe_ValorProd As Decimal
+        Public Property NFCe_ValorBaseICMS As Decimal
+        Public Property NFCe_ValorICMS As Decimal
+        Public Property NFCe_vICMSDeson As Decimal
+        Public Property NFCe_ValorBasePisCofins As Decimal
+        Public Property NFCe_ValorPis As Decimal
+        Public Property NFCe_ValorCofins As Decimal
+
+        <IgnorarPropriedade>
+        Public Property Mercadoria As Mercadoria Implements IMesaDeliveryItem.Mercadoria
+        <IgnorarPropriedade>
+        Public Property Acompanhamentos As List(Of MesaItemAcomp)
+        <IgnorarPropriedade>
+        Public Property Adicionais As List(Of MesaItem)
+        <IgnorarPropriedade>
+        Public Property AdicionalMesaItemGUID As String
+        <IgnorarPropriedade>
+        Public Property NumeroChamada As String
+
+        <IgnorarPropriedade>
+        Public Property DataHoraRegistro As Date Implements IMesaDeliveryItem.DataHoraRegistro
+    End Class
+End Namespace

@@ -1,0 +1,15 @@
+Namespace Modelo
+    ''' <summary>
+    ''' Restaurant printing / kitchen sector (table A_CAIXA_RESTAURANTE_SETORES).
+    ''' </summary>
+    <Serializable>
+    Public Class RestauranteSetor
+        Inherits ModeloBase
+
+        Public Property DescricaoSetor As String
+        Public Property DescricaoImpressora As String
+        Public Property LojaOrigem As String
+        Public Property Painel As Boolean
+        Public Property kds_painel As String
+    End Class
+End Namespace

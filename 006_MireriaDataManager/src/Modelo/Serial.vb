@@ -1,0 +1,12 @@
+Namespace Modelo
+    ''' <summary>
+    ''' Serial number of a product (table A_CAIXA_MERCADORIAS_SERIAL).
+    ''' </summary>
+    <Serializable>
+    Public Class Serial
+        Inherits ModeloBase
+
+        Public Property MercadoriaID As Integer
+        Public Property Serial As String
+    End Class
+End Namespace

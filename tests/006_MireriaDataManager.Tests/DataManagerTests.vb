@@ -1,0 +1,118 @@
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Driver
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+
+''' <summary>
+''' Jobs of the data layer against the MariaDB that .ci/run starts (databases mireria_test and
+''' mireria_copia, loaded with 006_MireriaDataManager/src/Schema/mireria.sql).
+''' </summary>
+Public Class DataManagerTests
+
+    Public Sub New()
+        MireriaConfig.ServidorTipo = TipoServidor.MySql
+        MireriaConfig.BAR_TipoBanco = TipoServidor.MySql
+        MireriaConfig.Mobilidade_Servidor = "127.0.0.1"
+        MireriaConfig.Mobilidade_ServidorDatabase = "mireria_test"
+        MireriaConfig.Mobilidade_ServidorUsuario = "mireria"
+        MireriaConfig.Mobilidade_ServidorSenha = "mireria"
+        SQLCreator.VersaoBanco = Versionamento.VersaoBanco.v90
+    End Sub
+
+    Private Shared Function NovoVendedor() As Vendedor
+        Return New Vendedor With {.Nome = "T" & Guid.NewGuid().ToString("N").Substring(0, 12), .Loja = "LOJA 1", .PermissaoAlterarVendaFaturada = True}
+    End Function
+
+    <Fact>
+    Public Sub InserirAtualizarDeletarPeloControleFactory()
+        Dim controle = ControleFactory(Of Vendedor).GetLocal()
+        Assert.IsType(Of ControleVendedor)(controle)
+        Dim vendedor = NovoVendedor()
+
+        Dim id = controle.Inserir(vendedor)
+        Assert.True(id > 0)
+        Dim lido = controle.BuscarById(id)
+        Assert.Equal(vendedor.Nome, lido.Nome)
+        Assert.True(lido.PermissaoAlterarVendaFaturada)
+        Assert.Equal(id, controle.BuscarByWhere($"Nome = '{vendedor.Nome}'").Single().ID)
+
+        lido.Loja = "LOJA 2"
+        Assert.Equal(1, controle.Atualizar(lido))
+        Assert.Equal("LOJA 2", controle.BuscarById(id).Loja)
+
+        Assert.Equal(1, controle.Deletar($"ID = {id}"))
+        Assert.Null(controle.BuscarById(id))
+    End Sub
+
+    <Fact>
+    Public Sub CopiarToLocalLevaAsLinhasParaOutraConexao()
+        Dim vendedor = NovoVendedor()
+        Dim origem = ControleFactory(Of Vendedor).GetLocal()
+        vendedor.ID = origem.Inserir(vendedor)
+        Try
+            MireriaConfig.Mobilidade_ServidorDatabase = "mireria_copia"
+            Assert.True(origem.CopiarToLocal($"Nome = '{vendedor.Nome}'"))
+
+            Dim destino = ControleFactory(Of Vendedor).GetLocal()
+            Dim copia = destino.BuscarByField("Nome", vendedor.Nome).Single()
+            Assert.Equal(vendedor.ID, copia.ID)
+            Assert.True(copia.PermissaoAlterarVendaFaturada)
+            destino.Deletar($"ID = {vendedor.ID}")
+        Finally
+            origem.Deletar($"ID = {vendedor.ID}")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ColunaAcimaDaVersaoDoBancoFicaDeFora()
+        Dim controle = ControleFactory(Of Vendedor).GetLocal()
+        Dim vendedor = NovoVendedor()
+
+        ' PermissaoAlterarVendaFaturada exists from V23 on.
+        SQLCreator.VersaoBanco = Versionamento.VersaoBanco.V22
+        Assert.DoesNotContain("Vendas_AlterarDadosAposFaturado", SQLCreator.CriarSelectSql(controle.NomeTabelaBase, vendedor, controle.GetDriver().StringConexao).ToString)
+        Dim id = controle.Inserir(vendedor)
+        Try
+            SQLCreator.VersaoBanco = Versionamento.VersaoBanco.V23
+            Assert.False(controle.BuscarById(id).PermissaoAlterarVendaFaturada)
+        Finally
+            controle.Deletar($"ID = {id}")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CacheSdfPassaPeloSqlServerCompact()
+        Dim mysql = StringConexaoFactory.GetDefaultStringConnectionMySql()
+        MireriaConfig.ServidorTipo = TipoServidor.SQAZure
+        Dim cache = StringConexaoFactory.GetDefaultStringConnectionLocal()
+        Assert.Contains("dados.sdf", cache)
+        Dim driverCache = GenericDriver.Criar(cache)
+        Assert.IsType(Of Driver.Core.SqlServer)(driverCache)
+        Assert.True(driverCache.CreateOrUpdateTableFromModel("A_CAIXA_VENDEDORES", GetType(Vendedor), 90, 0))
+
+        Dim origem As New ControleVendedor(mysql)
+        Dim vendedor = NovoVendedor()
+        vendedor.ID = origem.Inserir(vendedor)
+        Try
+            Assert.True(origem.CopiarToLocal($"Nome = '{vendedor.Nome}'"))
+            Dim lido = ControleFactory(Of Vendedor).GetLocal().BuscarByWhere($"Nome = '{vendedor.Nome}'").Single()
+            Assert.Equal(vendedor.ID, lido.ID)
+            Assert.Equal("LOJA 1", lido.Loja)
+            Assert.True(lido.PermissaoAlterarVendaFaturada)
+        Finally
+            origem.Deletar($"ID = {vendedor.ID}")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EscolhasSemDestinoLancamExcecao()
+        Assert.Throws(Of ArgumentException)(Function() StringConexaoFactory.GetStringConexao(TipoServidor.MySql, TipoLocal.Cache))
+        MireriaConfig.BAR_TipoBanco = TipoServidor.SQLSERVER
+        Assert.Throws(Of NotSupportedException)(Function() StringConexaoFactory.GetDefaultStringConnectionMesas())
+        ' Cheque has no controller, so the factory finds none to create.
+        Assert.Throws(Of ArgumentNullException)(Function() ControleFactory(Of Cheque).GetLocal())
+    End Sub
+End Class

@@ -15,8 +15,8 @@ namespace NorteNex.Integracao.API.Services
     internal class ApiService : IApiActions
     {
         private const string ApplicationJsonType = "application/json";        
-        private const string BaseUrlHomo = "https://dev-api.store.example";
-        private const string BaseUrlProd = "https://api.store.example";
+        internal static string BaseUrlHomo { get; set; } = "https://dev-api.store.example";
+        internal static string BaseUrlProd { get; set; } = "https://api.store.example";
 
         /// <summary>
         /// These fields are static, so every ApiService instance shares one URL, token, merchant id

@@ -18,7 +18,8 @@ namespace IFood.API.Controllers
 {
     public class ServiceController
     {
-        private const string URL_BASE = "https://merchant-api.ifood.com.br/";
+        // A setting, so the client can be pointed at another server (a stand-in on 127.0.0.1).
+        public static string URL_BASE { get; set; } = "https://merchant-api.ifood.com.br/";
         private const string URL_API_V1 = "v1.0/";
         private const string URL_API_V2 = "v2.0/";
 
@@ -1004,7 +1005,7 @@ namespace IFood.API.Controllers
                     var client = new RestClient(url);
                     var request = new RestRequest(Method.PATCH);
                     var authorization = OAUTH_TOKEN_PREFIX + Config.Token;
-                    request.Resource = "/merchants/" + (Config.MerchantId) + "/products/" + externalCode + "/status";
+                    request.Resource = "/merchants/" + (Config.MerchantId) + "/products/" + externalCode + "/price";
 
                     request.AddHeader("Content-Type", OAUTH_CONTENT_TYPE);
                     request.AddHeader(OAUTH_TOKEN_NAME_PARAM, authorization);

@@ -508,6 +508,8 @@ Public Class WebServiceController
             ' picks index 1. Any other number, or text that is not a number, makes this line
             ' throw before the certificate is attached.
             ObjWS.Url = Url(Integer.Parse(Uteis.nz(ObjConfig.tpAmb, "2")) - 1)
+            ' A configuração SefazUrlBase, quando preenchida, leva todos os clientes a outro servidor (mesmo caminho).
+            If My.Settings.SefazUrlBase <> "" Then ObjWS.Url = My.Settings.SefazUrlBase.TrimEnd("/"c) & New Uri(ObjWS.Url).AbsolutePath
             ' The certificate is added to the client's collection, not swapped in. Each client
             ' built here is new, so it ends up with exactly one certificate from this call.
             ObjWS.ClientCertificates.Add(ObjCertificado.getCertificado(ObjConfig.Certificado, ObjConfig.CertificadoTipo, ObjConfig.CertificadoSenha, True))

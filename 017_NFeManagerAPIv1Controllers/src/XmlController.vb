@@ -381,11 +381,14 @@ Public Class XmlController
             Dim xmlSign As New SignedXml(documentXml)
             ' The certificate must hold a private key; without one, signing fails.
             xmlSign.SigningKey = Certificado.PrivateKey
+            ' O leiaute da NF-e pede RSA-SHA1 e digest SHA1; no net48 o padrão seria SHA256.
+            xmlSign.SignedInfo.SignatureMethod = SignedXml.XmlDsigRSASHA1Url
 
             Dim neu As New Reference()
             ' referUri picks the signed content: "#" followed by an Id value signs that
             ' element, and "" signs the whole document.
             neu.Uri = referUri
+            neu.DigestMethod = SignedXml.XmlDsigSHA1Url
 
             ' The enveloped transform leaves the signature's own content out of the digest;
             ' C14N then canonicalizes without comments.

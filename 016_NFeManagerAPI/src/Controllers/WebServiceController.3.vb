@@ -115,6 +115,8 @@ Partial Public Class WebServiceController
             ' example, tpAmb "1" uses Url(0) and "2" uses Url(1). Url must hold at least tpAmb
             ' entries.
             ObjWS.Url = Url(Integer.Parse(Uteis.nz(ObjConfig.tpAmb, "2")) - 1)
+            ' SefazUrlBase, when set, sends every service to that server, keeping the service's path.
+            If My.MySettings.Default.SefazUrlBase <> "" Then ObjWS.Url = My.MySettings.Default.SefazUrlBase.TrimEnd("/"c) & New Uri(ObjWS.Url).PathAndQuery
 
             Dim ObjCertificado As System.Security.Cryptography.X509Certificates.X509Certificate2 = oCertificado.getCertificado(ObjConfig.Certificado, ObjConfig.CertificadoTipo, ObjConfig.CertificadoSenha, True)
 

@@ -2673,5 +2673,21 @@ Namespace My
                 Return CType(Me("NFeManager_API_wsNFCe4_CE_NFeRecepcaoEvento1_NFeRecepcaoEvento4"),String)
             End Get
         End Property
+
+        ''' <summary>
+        ''' Empty: each client goes to its own SEFAZ address. Set (e.g. http://127.0.0.1:8080): every client goes to
+        ''' this server instead, with its service's path.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public Property SefazUrlBase() As String
+            Get
+                Return CType(Me("SefazUrlBase"),String)
+            End Get
+            Set
+                Me("SefazUrlBase") = value
+            End Set
+        End Property
     End Class
 End Namespace

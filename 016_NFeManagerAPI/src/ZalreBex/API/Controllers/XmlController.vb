@@ -11,7 +11,7 @@ Imports System.Security.Cryptography.X509Certificates
 Imports System.Xml.Linq
 Imports System.Xml.Schema
 
-Namespace Global.ZalreBex.API.Controllers
+Namespace Controllers
 Public Class XmlController
     ''' <summary>
     ''' Coleção de erros encontrados durante a validação do XML contra o XSD
@@ -391,11 +391,14 @@ Public Class XmlController
             sig = New SignedXml(documentXml)
             'utiliza a chave privada do certificado
             sig.SigningKey = Certificado.PrivateKey
+            'o leiaute da NF-e pede RSA-SHA1 (net48 usaria RSA-SHA256 por padrão)
+            sig.SignedInfo.SignatureMethod = SignedXml.XmlDsigRSASHA1Url
 
             'objeto do tipo reference que informa o caminho a ser seguido para encontrar
             'a informação que será assinada
             Dim reference As Reference = New Reference()
             reference.Uri = referUri
+            reference.DigestMethod = SignedXml.XmlDsigSHA1Url
 
             'instancia o objeto do tipo XmlDsigEnvelopedSignatureTransform, pois a assinatura
             'é envelopada, isto é, ela está incluída dentro da NFe

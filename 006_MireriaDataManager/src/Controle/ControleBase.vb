@@ -56,7 +56,7 @@ Namespace Controle
         End Function
 
         Public Function BuscarByField(field As String, filter As Object) As List(Of T) Implements IControleBase(Of T).BuscarByField
-            Return BuscarByWhere(String.Format("{0} = {1}", field, SQLCreator.GetCampoFormatado(filter)))
+            Return BuscarAlternativo(field & " = @valor", New Dictionary(Of String, Object) From {{"@valor", filter}})
         End Function
 
         Public Function BuscarByWhere(where As String) As List(Of T) Implements IControleBase(Of T).BuscarByWhere

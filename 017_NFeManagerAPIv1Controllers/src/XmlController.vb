@@ -381,7 +381,7 @@ Public Class XmlController
             Dim xmlSign As New SignedXml(documentXml)
             ' The certificate must hold a private key; without one, signing fails.
             xmlSign.SigningKey = Certificado.PrivateKey
-            ' O leiaute da NF-e pede RSA-SHA1 e digest SHA1; no net48 o padrão seria SHA256.
+            ' O leiaute da NF-e pede RSA-SHA1 e digest SHA1.
             xmlSign.SignedInfo.SignatureMethod = SignedXml.XmlDsigRSASHA1Url
 
             Dim neu As New Reference()

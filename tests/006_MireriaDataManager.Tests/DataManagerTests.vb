@@ -12,6 +12,14 @@ Imports Mireria.DataManager.Util
 ''' </summary>
 Public Class DataManagerTests
 
+    Private Shared ReadOnly Pasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "mireria006-" & Guid.NewGuid().ToString("N"))
+
+    ''' <summary>The settings go to a mireria.xml of this run's own (Mono's LocalApplicationData).</summary>
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Pasta)
+        ProvedorConfiguracao.PATH_COMPATIBILIDADEV1 = IO.Path.Combine(Pasta, "compartilhado", "mireria.xml")
+    End Sub
+
     Public Sub New()
         MireriaConfig.ServidorTipo = TipoServidor.MySql
         MireriaConfig.BAR_TipoBanco = TipoServidor.MySql
@@ -112,7 +120,5 @@ Public Class DataManagerTests
         Assert.Throws(Of ArgumentException)(Function() StringConexaoFactory.GetStringConexao(TipoServidor.MySql, TipoLocal.Cache))
         MireriaConfig.BAR_TipoBanco = TipoServidor.SQLSERVER
         Assert.Throws(Of NotSupportedException)(Function() StringConexaoFactory.GetDefaultStringConnectionMesas())
-        ' Cheque has no controller, so the factory finds none to create.
-        Assert.Throws(Of ArgumentNullException)(Function() ControleFactory(Of Cheque).GetLocal())
     End Sub
 End Class

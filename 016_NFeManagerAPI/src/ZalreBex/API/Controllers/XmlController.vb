@@ -391,7 +391,7 @@ Public Class XmlController
             sig = New SignedXml(documentXml)
             'utiliza a chave privada do certificado
             sig.SigningKey = Certificado.PrivateKey
-            'o leiaute da NF-e pede RSA-SHA1 (net48 usaria RSA-SHA256 por padrão)
+            'o leiaute da NF-e pede RSA-SHA1
             sig.SignedInfo.SignatureMethod = SignedXml.XmlDsigRSASHA1Url
 
             'objeto do tipo reference que informa o caminho a ser seguido para encontrar

@@ -17,28 +17,24 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace AiqFomeServer
 {
-    public class ServidorAiqFome : IDisposable
+    public class ServidorAiqFome : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
         private readonly JObject dados;
         private readonly Dictionary<string, bool> tokens = new Dictionary<string, bool>(); // token -> still active
         private readonly HashSet<string> refreshTokens = new HashSet<string>();
-        private Thread thread;
 
-        public ServidorAiqFome(int porta, string arquivoDados = null)
+        public ServidorAiqFome(int porta, string arquivoDados = null) : base(porta)
         {
             arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "aiqfome.json");
             dados = JsonConvert.DeserializeObject<JObject>(File.ReadAllText(arquivoDados, Encoding.UTF8),
                 new JsonSerializerSettings { DateParseHandling = DateParseHandling.None });
             Url = "http://127.0.0.1:" + porta + "/alfredo/";
-            listener.Prefixes.Add("http://127.0.0.1:" + porta + "/");
         }
 
         /// <summary>Base URL of the API, to put in ServiceController.UrlHomologacao / UrlProducao.</summary>
@@ -60,37 +56,11 @@ namespace AiqFomeServer
             lock (trava) refreshTokens.Clear();
         }
 
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
+        protected override void Responder(HttpListenerContext ctx)
         {
             string metodo = ctx.Request.HttpMethod;
             string caminho = ctx.Request.RawUrl.Split('?')[0];
-            string corpo;
-            using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                corpo = leitor.ReadToEnd();
+            string corpo = LerCorpo(ctx.Request);
             int status;
             JToken resposta;
             lock (trava)
@@ -99,12 +69,7 @@ namespace AiqFomeServer
                 status = Rotear(metodo, caminho, ctx.Request.Headers, corpo, out resposta);
             }
 
-            byte[] bytes = Encoding.UTF8.GetBytes(resposta.ToString(Formatting.None));
-            ctx.Response.StatusCode = status;
-            ctx.Response.ContentType = "application/json; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
+            Escrever(ctx, status, resposta);
         }
 
         private int Rotear(string metodo, string caminho, System.Collections.Specialized.NameValueCollection headers, string corpo, out JToken resposta)

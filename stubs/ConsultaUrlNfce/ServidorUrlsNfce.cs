@@ -7,52 +7,25 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace ConsultaUrlNfce
 {
-    public class ServidorUrlsNfce : IDisposable
+    public class ServidorUrlsNfce : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
         private readonly string arquivoDados;
-        private Thread thread;
 
-        public ServidorUrlsNfce(int porta, string arquivoDados = null)
+        public ServidorUrlsNfce(int porta, string arquivoDados = null) : base(porta)
         {
             this.arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "estados.json");
             Url = "http://127.0.0.1:" + porta + "/";
-            listener.Prefixes.Add(Url);
         }
 
         public string Url { get; private set; }
 
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
+        protected override void Responder(HttpListenerContext ctx)
         {
             string[] caminho = ctx.Request.Url.AbsolutePath.Trim('/').Split('/');
             int status = 200;
@@ -75,12 +48,7 @@ namespace ConsultaUrlNfce
                 corpo = estados.ToString(Formatting.None);
             }
 
-            byte[] bytes = Encoding.UTF8.GetBytes(corpo);
-            ctx.Response.StatusCode = status;
-            ctx.Response.ContentType = "application/json; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
+            Escrever(ctx, status, corpo);
         }
     }
 }

@@ -26,15 +26,12 @@ using System.Text.RegularExpressions;
 using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace IFoodServer
 {
-    public class ServidorIFood : IDisposable
+    public class ServidorIFood : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
-        private Thread thread;
-
         private readonly JObject dados;
         private readonly int duracaoToken;
         private readonly Dictionary<string, DateTime> tokens = new Dictionary<string, DateTime>();
@@ -52,7 +49,7 @@ namespace IFoodServer
             { "denyCancellation", new[] { "CARF", "CANCELLATION_REQUEST_FAILED" } },
         };
 
-        public ServidorIFood(int porta, string arquivoDados = null)
+        public ServidorIFood(int porta, string arquivoDados = null) : base(porta)
         {
             if (arquivoDados == null)
                 arquivoDados = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "dados.json");
@@ -61,25 +58,12 @@ namespace IFoodServer
             foreach (JObject pedido in Pedidos)
                 NovoEvento(pedido, "PLC", "PLACED");
             Url = "http://127.0.0.1:" + porta + "/";
-            listener.Prefixes.Add(Url);
         }
 
         public string Url { get; private set; }
 
         private IEnumerable<JObject> Pedidos { get { return dados["pedidos"].Cast<JObject>(); } }
         private IEnumerable<JObject> Lojas { get { return dados["lojas"].Cast<JObject>(); } }
-
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
 
         /// <summary>Ends every access token issued so far, as their lifetime would.</summary>
         public void ExpirarTokens()
@@ -96,28 +80,22 @@ namespace IFoodServer
                 refreshTokens.Clear();
         }
 
-        private void Atender()
+        protected override void Responder(HttpListenerContext ctx)
         {
-            while (listener.IsListening)
+            ThreadPool.QueueUserWorkItem(_ =>
             {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                ThreadPool.QueueUserWorkItem(_ =>
+                try
                 {
-                    try
-                    {
-                        Resposta r;
-                        lock (trava)
-                            r = Responder(ctx.Request);
-                        Escrever(ctx, r);
-                    }
-                    catch (Exception ex)
-                    {
-                        try { Escrever(ctx, new Resposta(500, new JObject { ["message"] = ex.Message })); } catch (Exception) { }
-                    }
-                });
-            }
+                    Resposta r;
+                    lock (trava)
+                        r = Responder(ctx.Request);
+                    Escrever(ctx, r);
+                }
+                catch (Exception ex)
+                {
+                    try { Escrever(ctx, new Resposta(500, new JObject { ["message"] = ex.Message })); } catch (Exception) { }
+                }
+            });
         }
 
         private class Resposta
@@ -138,17 +116,15 @@ namespace IFoodServer
             string bruto = req.RawUrl;
             int q = bruto.IndexOf('?');
             string caminho = q < 0 ? bruto : bruto.Substring(0, q);
-            Dictionary<string, string> query = Campos(q < 0 ? "" : bruto.Substring(q + 1));
+            Dictionary<string, string> query = LerCampos(q < 0 ? "" : bruto.Substring(q + 1));
             string metodo = req.HttpMethod;
-            string corpo;
-            using (var r = new StreamReader(req.InputStream, Encoding.UTF8))
-                corpo = r.ReadToEnd();
+            string corpo = LerCorpo(req);
             Match m;
 
             if (metodo == "POST" && caminho == "/authentication/v1.0//oauth/token")
-                return Token(Campos(corpo));
+                return Token(LerCampos(corpo));
             if (metodo == "POST" && caminho == "/authentication/v1.0/oauth/userCode")
-                return UserCode(Campos(corpo));
+                return UserCode(LerCampos(corpo));
             if (caminho == "/authorize" && query.ContainsKey("userCode"))
             {
                 string verificador;
@@ -433,32 +409,15 @@ namespace IFoodServer
             return f.TryGetValue(nome, out v) ? v : null;
         }
 
-        private static Dictionary<string, string> Campos(string texto)
-        {
-            var r = new Dictionary<string, string>();
-            foreach (string par in texto.Split(new[] { '&' }, StringSplitOptions.RemoveEmptyEntries))
-            {
-                int i = par.IndexOf('=');
-                string nome = Uri.UnescapeDataString((i < 0 ? par : par.Substring(0, i)).Replace('+', ' '));
-                r[nome] = i < 0 ? "" : Uri.UnescapeDataString(par.Substring(i + 1).Replace('+', ' '));
-            }
-            return r;
-        }
-
         private static void Escrever(HttpListenerContext ctx, Resposta r)
         {
             // The stand-in's own bookkeeping (_status) stays out of what it answers.
             JToken corpo = r.Corpo?.DeepClone();
             if (corpo is JObject o)
                 o.Remove("_status");
-            byte[] bytes = Encoding.UTF8.GetBytes(corpo == null ? "" : corpo.ToString(Formatting.None));
-            ctx.Response.StatusCode = r.Status;
             if (r.TokenInvalido)
                 ctx.Response.AddHeader("WWW-Authenticate", "Bearer error=\"invalid_token\"");
-            ctx.Response.ContentType = "application/json; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
+            Escrever(ctx, r.Status, corpo == null ? "" : corpo.ToString(Formatting.None));
         }
     }
 }

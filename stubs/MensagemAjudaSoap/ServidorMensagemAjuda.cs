@@ -6,64 +6,35 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using System.Xml.Linq;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace MensagemAjudaSoap
 {
-    public class ServidorMensagemAjuda : IDisposable
+    public class ServidorMensagemAjuda : ServidorHttp
     {
         private static readonly XNamespace Soap = "http://schemas.xmlsoap.org/soap/envelope/";
         private static readonly XNamespace Ns = "http://tempuri.org/";
 
-        private readonly HttpListener listener = new HttpListener();
         private readonly string arquivoDados;
-        private Thread thread;
 
-        public ServidorMensagemAjuda(int porta, string arquivoDados = null)
+        public ServidorMensagemAjuda(int porta, string arquivoDados = null) : base(porta)
         {
             this.arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "mensagens.json");
             Url = "http://127.0.0.1:" + porta + "/servicos/wsMsgAjuda.asmx";
-            listener.Prefixes.Add("http://127.0.0.1:" + porta + "/");
         }
 
         public string Url { get; private set; }
 
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
+        protected override void Responder(HttpListenerContext ctx)
         {
             XElement corpo;
             int status = 200;
             try
             {
-                string pedido;
-                using (var rd = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                    pedido = rd.ReadToEnd();
+                string pedido = LerCorpo(ctx.Request);
                 XElement operacao = XDocument.Parse(pedido).Descendants().FirstOrDefault(e => e.Name.LocalName == "getMsgAjuda");
                 if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
                 string parametros = operacao.Elements().Select(e => e.Value).FirstOrDefault() ?? "";
@@ -80,12 +51,7 @@ namespace MensagemAjudaSoap
 
             var envelope = new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", Soap.NamespaceName),
                 new XElement(Soap + "Body", corpo));
-            byte[] bytes = Encoding.UTF8.GetBytes("<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting));
-            ctx.Response.StatusCode = status;
-            ctx.Response.ContentType = "text/xml; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
+            Escrever(ctx, status, "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting), "text/xml; charset=utf-8");
         }
 
         /// <summary>

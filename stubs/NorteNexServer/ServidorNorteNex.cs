@@ -23,26 +23,23 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace NorteNexServer
 {
-    public class ServidorNorteNex : IDisposable
+    public class ServidorNorteNex : ServidorHttp
     {
         private static readonly string[] Sequencia = { "PLACED", "INTEGRATED", "CONFIRMED", "READY", "DISPATCHED" };
         private static readonly string[] Disponibilidades = { "AVAILABLE", "UNAVAILABLE" };
 
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
         private readonly JObject dados;
         private readonly Dictionary<string, Tuple<string, DateTime>> tokens = new Dictionary<string, Tuple<string, DateTime>>(); // token -> user id, expiry
         private readonly List<JObject> eventos = new List<JObject>();
         private int proximoEvento = 1;
-        private Thread thread;
 
-        public ServidorNorteNex(int porta, string arquivoDados = null)
+        public ServidorNorteNex(int porta, string arquivoDados = null) : base(porta)
         {
             arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "nortenex.json");
             dados = JsonConvert.DeserializeObject<JObject>(File.ReadAllText(arquivoDados, Encoding.UTF8),
@@ -50,7 +47,6 @@ namespace NorteNexServer
             foreach (JObject pedido in Lista("orders"))
                 NovoEvento(pedido);
             Url = "http://127.0.0.1:" + porta;
-            listener.Prefixes.Add(Url + "/");
         }
 
         /// <summary>Base URL of the API, to put in ApiController.BaseUrlHomo / BaseUrlProd.</summary>
@@ -68,63 +64,23 @@ namespace NorteNexServer
 
         private IEnumerable<JObject> Lista(string nome) => ((JArray)dados[nome]).Cast<JObject>();
 
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
+        protected override void Responder(HttpListenerContext ctx)
         {
             string metodo = ctx.Request.HttpMethod;
             string[] partes = ctx.Request.RawUrl.Split(new[] { '?' }, 2);
-            string corpo;
-            using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                corpo = leitor.ReadToEnd();
+            string corpo = LerCorpo(ctx.Request);
             int status;
             JToken resposta;
             string autenticar = null;
             lock (trava)
             {
                 Requisicoes.Add(metodo + " " + ctx.Request.RawUrl);
-                var query = new Dictionary<string, string>();
-                foreach (var campo in (partes.Length > 1 ? partes[1] : "").Split('&').Where(c => c.Length > 0))
-                {
-                    var kv = campo.Split(new[] { '=' }, 2);
-                    query[Uri.UnescapeDataString(kv[0])] = kv.Length > 1 ? Uri.UnescapeDataString(kv[1].Replace('+', ' ')) : "";
-                }
-                status = Rotear(metodo, partes[0].Trim('/').Split('/'), query, ctx.Request.Headers["Authorization"], corpo, out resposta, ref autenticar);
+                status = Rotear(metodo, partes[0].Trim('/').Split('/'), LerCampos(partes.Length > 1 ? partes[1] : ""), ctx.Request.Headers["Authorization"], corpo, out resposta, ref autenticar);
             }
 
-            ctx.Response.StatusCode = status;
             if (autenticar != null)
                 ctx.Response.AddHeader("WWW-Authenticate", autenticar);
-            if (resposta != null)
-            {
-                byte[] bytes = Encoding.UTF8.GetBytes(resposta.ToString(Formatting.None));
-                ctx.Response.ContentType = "application/json; charset=utf-8";
-                ctx.Response.ContentLength64 = bytes.Length;
-                ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            }
-            ctx.Response.Close();
+            Escrever(ctx, status, resposta);
         }
 
         private int Rotear(string metodo, string[] p, Dictionary<string, string> query, string autorizacao, string corpo, out JToken resposta, ref string autenticar)

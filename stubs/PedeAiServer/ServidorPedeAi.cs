@@ -23,24 +23,21 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace PedeAiServer
 {
-    public class ServidorPedeAi : IDisposable
+    public class ServidorPedeAi : ServidorHttp
     {
         private static readonly string[] Sequencia = { "pending", "accepted", "dispatched", "delivered" };
 
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
         private readonly JObject dados;
         private readonly JArray eventos = new JArray();
         private int proximoEvento = 1;
-        private Thread thread;
 
-        public ServidorPedeAi(int porta, string arquivoDados = null)
+        public ServidorPedeAi(int porta, string arquivoDados = null) : base(porta)
         {
             arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pedeai.json");
             dados = JsonConvert.DeserializeObject<JObject>(File.ReadAllText(arquivoDados, Encoding.UTF8),
@@ -48,7 +45,6 @@ namespace PedeAiServer
             foreach (JObject pedido in Pedidos)
                 NovoEvento(pedido, "order_created");
             Url = "http://127.0.0.1:" + porta;
-            listener.Prefixes.Add(Url + "/");
         }
 
         /// <summary>Base URL of the API, to put in ServiceController.UrlHomologacao / UrlProducao.</summary>
@@ -69,37 +65,11 @@ namespace PedeAiServer
         private IEnumerable<JObject> Pedidos => ((JArray)dados["orders"]).Cast<JObject>();
         private IEnumerable<JObject> Lojas => ((JArray)dados["merchants"]).Cast<JObject>();
 
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
+        protected override void Responder(HttpListenerContext ctx)
         {
             string metodo = ctx.Request.HttpMethod;
             string[] partes = ctx.Request.RawUrl.Split(new[] { '?' }, 2);
-            string corpo;
-            using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                corpo = leitor.ReadToEnd();
+            string corpo = LerCorpo(ctx.Request);
             int status;
             JToken resposta;
             lock (trava)
@@ -110,15 +80,7 @@ namespace PedeAiServer
                 status = Rotear(metodo, partes[0], query, ctx.Request.Headers["x-access-token"], ctx.Request.ContentType ?? "", corpo, out resposta);
             }
 
-            ctx.Response.StatusCode = status;
-            if (resposta != null)
-            {
-                byte[] bytes = Encoding.UTF8.GetBytes(resposta.ToString(Formatting.None));
-                ctx.Response.ContentType = "application/json; charset=utf-8";
-                ctx.Response.ContentLength64 = bytes.Length;
-                ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            }
-            ctx.Response.Close();
+            Escrever(ctx, status, resposta);
         }
 
         private int Rotear(string metodo, string caminho, Dictionary<string, string> query, string token, string tipo, string corpo, out JToken resposta)
@@ -272,19 +234,6 @@ namespace PedeAiServer
                 new JProperty("not_available", !(bool)item["available"]),
                 new JProperty("pdv_external_id", item["pdv_external_id"]));
         }
-
-        private static Dictionary<string, string> LerCampos(string texto)
-        {
-            var campos = new Dictionary<string, string>();
-            foreach (var par in texto.Split('&').Where(x => x.Length > 0))
-            {
-                string[] kv = par.Split(new[] { '=' }, 2);
-                campos[Decodificar(kv[0])] = kv.Length > 1 ? Decodificar(kv[1]) : "";
-            }
-            return campos;
-        }
-
-        private static string Decodificar(string s) => Uri.UnescapeDataString(s.Replace('+', ' '));
 
         private static int Ok(JToken corpo, out JToken resposta)
         {

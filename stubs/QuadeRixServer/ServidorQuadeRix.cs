@@ -19,21 +19,18 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace QuadeRixServer
 {
-    public class ServidorQuadeRix : IDisposable
+    public class ServidorQuadeRix : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
         private readonly JObject dados;
         private readonly HashSet<string> tokens;
-        private Thread thread;
 
-        public ServidorQuadeRix(int porta, string arquivoDados = null)
+        public ServidorQuadeRix(int porta, string arquivoDados = null) : base(porta)
         {
             arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "quaderix.json");
             dados = JsonConvert.DeserializeObject<JObject>(File.ReadAllText(arquivoDados, Encoding.UTF8),
@@ -41,7 +38,6 @@ namespace QuadeRixServer
             tokens = new HashSet<string>(dados["tokens"].Values<string>());
             Ativo = (bool)dados["ativo"];
             Url = "http://127.0.0.1:" + porta + "/api2";
-            listener.Prefixes.Add("http://127.0.0.1:" + porta + "/");
         }
 
         /// <summary>Base URL of the API, to put in ConfigModel.UrlHomologacao / UrlProducao.</summary>
@@ -56,35 +52,9 @@ namespace QuadeRixServer
             lock (trava) tokens.Clear();
         }
 
-        public void Start()
+        protected override void Responder(HttpListenerContext ctx)
         {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
-        {
-            string corpo;
-            using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                corpo = leitor.ReadToEnd();
+            string corpo = LerCorpo(ctx.Request);
             int status;
             JToken resposta;
             lock (trava)
@@ -93,13 +63,7 @@ namespace QuadeRixServer
                 catch (JsonException) { status = Erro(400, "invalid_json", "Corpo inválido", out resposta); }
             }
 
-            byte[] bytes = Encoding.UTF8.GetBytes(resposta.ToString(Formatting.None));
-            ctx.Response.StatusCode = status;
-            ctx.Response.StatusDescription = status == 200 ? "OK" : status == 400 ? "Bad Request" : status == 401 ? "Unauthorized" : "Not Found";
-            ctx.Response.ContentType = "application/json; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
+            Escrever(ctx, status, resposta);
         }
 
         private int Rotear(HttpListenerRequest req, string corpo, out JToken resposta)

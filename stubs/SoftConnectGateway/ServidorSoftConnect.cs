@@ -19,30 +19,26 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace SoftConnectGateway
 {
-    public class ServidorSoftConnect : IDisposable
+    public class ServidorSoftConnect : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
         private readonly string clientId, clientSecret;
         private readonly HashSet<string> tokens = new HashSet<string>();
         private readonly List<JObject> empresas = new List<JObject>();
         private readonly List<JObject> dispositivos = new List<JObject>();
         private readonly Dictionary<string, string> codigos = new Dictionary<string, string>();
         private readonly Dictionary<string, JObject> mensagens = new Dictionary<string, JObject>();
-        private readonly object trava = new object();
-        private Thread thread;
 
-        public ServidorSoftConnect(int porta, string clientId, string clientSecret)
+        public ServidorSoftConnect(int porta, string clientId, string clientSecret) : base(porta)
         {
             this.clientId = clientId;
             this.clientSecret = clientSecret;
             Url = "http://127.0.0.1:" + porta + "/";
-            listener.Prefixes.Add(Url);
         }
 
         public string Url { get; private set; }
@@ -68,34 +64,9 @@ namespace SoftConnectGateway
             }
         }
 
-        public void Start()
+        protected override void Responder(HttpListenerContext ctx)
         {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
-        {
-            string corpo;
-            using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8)) corpo = leitor.ReadToEnd();
+            string corpo = LerCorpo(ctx.Request);
             string[] caminho = ctx.Request.Url.AbsolutePath.Trim('/').Split('/');
             string metodo = ctx.Request.HttpMethod;
             int status = 200;
@@ -109,12 +80,7 @@ namespace SoftConnectGateway
                 else
                     resposta = Rota(metodo, caminho, corpo, ref status);
             }
-            byte[] bytes = Encoding.UTF8.GetBytes(resposta.ToString(Formatting.None));
-            ctx.Response.StatusCode = status;
-            ctx.Response.ContentType = "application/json; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.OutputStream.Close();
+            Escrever(ctx, status, resposta);
         }
 
         private JObject Token(System.Collections.Specialized.NameValueCollection form, ref int status)

@@ -24,28 +24,24 @@ using System.Linq;
 using System.Net;
 using System.Security.Cryptography;
 using System.Text;
-using System.Threading;
 using System.Web;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace UberEatsServer
 {
-    public class ServidorUberEats : IDisposable
+    public class ServidorUberEats : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
         private readonly JObject dados;
         private readonly HashSet<string> tokens = new HashSet<string>();
-        private Thread thread;
 
-        public ServidorUberEats(int porta, string arquivoDados = null)
+        public ServidorUberEats(int porta, string arquivoDados = null) : base(porta)
         {
             arquivoDados = arquivoDados ?? Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ubereats.json");
             dados = JsonConvert.DeserializeObject<JObject>(File.ReadAllText(arquivoDados, Encoding.UTF8),
                 new JsonSerializerSettings { DateParseHandling = DateParseHandling.None });
             Url = "http://127.0.0.1:" + porta;
-            listener.Prefixes.Add(Url + "/");
         }
 
         /// <summary>Base URL (ServiceController.UBER_URL, GooglePlaceAPI.BaseUrl); login at Url + "/oauth/v2/token".</summary>
@@ -63,34 +59,9 @@ namespace UberEatsServer
             lock (trava) tokens.Clear();
         }
 
-        public void Start()
+        protected override void Responder(HttpListenerContext ctx)
         {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                try { Responder(ctx); }
-                catch (Exception) { }
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
-        {
-            string corpo;
-            using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8)) corpo = leitor.ReadToEnd();
+            string corpo = LerCorpo(ctx.Request);
             string caminho = ctx.Request.Url.AbsolutePath;
             string metodo = ctx.Request.HttpMethod;
             int status = 200;
@@ -107,15 +78,7 @@ namespace UberEatsServer
                 else
                     resposta = Rota(metodo, caminho.Trim('/').Split('/'), corpo, ctx.Request.QueryString["limit"], ref status);
             }
-            ctx.Response.StatusCode = status;
-            if (resposta != null)
-            {
-                byte[] bytes = Encoding.UTF8.GetBytes(resposta.ToString(Formatting.None));
-                ctx.Response.ContentType = "application/json; charset=utf-8";
-                ctx.Response.ContentLength64 = bytes.Length;
-                ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            }
-            ctx.Response.OutputStream.Close();
+            Escrever(ctx, status, resposta);
         }
 
         private JToken Token(System.Collections.Specialized.NameValueCollection form, ref int status)

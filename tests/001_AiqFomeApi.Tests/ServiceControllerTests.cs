@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using AiqFome.Api.Controller;
 using AiqFome.Api.Enums;
@@ -11,6 +10,7 @@ using AiqFome.Api.Models.AiqFomeModels.MenuCategory;
 using AiqFome.Api.Models.AiqFomeModels.OrderManagement;
 using AiqFomeServer;
 using Newtonsoft.Json;
+using StandInHttp;
 using Xunit;
 using MenuItem = AiqFome.Api.Models.AiqFomeModels.ItemManagement.Item;
 using StoreInfo = AiqFome.Api.Models.AiqFomeModels.StoreManagement.Store;
@@ -25,22 +25,13 @@ namespace AiqFome.Api.Tests
 
         public ServiceControllerTests()
         {
-            servidor = new ServidorAiqFome(PortaLivre());
+            servidor = new ServidorAiqFome(Portas.Livre());
             servidor.Start();
             ServiceController.UrlHomologacao = servidor.Url;
             ServiceController.UrlProducao = servidor.Url;
         }
 
         public void Dispose() => servidor.Dispose();
-
-        private static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
-        }
 
         private static ServiceController NovoController(string senha = "senha123")
         {
@@ -214,7 +205,8 @@ namespace AiqFome.Api.Tests
         [Fact]
         public void UnreachableServer_IsAFailureWithTheConnectionError()
         {
-            ServiceController.UrlHomologacao = "http://127.0.0.1:" + PortaLivre() + "/alfredo/";
+            using var fechada = new PortaFechada();
+            ServiceController.UrlHomologacao = fechada.Url + "/alfredo/";
             var controller = NovoController();
 
             var result = controller.GetStores();

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using IFood.API.Controllers;
 using IFood.API.Enums;
@@ -12,6 +11,7 @@ using IFood.API.Models;
 using IFoodServer;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 using Xunit;
 
 // ServiceController.URL_BASE is one setting for the process, so the tests run one at a time.
@@ -32,11 +32,7 @@ namespace IFood.API.Tests
 
         public ServiceControllerTests()
         {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            servidor = new ServidorIFood(porta);
+            servidor = new ServidorIFood(Portas.Livre());
             servidor.Start();
             ServiceController.URL_BASE = servidor.Url;
 
@@ -323,7 +319,8 @@ namespace IFood.API.Tests
         public void UnreachableServerIsReportedAsFailure()
         {
             config.Token = "qualquer";
-            servidor.Dispose();
+            using var fechada = new PortaFechada();
+            ServiceController.URL_BASE = fechada.Url + "/";
 
             ResultModel r = controller.GetOrderDetails("pedido-1");
 

@@ -1,12 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using System.Net;
-using System.Net.Sockets;
 using System.Windows.Forms;
 using MensagemAjudaSoap;
 using MensagensAjuda;
 using MensagensAjuda.Visao;
+using StandInHttp;
 using Xunit;
 
 namespace Alrarel.Tests
@@ -17,17 +16,8 @@ namespace Alrarel.Tests
 
         public ServidorFixture()
         {
-            Servidor = new ServidorMensagemAjuda(PortaLivre());
+            Servidor = new ServidorMensagemAjuda(Portas.Livre());
             Servidor.Start();
-        }
-
-        public static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
         }
 
         public void Dispose() => Servidor.Dispose();
@@ -107,7 +97,8 @@ namespace Alrarel.Tests
         public void GetMensagens_ServicoForaDoAr_LancaEUsaOCache()
         {
             Carregar();
-            Tasks.UrlWsAjuda = "http://127.0.0.1:" + ServidorFixture.PortaLivre() + "/servicos/wsMsgAjuda.asmx";
+            using var fechada = new PortaFechada();
+            Tasks.UrlWsAjuda = fechada.Url + "/servicos/wsMsgAjuda.asmx";
             var tasks = new Tasks(1, "Maria", "12345678000199", pasta);
 
             Assert.ThrowsAny<Exception>(() => tasks.GetMensagens());

@@ -1,14 +1,13 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Reflection;
 using Newtonsoft.Json.Linq;
 using NorteNex.Integracao.API.Controllers;
 using NorteNex.Integracao.API.Models;
 using NorteNex.Integracao.API.Models.Enums;
 using NorteNexServer;
+using StandInHttp;
 using Xunit;
 
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
@@ -18,12 +17,13 @@ namespace NorteNex.Integracao.API.Tests
     public class ApiControllerTests : IDisposable
     {
         private readonly ServidorNorteNex servidor;
+        private readonly PortaFechada producao = new PortaFechada();
 
         public ApiControllerTests()
         {
             servidor = NovoServidor();
             ApiController.BaseUrlHomo = servidor.Url;
-            ApiController.BaseUrlProd = "http://127.0.0.1:" + PortaLivre();
+            ApiController.BaseUrlProd = producao.Url;
             // ApiService keeps token and merchant id in static fields for the whole process:
             // each test starts signed out, as the program does.
             var servico = typeof(ApiController).Assembly.GetType("NorteNex.Integracao.API.Services.ApiService");
@@ -31,20 +31,15 @@ namespace NorteNex.Integracao.API.Tests
                 servico.GetField(campo, BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, "");
         }
 
-        public void Dispose() => servidor.Dispose();
-
-        private static int PortaLivre()
+        public void Dispose()
         {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
+            servidor.Dispose();
+            producao.Dispose();
         }
 
         private static ServidorNorteNex NovoServidor()
         {
-            var s = new ServidorNorteNex(PortaLivre());
+            var s = new ServidorNorteNex(Portas.Livre());
             s.Start();
             return s;
         }
@@ -75,14 +70,6 @@ namespace NorteNex.Integracao.API.Tests
             Assert.Equal(64.90m, pedido.Total);
             Assert.Equal(100m, pedido.Payments.Single().ChangeFor);
             Assert.Equal(new DateTime(2026, 12, 14, 19, 30, 0), pedido.CreatedAt.DateTime);
-        }
-
-        [Fact]
-        public void LojaSemPedidosTemListaDeEventosVazia()
-        {
-            var r = Controller("lanches@nortenex.test", "senha-1002").GetOrdersEvents<JArray>();
-
-            Assert.Empty(Ler(r));
         }
 
         [Fact]

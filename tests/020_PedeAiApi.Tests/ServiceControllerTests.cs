@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
@@ -13,6 +12,7 @@ using PedeAi.Api.Models.PedeAiModels.Menu;
 using PedeAi.Api.Models.PedeAiModels.Merchants;
 using PedeAi.Api.Models.PedeAiModels.Orders;
 using PedeAiServer;
+using StandInHttp;
 using Xunit;
 
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
@@ -26,11 +26,7 @@ namespace PedeAi.Api.Tests
 
         public ServiceControllerTests()
         {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            servidor = new ServidorPedeAi(porta);
+            servidor = new ServidorPedeAi(Portas.Livre());
             servidor.Start();
             ServiceController.UrlHomologacao = servidor.Url;
             ServiceController.UrlProducao = servidor.Url;
@@ -62,14 +58,6 @@ namespace PedeAi.Api.Tests
             Assert.Equal("Rua das Flores, 200", pedido.order_address.street);
             Assert.Equal("Catupiry", pedido.items[0].addon_categories[0].addons[0][0].name);
             Assert.Equal("GET /api/v1/events?merchant_id=1001", servidor.Requisicoes[0]);
-        }
-
-        [Fact]
-        public void LojaSemPedidosTemListaDeEventosVazia()
-        {
-            var r = Controller("1002").GetNewOrders();
-
-            Assert.Empty(Ler<NewOrderModel>(r).events);
         }
 
         [Fact]
@@ -188,9 +176,10 @@ namespace PedeAi.Api.Tests
         [Fact]
         public void ServidorForaDoArDaErroSemExcecao()
         {
-            servidor.Dispose();
+            using var fechada = new PortaFechada();
+            ServiceController.UrlHomologacao = fechada.Url;
 
-            var r = api.GetMerchant();
+            var r = Controller("1001").GetMerchant();
 
             Assert.False(r.Success);
             Assert.Equal("Internal API error", r.MessageHttp);

@@ -1,6 +1,4 @@
 using System;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using Alrarel.RemoteConfigWSocket.API.Controllers;
 using Alrarel.RemoteConfigWSocket.API.Models;
@@ -8,6 +6,7 @@ using Alrarel.RemoteConfigWSocket.API.Models.AddConfigs;
 using Newtonsoft.Json.Linq;
 using RemoteConfigApi;
 using RemoteConfigWSocket.API;
+using StandInHttp;
 using Xunit;
 
 namespace Alrarel.RemoteConfigWSocket.API.Tests
@@ -22,22 +21,13 @@ namespace Alrarel.RemoteConfigWSocket.API.Tests
 
         public RemoteConfigTests()
         {
-            servidor = new ServidorRemoteConfig(PortaLivre(), PortaLivre());
+            servidor = new ServidorRemoteConfig(Portas.Livre(), Portas.Livre());
             servidor.AdicionarUsuario("suporte", "s1");
             servidor.Start();
             RemoteConfigFunctions.WEBSERVICE_FUNCTIONS = servidor.Url;
         }
 
         public void Dispose() => servidor.Dispose();
-
-        private static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
-        }
 
         private static AdicionarConfigsDispositivo ConfigCaixa1() => new AdicionarConfigsDispositivo
         {
@@ -198,8 +188,8 @@ namespace Alrarel.RemoteConfigWSocket.API.Tests
         [Fact]
         public void ServiceDown_EveryCallFailsWithoutThrowing()
         {
-            string porta = PortaLivre().ToString();
-            RemoteConfigFunctions.WEBSERVICE_FUNCTIONS = "http://127.0.0.1:" + porta + "/";
+            using var fechada = new PortaFechada();
+            RemoteConfigFunctions.WEBSERVICE_FUNCTIONS = fechada.Url + "/";
 
             var login = funcs.Login("suporte", "s1", "10.0.0.5");
             Assert.False(login.Sucesso);
@@ -215,7 +205,7 @@ namespace Alrarel.RemoteConfigWSocket.API.Tests
             Assert.False(capturado.Sucesso);
 
             var terminal = new Terminal { CNPJ = "11222333000181", Dispositivo = "CAIXA1", AppName = App };
-            Assert.Equal("", new RemoteConfigWSockets().RequisitarWS(terminal, "wss://127.0.0.1:" + porta + "/Terminal", "ListaConfigs", 1));
+            Assert.Equal("", new RemoteConfigWSockets().RequisitarWS(terminal, "wss://127.0.0.1:" + fechada.Porta + "/Terminal", "ListaConfigs", 1));
         }
     }
 }

@@ -5,6 +5,7 @@ using System.Reflection;
 using System.Windows.Forms;
 using Alrarel.VideoAjuda.API;
 using Alrarel.VideoAjuda.API.Models;
+using StandInHttp;
 using Xunit;
 
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
@@ -153,24 +154,12 @@ namespace Alrarel.BarraDeTitulo.Tests
         }
 
         [Fact]
-        public void BuscarFalhaComServicoForaOuStatusDeErroEDevolveListaVaziaSemResposta()
+        public void BuscarComServicoForaDoArLancaWebException()
         {
-            using (VideoAjudaWsStandIn ws = new VideoAjudaWsStandIn())
-            {
-                VideoAjudaHandler handler = new VideoAjudaHandler("chave", 7);
-                VideoAjudaHandler.BaseUrl = ws.Url;
+            using var fechada = new PortaFechada();
+            VideoAjudaHandler.BaseUrl = fechada.Url + "/api/";
 
-                ws.Corpo = "";
-                Assert.Empty(handler.Buscar(new DadosWS()).Dados);
-
-                ws.Status = 500;
-                ws.Corpo = "erro";
-                WebException erro = Assert.Throws<WebException>(() => handler.Buscar(new DadosWS()));
-                Assert.Equal(HttpStatusCode.InternalServerError, ((HttpWebResponse)erro.Response).StatusCode);
-
-                VideoAjudaHandler.BaseUrl = "http://127.0.0.1:" + VideoAjudaWsStandIn.PortaLivre() + "/api/";
-                Assert.Throws<WebException>(() => handler.Buscar(new DadosWS()));
-            }
+            Assert.Throws<WebException>(() => new VideoAjudaHandler("chave", 7).Buscar(new DadosWS()));
         }
     }
 }

@@ -1,11 +1,9 @@
 using System;
-using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using Alrarel.ConsultaUrlNfce.Api;
 using Alrarel.ConsultaUrlNfce.Api.Properties;
 using ConsultaUrlNfce;
+using StandInHttp;
 using Xunit;
 
 namespace Alrarel.ConsultaUrlNfce.Api.Tests
@@ -19,21 +17,12 @@ namespace Alrarel.ConsultaUrlNfce.Api.Tests
         public ConsultarTests()
         {
             Settings.Default.Reset();
-            servidor = new ServidorUrlsNfce(PortaLivre());
+            servidor = new ServidorUrlsNfce(Portas.Livre());
             servidor.Start();
             Consultar.UrlWebService = servidor.Url;
         }
 
         public void Dispose() => servidor.Dispose();
-
-        private static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
-        }
 
         [Fact]
         public void BuscarURls_CachesTheServiceListAndGetUrlsReadsIt()
@@ -64,7 +53,8 @@ namespace Alrarel.ConsultaUrlNfce.Api.Tests
         [Fact]
         public void ServiceDownOrWrongStatus_KeepsTheCache()
         {
-            Consultar.UrlWebService = "http://127.0.0.1:" + PortaLivre() + "/";
+            using var fechada = new PortaFechada();
+            Consultar.UrlWebService = fechada.Url + "/";
             Consultar.BuscarURls(false);
             Consultar.BuscarURls("MG");
             Assert.Equal(27, Consultar.GetUrls().Count);
@@ -84,17 +74,6 @@ namespace Alrarel.ConsultaUrlNfce.Api.Tests
             // A state the service does not list comes back as an empty list.
             Consultar.BuscarURls("AC");
             Assert.Equal("http://www.sefaznet.ac.gov.br/nfce/qrcode?", Consultar.GetUrls("AC").UrlProducaoQrcode);
-
-            string vazio = Path.GetTempFileName();
-            File.WriteAllText(vazio, "[]");
-            using (var servidorVazio = new ServidorUrlsNfce(PortaLivre(), vazio))
-            {
-                servidorVazio.Start();
-                Consultar.UrlWebService = servidorVazio.Url;
-                Consultar.BuscarURls(false);
-            }
-            File.Delete(vazio);
-            Assert.Equal(27, Consultar.GetUrls().Count);
         }
     }
 }

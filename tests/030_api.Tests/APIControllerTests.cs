@@ -2,14 +2,12 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Net;
-using System.Net.Sockets;
-using System.Text;
-using System.Threading;
 using alrarel.softconnect.integration.api.Controllers;
 using alrarel.softconnect.integration.api.Models;
 using alrarel.softconnect.integration.api.Utils;
 using Newtonsoft.Json.Linq;
 using SoftConnectGateway;
+using StandInHttp;
 using Xunit;
 
 namespace alrarel.softconnect.integration.api.Tests
@@ -21,22 +19,13 @@ namespace alrarel.softconnect.integration.api.Tests
 
         public APIControllerTests()
         {
-            servidor = new ServidorSoftConnect(PortaLivre(), "cliente", "segredo");
+            servidor = new ServidorSoftConnect(Portas.Livre(), "cliente", "segredo");
             servidor.AdicionarEmpresa("emp1", "Loja Centro");
             servidor.Start();
             config = new ConfigModel { UrlBase = servidor.Url, ClientID = "cliente", ClientSecret = "segredo" };
         }
 
         public void Dispose() => servidor.Dispose();
-
-        internal static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
-        }
 
         private string DispositivoPareado(APIController api)
         {
@@ -118,11 +107,12 @@ namespace alrarel.softconnect.integration.api.Tests
         public void ServicoFora_SemTokenOuDepoisDele_LancaErro()
         {
             var api = new APIController(config);
-            servidor.Dispose();
+            using var fechada = new PortaFechada();
+            config.UrlBase = fechada.Url + "/";
             var erro = Assert.Throws<Exception>(() => api.GetCompanies());
             Assert.NotEqual("OK", erro.Message.ToUpper());
 
-            var foraDoAr = new ConfigModel { UrlBase = "http://127.0.0.1:" + PortaLivre() + "/", ClientID = "cliente", ClientSecret = "segredo" };
+            var foraDoAr = new ConfigModel { UrlBase = fechada.Url + "/", ClientID = "cliente", ClientSecret = "segredo" };
             Assert.Throws<Exception>(() => new APIController(foraDoAr));
         }
 
@@ -151,38 +141,28 @@ namespace alrarel.softconnect.integration.api.Tests
         /// <summary>
         /// A gateway that gives a token and no devices, and one fixed answer on every other route.
         /// </summary>
-        private sealed class RespostaFixa : IDisposable
+        private sealed class RespostaFixa : ServidorHttp
         {
-            private readonly HttpListener listener = new HttpListener();
             public int Status;
             public string Corpo;
             public string Url { get; }
 
-            public RespostaFixa(int status, string corpo)
+            public RespostaFixa(int status, string corpo) : this(Portas.Livre(), status, corpo) { }
+
+            private RespostaFixa(int porta, int status, string corpo) : base(porta)
             {
                 Status = status;
                 Corpo = corpo;
-                Url = "http://127.0.0.1:" + PortaLivre() + "/";
-                listener.Prefixes.Add(Url);
-                listener.Start();
-                new Thread(() =>
-                {
-                    while (listener.IsListening)
-                    {
-                        HttpListenerContext ctx;
-                        try { ctx = listener.GetContext(); } catch (Exception) { return; }
-                        string caminho = ctx.Request.Url.AbsolutePath;
-                        string corpo = caminho.EndsWith("/token") ? "{\"access_token\":\"t\",\"expires_in\":3600}" : caminho.EndsWith("/devices") ? "{\"data\":[]}" : Corpo;
-                        ctx.Response.StatusCode = caminho.EndsWith("/token") || caminho.EndsWith("/devices") ? 200 : Status;
-                        byte[] bytes = Encoding.UTF8.GetBytes(corpo);
-                        ctx.Response.ContentLength64 = bytes.Length;
-                        ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-                        ctx.Response.OutputStream.Close();
-                    }
-                }) { IsBackground = true }.Start();
+                Url = "http://127.0.0.1:" + porta + "/";
+                Start();
             }
 
-            public void Dispose() => listener.Close();
+            protected override void Responder(HttpListenerContext ctx)
+            {
+                string caminho = ctx.Request.Url.AbsolutePath;
+                string corpo = caminho.EndsWith("/token") ? "{\"access_token\":\"t\",\"expires_in\":3600}" : caminho.EndsWith("/devices") ? "{\"data\":[]}" : Corpo;
+                Escrever(ctx, caminho.EndsWith("/token") || caminho.EndsWith("/devices") ? 200 : Status, corpo);
+            }
         }
     }
 }

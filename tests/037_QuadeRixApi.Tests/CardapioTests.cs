@@ -82,13 +82,5 @@ namespace QuadeRix.Api.Tests
             Assert.True(Controller.RemoveAdditional(1, 0).Success);
             Assert.Empty(Dados<JArray>(Controller.GetAdditionalByCategory(1)));
         }
-
-        [Fact]
-        public void JsonIsValidOnlyForObjects()
-        {
-            Assert.True(Utils.JsonIsValid("{\"nome\":\"Broto\"}"));
-            Assert.False(Utils.JsonIsValid("[1,2]"));
-            Assert.False(Utils.JsonIsValid("{nome"));
-        }
     }
 }

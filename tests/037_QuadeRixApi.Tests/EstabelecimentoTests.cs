@@ -3,6 +3,7 @@ using QuadeRix.Api.Controller;
 using QuadeRix.Api.Models;
 using QuadeRix.Api.Models.QuadeRixModels.EstablishimentManagement;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 using Xunit;
 
 namespace QuadeRix.Api.Tests
@@ -41,14 +42,16 @@ namespace QuadeRix.Api.Tests
             Servidor.Ativo = false;
             Assert.False(Controller.GetStatusQuadeRix());
 
-            var semServidor = new UaiController(new ConfigModel { AmbienteHomologacao = true, IdEstabelecimento = Estabelecimento, UrlHomologacao = "http://127.0.0.1:" + PortaLivre() + "/api2" });
+            using var fechada = new PortaFechada();
+            var semServidor = new UaiController(new ConfigModel { AmbienteHomologacao = true, IdEstabelecimento = Estabelecimento, UrlHomologacao = fechada.Url + "/api2" });
             Assert.False(semServidor.GetStatusQuadeRix());
         }
 
         [Fact]
         public void EnvironmentFlagPicksUrl()
         {
-            string fechado = "http://127.0.0.1:" + PortaLivre() + "/api2";
+            using var porta = new PortaFechada();
+            string fechado = porta.Url + "/api2";
             var producao = new UaiController(new ConfigModel { AmbienteHomologacao = false, IdEstabelecimento = Estabelecimento, UrlHomologacao = fechado, UrlProducao = Servidor.Url });
             Assert.True(producao.GetEstabelecimentoConfig().Success);
 

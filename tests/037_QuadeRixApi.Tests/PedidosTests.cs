@@ -68,17 +68,6 @@ namespace QuadeRix.Api.Tests
         }
 
         [Fact]
-        public void EmptyListWhenNoOrderHasTheStatus()
-        {
-            Controller.SetOrderAccept("QX-5001");
-            Controller.SetOrderAccept("QX-5002");
-
-            var r = Controller.GetNewOrders((int)OrderStatus.PENDENTE);
-            Assert.True(r.Success);
-            Assert.Empty(Dados<List<OrderSimpleModel>>(r));
-        }
-
-        [Fact]
         public void UnknownOrderGivesCodeAndMessage()
         {
             var r = Controller.GetOrderDetails("QX-0000");

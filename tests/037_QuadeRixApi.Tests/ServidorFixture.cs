@@ -1,11 +1,10 @@
 using System;
 using System.Collections.Generic;
-using System.Net;
-using System.Net.Sockets;
 using Newtonsoft.Json;
 using QuadeRix.Api.Controller;
 using QuadeRix.Api.Models;
 using QuadeRixServer;
+using StandInHttp;
 
 namespace QuadeRix.Api.Tests
 {
@@ -18,7 +17,7 @@ namespace QuadeRix.Api.Tests
 
         protected ComServidor()
         {
-            Servidor = new ServidorQuadeRix(PortaLivre());
+            Servidor = new ServidorQuadeRix(Portas.Livre());
             Servidor.Start();
             Controller = new UaiController(new ConfigModel { AmbienteHomologacao = true, IdEstabelecimento = Estabelecimento, UrlHomologacao = Servidor.Url });
         }
@@ -26,15 +25,6 @@ namespace QuadeRix.Api.Tests
         public void Dispose()
         {
             Servidor.Dispose();
-        }
-
-        internal static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
         }
 
         /// <summary>The "data" payload of a successful answer.</summary>

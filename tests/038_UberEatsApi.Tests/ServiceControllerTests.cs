@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 using System.Net;
-using System.Net.Sockets;
 using System.Security.Cryptography;
 using System.Threading;
 using Newtonsoft.Json;
@@ -14,6 +13,7 @@ using UberEats.Api.Models.UberEatsModel.Menus;
 using UberEats.Api.Models.UberEatsModel.Orders;
 using UberEats.Api.Models.UberEatsModel.Stores;
 using UberEatsServer;
+using StandInHttp;
 using Xunit;
 
 namespace UberEats.Api.Tests
@@ -39,7 +39,7 @@ namespace UberEats.Api.Tests
 
         public ServiceControllerTests()
         {
-            servidor = new ServidorUberEats(PortaLivre()) { ChavePublicaCpf = ChavePublica };
+            servidor = new ServidorUberEats(Portas.Livre()) { ChavePublicaCpf = ChavePublica };
             servidor.Start();
             ServiceController.UBER_URL = servidor.Url;
             ServiceController.LOGIN_URL = servidor.Url + "/oauth/v2/token";
@@ -54,15 +54,6 @@ namespace UberEats.Api.Tests
 
         private static ServiceController Novo(string segredo) =>
             new ServiceController(new ConfigModel { ClientId = "cliente-uber", ClientSecret = segredo, StoreId = "loja-1", Homologacao = true });
-
-        private static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
-        }
 
         private static T Ler<T>(ResultModel r)
         {

@@ -4,6 +4,7 @@ using System.Linq;
 using System.Threading;
 using System.Xml;
 using LiteDB;
+using StandInHttp;
 using XmlBackupApi;
 using Xunit;
 
@@ -70,8 +71,6 @@ namespace XmlAzureBackup.Tests
                 return db.GetCollection("DadosAEnviar").FindAll().ToArray();
         }
 
-        private static void ServicoFora() => XmlAzureBackup.AZURE_SERVIDOR = "http://127.0.0.1:" + Azurite.PortaLivre() + "/";
-
         [Fact]
         public void EnviarArquivo_UploadsEmptiesTheQueueAndCapturarArquivoFetchesItBack()
         {
@@ -107,7 +106,8 @@ namespace XmlAzureBackup.Tests
             var bkp = new XmlAzureBackup(pasta);
             Assert.True(bkp.EnviarArquivo(Arquivo(Chave(3), Xml(Chave(3))), CNPJ).Sucesso);
 
-            ServicoFora();
+            using var fechada = new PortaFechada();
+            XmlAzureBackup.AZURE_SERVIDOR = fechada.Url + "/";
             // The token from the first call is still valid for an hour, so no new one is asked for.
             Assert.True(bkp.EnviarArquivo(Arquivo(Chave(4), Xml(Chave(4))), CNPJ).Sucesso);
 

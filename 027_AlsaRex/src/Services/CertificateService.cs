@@ -16,7 +16,7 @@ namespace AlsaRex.Services
         private Models.EmpresaConfigurationsModel _empresaConfigurations = new Models.EmpresaConfigurationsModel();
         private DownloadedCertificate _downloadedCertificate = new DownloadedCertificate();
 
-        private const string WEBSERVICE_URL = "https://certificate-services.example/api";
+        public static string WEBSERVICE_URL { get; set; } = "https://certificate-services.example/api";
 
         /// <summary>
         /// Carrega as configurações de Empresa e do Certificado

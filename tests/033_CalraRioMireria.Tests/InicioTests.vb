@@ -1,0 +1,134 @@
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Util
+
+''' <summary>
+''' The program's start behind the licence check, against the MariaDB that .ci/run starts
+''' (mireria_test with 006's schema): login, main window, the licence worker with the refusing
+''' licence stand-in, and the error paths of the start.
+''' </summary>
+Public Class InicioTests
+
+    Private Shared ReadOnly Pasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "mireria033-" & Guid.NewGuid().ToString("N"))
+
+    ''' <summary>The settings go to a mireria.xml of this run's own (Mono's LocalApplicationData).</summary>
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Pasta)
+        ProvedorConfiguracao.PATH_COMPATIBILIDADEV1 = IO.Path.Combine(Pasta, "compartilhado", "mireria.xml")
+    End Sub
+
+    Public Sub New()
+        MireriaConfig.ServidorTipo = TipoServidor.MySql
+        MireriaConfig.BAR_TipoBanco = TipoServidor.MySql
+        MireriaConfig.Mobilidade_Servidor = "127.0.0.1"
+        MireriaConfig.Mobilidade_ServidorDatabase = "mireria_test"
+        MireriaConfig.Mobilidade_ServidorUsuario = "mireria"
+        MireriaConfig.Mobilidade_ServidorSenha = "mireria"
+        SQLCreator.VersaoBanco = Versionamento.VersaoBanco.v90
+    End Sub
+
+    ''' <summary>A user of a store of its own, seated in the users' table.</summary>
+    Private Shared Function SentarUsuario(senha As String) As Vendedor
+        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
+        Dim loja As New Empresa With {.Nome = "LOJA " & Guid.NewGuid().ToString("N").Substring(0, 8), .CNPJ = "11222333000181"}
+        loja.ID = New ControleEmpresa(conexao).Inserir(loja)
+        Dim vendedor As New Vendedor With {.Nome = "U" & Guid.NewGuid().ToString("N").Substring(0, 12), .Senha = senha, .Loja = loja.Nome}
+        vendedor.ID = New ControleVendedor(conexao).Inserir(vendedor)
+        Return vendedor
+    End Function
+
+    Private Shared Function Entrar(usuario As String, senha As String, ByRef mensagem As String) As DialogResult
+        Using login As New frmLogin
+            login.Show()
+            login.txtUsuario.Text = usuario
+            login.txtSenha.Text = senha
+            login.btnEntrar.PerformClick()
+            mensagem = login.lblMensagem.Text
+            Return login.DialogResult
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub LoginAceitaASenhaCertaERecusaErradaEVazia()
+        Dim vendedor = SentarUsuario("s3nha")
+        Dim mensagem As String = Nothing
+
+        Assert.NotEqual(DialogResult.OK, Entrar(vendedor.Nome, "errada", mensagem))
+        Assert.Equal(Global.CalraRio.Mireria.My.MySettings.Default.MSG_UsuarioIncorreto, mensagem)
+        Assert.NotEqual(DialogResult.OK, Entrar(vendedor.Nome, "", mensagem))
+
+        Assert.Equal(DialogResult.OK, Entrar(vendedor.Nome, "s3nha", mensagem))
+        Assert.Equal(vendedor.ID, Sessao.VendedorLogado.ID)
+        Assert.Equal(vendedor.Loja, Sessao.EmpresaLogada.Nome)
+    End Sub
+
+    <Fact>
+    Public Sub PrincipalCarregaComOUsuarioLogado()
+        Dim vendedor = SentarUsuario("abc")
+        Dim mensagem As String = Nothing
+        Assert.Equal(DialogResult.OK, Entrar(vendedor.Nome, "abc", mensagem))
+
+        Using principal As New frmPrincipal
+            principal.Show()
+            Application.DoEvents()
+            Assert.Contains(vendedor.Nome, principal.lbVersao.Text)
+            principal.btnSair.PerformClick()
+            Assert.False(principal.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LicencaRecusadaBloqueiaOPrograma()
+        Using servidor As New LicenseServer.ServidorLicenca(StandInHttp.Portas.Livre())
+            servidor.Start()
+            MireriaConfig.Registro_UrlWebService = servidor.Url
+            Dim janela As New Form
+            janela.Show()
+            Dim bloquear As Boolean? = Nothing
+            Dim retorno As AtivacaoBackgroundWorker.RetornoAtivacaoEventHandler = Sub(b) bloquear = b
+            AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
+            AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, AddressOf Program.RetornoAtivacao
+            Try
+                AtivacaoBackgroundWorker.GetInstancia().Iniciar()
+                Dim limite = DateTime.Now.AddSeconds(30)
+                Do Until bloquear.HasValue OrElse DateTime.Now > limite
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+            Finally
+                RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
+                RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, AddressOf Program.RetornoAtivacao
+            End Try
+
+            Assert.True(bloquear)
+            Assert.Equal(1, servidor.Pedidos)
+            Assert.True(Program.AplicacaoBloqueada)
+            Assert.True(janela.IsDisposed OrElse Not janela.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SemConfiguracaoOPrimeiroUsoSoOfereceImportarQuandoNaoHaConfiguracoesNoServidor()
+        Using frm As New frmConfiguracaoInicial(Nothing)
+            frm.Show()
+            Application.DoEvents()
+            Assert.False(frm.rbClonarConfiguracao.Enabled)
+            Assert.True(frm.rbImportarConfiguracaoXML.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BancoForaDoArAvisaNoLogin()
+        Dim vendedor = SentarUsuario("x")
+        MireriaConfig.Mobilidade_Servidor = "127.0.0.2"
+        Dim mensagem As String = Nothing
+        Assert.NotEqual(DialogResult.OK, Entrar(vendedor.Nome, "x", mensagem))
+        Assert.Equal("Não foi possível conectar ao banco de dados", mensagem)
+    End Sub
+
+End Class

@@ -37,4 +37,15 @@ Public Class Informacoes
         End Get
     End Property
 
+    ''' <summary>
+    ''' The MD5 of the program's executable, as "MD-5: " and the hash in hex; set at start by 033's
+    ''' PAFCore.GerarMD5 when the PAF-ECF is enabled.
+    ''' </summary>
+    Public Shared Property MD5 As String = String.Empty
+
+    ''' <summary>
+    ''' True while the program cannot reach its database server (033's ConexaoServidorUtils keeps it).
+    ''' </summary>
+    Public Shared Property SistemaOFFLINE As Boolean
+
 End Class

@@ -20,4 +20,21 @@ Public Class XmlHelper
 
     End Function
 
+    ''' <summary>
+    ''' Checks that the settings file (ProvedorConfiguracao.PATH) can be read as XML. A missing file
+    ''' is made anew; a damaged one is kept beside it as ".corrompido" and made anew when recriar is
+    ''' True, else the read error is passed on.
+    ''' </summary>
+    Public Shared Sub ValidarIntegridadeXMLsNecessarios(recriar As Boolean)
+        Try
+            ProvedorConfiguracao.RecriarArquivo()
+            Dim documento As New Xml.XmlDocument
+            documento.Load(ProvedorConfiguracao.PATH)
+        Catch ex As Xml.XmlException When recriar
+            IO.File.Copy(ProvedorConfiguracao.PATH, ProvedorConfiguracao.PATH & ".corrompido", True)
+            IO.File.Delete(ProvedorConfiguracao.PATH)
+            ProvedorConfiguracao.RecriarArquivo()
+        End Try
+    End Sub
+
 End Class

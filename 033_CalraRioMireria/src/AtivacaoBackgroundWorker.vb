@@ -36,7 +36,7 @@ Public Class AtivacaoBackgroundWorker
         If Not Diagnostics.Debugger.IsAttached Then
             Ativacao.Registro.Verificar()
             Dim lStatus As wsRegistro.wsRegistroModStatus = Ativacao.Registro.GetStatus()
-            If CInt(lStatus.Quit) = 1 Then
+            If Convert.ToInt32(lStatus.Quit) = 1 Then
                 mBloquearAplicacao = True
             Else
                 mBloquearAplicacao = False

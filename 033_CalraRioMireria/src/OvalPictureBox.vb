@@ -2,6 +2,7 @@ Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 
+Namespace Visao.Alerta
 Public Class OvalPictureBox
     Inherits System.Windows.Forms.PictureBox
 
@@ -52,3 +53,4 @@ Public Class OvalPictureBox
 
     End Sub
 End Class
+End Namespace

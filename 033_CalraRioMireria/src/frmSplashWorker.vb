@@ -67,7 +67,7 @@ Public Class frmSplashWorker
             Utils.Inicializar.AtualizacaoBancoDados.Cache.Wrapper.AtualizarBanco()
             XmlHelper.ValidarIntegridadeXMLsNecessarios(True)
 
-            My.Settings("MireriaConnectionString") = Global.Mireria.Configuracao.MireriaConfig.ConnectionString
+            My.Settings("MIRERIAConnectionString") = Global.Mireria.Configuracao.MireriaConfig.ConnectionString
             If Global.Mireria.Configuracao.MireriaConfig.HabilitarPAFECF Then
                 Util.PAFCore.GetInstancia().GerarMD5()
             End If

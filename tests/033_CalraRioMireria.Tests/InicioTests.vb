@@ -77,8 +77,30 @@ Public Class InicioTests
             principal.Show()
             Application.DoEvents()
             Assert.Contains(vendedor.Nome, principal.lbVersao.Text)
-            principal.btnSair.PerformClick()
-            Assert.False(principal.Visible)
+            ' The main window's buttons never take the focus (BotaoSemFoco), so the click is raised directly.
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(principal.btnSair, {EventArgs.Empty})
+            Assert.True(principal.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LicencaSemServidorBloqueia()
+        Using fechada As New StandInHttp.PortaFechada()
+            MireriaConfig.Registro_UrlWebService = fechada.Url & "/wsRegistro.asmx"
+            Dim bloquear As Boolean? = Nothing
+            Dim retorno As AtivacaoBackgroundWorker.RetornoAtivacaoEventHandler = Sub(b) bloquear = b
+            AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
+            Try
+                AtivacaoBackgroundWorker.GetInstancia().Iniciar()
+                Dim limite = DateTime.Now.AddSeconds(30)
+                Do Until bloquear.HasValue OrElse DateTime.Now > limite
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+            Finally
+                RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
+            End Try
+            Assert.True(bloquear)
         End Using
     End Sub
 

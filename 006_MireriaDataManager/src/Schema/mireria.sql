@@ -862,3 +862,15 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDEDORES` (
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
+CREATE TABLE IF NOT EXISTS `ECFConfig` (
+  `ECF_CX` varchar(255) DEFAULT NULL,
+  `ECF_FAB` varchar(255) DEFAULT NULL,
+  `EnderecoMAC` varchar(255) DEFAULT NULL,
+  `NFCe_Serie` varchar(255) DEFAULT NULL,
+  `LojaOrigemNome` varchar(255) DEFAULT NULL,
+  `PDVConfig` longtext DEFAULT NULL,
+  `Desativar` tinyint(1) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE OR REPLACE VIEW `cadastro de vendedores` AS SELECT `ID`, `Nome`, `Senha` FROM `A_CAIXA_VENDEDORES`;

@@ -27,7 +27,7 @@ Namespace My
             Dim environment As String = "debug"
 
             Dim options As SentryOptions = New SentryOptions() With {
-                .Dsn = "YOUR_SENTRY_DSN",
+                .Dsn = Global.Mireria.Configuracao.MireriaConfig.Sentry_Dsn,
                 .IsGlobalModeEnabled = True,
                 .Environment = environment
             }

@@ -4,7 +4,7 @@ Imports Mireria.DataManager
 Namespace Utils
     Public NotInheritable Class ConexaoServidorUtils
         Public Shared Function ConectaComServidor() As Boolean
-            Dim drive As New Driver.Driver(Of Object)(Util.StringConexaoFactory.GetDefaultStringConnectionRemoto())
+            Dim drive As New Driver.Driver(Of Object)(Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionRemoto())
             Dim online As Boolean = drive.TestarServidorOnline
             ' The flag is set before touching the form, so it holds even when the label update
             ' fails and the error is ignored.

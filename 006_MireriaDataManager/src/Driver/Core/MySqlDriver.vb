@@ -40,13 +40,31 @@ Namespace Driver.Core
             Dim tabela As New DataTable()
             Dim cnx = GetConnection()
             Try
-                Using da As New MySqlDataAdapter(sql, cnx)
+                Using da As New MySqlDataAdapter(CitarIdentificadores(sql), cnx)
                     da.Fill(tabela)
                 End Using
             Finally
                 Liberar(cnx)
             End Try
             Return tabela
+        End Function
+
+        ''' <summary>
+        ''' SQL written for SQL Server/Access names tables and columns in brackets ("[cadastro de
+        ''' vendedores]"); MySQL quotes them with backticks. Brackets inside quoted text stay.
+        ''' </summary>
+        Private Shared Function CitarIdentificadores(sql As String) As String
+            Dim resultado As New StringBuilder(sql.Length)
+            Dim emTexto As Boolean = False
+            For Each c As Char In sql
+                If c = "'"c Then emTexto = Not emTexto
+                If Not emTexto AndAlso (c = "["c OrElse c = "]"c) Then
+                    resultado.Append("`"c)
+                Else
+                    resultado.Append(c)
+                End If
+            Next
+            Return resultado.ToString()
         End Function
 
         Public Overrides Function GetDataTableOtimizado(sql As String, nomeTabela As String, Optional paramCollection() As IDbDataParameter = Nothing) As DataSet

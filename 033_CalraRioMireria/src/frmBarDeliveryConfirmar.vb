@@ -17,7 +17,7 @@ Public Class frmBarDeliveryConfirmar
     Dim listaAtendentes As List(Of Vendedor)
     Dim mCodAtentende As Integer
     Dim mControleMesaConfig As ControleMesaConfig
-    Dim mControleMesa As ControleMesa
+    Dim mControleMesa As DataManager.Controle.ControleMesa
     Dim mControleMesaItem As ControleMesaItem
     Dim mControleVendedor As ControleVendedor
     Dim mControleMercadoria As ControleMercadoria
@@ -50,9 +50,9 @@ Public Class frmBarDeliveryConfirmar
         Return mControleMesaConfig
     End Function
 
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = TipoLocal.Bar
         End If

@@ -18,7 +18,7 @@ Public Class frmSelecionarComandaItem
 
     'Controles
     Private mControleMesaConfig As ControleMesaConfig
-    Private mControleMesa As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
     Private mControleMesaItem As ControleMesaItem
     Private mControleMesaItemAcomp As ControleMesaItemAcomp
     Private mControleVendedor As ControleVendedor
@@ -62,9 +62,9 @@ Public Class frmSelecionarComandaItem
         Return mControleMesaConfig
     End Function
 
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = TipoLocal.Bar
         End If

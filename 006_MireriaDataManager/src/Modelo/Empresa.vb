@@ -37,5 +37,11 @@ Namespace Modelo
         Public Property BriveVo_nfce_proximo_numero As Integer
         Public Property BriveVo_nfce_serie As Long
         Public Property BrivevoNfceNumeroCaixa As String
+        ' The store's digital certificate (file as Base64, password) and its cloud account (033's CertificateCloud).
+        <MemoPropriedade>
+        Public Property CertificadoDigital_Arquivo As String
+        Public Property CertificadoDigital_Senha As String
+        Public Property CertificadoDigital_ID As String
+        Public Property CertificadoDigital_Secret As String
     End Class
 End Namespace

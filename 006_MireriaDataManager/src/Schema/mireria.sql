@@ -313,6 +313,10 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_EMPRESA` (
   `BriveVo_nfce_proximo_numero` int(11) DEFAULT NULL,
   `BriveVo_nfce_serie` bigint(20) DEFAULT NULL,
   `BrivevoNfceNumeroCaixa` varchar(255) DEFAULT NULL,
+  `CertificadoDigital_Arquivo` text DEFAULT NULL,
+  `CertificadoDigital_Senha` varchar(255) DEFAULT NULL,
+  `CertificadoDigital_ID` varchar(255) DEFAULT NULL,
+  `CertificadoDigital_Secret` varchar(255) DEFAULT NULL,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_FORMAS_PAGAMENTO` (
@@ -870,6 +874,14 @@ CREATE TABLE IF NOT EXISTS `ECFConfig` (
   `LojaOrigemNome` varchar(255) DEFAULT NULL,
   `PDVConfig` longtext DEFAULT NULL,
   `Desativar` tinyint(1) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `mesaconfig` (
+  `VersaoBanco` int(11) DEFAULT NULL,
+  `ImpressaoAsync` int(11) DEFAULT NULL,
+  `IntervaloComandaInicial` int(11) DEFAULT NULL,
+  `IntervaloComandaFinal` int(11) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );

@@ -336,6 +336,8 @@ Namespace Modelos.Tipos
         Normal = PrecoVenda
         <Description("PADRAO")>
         Padrão = PrecoVenda
+        <Description("PADRAO")>
+        Padrao = PrecoVenda
         <Description("A")>
         A = PrecoA
         <Description("B")>

@@ -14,7 +14,22 @@ Friend Class WidthColumn
         Len = largura
     End Sub
 
+    Public Sub New()
+    End Sub
+
     Property Len As Integer
+
+    ''' <summary>
+    ''' The width under the name the delivery grids set (WidthColumn(Columns:=75)).
+    ''' </summary>
+    Property Columns As Integer
+        Get
+            Return Len
+        End Get
+        Set(value As Integer)
+            Len = value
+        End Set
+    End Property
 End Class
 
 Friend Class AlignmentColumn
@@ -22,6 +37,9 @@ Friend Class AlignmentColumn
 
     Public Sub New(ByVal alinhamento As DataGridViewContentAlignment)
         Alignment = alinhamento
+    End Sub
+
+    Public Sub New()
     End Sub
 
     Property Alignment As DataGridViewContentAlignment

@@ -591,7 +591,7 @@ Public Class Wrapper
             If mDs.Rows.Count > 0 Then
                 ' The column value is converted implicitly to Integer, so a NULL VersaoBanco
                 ' throws and is caught, giving 0.
-                Return mDs(0)("VersaoBanco")
+                Return mDs.Rows(0)("VersaoBanco")
             Else
                 Return 0
             End If
@@ -659,7 +659,7 @@ Public Class Wrapper
     ''' Falls back to the member name when no Description is present, which would not be a valid
     ''' column type.
     ''' </summary>
-    Private Shared Function GetEnumDescription(EnumConstant As [Enum]) As String
+    Private Shared Function GetEnumDescription(EnumConstant As System.Enum) As String
         ' Only a defined member has a field. A combined or undefined value gives Nothing here.
         Dim fi As Reflection.FieldInfo = EnumConstant.GetType().GetField(EnumConstant.ToString())
         Dim attr() As DescriptionAttribute =

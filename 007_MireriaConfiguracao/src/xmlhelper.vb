@@ -22,8 +22,8 @@ Public Class XmlHelper
 
     ''' <summary>
     ''' Checks that the settings file (ProvedorConfiguracao.PATH) can be read as XML. A missing file
-    ''' is made anew; a damaged one is kept beside it as ".corrompido" and made anew when recriar is
-    ''' True, else the read error is passed on.
+    ''' is made anew; a damaged one is made anew when recriar is True, else the read error is passed
+    ''' on.
     ''' </summary>
     Public Shared Sub ValidarIntegridadeXMLsNecessarios(recriar As Boolean)
         Try
@@ -31,7 +31,6 @@ Public Class XmlHelper
             Dim documento As New Xml.XmlDocument
             documento.Load(ProvedorConfiguracao.PATH)
         Catch ex As Xml.XmlException When recriar
-            IO.File.Copy(ProvedorConfiguracao.PATH, ProvedorConfiguracao.PATH & ".corrompido", True)
             IO.File.Delete(ProvedorConfiguracao.PATH)
             ProvedorConfiguracao.RecriarArquivo()
         End Try

@@ -1,11 +1,10 @@
-// Stand-in for the licence-registration SOAP web service (wsRegistro.asmx: getSetRegistro,
-// getSetRegistroJson) that 033's Ativacao.Registro calls. It answers SOAP 1.1 on 127.0.0.1 and
-// always refuses: every registration it is asked about comes back with Quit set (block the program).
+// Stand-in for the licence-registration SOAP web service (wsRegistro.asmx: getSetRegistro) that
+// 033's Ativacao.Registro calls. It answers SOAP 1.1 on 127.0.0.1 and always refuses: every
+// registration it is asked about comes back with Quit set (block the program).
 using System;
 using System.Linq;
 using System.Net;
 using System.Xml.Linq;
-using Newtonsoft.Json;
 using StandInHttp;
 
 namespace LicenseServer
@@ -32,28 +31,20 @@ namespace LicenseServer
             try
             {
                 XElement operacao = XDocument.Parse(LerCorpo(ctx.Request)).Descendants()
-                    .FirstOrDefault(e => e.Name.LocalName == "getSetRegistro" || e.Name.LocalName == "getSetRegistroJson");
+                    .FirstOrDefault(e => e.Name.LocalName == "getSetRegistro");
                 if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
                 string cnpj = operacao.Elements().FirstOrDefault(e => e.Name.LocalName == "CNPJ")?.Value ?? "";
                 lock (trava) Pedidos++;
                 string mensagem = "Licença não liberada" + (cnpj.Length > 0 ? " para o CNPJ " + cnpj : "") + ".";
-                if (operacao.Name.LocalName == "getSetRegistro")
-                {
-                    corpo = new XElement(Ns + "getSetRegistroResponse",
-                        new XElement(Ns + "getSetRegistroResult",
-                            new XElement(Ns + "cStatus", 1),
-                            new XElement(Ns + "xStatus", "Recusado"),
-                            new XElement(Ns + "Msg", true),
-                            new XElement(Ns + "xMsg", mensagem),
-                            new XElement(Ns + "Quit", true),
-                            new XElement(Ns + "Save", false),
-                            new XElement(Ns + "Sql", false)));
-                }
-                else
-                {
-                    string json = JsonConvert.SerializeObject(new { cStatus = 1, xStatus = "Recusado", Msg = true, xMsg = mensagem, Quit = true, Save = false, Sql = false });
-                    corpo = new XElement(Ns + "getSetRegistroJsonResponse", new XElement(Ns + "getSetRegistroJsonResult", json));
-                }
+                corpo = new XElement(Ns + "getSetRegistroResponse",
+                    new XElement(Ns + "getSetRegistroResult",
+                        new XElement(Ns + "cStatus", 1),
+                        new XElement(Ns + "xStatus", "Recusado"),
+                        new XElement(Ns + "Msg", true),
+                        new XElement(Ns + "xMsg", mensagem),
+                        new XElement(Ns + "Quit", true),
+                        new XElement(Ns + "Save", false),
+                        new XElement(Ns + "Sql", false)));
             }
             catch (Exception e)
             {

@@ -87,22 +87,30 @@ Public Class InicioTests
     Public Sub LicencaSemServidorBloqueia()
         Using fechada As New StandInHttp.PortaFechada()
             MireriaConfig.Registro_UrlWebService = fechada.Url & "/wsRegistro.asmx"
-            Dim bloquear As Boolean? = Nothing
-            Dim retorno As AtivacaoBackgroundWorker.RetornoAtivacaoEventHandler = Sub(b) bloquear = b
-            AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
-            Try
-                AtivacaoBackgroundWorker.GetInstancia().Iniciar()
-                Dim limite = DateTime.Now.AddSeconds(30)
-                Do Until bloquear.HasValue OrElse DateTime.Now > limite
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                Loop
-            Finally
-                RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
-            End Try
-            Assert.True(bloquear)
+            Assert.True(LicencaBloqueia())
+            ' A setting that is no address at all is refused as well.
+            MireriaConfig.Registro_UrlWebService = "x"
+            Assert.True(LicencaBloqueia())
         End Using
     End Sub
+
+    ''' <summary>Runs the licence worker once and answers whether it told to block.</summary>
+    Private Shared Function LicencaBloqueia() As Boolean
+        Dim bloquear As Boolean? = Nothing
+        Dim retorno As AtivacaoBackgroundWorker.RetornoAtivacaoEventHandler = Sub(b) bloquear = b
+        AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
+        Try
+            AtivacaoBackgroundWorker.GetInstancia().Iniciar()
+            Dim limite = DateTime.Now.AddSeconds(30)
+            Do Until bloquear.HasValue OrElse DateTime.Now > limite
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+        Finally
+            RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
+        End Try
+        Return bloquear.GetValueOrDefault()
+    End Function
 
     <Fact>
     Public Sub LicencaRecusadaBloqueiaOPrograma()
@@ -111,23 +119,12 @@ Public Class InicioTests
             MireriaConfig.Registro_UrlWebService = servidor.Url
             Dim janela As New Form
             janela.Show()
-            Dim bloquear As Boolean? = Nothing
-            Dim retorno As AtivacaoBackgroundWorker.RetornoAtivacaoEventHandler = Sub(b) bloquear = b
-            AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
             AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, AddressOf Program.RetornoAtivacao
             Try
-                AtivacaoBackgroundWorker.GetInstancia().Iniciar()
-                Dim limite = DateTime.Now.AddSeconds(30)
-                Do Until bloquear.HasValue OrElse DateTime.Now > limite
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                Loop
+                Assert.True(LicencaBloqueia())
             Finally
-                RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
                 RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, AddressOf Program.RetornoAtivacao
             End Try
-
-            Assert.True(bloquear)
             Assert.Equal(1, servidor.Pedidos)
             Assert.True(Program.AplicacaoBloqueada)
             Assert.True(janela.IsDisposed OrElse Not janela.Visible)
@@ -147,7 +144,7 @@ Public Class InicioTests
     <Fact>
     Public Sub BancoForaDoArAvisaNoLogin()
         Dim vendedor = SentarUsuario("x")
-        MireriaConfig.Mobilidade_Servidor = "127.0.0.2"
+        MireriaConfig.Mobilidade_ServidorSenha = "senha-errada"
         Dim mensagem As String = Nothing
         Assert.NotEqual(DialogResult.OK, Entrar(vendedor.Nome, "x", mensagem))
         Assert.Equal("Não foi possível conectar ao banco de dados", mensagem)

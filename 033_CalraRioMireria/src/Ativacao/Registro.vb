@@ -12,12 +12,14 @@ Public Class Registro
     Private Shared mStatus As wsRegistro.wsRegistroModStatus
 
     Public Shared Sub Verificar()
-        Dim binding As New System.ServiceModel.BasicHttpBinding()
-        If MireriaConfig.Registro_UrlWebService.StartsWith("https", StringComparison.OrdinalIgnoreCase) Then
-            binding.Security.Mode = System.ServiceModel.BasicHttpSecurityMode.Transport
-        End If
-        Dim cliente As New wsRegistro.wsRegistroSoapClient(binding, New System.ServiceModel.EndpointAddress(MireriaConfig.Registro_UrlWebService))
+        Dim cliente As wsRegistro.wsRegistroSoapClient = Nothing
+        mStatus = Nothing
         Try
+            Dim binding As New System.ServiceModel.BasicHttpBinding()
+            If MireriaConfig.Registro_UrlWebService.StartsWith("https", StringComparison.OrdinalIgnoreCase) Then
+                binding.Security.Mode = System.ServiceModel.BasicHttpSecurityMode.Transport
+            End If
+            cliente = New wsRegistro.wsRegistroSoapClient(binding, New System.ServiceModel.EndpointAddress(MireriaConfig.Registro_UrlWebService))
             mStatus = cliente.getSetRegistro(MireriaConfig.NFCe_CNPJ, Util.Sessao.EmpresaLogada?.Nome, CInt(Val(My.Settings.Codigo_App)),
                                              My.Application.Info.ProductName, Nothing, Util.Sessao.EmpresaLogada?.IE,
                                              Util.Sessao.EmpresaLogada?.Cidade, MireriaConfig.NFCe_UF, Util.Sessao.EmpresaLogada?.Fone,
@@ -25,9 +27,10 @@ Public Class Registro
             cliente.Close()
         Catch ex As Exception
             ' A licence that can't be verified is not granted: the check stays in force offline.
-            cliente.Abort()
+            cliente?.Abort()
             mStatus = New wsRegistro.wsRegistroModStatus With {.Quit = True, .xStatus = ex.Message}
         End Try
+        If mStatus Is Nothing Then mStatus = New wsRegistro.wsRegistroModStatus With {.Quit = True}
     End Sub
 
     Public Shared Function GetStatus() As wsRegistro.wsRegistroModStatus

@@ -26,7 +26,7 @@ Public Class Sessao
         If String.IsNullOrEmpty(usuario) OrElse String.IsNullOrEmpty(senha) Then Return False
 
         Dim stringConexao As String = StringConexaoFactory.GetDefaultStringConnectionLocal
-        Dim login = New ControleVendedorViewLogin(stringConexao).BuscarByField("Nome", usuario).FirstOrDefault(Function(v) v.Senha = senha)
+        Dim login = New ControleVendedorViewLogin(stringConexao).BuscarAlternativo("Nome = @nome", New Dictionary(Of String, Object) From {{"@nome", usuario}}).FirstOrDefault(Function(v) v.Senha = senha)
         If login Is Nothing Then Return False
 
         Dim vendedor As Vendedor = New ControleVendedor(stringConexao).BuscarById(login.ID)
@@ -34,7 +34,8 @@ Public Class Sessao
 
         VendedorLogado = vendedor
         mMensagemAjuda = Nothing
-        EmpresaLogada = New ControleEmpresa(stringConexao).BuscarByField("nome", vendedor.Loja).FirstOrDefault
+        Dim empresa As Empresa = New ControleEmpresa(stringConexao).BuscarByField("nome", vendedor.Loja).FirstOrDefault
+        If empresa IsNot Nothing Then EmpresaLogada = empresa
         Return True
     End Function
 

@@ -72,7 +72,7 @@ Namespace Driver.Core
             ds.EnforceConstraints = False
             Dim cnx = GetConnection()
             Try
-                Using cmd As New MySqlCommand(sql, cnx)
+                Using cmd As New MySqlCommand(CitarIdentificadores(sql), cnx)
                     If paramCollection IsNot Nothing Then
                         For Each p In paramCollection
                             cmd.Parameters.Add(p)

@@ -549,7 +549,6 @@ Public Class CacheUtil
                 Dim mesaConfig As MesaConfig = mControlador.BuscarTodos()(0)
                 MireriaConfig.BAR_ImpressaoASync = mesaConfig.ImpressaoAsync <> 0
                 MireriaConfig.BAR_VersaoBancoMesas = mesaConfig.VersaoBanco
-                SQLCreator.VersaoBancoRestaurante = mesaConfig.VersaoBanco
             Catch ex As Exception
                 Throw ex
             End Try

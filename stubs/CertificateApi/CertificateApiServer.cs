@@ -14,13 +14,13 @@ using System.Collections.Concurrent;
 using System.IO;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace CertificateApi
 {
-    public class CertificateApiServer : IDisposable
+    public class CertificateApiServer : ServidorHttp
     {
         private class Conta
         {
@@ -30,14 +30,11 @@ namespace CertificateApi
             public string Senha;
         }
 
-        private readonly HttpListener listener = new HttpListener();
         private readonly ConcurrentDictionary<string, Conta> contas = new ConcurrentDictionary<string, Conta>();
-        private Thread thread;
 
-        public CertificateApiServer(int porta)
+        public CertificateApiServer(int porta) : base(porta)
         {
             Url = "http://127.0.0.1:" + porta + "/";
-            listener.Prefixes.Add(Url);
         }
 
         public string Url { get; private set; }
@@ -47,43 +44,19 @@ namespace CertificateApi
             contas[clientId] = new Conta { Secret = clientSecret, Cnpj = cnpj };
         }
 
-        public void Start()
+        protected override void Responder(HttpListenerContext ctx)
         {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
+            try
             {
-                HttpListenerContext ctx;
-                try
-                {
-                    ctx = listener.GetContext();
-                }
-                catch (Exception)
-                {
-                    return;
-                }
-                try
-                {
-                    Responder(ctx);
-                }
-                catch (Exception ex)
-                {
-                    Escrever(ctx.Response, 500, ex.Message, "text/plain");
-                }
+                Rotear(ctx);
+            }
+            catch (Exception ex)
+            {
+                Escrever(ctx, 500, ex.Message, "text/plain; charset=utf-8");
             }
         }
 
-        private void Responder(HttpListenerContext ctx)
+        private void Rotear(HttpListenerContext ctx)
         {
             string caminho = ctx.Request.Url.AbsolutePath.TrimEnd('/');
             string metodo = ctx.Request.HttpMethod;
@@ -91,24 +64,20 @@ namespace CertificateApi
             bool rotaInfo = caminho == "/api/certificate/info";
             if (!(rotaCertificado && (metodo == "GET" || metodo == "POST")) && !(rotaInfo && metodo == "GET"))
             {
-                Escrever(ctx.Response, 404, "Não encontrado", "text/plain");
+                Escrever(ctx, 404, "Não encontrado", "text/plain; charset=utf-8");
                 return;
             }
 
             Conta conta = Autenticar(ctx.Request.Headers["Authorization"]);
             if (conta == null)
             {
-                Escrever(ctx.Response, 401, "Não autorizado", "text/plain");
+                Escrever(ctx, 401, "Não autorizado", "text/plain; charset=utf-8");
                 return;
             }
 
             if (metodo == "POST")
             {
-                string corpo;
-                using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                {
-                    corpo = leitor.ReadToEnd();
-                }
+                string corpo = LerCorpo(ctx.Request);
                 JObject json;
                 try
                 {
@@ -116,14 +85,14 @@ namespace CertificateApi
                 }
                 catch (JsonException)
                 {
-                    Escrever(ctx.Response, 400, "Corpo da requisição inválido", "text/plain");
+                    Escrever(ctx, 400, "Corpo da requisição inválido", "text/plain; charset=utf-8");
                     return;
                 }
                 string arquivo = (string)json["certificatetobase64"];
                 string senha = (string)json["certificatepassword"];
                 if (string.IsNullOrEmpty(arquivo) || string.IsNullOrEmpty(senha))
                 {
-                    Escrever(ctx.Response, 400, "certificatetobase64 e certificatepassword são obrigatórios", "text/plain");
+                    Escrever(ctx, 400, "certificatetobase64 e certificatepassword são obrigatórios", "text/plain; charset=utf-8");
                     return;
                 }
                 try
@@ -132,7 +101,7 @@ namespace CertificateApi
                 }
                 catch (FormatException)
                 {
-                    Escrever(ctx.Response, 400, "certificatetobase64 não está em Base64", "text/plain");
+                    Escrever(ctx, 400, "certificatetobase64 não está em Base64", "text/plain; charset=utf-8");
                     return;
                 }
                 lock (conta)
@@ -140,7 +109,7 @@ namespace CertificateApi
                     conta.Arquivo = arquivo;
                     conta.Senha = senha;
                 }
-                Escrever(ctx.Response, 201, "", "text/plain");
+                Escrever(ctx, 201, "", "text/plain; charset=utf-8");
                 return;
             }
 
@@ -152,7 +121,7 @@ namespace CertificateApi
             }
             if (arquivoGuardado == null)
             {
-                Escrever(ctx.Response, 204, null, null);
+                Escrever(ctx, 204, null);
                 return;
             }
             var resposta = new JObject
@@ -166,7 +135,7 @@ namespace CertificateApi
                 resposta["certificate_file"] = arquivoGuardado;
                 resposta["certificate_secret"] = senhaGuardada;
             }
-            Escrever(ctx.Response, 200, resposta.ToString(Formatting.None), "application/json");
+            Escrever(ctx, 200, resposta.ToString(Formatting.None));
         }
 
         private Conta Autenticar(string cabecalho)
@@ -195,19 +164,6 @@ namespace CertificateApi
                 return conta;
             }
             return null;
-        }
-
-        private static void Escrever(HttpListenerResponse resposta, int status, string texto, string tipo)
-        {
-            resposta.StatusCode = status;
-            if (texto != null)
-            {
-                byte[] dados = Encoding.UTF8.GetBytes(texto);
-                resposta.ContentType = tipo + "; charset=utf-8";
-                resposta.ContentLength64 = dados.Length;
-                resposta.OutputStream.Write(dados, 0, dados.Length);
-            }
-            resposta.Close();
         }
     }
 }

@@ -17,19 +17,16 @@ using System.Linq;
 using System.Net;
 using System.Security.Cryptography.Xml;
 using System.Text;
-using System.Threading;
 using System.Xml;
+using StandInHttp;
 
 namespace Sefaz
 {
-    public class SefazServer : IDisposable
+    public class SefazServer : ServidorHttp
     {
         public const string NsNFe = "http://www.portalfiscal.inf.br/nfe";
         private const string VerAplic = "SEFAZ-STANDIN_1.0";
 
-        private readonly HttpListener listener = new HttpListener();
-        private readonly object trava = new object();
-        private Thread thread;
 
         private class Nota { public string Chave, NProt, DigVal, DhRecbto, CStat, XMotivo, CNPJ, IE, XNome, UF, Versao; public List<string> Eventos = new List<string>(); }
         private readonly Dictionary<string, Nota> notas = new Dictionary<string, Nota>();
@@ -37,43 +34,21 @@ namespace Sefaz
         private readonly List<Tuple<string, int, int>> inutilizadas = new List<Tuple<string, int, int>>();
         private long sequencia = 1;
 
-        public SefazServer(int porta)
+        public SefazServer(int porta) : base(porta)
         {
             Url = "http://127.0.0.1:" + porta + "/";
-            listener.Prefixes.Add(Url);
         }
 
         public string Url { get; private set; }
 
-        public void Start()
-        {
-            listener.Start();
-            thread = new Thread(() =>
-            {
-                while (listener.IsListening)
-                {
-                    HttpListenerContext ctx;
-                    try { ctx = listener.GetContext(); } catch { return; }
-                    ThreadPool.QueueUserWorkItem(_ => Atender(ctx));
-                }
-            }) { IsBackground = true };
-            thread.Start();
-        }
-
-        public void Dispose()
-        {
-            try { listener.Stop(); listener.Close(); } catch { }
-        }
-
-        private void Atender(HttpListenerContext ctx)
+        protected override void Responder(HttpListenerContext ctx)
         {
             string resposta, tipo;
             int status = 200;
             bool soap12 = false;
             try
             {
-                string corpo;
-                using (var leitor = new StreamReader(ctx.Request.InputStream, Encoding.UTF8)) corpo = leitor.ReadToEnd();
+                string corpo = LerCorpo(ctx.Request);
                 var envelope = new XmlDocument { PreserveWhitespace = true };
                 envelope.LoadXml(corpo);
                 soap12 = envelope.DocumentElement.NamespaceURI == "http://www.w3.org/2003/05/soap-envelope";
@@ -104,16 +79,7 @@ namespace Sefaz
                     : "<soap:Fault><faultcode>soap:Server</faultcode><faultstring>" + texto + "</faultstring></soap:Fault>");
             }
             tipo = soap12 ? "application/soap+xml; charset=utf-8" : "text/xml; charset=utf-8";
-            var bytes = Encoding.UTF8.GetBytes(resposta);
-            try
-            {
-                ctx.Response.StatusCode = status;
-                ctx.Response.ContentType = tipo;
-                ctx.Response.ContentLength64 = bytes.Length;
-                ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-                ctx.Response.Close();
-            }
-            catch { }
+            Escrever(ctx, status, resposta, tipo);
         }
 
         private static string SecurityElement(string s) => System.Security.SecurityElement.Escape(s ?? "");

@@ -22,7 +22,7 @@ namespace XmlBackupApi
         public static Azurite Iniciar()
         {
             string main = LocalizarMain(AppDomain.CurrentDomain.BaseDirectory);
-            int porta = PortaLivre();
+            int porta = StandInHttp.Portas.Livre();
             var a = new Azurite { BlobEndpoint = "http://127.0.0.1:" + porta + "/" + Conta };
             a.processo = Process.Start(new ProcessStartInfo("node",
                 "\"" + main + "\" --blobHost 127.0.0.1 --blobPort " + porta + " --inMemoryPersistence --silent --disableTelemetry")
@@ -47,15 +47,6 @@ namespace XmlBackupApi
             }
             a.Dispose();
             throw new TimeoutException("Azurite não respondeu na porta " + porta + ".");
-        }
-
-        public static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
         }
 
         private static string LocalizarMain(string pasta)

@@ -11,66 +11,41 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
-using System.Threading;
 using Microsoft.WindowsAzure.Storage;
 using Microsoft.WindowsAzure.Storage.Auth;
 using Microsoft.WindowsAzure.Storage.Blob;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
+using StandInHttp;
 
 namespace XmlBackupApi
 {
-    public class ServidorXmlBackup : IDisposable
+    public class ServidorXmlBackup : ServidorHttp
     {
-        private readonly HttpListener listener = new HttpListener();
         private readonly CloudBlobClient blobs;
-        private Thread thread;
 
-        public ServidorXmlBackup(int porta, string blobEndpoint)
+        public ServidorXmlBackup(int porta, string blobEndpoint) : base(porta)
         {
             var conta = new CloudStorageAccount(new StorageCredentials(Azurite.Conta, Azurite.Chave), new Uri(blobEndpoint), null, null, null);
             blobs = conta.CreateCloudBlobClient();
             Url = "http://127.0.0.1:" + porta + "/";
-            listener.Prefixes.Add(Url);
         }
 
         public string Url { get; private set; }
 
-        public void Start()
+        protected override void Responder(HttpListenerContext ctx)
         {
-            listener.Start();
-            thread = new Thread(Atender) { IsBackground = true };
-            thread.Start();
+            try { Rotear(ctx); }
+            catch (Exception ex) { Escrever(ctx, 500, JsonConvert.SerializeObject(new { erro = ex.Message }), "application/json; charset=utf-8"); }
         }
 
-        public void Dispose()
-        {
-            listener.Close();
-        }
-
-        private void Atender()
-        {
-            while (listener.IsListening)
-            {
-                HttpListenerContext ctx;
-                try { ctx = listener.GetContext(); }
-                catch (Exception) { return; }
-                ThreadPool.QueueUserWorkItem(_ =>
-                {
-                    try { Responder(ctx); }
-                    catch (Exception ex) { Escrever(ctx, 500, "application/json", JsonConvert.SerializeObject(new { erro = ex.Message })); }
-                });
-            }
-        }
-
-        private void Responder(HttpListenerContext ctx)
+        private void Rotear(HttpListenerContext ctx)
         {
             string caminho = ctx.Request.Url.AbsolutePath.Trim('/');
             JObject pedido;
             try
             {
-                using (var r = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
-                    pedido = JObject.Parse(r.ReadToEnd());
+                pedido = JObject.Parse(LerCorpo(ctx.Request));
             }
             catch (JsonException)
             {
@@ -82,7 +57,7 @@ namespace XmlBackupApi
                 string cnpj = Digitos((string)pedido?["cnpj"]);
                 if (cnpj.Length != 14)
                 {
-                    Escrever(ctx, 400, "application/json", JsonConvert.SerializeObject(new { erro = "CNPJ inválido." }));
+                    Escrever(ctx, 400, JsonConvert.SerializeObject(new { erro = "CNPJ inválido." }), "application/json; charset=utf-8");
                     return;
                 }
                 CloudBlobContainer container = blobs.GetContainerReference("xml" + cnpj);
@@ -93,14 +68,14 @@ namespace XmlBackupApi
                     Permissions = SharedAccessBlobPermissions.Create | SharedAccessBlobPermissions.Write,
                     SharedAccessExpiryTime = expira.ToUniversalTime(),
                 });
-                Escrever(ctx, 200, "application/json", JsonConvert.SerializeObject(new { Token = sas, Uri = container.Uri + sas, DataHoraExpiracao = expira }));
+                Escrever(ctx, 200, JsonConvert.SerializeObject(new { Token = sas, Uri = container.Uri + sas, DataHoraExpiracao = expira }), "application/json; charset=utf-8");
             }
             else if (ctx.Request.HttpMethod == "POST" && caminho == "api/XMLBackup/DownloadXML")
             {
                 string chave = Digitos((string)pedido?["chavedeacesso"]);
                 if (chave.Length != 44)
                 {
-                    Escrever(ctx, 400, "application/json", JsonConvert.SerializeObject(new { erro = "Chave de acesso inválida." }));
+                    Escrever(ctx, 400, JsonConvert.SerializeObject(new { erro = "Chave de acesso inválida." }), "application/json; charset=utf-8");
                     return;
                 }
                 CloudBlobContainer container = blobs.GetContainerReference("xml" + chave.Substring(6, 14));
@@ -108,29 +83,19 @@ namespace XmlBackupApi
                     ? container.ListBlobs(null, true).OfType<CloudBlockBlob>().FirstOrDefault(b => b.Name.Contains(chave))
                     : null;
                 if (blob == null)
-                    Escrever(ctx, 404, "application/json", JsonConvert.SerializeObject(new { erro = "XML não encontrado." }));
+                    Escrever(ctx, 404, JsonConvert.SerializeObject(new { erro = "XML não encontrado." }), "application/json; charset=utf-8");
                 else
-                    Escrever(ctx, 200, "application/xml", blob.DownloadText(Encoding.UTF8));
+                    Escrever(ctx, 200, blob.DownloadText(Encoding.UTF8), "application/xml; charset=utf-8");
             }
             else
             {
-                Escrever(ctx, 404, "application/json", JsonConvert.SerializeObject(new { erro = "Não encontrado." }));
+                Escrever(ctx, 404, JsonConvert.SerializeObject(new { erro = "Não encontrado." }), "application/json; charset=utf-8");
             }
         }
 
         private static string Digitos(string s)
         {
             return new string((s ?? "").Where(char.IsDigit).ToArray());
-        }
-
-        private static void Escrever(HttpListenerContext ctx, int status, string tipo, string corpo)
-        {
-            byte[] bytes = Encoding.UTF8.GetBytes(corpo);
-            ctx.Response.StatusCode = status;
-            ctx.Response.ContentType = tipo + "; charset=utf-8";
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
         }
     }
 }

@@ -1,5 +1,4 @@
 Imports System.Net
-Imports System.Net.Sockets
 Imports System.Security.Cryptography.X509Certificates
 Imports NFeManager.API.Controllers
 Imports NFeManager.API.Models
@@ -20,7 +19,7 @@ Public Class NFeControllerTests
     Private Shared nNFSeq As Integer = 100
 
     Public Sub New()
-        sefaz = New Sefaz.SefazServer(PortaLivre())
+        sefaz = New Sefaz.SefazServer(StandInHttp.Portas.Livre())
         sefaz.Start()
         Global.NFeManager.API.My.MySettings.Default.SefazUrlBase = sefaz.Url
     End Sub
@@ -30,14 +29,6 @@ Public Class NFeControllerTests
         Global.NFeManager.API.My.MySettings.Default.SefazUrlBase = ""
         If Directory.Exists(temp) Then Directory.Delete(temp, True)
     End Sub
-
-    Private Shared Function PortaLivre() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim porta = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return porta
-    End Function
 
     Private Function Config(Optional uf As String = "RS") As NFeConfigModel
         Return New NFeConfigModel With {.UF = uf, .cUF = XmlController.getcUF(uf), .tpAmb = "2", .PathFolderTemp = temp,
@@ -107,7 +98,7 @@ Public Class NFeControllerTests
     <Fact>
     Public Sub NFCe_AssinadaValidaEnviadaAutorizada_ReciboEChaveConsultados_CanceladaEConsultadaComoCancelada()
         ' AtualizarUrlsNFCe (029) fills the QR-code and look-up addresses that the NFC-e needs.
-        Using urls As New ConsultaUrlNfce.ServidorUrlsNfce(PortaLivre())
+        Using urls As New ConsultaUrlNfce.ServidorUrlsNfce(StandInHttp.Portas.Livre())
             urls.Start()
             Alrarel.ConsultaUrlNfce.Api.Consultar.UrlWebService = urls.Url
             NFeController.AtualizarUrlsNFCe()
@@ -198,8 +189,10 @@ Public Class NFeControllerTests
 
     <Fact>
     Public Sub ServicoFora_Excecao()
-        Global.NFeManager.API.My.MySettings.Default.SefazUrlBase = "http://127.0.0.1:" & PortaLivre()
-        Assert.ThrowsAny(Of WebException)(Function() New NFeController(Config()).NFCe4_StatusServico())
+        Using fechada As New StandInHttp.PortaFechada()
+            Global.NFeManager.API.My.MySettings.Default.SefazUrlBase = fechada.Url
+            Assert.ThrowsAny(Of WebException)(Function() New NFeController(Config()).NFCe4_StatusServico())
+        End Using
     End Sub
 
 End Class

@@ -116,14 +116,12 @@ Public Class NFeControllerTests
 
     <Fact>
     Public Sub ServicoFora_Lanca()
-        Dim porta = SefazLocal.PortaLivre()
         Dim antes = Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase
-        Try
-            Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = "http://127.0.0.1:" & porta
+        Using fechada As New StandInHttp.PortaFechada()
+            Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = fechada.Url
             Assert.ThrowsAny(Of Net.WebException)(Function() Controller().NFCe_StatusServico())
-        Finally
-            Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = antes
-        End Try
+        End Using
+        Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = antes
     End Sub
 
 End Class

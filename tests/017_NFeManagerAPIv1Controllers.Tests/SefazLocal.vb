@@ -1,6 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
-
 ''' <summary>
 ''' Sobe o SEFAZ de teste (stubs/Sefaz) numa porta livre de 127.0.0.1 e aponta para ele a
 ''' configuração SefazUrlBase do 017.
@@ -11,18 +8,10 @@ Public Class SefazLocal
     Private ReadOnly Servidor As Sefaz.SefazServer
 
     Public Sub New()
-        Servidor = New Sefaz.SefazServer(PortaLivre())
+        Servidor = New Sefaz.SefazServer(StandInHttp.Portas.Livre())
         Servidor.Start()
         Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = Servidor.Url
     End Sub
-
-    Public Shared Function PortaLivre() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim porta = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return porta
-    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Global.NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = ""

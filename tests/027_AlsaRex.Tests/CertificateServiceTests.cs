@@ -1,8 +1,6 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Security.Cryptography.X509Certificates;
 using System.Windows.Forms;
 using AlsaRex.Models;
@@ -26,7 +24,7 @@ namespace AlsaRex.Tests
         public CertificateServiceTests()
         {
             Directory.CreateDirectory(pasta);
-            servidor = new CertificateApiServer(PortaLivre());
+            servidor = new CertificateApiServer(StandInHttp.Portas.Livre());
             servidor.AddAccount(Id, Secret, Cnpj);
             servidor.Start();
             CertificateService.WEBSERVICE_URL = servidor.Url + "api";
@@ -36,15 +34,6 @@ namespace AlsaRex.Tests
         {
             servidor.Dispose();
             Directory.Delete(pasta, true);
-        }
-
-        private static int PortaLivre()
-        {
-            var l = new TcpListener(IPAddress.Loopback, 0);
-            l.Start();
-            int porta = ((IPEndPoint)l.LocalEndpoint).Port;
-            l.Stop();
-            return porta;
         }
 
         private CertificateConfigurationsModel Config(string secret = Secret) => new CertificateConfigurationsModel
@@ -175,11 +164,14 @@ namespace AlsaRex.Tests
         [Fact]
         public void ServiceDown_DownloadAndUploadThrow()
         {
-            CertificateService.WEBSERVICE_URL = "http://127.0.0.1:" + PortaLivre() + "/api";
-            var service = new CertificateService(Config());
+            using (var fechada = new StandInHttp.PortaFechada())
+            {
+                CertificateService.WEBSERVICE_URL = fechada.Url + "/api";
+                var service = new CertificateService(Config());
 
-            Assert.Throws<Exception>(() => service.DownloadGetInfo());
-            Assert.Throws<Exception>(() => service.Upload("AAAA", "x"));
+                Assert.Throws<Exception>(() => service.DownloadGetInfo());
+                Assert.Throws<Exception>(() => service.Upload("AAAA", "x"));
+            }
         }
     }
 }

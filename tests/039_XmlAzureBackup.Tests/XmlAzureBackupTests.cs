@@ -18,7 +18,7 @@ namespace XmlAzureBackup.Tests
 
         public Servicos()
         {
-            Api = new ServidorXmlBackup(Azurite.PortaLivre(), Azurite.BlobEndpoint);
+            Api = new ServidorXmlBackup(StandInHttp.Portas.Livre(), Azurite.BlobEndpoint);
             Api.Start();
         }
 

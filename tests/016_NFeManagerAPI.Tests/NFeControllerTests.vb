@@ -45,6 +45,12 @@ Public Class NFeControllerTests
 
     ''' <summary>An NFC-e 4.00 built from the schema classes by XmlController (key, QR code), in an enviNFe batch, signed.</summary>
     Private Function MontarNFCe(ByRef chave As String, Optional sincrono As Boolean = False) As XmlDocument
+        ' AtualizarUrlsNFCe (029) fills the QR-code and look-up addresses that the NFC-e needs (a fresh machine has none cached).
+        Using urls As New ConsultaUrlNfce.ServidorUrlsNfce(StandInHttp.Portas.Livre())
+            urls.Start()
+            Alrarel.ConsultaUrlNfce.Api.Consultar.UrlWebService = urls.Url
+            NFeController.AtualizarUrlsNFCe()
+        End Using
         nNFSeq += 1
         Dim agora = DateTime.Now
         Dim dhEmi = agora.ToString("yyyy-MM-dd'T'HH:mm:ss") & agora.ToString("zzz")
@@ -97,12 +103,6 @@ Public Class NFeControllerTests
 
     <Fact>
     Public Sub NFCe_AssinadaValidaEnviadaAutorizada_ReciboEChaveConsultados_CanceladaEConsultadaComoCancelada()
-        ' AtualizarUrlsNFCe (029) fills the QR-code and look-up addresses that the NFC-e needs.
-        Using urls As New ConsultaUrlNfce.ServidorUrlsNfce(StandInHttp.Portas.Livre())
-            urls.Start()
-            Alrarel.ConsultaUrlNfce.Api.Consultar.UrlWebService = urls.Url
-            NFeController.AtualizarUrlsNFCe()
-        End Using
         Dim chave As String = Nothing
         Dim lote = MontarNFCe(chave)
         Assert.Empty(XmlController.ValidarXml(lote, Path.Combine(Pasta, "XSDs", "4_00", "enviNFe_v4.00.xsd")))

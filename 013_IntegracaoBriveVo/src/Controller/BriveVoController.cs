@@ -42,7 +42,7 @@ namespace IntegracaoBriveVo.Controller
         public RespostaDeviceAdd AddDevice()
         {
             RequisicaoModel Req = new RequisicaoModel();
-            Req.Metodo = RestSharp.Method.POST;
+            Req.Metodo = Method.POST;
             Req.EndPoint = "/device/add";
             Req.UtilizaToken = false;
             // Strips "/device/add" from the configured store URL so that a URL pasted with the
@@ -1159,7 +1159,7 @@ namespace IntegracaoBriveVo.Controller
         public RespostaToken GetToken()
         {
             RequisicaoModel Req = new RequisicaoModel();
-            Req.Metodo = RestSharp.Method.POST;
+            Req.Metodo = Method.POST;
             Req.EndPoint = "authentication/token";
             NameValueCollection NVC = new NameValueCollection();
             // The header name is "ContentType" without a hyphen. It is added as a plain custom

@@ -100,7 +100,7 @@ namespace IntegracaoBriveVo.Controller
                 System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
 
                 var restClient = new RestSharp.RestClient(requisicao.UrlBase);
-                var restRequest = new RestSharp.RestRequest(requisicao.EndPoint, requisicao.Metodo);
+                var restRequest = new RestSharp.RestRequest(requisicao.EndPoint, (RestSharp.Method)requisicao.Metodo);
 
                 // ------------------------------------------------------------------
                 // ------------------------------------------------------------------
@@ -239,7 +239,7 @@ namespace IntegracaoBriveVo.Controller
         {
             RequisicaoModel requisicao = new RequisicaoModel();
             requisicao.UrlBase = Configuracoes.StoreUrl;
-            requisicao.Metodo = RestSharp.Method.POST;
+            requisicao.Metodo = Method.POST;
             requisicao.EndPoint = Configuracoes.TokenEndPoint;
             requisicao.UtilizaToken = false;
             requisicao.FORMRequisicao = new NameValueCollection();

@@ -174,7 +174,7 @@ namespace IntegracaoBriveVo.API.Controller
             var reqWS = new RequisicaoModel();
             reqWS.UrlBase = urlBase;
 
-            reqWS.Metodo = RestSharp.Method.POST;
+            reqWS.Metodo = Method.POST;
             // A trailing slash is removed so a slash-terminated endpoint attribute doesn't produce
             // a "//" path.
             reqWS.EndPoint = endpoint.TrimEnd('/');
@@ -419,7 +419,7 @@ namespace IntegracaoBriveVo.API.Controller
         {
             var reqWS = new RequisicaoModel();
             reqWS.UrlBase = urlBase;
-            reqWS.Metodo = RestSharp.Method.PUT;
+            reqWS.Metodo = Method.PUT;
             var endpt = endpoint.TrimEnd('/');
             // With no id the PUT goes to the bare endpoint; otherwise "/id" is appended, for
             // example "/api/areas/areas/5".

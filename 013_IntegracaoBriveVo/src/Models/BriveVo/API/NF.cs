@@ -2,6 +2,8 @@ using IntegracaoBriveVo.API.Models.BriveVo.API;
 using IntegracaoBriveVo.Attributes;
 using IntegracaoBriveVo.Controller;
 using IntegracaoBriveVo.Models.XMLFiscal;
+// The NF-e proc schema class is 016's (generated from the NF-e 4.00 schemas).
+using TNfeProc = NFeManager.API.Models.XSD4.TNfeProc;
 using System;
 using System.Collections.Generic;
 

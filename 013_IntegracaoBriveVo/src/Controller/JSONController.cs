@@ -1,10 +1,10 @@
-namespace CalraRio.ApiManager.Controller {
+namespace IntegracaoBriveVo.Controller {
     using Newtonsoft.Json;
 
     /// <summary>
     /// Static helpers that wrap Newtonsoft.Json with the settings this integration uses.
     /// </summary>
-    internal static class JSONController {
+    public static class JSONController {
         public static string ConverterParaJSON(object ObjetoASerConvertido,
                                                bool Identar = false,
                                                bool MostrarCamposNulos = false) {
@@ -15,6 +15,10 @@ namespace CalraRio.ApiManager.Controller {
                                                new JsonSerializerSettings() {
                                                    NullValueHandling = MostrarCamposNulos ? NullValueHandling.Include : NullValueHandling.Ignore
                                                });
+        }
+
+        public static string ConverterParaJSON<T>(T ObjetoASerConvertido, bool Identar = false, bool MostrarCamposNulos = false) {
+            return ConverterParaJSON((object)ObjetoASerConvertido, Identar, MostrarCamposNulos);
         }
 
         /// <summary>

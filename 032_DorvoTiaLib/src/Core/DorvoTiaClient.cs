@@ -10,7 +10,9 @@ using DorvoTia.Lib.Configurations;
 using DorvoTia.Lib.Helpers;
 using DorvoTia.Lib.Log;
 using DorvoTia.Lib.Services;
+#if STACKOVERFLOW_TESTE
 using DorvoTia.Lib.Tests;
+#endif
 
 namespace DorvoTia.Lib.Core
 {
@@ -266,6 +268,9 @@ namespace DorvoTia.Lib.Core
             }
         }
 
+#if STACKOVERFLOW_TESTE
+        // Leftover check of the HTTP setup against a public host (Tests/IStackOverflowApi.cs, out
+        // of the build): built only with STACKOVERFLOW_TESTE defined.
         /// <summary>
         /// Uses its own HttpClient with gzip and deflate decompression and no authentication,
         /// separate from the store clients.
@@ -319,6 +324,7 @@ namespace DorvoTia.Lib.Core
                 return null;
             }
         }
+#endif
 
         /// <summary>
         /// Both checks only log the problem, since the catch swallows the exception it throws.

@@ -5,6 +5,7 @@ using DorvoTia.Lib.Models;
 using DorvoTia.Lib.Utils;
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Net.Http;
 using System.Threading.Tasks;
 
@@ -36,7 +37,7 @@ namespace DorvoTia.Lib.Services
                 // ConfigureAwait(false) keeps the continuation off the caller's context, which the
                 // blocking wrapper below relies on.
                 var result = await _empresaConfiguracaoChaveApi.GetEmpresaConfiguracaoChaves().ConfigureAwait(false);
-                allEmpresaConfiguracoesChaves = result.Content.Data;
+                allEmpresaConfiguracoesChaves = result.Content.Data.ToList();
 
                 return allEmpresaConfiguracoesChaves;
             }

@@ -538,6 +538,8 @@ namespace DorvoTia.Lib.Models.Dtos.BriveVo.Pedido
         public string DescontoPercentual { get; set; }
         [JsonProperty("percentual_acrescimo")]
         public string PercentualAcrescimo { get; set; }
+        [JsonProperty("valor_inicial")]
+        public string ValorInicial { get; set; }
         [JsonProperty("valor_liquido_unitario")]
         public string ValorLiquidoUnitario { get; set; }
         [JsonProperty("valor_liquido_total")]

@@ -7,5 +7,10 @@ Public Enum TipoFonte
     MONO
     ROBOTO
     COUSINE
+    ' Names the callers use.
+    Courier_New_Negrito
+    Consolas_Negrito
+    FontSystem
+    FonteCmd
 End Enum
 End Namespace

@@ -12,14 +12,16 @@ Public Class Daruma
     Private Const NRCARACTERES As Integer = 60
 
 #Region "Métodos estáticos do arquivo DarumaFramework"
+    ' The text arguments are passed ByVal: the library gets the same char* as with a VB ByRef String
+    ' (which Mono cannot marshal), and none of these calls hands text back.
 
-    Public Declare Function iImprimirTexto_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByRef stTexto As String, iTam As Integer) As Integer
+    Public Declare Function iImprimirTexto_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByVal stTexto As String, iTam As Integer) As Integer
 
-    Public Declare Function eDefinirProduto_Daruma Lib "Darumaframework.dll" (ByRef sProduto As String) As Integer
+    Public Declare Function eDefinirProduto_Daruma Lib "Darumaframework.dll" (ByVal sProduto As String) As Integer
 
     Public Declare Function eBuscarPortaVelocidade_DUAL_DarumaFramework Lib "Darumaframework.dll" () As Integer
 
-    Public Declare Function iImprimirBMP_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByRef pszArqOrigem As String) As Integer
+    Public Declare Function iImprimirBMP_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByVal pszArqOrigem As String) As Integer
 
     Public Declare Function iAcionarGaveta_DUAL_DarumaFramework Lib "Darumaframework.dll" () As Integer
 
@@ -27,11 +29,11 @@ Public Class Daruma
 
     Public Declare Function rStatusImpressora_DUAL_DarumaFramework Lib "Darumaframework.dll" () As Integer
 
-    Public Declare Function regAlterarValor_Daruma Lib "Darumaframework.dll" (ByRef pszPathChave As String, ByRef pszValor As String) As Integer
+    Public Declare Function regAlterarValor_Daruma Lib "Darumaframework.dll" (ByVal pszPathChave As String, ByVal pszValor As String) As Integer
 
-    Public Declare Function regPortaComunicacao_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByRef stParametro As String) As Integer
+    Public Declare Function regPortaComunicacao_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByVal stParametro As String) As Integer
 
-    Public Declare Function iEnviarBMP_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByRef stArqOrigem As String) As Integer
+    Public Declare Function iEnviarBMP_DUAL_DarumaFramework Lib "Darumaframework.dll" (ByVal stArqOrigem As String) As Integer
 
 #End Region
 
@@ -115,7 +117,7 @@ Public Class Daruma
         Imprimir(Documento, Nothing, ImprimirLogo)
     End Sub
 
-    Public Sub Imprimir(Documento As System.Collections.Generic.List(Of Modelos.LinhaImpressao), Cabecalho As System.Collections.Generic.List(Of Modelos.LinhaCabecalho), Optional ImprimirLogo As Boolean = False, Optional QuantidadeCaracteresImprimiveis As Integer = 54) Implements IImpressora.Imprimir
+    Public Sub Imprimir(Documento As System.Collections.Generic.List(Of LinhaImpressao), Cabecalho As System.Collections.Generic.List(Of LinhaCabecalho), Optional ImprimirLogo As Boolean = False, Optional QuantidadeCaracteresImprimiveis As Integer = 54) Implements IImpressora.Imprimir
         Dim strDocumento As New StringBuilder
 
         Dim retorno As Integer

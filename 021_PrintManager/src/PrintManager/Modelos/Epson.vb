@@ -287,7 +287,7 @@ Public Class Epson
     ''' Each CR-separated line becomes a regular Tahoma line at the given size, with LFs removed. No
     ''' header is passed on.
     ''' </summary>
-    Public Overloads Sub Imprimir(Documento As Text.StringBuilder, tamanhoFonte As Integer, Optional ImprimirLogo As Boolean = False) Implements IImpressora.Imprimir
+    Public Overloads Sub Imprimir(Documento As System.Text.StringBuilder, tamanhoFonte As Integer, Optional ImprimirLogo As Boolean = False) Implements IImpressora.Imprimir
         Dim mLinhas As New List(Of LinhaImpressao)
 
         For Each mlinha In Documento.ToString.Split(vbCr)
@@ -391,7 +391,7 @@ Public Class Epson
     ''' limit of 7000, a chunk at 7001 characters plus a 50-character segment goes out as 7051. A
     ''' final chunk is always added, even if empty.
     ''' </summary>
-    Public Function DividirBufferImpressao(mLinhas As Text.StringBuilder, mTamanoMaximoCaracteres As Long) As List(Of String)
+    Public Function DividirBufferImpressao(mLinhas As System.Text.StringBuilder, mTamanoMaximoCaracteres As Long) As List(Of String)
         Dim bufferAtual As New System.Text.StringBuilder
         Dim ListaDeBuffers As New List(Of String)
 

@@ -154,7 +154,7 @@ Public Class Devolucao
                     Else
                         cod = "Cod. Barras: " & item.Mercadoria.CodigoBarra
                     End If
-                Case TipoPesquisa.Refaencia
+                Case TipoPesquisa.Referencia
                     If String.IsNullOrEmpty(item.Mercadoria.Referencia) Then
                         cod = "Codigo: " & item.MercadoriaID
                     Else

@@ -75,6 +75,7 @@ Namespace PrintManager.Layouts.Venda
             Dim continua = False
             Dim listaItems As New List(Of PedidoItem)
             listaItems = mPedido.Itens
+            ImprimirItens(listaItems)
 
             AdicionarLinha("------------------------------------------------", 10, FontStyle.Regular, TipoAlinhamento.PADRAO)
 

@@ -32,7 +32,7 @@ Public Class ElginHPRTP
         Try
             ' This overload sends ASCII only. Characters outside ASCII become '?', and tam is not
             ' used.
-            mPrinterHPRTPrinter.DirectIO(Text.Encoding.ASCII.GetBytes(buffer), System.Text.Encoding.ASCII.GetBytes(0), 0, 0)
+            mPrinterHPRTPrinter.DirectIO(System.Text.Encoding.ASCII.GetBytes(buffer), System.Text.Encoding.ASCII.GetBytes(0), 0, 0)
 
             Return 1
 
@@ -98,7 +98,7 @@ Public Class ElginHPRTP
         Try
             SyncLock New Object
 
-                Dim strData As New Text.StringBuilder
+                Dim strData As New System.Text.StringBuilder
                 ' A value longer than two characters is used as the full port string. Otherwise it
                 ' is a COM number, so "3" opens "COM3".
                 If PortaIP.Length > 2 Then
@@ -144,7 +144,7 @@ Public Class ElginHPRTP
                     strData.AppendLine(textoFormatado)
 
                     If Item.Imagem IsNot Nothing Then
-                        strData = New Text.StringBuilder
+                        strData = New System.Text.StringBuilder
                         ImprimirImagem(Item.Imagem)
                     End If
 
@@ -152,7 +152,7 @@ Public Class ElginHPRTP
                         ' Buffered text is sent first so it prints above the QR code and not after
                         ' it.
                         ComandoTX(strData.ToString)
-                        strData = New Text.StringBuilder
+                        strData = New System.Text.StringBuilder
 
                         ' Centers the QR code. The next command switches back to left alignment
                         ' for the following lines.
@@ -282,7 +282,7 @@ Public Class ElginHPRTP
         Return textoLinha
     End Function
 
-    Public Sub Imprimir(Documento As Text.StringBuilder, tamanhoFonte As Integer, Optional ImprimirLogo As Boolean = False) Implements IImpressora.Imprimir
+    Public Sub Imprimir(Documento As System.Text.StringBuilder, tamanhoFonte As Integer, Optional ImprimirLogo As Boolean = False) Implements IImpressora.Imprimir
         Dim DocumentoLista As New List(Of LinhaImpressao)
         ' Lines are split on CR and any LF is removed, so CRLF text gives one entry per line. Text
         ' with only LF becomes a single line with the breaks removed.

@@ -41,7 +41,7 @@ Namespace Controle
             Return SQLCreator.CriarSelectSql(NomeTabelaBase, Activator.CreateInstance(GetType(T)), mStringConexao)
         End Function
 
-        Private Function Mapear(dados As DataTable) As List(Of T)
+        Protected Function Mapear(dados As DataTable) As List(Of T)
             Dim lista As New List(Of T)
             SQLCreator.Mapear(lista, dados, GetType(T))
             Return lista
@@ -108,6 +108,13 @@ Namespace Controle
         ''' </summary>
         Public Function Deletar(where As String) As Integer Implements IControleBase(Of T).Deletar
             Return GetDriver().ExecuteNoQuery("DELETE FROM " & NomeTabelaBase & If(String.IsNullOrEmpty(where), "", " WHERE " & where))
+        End Function
+
+        ''' <summary>
+        ''' Deletes every row, as Deletar(String.Empty).
+        ''' </summary>
+        Public Function Deletar() As Integer
+            Return Deletar(String.Empty)
         End Function
 
         Public Function ExecutarComando(comandosql As String) As Integer Implements IControleBase(Of T).ExecutarComando

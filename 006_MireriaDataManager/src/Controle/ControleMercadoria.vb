@@ -10,5 +10,13 @@ Public Class ControleMercadoria
         MyBase.New(stringConexao, NOME_TABELA)
     End Sub
 
+    ''' <summary>
+    ''' Rows of the query strSQL; with no query, the whole product table (what the autocomplete loads).
+    ''' </summary>
+    Public Function BuscarByQuery(ByVal strSQL As String) As DataTable
+        If String.IsNullOrEmpty(strSQL) Then Return BuscarByWhereDataTable(String.Empty)
+        Return GetDriver.GetDataTable(strSQL)
+    End Function
+
 End Class
 End Namespace

@@ -10,5 +10,12 @@ Public Class ControleMesa
         MyBase.New(stringConexao, NOME_TABELA)
     End Sub
 
+    ''' <summary>
+    ''' The tables matching where, without their items (BuscarByWhere loads none).
+    ''' </summary>
+    Public Function BuscarByWhereSemItens(ByVal where As String) As List(Of Mesa)
+        Return BuscarByWhere(where)
+    End Function
+
 End Class
 End Namespace

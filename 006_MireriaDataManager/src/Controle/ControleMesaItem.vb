@@ -10,5 +10,12 @@ Public Class ControleMesaItem
         MyBase.New(stringConexao, NOME_TABELA)
     End Sub
 
+    ''' <summary>
+    ''' The rows of the query strSQL (its columns named as the model's), as models.
+    ''' </summary>
+    Public Function BuscarByQuery(ByVal strSQL As String) As List(Of MesaItem)
+        Return Mapear(GetDriver.GetDataTable(strSQL))
+    End Function
+
 End Class
 End Namespace

@@ -35,6 +35,13 @@ Namespace Driver
             Return mDriver.TestConection()
         End Function
 
+        ''' <summary>
+        ''' Other name of TestarServidorOnline.
+        ''' </summary>
+        Public Function TestarConexao() As Boolean
+            Return TestarServidorOnline()
+        End Function
+
         Public Sub Mapear(lista As IList, dataTable As DataTable)
             SQLCreator.Mapear(lista, dataTable, GetType(T))
         End Sub

@@ -32,6 +32,24 @@ Namespace Modelo
 			End Set
 		End Property
 
+		''' <summary>
+		''' Other name of tl (no column of its own); Campos names the columns for SQL text.
+		''' </summary>
+		<IgnorarPropriedade>
+		Public Property Bairro() As String
+			Get
+				Return tl
+			End Get
+			Set(ByVal value As String)
+				tl = value
+			End Set
+		End Property
+
+		Public Class Campos
+			Public Const Bairro As String = "tl"
+			Public Const TaxaEntrega As String = "TaxaEntrega"
+		End Class
+
 #End Region
 
 #Region "IMPLEMENTAÇÃO DE INTERFACES"

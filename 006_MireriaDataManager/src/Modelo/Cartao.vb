@@ -12,5 +12,8 @@ Namespace Modelo
         Public Property Dias As Integer
         Public Property MaximoParcelas As Integer
         Public Property CnpjFornecedor As String
+        Public Property LojaOrigem As String
+        Public Property TipoCred As String
+        Public Property CodigoDestino As String
     End Class
 End Namespace

@@ -454,6 +454,40 @@ Namespace Modelo
             End Set
         End Property
 
+        ''' <summary>
+        ''' Other names callers give to QuantidadeVendida, PrecoVendido and CodigoMercadoria (no
+        ''' columns of their own).
+        ''' </summary>
+        <IgnorarPropriedade>
+        Public Property Quantidade() As Double
+            Get
+                Return QuantidadeVendida
+            End Get
+            Set(ByVal value As Double)
+                QuantidadeVendida = value
+            End Set
+        End Property
+
+        <IgnorarPropriedade>
+        Public Property Preco() As Double
+            Get
+                Return PrecoVendido
+            End Get
+            Set(ByVal value As Double)
+                PrecoVendido = value
+            End Set
+        End Property
+
+        <IgnorarPropriedade>
+        Public Property Codigo() As Integer
+            Get
+                Return CodigoMercadoria
+            End Get
+            Set(ByVal value As Integer)
+                CodigoMercadoria = value
+            End Set
+        End Property
+
 #End Region
 
 #Region "Funções"

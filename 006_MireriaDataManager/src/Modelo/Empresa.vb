@@ -43,5 +43,20 @@ Namespace Modelo
         Public Property CertificadoDigital_Senha As String
         Public Property CertificadoDigital_ID As String
         Public Property CertificadoDigital_Secret As String
+        Public Property Complemento As String
+        Public Property Fax As String
+        Public Property Contato As String
+        Public Property TipoPrecoAtacado As String
+        Public Property tabela_preco_empresa As String
+        Public Property FuncoesCaixa_LimiteParaSangria As Decimal
+        Public Property CertificadoDigital_NuvemAtivada As Boolean
+        <MemoPropriedade>
+        Public Property QueroBonus_JsonConfig As String
+        <MemoPropriedade>
+        Public Property CupomSorteioConfiguracao As String
+        <Versionamento.VersaoBancoDados(Versionamento.VersaoBanco.v82)>
+        Public Property cartao_cadastro_proprio As Boolean
+        <IgnorarPropriedade>
+        Public Property MfePos As List(Of IntegrarLojasMFePOS)
     End Class
 End Namespace

@@ -7,7 +7,9 @@ Namespace Modelo
         Inherits ModeloBase
 
         Public Property Grupo As String
-        Public Property Observacoes As String
+        <IgnorarPropriedade>
+        Public Property Observacoes As List(Of RestauranteObservacao)
+        Public Property GrupoAcompanhamento As String
         <IgnorarPropriedade>
         Public Property Adicionais As List(Of GrupoAdicional)
     End Class

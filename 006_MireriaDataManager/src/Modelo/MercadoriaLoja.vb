@@ -10,5 +10,9 @@ Namespace Modelo
         Public Property CodigoBarras As String
         Public Property Estoque As Double
         Public Property BriveVo_Descricao_Mercadoria As String
+        Public Property PrecoGrade As Decimal
+        Public Property Cores As String
+        Public Property Tam As String
+        Public Property Loja As String
     End Class
 End Namespace

@@ -11,5 +11,6 @@ Namespace Modelo
         Public Property ImpressaoAsync As Integer
         Public Property IntervaloComandaInicial As Integer
         Public Property IntervaloComandaFinal As Integer
+        Public Property pedido_sequencia_ultimo_numero As Integer
     End Class
 End Namespace

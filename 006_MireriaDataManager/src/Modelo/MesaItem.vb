@@ -40,6 +40,16 @@ Namespace Modelo
         Public Property BarClienteNome As String
 
         Public Property AtendenteItem As Integer
+        ''' <summary>Other name of AtendenteItem (no column of its own).</summary>
+        <IgnorarPropriedade>
+        Public Property AtendenteID As Integer
+            Get
+                Return AtendenteItem
+            End Get
+            Set(value As Integer)
+                AtendenteItem = value
+            End Set
+        End Property
         Public Property Observacao As String
         Public Property AtendenteItemNome As String
         Public Property GUIDItem As String

@@ -12,5 +12,7 @@ Namespace Modelo
         Public Property Quantidade As Decimal
         Public Property GUIDItem As String
         Public Property NumeroMesa As Integer
+        <IgnorarPropriedade>
+        Public Property PedidoItemID As Integer
     End Class
 End Namespace

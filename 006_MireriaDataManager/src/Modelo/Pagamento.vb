@@ -43,5 +43,25 @@ Namespace Modelo
             End Get
         End Property
         <IgnorarPropriedade> Public Property Transacao As ModeloTEF.TransacaoTD
+        Public Property Prazo As Integer
+        Public Property PosHabilitar As Boolean
+        Public Property TransacaoPix As String
+        Public Property GuidLancamento As String
+        Public Property Lacrar As Boolean
+        Public Property MFeOperacaoDigitada As Boolean
+        Public Property CodigoDestino As String
+        Public Property cartao_credito_id As Integer
+        Public Property CacheEnviado As Boolean
+        Public Property Impresso As Boolean
+        <IgnorarPropriedade> Public Property Cheques As List(Of Cheque)
+        ''' <summary>Other name of FormaPagamentoId (no column of its own).</summary>
+        <IgnorarPropriedade> Public Property IDFormaPagamento As Integer
+            Get
+                Return FormaPagamentoId
+            End Get
+            Set(value As Integer)
+                FormaPagamentoId = value
+            End Set
+        End Property
     End Class
 End Namespace

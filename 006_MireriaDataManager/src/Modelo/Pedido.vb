@@ -21,6 +21,7 @@ Namespace Modelo
         Public Property Lacrar As Boolean
         Public Property Mesa As Integer
         Public Property NumeroComanda As String
+        Public Property NumeroChamada As String
         Public Property CodigoIndicador As Integer
         Public Property ComissaoIndicador As Decimal
         Public Property EntregadorCodigo As Integer
@@ -97,6 +98,28 @@ Namespace Modelo
         Public Property NFCe_XML_Cancelado As String
         <MemoPropriedade>
         Public Property NFCe_Xml_Cancelamento As String
+        Public Property ValorSubTotal As Decimal
+        Public Property DescontoCupom As Decimal
+        Public Property ValorAcrescimoItens As Decimal
+        Public Property ValorDescontadoItem As Decimal
+        Public Property ValorTroca As Decimal
+        Public Property VendaTrocada As Boolean
+        Public Property SerieECF As String
+        Public Property cancelado As Boolean
+        Public Property Turno As String
+        Public Property Setor As String
+        Public Property UsuarioCaixa As String
+        Public Property BloquearDecontoPedido As Boolean
+        Public Property PossuiPromocao As Boolean
+        Public Property NumeroCooCancelado As String
+        Public Property NumeroDav As Integer
+        Public Property TemDav As Boolean
+        Public Property SAT_EquipamentoSerie As String
+        Public Property BriveVoLancamentoUsuarioID As Integer
+        Public Property vendamais_cupomdesconto_id As String
+        Public Property CacheErro As String
+        Public Property VendaLog As Boolean
+        Public Property NFCe_ProtocoloVersao As String
 
         <IgnorarPropriedade>
         Public Property Cliente As Cliente
@@ -121,6 +144,8 @@ Namespace Modelo
         <IgnorarPropriedade>
         Public Property NFCe_RetEventos As Object
 
+        <IgnorarPropriedade>
+        Public Property MensagemAbastecimento As String
         Public Function Clone() As Object Implements ICloneable.Clone
             Using ms As New MemoryStream()
                 Dim bf As New BinaryFormatter()

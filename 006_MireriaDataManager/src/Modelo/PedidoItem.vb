@@ -68,6 +68,15 @@ Namespace Modelo
         Public Property NFCe_ValorPis As Decimal
         Public Property NFCe_ValorCofins As Decimal
 
+        Public Property DescontoPercentual As Decimal
+        Public Property ClubePromocao As String
+        Public Property PromocaoID As Integer
+        Public Property TipoPrecoItem As String
+        Public Property PrecoCupomFiscal As Decimal
+        Public Property QuantidadeTruncada As Decimal
+        Public Property IsCodigoBalanca As Boolean
+        Public Property BarClienteNome As String
+        Public Property pedido_sequencia As Integer
         <IgnorarPropriedade>
         Public Property Mercadoria As Mercadoria Implements IMesaDeliveryItem.Mercadoria
         <IgnorarPropriedade>
@@ -81,5 +90,65 @@ Namespace Modelo
 
         <IgnorarPropriedade>
         Public Property DataHoraRegistro As Date Implements IMesaDeliveryItem.DataHoraRegistro
+
+        ''' <summary>The item's value after its discount (SubTotal less DescontoItem), as the receipts sum it; not stored.</summary>
+        <IgnorarPropriedade>
+        Public ReadOnly Property Total As Decimal
+            Get
+                Return SubTotal - DescontoItem
+            End Get
+        End Property
+        <IgnorarPropriedade>
+        Public Property PedidoItemID As Integer
+
+        ' Other names callers give to columns above (no column of their own).
+        <IgnorarPropriedade>
+        Public Property QuantidadeVendida As Decimal
+            Get
+                Return Quantidade
+            End Get
+            Set(value As Decimal)
+                Quantidade = value
+            End Set
+        End Property
+        <IgnorarPropriedade>
+        Public Property CodigoMercadoria As Integer
+            Get
+                Return MercadoriaID
+            End Get
+            Set(value As Integer)
+                MercadoriaID = value
+            End Set
+        End Property
+        <IgnorarPropriedade>
+        Public Property Cores As String
+            Get
+                Return Cor
+            End Get
+            Set(value As String)
+                Cor = value
+            End Set
+        End Property
+        <IgnorarPropriedade>
+        Public Property Tam As String
+            Get
+                Return Tamanho
+            End Get
+            Set(value As String)
+                Tamanho = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Deep copy by binary serialization, as Pedido.Clone.
+        ''' </summary>
+        Public Function Clone() As Object
+            Using ms As New IO.MemoryStream()
+                Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                bf.Serialize(ms, Me)
+                ms.Position = 0
+                Return bf.Deserialize(ms)
+            End Using
+        End Function
     End Class
 End Namespace

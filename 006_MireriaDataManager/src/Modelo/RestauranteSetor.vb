@@ -11,5 +11,7 @@ Namespace Modelo
         Public Property LojaOrigem As String
         Public Property Painel As Boolean
         Public Property kds_painel As String
+        Public Property AgruparItens As Boolean
+        Public Property ImprimirCodigoBarras As Boolean
     End Class
 End Namespace

@@ -8,5 +8,6 @@ Namespace Modelo
 
         Public Property MercadoriaID As Integer
         Public Property Serial As String
+        Public Property PrecoVenda As Decimal
     End Class
 End Namespace

@@ -10,5 +10,6 @@ Namespace ModeloPAF
         Public Property CodigoMireria As String 'F¦
         Public Property CodigoCancelado As String 'T¦
         Public Property CodigoSPED As String 'D2¦
+        Public Property Tributacao As String
     End Class
 End Namespace

@@ -54,8 +54,11 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_CARTAO_CREDITO` (
   `TaxaAdministracao` double DEFAULT NULL,
   `Dias` int(11) DEFAULT NULL,
   `MaximoParcelas` int(11) DEFAULT NULL,
-  `ID` int(11) NOT NULL AUTO_INCREMENT,
   `CnpjFornecedor` varchar(255) DEFAULT NULL,
+  `LojaOrigem` varchar(255) DEFAULT NULL,
+  `TipoCred` varchar(255) DEFAULT NULL,
+  `CodigoDestino` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_CARTAO_ADMINISTRADORAS` (
@@ -145,6 +148,14 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_CREDITO_CLIENTE` (
   `Fone` varchar(255) DEFAULT NULL,
   `Valor` double DEFAULT NULL,
   `Lancamento_DataHora` datetime DEFAULT NULL,
+  `CodigoCliente` int(11) DEFAULT NULL,
+  `NomeCliente` varchar(255) DEFAULT NULL,
+  `Pedido` int(11) DEFAULT NULL,
+  `Datas` datetime DEFAULT NULL,
+  `Origem` varchar(255) DEFAULT NULL,
+  `Lancamento_Usuario` varchar(255) DEFAULT NULL,
+  `Baixa_DataHora` datetime DEFAULT NULL,
+  `Baixa_Usuario` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -295,7 +306,6 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_EMPRESA` (
   `Fone` varchar(255) DEFAULT NULL,
   `TrocaMensagem` varchar(255) DEFAULT NULL,
   `TrocaPrazoDias` int(11) DEFAULT NULL,
-  `ID` int(11) NOT NULL AUTO_INCREMENT,
   `IM` varchar(255) DEFAULT NULL,
   `CodigoCidade` int(11) DEFAULT NULL,
   `RegimeTributario` int(11) DEFAULT NULL,
@@ -317,6 +327,17 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_EMPRESA` (
   `CertificadoDigital_Senha` varchar(255) DEFAULT NULL,
   `CertificadoDigital_ID` varchar(255) DEFAULT NULL,
   `CertificadoDigital_Secret` varchar(255) DEFAULT NULL,
+  `Complemento` varchar(255) DEFAULT NULL,
+  `Fax` varchar(255) DEFAULT NULL,
+  `Contato` varchar(255) DEFAULT NULL,
+  `TipoPrecoAtacado` varchar(255) DEFAULT NULL,
+  `tabela_preco_empresa` varchar(255) DEFAULT NULL,
+  `FuncoesCaixa_LimiteParaSangria` double DEFAULT NULL,
+  `CertificadoDigital_NuvemAtivada` tinyint(1) DEFAULT NULL,
+  `QueroBonus_JsonConfig` text DEFAULT NULL,
+  `CupomSorteioConfiguracao` text DEFAULT NULL,
+  `cartao_cadastro_proprio` tinyint(1) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_FORMAS_PAGAMENTO` (
@@ -327,12 +348,27 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_FORMAS_PAGAMENTO` (
   `IndicadorPagamento` int(11) DEFAULT NULL,
   `PDV_POS` tinyint(1) DEFAULT NULL,
   `PDV_GerarReceber` tinyint(1) DEFAULT NULL,
+  `FormaECF` varchar(255) DEFAULT NULL,
+  `Ordem` int(11) DEFAULT NULL,
+  `atalho_numero` int(11) DEFAULT NULL,
+  `Avista` tinyint(1) DEFAULT NULL,
+  `GerarReceber` tinyint(1) DEFAULT NULL,
+  `Parcelado` tinyint(1) DEFAULT NULL,
+  `ParcelasLimite` int(11) DEFAULT NULL,
+  `PDV_Exibir` tinyint(1) DEFAULT NULL,
+  `PDV_CarteiraDigital` tinyint(1) DEFAULT NULL,
+  `PDV_PreVenda` tinyint(1) DEFAULT NULL,
+  `PDV_ValeGerar` tinyint(1) DEFAULT NULL,
+  `PDV_ValeUtilizar` tinyint(1) DEFAULT NULL,
+  `PDV_CadastrarCheque` tinyint(1) DEFAULT NULL,
+  `PDV_CodigoTransacaoSitef` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_GRUPOS` (
   `Grupo` varchar(255) DEFAULT NULL,
   `Observacoes` varchar(255) DEFAULT NULL,
+  `GrupoAcompanhamento` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -486,6 +522,9 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_LOJAS` (
   `CodigoBarras` varchar(255) DEFAULT NULL,
   `Estoque` double DEFAULT NULL,
   `BriveVo_Descricao_Mercadoria` varchar(255) DEFAULT NULL,
+  `PrecoGrade` double DEFAULT NULL,
+  `Cores` varchar(255) DEFAULT NULL,
+  `Tam` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -494,6 +533,30 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_PROMOCAO` (
   `Preco` double DEFAULT NULL,
   `TipoPromocao` varchar(255) DEFAULT NULL,
   `Ativa` tinyint(1) DEFAULT NULL,
+  `IDPromocao` int(11) DEFAULT NULL,
+  `QuantidadeCriterio` double DEFAULT NULL,
+  `LimitePromocoesPorPedido` int(11) DEFAULT NULL,
+  `DescontoValor` double DEFAULT NULL,
+  `PrecoFixo` double DEFAULT NULL,
+  `ClubeNome` varchar(255) DEFAULT NULL,
+  `IDMercadoriaBrinde` int(11) DEFAULT NULL,
+  `PromocaoCombo` tinyint(1) DEFAULT NULL,
+  `PromocaoQuantidade` double DEFAULT NULL,
+  `PromocaoQuantidadeBonificada` int(11) DEFAULT NULL,
+  `PromocaoQuantidadeTipo` varchar(255) DEFAULT NULL,
+  `PromocaoMultiplos` int(11) DEFAULT NULL,
+  `PromocaoDataFim` datetime DEFAULT NULL,
+  `PromocaoHoraFim` datetime DEFAULT NULL,
+  `DiaHoraInicio` datetime DEFAULT NULL,
+  `DiaHoraFim` datetime DEFAULT NULL,
+  `DiaSegunda` tinyint(1) DEFAULT NULL,
+  `DiaTerca` tinyint(1) DEFAULT NULL,
+  `DiaQuarta` tinyint(1) DEFAULT NULL,
+  `DiaQuinta` tinyint(1) DEFAULT NULL,
+  `DiaSexta` tinyint(1) DEFAULT NULL,
+  `DiaSabado` tinyint(1) DEFAULT NULL,
+  `DiaDomingo` tinyint(1) DEFAULT NULL,
+  `Lancamento_DataHora` datetime DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -553,6 +616,26 @@ CREATE TABLE IF NOT EXISTS `mesaadiantamentos` (
   `ClienteNome` varchar(255) DEFAULT NULL,
   `Descricao` varchar(255) DEFAULT NULL,
   `ValorPago` double DEFAULT NULL,
+  `ChaveSMobile` varchar(255) DEFAULT NULL,
+  `DataVenda` datetime DEFAULT NULL,
+  `Vencimento` datetime DEFAULT NULL,
+  `NomeCartao` varchar(255) DEFAULT NULL,
+  `Bandeira` varchar(255) DEFAULT NULL,
+  `Rede` varchar(255) DEFAULT NULL,
+  `tpCred` varchar(255) DEFAULT NULL,
+  `CNPJRedeAutorizadoraCartao` varchar(255) DEFAULT NULL,
+  `NumeroDocumento` varchar(255) DEFAULT NULL,
+  `NumeroParcelas` int(11) DEFAULT NULL,
+  `TpIntegra` int(11) DEFAULT NULL,
+  `ValorDigitado` double DEFAULT NULL,
+  `Prazo` int(11) DEFAULT NULL,
+  `PDV_POS` tinyint(1) DEFAULT NULL,
+  `PDV_TEF` tinyint(1) DEFAULT NULL,
+  `Impresso` tinyint(1) DEFAULT NULL,
+  `CacheEnviado` tinyint(1) DEFAULT NULL,
+  `Cancelado` tinyint(1) DEFAULT NULL,
+  `CartaoViaCliente` text DEFAULT NULL,
+  `CartaoViaEstabelecimento` text DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -663,7 +746,6 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA` (
   `Veiculo_Marca` varchar(255) DEFAULT NULL,
   `Veiculo_Modelo` varchar(255) DEFAULT NULL,
   `Veiculo_Km` varchar(255) DEFAULT NULL,
-  `ID` int(11) NOT NULL AUTO_INCREMENT,
   `Observacao` varchar(255) DEFAULT NULL,
   `Chave` varchar(255) DEFAULT NULL,
   `ChaveSMobile` varchar(255) DEFAULT NULL,
@@ -704,6 +786,29 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA` (
   `NFCe_XML_Autorizado` text DEFAULT NULL,
   `NFCe_XML_Cancelado` text DEFAULT NULL,
   `NFCe_Xml_Cancelamento` text DEFAULT NULL,
+  `ValorSubTotal` double DEFAULT NULL,
+  `DescontoCupom` double DEFAULT NULL,
+  `ValorAcrescimoItens` double DEFAULT NULL,
+  `ValorDescontadoItem` double DEFAULT NULL,
+  `ValorTroca` double DEFAULT NULL,
+  `VendaTrocada` tinyint(1) DEFAULT NULL,
+  `SerieECF` varchar(255) DEFAULT NULL,
+  `cancelado` tinyint(1) DEFAULT NULL,
+  `Turno` varchar(255) DEFAULT NULL,
+  `Setor` varchar(255) DEFAULT NULL,
+  `UsuarioCaixa` varchar(255) DEFAULT NULL,
+  `BloquearDecontoPedido` tinyint(1) DEFAULT NULL,
+  `PossuiPromocao` tinyint(1) DEFAULT NULL,
+  `NumeroCooCancelado` varchar(255) DEFAULT NULL,
+  `NumeroDav` int(11) DEFAULT NULL,
+  `TemDav` tinyint(1) DEFAULT NULL,
+  `SAT_EquipamentoSerie` varchar(255) DEFAULT NULL,
+  `BriveVoLancamentoUsuarioID` int(11) DEFAULT NULL,
+  `vendamais_cupomdesconto_id` varchar(255) DEFAULT NULL,
+  `CacheErro` varchar(255) DEFAULT NULL,
+  `VendaLog` tinyint(1) DEFAULT NULL,
+  `NFCe_ProtocoloVersao` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_ITEM` (
@@ -740,7 +845,6 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_ITEM` (
   `Tamanho` varchar(255) DEFAULT NULL,
   `Cor` varchar(255) DEFAULT NULL,
   `NFCe_infAdprod` varchar(255) DEFAULT NULL,
-  `ID` int(11) NOT NULL AUTO_INCREMENT,
   `Observacao` varchar(255) DEFAULT NULL,
   `Indice` int(11) DEFAULT NULL,
   `Acrescimo` double DEFAULT NULL,
@@ -768,6 +872,16 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_ITEM` (
   `NFCe_ValorBasePisCofins` double DEFAULT NULL,
   `NFCe_ValorPis` double DEFAULT NULL,
   `NFCe_ValorCofins` double DEFAULT NULL,
+  `DescontoPercentual` double DEFAULT NULL,
+  `ClubePromocao` varchar(255) DEFAULT NULL,
+  `PromocaoID` int(11) DEFAULT NULL,
+  `TipoPrecoItem` varchar(255) DEFAULT NULL,
+  `PrecoCupomFiscal` double DEFAULT NULL,
+  `QuantidadeTruncada` double DEFAULT NULL,
+  `IsCodigoBalanca` tinyint(1) DEFAULT NULL,
+  `BarClienteNome` varchar(255) DEFAULT NULL,
+  `pedido_sequencia` int(11) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_PAGAMENTO` (
@@ -783,7 +897,6 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_PAGAMENTO` (
   `ValorPago` double DEFAULT NULL,
   `ValorDigitado` double DEFAULT NULL,
   `TpIntegra` int(11) DEFAULT NULL,
-  `ID` int(11) NOT NULL AUTO_INCREMENT,
   `ChaveSMobile` varchar(255) DEFAULT NULL,
   `Bandeira` varchar(255) DEFAULT NULL,
   `CNPJRedeAutorizadoraCartao` varchar(255) DEFAULT NULL,
@@ -799,6 +912,17 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_PAGAMENTO` (
   `MFeIDFechamento` varchar(255) DEFAULT NULL,
   `MFeInstituicaoFinanceira` varchar(255) DEFAULT NULL,
   `MFePOSID` int(11) DEFAULT NULL,
+  `Prazo` int(11) DEFAULT NULL,
+  `PosHabilitar` tinyint(1) DEFAULT NULL,
+  `TransacaoPix` varchar(255) DEFAULT NULL,
+  `GuidLancamento` varchar(255) DEFAULT NULL,
+  `Lacrar` tinyint(1) DEFAULT NULL,
+  `MFeOperacaoDigitada` tinyint(1) DEFAULT NULL,
+  `CodigoDestino` varchar(255) DEFAULT NULL,
+  `cartao_credito_id` int(11) DEFAULT NULL,
+  `CacheEnviado` tinyint(1) DEFAULT NULL,
+  `Impresso` tinyint(1) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_ULTIMO_PRE_VENDA_NUMERO` (
@@ -824,12 +948,15 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_RESTAURANTE_SETORES` (
   `LojaOrigem` varchar(255) DEFAULT NULL,
   `Painel` tinyint(1) DEFAULT NULL,
   `kds_painel` varchar(255) DEFAULT NULL,
+  `AgruparItens` tinyint(1) DEFAULT NULL,
+  `ImprimirCodigoBarras` tinyint(1) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
 CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_SERIAL` (
   `MercadoriaID` int(11) DEFAULT NULL,
   `Serial` varchar(255) DEFAULT NULL,
+  `PrecoVenda` double DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -882,6 +1009,239 @@ CREATE TABLE IF NOT EXISTS `mesaconfig` (
   `ImpressaoAsync` int(11) DEFAULT NULL,
   `IntervaloComandaInicial` int(11) DEFAULT NULL,
   `IntervaloComandaFinal` int(11) DEFAULT NULL,
+  `pedido_sequencia_ultimo_numero` int(11) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_BRIVEVO_FORMAS_PAGAMENTO` (
+  `Nome` varchar(255) DEFAULT NULL,
+  `Tipo` varchar(255) DEFAULT NULL,
+  `CodigoNFCe` varchar(255) DEFAULT NULL,
+  `Padrao` tinyint(1) DEFAULT NULL,
+  `Ordem` int(11) DEFAULT NULL,
+  `codigo_transacao_sitef` varchar(255) DEFAULT NULL,
+  `carteira_digital` tinyint(1) DEFAULT NULL,
+  `Pdv_Pos` tinyint(1) DEFAULT NULL,
+  `pre_venda` tinyint(1) DEFAULT NULL,
+  `atalho_numero` int(11) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_BRIVEVO_TIPOS_PAGAMENTO` (
+  `Tipo` varchar(255) DEFAULT NULL,
+  `Descricao` varchar(255) DEFAULT NULL,
+  `Avista` tinyint(1) DEFAULT NULL,
+  `GerarReceber` tinyint(1) DEFAULT NULL,
+  `PDV_GerarReceber` tinyint(1) DEFAULT NULL,
+  `Parcelado` tinyint(1) DEFAULT NULL,
+  `ParcelasLimite` int(11) DEFAULT NULL,
+  `PDV_CadastrarCheque` tinyint(1) DEFAULT NULL,
+  `PDV_Exibir` tinyint(1) DEFAULT NULL,
+  `PDV_POS` tinyint(1) DEFAULT NULL,
+  `PDV_TEF` tinyint(1) DEFAULT NULL,
+  `PDV_ValeGerar` tinyint(1) DEFAULT NULL,
+  `PDV_ValeUtilizar` tinyint(1) DEFAULT NULL,
+  `NFCe_tPag` varchar(255) DEFAULT NULL,
+  `PDV_DescricaoPagamento` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_REGISTRO_DIGITACAO` (
+  `Registro` bigint(20) DEFAULT NULL,
+  `Datas` datetime DEFAULT NULL,
+  `Pagamento` varchar(255) DEFAULT NULL,
+  `ValorInformado` double DEFAULT NULL,
+  `LojaOrigem` varchar(255) DEFAULT NULL,
+  `CacheEnviado` tinyint(1) DEFAULT NULL,
+  `BrivevoPagamentoId` int(11) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_CLIENTE_DELETADO` (
+  `cliente_id` bigint(20) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_CLIENTE_PRECO` (
+  `CodigoCliente` int(11) DEFAULT NULL,
+  `CodigoMercadoria` int(11) DEFAULT NULL,
+  `Preco` double DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_CONFIGURACAO_GERAL` (
+  `ModuloApp` varchar(255) DEFAULT NULL,
+  `VersaoBancoCache` int(11) DEFAULT NULL,
+  `VersaoMemoriaRestaurante` int(11) DEFAULT NULL,
+  `TipoControleCredito` varchar(255) DEFAULT NULL,
+  `tabela_preco_empresa` tinyint(1) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_DADOS_CUPOM` (
+  `TEFCV` varchar(255) DEFAULT NULL,
+  `TEFCCF` varchar(255) DEFAULT NULL,
+  `Cancelado` tinyint(1) DEFAULT NULL,
+  `CancelamentoDataHora` datetime DEFAULT NULL,
+  `CancelamentoUsuario` varchar(255) DEFAULT NULL,
+  `UsuarioCaixa` varchar(255) DEFAULT NULL,
+  `UsuarioCaixaCod` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_EMPRESA_CONTATOS` (
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `gerenciadorimpressao` (
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_INTEGRAR_LOJAS` (
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_INTEGRAR_LOJAS_MFE_ADQUIRENTE` (
+  `idLoja` int(11) DEFAULT NULL,
+  `idAdquirente` int(11) DEFAULT NULL,
+  `AdquirenteDescricao` varchar(255) DEFAULT NULL,
+  `CNPJAdquirente` varchar(255) DEFAULT NULL,
+  `ChaveRequisicao` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_INTEGRAR_LOJAS_MFE_POS` (
+  `idLoja` varchar(255) DEFAULT NULL,
+  `idAdquirente` varchar(255) DEFAULT NULL,
+  `Descricao` varchar(255) DEFAULT NULL,
+  `Serial` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_COMPOSICAO` (
+  `MercadoriaID` int(11) DEFAULT NULL,
+  `MercadoriaComposicaoID` int(11) DEFAULT NULL,
+  `Quantidade` double DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_DELETADAS` (
+  `produto_id` bigint(20) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_PROMOCAO_LOJAS` (
+  `IDPromocao` int(11) DEFAULT NULL,
+  `LojaOrigem` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `mesamercadoria` (
+  `descricao` varchar(255) DEFAULT NULL,
+  `grupo` varchar(255) DEFAULT NULL,
+  `preco` double DEFAULT NULL,
+  `preco_promocao` double DEFAULT NULL,
+  `referencia` varchar(255) DEFAULT NULL,
+  `temAcompanhamento` int(11) DEFAULT NULL,
+  `ViaBar` int(11) DEFAULT NULL,
+  `ViaCozinha` int(11) DEFAULT NULL,
+  `naoCobrarTaxaServico` int(11) DEFAULT NULL,
+  `naovender` int(11) DEFAULT NULL,
+  `quantidadeAcompanhamento` int(11) DEFAULT NULL,
+  `IDRestauranteSetor` bigint(20) DEFAULT NULL,
+  `Restaurante_Pizza` int(11) DEFAULT NULL,
+  `Restaurante_TipoCalculo` int(11) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `mesaobservacao` (
+  `Grupo` varchar(255) DEFAULT NULL,
+  `Observacao` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `mesausuario` (
+  `Codigo` int(11) DEFAULT NULL,
+  `Nome` varchar(255) DEFAULT NULL,
+  `Senha` varchar(255) DEFAULT NULL,
+  `TipoViaImpressao` int(11) DEFAULT NULL,
+  `HabilitarGarcom` int(11) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_NFCE_INUTILIZADAS` (
+  `Numero` int(11) DEFAULT NULL,
+  `Serie` int(11) DEFAULT NULL,
+  `Usuario_Codigo` int(11) DEFAULT NULL,
+  `Usuario_Nome` varchar(255) DEFAULT NULL,
+  `LojaOrigem` varchar(255) DEFAULT NULL,
+  `Data_Inutilizacao` datetime DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_NFE_CIDADES` (
+  `Cidade` varchar(255) DEFAULT NULL,
+  `sUF` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_ORCAMENTO` (
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_ORCAMENTO_ITEM_PROFISSIONAL` (
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_PDV_CONFIG` (
+  `DataSincronizacao_Mercadorias` datetime DEFAULT NULL,
+  `DataSincronizacao_Clientes` datetime DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_PAGAMENTO_ACUMULADO` (
+  `DataVenda` datetime DEFAULT NULL,
+  `Turno` varchar(255) DEFAULT NULL,
+  `UsuarioCaixaCod` int(11) DEFAULT NULL,
+  `LojaOrigem` varchar(255) DEFAULT NULL,
+  `Descricao` varchar(255) DEFAULT NULL,
+  `TotalValorPago` double DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_PAINEL_CHAMADA_REGISTRO` (
+  `Pedido` varchar(255) DEFAULT NULL,
+  `Data` datetime DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_ITEM_COMPOSICAO` (
+  `ChaveIDItem` varchar(255) DEFAULT NULL,
+  `MercadoriaComposicaoID` int(11) DEFAULT NULL,
+  `Quantidade` double DEFAULT NULL,
+  `VendaLog` tinyint(1) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_POSTO_ABASTECIMENTOS` (
+  `Bico` int(11) DEFAULT NULL,
+  `Bomba` int(11) DEFAULT NULL,
+  `CodigoMercadoria` int(11) DEFAULT NULL,
+  `Combustivel` varchar(255) DEFAULT NULL,
+  `Volume` double DEFAULT NULL,
+  `ValorTotal` double DEFAULT NULL,
+  `EncerranteInicial` double DEFAULT NULL,
+  `EncerranteFinal` double DEFAULT NULL,
+  `HoraAbastecimento` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_RESTAURANTE_GRUPO_FAMILIA` (
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
+CREATE TABLE IF NOT EXISTS `A_CAIXA_RESTAURANTE_TIPO_CALCULO` (
+  `TipoCalculo` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );

@@ -8,6 +8,11 @@ namespace Mireria.PrintManager.Enums
         ESQUERDA = 0,
         PADRAO = 1,
         DIREITA = 2,
-        CENTRALIZADO = 3
+        CENTRALIZADO = 3,
+        // Names the callers (025, 018) use.
+        Esquerda = ESQUERDA,
+        Direita = DIREITA,
+        Centralizado = CENTRALIZADO,
+        Centro = CENTRALIZADO
     }
 }

@@ -17,6 +17,13 @@ using System.Collections.Generic;
 using System.Linq;
 using Cliente = Mireria.DataManager.Modelo.Cliente;
 using ClienteTipo = Mireria.DataManager.ClienteTipo;
+using Empresa = Mireria.DataManager.Modelo.Empresa;
+using Bairro = Mireria.DataManager.Modelo.Bairro;
+using Indicador = Mireria.DataManager.Modelo.Indicador;
+using MercadoriaDeletada = CalraRio.ApiManager.Model.MercadoriaDeletada;
+using ClienteDeletado = CalraRio.ApiManager.Model.ClienteDeletado;
+using ControllerCliente = CalraRio.ApiManager.Controller.Integracao.Cliente.ControllerCliente;
+using ControllerBairro = CalraRio.ApiManager.Controller.Integracao.Bairro.ControllerBairro;
 
 namespace CalraRio.ApiManager.Controller
 {

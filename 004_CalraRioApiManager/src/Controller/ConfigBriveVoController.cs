@@ -1,7 +1,7 @@
 using Newtonsoft.Json;
 using CalraRio.ApiManager.Model;
-using CalraRio.ApiManager.Util.Log;
 using Mireria.Configuracao;
+using IntegracaoBriveVo.Controller;
 using System;
 using System.Collections.Generic;
 using System.Linq;

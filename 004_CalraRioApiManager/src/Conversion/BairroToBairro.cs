@@ -1,6 +1,7 @@
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using Mireria.DataManager.Modelo;
 using System.Collections.Generic;
+using Bairro = Mireria.DataManager.Modelo.Bairro;
 
 namespace CalraRio.ApiManager.Conversion
 {

@@ -18,7 +18,7 @@ namespace CalraRio.ApiManager.Conversion
             // dia and parcelas are cast straight to short, so values above 32767 wrap.
             modeloMireria.Dias = (short)modeloBriveVo.dia;
             // Comma becomes dot before parsing, so "2,5" reads as 2.5.
-            modeloMireria.TaxaAdministracao = StringUtils.ToDoubleSafe(modeloBriveVo.taxa_administrativa.Replace(",", "."));
+            modeloMireria.TaxaAdministracao = (decimal)StringUtils.ToDoubleSafe(modeloBriveVo.taxa_administrativa.Replace(",", "."));
             modeloMireria.CnpjFornecedor = modeloBriveVo.cnpj;
             modeloMireria.AliasCartao = modeloBriveVo.alias_cartao;
             modeloMireria.MaximoParcelas = (short)modeloBriveVo.parcelas;

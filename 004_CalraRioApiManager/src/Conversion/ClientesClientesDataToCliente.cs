@@ -85,7 +85,7 @@ namespace CalraRio.ApiManager.Conversion
             }
 
             //setar valialor default para data de cadastro e de nascimento
-            modeloDataManager.TipoPreco = modeloBriveVo.tabela_preco?.descricao;
+            modeloDataManager.TipoPreco = (modeloBriveVo.tabela_preco as Newtonsoft.Json.Linq.JObject)?["descricao"]?.ToString();
             // Registration and entry dates are not sent, so both are set to ten years before now.
             modeloDataManager.DataCadastro = DateTime.Now.AddYears(-10);
 

@@ -2,6 +2,7 @@ using IntegracaoBriveVo.API.Models.BriveVo.API;
 using Mireria.DataManager.Modelo;
 using CalraRio.ApiManager.Conversion.Util;
 using System;
+using Empresa = Mireria.DataManager.Modelo.Empresa;
 
 namespace CalraRio.ApiManager.Conversion
 {

@@ -1,3 +1,4 @@
+using IntegracaoBriveVo.Controller;
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using Newtonsoft.Json;
 using Mireria.DataManager.Modelo;

@@ -71,7 +71,7 @@ namespace CalraRio.ApiManager.Conversion
             modeloDataManager.NFCe_Documento = modeloBriveVo.api_cliente_cpf;
 
             if (modeloBriveVo.caixa_funcoes_id != null)
-                modeloDataManager.IntegracaoCaixaId = (long)modeloBriveVo.caixa_funcoes_id.Value;
+                modeloDataManager.IntegracaoCaixaId = (int)modeloBriveVo.caixa_funcoes_id.Value;
 
             if (!string.IsNullOrEmpty(modeloBriveVo.data_hora_autorizacao))
                 modeloDataManager.NFCe_Data = modeloBriveVo.data_hora_autorizacao.ToDateTimeSafe().ToString("yyyy-MM-ddTHH:mm:sszzz");
@@ -307,7 +307,7 @@ namespace CalraRio.ApiManager.Conversion
                     {
                         Descricao = p.forma_pagamento_nome,
                         ValorPago = p.valor_parcela.ToDecimalSafe(),
-                        IDFormaPagamento = p.forma_pagamento_id,
+                        IDFormaPagamento = (int)p.forma_pagamento_id,
                         Vencimento = p.vencimento.ToDateTimeSafe(),
                         Prazo = (p.vencimento.ToDateTimeSafe() - modeloDataManager.DataVenda).Days,
                         NomeCartao = ObterNomeCartao(p.cartao_credito_id),

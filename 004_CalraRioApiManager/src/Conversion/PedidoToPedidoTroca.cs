@@ -60,17 +60,17 @@ namespace CalraRio.ApiManager.Conversion
             modeloApi.venda_origem_funcionario_id = vendedorIDVendaOriginal;
 
 
-            // Trocar and Devolver send only the credit, and TrocarPor sends only the refund. Any
+            // PagarDiferenca and SalvarCredito send only the credit, and DevolverValor only the refund. Any
             // other type keeps both amounts.
-            switch (pedidoDataManager.TipoTroca)
+            switch ((TipoTrocaEnum)pedidoDataManager.TipoTroca)
             {
-                case TipoTrocaEnum.Trocar:
+                case TipoTrocaEnum.PagarDiferenca:
                     modeloApi.valor_devolvido = 0;
                     break;
-                case TipoTrocaEnum.Devolver:
+                case TipoTrocaEnum.SalvarCredito:
                     modeloApi.valor_devolvido = 0;
                     break;
-                case TipoTrocaEnum.TrocarPor:
+                case TipoTrocaEnum.DevolverValor:
                     modeloApi.valor_credito = 0;
                     break;
 

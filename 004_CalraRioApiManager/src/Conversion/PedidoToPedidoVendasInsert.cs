@@ -8,6 +8,7 @@ using CalraRio.ApiManager.Conversion.Util;
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using Empresa = Mireria.DataManager.Modelo.Empresa;
 
 namespace CalraRio.ApiManager.Conversion
 {

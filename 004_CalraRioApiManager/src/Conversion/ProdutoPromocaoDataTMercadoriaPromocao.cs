@@ -58,7 +58,7 @@ namespace CalraRio.ApiManager.Conversion
                 // above 0. Otherwise the discount type is "0".
                 mercadoriapromocao.DescontoTipo = itens.percentual_promocao.ToIntSafe(0) > 0 ? "1" : "0";
                 mercadoriapromocao.PromocaoQuantidadeTipo = GetPromocaoQuantidadeTipo(itens.tipo_promocao);
-                mercadoriapromocao.MercadoriaID = itens.produto_id.ToLongSafe(0);
+                mercadoriapromocao.MercadoriaID = itens.produto_id.ToIntSafe(0);
                 // decimal.Parse uses the current culture and throws on empty text. The cast
                 // truncates, so "3.9" becomes 3.
                 mercadoriapromocao.QuantidadeCriterio = (int)(decimal.Parse(itens.quantidade));

@@ -37,11 +37,11 @@ namespace CalraRio.ApiManager.Conversion
             {
                 switch (MireriaConfig.Vendas_TipoPesquisa)
                 {
-                    case TipoPesquisa.Interna:
+                    case TipoPesquisa.Interno:
                         return produtosProdutosData.produto_id;
                     case TipoPesquisa.CodigoBarras:
                         return string.IsNullOrEmpty(produtosProdutosData.codigo_barras) ? produtosProdutosData.produto_id : produtosProdutosData.codigo_barras;
-                    case TipoPesquisa.NFe:
+                    case TipoPesquisa.Referencia:
                         return string.IsNullOrEmpty(produtosProdutosData.codigo_nfe) ? produtosProdutosData.produto_id : produtosProdutosData.codigo_nfe;
                     default:
                         return produtosProdutosData.produto_id;

@@ -1,6 +1,7 @@
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using Mireria.DataManager.Modelo;
 using CalraRio.ApiManager.Conversion.Util;
+using Indicador = Mireria.DataManager.Modelo.Indicador;
 
 namespace CalraRio.ApiManager.Conversion
 {

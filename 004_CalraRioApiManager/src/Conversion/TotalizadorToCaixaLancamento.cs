@@ -23,7 +23,7 @@ namespace CalraRio.ApiManager.Conversion
             {
                 ValorSaida = modeloBrivevo.sangria,
                 Tipo = "ESPECIE",
-                Origem = EnumCaixaLancamentoOrigem.Sangria
+                Origem = EnumCaixaLancamentoOrigem.SANGRIA
             });
 
             //2. Suprimento
@@ -31,7 +31,7 @@ namespace CalraRio.ApiManager.Conversion
             {
                 ValorEntrada = modeloBrivevo.suprimento,
                 Tipo = "ESPECIE",
-                Origem = EnumCaixaLancamentoOrigem.Suprimento
+                Origem = EnumCaixaLancamentoOrigem.SUPRIMENTO
             });
 
             //3. Pagamentos
@@ -43,7 +43,7 @@ namespace CalraRio.ApiManager.Conversion
                 // not set here, unlike for received payments.
                 item.Tipo = pagamento.forma_pagamento_nome;
                 item.FormasPagamento = new List<Pagamento>();
-                item.Origem = EnumCaixaLancamentoOrigem.Controle;
+                item.Origem = EnumCaixaLancamentoOrigem.VENDA;
 
                 item.FormasPagamento.Add(new Pagamento()
                 {
@@ -59,7 +59,7 @@ namespace CalraRio.ApiManager.Conversion
             foreach (var recebimento in modeloBrivevo.recebimento)
             {
                 var item = new CaixaLancamento();
-                item.Origem = EnumCaixaLancamentoOrigem.Loja;
+                item.Origem = EnumCaixaLancamentoOrigem.RECEBIMENTO;
                 item.Tipo = recebimento.forma_pagamento_nome;
                 item.FormasPagamento = new List<Pagamento>();
                 // Received payments count as cash in, at valor_pago, and the same value goes into
@@ -84,7 +84,7 @@ namespace CalraRio.ApiManager.Conversion
                 var item = new CaixaLancamento();
                 item.SaldoCartao = new List<Pagamento>();
 
-                item.Origem = EnumCaixaLancamentoOrigem.Cartao;
+                item.Origem = EnumCaixaLancamentoOrigem.TOTALIZADOR_BANDEIRA_CARTAO;
                 item.Tipo = "CARTAO";
                 item.FormasPagamento = new List<Pagamento>();
 

@@ -11,8 +11,9 @@ namespace CalraRio.ApiManager.Util
     {
         /// <summary>
         /// Base address of the monitoring service; every request path below is relative to it.
+        /// Settable so a run can point it elsewhere (a stand-in on 127.0.0.1).
         /// </summary>
-        private const string WsUrl = "https://monitor.example/";
+        public static string WsUrl { get; set; } = "https://monitor.example/";
         private const string WsKey = "YOUR_HEALTHCHECK_KEY"; // Key do AzureMonitoring
 
         /// <summary>

@@ -15,8 +15,9 @@ namespace CalraRio.ApiManager.Controller.Integracao.Auditoria
         private ConfigAudits _config;
         private Audit _auditoria;
 
-        private const string WEBSERVICE_URL_HOMO = "https://eventos-api.example";
-        private const string WEBSERVICE_URL_PROD = "https://eventos-api.example";
+        // Settable so a run can point them elsewhere (a stand-in on 127.0.0.1).
+        public static string WEBSERVICE_URL_HOMO { get; set; } = "https://eventos-api.example";
+        public static string WEBSERVICE_URL_PROD { get; set; } = "https://eventos-api.example";
 
         public ControllerAudit(ConfigAudits config,Audit auditoria)
         {

@@ -2,6 +2,7 @@ using System.Collections.Generic;
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using CalraRio.ApiManager.Conversion;
 using Mireria.DataManager.Modelo;
+using static CalraRio.ApiManager.Controller.ApiManagerController;
 
 namespace CalraRio.ApiManager.Controller.Integracao.CartaoCredito
 {

@@ -2,11 +2,13 @@ using System.Collections.Generic;
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using CalraRio.ApiManager.Conversion;
 using Mireria.DataManager.Modelo;
+using static CalraRio.ApiManager.Controller.ApiManagerController;
 using IntegracaoBriveVo.Models.BriveVo;
 using IntegracaoBriveVo.API.Util;
 using CalraRio.ApiManager.Model;
 using System;
 using CalraRio.ApiManager.Conversion.Util;
+using ClienteDeletado = CalraRio.ApiManager.Model.ClienteDeletado;
 
 namespace CalraRio.ApiManager.Controller.Integracao.Cliente
 {

@@ -1,3 +1,4 @@
+using IntegracaoBriveVo.Controller;
 using IntegracaoBriveVo.API.Controller;
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using IntegracaoBriveVo.API.Util;

@@ -14,6 +14,7 @@ using Mireria.DataManager.Util;
 using DorvoTia.Lib.Core;
 using DorvoTia.Lib.Models;
 using DorvoTia.Lib.Services;
+using MercadoriaDeletada = CalraRio.ApiManager.Model.MercadoriaDeletada;
 
 namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
 {
@@ -49,7 +50,7 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
             // timestamp is passed by ref so the caller receives the sync point for the next
             // incremental fetch.
             var listaProdutosResultado = productService.GetProducts(regimeTributario, ref timestamp, listaGrupos: listaGrupos,vinculosFiscais: vinculosFiscais,
-                per_page_sync:MireriaConfig.BRIVEVO_PerPageProdutos);
+                per_page:MireriaConfig.BRIVEVO_PerPageProdutos);
 
             // Must run before GetMercadoriasLojas, which reads this list and returns nothing while
             // it is null.

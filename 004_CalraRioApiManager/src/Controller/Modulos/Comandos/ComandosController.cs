@@ -111,7 +111,7 @@ namespace CalraRio.ApiManager.Controller.Modulos.Comandos {
                 cmd.id = comando.id;
 
                 ControllerComando ctrl = new ControllerComando(getConfig());
-                var retorno = ctrl.Edit(cmd);
+                var retorno = ctrl.Edit(cmd, Convert.ToInt64(cmd.id));
                 if (retorno.Valido) {
                     return true;
                 }
@@ -129,7 +129,7 @@ namespace CalraRio.ApiManager.Controller.Modulos.Comandos {
             try {
 
                 ControllerComando ctrl = new ControllerComando(getConfig());
-                var retorno = ctrl.Edit(modelo);
+                var retorno = ctrl.Edit(modelo, Convert.ToInt64(modelo.id));
                 if (retorno.Valido) {
                     return true;
                 }

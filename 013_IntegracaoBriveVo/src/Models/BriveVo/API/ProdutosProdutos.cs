@@ -89,6 +89,7 @@ namespace IntegracaoBriveVo.Models.BriveVo.API
     public class ProdutosProdutosDataVinculoFiscal
     {
         public long id { get; set; }
+        public string modelo { get; set; }
         public string tipo_vinculo { get; set; }
         public int cfop_nfce_saida { get; set; }
         public string cst_csosn { get; set; }

@@ -48,4 +48,49 @@ Public Class Informacoes
     ''' </summary>
     Public Shared Property SistemaOFFLINE As Boolean
 
+    ''' <summary>
+    ''' True while the BriveVo back office answers (033's VerificarConectividadeBriveVoWorker keeps it).
+    ''' </summary>
+    Public Shared Property BriveVoOnLine As Boolean
+
+    ' The PAF-ECF developer identification that the fiscal reports and the PAF files print. The
+    ' program's files give none of it, so each is empty.
+    Public Shared Function CNPJ() As String
+        Return String.Empty
+    End Function
+
+    Public Shared Function RazaoSocial() As String
+        Return String.Empty
+    End Function
+
+    Public Shared Function Endereco() As String
+        Return String.Empty
+    End Function
+
+    Public Shared Function Fone() As String
+        Return String.Empty
+    End Function
+
+    Public Shared Function Contato() As String
+        Return String.Empty
+    End Function
+
+    Public Const InscricaoEstadual As String = ""
+    Public Const InscricaoMunicipal As String = ""
+    Public Const Denominacao As String = ""
+    Public Const NomePAF_ECF As String = ""
+    Public Const VersaoER_PAF_ECF As String = ""
+    Public Const ArquivoConfigPAF_ECF As String = ""
+    Public Const NomeMireriaLib1 As String = ""
+    Public Const MD5Aplicativo As String = ""
+    Public Const MD5Bematech As String = ""
+    Public Const MD5Daruma As String = ""
+    Public Const MD5Elgin As String = ""
+    Public Const MD5Epson As String = ""
+    Public Const MD5Sweda As String = ""
+    Public Const MD5Urano As String = ""
+    Public Const MD5Lib1 As String = ""
+    Public Const ChavePublica As String = ""
+    Public Const ChavePrivada As String = ""
+
 End Class

@@ -102,7 +102,7 @@ Public Class frmBarAdiantamento
         Dim vendedorSupervisorID As Integer
         Dim vendedorSupervisor As Vendedor
 
-        Dim frmSenha As New frmBarSenhaSupervisor(frmBarSenhaSupervisor.TipoValidacao.PADRAO)
+        Dim frmSenha As New frmSenhaSupervisor()
         If frmSenha.ShowDialog <> DialogResult.OK Then
             Exit Sub
         End If

@@ -146,7 +146,7 @@ Public Class frmBarDescontoItem
     End If
     ' The order matters: formatting first, then the percentage from the new Desconto, then the
     ' limit check against it.
-    txtValor.Text = Util.Formatacao.Formatar(Double.Parse(txtValor.Text), 2)
+    txtValor.Text = Formatacao.Formatar(Double.Parse(txtValor.Text), 2)
     CalcularDescontoPercentual()
     ChecarLimiteDesconto()
   End Sub

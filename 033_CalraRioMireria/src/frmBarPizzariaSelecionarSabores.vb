@@ -33,10 +33,10 @@ Public Class frmBarPizzariaSelecionarSabores
         Return mControleMesaConfig
     End Function
 
-    Private mControleMesa As ControleMesa
-    Private Function GetControleMesa() As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Restaurante))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Restaurante))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = Enuns.TipoLocal.Restaurante
         End If

@@ -24,7 +24,7 @@ Public Class frmMesasAbertas
     Private mDescontoMesas As Decimal, mTotalServicoMesas As Decimal, caller As Object, mModoVisualizacao As Boolean
 
 
-    Private mControleMesa As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
     Private mControleMesaItem As ControleMesaItem
     Private mControleVendedor As ControleVendedor
     Private mControleMercadoria As ControleMercadoria
@@ -68,9 +68,9 @@ Public Class frmMesasAbertas
     ''' Table and table-item controllers use the BAR_TipoBanco server with TipoLocal.LOCAL. Seller,
     ''' product and client controllers use ServidorTipo with TipoLocal.ECF.
     ''' </summary>
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.LOCAL))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.LOCAL))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = Configuracao.Enuns.TipoLocal.LOCAL
         End If
@@ -120,7 +120,7 @@ Public Class frmMesasAbertas
 
         cbStatus.DisplayMember = "Description"
         cbStatus.ValueMember = "Value"
-        Dim values As Array = [Enum].GetValues(GetType(Configuracao.Enuns.Status_Mesa))
+        Dim values As Array = System.Enum.GetValues(GetType(Configuracao.Enuns.Status_Mesa))
         For Each srcCli As Configuracao.Enuns.Status_Mesa In values
             Dim limp = New dl(Of String, Integer)(Enumeradores.Util.GetEnumDescription(srcCli), srcCli)
             cbStatus.Items.Add(limp)

@@ -194,21 +194,24 @@ Namespace Enuns
         Restaurante = LocalMesa
         TipoLocal_Bar = LocalMesa
         Transacao = LocalMesa
+        ' The SQL CE cache, which SQLCreator tells apart from the local database by its string.
         Cache = 3
-        Cliente = 4
-        Desenvolvimento = 5
-        Desktop = 6
-        ECF = 7
-        Empresa = 8
-        Filial = 9
-        LocalDAT = 10
-        LocalNoServidor = 11
-        Loja = 12
-        Online = 13
-        Principal = 14
-        Server = 15
-        Servidor = 16
-        Web = 17
+        ' The database each caller reads: table screens the tables' database, sales screens and
+        ' prints the local one, the cache updater's and stock's server side the remote one.
+        Cliente = Local
+        Desenvolvimento = Local
+        Desktop = Local
+        ECF = Local
+        Empresa = LocalMesa
+        Filial = Local
+        LocalDAT = Local
+        LocalNoServidor = Local
+        Loja = LocalMesa
+        Online = Remoto
+        Principal = LocalMesa
+        Server = Remoto
+        Servidor = LocalMesa
+        Web = Local
     End Enum
 
     Public Enum TipoNumeroChamada

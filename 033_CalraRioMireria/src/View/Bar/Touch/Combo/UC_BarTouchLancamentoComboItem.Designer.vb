@@ -28,7 +28,7 @@ Partial Class UC_BarTouchLancamentoComboItem
         Me.tblLayoutComponentesQuantidade = New System.Windows.Forms.TableLayoutPanel
         Me.btnQuantidadeRemover = New System.Windows.Forms.Button
         Me.btnQuantidadeAdicionar = New System.Windows.Forms.Button
-        Me.txtQuantidade = New CalraRio.Mireria.View.NumberTextBox
+        Me.txtQuantidade = New CalraRio.Mireria.NumberTextBox
         Me.lblItemDescricao = New System.Windows.Forms.Label
         Me.tblLayoutMain.SuspendLayout()
         Me.tblLayoutComponentesQuantidade.SuspendLayout()
@@ -126,7 +126,7 @@ Partial Class UC_BarTouchLancamentoComboItem
         Me.txtQuantidade.TabIndex = 2
         Me.txtQuantidade.Text = "0"
         Me.txtQuantidade.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.txtQuantidade.TypeMasked = CalraRio.Mireria.View.NumberTextBox.TypeMasked_Enum.Number
+        Me.txtQuantidade.TypeMasked = CalraRio.Mireria.NumberTextBox.TypeMasked_Enum.Number
         '
         'lblItemDescricao
         '
@@ -162,6 +162,6 @@ Partial Class UC_BarTouchLancamentoComboItem
     Friend WithEvents btnQuantidadeAdicionar As System.Windows.Forms.Button
     Friend WithEvents lblItemValor As System.Windows.Forms.Label
     Friend WithEvents lblItemDescricao As System.Windows.Forms.Label
-    Friend WithEvents txtQuantidade As CalraRio.Mireria.View.NumberTextBox
+    Friend WithEvents txtQuantidade As CalraRio.Mireria.NumberTextBox
 End Class
 End Namespace

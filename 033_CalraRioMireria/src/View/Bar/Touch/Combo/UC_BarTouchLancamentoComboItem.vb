@@ -7,7 +7,7 @@ Namespace View.Bar.Touch.Combo
 Public Class UC_BarTouchLancamentoComboItem
     Friend ComboItemSelecionado As LancamentoComboOpcaoItemViewModel
     Friend ComboOpcaoSelecionada As LancamentoComboOpcaoViewModel
-    Friend UC_BotaoTextoComDetalhesAtual As Util.Controles.UC_BotaoTextoComDetalhes
+    Friend UC_BotaoTextoComDetalhesAtual As Global.CalraRio.Mireria.Util.Controles.UC_BotaoTextoComDetalhes
 #Region "Global Events"
     Private Sub btnQuantidadeAdicionar_Click(sender As Object, e As EventArgs) Handles btnQuantidadeAdicionar.Click
         Dim valorQuantidade = Double.Parse(txtQuantidade.Text)

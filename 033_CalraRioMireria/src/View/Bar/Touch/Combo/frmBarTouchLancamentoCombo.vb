@@ -1,7 +1,7 @@
 Option Compare Text
 
 Imports CalraRio.Mireria.Utils
-Imports CalraRio.Mireria.Enums
+Imports CalraRio.Mireria.View.Bar.Touch.Combo.Enums
 
 Namespace View.Bar.Touch.Combo
 Public Class frmBarTouchLancamentoCombo

@@ -65,6 +65,8 @@ Public Class frmSplashWorker
             AddHandler Utils.Inicializar.AtualizacaoBancoDados.Cache.Wrapper.FinalizadaAtualizacaoCache, AddressOf FinalizarAtualizacao
             AddHandler Utils.Inicializar.AtualizacaoBancoDados.Cache.Wrapper.ProgressAtualizacaoCache, AddressOf AtualizarStatusProgress
             Utils.Inicializar.AtualizacaoBancoDados.Cache.Wrapper.AtualizarBanco()
+            ' The tables' database: its updater also sets the restaurant models' version gate.
+            Utils.Inicializar.AtualizacaoBancoDados.Mesas.Wrapper.AtualizarBanco()
             XmlHelper.ValidarIntegridadeXMLsNecessarios(True)
 
             My.Settings("MIRERIAConnectionString") = Global.Mireria.Configuracao.MireriaConfig.ConnectionString

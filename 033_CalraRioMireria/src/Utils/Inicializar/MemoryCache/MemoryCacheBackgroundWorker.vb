@@ -37,16 +37,16 @@ Namespace Utils.Inicializar.MemoryCache
         Private Sub DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles mWorker.DoWork
             'mercadoria
             MemoryCaching.CachingProvider(Of Modelo.Mercadoria).RemoveItem()
-            MemoryCaching.CachingProvider(Of Modelo.Mercadoria).AddItem(Util.ControleFactory(Of Modelo.Mercadoria).GetLocal.BuscarTodos)
+            MemoryCaching.CachingProvider(Of Modelo.Mercadoria).AddItem(DataManager.Util.ControleFactory(Of Modelo.Mercadoria).GetLocal.BuscarTodos)
             'cliente
             MemoryCaching.CachingProvider(Of Modelo.Cliente).RemoveItem()
-            MemoryCaching.CachingProvider(Of Modelo.Cliente).AddItem(Util.ControleFactory(Of Modelo.Cliente).GetLocal.BuscarTodos)
+            MemoryCaching.CachingProvider(Of Modelo.Cliente).AddItem(DataManager.Util.ControleFactory(Of Modelo.Cliente).GetLocal.BuscarTodos)
             'formapagamento
             MemoryCaching.CachingProvider(Of Modelo.FormaPagamento).RemoveItem()
-            MemoryCaching.CachingProvider(Of Modelo.FormaPagamento).AddItem(Util.ControleFactory(Of Modelo.FormaPagamento).GetLocal.BuscarTodos)
+            MemoryCaching.CachingProvider(Of Modelo.FormaPagamento).AddItem(DataManager.Util.ControleFactory(Of Modelo.FormaPagamento).GetLocal.BuscarTodos)
             'cartao
             MemoryCaching.CachingProvider(Of Modelo.Cartao).RemoveItem()
-            MemoryCaching.CachingProvider(Of Modelo.Cartao).AddItem(Util.ControleFactory(Of Modelo.Cartao).GetLocal.BuscarTodos)
+            MemoryCaching.CachingProvider(Of Modelo.Cartao).AddItem(DataManager.Util.ControleFactory(Of Modelo.Cartao).GetLocal.BuscarTodos)
 
         End Sub
 

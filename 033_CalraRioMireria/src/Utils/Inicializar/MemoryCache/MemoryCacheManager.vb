@@ -6,11 +6,11 @@ Namespace Utils.Inicializar.MemoryCache
             Dim lt As List(Of T) = MemoryCaching.CachingProvider(Of T).GetItem()
             ' When nothing is cached, the list is loaded from the local store and cached.
             If lt Is Nothing Then
-                lt = Util.ControleFactory(Of T).GetLocal().BuscarTodos
+                lt = DataManager.Util.ControleFactory(Of T).GetLocal().BuscarTodos
                 MemoryCaching.CachingProvider(Of T).AddItem(lt)
                 Return lt
             ElseIf lt.Count = 0 Then
-                Return Util.ControleFactory(Of T).GetLocal().BuscarTodos
+                Return DataManager.Util.ControleFactory(Of T).GetLocal().BuscarTodos
             Else
                 Return lt
             End If

@@ -34,12 +34,14 @@ Public Class Wrapper
 #End Region
 
     ''' <summary>
-    ''' For a MySql server no column is touched, and the update counts as done.
+    ''' For a MySql server no column is touched, and the update counts as done; the version gate
+    ''' takes the version stored in mesaconfig.
     ''' </summary>
     Public Shared Function AtualizarBanco() As Boolean
         If MireriaConfig.BAR_TipoBanco = TipoServidor.MySql Then
             'caso seja restaurante retorna true
             AtualizarVersaoBanco(12)
+            SQLCreator.VersaoBancoRestaurante = GetVersaoBanco()
             Return True
         End If
 

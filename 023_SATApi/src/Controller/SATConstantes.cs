@@ -28,6 +28,11 @@ namespace SAT.Api.Controller
         EPSON = 7,
         [AtributteTipoSAT(Enum_SAT_TipoSAT.SAT_SP)]
         TANCA = 8,
+        /// <summary>
+        /// No device chosen (SATController picks the software-house CNPJ for it); no adapter.
+        /// </summary>
+        [AtributteTipoSAT(Enum_SAT_TipoSAT.SAT_SP)]
+        NENHUM = 9,
     }
 
     /// <summary>

@@ -187,6 +187,7 @@ namespace SAT.Api.Controller
             ConsultaMensagensSEFAZ();
             config ConfigOBJ = new config();
             ConfigOBJ.tipoInter = ConfigRede.TipoInterface.ToString();
+            ConfigOBJ.proxy = (int)ConfigRede.ProxyUtilizado;
 
             // Wireless settings are copied only when the interface type's enum name is exactly
             // "WIFI" and wireless settings were supplied.
@@ -596,7 +597,8 @@ namespace SAT.Api.Controller
                 Detalhes.prod.uCom = Venda.Itens[i].ProdutoServico_UnidadeMedidaComercial;
                 Detalhes.prod.qCom = Venda.Itens[i].ProdutoServico_QuantidadeComercial.FormatarDecimal(4, 0);
                 Detalhes.prod.vUnCom = Venda.Itens[i].ProdutoServico_ValorUnidadeComercial.FormatarDecimal(3, 0);
-                Detalhes.prod.indRegra = Venda.Itens[i].Produto_ArredondarOuTruncar.ToString();
+                // The layout takes "A" (round) or "T" (truncate): the first letter of the enum name.
+                Detalhes.prod.indRegra = Venda.Itens[i].Produto_ArredondarOuTruncar.ToString().Substring(0, 1);
                 Detalhes.prod.vDesc = Venda.Itens[i].ProdutoServico_Desconto.FormatarDecimal(2, 0);
                 Detalhes.prod.vOutro = Venda.Itens[i].ProdutoServico_Acrescimo.FormatarDecimal(2, 0);
                 Detalhes.prod.NCM = Venda.Itens[i].ProdutoServico_NCM.ToStringNuloSeVazio();

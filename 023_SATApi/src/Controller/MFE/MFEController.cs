@@ -1,5 +1,4 @@
 using SAT.Api.Models.MFE;
-using SAT.Api.Helpers;
 using System.Xml;
 using System.Text;
 using System.Threading;

@@ -1,0 +1,12 @@
+namespace SAT.Api.Models.XSD {
+    using System.Xml.Serialization;
+
+    // The rest of consAtiva.cs: its environment type (1 = production, 2 = homologation).
+    [XmlType(AnonymousType = true)]
+    public enum consAtivaTpAmb {
+        [XmlEnum("1")]
+        Item1,
+        [XmlEnum("2")]
+        Item2,
+    }
+}

@@ -7,6 +7,8 @@
 // /softauth/api/v2/... route they add wins over the catch-all. Use TokenValido(p) / SemToken() for
 // the bearer check, and Lock is held around every handler.
 //
+// (004's sale reads, its audit and health-status hosts: RotasApiManager.cs.)
+//
 // Served here (the V1 client, 013's WebController):
 //   POST /softauth/device/add (client_id, device_id form fields): links the device to the client;
 //   POST /softauth/authentication/token (grant_type=client_credentials, client_id, client_secret,
@@ -81,6 +83,7 @@ namespace BackOfficeApi
             RegistrarRotasAutenticacao();
             RegistrarRotasV1();
             RegistrarRotasV2();
+            RegistrarRotasApiManager();
             // Catch-all of the V1 resources, last so that the routes above win.
             Rota("GET", @"^/softauth/api/(?<r>.+)$", GetRecurso);
             Rota("POST", @"^/softauth/api/(?<r>.+)$", PostRecurso);
@@ -97,6 +100,7 @@ namespace BackOfficeApi
         protected object Lock { get { return trava; } }
 
         partial void RegistrarRotasV2();
+        partial void RegistrarRotasApiManager();
 
         /// <summary>Adds a route: method, regex over the path (no query), handler.</summary>
         protected void Rota(string metodo, string padrao, Func<Pedido, Resposta> tratar)

@@ -67,7 +67,7 @@ namespace CalraRio.ApiManager.Tests
         }
     }
 
-    public class ApiManagerTests : IClassFixture<BackOffice>
+    public partial class ApiManagerTests : IClassFixture<BackOffice>
     {
         private readonly BackOffice backOffice;
 

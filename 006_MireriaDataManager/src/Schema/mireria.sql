@@ -525,6 +525,7 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_LOJAS` (
   `PrecoGrade` double DEFAULT NULL,
   `Cores` varchar(255) DEFAULT NULL,
   `Tam` varchar(255) DEFAULT NULL,
+  `Loja` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -557,6 +558,10 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_MERCADORIAS_PROMOCAO` (
   `DiaSabado` tinyint(1) DEFAULT NULL,
   `DiaDomingo` tinyint(1) DEFAULT NULL,
   `Lancamento_DataHora` datetime DEFAULT NULL,
+  `PromocaoAplicada` varchar(255) DEFAULT NULL,
+  `PromocaoDataInicio` datetime DEFAULT NULL,
+  `PromocaoHoraInicio` datetime DEFAULT NULL,
+  `DescontoTipo` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
@@ -808,6 +813,7 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA` (
   `CacheErro` varchar(255) DEFAULT NULL,
   `VendaLog` tinyint(1) DEFAULT NULL,
   `NFCe_ProtocoloVersao` varchar(255) DEFAULT NULL,
+  `NumeroChamada` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );

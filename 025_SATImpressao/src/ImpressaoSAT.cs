@@ -137,7 +137,7 @@ namespace SAT.Impressao
       }
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "CUPOM FISCAL ELETRÔNICO - SAT", Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -350,7 +350,7 @@ namespace SAT.Impressao
         // received.
         if (sATReqPagto.Length > 0)
         {
-          var pagamentosDMonetario = sATReqPagto.Where(p => p.MeioDePagamento != Enum_SAT_MeioPagamento.Dinheiro);
+          var pagamentosDMonetario = sATReqPagto.Where(p => p.MeioDePagamento != Enum_SAT_MeioPagamento.DINHEIRO);
           foreach (SATReqVenda_Pagamentos pagto in pagamentosDMonetario)
           {
             document.Add(new LinhaImpressao() { Texto = Definir2ColunasEsquerdaDireita(SATCodigoPagamento.getDescricaoPagamento(pagto.MeioDePagamento.ToString()) + ":", pagto.ValorPagamento.ToString(), QtdCaractereLinhaSeparadora), Formatacao = formatacaoRegular });
@@ -436,7 +436,7 @@ namespace SAT.Impressao
       InserirSeparador();
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "SAT Nº " + pedido.infCFe.ide.nserieSAT, Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -510,12 +510,12 @@ namespace SAT.Impressao
     /// </summary>
     private List<string> GetTextoAbaixoDoQrCode(SATResposta Resposta, List<string> LinhaInfoObrigatoria)
     {
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo \"De olho na nota\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }
 
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.MFE)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.MFE_CE)
       {
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo  \"Sua Nota Tem Valor\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }
@@ -560,7 +560,7 @@ namespace SAT.Impressao
       document.Add(new LinhaImpressao() { Texto = "Extrato nº " + pedido.infCFe.ide.nCFe, Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "CUPOM FISCAL ELETRÔNICO - SAT", Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -613,7 +613,7 @@ namespace SAT.Impressao
       InserirSeparador();
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "SAT Nº " + pedido.infCFe.ide.nserieSAT, Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -662,12 +662,12 @@ namespace SAT.Impressao
 
       //Obter informações obrigatórias, do tipo de sat.
       List<string> LinhaInfoObrigatoria = new List<string>();
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo \"De olho na nota\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }
 
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.MFE)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.MFE_CE)
       {
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo  \"Sua Nota Tem Valor\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }
@@ -712,7 +712,7 @@ namespace SAT.Impressao
       document.Add(new LinhaImpressao() { Texto = "Extrato nº " + pedidoCancelado.infCFe.ide.nCFe, Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "CUPOM FISCAL ELETRÔNICO - SAT", Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -736,7 +736,7 @@ namespace SAT.Impressao
       InserirLinhaEmBranco();
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "SAT Nº " + pedidoCancelado.infCFe.ide.nserieSAT, Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -789,7 +789,7 @@ namespace SAT.Impressao
       InserirLinhaEmBranco();
 
       //Dependendo do parametro, Equipamento SAT, mostra "MFE" como modelo fiscal.
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         document.Add(new LinhaImpressao() { Texto = "SAT Nº " + pedidoCancelado.infCFe.ide.nserieSAT, Formatacao = formatacaoNegrito, Alinhamento = TipoAlinhamento.Centralizado });
       }
@@ -836,12 +836,12 @@ namespace SAT.Impressao
 
       //Obter informações obrigatórias, do tipo de sat.
       List<string> LinhaInfoObrigatoria = new List<string>();
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.SAT_SP)
       {
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo \"De olho na nota\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }
 
-      if (Resposta.TipoSat == Enum_SAT_TipoSAT.MFE)
+      if (Resposta.TipoSat == Enum_SAT_TipoSAT.MFE_CE)
       {
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo  \"Sua Nota Tem Valor\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }

@@ -313,6 +313,8 @@ namespace Mireria.PrintManager.Impressoras.Modelos
 
                 mLinhaConteudoImpressa++;
             }
+            // The fonts drawn above live only as long as their collection.
+            GC.KeepAlive(pc);
         }
 
         void EndPrintPageHandler(object sender, PrintEventArgs e)

@@ -70,6 +70,8 @@ Public Class frmSplashWorker
             XmlHelper.ValidarIntegridadeXMLsNecessarios(True)
 
             My.Settings("MIRERIAConnectionString") = Global.Mireria.Configuracao.MireriaConfig.ConnectionString
+            ' The back-office profile stored in BRIVEVO_Config (frmConfigBriveVo) is the one 004's controllers use.
+            CalraRio.ApiManager.Controller.ControllerBase.SetConfig(CalraRio.ApiManager.Controller.ConfigBriveVoController.GetConfig().FirstOrDefault())
             If Global.Mireria.Configuracao.MireriaConfig.HabilitarPAFECF Then
                 Util.PAFCore.GetInstancia().GerarMD5()
             End If

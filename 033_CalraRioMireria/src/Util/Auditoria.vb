@@ -213,7 +213,7 @@ Public Class Auditoria
                 {
                     .AppDestino = auditoria.target_application,
                     .Cnpj = auditoria.company_identification,
-                    .EnvironmentWS = EnvironmentServer.Production
+                    .EnvironmentWS = EnvironmentServer.Prod
                 }
             'Teste - Alterar aqui do ambiente se for testar.
 
@@ -262,7 +262,7 @@ Public Class Auditoria
                 {
                     .AppDestino = "brivevo",
                     .Cnpj = Sessao.EmpresaLogada.CNPJ,
-                    .EnvironmentWS = EnvironmentServer.Production
+                    .EnvironmentWS = EnvironmentServer.Prod
                 }
             ' Teste - Alterar aqui se for testar.
 
@@ -300,7 +300,7 @@ Public Class Auditoria
                 {
                     .AppDestino = "brivevo",
                     .Cnpj = Sessao.EmpresaLogada.CNPJ,
-                    .EnvironmentWS = EnvironmentServer.Production
+                    .EnvironmentWS = EnvironmentServer.Prod
                 }
             ' Teste - Alterar aqui se for testar.
 

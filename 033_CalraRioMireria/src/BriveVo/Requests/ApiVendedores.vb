@@ -13,7 +13,7 @@ Public Class ApiVendedores
 
         ' A timestamp is sent only when a local seller is already linked (BriveVoUsuarioID >
         ' 0). Otherwise it is empty.
-        Dim vendedoresIntegrados = Util.ControleFactory(Of Modelo.Vendedor).GetLocal().BuscarByWhere("[BriveVoUsuarioID]>0")
+        Dim vendedoresIntegrados = DataManager.Util.ControleFactory(Of Modelo.Vendedor).GetLocal().BuscarByWhere("[BriveVoUsuarioID]>0")
         Dim newtimestamp As String = If(vendedoresIntegrados.Count() > 0, MireriaConfig.BRIVEVO_FuncionariosTimeStamp, String.Empty)
         Dim vendedores As List(Of DataManager.Modelo.Vendedor) = provider.Employees.GetEmployees(newtimestamp, Nothing, Nothing, nome)
         ' The stored timestamp is the one just sent, not one from the response. With no linked

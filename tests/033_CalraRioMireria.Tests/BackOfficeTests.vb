@@ -1,0 +1,54 @@
+Imports Mireria.Configuracao
+Imports CalraRio.ApiManager.Controller
+Imports CalraRio.ApiManager.Model
+Imports CalraRio.ApiManager.Util
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The back-office profile as the splash makes it active: stored in BRIVEVO_Config the way
+''' frmConfigBriveVo stores it, against the back-office stand-in (stubs/BackOfficeApi).
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>Stores one profile at the given back office and runs the splash as Program.Main opens it.</summary>
+    Private Shared Function AbrirComPerfil(urlBackOffice As String) As ConfigBriveVo
+        MireriaConfig.BRIVEVO_Config = Nothing
+        Dim perfil As New ConfigBriveVo With {.URL = urlBackOffice & "/api?empresa_cnpj=11222333000181", .ClientID = "cliente-loja-1",
+            .SecretID = "segredo-loja-1", .DeviceID = "PDV-01", .Device = "PDV-01", .Empresa = "1"}
+        ConfigBriveVoController.Add(perfil)
+        ControllerBase.SetConfig(Nothing)
+        Using splash As New frmSplashWorker
+            splash.Show()
+            Application.DoEvents()
+        End Using
+        Return perfil
+    End Function
+
+    <Fact>
+    Public Sub SplashAtivaOPerfilGuardadoEmBRIVEVO_Config()
+        Dim perfil = AbrirComPerfil("http://127.0.0.1:1/softauth")
+        Dim ativo = ControllerBase.GetConfig()
+        Assert.Equal(perfil.ClientID, ativo.ClientID)
+        Assert.Equal(perfil.DeviceID, ativo.DeviceID)
+        Assert.Equal("http://127.0.0.1:1/softauth", ativo.StoreUrl)
+    End Sub
+
+    <Fact>
+    Public Sub ConectividadeBriveVoOnlineSoComOServidorNoAr()
+        Dim monitor = Inicializar.BriveVo.VerificarConectividadeBriveVoWorker.GetInstancia()
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            HealthCheck.WsUrl = servidor.Url.Replace("/softauth", "/monitor/")
+            AbrirComPerfil(servidor.Url)
+            Assert.True(monitor.BriveVoOnLine())
+            Assert.True(Informacoes.BriveVoOnLine)
+
+            Using fechada As New StandInHttp.PortaFechada()
+                AbrirComPerfil(fechada.Url & "/softauth")
+                Assert.False(monitor.BriveVoOnLine())
+                Assert.False(Informacoes.BriveVoOnLine)
+            End Using
+        End Using
+    End Sub
+
+End Class

@@ -85,7 +85,7 @@ namespace SAT.Conversor
                 if (item.Mercadoria.IsServico == false)
                 {
                     SETIten.Produto_ICMS_Origem = (Enum_SAT_Origem_ICMS)(int)item.Mercadoria.Origem;
-                    SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)Convert.ToInt32(CST_ICMS.getCST(item.NFCe_CST));
+                    SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)Convert.ToInt32(CST_ICMS.getCST(Convert.ToInt64(item.NFCe_CST)));
                     SETIten.Produto_ICMS_Aliquota = item.NFCe_AliquotaItem;
                 }
                 else
@@ -95,7 +95,7 @@ namespace SAT.Conversor
                     SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)(-1);
                     SETIten.Servico_CodigoListaServico = item.Mercadoria.ItemListaServico;
                     SETIten.Servico_Aliquota = item.Mercadoria.NFCe_Aliquota;
-                    SETIten.Servico_NaturezaOperacao = Enum_SAT_ServicoNaturezaOperacao.PrestacaoServicoMunicipioBrasil;
+                    SETIten.Servico_NaturezaOperacao = Enum_SAT_ServicoNaturezaOperacao.TRIBUTACAO_MUNICPIO;
                 }
                 // PIS and COFINS share the same base value and differ only in CST and rate.
                 SETIten.ProdutoServico_PIS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoPIS));
@@ -135,11 +135,11 @@ namespace SAT.Conversor
                         FormaPagamento FormaPag = (FormaPagamento)pag.Tag;
                         if (FormaPag.NFCe_tPag == "01")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.Dinheiro;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.DINHEIRO;
                         }
                         else if (FormaPag.NFCe_tPag == "02")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.Cheque;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.CHEQUE;
                         }
                         else if (FormaPag.NFCe_tPag == "03" || FormaPag.NFCe_tPag == "04")
                         {
@@ -148,44 +148,44 @@ namespace SAT.Conversor
                         }
                         else if (FormaPag.NFCe_tPag == "05")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.CarteiraDigital;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.CREDITO_LOJA;
                         }
                         else if (FormaPag.NFCe_tPag == "10")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValeAlimentacao;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.VALE_ALIMENTACAO;
                         }
                         else if (FormaPag.NFCe_tPag == "11")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValeRefeicao;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.VALE_REFEICAO;
                         }
 
                         else if (FormaPag.NFCe_tPag == "12")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValePresente;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.VALE_PRESENTE;
                         }
                         else if (FormaPag.NFCe_tPag == "13")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.ValeCombustivel;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.VALE_COMBUSTIVEL;
                         }
                         else if (FormaPag.NFCe_tPag == "17")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.PixEstatico;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.PIX;
                         }
                         else if (FormaPag.NFCe_tPag == "15")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.BoletoBancario;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.DUPLICATA_EM_CARTEIRA;
                         }
                         else if (FormaPag.NFCe_tPag == "16")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.DepositoBancario;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.DEPOSITO;
                         }
                         else if (FormaPag.NFCe_tPag == "18")
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.TransferenciaCartCard;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.CARTEIRA_DIGITAL;
                         }
                         else
                         {
-                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.Outros;
+                            pagamentoSAT.MeioDePagamento = Enum_SAT_MeioPagamento.OUTROS;
                         }
                     }
 

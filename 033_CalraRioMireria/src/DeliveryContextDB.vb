@@ -37,7 +37,7 @@ Public Class DeliveryContextDB
     ''' </summary>
     Public ReadOnly Property Delivery As ControleDelivery
         Get
-            If _delivery Is Nothing Then _delivery = ControleFactory(Of Delivery).GetMesas()
+            If _delivery Is Nothing Then _delivery = ControleFactory(Of DataManager.Modelo.Delivery).GetMesas()
             Return _delivery
         End Get
     End Property

@@ -53,7 +53,7 @@ Partial Public Class frmDeliveryLancamento
     ''' These fields hold the state of the order being entered. They start as Nothing, False or 0
     ''' until set, so code that reads them must allow for those unset values.
     ''' </summary>
-    Private pedido As Delivery
+    Private pedido As DataManager.Modelo.Delivery
     Private atendenteSelecionado As Vendedor
     Private clienteSelecionado As Cliente
     Private produtoSelecionado As Mercadoria

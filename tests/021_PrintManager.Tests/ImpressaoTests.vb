@@ -99,11 +99,40 @@ Public Class ImpressaoTests
             Assert.Matches("CAFE COADO +2 +x 4,50 += 9,00", texto)
             Assert.Matches("PAO DE QUEIJO +3 +x 2,50 += 7,50", texto)
             ' The total sums the items after their discounts: 9,00 + 7,00.
-            Assert.Contains("VALOR TOTAL: 16,00", texto)
+            Assert.True(texto.Contains("VALOR TOTAL: 16,00"), texto)
             ' Bold lines are wrapped in ESC E 1 / ESC E 0; the job ends with the cut GS V A 11.
             Assert.Contains(ChrW(27) & "E" & ChrW(1) & "CARRINHO - 4321" & ChrW(27) & "E" & ChrW(0), texto)
             Assert.EndsWith(ChrW(29) & "VA" & ChrW(11), texto)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub VendaNaImpressoraDoWindowsSaiNaFilaDoCups()
+        ' Any type but DLL draws the lines on the Windows printer named in PMPorta: here the cups-pdf
+        ' queue of .ci/run, which writes its PDFs to ~/PDF.
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim pasta = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim antes = If(IO.Directory.Exists(pasta), IO.Directory.GetFiles(pasta), New String() {})
+        Dim layout As New Layouts.Venda.PedidoDeVenda(NovaVenda())
+
+        Call New Impressao(TipoImpressao.Ticket).Imprimir(layout.GetImpressao(), layout.GetCabecalho(), False, 54)
+
+        Dim novo As String = Nothing
+        For i = 1 To 100
+            novo = If(IO.Directory.Exists(pasta), IO.Directory.GetFiles(pasta).Except(antes).FirstOrDefault(), Nothing)
+            If novo IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.NotNull(novo)
+        Threading.Thread.Sleep(1000)
+        Dim pdftotext = Process.Start(New ProcessStartInfo("pdftotext", $"""{novo}"" -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim texto = pdftotext.StandardOutput.ReadToEnd()
+        pdftotext.WaitForExit()
+        IO.File.Delete(novo)
+        Assert.Contains("PADARIA EXEMPLO LTDA", texto)
+        Assert.Contains("CARRINHO - 4321", texto)
+        Assert.Contains("PAO DE QUEIJO", texto)
     End Sub
 
     <Fact>

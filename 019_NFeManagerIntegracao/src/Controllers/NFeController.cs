@@ -66,6 +66,7 @@ namespace NFeManager.Integracao.Controllers
                 CertificadoTipo = config.CertificadoTipo,
                 tpAmb = ((int)config.Ambiente).ToString(),
                 UF = config.UF.ToString(),
+                cUF = ((int)config.UF).ToString(),
                 CNPJ = config.CNPJ,
                 WSReceiveTimeout = config.TimeoutSolicitacao,
                 PastaInput = config.PastaInput,

@@ -9,6 +9,8 @@ using System.Xml;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     partial class NFCe_310 : NF_Abstracao
     {
         /// <summary>

@@ -3,7 +3,6 @@ using NFeManager.Integracao.Commom;
 using NFeManager.Integracao.Controllers.Services.Abstraction;
 using NFeManager.Integracao.Models;
 using NFeManager.Integracao.Models.Enums;
-using NFeManager.Integracao.Models.XSD;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -147,7 +146,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 foreach (ECFReferenciada ECFref in nf.ListaECFReferenciada)
                 {
                     TNFeInfNFeIdeNFrefRefECF refECF = new TNFeInfNFeIdeNFrefRefECF();
-                    refECF.mod = TNFeInfNFeIdeNFrefRefECFMod.Item2;
+                    refECF.mod = TNFeInfNFeIdeNFrefRefECFMod.Item2D;
                     refECF.nCOO = ECFref.NumeroDoCOO;
                     refECF.nECF = ECFref.NumeroDaECF;
                     NFrefList.Add(new TNFeInfNFeIdeNFref() { Item = refECF, ItemElementName = ItemChoiceType1.refECF });
@@ -182,8 +181,8 @@ namespace NFeManager.Integracao.Controllers.Services
                 xMun = nf.emitente.Cidade,
                 UF = (TUfEmi)API.Controllers.XmlController.getEnum(typeof(TUfEmi), nf.emitente.UF.ToString()),
                 CEP = nf.emitente.CEP,
-                cPais = TEnderEmiCPais.Item0,
-                xPais = TEnderEmiXPais.Item0,
+                cPais = TEnderEmiCPais.Item1058,
+                xPais = TEnderEmiXPais.BRASIL1,
                 fone = nf.emitente.Telefone.SomenteNumeros().TratarStringVazia(),
             };
             emit.IE = nf.emitente.InscricaoEstadual;
@@ -245,7 +244,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         xMun = nf.destinatario.Cidade,
                         UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), nf.destinatario.UF.ToString()),
                         CEP = nf.destinatario.CEP.TratarStringVazia(),
-                        cPais = (Tpais)API.Controllers.XmlController.getEnum(typeof(Tpais), nf.destinatario.CodPais),
+                        cPais = nf.destinatario.CodPais,
                         xPais = nf.destinatario.NomePais.TratarStringVazia(),
                         fone = nf.destinatario.Telefone.SomenteNumeros().TratarStringVazia()
                     };
@@ -372,7 +371,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 // An empty CEST becomes null, so the element is left out.
                 det.CEST = String.IsNullOrEmpty(prod.CEST) ? null : prod.CEST;
                 det.EXTIPI = prod.ExIPI;
-                det.CFOP = (TCfop)API.Controllers.XmlController.getEnum(typeof(TCfop), prod.CFOP.ToString());
+                det.CFOP = prod.CFOP.ToString();
                 det.uCom = prod.UnidadeComercial;
                 det.qCom = prod.QuantidadeComercial.DecimalToStringNFeSafe(4);
                 det.vUnCom = prod.ValorUnitarioComercial.DecimalToStringNFeSafe(10);
@@ -643,7 +642,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                     // or the serializer drops the value-type enum.
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
-                                        icms20.motDesICMSSpecified = true;
                                         icms20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms20.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -669,7 +667,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
-                                        icms30.motDesICMSSpecified = true;
                                         icms30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms30.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -699,7 +696,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
-                                        icms40.motDesICMSSpecified = true;
                                         icms40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms40.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -769,7 +765,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                     icms70.vICMSST = prod.ICMS.ST_ValorICMS.DecimalToStringNFeSafe(2, false, false);
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
-                                        icms70.motDesICMSSpecified = true;
                                         icms70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms70.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -799,7 +794,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                     icms90.vICMSST = prod.ICMS.ST_ValorICMS.DecimalToStringNFeSafe(2, false, false);
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
-                                        icms90.motDesICMSSpecified = true;
                                         icms90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms90.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -965,11 +959,11 @@ namespace NFeManager.Integracao.Controllers.Services
                         // Only rates of exactly 4 and 7 map to their own codes. Every other
                         // interstate rate, 12 or not, is sent as Item12.
                         if (aliqInterna == 4)
-                            icmsufdest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item4;
+                            icmsufdest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item400;
                         else if (aliqInterna == 7)
-                            icmsufdest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item7;
+                            icmsufdest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item700;
                         else
-                            icmsufdest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item12;
+                            icmsufdest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item1200;
 
                         icmsufdest.pICMSInterPart = prod.DIFAL.PercentualPartilha.DecimalToStringNFeSafe(4);
                         icmsufdest.vFCPUFDest = prod.DIFAL.ValorICMSFCP_UFDestino.DecimalToStringNFeSafe(2);
@@ -1457,7 +1451,7 @@ namespace NFeManager.Integracao.Controllers.Services
                             vISSRet = prod.ISS.ValorRetencaoISS.DecimalToStringNFeSafe(2, true),
                             cServico = prod.ISS.CodigoServicoPrestado,
                             cMun = prod.ISS.CodigoMunicipioIncidenciaImposto,
-                            cPais = (Tpais)API.Controllers.XmlController.getEnum(typeof(Tpais), prod.ISS.CodigoPaisServidoPrestado.ToString()),
+                            cPais = prod.ISS.CodigoPaisServidoPrestado.ToString(),
                             nProcesso = prod.ISS.NumeroProcessoJudicialExibilidadeSuspensa,
                             indIncentivo = (TNFeInfNFeDetImpostoISSQNIndIncentivo)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoISSQNIndIncentivo), prod.ISS.IndicadorIncentivoFiscal.ToString())
                         };
@@ -1654,7 +1648,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     retTransp.vBCRet = nf.Transp.Retencao.BaseRetencao.DecimalToStringNFeSafe(2);
                     retTransp.pICMSRet = nf.Transp.Retencao.AliquotaRetencao.DecimalToStringNFeSafe(4);
                     retTransp.vICMSRet = nf.Transp.Retencao.ValorICMSRetido.DecimalToStringNFeSafe(2);
-                    retTransp.CFOP = (TCfopTransp)API.Controllers.XmlController.getEnum(typeof(TCfopTransp), nf.Transp.Retencao.CFOP.ToString());
+                    retTransp.CFOP = nf.Transp.Retencao.CFOP.ToString();
                     retTransp.cMunFG = nf.Transp.Retencao.CodigoMunicipioFatoGerador;
                     transp.retTransp = retTransp;
                 }
@@ -1811,7 +1805,7 @@ namespace NFeManager.Integracao.Controllers.Services
             if (!String.IsNullOrEmpty(nf.Exportacao_LocalEmbarque))
             {
                 TNFeInfNFeExporta exporta = new TNFeInfNFeExporta();
-                exporta.UFSaidaPais = nf.Exportacao_UFEmbarque;
+                exporta.UFSaidaPais = (TUfEmi)API.Controllers.XmlController.getEnum(typeof(TUfEmi), nf.Exportacao_UFEmbarque.ToString());
                 exporta.xLocExporta = nf.Exportacao_LocalEmbarque;
                 exporta.xLocDespacho = nf.Exportacao_DescricaoDespacho;
                 xmlNF.infNFe.exporta = new TNFeInfNFeExporta();
@@ -1831,8 +1825,8 @@ namespace NFeManager.Integracao.Controllers.Services
             var ReferenceUri = "#" + xmlNF.infNFe.Id;
             // The certificate comes from the configured source. The named flag lets lookup fall
             // back to the Windows certificate store when no file is found.
-            X509Certificate2 certificateForSigning = new API.Controllers.CertificadoController().getCertificado(_config.Certificado, _config.CertificadoTipo, _config.CertificadoSenha, buscarCertificadoWindowsSeNaoEncontrarEmArqFisico: true);
-            XmlDocument signedXml = API.Controllers.XmlController.AssinarXml(doc, ReferenceUri, certificateForSigning);
+            X509Certificate2 certificateForSigning = new API.Controllers.CertificadoController().getCertificado(_config.Certificado, _config.CertificadoTipo, _config.CertificadoSenha, true);
+            XmlElement signedXml = API.Controllers.XmlController.AssinarXml(doc, ReferenceUri, certificateForSigning);
             // The signature is read back into an object so that its DigestValue can feed the QR
             // code below. For this reason the QR code can only be built after signing.
             xmlNF.Signature = (SignatureType)API.Controllers.XmlController.CreateObject(signedXml.OuterXml, new SignatureType());
@@ -1844,7 +1838,7 @@ namespace NFeManager.Integracao.Controllers.Services
             // This uses _config.cUF rather than the cUF derived from the issuer's UF, and the
             // already formatted dhEmi and vNF strings. dest?.Item passes null when the invoice has
             // no buyer. total.ICMSTot must already be set at this point.
-            xmlNF.infNFeSupl.qrCodeCDATA = API.Controllers.XmlController.getQRCodeHashCDATA(_config.cUF, mchNFe, _config.tpAmb, xmlNF.infNFe.ide.dhEmi, xmlNF.infNFe.total.ICMSTot.vNF,
+            xmlNF.infNFeSupl.qrCode = API.Controllers.XmlController.getQRCodeHash(_config.cUF, mchNFe, _config.tpAmb, xmlNF.infNFe.ide.dhEmi, xmlNF.infNFe.total.ICMSTot.vNF,
                 xmlNF.infNFe.total.ICMSTot.vICMS, Convert.ToBase64String(xmlNF.Signature.SignedInfo.Reference.DigestValue), nf.CSC_Token, nf.CSC_Guid, xmlNF.infNFe.dest?.Item, "100");
             #region TenviNFe - Assinado
 

@@ -1,4 +1,5 @@
 using NFeManager.API.Controllers;
+using XSD = NFeManager.API.Models.XSD;
 using NFeManager.API.Models;
 using NFeManager.Integracao.Controllers.Services.Abstraction;
 using NFeManager.Integracao.Models;

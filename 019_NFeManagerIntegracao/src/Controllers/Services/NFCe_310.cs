@@ -11,9 +11,12 @@ using NFeManager.Integracao.Controllers;
 using NFeManager.API.Controllers;
 using NFeManager.API.Models;
 using NFeManager.API.Models.XSD;
+using XSD = NFeManager.API.Models.XSD;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     internal partial class NFCe_310 : NF_Abstracao
     {
         private const string vXML = "3.10";

@@ -1,6 +1,7 @@
 using NFeManager.API.Controllers;
 using NFeManager.API.Models;
 using NFeManager.API.Models.XSD4;
+using NFeManager.Integracao.Models.XSD4;
 using NFeManager.Integracao.Controllers.Services.Abstraction;
 using NFeManager.Integracao.Models;
 using System;
@@ -10,6 +11,8 @@ using System.Threading;
 using System.Xml;
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     internal partial class NFCe_400 :NF_Abstracao
     {
         /// <summary>
@@ -40,7 +43,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 Eventos.infEvento.Id = "ID" + tpEvento + Chave + Correcao.SequencialEvento.ToString("00");
                 Eventos.infEvento.cOrgao = (TCOrgaoIBGE)XmlController.getEnum(typeof(TCOrgaoIBGE), UF);
                 Eventos.infEvento.tpAmb = (TAmb)XmlController.getEnum(typeof(TAmb), _config.tpAmb);
-                Eventos.infEvento.ItemElementName = ItemChoiceType10.CNPJ;
+                Eventos.infEvento.ItemElementName = ItemChoiceType9.CNPJ;
                 Eventos.infEvento.Item = CNPJ;
                 Eventos.infEvento.chNFe = Chave;
                 // zzz appends the local UTC offset, for example -03:00.
@@ -78,13 +81,13 @@ namespace NFeManager.Integracao.Controllers.Services
                 // The envelope is serialized once without a signature so it can be signed. The
                 // signature is then attached to the event object and the envelope is serialized
                 // again, because the signed reference "#Id" must resolve inside the document.
-                XmlDocument args = XmlController.CreateXmlDoc(xmlEnvio, throwExceptionIfNotOk: true, Debuga: false);
+                XmlDocument args = XmlController.CreateXmlDoc(xmlEnvio);
                 string uri = "#" + Eventos.infEvento.Id;
                 Eventos.Signature = (SignatureType)XmlController.CreateObject(XmlController.AssinarXml(args, uri, new CertificadoController().getCertificado(_config.Certificado, _config.CertificadoTipo, _config.CertificadoSenha, true)).OuterXml, new SignatureType());
                 // The array is rebuilt so the final serialization includes the Signature just
                 // assigned.
                 xmlEnvio.evento = (new List<TEvento>() { Eventos }).ToArray();
-                result = XmlController.CreateXmlDoc(xmlEnvio, throwExceptionIfNotOk: true, Debuga: false);
+                result = XmlController.CreateXmlDoc(xmlEnvio);
             return result;
         }
         /// <summary>
@@ -135,7 +138,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                 // This blocks the calling thread for the whole wait.
                 Thread.Sleep(nTmed * 1000 + 100);
-                var retConsSit = ConsultarRecibo(nRecibo, log: false);
+                var retConsSit = ConsultarRecibo(nRecibo, false);
                 // 104 means the receipt query returned a processed batch. 105 triggers one more
                 // query after twice the wait, so with tMed = 3 that is 6000 ms more.
                 if (retConsSit.CodigoSucesso == "104")
@@ -146,7 +149,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     Thread.Sleep(nTmed * 2000);
                     // The second query's result is passed on unchecked. Its XML goes straight to
                     // TratarRetorno104.
-                    var retConsSit2 = ConsultarRecibo(nRecibo, log: false);
+                    var retConsSit2 = ConsultarRecibo(nRecibo, false);
                     return TratarRetorno104(xmlRequisicao, retConsSit2.XMLRetornoSucesso);
                 }
                 else
@@ -280,7 +283,7 @@ namespace NFeManager.Integracao.Controllers.Services
             TNfe.protNFe = protNFe;
             TNfe.versao = req.versao;           
 
-            var xml = XmlController.CreateXmlDoc(TNfe, throwExceptionIfNotOk: true, Debuga: false);
+            var xml = XmlController.CreateXmlDoc(TNfe);
             // 100 and 150 fill the success fields. 110 and 301 to 303 mark the note as denied but
             // still keep the processed XML and protocol. Every other status is a plain rejection
             // with no XML.
@@ -288,6 +291,7 @@ namespace NFeManager.Integracao.Controllers.Services
             {
                 case "100":
                 case "150":
+                    ret.Autorizado = true;
                     ret.CodigoSucesso = protNFe.infProt.cStat;
                     ret.MensagemSucesso = protNFe.infProt.xMotivo;
                     ret.XMLRetornoSucesso = xml;

@@ -10,22 +10,21 @@ using System.Linq;
 using System.Security.Cryptography.X509Certificates;
 using System.Text;
 using System.Xml;
+// 016's schema classes number their choice enums one lower (transporta: ItemChoiceType8) than this file names them.
 using ItemChoiceType = NFeManager.API.Models.XSD4.ItemChoiceType;
-using ItemChoiceType1 = NFeManager.API.Models.XSD4.ItemChoiceType1;
-using ItemChoiceType2 = NFeManager.API.Models.XSD4.ItemChoiceType2;
-using ItemChoiceType3 = NFeManager.API.Models.XSD4.ItemChoiceType3;
-using ItemChoiceType4 = NFeManager.API.Models.XSD4.ItemChoiceType4;
-using ItemChoiceType5 = NFeManager.API.Models.XSD4.ItemChoiceType5;
-using ItemChoiceType6 = NFeManager.API.Models.XSD4.ItemChoiceType6;
-using ItemChoiceType7 = NFeManager.API.Models.XSD4.ItemChoiceType7;
+using ItemChoiceType1 = NFeManager.API.Models.XSD4.ItemChoiceType;
+using ItemChoiceType2 = NFeManager.API.Models.XSD4.ItemChoiceType1;
+using ItemChoiceType3 = NFeManager.API.Models.XSD4.ItemChoiceType2;
+using ItemChoiceType4 = NFeManager.API.Models.XSD4.ItemChoiceType3;
+using ItemChoiceType5 = NFeManager.API.Models.XSD4.ItemChoiceType4;
+using ItemChoiceType6 = NFeManager.API.Models.XSD4.ItemChoiceType5;
+using ItemChoiceType7 = NFeManager.API.Models.XSD4.ItemChoiceType8;
 using ItemsChoiceType = NFeManager.API.Models.XSD4.ItemsChoiceType;
 using ItemsChoiceType1 = NFeManager.API.Models.XSD4.ItemsChoiceType1;
 using ItemsChoiceType3 = NFeManager.API.Models.XSD4.ItemsChoiceType3;
 using ItemsChoiceType4 = NFeManager.API.Models.XSD4.ItemsChoiceType4;
 using ItemsChoiceType5 = NFeManager.API.Models.XSD4.ItemsChoiceType5;
-using ItemsChoiceType6 = NFeManager.API.Models.XSD4.ItemsChoiceType6;
 using SignatureType = NFeManager.API.Models.XSD4.SignatureType;
-using TipoBandeiraOperadoraCartao = NFeManager.API.Models.XSD4.TNFeInfNFePagDetPagCardTBand;
 using TNFeInfNFeInfAdic = NFeManager.API.Models.XSD4.TNFeInfNFeInfAdic;
 using TNFeInfNFeInfAdicObsCont = NFeManager.API.Models.XSD4.TNFeInfNFeInfAdicObsCont;
 using TProcEmi = NFeManager.API.Models.XSD4.TProcEmi;
@@ -221,7 +220,7 @@ namespace NFeManager.Integracao.Controllers.Services
             //cPais - 
             infNFeEmit.enderEmit.cPais = TEnderEmiCPais.Item1058;
             //xPais - 
-            infNFeEmit.enderEmit.xPais = TEnderEmiXPais.BRASIL;
+            infNFeEmit.enderEmit.xPais = TEnderEmiXPais.BRASIL1;
             //fone
             infNFeEmit.enderEmit.fone = Extensions.TratarStringVazia(Extensions.SomenteNumeros(nf.emitente.Telefone));
             // IE                   
@@ -763,13 +762,11 @@ namespace NFeManager.Integracao.Controllers.Services
                                 // with .Value, so an exempted amount with no reason throws.
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    iCMS20.motDesICMSSpecified = true;
                                     iCMS20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS20.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 else if (item.ICMS.MotivoDesoneracaoICMS != null)
                                 {
-                                    iCMS20.motDesICMSSpecified = true;
                                     iCMS20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS20.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
@@ -791,8 +788,8 @@ namespace NFeManager.Integracao.Controllers.Services
                                 iCMS30.vBCST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_BaseCalculo, 2);
                                 iCMS30.pICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_AliquotaICMS, 4, false, false);
                                 iCMS30.vICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_ValorICMS, 2, false, false);
-                                // CST 30 and CST 70 set no motDesICMSSpecified flag, unlike CST
-                                // 20, 40 and 90.
+                                // 016's schema classes have no motDesICMSSpecified flag: motDesICMS
+                                // is always written.
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
                                     iCMS30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
@@ -816,12 +813,12 @@ namespace NFeManager.Integracao.Controllers.Services
                                 if (item.ICMS.CST_CSOSN == enumImpostosICMSCST_CSOSN.Trib40) iCMS40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item40; else if (item.ICMS.CST_CSOSN == enumImpostosICMSCST_CSOSN.Trib41) iCMS40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item41; else iCMS40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item50;
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    iCMS40.motDesICMSSpecified = true; iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
+                                    iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS40.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 else if (item.ICMS.MotivoDesoneracaoICMS != null)
                                 {
-                                    iCMS40.motDesICMSSpecified = true; iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
+                                    iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS40.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 modeloICMS.Item = iCMS40;
@@ -934,13 +931,11 @@ namespace NFeManager.Integracao.Controllers.Services
                                 iCMS90.vICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_ValorICMS, 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    iCMS90.motDesICMSSpecified = true;
                                     iCMS90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS90.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 else if (item.ICMS.MotivoDesoneracaoICMS != null)
                                 {
-                                    iCMS90.motDesICMSSpecified = true;
                                     iCMS90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS90.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
@@ -1093,9 +1088,9 @@ namespace NFeManager.Integracao.Controllers.Services
                         // pICMSUFDest
                         modeloICMSUFDest.pICMSUFDest = Extensions.DecimalToStringNFeSafe(item.DIFAL.AliquotaInterna_UFDestino, 4);
                         // pICMSInter
-                        if (item.DIFAL.AliquotaInterestadual == 4) modeloICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item4; else
-                            if (item.DIFAL.AliquotaInterestadual == 7) modeloICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item7; else
-                            modeloICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item12;
+                        if (item.DIFAL.AliquotaInterestadual == 4) modeloICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item400; else
+                            if (item.DIFAL.AliquotaInterestadual == 7) modeloICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item700; else
+                            modeloICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item1200;
                         // pICMSInterPart
                         modeloICMSUFDest.pICMSInterPart = Extensions.DecimalToStringNFeSafe(item.DIFAL.PercentualPartilha, 4);
                         // vFCPUFDest
@@ -1453,7 +1448,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         // cMunFG
                         modeloISS.cMunFG = item.ISS.CodigoMunicipioFatoGerador;
                         // cListServ
-                        modeloISS.cListServ = (TCListServ)API.Controllers.XmlController.getEnum(typeof(TCListServ), item.ISS.ItemListaServico.ToString());
+                        modeloISS.cListServ = item.ISS.ItemListaServico.ToString();
                         //vDeducao
                         modeloISS.vDeducao = Extensions.DecimalToStringNFeSafe(item.ISS.ValorDeducaoBaseISS, 2, true, false);
                         //vOutro
@@ -1831,27 +1826,26 @@ namespace NFeManager.Integracao.Controllers.Services
 
                         // The payment type is looked up from the enum's integer padded to two
                         // digits, so 3 becomes "03".
-                        infNFePagDetPag.tPag = (TNFeInfNFePagDetPagTPag)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFePagDetPagTPag), ((int)info.FormaPagamento).ToString("00"));
+                        infNFePagDetPag.tPag = ((int)info.FormaPagamento).ToString("00");
                         infNFePagDetPag.vPag = Extensions.DecimalToStringNFeSafe(info.ValorPagamento, 2);
                         infNFePagDetPag.indPagSpecified = true;
                         // IndicadorPagamento is read with .Value, so every payment entry must
                         // carry it.
-                        infNFePagDetPag.indPag = info.IndicadorPagamento.Value;
+                        infNFePagDetPag.indPag = (TNFeInfNFePagDetPagIndPag)info.IndicadorPagamento.Value;
 
                         if (!string.IsNullOrEmpty(info.DescricaoPagamento)) infNFePagDetPag.xPag = info.DescricaoPagamento;
 
                         // Types 03 and 04 get a card group. Type 17 gets one too, unless its print
                         // label is "PIX OFF".
-                        if (infNFePagDetPag.tPag == TNFeInfNFePagDetPagTPag.Item03 || infNFePagDetPag.tPag == TNFeInfNFePagDetPagTPag.Item04
-                            || (infNFePagDetPag.tPag == TNFeInfNFePagDetPagTPag.Item17 && info.FormaPagamentoParaImpressaoNFCe != "PIX OFF"))
+                        if (infNFePagDetPag.tPag == "03" || infNFePagDetPag.tPag == "04"
+                            || (infNFePagDetPag.tPag == "17" && info.FormaPagamentoParaImpressaoNFCe != "PIX OFF"))
                         {
                             infNFePagDetPag.card = new TNFeInfNFePagDetPagCard();
 
                             infNFePagDetPag.card.tpIntegra = (TNFeInfNFePagDetPagCardTpIntegra)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFePagDetPagCardTpIntegra), ((int)info.Cartao_TipoIntegracao).ToString());
                             if (infNFePagDetPag.card.tpIntegra == TNFeInfNFePagDetPagCardTpIntegra.Item2)
                             {
-                                infNFePagDetPag.card.tBand = (TipoBandeiraOperadoraCartao)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFePagDetPagCardTBand), ((int)info.Cartao_Bandeira).ToString("00"));
-                                infNFePagDetPag.card.tBandSpecified = true;
+                                infNFePagDetPag.card.tBand = ((int)info.Cartao_Bandeira).ToString("00");
                             }
 
                             if (info.Cartao_CNPJ != null)
@@ -1859,13 +1853,9 @@ namespace NFeManager.Integracao.Controllers.Services
                                 if (info.Cartao_CNPJ.Length > 0)
                                 {
                                     infNFePagDetPag.card.CNPJ = info.Cartao_CNPJ;
-                                    if (infNFePagDetPag.tPag != TNFeInfNFePagDetPagTPag.Item17 && infNFePagDetPag.card.tpIntegra == TNFeInfNFePagDetPagCardTpIntegra.Item1)
-                                        infNFePagDetPag.card.tBandSpecified = true;
+                                    if (infNFePagDetPag.tPag != "17" && infNFePagDetPag.card.tpIntegra == TNFeInfNFePagDetPagCardTpIntegra.Item1)
+                                        infNFePagDetPag.card.tBand = ((int)info.Cartao_Bandeira).ToString("00");
 
-                                    // When a card acquirer CNPJ is supplied, tBand is always set
-                                    // from Cartao_Bandeira. tBandSpecified is set only in the
-                                    // branches above.
-                                    infNFePagDetPag.card.tBand = (TipoBandeiraOperadoraCartao)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFePagDetPagCardTBand), ((int)info.Cartao_Bandeira).ToString("00"));
                                     infNFePagDetPag.card.cAut = info.Cartao_NumAutorizacao;
                                 }
                             }
@@ -1906,7 +1896,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     List<TNFeInfNFePagDetPag> infNFePagDetPagArray = new List<TNFeInfNFePagDetPag>();
 
                     TNFeInfNFePagDetPag infNFePagDetPag = new TNFeInfNFePagDetPag();
-                    infNFePagDetPag.tPag = TNFeInfNFePagDetPagTPag.Item90;
+                    infNFePagDetPag.tPag = "90";
                     infNFePagDetPag.vPag = "0.00";
 
                     infNFePagDetPagArray.Add(infNFePagDetPag);
@@ -1921,7 +1911,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     List<TNFeInfNFePagDetPag> infNFePagDetPagArray = new List<TNFeInfNFePagDetPag>();
 
                     TNFeInfNFePagDetPag infNFePagDetPag = new TNFeInfNFePagDetPag();
-                    infNFePagDetPag.tPag = TNFeInfNFePagDetPagTPag.Item01;
+                    infNFePagDetPag.tPag = "01";
                     if (nf.TotaisCalcularAutomaticamente == true) infNFePagDetPag.vPag = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ICMSTotal.ValorTotalNFe, 2); else infNFePagDetPag.vPag = Extensions.DecimalToStringNFeSafe(nf.Total.ICMSTotal.ValorTotalNFe, 2);
 
                     infNFePagDetPagArray.Add(infNFePagDetPag);
@@ -1939,7 +1929,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     {
                         TNFeInfNFePagDetPag infNFePagDetPag = new TNFeInfNFePagDetPag();
 
-                        infNFePagDetPag.tPag = TNFeInfNFePagDetPagTPag.Item14;
+                        infNFePagDetPag.tPag = "14";
                         infNFePagDetPag.vPag = Extensions.DecimalToStringNFeSafe(info.ValorDuplicata, 2);
 
                         infNFePagDetPagArray.Add(infNFePagDetPag);
@@ -1970,7 +1960,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     List<TNFeInfNFePagDetPag> infNFePagDetPagArray = new List<TNFeInfNFePagDetPag>();
 
                     TNFeInfNFePagDetPag infNFePagDetPag = new TNFeInfNFePagDetPag();
-                    infNFePagDetPag.tPag = TNFeInfNFePagDetPagTPag.Item90;
+                    infNFePagDetPag.tPag = "90";
 
                     infNFePagDetPagArray.Add(infNFePagDetPag);
 
@@ -2024,7 +2014,7 @@ namespace NFeManager.Integracao.Controllers.Services
             if (!string.IsNullOrEmpty(nf.Exportacao_LocalEmbarque))
             {
                 var iExporta = new TNFeInfNFeExporta();
-                iExporta.UFSaidaPais = nf.Exportacao_UFEmbarque;
+                iExporta.UFSaidaPais = (TUfEmi)XmlController.getEnum(typeof(TUfEmi), nf.Exportacao_UFEmbarque.ToString());
                 iExporta.xLocExporta = nf.Exportacao_LocalEmbarque.RemoverAcentos();
                 iExporta.xLocDespacho = nf.Exportacao_DescricaoDespacho.RemoverAcentos();
 
@@ -2068,7 +2058,7 @@ namespace NFeManager.Integracao.Controllers.Services
             // The QR code uses the total vNF and vICMS, which requires ICMSTot to be set. It
             // passes the recipient's document only when a recipient exists, and a contingency flag
             // taken from dhCont.
-            NFe.infNFeSupl.qrCodeCDATA = XmlController.getQRCodeHashCDATA(_config.cUF, chNFe, _config.tpAmb,
+            NFe.infNFeSupl.qrCode = XmlController.getQRCodeHash(_config.cUF, chNFe, _config.tpAmb,
                 NFe.infNFe.ide.dhEmi,
                 NFe.infNFe.total.ICMSTot.vNF,
                 NFe.infNFe.total.ICMSTot.vICMS,

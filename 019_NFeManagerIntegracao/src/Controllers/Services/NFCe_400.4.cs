@@ -1,14 +1,13 @@
 using NFeManager.API.Controllers;
 using NFeManager.API.Models;
-using NFeManager.API.Models.Enums;
 using NFeManager.API.Models.XSD4;
+using NFeManager.Integracao.Models.XSD4;
 using NFeManager.Integracao.Controllers.Services.Abstraction;
 using NFeManager.Integracao.Models;
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Xml;
-using TipoEnvio = NFeManager.API.Models.Enums.TipoEnvio;
 
 namespace NFeManager.Integracao.Controllers.Services
 {

@@ -1,8 +1,8 @@
-using GeDFe;
 using HoraCertaUtils;
 using NFeManager.API.Controllers;
 using NFeManager.API.Models;
 using NFeManager.API.Models.XSD4;
+using NFeManager.Integracao.Models.XSD4;
 using NFeManager.Integracao.Commom;
 using NFeManager.Integracao.Controllers.Services.Abstraction;
 using NFeManager.Integracao.Models;
@@ -16,6 +16,8 @@ using System.Windows.Forms;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     internal partial class NFCe_400 : NF_Abstracao
     {
         private const string vXML = "4.00";
@@ -421,7 +423,7 @@ namespace NFeManager.Integracao.Controllers.Services
             eventoEvento.infEvento.Id = "ID" + tpEvento + chaveAcesso + "01";
             eventoEvento.infEvento.cOrgao = (TCOrgaoIBGE)XmlController.getEnum(typeof(TCOrgaoIBGE), Uf);
             eventoEvento.infEvento.tpAmb = (TAmb)XmlController.getEnum(typeof(TAmb), _config.tpAmb);
-            eventoEvento.infEvento.ItemElementName = ItemChoiceType10.CNPJ;
+            eventoEvento.infEvento.ItemElementName = ItemChoiceType9.CNPJ;
             eventoEvento.infEvento.Item = Cnpj;
             eventoEvento.infEvento.chNFe = chaveAcesso; 
             // Without a given time, the event time comes from HoraCerta. Both paths write ISO

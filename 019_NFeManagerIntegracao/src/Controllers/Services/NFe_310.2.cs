@@ -9,7 +9,6 @@ using NFeManager.Integracao.Models;
 using NFeManager.Integracao.Models.Enums;
 using System.Xml;
 using NFeManager.Integracao.Utils;
-using NFeManager.API.Core.Interfaces;
 using System.Threading;
 using static NFeManager.Integracao.Utils.Util;
 using static NFeManager.API.Controllers.XmlController;
@@ -17,6 +16,8 @@ using static NFeManager.Integracao.Models.RetBase;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     partial class NFe_310 : NF_Abstracao
     {
         public override RetEventos CartaCorrecao(ReqCartaCorrecao Correcao)

@@ -220,7 +220,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     xMun = nf.destinatario.Cidade,
                     UF = (TUf)XmlController.getEnum(typeof(TUf), nf.destinatario.UF.ToString()),
                     CEP = nf.destinatario.CEP.TratarStringVazia(),
-                    cPais = (Tpais)XmlController.getEnum(typeof(Tpais), nf.destinatario.CodPais),
+                    cPais = nf.destinatario.CodPais,
                     xPais = nf.destinatario.NomePais.TratarStringVazia(),
                     fone = nf.destinatario.Telefone.SomenteNumeros().TratarStringVazia(),
                 },
@@ -388,7 +388,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     NCM = NFItem.NCM,
                     CEST = string.IsNullOrEmpty(NFItem.CEST) ? (string)null : NFItem.CEST,
                     EXTIPI = NFItem.ExIPI,
-                    CFOP = (TCfop)XmlController.getEnum(typeof(TCfop), NFItem.CFOP.ToString()),
+                    CFOP = NFItem.CFOP.ToString(),
                     uCom = NFItem.UnidadeComercial,
                     qCom = NFItem.QuantidadeComercial.DecimalToStringNFeSafe(4),
                     vUnCom = NFItem.ValorUnitarioComercial.DecimalToStringNFeSafe(10),
@@ -679,7 +679,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 {
                                     // motDesICMS is an optional value type, so the Specified flag
                                     // is what makes it appear in the output.
-                                    ICMS20.motDesICMSSpecified = true;
                                     ICMS20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS20.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -699,7 +698,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 };
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    ICMS30.motDesICMSSpecified = true;
                                     ICMS30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS30.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -723,7 +721,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    ICMS40.motDesICMSSpecified = true;
                                     ICMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS40.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -778,7 +775,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 };
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    ICMS70.motDesICMSSpecified = true;
                                     ICMS70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS70.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -803,7 +799,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 };
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    ICMS90.motDesICMSSpecified = true;
                                     ICMS90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS90.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -937,11 +932,11 @@ namespace NFeManager.Integracao.Controllers.Services
                         // Interstate rates 4 and 7 map to their codes, and any other value, not
                         // only 12, is written as Item12.
                         if (AliqInter == 4)//4%
-                            ICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item4;
+                            ICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item400;
                         else if (AliqInter == 7)//7%
-                            ICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item7;
+                            ICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item700;
                         else
-                            ICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item12;
+                            ICMSUFDest.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item1200;
                         ICMSUFDest.pICMSInterPart = NFItem.DIFAL.PercentualPartilha.DecimalToStringNFeSafe(4);
                         ICMSUFDest.vFCPUFDest = NFItem.DIFAL.ValorICMSFCP_UFDestino.DecimalToStringNFeSafe();
                         ICMSUFDest.vICMSUFDest = NFItem.DIFAL.ValorICMS_UFDestino.DecimalToStringNFeSafe();
@@ -1489,7 +1484,7 @@ namespace NFeManager.Integracao.Controllers.Services
                             vISSRet = NFItem.ISS.ValorRetencaoISS.DecimalToStringNFeSafe(2, true, false),
                             cServico = NFItem.ISS.CodigoServicoPrestado,
                             cMun = NFItem.ISS.CodigoMunicipioIncidenciaImposto,
-                            cPais = (Tpais)XmlController.getEnum(typeof(Tpais), NFItem.ISS.CodigoPaisServidoPrestado.ToString()),
+                            cPais = NFItem.ISS.CodigoPaisServidoPrestado.ToString(),
                             nProcesso = NFItem.ISS.NumeroProcessoJudicialExibilidadeSuspensa,
                             indIncentivo = (TNFeInfNFeDetImpostoISSQNIndIncentivo)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoISSQNIndIncentivo), NFItem.ISS.IndicadorIncentivoFiscal.ToString()),
                         };
@@ -1657,7 +1652,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     retTransp.vBCRet = nf.Transp.Retencao.BaseRetencao.DecimalToStringNFeSafe();
                     retTransp.pICMSRet = nf.Transp.Retencao.AliquotaRetencao.DecimalToStringNFeSafe(4);
                     retTransp.vICMSRet = nf.Transp.Retencao.ValorICMSRetido.DecimalToStringNFeSafe();
-                    retTransp.CFOP = (TCfopTransp)XmlController.getEnum(typeof(TCfopTransp), nf.Transp.Retencao.CFOP.ToString());
+                    retTransp.CFOP = nf.Transp.Retencao.CFOP.ToString();
                     retTransp.cMunFG = nf.Transp.Retencao.CodigoMunicipioFatoGerador;
 
                     transp.retTransp = retTransp;

@@ -1,15 +1,12 @@
-using NFeManager.Integracao.Controllers.UtilController;
 using NFeManager.Integracao.Controllers.Services.Abstraction;
 using NFeManager.Integracao.Models;
 using NFeManager.API.Controllers;
 using NFeManager.API.Models.XSD;
 using System.Xml;
 using System.Linq;
-using NFeManager.Integracao.Core;
 
 namespace NFeManager.Integracao.Controllers.Services {
 
-    [System.Obsolete("Fora do AR")]
     partial class NFe_310: NF_Abstracao {
 
         /// <summary>

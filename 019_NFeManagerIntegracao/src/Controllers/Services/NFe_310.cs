@@ -9,6 +9,8 @@ using NFeManager.Integracao.Commom;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     [Obsolete("Fora do AR")]
     internal partial class NFe_310 : Abstraction.NF_Abstracao
     {

@@ -7,9 +7,12 @@ using NFeManager.Integracao.Models;
 using NFeManager.API.Controllers;
 using NFeManager.API.Models;
 using NFeManager.API.Models.XSD4;
+using NFeManager.Integracao.Models.XSD4;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     internal partial class NFe_400 : Abstraction.NF_Abstracao
     {
         /// <summary>
@@ -105,7 +108,7 @@ namespace NFeManager.Integracao.Controllers.Services
             evento.infEvento.Id = "ID" + codigoEvento + chave + Correcao.SequencialEvento.ToString("00");
             evento.infEvento.cOrgao = (TCOrgaoIBGE)XmlController.getEnum(typeof(TCOrgaoIBGE), uf);
             evento.infEvento.tpAmb = (TAmb)XmlController.getEnum(typeof(TAmb), _config.tpAmb);
-            evento.infEvento.ItemElementName = ItemChoiceType10.CNPJ;
+            evento.infEvento.ItemElementName = ItemChoiceType9.CNPJ;
             evento.infEvento.Item = cnpj;
             evento.infEvento.chNFe = chave;
             // Local time with its offset, as in 2024-01-31T14:05:00-03:00. The zzz part supplies
@@ -468,7 +471,7 @@ namespace NFeManager.Integracao.Controllers.Services
             nfeProc.protNFe = protocolo;
             nfeProc.versao = req.versao;
 
-            var nfeResultadoProc = XmlController.CreateXmlDoc(nfeProc, true, false);
+            XmlNode nfeResultadoProc = XmlController.CreateXmlDoc(nfeProc, true, false);
 
             // Applied after serialization because the generated nfeProc needs a namespace added
             // before it is returned.

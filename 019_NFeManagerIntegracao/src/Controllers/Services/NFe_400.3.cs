@@ -137,7 +137,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 {
                     nfRef = new TNFeInfNFeIdeNFref();
                     nfRef.Item = chaveNFe;
-                    nfRef.ItemElementName = ItemChoiceType2.refNFe;
+                    nfRef.ItemElementName = ItemChoiceType1.refNFe;
                     ListNFref.Add(nfRef);
                 }
             }
@@ -158,7 +158,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     nfRef = new TNFeInfNFeIdeNFref();
                     nfRef.Item = refNF;
-                    nfRef.ItemElementName = ItemChoiceType2.refNF;
+                    nfRef.ItemElementName = ItemChoiceType1.refNF;
 
                     ListNFref.Add(nfRef);
                 }
@@ -176,9 +176,9 @@ namespace NFeManager.Integracao.Controllers.Services
                     // A 14-character document is treated as a CNPJ and anything else as a CPF. The
                     // length test assumes the value contains only digits.
                     if (item.CPF_CNPJEmitente.Length == 14)
-                        refNFP.ItemElementName = ItemChoiceType1.CNPJ;
+                        refNFP.ItemElementName = ItemChoiceType.CNPJ;
                     else
-                        refNFP.ItemElementName = ItemChoiceType1.CPF;
+                        refNFP.ItemElementName = ItemChoiceType.CPF;
                     refNFP.Item = item.CPF_CNPJEmitente;
                     refNFP.IE = item.IEEmitente;
                     refNFP.mod = (TNFeInfNFeIdeNFrefRefNFPMod)XmlController.getEnum(typeof(TNFeInfNFeIdeNFrefRefNFPMod), item.ModeloDocumento);
@@ -187,7 +187,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     nfRef = new TNFeInfNFeIdeNFref();
                     nfRef.Item = refNFP;
-                    nfRef.ItemElementName = ItemChoiceType2.refNFP;
+                    nfRef.ItemElementName = ItemChoiceType1.refNFP;
 
                     ListNFref.Add(nfRef);
                 }
@@ -199,7 +199,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 {
                     nfRef = new TNFeInfNFeIdeNFref();
                     nfRef.Item = chave;
-                    nfRef.ItemElementName = ItemChoiceType2.refCTe;
+                    nfRef.ItemElementName = ItemChoiceType1.refCTe;
                     ListNFref.Add(nfRef);
                 }
             }
@@ -217,7 +217,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     nfRef = new TNFeInfNFeIdeNFref();
                     nfRef.Item = refECF;
-                    nfRef.ItemElementName = ItemChoiceType2.refECF;
+                    nfRef.ItemElementName = ItemChoiceType1.refECF;
 
                     ListNFref.Add(nfRef);
                 }
@@ -234,9 +234,9 @@ namespace NFeManager.Integracao.Controllers.Services
             // The same length rule as the referenced producer note applies here. It runs before
             // the mandatory IE and address fields are filled.
             if (nf.emitente.CPF_CNPJ.Length == 14)
-                emit.ItemElementName = ItemChoiceType3.CNPJ;
+                emit.ItemElementName = ItemChoiceType2.CNPJ;
             else
-                emit.ItemElementName = ItemChoiceType3.CPF;
+                emit.ItemElementName = ItemChoiceType2.CPF;
             emit.Item = nf.emitente.CPF_CNPJ;
             emit.xNome = nf.emitente.RazaoSocial;
             emit.xFant = nf.emitente.NomeFantasia;
@@ -256,7 +256,7 @@ namespace NFeManager.Integracao.Controllers.Services
             emit.enderEmit.cPaisSpecified = true;
             emit.enderEmit.cPais = TEnderEmiCPais.Item1058;
             emit.enderEmit.xPaisSpecified = true;
-            emit.enderEmit.xPais = TEnderEmiXPais.BRASIL;
+            emit.enderEmit.xPais = TEnderEmiXPais.BRASIL1;
             // The phone number is reduced to digits before the empty check, so a value made only
             // of punctuation is also dropped.
             emit.enderEmit.fone = Commom.Extensions.TratarStringVazia(Commom.Extensions.SomenteNumeros(nf.emitente.Telefone));
@@ -275,11 +275,11 @@ namespace NFeManager.Integracao.Controllers.Services
             if (nf.destinatario.AtivarVerificacaoTipoID)
             {
                 if (nf.destinatario.TipoID == Models.Enums.enumDestinatarioIndicadorID.CPF)
-                    dest.ItemElementName = ItemChoiceType4.CPF;
+                    dest.ItemElementName = ItemChoiceType3.CPF;
                 else if (nf.destinatario.TipoID == Models.Enums.enumDestinatarioIndicadorID.CNPJ)
-                    dest.ItemElementName = ItemChoiceType4.CNPJ;
+                    dest.ItemElementName = ItemChoiceType3.CNPJ;
                 else
-                    dest.ItemElementName = ItemChoiceType4.idEstrangeiro;
+                    dest.ItemElementName = ItemChoiceType3.idEstrangeiro;
             }
             else
             {
@@ -289,20 +289,20 @@ namespace NFeManager.Integracao.Controllers.Services
                 if (nf.destinatario.CPF_CNPJ_IDEstrangeiro != null)
                 {
                     if (Util.IsCpf(nf.destinatario.CPF_CNPJ_IDEstrangeiro) && ide.idDest != TNFeInfNFeIdeIdDest.Item3)
-                        dest.ItemElementName = ItemChoiceType4.CPF;
+                        dest.ItemElementName = ItemChoiceType3.CPF;
                     else if (Util.IsCnpj(nf.destinatario.CPF_CNPJ_IDEstrangeiro) && ide.idDest != TNFeInfNFeIdeIdDest.Item3)
-                        dest.ItemElementName = ItemChoiceType4.CNPJ;
+                        dest.ItemElementName = ItemChoiceType3.CNPJ;
                     else
-                        dest.ItemElementName = ItemChoiceType4.idEstrangeiro;
+                        dest.ItemElementName = ItemChoiceType3.idEstrangeiro;
                 }
                 else
-                    dest.ItemElementName = ItemChoiceType4.idEstrangeiro;
+                    dest.ItemElementName = ItemChoiceType3.idEstrangeiro;
             }
 
             // The IE indicator rules apply only to domestic CNPJ recipients. Each branch that
             // marks the recipient as non-contributor (9) also forces the final-consumer flag to 1,
             // so the two fields stay consistent.
-            if (dest.ItemElementName == ItemChoiceType4.CNPJ && ide.idDest != TNFeInfNFeIdeIdDest.Item3)
+            if (dest.ItemElementName == ItemChoiceType3.CNPJ && ide.idDest != TNFeInfNFeIdeIdDest.Item3)
             {
                 if (nf.destinatario.IndicadorInscricaoEstadual == Models.Enums.enumIndicadorIEDest.Indicador1)
                 {
@@ -335,7 +335,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     ide.indFinal = TNFeInfNFeIdeIndFinal.Item1;
                 }
             }
-            else if (dest.ItemElementName == ItemChoiceType4.CPF && !String.IsNullOrEmpty(Commom.Extensions.ValidacaoIE(nf.destinatario.InscricaoEstadual)))
+            else if (dest.ItemElementName == ItemChoiceType3.CPF && !String.IsNullOrEmpty(Commom.Extensions.ValidacaoIE(nf.destinatario.InscricaoEstadual)))
             {
                 dest.IE = Commom.Extensions.ValidacaoIE(nf.destinatario.InscricaoEstadual);
                 dest.indIEDest = TNFeInfNFeDestIndIEDest.Item1;
@@ -387,9 +387,9 @@ namespace NFeManager.Integracao.Controllers.Services
                     // If the value passes neither CPF nor CNPJ validation, ItemElementName keeps
                     // its default. The value is still assigned to Item.
                     if (Util.IsCpf(nf.localRetirada.CPF_CNPJ))
-                        lRet.ItemElementName = ItemChoiceType5.CPF;
+                        lRet.ItemElementName = ItemChoiceType4.CPF;
                     else if (Util.IsCnpj(nf.localRetirada.CPF_CNPJ))
-                        lRet.ItemElementName = ItemChoiceType5.CNPJ;
+                        lRet.ItemElementName = ItemChoiceType4.CNPJ;
 
                     lRet.Item = nf.localRetirada.CPF_CNPJ;
                     lRet.xLgr = nf.localRetirada.Logradouro;
@@ -422,9 +422,9 @@ namespace NFeManager.Integracao.Controllers.Services
                 lEnt = new TLocal();
                 lEnt.xNome = nf.localEntrega.Nome;
                 if (Util.IsCpf(nf.localEntrega.CPF_CNPJ))
-                    lEnt.ItemElementName = ItemChoiceType5.CPF;
+                    lEnt.ItemElementName = ItemChoiceType4.CPF;
                 else if (Util.IsCnpj(nf.localEntrega.CPF_CNPJ))
-                    lEnt.ItemElementName = ItemChoiceType5.CNPJ;
+                    lEnt.ItemElementName = ItemChoiceType4.CNPJ;
 
                 lEnt.Item = nf.localEntrega.CPF_CNPJ;
                 lEnt.xLgr = nf.localEntrega.Logradouro;
@@ -466,13 +466,13 @@ namespace NFeManager.Integracao.Controllers.Services
                     {
                         if (Util.IsCpf(cpfCNPJ))
                         {
-                            AXml.ItemElementName = ItemChoiceType6.CPF;
+                            AXml.ItemElementName = ItemChoiceType5.CPF;
                             AXml.Item = cpfCNPJ;
                             _AXML.Add(AXml);
                         }
                         else if (Util.IsCnpj(cpfCNPJ))
                         {
-                            AXml.ItemElementName = ItemChoiceType6.CNPJ;
+                            AXml.ItemElementName = ItemChoiceType5.CNPJ;
                             AXml.Item = cpfCNPJ;
                             _AXML.Add(AXml);
                         }
@@ -485,7 +485,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 if (nf.emitente.UF == Models.Enums.enumCodigoUFs.BA && !nf.AutorizadoXMLCPF_CNPJ.Contains("13937073000156"))
                 {
                     var AXmlS = new TNFeInfNFeAutXML();
-                    AXmlS.ItemElementName = ItemChoiceType6.CNPJ;
+                    AXmlS.ItemElementName = ItemChoiceType5.CNPJ;
                     AXmlS.Item = "13937073000156";
                     _AXML.Add(AXmlS);
                 }
@@ -493,7 +493,7 @@ namespace NFeManager.Integracao.Controllers.Services
             else if (nf.emitente.UF == Models.Enums.enumCodigoUFs.BA)
             {
                 var AXmlS = new TNFeInfNFeAutXML();
-                AXmlS.ItemElementName = ItemChoiceType6.CNPJ;
+                AXmlS.ItemElementName = ItemChoiceType5.CNPJ;
                 AXmlS.Item = "13937073000156";
                 _AXML.Add(AXmlS);
             }
@@ -987,7 +987,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem MotRed = (TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem), ((int)item.ICMS.MonoCombMotivoReducaoAdRem).ToString());
                                 if ((item.ICMS.MonoCombPercReducaoAdRem > 0) && (MotRed > 0))
                                 {
-                                    Icms15.motRedAdRemSpecified = true;
                                     Icms15.pRedAdRem = item.ICMS.MonoCombPercReducaoAdRem.DecimalToStringNFeSafe( 2, false, false);
                                     Icms15.motRedAdRem = MotRed;
                                 }
@@ -1010,7 +1009,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 // needs both a reason and an indicator value.
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    Icms20.motDesICMSSpecified = true;
                                     // The reason is cast from a nullable value. A positive
                                     // relieved amount with no reason given fails here, because
                                     // only the deduction indicator below checks for null.
@@ -1049,7 +1047,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 Icms30.vICMSST = item.ICMS.ST_ValorICMS.DecimalToStringNFeSafe( 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    Icms30.motDesICMSSpecified = true;
                                     Icms30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
                                     Icms30.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
@@ -1084,7 +1081,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                     Icms40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item50;
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    Icms40.motDesICMSSpecified = true;
 
                                     // Here a missing relief reason falls back to code 9, and the
                                     // deduction indicator is written only when a reason exists.
@@ -1206,7 +1202,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 Icms70.vICMSST = item.ICMS.ST_ValorICMS.DecimalToStringNFeSafe( 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    Icms70.motDesICMSSpecified = true;
                                     Icms70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
                                     Icms70.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
@@ -1250,7 +1245,6 @@ namespace NFeManager.Integracao.Controllers.Services
                                 Icms90.vICMSST = item.ICMS.ST_ValorICMS.DecimalToStringNFeSafe( 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    Icms90.motDesICMSSpecified = true;
                                     Icms90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
                                     Icms90.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
@@ -1483,11 +1477,11 @@ namespace NFeManager.Integracao.Controllers.Services
                         // The interstate rate must be exactly 4 or 7 to get those codes. Any other
                         // value, including 12 or 0, is sent as 12.
                         if (AECI == (decimal)4)
-                            difalToImposto.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item4;
+                            difalToImposto.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item400;
                         else if (AECI == (decimal)7)
-                            difalToImposto.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item7;
+                            difalToImposto.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item700;
                         else
-                            difalToImposto.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item12;
+                            difalToImposto.pICMSInter = TNFeInfNFeDetImpostoICMSUFDestPICMSInter.Item1200;
 
                         difalToImposto.pICMSInterPart = item.DIFAL.PercentualPartilha.DecimalToStringNFeSafe( 4);
                         difalToImposto.vFCPUFDest = item.DIFAL.ValorICMSFCP_UFDestino.DecimalToStringNFeSafe( 2);
@@ -2023,7 +2017,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         iss.vAliq = item.ISS.AliquotaISS.DecimalToStringNFeSafe( 4);
                         iss.vISSQN = item.ISS.ValorISS.DecimalToStringNFeSafe( 2);
                         iss.cMunFG = item.ISS.CodigoMunicipioFatoGerador;
-                        iss.cListServ = (TCListServ)XmlController.getEnum(typeof(TCListServ), item.ISS.ItemListaServico.ToString());
+                        iss.cListServ = item.ISS.ItemListaServico.ToString();
                         iss.vDeducao = item.ISS.ValorDeducaoBaseISS.DecimalToStringNFeSafe( 2, true, false);
                         iss.vOutro = item.ISS.ValorOutrasRetencoes.DecimalToStringNFeSafe( 2, true, false);
                         iss.vDescIncond = item.ISS.ValorDescontoIncondicionado.DecimalToStringNFeSafe( 2, true, false);
@@ -2267,9 +2261,9 @@ namespace NFeManager.Integracao.Controllers.Services
                         // For the carrier, an 11-character document is a CPF and anything else is
                         // a CNPJ. This is the reverse of the length test used for the issuer.
                         if (nf.Transp.CPF_CNPJ.Length == 11)
-                            transporta.ItemElementName = ItemChoiceType7.CPF;
+                            transporta.ItemElementName = ItemChoiceType8.CPF;
                         else
-                            transporta.ItemElementName = ItemChoiceType7.CNPJ;
+                            transporta.ItemElementName = ItemChoiceType8.CNPJ;
                         transporta.Item = nf.Transp.CPF_CNPJ;
                     }
                     transporta.xNome = nf.Transp.RazaoSocial_Nome;
@@ -2418,12 +2412,12 @@ namespace NFeManager.Integracao.Controllers.Services
 
                         // The payment type is padded to two digits before lookup, for example 3
                         // becomes "03".
-                        pagItem.tPag = (TNFeInfNFePagDetPagTPag)XmlController.getEnum(typeof(TNFeInfNFePagDetPagTPag), ((int)item.FormaPagamento).ToString("00"));
+                        pagItem.tPag = ((int)item.FormaPagamento).ToString("00");
                         pagItem.vPag = item.ValorPagamento.DecimalToStringNFeSafe( 2);
 
                         // Card data is written for credit (03), debit (04) and type 17 payments.
                         // Type 17 is skipped when the print label is "PIX OFF".
-                        if (pagItem.tPag == TNFeInfNFePagDetPagTPag.Item03 || pagItem.tPag == TNFeInfNFePagDetPagTPag.Item04 || (pagItem.tPag == TNFeInfNFePagDetPagTPag.Item17 && item.FormaPagamentoParaImpressaoNFCe != "PIX OFF"))
+                        if (pagItem.tPag == "03" || pagItem.tPag == "04" || (pagItem.tPag == "17" && item.FormaPagamentoParaImpressaoNFCe != "PIX OFF"))
                         {
                             pagItem.card = new TNFeInfNFePagDetPagCard();
                             pagItem.card.tpIntegra = (TNFeInfNFePagDetPagCardTpIntegra)XmlController.getEnum(typeof(TNFeInfNFePagDetPagCardTpIntegra), ((int)item.Cartao_TipoIntegracao).ToString());
@@ -2431,13 +2425,11 @@ namespace NFeManager.Integracao.Controllers.Services
                             {
                                 pagItem.card.CNPJ = item.Cartao_CNPJ;
 
-                                // The card brand is marked as specified only for non-17 payments
-                                // with integration type 1. In other cases it is set but not
-                                // serialized.
-                                if (pagItem.tPag != TNFeInfNFePagDetPagTPag.Item17 && pagItem.card.tpIntegra == TNFeInfNFePagDetPagCardTpIntegra.Item1)
-                                    pagItem.card.tBandSpecified = true;
+                                // The card brand is written only for non-17 payments with
+                                // integration type 1.
+                                if (pagItem.tPag != "17" && pagItem.card.tpIntegra == TNFeInfNFePagDetPagCardTpIntegra.Item1)
+                                    pagItem.card.tBand = ((int)item.Cartao_Bandeira).ToString("00");
 
-                                pagItem.card.tBand = (TNFeInfNFePagDetPagCardTBand)XmlController.getEnum(typeof(TNFeInfNFePagDetPagCardTBand), ((int)item.Cartao_Bandeira).ToString());
                                 pagItem.card.cAut = item.Cartao_NumAutorizacao;
                             }
                         }
@@ -2488,7 +2480,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     pag = new TNFeInfNFePag();
                     var detPag = new List<TNFeInfNFePagDetPag>();
                     var pagItem = new TNFeInfNFePagDetPag();
-                    pagItem.tPag = TNFeInfNFePagDetPagTPag.Item90;
+                    pagItem.tPag = "90";
                     pagItem.vPag = "0.00";
                     detPag.Add(pagItem);
                     pag.detPag = detPag.ToArray();
@@ -2503,9 +2495,9 @@ namespace NFeManager.Integracao.Controllers.Services
                         var pagItem = new TNFeInfNFePagDetPag();
 
                         if (item.TipoPagamento != null)
-                            pagItem.tPag = (TNFeInfNFePagDetPagTPag)XmlController.getEnum(typeof(TNFeInfNFePagDetPagTPag), ((int)item.TipoPagamento).ToString("00"));
+                            pagItem.tPag = ((int)item.TipoPagamento).ToString("00");
                         else
-                            pagItem.tPag = TNFeInfNFePagDetPagTPag.Item15;
+                            pagItem.tPag = "15";
                         pagItem.vPag = item.ValorDuplicata.DecimalToStringNFeSafe( 2);
                         detPag.Add(pagItem);
                     }
@@ -2523,7 +2515,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     else if ((somaDetPag - somaTotal) < decimal.Zero)
                     {
                         var pagItem = new TNFeInfNFePagDetPag();
-                        pagItem.tPag = TNFeInfNFePagDetPagTPag.Item01;
+                        pagItem.tPag = "01";
                         pagItem.vPag = (somaTotal - somaDetPag).DecimalToStringNFeSafe( 2);
                         detPag.Add(pagItem);
                     }
@@ -2536,7 +2528,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     pag = new TNFeInfNFePag();
                     var detPag = new List<TNFeInfNFePagDetPag>();
                     var pagItem = new TNFeInfNFePagDetPag();
-                    pagItem.tPag = TNFeInfNFePagDetPagTPag.Item01;
+                    pagItem.tPag = "01";
                     pagItem.vPag = nf.Total.ICMSTotal.ValorTotalNFe.DecimalToStringNFeSafe( 2);
                     detPag.Add(pagItem);
 
@@ -2548,7 +2540,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     pag = new TNFeInfNFePag();
                     var detPag = new List<TNFeInfNFePagDetPag>();
                     var pagItem = new TNFeInfNFePagDetPag();
-                    pagItem.tPag = TNFeInfNFePagDetPagTPag.Item15;
+                    pagItem.tPag = "15";
                     pagItem.vPag = nf.Total.ICMSTotal.ValorTotalNFe.DecimalToStringNFeSafe( 2);
                     detPag.Add(pagItem);
                     pag.detPag = detPag.ToArray();

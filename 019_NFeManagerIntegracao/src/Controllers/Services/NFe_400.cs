@@ -11,9 +11,12 @@ using System.Xml;
 using System.Linq;
 using XSD = NFeManager.API.Models.XSD;
 using XSD4 = NFeManager.API.Models.XSD4;
+using NFeManager.Integracao.Models.XSD4;
 
 namespace NFeManager.Integracao.Controllers.Services
 {
+    // NFeController here is 016's SEFAZ client, not this part's facade of the same name.
+    using NFeController = NFeManager.API.Controllers.NFeController;
     internal partial class NFe_400 : NF_Abstracao
     {
         private const string vXML = "4.00";
@@ -321,7 +324,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 rs = (XSD4.TRetInutNFe)XmlController.CreateObject(result.respXML.OuterXml, rs);
 
                 //Processar o XML de uso
-                var p = new XSD4.TProcInutNFe();
+                var p = new TProcInutNFe();
                 p.inutNFe = r;
                 p.retInutNFe = rs;
                 p.versao = r.versao;
@@ -411,8 +414,8 @@ namespace NFeManager.Integracao.Controllers.Services
                 
                 //Processar o XML de uso para gravar
                 var p = new XSD4.TProcEvento();
-                var env = new XSD4.TEnvEvento();
-                env = (XSD4.TEnvEvento)XmlController.CreateObject(Documento.OuterXml, env);
+                var env = new TEnvEvento();
+                env = (TEnvEvento)XmlController.CreateObject(Documento.OuterXml, env);
                 p.evento = env.evento.FirstOrDefault();
                 p.retEvento = r.retEvento.FirstOrDefault();
                 p.versao = env.versao;
@@ -466,7 +469,7 @@ namespace NFeManager.Integracao.Controllers.Services
             string versao = "1.00";
 
             #region Montar XML
-            var evento = new XSD4.TEnvEvento();
+            var evento = new TEnvEvento();
             evento.idLote = "1";
             evento.versao = versao;
 
@@ -479,7 +482,7 @@ namespace NFeManager.Integracao.Controllers.Services
             infEvento.infEvento.Id = "ID" + cStat + chaveAcesso + "01";
             infEvento.infEvento.cOrgao = (XSD4.TCOrgaoIBGE)XmlController.getEnum(typeof(XSD4.TCOrgaoIBGE), cOrgaoUF);
             infEvento.infEvento.tpAmb = (XSD4.TAmb)XmlController.getEnum(typeof(XSD4.TAmb), _config.tpAmb);
-            infEvento.infEvento.ItemElementName = XSD4.ItemChoiceType10.CNPJ;
+            infEvento.infEvento.ItemElementName = XSD4.ItemChoiceType9.CNPJ;
             infEvento.infEvento.Item = cnpj;
             infEvento.infEvento.chNFe = chaveAcesso;
             // The offset is written as "-03:00" (zzz). Local machine time is used, so the clock

@@ -1,5 +1,4 @@
 using NFeManager.Integracao.Models.Attributes;
-using NFeManager.Integracao.Resources;
 
 namespace NFeManager.Integracao.Models.Enums
 {

@@ -179,6 +179,7 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
         {
             short Retorno = 0;
             this.mDispositivoSelecionado = mDispositivoSelecionado;
+            mDocumentoFiscalVinculado = DocumentoFiscalVinculado;
             Declaracoes.PTI_ClearKey(mDispositivoSelecionado.terminalId, ref Retorno);
             TratarRetorno(Retorno);
             Transacao transacao = new Transacao();

@@ -8,10 +8,10 @@ Namespace ModeloTEF
         Public Property Valor As Decimal
         Public Property QuantidadeParcelas As Integer
         Public Property Confirmada As Boolean
-        Public Property ViaCliente As List(Of String)
-        Public Property ViaEstabelecimento As List(Of String)
-        Public Property LinhasComprovante As List(Of String)
-        Public Property CupomReduzido As List(Of String)
+        Public Property ViaCliente As New ArrayList
+        Public Property ViaEstabelecimento As New ArrayList
+        Public Property LinhasComprovante As New ArrayList
+        Public Property CupomReduzido As New ArrayList
         Public Property Administradora As String
         Public Property Agencia As String
         Public Property ArquivoResposta As String
@@ -29,7 +29,7 @@ Namespace ModeloTEF
         Public Property Data As String
         Public Property DataCheque As String
         Public Property DataPreDatado As String
-        Public Property DataVencimentoParcela As String
+        Public Property DataVencimentoParcela As New ArrayList
         Public Property DescontoImediato As String
         Public Property DigitoAgencia As String
         Public Property DigitoContaCorrente As String
@@ -39,7 +39,7 @@ Namespace ModeloTEF
         Public Property IdentificacaoTransacaoSaque As String
         Public Property Moeda As String
         Public Property NSU As String
-        Public Property NSUParcela As String
+        Public Property NSUParcela As New ArrayList
         Public Property NSUTransacaoCancelada As String
         Public Property NumeroCheque As String
         Public Property NumeroCupom As String
@@ -61,6 +61,6 @@ Namespace ModeloTEF
         Public Property TipoPessoa As String
         Public Property Trailer As String
         Public Property ValorOriginal As String
-        Public Property ValorParcela As String
+        Public Property ValorParcela As New ArrayList
     End Class
 End Namespace

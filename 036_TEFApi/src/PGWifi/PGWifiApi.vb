@@ -576,8 +576,8 @@ Namespace PGWifi
 TentarNovamente:
                     Try
                         ' Encoding.ASCII turns any character above 127 into "?", so text must
-                        ' already be plain ASCII at this point.
-                        Declaracoes.PGW_Print(CType(mDispositivo, UShort), System.Text.Encoding.ASCII.GetBytes(linha), mRetorno)
+                        ' already be plain ASCII at this point. The library reads a NUL-terminated text.
+                        Declaracoes.PGW_Print(CType(mDispositivo, UShort), System.Text.Encoding.ASCII.GetBytes(linha & vbNullChar), mRetorno)
 
                         TratarRetorno(mRetorno, CType(mDispositivo, Integer))
                     Catch ex As Exception

@@ -4,7 +4,8 @@
 // consStatServ -> retConsStatServ 107; enviNFe -> retEnviNFe 103 with infRec, or 104 with protNFe when
 // indSinc=1; consReciNFe -> retConsReciNFe 104 (106 unknown receipt); consSitNFe -> retConsSitNFe 100,
 // 101 once cancelled (217 unknown key); envEvento -> retEnvEvento 128 with retEvento 135 (cancel,
-// tpEvento 110111); inutNFe -> retInutNFe 102 (256 range already voided); ConsCad -> retConsCad 111
+// tpEvento 110111, or correction letter, 110110); inutNFe -> retInutNFe 102 (256 range already
+// voided); ConsCad -> retConsCad 111
 // for a taxpayer that has issued a received NF-e (259 otherwise). It keeps in memory what it was
 // sent, so later queries answer from it, and checks the XML signature of each NF-e, event and
 // voiding: missing 225, wrong 297 (rejected, nothing kept). Layout 3.10 calls without the
@@ -240,17 +241,17 @@ namespace Sefaz
                 notas.TryGetValue(chave, out nota);
                 if (erro != 0) { cStat = erro.ToString(); xMotivo = MotivoAssinatura(erro); }
                 else if (nota == null) { cStat = "217"; xMotivo = "Rejeição: NF-e não consta na base de dados da SEFAZ"; }
-                else if (tpEvento != "110111") { cStat = "490"; xMotivo = "Rejeição: Tipo do evento não atendido"; }
+                else if (tpEvento != "110111" && tpEvento != "110110") { cStat = "490"; xMotivo = "Rejeição: Tipo do evento não atendido"; }
                 else if (nota.CStat == "101") { cStat = "573"; xMotivo = "Rejeição: Duplicidade de evento"; }
-                else if (Txt(inf, "nProt") != nota.NProt) { cStat = "222"; xMotivo = "Rejeição: Protocolo de Autorização de Uso difere do cadastrado"; }
+                else if (tpEvento == "110111" && Txt(inf, "nProt") != nota.NProt) { cStat = "222"; xMotivo = "Rejeição: Protocolo de Autorização de Uso difere do cadastrado"; }
                 else { cStat = "135"; xMotivo = "Evento registrado e vinculado a NF-e"; nProt = NovoNumero(cOrgao); }
                 string ret = "<retEvento versao=\"" + versao + "\"><infEvento><tpAmb>" + tpAmb + "</tpAmb><verAplic>" + VerAplic + "</verAplic><cOrgao>" + cOrgao +
                              "</cOrgao><cStat>" + cStat + "</cStat><xMotivo>" + xMotivo + "</xMotivo><chNFe>" + chave + "</chNFe><tpEvento>" + tpEvento +
-                             "</tpEvento><xEvento>Cancelamento</xEvento><nSeqEvento>" + nSeq + "</nSeqEvento><dhRegEvento>" + dh + "</dhRegEvento>" +
+                             "</tpEvento><xEvento>" + (tpEvento == "110110" ? "Carta de Correcao" : "Cancelamento") + "</xEvento><nSeqEvento>" + nSeq + "</nSeqEvento><dhRegEvento>" + dh + "</dhRegEvento>" +
                              (nProt != null ? "<nProt>" + nProt + "</nProt>" : "") + "</infEvento></retEvento>";
                 if (cStat == "135")
                 {
-                    nota.CStat = "101"; nota.XMotivo = "Cancelamento de NF-e homologado";
+                    if (tpEvento == "110111") { nota.CStat = "101"; nota.XMotivo = "Cancelamento de NF-e homologado"; }
                     nota.Eventos.Add("<procEventoNFe versao=\"" + versao + "\">" + evento.OuterXml.Replace(" xmlns=\"" + NsNFe + "\"", "") + ret + "</procEventoNFe>");
                 }
                 retornos.Append(ret);

@@ -22,6 +22,8 @@ namespace NFeManager.Integracao.Models
         public decimal MonoCombQuantidadeTributadaRetido { get; set; }
         public decimal MonoCombValorICMSRetido { get; set; }
         public decimal ValorProdutos { get; set; }
+        /// <summary>The products total the DANFE NFC-e (018) prints when set; not written to the XML.</summary>
+        public decimal ValorProdutosImpressaoNFCe { get; set; }
         public decimal ValorFrete { get; set; }
         public decimal ValorSeguro { get; set; }
         public decimal ValorDesconto { get; set; }

@@ -52,5 +52,13 @@ namespace NFeManager.Integracao.Models
         public bool? ProduzidoEscalaRelevante { get; set; }
         public List<Rastreavel> Rastreabilidade { get; set; }
         public short ValorEntraNoTotalDaNF { get; set; } = 1;
+        // What the DANFE NFC-e (018) prints beside the item; not written to the XML.
+        public string SituacaoTributariaNaImpressaoNFCe { get; set; }
+        public string CodigoReferenciaImpressao { get; set; }
+        public bool InformarDescontoNaImpressao { get; set; }
+        public bool InformarAcrescimoNaImpressao { get; set; }
+        public decimal? ValorDescontoImpressao { get; set; }
+        public decimal? ValorDescontoPromocao { get; set; }
+        public string TipoPromocao { get; set; }
     }
 }

@@ -35,11 +35,12 @@ namespace NFeManager.Integracao.Models
     /// <summary>A request XML built and signed locally, not sent (contingency, later sending).</summary>
     public class RetXMLAvulso
     {
-        public bool Valido { get; set; }
+        // Valid unless the schema check fails (the services set it false then, and only then).
+        public bool Valido { get; set; } = true;
         public string ChaveAcesso { get; set; }
         public string DigestValueRequisicao { get; set; }
         public XmlNode XMLRequisicao { get; set; }
-        public List<Erro> ListaErros { get; set; }
+        public List<Erro> ListaErros { get; set; } = new List<Erro>();
     }
 
     /// <summary>Taxpayer look-up return.</summary>

@@ -9,7 +9,8 @@ namespace NFeManager.Integracao.Models
     /// </summary>
     public class RetBase
     {
-        public bool Autorizado { get; set; }
+        // True unless a failure says otherwise: the services set it false on every failure only.
+        public bool Autorizado { get; set; } = true;
         public bool TimeOut { get; set; }
         public bool ErroHttp { get; set; }
         public List<Erro> ListaErros { get; set; } = new List<Erro>();
@@ -17,6 +18,8 @@ namespace NFeManager.Integracao.Models
         public string MensagemSucesso { get; set; }
         public DateTime? DataHoraRetornoSucesso { get; set; }
         public System.Xml.XmlNode XMLRetornoSucesso { get; set; }
+        public DateTime? DataHoraEmissao { get; set; }
+        public System.Xml.XmlNode XmlRequisicao { get; set; }
     }
 
     /// <summary>One error of a return: the SEFAZ or HTTP code, its text and the exception behind it.</summary>

@@ -12,16 +12,11 @@ namespace NFeManager.Integracao.Models
         public bool Denegada { get; set; }
         public bool Contingencia { get; set; }
         public string ChaveAcesso { get; set; }
-        public string CodigoSucesso { get; set; }
         public string ProtocoloRetorno { get; set; }
-        public DateTime? DataHoraRetornoSucesso { get; set; }
-        public DateTime? DataHoraEmissao { get; set; }
         public string CodigoEvento { get; set; }
         public int SequenciaEvento { get; set; }
         public string DigestValueRequisicao { get; set; }
         public string DigestValueRetorno { get; set; }
-        public XmlNode XMLRetornoSucesso { get; set; }
-        public XmlNode XmlRequisicao { get; set; }
         public bool EhRecibo { get; set; }
         public string NumeroRecibo { get; set; }
         public bool ReciboEmProcessamento { get; set; }

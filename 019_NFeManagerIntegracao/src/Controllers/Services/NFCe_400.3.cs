@@ -762,11 +762,13 @@ namespace NFeManager.Integracao.Controllers.Services
                                 // with .Value, so an exempted amount with no reason throws.
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    iCMS20.motDesICMSSpecified = true;
                                     iCMS20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS20.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 else if (item.ICMS.MotivoDesoneracaoICMS != null)
                                 {
+                                    iCMS20.motDesICMSSpecified = true;
                                     iCMS20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS20.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
@@ -788,10 +790,9 @@ namespace NFeManager.Integracao.Controllers.Services
                                 iCMS30.vBCST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_BaseCalculo, 2);
                                 iCMS30.pICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_AliquotaICMS, 4, false, false);
                                 iCMS30.vICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_ValorICMS, 2, false, false);
-                                // 016's schema classes have no motDesICMSSpecified flag: motDesICMS
-                                // is always written.
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    iCMS30.motDesICMSSpecified = true;
                                     iCMS30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS30.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
@@ -813,12 +814,12 @@ namespace NFeManager.Integracao.Controllers.Services
                                 if (item.ICMS.CST_CSOSN == enumImpostosICMSCST_CSOSN.Trib40) iCMS40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item40; else if (item.ICMS.CST_CSOSN == enumImpostosICMSCST_CSOSN.Trib41) iCMS40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item41; else iCMS40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item50;
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
-                                    iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
+                                    iCMS40.motDesICMSSpecified = true; iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS40.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 else if (item.ICMS.MotivoDesoneracaoICMS != null)
                                 {
-                                    iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
+                                    iCMS40.motDesICMSSpecified = true; iCMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS40.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 modeloICMS.Item = iCMS40;
@@ -897,6 +898,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 iCMS70.vICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_ValorICMS, 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    iCMS70.motDesICMSSpecified = true;
                                     iCMS70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS70.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
@@ -931,11 +933,13 @@ namespace NFeManager.Integracao.Controllers.Services
                                 iCMS90.vICMSST = Extensions.DecimalToStringNFeSafe(item.ICMS.ST_ValorICMS, 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    iCMS90.motDesICMSSpecified = true;
                                     iCMS90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS90.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }
                                 else if (item.ICMS.MotivoDesoneracaoICMS != null)
                                 {
+                                    iCMS90.motDesICMSSpecified = true;
                                     iCMS90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS.Value).ToString());
                                     iCMS90.vICMSDeson = Extensions.DecimalToStringNFeSafe(item.ICMS.ValorICMSDesonerado, 2, false, false);
                                 }

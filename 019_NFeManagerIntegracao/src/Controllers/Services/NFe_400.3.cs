@@ -987,6 +987,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem MotRed = (TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem), ((int)item.ICMS.MonoCombMotivoReducaoAdRem).ToString());
                                 if ((item.ICMS.MonoCombPercReducaoAdRem > 0) && (MotRed > 0))
                                 {
+                                    Icms15.motRedAdRemSpecified = true;
                                     Icms15.pRedAdRem = item.ICMS.MonoCombPercReducaoAdRem.DecimalToStringNFeSafe( 2, false, false);
                                     Icms15.motRedAdRem = MotRed;
                                 }
@@ -1009,6 +1010,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 // needs both a reason and an indicator value.
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    Icms20.motDesICMSSpecified = true;
                                     // The reason is cast from a nullable value. A positive
                                     // relieved amount with no reason given fails here, because
                                     // only the deduction indicator below checks for null.
@@ -1047,6 +1049,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 Icms30.vICMSST = item.ICMS.ST_ValorICMS.DecimalToStringNFeSafe( 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    Icms30.motDesICMSSpecified = true;
                                     Icms30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
                                     Icms30.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
@@ -1081,6 +1084,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                     Icms40.CST = TNFeInfNFeDetImpostoICMSICMS40CST.Item50;
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    Icms40.motDesICMSSpecified = true;
 
                                     // Here a missing relief reason falls back to code 9, and the
                                     // deduction indicator is written only when a reason exists.
@@ -1202,6 +1206,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 Icms70.vICMSST = item.ICMS.ST_ValorICMS.DecimalToStringNFeSafe( 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    Icms70.motDesICMSSpecified = true;
                                     Icms70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
                                     Icms70.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
@@ -1245,6 +1250,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 Icms90.vICMSST = item.ICMS.ST_ValorICMS.DecimalToStringNFeSafe( 2, false, false);
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    Icms90.motDesICMSSpecified = true;
                                     Icms90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
                                     Icms90.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 

@@ -642,6 +642,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                     // or the serializer drops the value-type enum.
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
+                                        icms20.motDesICMSSpecified = true;
                                         icms20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms20.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -667,6 +668,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
+                                        icms30.motDesICMSSpecified = true;
                                         icms30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms30.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -696,6 +698,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
+                                        icms40.motDesICMSSpecified = true;
                                         icms40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms40.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -765,6 +768,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                     icms70.vICMSST = prod.ICMS.ST_ValorICMS.DecimalToStringNFeSafe(2, false, false);
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
+                                        icms70.motDesICMSSpecified = true;
                                         icms70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms70.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }
@@ -794,6 +798,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                     icms90.vICMSST = prod.ICMS.ST_ValorICMS.DecimalToStringNFeSafe(2, false, false);
                                     if (prod.ICMS.ValorICMSDesonerado > 0)
                                     {
+                                        icms90.motDesICMSSpecified = true;
                                         icms90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)prod.ICMS.MotivoDesoneracaoICMS).ToString());
                                         icms90.vICMSDeson = prod.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                     }

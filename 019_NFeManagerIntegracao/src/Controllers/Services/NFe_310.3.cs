@@ -679,6 +679,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 {
                                     // motDesICMS is an optional value type, so the Specified flag
                                     // is what makes it appear in the output.
+                                    ICMS20.motDesICMSSpecified = true;
                                     ICMS20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS20.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -698,6 +699,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 };
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    ICMS30.motDesICMSSpecified = true;
                                     ICMS30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS30.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -721,6 +723,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    ICMS40.motDesICMSSpecified = true;
                                     ICMS40.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS40MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS40MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS40.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -775,6 +778,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 };
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    ICMS70.motDesICMSSpecified = true;
                                     ICMS70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS70.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }
@@ -799,6 +803,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 };
                                 if (NFItem.ICMS.ValorICMSDesonerado != null && NFItem.ICMS.ValorICMSDesonerado > 0)
                                 {
+                                    ICMS90.motDesICMSSpecified = true;
                                     ICMS90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)NFItem.ICMS.MotivoDesoneracaoICMS).ToString());
                                     ICMS90.vICMSDeson = NFItem.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe(2, false, false);
                                 }

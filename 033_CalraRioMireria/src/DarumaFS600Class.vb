@@ -809,7 +809,7 @@ Partial Public Class DarumaFS600Class
         ImprimirLinhaRelatorio("Endereço: " & Informacoes.Endereco())
         ImprimirLinhaRelatorio("Tefefone: " & Informacoes.Fone())
         ImprimirLinhaRelatorio("Contato: " & Informacoes.Contato())
-        ImprimirLinhaRelatorio("Nome Comercial: " & Informacoes.NomeComercial())
+        ImprimirLinhaRelatorio("Nome Comercial: " & Informacoes.NomeComercial)
         ImprimirLinhaRelatorio("Versão: " & Informacoes.Versao)
         ImprimirLinhaRelatorio("Principal Arquivo Executável: Mireria.exe")
         ImprimirLinhaRelatorio(Informacoes.MD5Aplicativo)
@@ -864,10 +864,10 @@ Partial Public Class DarumaFS600Class
         Implements IECF.EmitirSintegra
         Try
             ' Dates are passed as ddMMyyyy, the same layout as EmitirMemoriaFiscal.
-            Dim di As String = VB6.Format(dataInicial.Day, "00") & VB6.Format(dataInicial.Month, "00") &
-                               VB6.Format(dataInicial.Year, "0000")
-            Dim df As String = VB6.Format(dataFinal.Day, "00") & VB6.Format(dataFinal.Month, "00") &
-                               VB6.Format(dataFinal.Year, "0000")
+            Dim di As String = Format(dataInicial.Day, "00") & Format(dataInicial.Month, "00") &
+                               Format(dataInicial.Year, "0000")
+            Dim df As String = Format(dataFinal.Day, "00") & Format(dataFinal.Month, "00") &
+                               Format(dataFinal.Year, "0000")
             Int_Retorno = Daruma_Registry_SintegraPath(MireriaConfig.PAF_PastaSintegra & "\")
             ' Only -4 is turned into an exception here. Every other value goes on to file
             ' generation.
@@ -2009,22 +2009,37 @@ Partial Public Class DarumaFS600Class
 
 #End Region
 
-    Private Declare Function Daruma_Sintegra_GerarRegistrosArq Lib "DARUMA32.DLL" (
-        ByRef cInicial As String,
-        ByRef cFinal As String,
-        ByRef cCidade As String,
-        ByRef cFax As String,
-        ByRef cConvenio As String,
-        ByRef cNatureza As String,
-        ByRef cFinalidade As String,
-        ByRef cEndereco As String,
-        ByRef cNumero As String,
-        ByRef cComplemento As String,
-        ByRef cBairro As String,
-        ByRef cCEP As String,
-        ByRef cContato As String,
-        ByRef cTelefone As String) As Integer
+    Public ReadOnly Property InscricaoMunicipal As String Implements IECF_INFORMACOES.InscricaoMunicipal
+        Get
+            Return ""
+        End Get
+    End Property
 
-    Private Declare Function Daruma_Registry_SintegraPath Lib "DARUMA32.DLL" (ByRef path As String) As Integer
+    ''' <summary>The X reading as text: the library writes it to Retorno.txt in its registry Path.</summary>
+    Public Function ReceberLeituraX() As String Implements IECF.ReceberLeituraX
+        Daruma_Registry_AlteraRegistry("Path", MireriaConfig.PAF_PastaDemaisArquivos)
+        Int_Retorno = Daruma_FI_LeituraXSerial()
+        If Int_Retorno = 0 Then Throw New Exception(MSG_ERRO_COM)
+        If Int_Retorno = -27 Then ProcessarRetorno()
+        Return IO.File.ReadAllText(IO.Path.Combine(MireriaConfig.PAF_PastaDemaisArquivos, "Retorno.txt"), System.Text.Encoding.Default)
+    End Function
+
+    Private Declare Function Daruma_Sintegra_GerarRegistrosArq Lib "DARUMA32.DLL" (
+        ByVal cInicial As String,
+        ByVal cFinal As String,
+        ByVal cCidade As String,
+        ByVal cFax As String,
+        ByVal cConvenio As String,
+        ByVal cNatureza As String,
+        ByVal cFinalidade As String,
+        ByVal cEndereco As String,
+        ByVal cNumero As String,
+        ByVal cComplemento As String,
+        ByVal cBairro As String,
+        ByVal cCEP As String,
+        ByVal cContato As String,
+        ByVal cTelefone As String) As Integer
+
+    Private Declare Function Daruma_Registry_SintegraPath Lib "DARUMA32.DLL" (ByVal path As String) As Integer
 
 End Class

@@ -53,7 +53,12 @@ Public Class frmBicos
             mPosto.IniciarComunicacao()
             Dim mAbastecimentos = mPosto.GetAbastecimentos()
             Dim mConttrols = Me.Controls
+            ' Each dispense read off the concentrator is kept in the local table, with the product and
+            ' pump of its nozzle, until it is sold.
             For Each mAbastecimento In mAbastecimentos
+                Dim mBico = Global.Mireria.DataManager.Util.ControleFactory(Of PostoBico).GetLocal().BuscarByField("Bico", mAbastecimento.Bico).FirstOrDefault()
+                If mBico IsNot Nothing Then mAbastecimento.Bomba = mBico.Bomba : mAbastecimento.CodigoMercadoria = mBico.CodigoMercadoria
+                Global.Mireria.DataManager.Util.ControleFactory(Of PostoAbastecimento).GetLocal().Inserir(mAbastecimento)
             Next
         Catch ex As Exception
             LogException.Main(ex, "", True)
@@ -62,6 +67,7 @@ Public Class frmBicos
     End Sub
     Private Sub AtualizarBicosDoBanco()
         mListaAbast.Clear()
+        mListaAbast.AddRange(Global.Mireria.DataManager.Util.ControleFactory(Of PostoAbastecimento).GetLocal().BuscarTodos())
         Me.dgPendentes.Rows.Clear()
         ' Rows are addressed by index, so mrow must advance once for each Rows.Add.
         Dim mrow As Integer = 0

@@ -21,9 +21,9 @@ Public Class frmConferenciaMesa
 
 
 #Region " PROPRIEDADES PRIVADAS "
-    Private Function GetControladorMesas() As ControleMesa
+    Private Function GetControladorMesas() As DataManager.Controle.ControleMesa
         Dim caminhoDB = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Servidor)
-        Dim controlador As New ControleMesa(caminhoDB)
+        Dim controlador As New DataManager.Controle.ControleMesa(caminhoDB)
         controlador.Servidor = MireriaConfig.BAR_TipoBanco
         controlador.Local = TipoLocal.Servidor
         Return controlador

@@ -404,6 +404,13 @@ Public Class frmMenuFiscal
     Private Sub frmMenuFiscal_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
     End Sub
 
+    ''' <summary>The pending dispenses of the pumps (frmBicos).</summary>
+    Private Sub btnAbasPendentes_Click(sender As Object, e As EventArgs) Handles btnAbasPendentes.Click
+        Using frm As New frmBicos
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The concomitância flag is turned off and the ECF instance reset before the sales dialog
     ''' opens, then both are restored after it closes.

@@ -22,7 +22,7 @@ Public Class frmStatusFechamento
             Exit Sub
         End If
 
-        For Each item As Util.Operacao In TEF.Util.FechamentoMesasSolicitados
+        For Each item As TEF.Util.Operacao In TEF.Util.FechamentoMesasSolicitados
             Me.dgListaFechamentos.Rows.Add(item.ID, item.Status)
         Next
     End Sub
@@ -35,7 +35,7 @@ Public Class frmStatusFechamento
         CarregarFechamentos()
     End Sub
 
-    Private Sub btnCancelarFechamentos_Click(sender As Object, e As EventArgs)
+    Private Sub btnCancelarFechamentos_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         If dgListaFechamentos.SelectedRows.Count > 0 Then
             Dim idMesaToCancelar As String = dgListaFechamentos.SelectedRows(0).Cells(0).Value.ToString
             Dim status As String = dgListaFechamentos.SelectedRows(0).Cells(1).Value.ToString

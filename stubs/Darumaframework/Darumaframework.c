@@ -49,3 +49,17 @@ int rConsultaStatusImpressora_DUAL_DarumaFramework(const char *indice, const cha
 {
     return access(porta, W_OK) == 0 ? 1 : -50;
 }
+
+/* RestauranteDaruma's port settings: the speed and the thermal flag change nothing on a file or
+ * pseudo-terminal port. */
+int regVelocidade_DUAL_DarumaFramework(const char *velocidade) { return 1; }
+int regTermica_DUAL_DarumaFramework(const char *termica) { return 1; }
+
+/* File signature of the PAF-ECF files (033's Util/EAD, AssinarDaruma): the private key file is the
+ * maker's and can't be had here, so nothing is signed: -1 when the file or the key can't be read,
+ * -2 for a key the stand-in can't use. */
+int eRSAAssinarArquivo_ECF_Daruma(const char *arquivo, const char *chave)
+{
+    if (!arquivo || access(arquivo, R_OK) != 0 || !chave || access(chave, R_OK) != 0) return -1;
+    return -2;
+}

@@ -2,10 +2,18 @@
  * libInterfaceEpsonNF.so). IniciaPorta opens the named port like a device (it must exist: a
  * serial port, e.g. stubs/SerialPortStandIn's pseudo-terminal, or a file); the text, tags and
  * commands the program sends are written to it as given. Returns 1 for success and 0 when the
- * port is not open or the write fails, as the program's TratarRetorno reads them. */
+ * port is not open or the write fails, as the program's TratarRetorno reads them.
+ * The EPSON_* functions stand in for the fiscal printer (033 Fiscal/Epson): the coupon state and the
+ * printed lines come from ../EcfEstado (written to $ECF_STANDIN_ARQUIVO; ECF_STANDIN_DESLIGADA=1
+ * turns the printer off). They answer 0 when done and an error code otherwise, as the Epson
+ * driver reads them; EPSON_Obter_Estado_Impressora then gives the status of the last command. */
 #include <fcntl.h>
 #include <string.h>
 #include <unistd.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <time.h>
+#include "../EcfEstado/ecf_estado.h"
 
 static int porta = -1;
 
@@ -49,3 +57,148 @@ int LeituraStatusEstendido(unsigned char *estado) { return porta >= 0 ? 1 : 0; }
 int AjustaLarguraPapel(int largura) { return porta >= 0 ? 1 : 0; }
 int HabilitaEsperaImpressao(int espera) { return 1; }
 int ConfiguraCodigoBarras(int altura, int largura, int hri, int fonte, int margem) { return porta >= 0 ? 1 : 0; }
+
+/* ---- fiscal printer (EPSON_*) ---- */
+static int erro_epson;
+
+static int epson(int r)
+{
+    static const int codigo[] = { [ECF_OK] = 0, [ECF_DESLIGADA] = 0x0001, [ECF_CUPOM_ABERTO] = 0x0801, [ECF_CUPOM_FECHADO] = 0x0802,
+        [ECF_SEM_ITEM] = 0x0803, [ECF_NAO_TOTALIZADO] = 0x0804, [ECF_TOTALIZADO] = 0x0805, [ECF_PAGAMENTO_FALTA] = 0x0806,
+        [ECF_ITEM_INVALIDO] = 0x0807, [ECF_RELATORIO_FECHADO] = 0x0808, [ECF_DOCUMENTO_ABERTO] = 0x0809, [ECF_NADA_A_CANCELAR] = 0x080A };
+    erro_epson = codigo[r];
+    return erro_epson;
+}
+static int ok(void) { return epson(ecf_ligada() ? ECF_OK : ECF_DESLIGADA); }
+static long long casas(const char *valor, int n) { return ecf_valor(valor, n); }
+
+int EPSON_Serial_Abrir_Porta(int velocidade, const char *porta) { return ok(); }
+int EPSON_Serial_Fechar_Porta(void) { return 0; }
+int EPSON_Fiscal_Abrir_Cupom(const char *cnpj, const char *nome, const char *e1, const char *e2, int posicao) { return epson(ecf_abrir_cupom(cnpj)); }
+int EPSON_Fiscal_Vender_Item(const char *codigo, const char *descricao, const char *quantidade, int casas_qtd, const char *unidade,
+                             const char *preco, int casas_preco, const char *aliquota, int linhas)
+{
+    return epson(ecf_vender(codigo, descricao, aliquota, casas(quantidade, casas_qtd), casas(preco, casas_preco)));
+}
+int EPSON_Fiscal_Cancelar_Item(const char *item) { return epson(ecf_cancelar_item(atoi(item))); }
+int EPSON_Fiscal_Cancelar_Ultimo_Item(void) { return epson(ecf_cancelar_item(0)); }
+int EPSON_Fiscal_Desconto_Acrescimo_Item(const char *valor, int n, int desconto, int percentual)
+{
+    if (ecf_ligada()) ecf_registrar("ITEM %s %s", desconto ? "DESCONTO" : "ACRESCIMO", valor);
+    return ok();
+}
+int EPSON_Fiscal_Desconto_Acrescimo_Subtotal(const char *valor, int n, int desconto, int percentual)
+{
+    if (!ecf_ligada()) return epson(ECF_DESLIGADA);
+    long long v = casas(valor, n);
+    if (!ecf.totalizado) return epson(ecf_totalizar(desconto ? v : 0, desconto ? 0 : v));
+    if (desconto) ecf.desconto += v; else ecf.acrescimo += v;
+    return 0;
+}
+int EPSON_Fiscal_Pagamento(const char *forma, const char *valor, int n, const char *d1, const char *d2)
+{
+    if (ecf_ligada() && ecf.cupom_aberto && !ecf.totalizado) ecf_totalizar(0, 0);
+    return epson(ecf_pagar(forma, casas(valor, n)));
+}
+int EPSON_Fiscal_Imprimir_MensagemEX(const char *mensagem)
+{
+    if (!ecf_ligada()) return epson(ECF_DESLIGADA);
+    if (!ecf.cupom_aberto) return epson(ECF_CUPOM_FECHADO);
+    ecf_registrar("MENSAGEM %s", mensagem);
+    return 0;
+}
+int EPSON_Fiscal_Fechar_Cupom(int cortar, int adicional) { return epson(ecf_fechar(NULL)); }
+int EPSON_Fiscal_Cancelar_Cupom(void) { return epson(ecf_cancelar()); }
+int EPSON_Fiscal_Obter_SubTotal(char *b) { ecf_numero(b, ecf_subtotal() / 10, 14); return ok(); }
+
+int EPSON_NaoFiscal_Abrir_Relatorio_Gerencial(const char *indice) { return epson(ecf_abrir_relatorio(indice)); }
+int EPSON_NaoFiscal_Imprimir_Linha(const char *linha) { return epson(ecf_linha_relatorio(linha)); }
+int EPSON_NaoFiscal_Fechar_Relatorio_Gerencial(int cortar) { return epson(ecf_fechar_relatorio()); }
+int EPSON_NaoFiscal_Abrir_CCD(const char *forma, const char *valor, int n, const char *parcelas) { return epson(ecf_abrir_vinculado(forma, casas(valor, n))); }
+int EPSON_NaoFiscal_Fechar_CCD(int cortar) { return epson(ecf_fechar_vinculado()); }
+int EPSON_NaoFiscal_Abrir_Comprovante(const char *c, const char *n, const char *e1, const char *e2, int p)
+{
+    if (!ecf_ligada()) return epson(ECF_DESLIGADA);
+    ecf.nao_fiscal_aberto = 1; ecf.coo++; ecf.gnf++;
+    ecf_registrar("COMPROVANTE NAO FISCAL COO=%06d GNF=%06d", ecf.coo, ecf.gnf);
+    return 0;
+}
+int EPSON_NaoFiscal_Vender_Item(const char *totalizador, const char *valor, int n) { if (ecf_ligada()) ecf_registrar("RECEBIMENTO %s %s", totalizador, valor); return ok(); }
+int EPSON_NaoFiscal_Pagamento(const char *forma, const char *valor, int n, const char *l1, const char *l2) { if (ecf_ligada()) ecf_registrar("PAGAMENTO %s %s", forma, valor); return ok(); }
+int EPSON_NaoFiscal_Fechar_Comprovante(int cortar) { if (!ecf_ligada()) return epson(ECF_DESLIGADA); ecf.nao_fiscal_aberto = 0; ecf_registrar("COMPROVANTE FECHADO"); return 0; }
+int EPSON_NaoFiscal_Cancelar_Comprovante(void) { if (!ecf_ligada()) return epson(ECF_DESLIGADA); ecf.nao_fiscal_aberto = 0; ecf_registrar("COMPROVANTE CANCELADO"); return 0; }
+int EPSON_NaoFiscal_Sangria(const char *valor, int n) { return epson(ecf_movimento("SANGRIA", "Dinheiro", casas(valor, n))); }
+int EPSON_NaoFiscal_Fundo_Troco(const char *valor, int n) { return epson(ecf_movimento("SUPRIMENTO", "Dinheiro", casas(valor, n))); }
+
+int EPSON_Impressora_Abrir_Gaveta(void) { return epson(ecf_gaveta()); }
+int EPSON_Impressora_Avancar_Papel(int linhas) { return ok(); }
+int EPSON_Impressora_Cortar_Papel(void) { if (ecf_ligada()) ecf_registrar("CORTE"); return ok(); }
+int EPSON_RelatorioFiscal_LeituraX(void) { return epson(ecf_leitura_x(NULL)); }
+int EPSON_RelatorioFiscal_Salvar_LeituraX(const char *arquivo)
+{
+    char n[1024];
+    strncpy(n, arquivo, sizeof n - 1); n[sizeof n - 1] = 0;
+    for (char *p = n; *p; p++) if (*p == '\\') *p = '/';
+    return epson(ecf_leitura_x(n));
+}
+int EPSON_RelatorioFiscal_RZ(const char *data, const char *hora, int verao, char *mapa) { return epson(ecf_reducao_z()); }
+int EPSON_RelatorioFiscal_Abrir_Jornada(void) { return ok(); }
+int EPSON_RelatorioFiscal_Leitura_MF(const char *i, const char *f, const char *t, char *d, const char *a, const char *r, int n) { if (ecf_ligada()) ecf_registrar("MEMORIA FISCAL %s %s", i, f); return ok(); }
+int EPSON_Obter_Dados_MF_MFD(const char *i, const char *f, int tf, int td, int ta, int fo, const char *a) { if (ecf_ligada()) ecf_registrar("MFD %s %s %s", i, f, a); return ok(); }
+int EPSON_Config_Aliquota(const char *aliquota, int iss) { if (ecf_ligada()) ecf_registrar("ALIQUOTA %s %s", aliquota, iss ? "ISS" : "ICMS"); return ok(); }
+int EPSON_Config_Dados_Sintegra(const char *a, const char *b, const char *c, const char *d, const char *e, const char *f,
+                                const char *g, const char *h, const char *i, const char *j, const char *k) { return ok(); }
+int EPSON_Config_Relatorio_Gerencial(const char *nome) { return ok(); }
+int EPSON_Config_Totalizador_NaoFiscal(const char *nome, int indice) { return ok(); }
+
+/* status and data; the fiscal-state map opens with the document open: 00 none, 01 coupon, 02 voucher, 04 report, 05 non-fiscal */
+int EPSON_Obter_Estado_Cupom(char *b)
+{
+    ecf_copiar(b, ecf.cupom_aberto ? "01" : ecf.vinculado_aberto ? "02" : ecf.relatorio_aberto ? "04" : ecf.nao_fiscal_aberto ? "05" : "00");
+    return ok();
+}
+int EPSON_Obter_Estado_Impressora(char *b)
+{
+    char t[32];
+    if (!ecf_ligada()) return 1;
+    snprintf(t, sizeof t, "00000000%04X0000%04X", ecf.cupom_aberto ? 1 : 0, erro_epson & 0xFFFF);
+    ecf_copiar(b, t);
+    return 0;
+}
+int EPSON_Obter_Tabela_Pagamentos(char *b) { ecf_copiar(b, "01Dinheiro        02Cheque          03Cartao          04Ticket          "); return ok(); }
+int EPSON_Obter_Tabela_Aliquotas(char *b) { ecf_copiar(b, "01T1800 02T1200 03T0700 "); return ok(); }
+int EPSON_Obter_Tabela_Relatorios_Gerenciais(char *b) { ecf_copiar(b, "01GERAL "); return ok(); }
+int EPSON_Obter_Contadores(char *b)
+{
+    char t[128];
+    snprintf(t, sizeof t, "%06d%06d%06d%06d%04d%04d%06d", ecf.coo, ecf.gnf, ecf.ccf, ecf.grg, ecf.cro, ecf.crz, ecf.cdc);
+    ecf_copiar(b, t);
+    return ok();
+}
+int EPSON_Obter_GT(char *b) { ecf_numero(b, ecf.grande_total / 10, 18); return ok(); }
+int EPSON_Obter_Venda_Bruta(char *v, char *g) { ecf_numero(v, ecf.venda_bruta_dia / 10, 14); ecf_numero(g, ecf.grande_total / 10, 18); return ok(); }
+static void agora(char *b, const char *formato)
+{
+    char t[32];
+    time_t s = time(NULL);
+    strftime(t, sizeof t, formato, localtime(&s));
+    ecf_copiar(b, t);
+}
+int EPSON_Obter_Hora_Relogio(char *b) { agora(b, "%d%m%Y%H%M%S"); return ok(); }
+int EPSON_Obter_Data_Hora_Jornada(char *b) { agora(b, "%d%m%Y%H%M%S"); return ok(); }
+/* these two fill a StringBuilder of 109 and 68 characters */
+int EPSON_Obter_Dados_Impressora(char *b) { snprintf(b, 109, "%-20s%-20s%-20s", "EP000000000000000001", "EPSON", "TM-T81 FBIII"); return ok(); }
+int EPSON_Obter_Dados_Jornada(char *b)
+{
+    char t[70];
+    memset(t, '0', 68); t[68] = 0;
+    t[64] = ecf.cupom_aberto || ecf.ccf ? '1' : '0';
+    memcpy(b, t, 68);
+    return ok();
+}
+int EPSON_Obter_Dados_Ultima_RZ(char *b) { return ok(); }
+int EPSON_Obter_Dados_Usuario(char *b) { ecf_copiar(b, "00000000000191ISENTO"); return ok(); }
+int EPSON_Obter_Informacao_Ultimo_Documento(char *b) { ecf_numero(b, ecf.coo, 6); return ok(); }
+int EPSON_Obter_Numero_ECF_Loja(char *b) { ecf_numero(b, 1, 3); return ok(); }
+int EPSON_Obter_Numero_Usuario(char *b) { ecf_numero(b, 1, 2); return ok(); }
+int EPSON_Obter_Versao_SWBasicoEX(char *v, char *d, char *data) { ecf_copiar(v, "01.00.00"); agora(data, "%d%m%y"); return ok(); }

@@ -4,8 +4,8 @@
 // Parametros (Nome/Valor); the "dados" parameter carries a SOAP envelope in base 64. The stand-in
 // takes the file away, posts that envelope to the SEFAZ web service (the SEFAZ stand-in, stubs/Sefaz)
 // and writes the answer with the same Identificador into the output folder:
-// <Integrador><Identificador><Valor>id</Valor></Identificador><Resposta><retorno>numeroSessao|06000|
-// 0000|message|||SEFAZ answer in base 64</retorno></Resposta></Integrador>, or "Erro|reason" when the
+// <Integrador><Identificador><Valor>id</Valor></Identificador><Resposta><Retorno>numeroSessao|06000|
+// 0000|message|||SEFAZ answer in base 64</Retorno></Resposta></Integrador>, or "Erro|reason" when the
 // SEFAZ can't be reached or the request has no envelope. Tests start it in-process on their folders.
 using System;
 using System.IO;
@@ -73,7 +73,7 @@ namespace MFeFolder
             {
                 w.WriteStartElement("Integrador");
                 w.WriteStartElement("Identificador"); w.WriteElementString("Valor", id); w.WriteEndElement();
-                w.WriteStartElement("Resposta"); w.WriteElementString("retorno", retorno); w.WriteEndElement();
+                w.WriteStartElement("Resposta"); w.WriteElementString("Retorno", retorno); w.WriteEndElement();
                 w.WriteEndElement();
             }
             string temp = Path.Combine(saida, id + ".tmp");

@@ -15,5 +15,14 @@ Namespace Modelo
         Public Property LojaOrigem As String
         Public Property TipoCred As String
         Public Property CodigoDestino As String
+        ''' <summary>The card payment of a sale or receipt (TEF): its amount as typed (pt-BR text), installments and what was paid by card.</summary>
+        <IgnorarPropriedade>
+        Public Property Valor As String
+        <IgnorarPropriedade>
+        Public Property Parcelas As Integer
+        <IgnorarPropriedade>
+        Public Property ValorPagoTD As Decimal
+        <IgnorarPropriedade>
+        Public Property ValorPagoCartaoTD As Decimal
     End Class
 End Namespace

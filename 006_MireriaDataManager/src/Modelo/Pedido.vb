@@ -146,6 +146,12 @@ Namespace Modelo
 
         <IgnorarPropriedade>
         Public Property MensagemAbastecimento As String
+        ''' <summary>
+        ''' What the sale's closing paid in each form, as the coupon registers it: 0 cash, 1 cheque,
+        ''' 2 card, 3 duplicata, 4 TEF-off, 5 other, 7 gift credit, 9 ticket.
+        ''' </summary>
+        <IgnorarPropriedade>
+        Public Property ValoresPagosPorForma As Decimal() = New Decimal(9) {}
         Public Function Clone() As Object Implements ICloneable.Clone
             Using ms As New MemoryStream()
                 Dim bf As New BinaryFormatter()

@@ -487,10 +487,11 @@ Namespace Fiscal.Tipos.TEF
 
     Public Enum TipoViaTEF
         ''' <summary>
-        ''' Completa is 2 and Diferenciada 1. No member has 0, the value of an unset field.
+        ''' Completa is 2, Diferenciada 1 and FornecidaTEF (the receipts as the TEF host gives them, TEF/Util.vb) 3. No member has 0, the value of an unset field.
         ''' </summary>
         Completa = 2
         Diferenciada = 1
+        FornecidaTEF = 3
     End Enum
 
 End Namespace

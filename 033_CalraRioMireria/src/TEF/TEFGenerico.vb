@@ -862,7 +862,7 @@ Namespace TEF
 
         ''' <summary>
         ''' When the manager is active this waits half a second before the next exchange. The
-        ''' keyboard is unlocked on the error path.
+        ''' keyboard is unlocked on the error path, and the error goes to the caller.
         ''' </summary>
         Sub EnviarATV(r As String, retornarException As Boolean) Implements ITEFDiscado.EnviarATV
             Try
@@ -875,6 +875,7 @@ Namespace TEF
                 End If
             Catch ex As Exception
                 printer.TEF.TravarTeclado(False)
+                Throw
             End Try
         End Sub
 

@@ -8,6 +8,7 @@ Imports Mireria.Configuracao.Enuns
 Imports TEFApi
 Imports System.IO
 Imports Newtonsoft.Json
+Imports CalraRio.Mireria.Util
 Imports System.Runtime.InteropServices
 Namespace TEF
 Public Class Util
@@ -61,12 +62,12 @@ Public Class Util
 
         ' Positive transactions are enabled only when the receipt copies come from the TEF
         ' provider.
-        If (Configuracao.MireriaConfig.TEF_TipoVia = TipoViaTEF.FornecidaTEF) Then
+        If (Configuracao.MireriaConfig.TEF_TipoVia = Configuracao.Fiscal.Tipos.TEF.TipoViaTEF.FornecidaTEF) Then
             ativoTransacoesPositivo = True
         End If
         ' The format is "[ParmsClient=1=<logged company CNPJ through
         ' GetApenasNumeros>;2=<Informacoes.CNPJ()>]".
-        Dim parmsClient As String = $"[ParmsClient=1={Alrarel.Utils.CustomExtensions.StringExtension.GetApenasNumeros(Sessao.EmpresaLogada.CNPJ)};2={Configuracao.Informacoes.CNPJ()}]"
+        Dim parmsClient As String = $"[ParmsClient=1={Sessao.EmpresaLogada.CNPJ.GetApenasNumeros()};2={Configuracao.Informacoes.CNPJ()}]"
         ' Invalid JSON in TEF_SITEF_BandeirasPersonalizadas throws here with no handler. The
         ' exception leaves GetTEFApi and the cache stays empty.
         Dim mConfiguracao As New DLL.Configuracao.DLLApiConfig(Configuracao.MireriaConfig.TEF_SITEF_Endereco,
@@ -117,7 +118,7 @@ Public Class Util
         mTEFApi = Nothing
     End Sub
     Private Shared Function GetPGWifiBluetoothApi() As ITEF
-        Dim mConfiguracao As New PGWifi.Configuracao.PGWifiApiConfig(Configuracao.Informacoes.NomeComercial(),
+        Dim mConfiguracao As New PGWifi.Configuracao.PGWifiApiConfig(Configuracao.Informacoes.NomeComercial,
                                                            Configuracao.Informacoes.Versao(),
                                                            Configuracao.MireriaConfig.TEF_PGWifi_PastaLog,
                                                            Configuracao.MireriaConfig.TEF_PGWifi_PortaBase,
@@ -148,7 +149,7 @@ Public Class Util
     Private Shared Function GetClientApi() As ITEF
         Dim mConfiguracao As New Client.Configuracao.ClientApiConfig(Configuracao.MireriaConfig.TEF_TDRESP,
                                                            Configuracao.MireriaConfig.TEF_TDREQ,
-                                                           Configuracao.Informacoes.NomeComercial(),
+                                                           Configuracao.Informacoes.NomeComercial,
                                                            Configuracao.Informacoes.RazaoSocial(),
                                                            Configuracao.Informacoes.Versao(),
                                                            Configuracao.MireriaConfig.TEF_TipoVia)
@@ -211,10 +212,10 @@ Public Class Util
         End If
         Return mControleMesaAdiantamento
     End Function
-    Private Shared mControleMesa As ControleMesa
-    Private Shared Function GetControleMesa() As ControleMesa
+    Private Shared mControleMesa As DataManager.Controle.ControleMesa
+    Private Shared Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, TipoLocal.Server))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, TipoLocal.Server))
         End If
         Return mControleMesa
     End Function
@@ -357,7 +358,7 @@ Public Class Util
             Return origem
         End If
         ' PayGo
-        Dim mTransacao As Api.TEF.Modelo.Transacao = origem
+        Dim mTransacao As Global.Mireria.Api.TEF.Modelo.Transacao = origem
         ' A null source or an empty NSU returns a TransacaoTD with no status. Callers treat that
         ' as the no-result branch.
         If (String.IsNullOrEmpty(origem?.NSU) = True) Then

@@ -347,7 +347,7 @@ Namespace Util
 
                 ' dataFinal is parsed with CDate in the current culture. An invalid value throws,
                 ' shows a message and returns an empty string.
-                RegistroGravarArquivo(dataInicial, CDate(dataFinal), String.Empty, strNomeArquivo)
+                RegistroGravarArquivo(dataInicial, CDate(dataFinal), ecf, strNomeArquivo)
 
                 Return strNomeArquivo
 

@@ -318,7 +318,7 @@ Partial Public Class PAFCore
     End Function
     Private Function GerarArquivoEFDAccess(dataInicial As Date, dataFinal As Date) As String
         Try
-            Dim _wApp As Access.Application
+            Dim _wApp As Object
             ' Hour, minute and second are not zero-padded, so the name length varies; 9:05:07 adds
             ' "957". Two runs in the same second get the same name.
             Dim _NomeArquivo As String = MireriaConfig.PAF_NumeroLaudo + Date.Now.ToString("ddMMyyyy") & Date.Now.Hour & Date.Now.Minute & Date.Now.Second

@@ -59,7 +59,7 @@ Partial Public Class PAFCore
             where = $"{NameOf(Pedido.numerocupomfiscal)}='{numerocupom.ToString("000000")}' AND {NameOf(Pedido.SerieECF)}='{MireriaConfig.PAF_ECF_NumeroFabricacao}' AND {NameOf(Pedido.lojaorigem)}='{Sessao.VendedorLogado.Loja}'"
         End If
 
-        Dim pedidos = ControlePedido.BuscarByWhereComDependencias(where)
+        Dim pedidos = ControlePedido.BuscarByWhereComDependencias(where, False)
         Dim Pedido1 As Pedido = Nothing
         ' With no matching order, a new "DESISTÊNCIA DE VENDA" order for client 1 is built; its ID
         ' stays 0, so it is inserted below.
@@ -124,11 +124,12 @@ Partial Public Class PAFCore
                     Next
 
                     ' aqui estamos alterando as quantidades para negativo, pois estamos invertendo a baixa de estoque
-                    Pedido1.Clone.Itens.ForEach(Function(f)
-                                                    f.Quantidade *= -1
-                                                    Return True
-                                                End Function)
-                    SalvarVendaTask.GetInstance.BaixarEstoque(TipoLocal.Online, Pedido1.Itens)
+                    Dim itensEstorno As List(Of PedidoItem) = CType(Pedido1.Clone, Pedido).Itens
+                    itensEstorno.ForEach(Function(f)
+                                             f.Quantidade *= -1
+                                             Return True
+                                         End Function)
+                    SalvarVendaTask.GetInstance.BaixarEstoque(TipoLocal.Online, itensEstorno)
                 Catch ex1 As Exception
                 End Try
             End If
@@ -230,8 +231,9 @@ Partial Public Class PAFCore
             ' between quotes.
             Dim dataAtual As String = If(online, DateTime.Now.Date.ToString("MM/dd/yyyy"), DateTime.Now.Date.ToString("dd/MM/yyyy"))
             Dim where As String = $"{NameOf(Pedido.setor)}='{"VENDAS"}' AND {NameOf(Pedido.numerocupomfiscal)}{" IS NULL"} AND {NameOf(Pedido.datavenda)}<({If(MireriaConfig.ServidorTipo = TipoServidor.Access, "#", "'")}{dataAtual}{If(MireriaConfig.ServidorTipo = TipoServidor.Access, "#", "'")}) AND {NameOf(Pedido.clienteid)} IS NOT NULL AND {NameOf(Pedido.vendedorid)} IS NOT NULL AND {NameOf(Pedido.DataFatura)} IS NULL AND {NameOf(Pedido.cancelado)}={"0"}"
-            listaPedidos = ControlePedido.BuscarByWhereComDependencias(where)
+            listaPedidos = ControlePedido.BuscarByWhereComDependencias(where, False)
             For Each item In listaPedidos
+                CodigoVendaErro = item.ID
                 ' Orders whose items are all cancelled, or have zero quantity or price, are
                 ' skipped and no receipt is opened.
                 If item.Itens.Count > 0 Then
@@ -247,7 +249,7 @@ Partial Public Class PAFCore
                         Function(f)
                             Return Not f.Cancelado And f.Quantidade > 0 And f.Preco > 0
                         End Function).ToList
-                            ECF.GetInstancia.VenderItem(i)
+                            ECF.GetInstancia.VenderItem(i, False)
                             ' DescontoPercentual is a fraction: price 10, quantity 2 and 0.1 add
                             ' 18.
                             SomaPrevenda += (i.PrecoCupomFiscal * i.Quantidade * (1 - (i.DescontoPercentual)))

@@ -397,9 +397,9 @@ Namespace Util
             'CABEÇALHO
             Dim cabecalho = "MESA       DATA       HORA       TOTAL"
 
-            Dim controle As ControleMesa
+            Dim controle As DataManager.Controle.ControleMesa
             Dim strConexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Transacao)
-            controle = New ControleMesa(strConexao)
+            controle = New DataManager.Controle.ControleMesa(strConexao)
             controle.Servidor = MireriaConfig.BAR_TipoBanco
             controle.Local = Enuns.TipoLocal.Transacao
             ' Closed tables are dropped here; tables with a zero or negative total are dropped

@@ -124,7 +124,7 @@ Namespace Util
             Else
                 ' With no logged-in seller, the first company record is used. If there are none,
                 ' the store fields stay unset.
-                Dim strConexao = StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo)
+                Dim strConexao = StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, Enuns.TipoLocal.Local)
                 Dim cont As New ControleEmpresa(strConexao)
                 cont.Servidor = MireriaConfig.ServidorTipo
                 Dim lista = cont.BuscarTodos

@@ -8,7 +8,7 @@ Imports CalraRio.Mireria.Dao
 Imports CalraRio.Mireria.Fiscal
 Imports CalraRio.Mireria.Fiscal.Interface
 Imports CalraRio.Mireria.Fiscal.Tipos
-Imports CalraRio.Mireria.Kernel
+Imports Mireria.Configuracao.Kernel
 Imports CalraRio.Mireria.Modelos.Dados
 Imports CalraRio.Mireria.Modelos.PAF.Docs
 Imports CalraRio.Mireria.Util

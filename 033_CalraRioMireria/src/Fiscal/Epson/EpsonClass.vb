@@ -658,18 +658,18 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             ' Company fields are cut to the widths the call takes: name 35, address 34, number 5,
             ' district 15, city 30, postal code 8, fax 10 and phone 12. UF goes uncut, and
             ' complement and contact are fixed texts.
-            Dim strEstabel = Left(Util.Sessao.EmpresaLogada.RazaoSocial, 35)
-            Dim strEndereco = Left(Util.Sessao.EmpresaLogada.Endereco, 34)
-            Dim strNumero = Left(Util.Sessao.EmpresaLogada.Numero, 5)
+            Dim strEstabel = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.RazaoSocial, 35)
+            Dim strEndereco = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.Endereco, 34)
+            Dim strNumero = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.Numero, 5)
             Dim strComplemento = " "
-            Dim strBairro = Left(Util.Sessao.EmpresaLogada.Bairro, 15)
-            Dim strCidade = Left(Util.Sessao.EmpresaLogada.Cidade, 30)
-            Dim strCEP = Left(Util.Sessao.EmpresaLogada.CEP, 8)
-            Dim strFax = Left(Util.Sessao.EmpresaLogada.Fax, 10)
-            Dim strFone = Left(Util.Sessao.EmpresaLogada.Fone, 12)
+            Dim strBairro = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.Bairro, 15)
+            Dim strCidade = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.Cidade, 30)
+            Dim strCEP = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.CEP, 8)
+            Dim strFax = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.Fax, 10)
+            Dim strFone = Left(Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.Fone, 12)
             Dim strContato = "O MESMO"
 
-            mRetorno = InterfaceEpson.EPSON_Config_Dados_Sintegra(strEstabel, strEndereco, strNumero, strComplemento, strBairro, strCidade, strCEP, Util.Sessao.EmpresaLogada.UF, strFax, strFone, strContato)
+            mRetorno = InterfaceEpson.EPSON_Config_Dados_Sintegra(strEstabel, strEndereco, strNumero, strComplemento, strBairro, strCidade, strCEP, Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada.UF, strFax, strFone, strContato)
 
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Config_Dados_Sintegra")
 

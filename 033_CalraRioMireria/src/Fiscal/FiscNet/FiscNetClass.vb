@@ -122,11 +122,11 @@ Public Class FiscNetClass
     End Function
 
     <DllImport("DLLG2.dll", EntryPoint:="DLLG2_ObtemNomeErro", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
-    Private Shared Function DLLG2_ObtemNomeErro(CanalSerial As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef NomeErro As String, TamanhoNomeErro As Integer) As String
+    Private Shared Function DLLG2_ObtemNomeErro(CanalSerial As Integer, ByVal NomeErro As String, TamanhoNomeErro As Integer) As String
     End Function
 
     <DllImport("DLLG2.dll", EntryPoint:="DLLG2_ObtemCircunstancia", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
-    Private Shared Function DLLG2_ObtemCircunstancia(CanalSerial As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef Circunstancia As String, TamanhoNomeErro As Integer) As String
+    Private Shared Function DLLG2_ObtemCircunstancia(CanalSerial As Integer, ByVal Circunstancia As String, TamanhoNomeErro As Integer) As String
     End Function
 
     <DllImport("DLLG2.dll", EntryPoint:="DLLG2_ObtemRetornos", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
@@ -155,7 +155,7 @@ Public Class FiscNetClass
     End Sub
 
     <DllImport("DLLG2.dll", EntryPoint:="DLLG2_AdicionaParam", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
-    Private Shared Sub DLLG2_AdicionaParam(CanalSerial As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef NomeParam As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef ValorParam As String, TipoParam As Integer)
+    Private Shared Sub DLLG2_AdicionaParam(CanalSerial As Integer, ByVal NomeParam As String, ByVal ValorParam As String, TipoParam As Integer)
     End Sub
 
     <DllImport("DLLG2.dll", EntryPoint:="DLLG2_SetaArquivoLog", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
@@ -267,34 +267,34 @@ Public Class FiscNetClass
             End Try
 
             If tipoGerencial = Gerenciais.Geral Then
-                AbrirGerencial(1)
+                AbrirGerencial(CShort(1))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.MeiosPagto Then
-                AbrirGerencial(2)
+                AbrirGerencial(CShort(2))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.IdentPafEcf Then
-                AbrirGerencial(3)
+                AbrirGerencial(CShort(3))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.DavEmitidos Then
-                AbrirGerencial(4)
+                AbrirGerencial(CShort(4))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.ConferenciaMesa Then
-                AbrirGerencial(5)
+                AbrirGerencial(CShort(5))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.MesasAbertas Then
-                AbrirGerencial(6)
+                AbrirGerencial(CShort(6))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.TransferenciaEntreMesas Then
-                AbrirGerencial(7)
+                AbrirGerencial(CShort(7))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.AbastecimentosPendentes Then
-                AbrirGerencial(8)
+                AbrirGerencial(CShort(8))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.ControleEncerrantes Then
-                AbrirGerencial(9)
+                AbrirGerencial(CShort(9))
                 Exit Sub
             ElseIf tipoGerencial = Gerenciais.CartaoPresente Then
-                AbrirGerencial(10)
+                AbrirGerencial(CShort(10))
                 Exit Sub
             End If
         Catch ex As Exception

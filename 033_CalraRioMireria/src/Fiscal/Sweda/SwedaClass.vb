@@ -1303,9 +1303,9 @@ Namespace Fiscal.Sweda
             ImprimirLinhaRelatorio(vbCrLf & "Operações fiscais: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
             ImprimirLinhaRelatorio("------------------------------------------------")
 
-            Dim dadosLista As New Dados.TotaisPorFormaAgrupado
+            Dim dadosLista As New Modelos.Dados.TotaisPorFormaAgrupado
 
-            Dim tot1 As Dados.TotaisPorForma = Nothing
+            Dim tot1 As Modelos.Dados.TotaisPorForma = Nothing
             For Each tot1 In lista
                 dadosLista.Add(tot1.IdDoc, tot1.ValorAcumulado)
 
@@ -1334,7 +1334,7 @@ Namespace Fiscal.Sweda
 
             Dim lista2 As ArrayList = Nothing
 
-            For Each tot2 As Dados.TotaisPorForma In lista2
+            For Each tot2 As Modelos.Dados.TotaisPorForma In lista2
                 dadosLista.Add(tot2.IdDoc, tot2.ValorAcumulado)
 
                 Dim espacos1 As Integer = 15
@@ -1365,7 +1365,7 @@ Namespace Fiscal.Sweda
             ImprimirLinhaRelatorio(vbCrLf & "Totalizador no periodo: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
 
             Dim total As Decimal = 0
-            For Each t As Dados.TotaisPorForma In lista
+            For Each t As Modelos.Dados.TotaisPorForma In lista
                 total += t.ValorAcumulado
             Next
 

@@ -1117,9 +1117,9 @@ Namespace TEF.Core
         End Function
 
         Private Sub Condicao_712(ByVal transacao As TransacaoTD, ByVal gerencial As Boolean)
-            ' With a reduced coupon, the full customer copy is printed. Otherwise the plain
+            ' With a customer copy (712), it is printed. Otherwise the plain
             ' receipt lines are printed and recorded as the store copy.
-            If GetVerificarRegistro(transacao.TamanhoCupomReduzido) Then
+            If GetVerificarRegistro(transacao.TamanhoViaCliente) Then
                 ImprimirBuffer(transacao.ViaCliente, gerencial, transacao.Header)
                 transacao.ViaClienteImpressa.Clear()
                 transacao.ViaClienteImpressa.AddRange(transacao.ViaCliente)

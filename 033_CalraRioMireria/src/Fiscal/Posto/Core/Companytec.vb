@@ -18,11 +18,11 @@ Public Class Companytec
 
     Declare Function VB_ReceiveText Lib "companytec.dll" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef st As String) As Int16
 
-    Declare Function VB_OpenSocket Lib "companytec.dll" (ByRef ip As String) As Int16
+    Declare Function VB_OpenSocket Lib "companytec.dll" (<MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef:=GetType(AnsiBStrMarshaler))> ByRef ip As String) As Int16
 
     Declare Function VB_CloseSocket Lib "companytec.dll" () As Int16
 
-    Declare Function VB_ReadSale Lib "companytec.dll" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef st As String) As Int16
+    Declare Function VB_ReadSale Lib "companytec.dll" (<MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef:=GetType(AnsiBStrMarshaler))> ByRef st As String) As Int16
 
     Declare Function VB_NextSale Lib "companytec.dll" () As Int16
 

@@ -1,5 +1,6 @@
 Option Compare Text
 Imports System.Runtime.CompilerServices
+Imports System.Runtime.InteropServices
 Imports Mireria.Configuracao
 Imports Mireria.DataManager.Modelo
 
@@ -9,12 +10,12 @@ Namespace Fiscal.Posto.Core
 ''' </summary>
 Public Class VWTech
 
-    Private Declare Function GetAbastecimento Lib "ControlTech32.dll" (ByRef Abastecimento As String) As Integer
+    Private Declare Function GetAbastecimento Lib "ControlTech32.dll" (<MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef:=GetType(AnsiBStrMarshaler))> ByRef Abastecimento As String) As Integer
     
     
     '#### FUNÇÕES COMUNICAÇÃO ####
 
-    Private Declare Function InicializaCom Lib "ControlTech32.dll" (ByVal PortaCom As Integer, ByRef Host_IP As String, ByVal PortaIP As Integer) As Integer
+    Private Declare Function InicializaCom Lib "ControlTech32.dll" (ByVal PortaCom As Integer, <MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef:=GetType(AnsiBStrMarshaler))> ByRef Host_IP As String, ByVal PortaIP As Integer) As Integer
 
     Private Declare Function FinalizaCom Lib "ControlTech32.dll" () As Integer
 

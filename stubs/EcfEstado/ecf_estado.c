@@ -1,0 +1,284 @@
+/* Coupon state of the fiscal printer stand-ins (see ecf_estado.h): what a printer keeps and
+ * prints, written line by line to the file named by ECF_STANDIN_ARQUIVO so that a test can read
+ * what was printed. ECF_STANDIN_DESLIGADA=1 turns the printer "off". */
+#include <stdarg.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <ctype.h>
+#include "ecf_estado.h"
+
+EcfEstado ecf;
+
+int ecf_ligada(void)
+{
+    const char *v = getenv("ECF_STANDIN_DESLIGADA");
+    return !(v && *v && strcmp(v, "0") != 0);
+}
+
+void ecf_registrar(const char *fmt, ...)
+{
+    const char *nome = getenv("ECF_STANDIN_ARQUIVO");
+    if (!nome || !*nome) return;
+    FILE *f = fopen(nome, "a");
+    if (!f) return;
+    va_list ap;
+    va_start(ap, fmt);
+    vfprintf(f, fmt, ap);
+    va_end(ap);
+    fputc('\n', f);
+    fclose(f);
+}
+
+static const char *real(long long milesimos)
+{
+    static char buf[4][40];
+    static int i;
+    char *b = buf[i++ & 3];
+    long long c = (milesimos >= 0 ? milesimos + 5 : milesimos - 5) / 10;
+    snprintf(b, 40, "%s%lld.%02lld", c < 0 ? "-" : "", llabs(c) / 100, llabs(c) % 100);
+    return b;
+}
+
+long long ecf_valor(const char *texto, int casas)
+{
+    if (!texto) return 0;
+    const char *sep = NULL;
+    for (const char *p = texto; *p; p++) if (*p == ',' || *p == '.') sep = p;
+    long long inteiro = 0, frac = 0;
+    int nfrac = 0, negativo = 0;
+    for (const char *p = texto; *p && (!sep || p < sep); p++) {
+        if (*p == '-') negativo = 1;
+        if (isdigit((unsigned char)*p)) inteiro = inteiro * 10 + (*p - '0');
+    }
+    if (sep) {
+        for (const char *p = sep + 1; *p; p++)
+            if (isdigit((unsigned char)*p) && nfrac < 3) { frac = frac * 10 + (*p - '0'); nfrac++; }
+        while (nfrac < 3) { frac *= 10; nfrac++; }
+        long long v = inteiro * 1000 + frac;
+        return negativo ? -v : v;
+    }
+    long long v = inteiro;
+    for (int k = casas; k < 3; k++) v *= 10;
+    for (int k = 3; k < casas; k++) v /= 10;
+    return negativo ? -v : v;
+}
+
+long long ecf_subtotal(void) { return ecf.total - ecf.desconto + ecf.acrescimo; }
+
+void ecf_copiar(char *buffer, const char *texto)
+{
+    if (!buffer) return;
+    size_t n = strlen(buffer), t = strlen(texto);
+    if (t > n) t = n;
+    memcpy(buffer, texto, t);
+    buffer[t] = 0;
+}
+
+void ecf_numero(char *buffer, long long valor, int digitos)
+{
+    char b[40];
+    snprintf(b, sizeof b, "%0*lld", digitos, valor);
+    ecf_copiar(buffer, b);
+}
+
+static int documento_aberto(void)
+{
+    return ecf.cupom_aberto || ecf.relatorio_aberto || ecf.vinculado_aberto || ecf.nao_fiscal_aberto;
+}
+
+int ecf_abrir_cupom(const char *consumidor)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (ecf.cupom_aberto) return ECF_CUPOM_ABERTO;
+    if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
+    memset(ecf.item_cancelado, 0, sizeof ecf.item_cancelado);
+    ecf.cupom_aberto = 1; ecf.totalizado = 0;
+    ecf.itens = ecf.itens_cancelados = 0;
+    ecf.total = ecf.desconto = ecf.acrescimo = ecf.pago = 0;
+    ecf.coo++; ecf.ccf++;
+    ecf_registrar("CUPOM ABERTO COO=%06d CCF=%06d CONSUMIDOR=%s", ecf.coo, ecf.ccf, consumidor ? consumidor : "");
+    return ECF_OK;
+}
+
+int ecf_vender(const char *codigo, const char *descricao, const char *aliquota, long long quantidade, long long preco)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
+    if (ecf.totalizado) return ECF_TOTALIZADO;
+    if (ecf.itens >= 999) return ECF_ITEM_INVALIDO;
+    long long valor = (quantidade * preco + 500) / 1000;
+    valor = (valor + 5) / 10 * 10;
+    ecf.item_valor[++ecf.itens] = valor;
+    ecf.total += valor;
+    ecf_registrar("ITEM %03d %s %s %s QTD=%lld.%03lld PRECO=%s TOTAL=%s", ecf.itens, codigo ? codigo : "",
+                  descricao ? descricao : "", aliquota ? aliquota : "", quantidade / 1000, quantidade % 1000, real(preco), real(valor));
+    return ECF_OK;
+}
+
+int ecf_cancelar_item(int numero)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
+    if (ecf.totalizado) return ECF_TOTALIZADO;
+    if (numero == 0) numero = ecf.itens;
+    if (numero < 1 || numero > ecf.itens || ecf.item_cancelado[numero]) return ECF_ITEM_INVALIDO;
+    ecf.item_cancelado[numero] = 1;
+    ecf.itens_cancelados++;
+    ecf.total -= ecf.item_valor[numero];
+    ecf_registrar("ITEM %03d CANCELADO VALOR=%s", numero, real(ecf.item_valor[numero]));
+    return ECF_OK;
+}
+
+int ecf_totalizar(long long desconto, long long acrescimo)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
+    if (ecf.totalizado) return ECF_TOTALIZADO;
+    if (ecf.itens == ecf.itens_cancelados) return ECF_SEM_ITEM;
+    ecf.desconto = desconto; ecf.acrescimo = acrescimo; ecf.totalizado = 1;
+    ecf_registrar("SUBTOTAL %s DESCONTO=%s ACRESCIMO=%s TOTAL=%s", real(ecf.total), real(desconto), real(acrescimo), real(ecf_subtotal()));
+    return ECF_OK;
+}
+
+int ecf_pagar(const char *forma, long long valor)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
+    if (!ecf.totalizado) return ECF_NAO_TOTALIZADO;
+    ecf.pago += valor;
+    ecf_registrar("PAGAMENTO %s %s", forma ? forma : "", real(valor));
+    return ECF_OK;
+}
+
+int ecf_fechar(const char *mensagem)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
+    if (!ecf.totalizado) return ECF_NAO_TOTALIZADO;
+    if (ecf.pago < ecf_subtotal()) return ECF_PAGAMENTO_FALTA;
+    if (mensagem && *mensagem) ecf_registrar("MENSAGEM %s", mensagem);
+    ecf.grande_total += ecf_subtotal();
+    ecf.venda_bruta_dia += ecf_subtotal();
+    ecf_registrar("CUPOM FECHADO COO=%06d CCF=%06d TOTAL=%s PAGO=%s TROCO=%s", ecf.coo, ecf.ccf,
+                  real(ecf_subtotal()), real(ecf.pago), real(ecf.pago - ecf_subtotal()));
+    ecf.cupom_aberto = ecf.totalizado = 0;
+    ecf.ultimo_cancelado = 0;
+    return ECF_OK;
+}
+
+int ecf_cancelar(void)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (ecf.cupom_aberto) {
+        ecf_registrar("CUPOM CANCELADO COO=%06d CCF=%06d TOTAL=%s", ecf.coo, ecf.ccf, real(ecf_subtotal()));
+        ecf.cupom_aberto = ecf.totalizado = 0;
+        ecf.ultimo_cancelado = 1;
+        return ECF_OK;
+    }
+    if (ecf.ccf == 0 || ecf.ultimo_cancelado) return ECF_NADA_A_CANCELAR;
+    /* the last coupon, already closed: its cancellation is a document of its own */
+    ecf.coo++;
+    ecf.grande_total -= ecf_subtotal();
+    ecf.venda_bruta_dia -= ecf_subtotal();
+    ecf_registrar("CUPOM CANCELADO COO=%06d CCF=%06d TOTAL=%s", ecf.coo, ecf.ccf, real(ecf_subtotal()));
+    ecf.ultimo_cancelado = 1;
+    return ECF_OK;
+}
+
+int ecf_abrir_relatorio(const char *nome)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (ecf.cupom_aberto) return ECF_CUPOM_ABERTO;
+    if (ecf.relatorio_aberto) return ECF_OK;
+    if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
+    ecf.relatorio_aberto = 1; ecf.coo++; ecf.gnf++; ecf.grg++;
+    ecf_registrar("RELATORIO GERENCIAL %s COO=%06d GNF=%06d GRG=%06d", nome ? nome : "", ecf.coo, ecf.gnf, ecf.grg);
+    return ECF_OK;
+}
+
+int ecf_linha_relatorio(const char *texto)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.relatorio_aberto && !ecf.vinculado_aberto && ecf_abrir_relatorio("") != ECF_OK) return ECF_RELATORIO_FECHADO;
+    ecf_registrar("LINHA %s", texto ? texto : "");
+    return ECF_OK;
+}
+
+int ecf_fechar_relatorio(void)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.relatorio_aberto) return ECF_RELATORIO_FECHADO;
+    ecf.relatorio_aberto = 0;
+    ecf_registrar("RELATORIO FECHADO COO=%06d", ecf.coo);
+    return ECF_OK;
+}
+
+int ecf_abrir_vinculado(const char *forma, long long valor)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
+    ecf.vinculado_aberto = 1; ecf.coo++; ecf.gnf++; ecf.cdc++;
+    ecf_registrar("VINCULADO %s %s COO=%06d CDC=%06d", forma ? forma : "", real(valor), ecf.coo, ecf.cdc);
+    return ECF_OK;
+}
+
+int ecf_fechar_vinculado(void)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.vinculado_aberto) return ECF_RELATORIO_FECHADO;
+    ecf.vinculado_aberto = 0;
+    ecf_registrar("VINCULADO FECHADO COO=%06d", ecf.coo);
+    return ECF_OK;
+}
+
+int ecf_movimento(const char *tipo, const char *forma, long long valor)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
+    ecf.coo++; ecf.gnf++;
+    ecf_registrar("%s %s %s COO=%06d GNF=%06d", tipo, forma ? forma : "", real(valor), ecf.coo, ecf.gnf);
+    return ECF_OK;
+}
+
+int ecf_leitura_x(const char *arquivo)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
+    ecf.coo++; ecf.gnf++;
+    char texto[512];
+    snprintf(texto, sizeof texto, "LEITURA X COO=%06d GNF=%06d CRZ=%06d VENDA BRUTA=%s GT=%s",
+             ecf.coo, ecf.gnf, ecf.crz, real(ecf.venda_bruta_dia), real(ecf.grande_total));
+    ecf_registrar("%s", texto);
+    if (arquivo && *arquivo) {
+        FILE *f = fopen(arquivo, "w");
+        if (!f) return ECF_DOCUMENTO_ABERTO;
+        fprintf(f, "%s\r\n", texto);
+        fclose(f);
+    }
+    return ECF_OK;
+}
+
+int ecf_reducao_z(void)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (ecf.cupom_aberto) return ECF_CUPOM_ABERTO;
+    ecf.coo++; ecf.crz++;
+    ecf_registrar("REDUCAO Z COO=%06d CRZ=%06d VENDA BRUTA=%s GT=%s", ecf.coo, ecf.crz, real(ecf.venda_bruta_dia), real(ecf.grande_total));
+    ecf.venda_bruta_dia = 0;
+    return ECF_OK;
+}
+
+int ecf_gaveta(void)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    ecf_registrar("GAVETA");
+    return ECF_OK;
+}
+
+int ecf_texto(const char *texto)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    ecf_registrar("TEXTO %s", texto ? texto : "");
+    return ECF_OK;
+}

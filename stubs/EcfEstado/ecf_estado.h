@@ -1,0 +1,60 @@
+/* Coupon state shared by the fiscal printer stand-ins (stubs/BemaFI32, stubs/InterfaceEpsonNF,
+ * stubs/CONVECF, stubs/MP2032, ...): each library compiles ecf_estado.c in and translates its own
+ * calls and return codes to these. Amounts are kept in thousandths of a real. */
+#ifndef ECF_ESTADO_H
+#define ECF_ESTADO_H
+
+enum {
+    ECF_OK = 0,
+    ECF_DESLIGADA,          /* the printer does not answer */
+    ECF_CUPOM_ABERTO,       /* a coupon is already open */
+    ECF_CUPOM_FECHADO,      /* no coupon open */
+    ECF_SEM_ITEM,           /* coupon without items */
+    ECF_NAO_TOTALIZADO,     /* payment before the subtotal */
+    ECF_TOTALIZADO,         /* item or subtotal after the subtotal */
+    ECF_PAGAMENTO_FALTA,    /* closing before the total is paid */
+    ECF_ITEM_INVALIDO,      /* no such item, or already cancelled */
+    ECF_RELATORIO_FECHADO,  /* no report open */
+    ECF_DOCUMENTO_ABERTO,   /* another document (report, voucher) is open */
+    ECF_NADA_A_CANCELAR
+};
+
+typedef struct {
+    int cupom_aberto, totalizado, relatorio_aberto, vinculado_aberto, nao_fiscal_aberto;
+    int itens, itens_cancelados;
+    long long total, desconto, acrescimo, pago; /* thousandths */
+    long long item_valor[1000];
+    int item_cancelado[1000];
+    int coo, ccf, gnf, grg, cdc, crz, cro;
+    long long grande_total, venda_bruta_dia;
+    int ultimo_cancelado;
+} EcfEstado;
+
+extern EcfEstado ecf;
+
+int ecf_ligada(void);                       /* 0 while ECF_STANDIN_DESLIGADA is set (not "0") */
+void ecf_registrar(const char *fmt, ...);   /* one line appended to $ECF_STANDIN_ARQUIVO */
+long long ecf_valor(const char *texto, int casas); /* "12,34", "12.34", or digits with casas implied decimals */
+long long ecf_subtotal(void);               /* items - discount + surcharge */
+void ecf_copiar(char *buffer, const char *texto);  /* into a caller's preset buffer, never past its length */
+void ecf_numero(char *buffer, long long valor, int digitos);
+
+int ecf_abrir_cupom(const char *consumidor);
+int ecf_vender(const char *codigo, const char *descricao, const char *aliquota, long long quantidade, long long preco);
+int ecf_cancelar_item(int numero);          /* 0 = last item */
+int ecf_totalizar(long long desconto, long long acrescimo);
+int ecf_pagar(const char *forma, long long valor);
+int ecf_fechar(const char *mensagem);
+int ecf_cancelar(void);
+int ecf_abrir_relatorio(const char *nome);
+int ecf_linha_relatorio(const char *texto);
+int ecf_fechar_relatorio(void);
+int ecf_abrir_vinculado(const char *forma, long long valor);
+int ecf_fechar_vinculado(void);
+int ecf_movimento(const char *tipo, const char *forma, long long valor); /* SANGRIA, SUPRIMENTO, RECEBIMENTO */
+int ecf_leitura_x(const char *arquivo);     /* printed; also written to arquivo when given */
+int ecf_reducao_z(void);
+int ecf_gaveta(void);
+int ecf_texto(const char *texto);           /* free text of a non-fiscal printer */
+
+#endif

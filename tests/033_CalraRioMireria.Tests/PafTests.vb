@@ -1,0 +1,92 @@
+Imports System.IO
+Imports System.Reflection
+Imports Mireria.Configuracao
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Fiscal
+Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
+
+''' <summary>
+''' The PAF-ECF menu (frmMenuFiscal) on the Bematech driver and its stand-in (stubs/BemaFI32): what
+''' the printer did lands in the file ECF_STANDIN_ARQUIVO names. In EcfTests' collection, as both
+''' use the one printer of the process.
+''' </summary>
+<Collection("ECF")>
+Public Class PafTests
+    Implements IDisposable
+
+    Private ReadOnly Arquivo As String = Path.GetTempFileName()
+
+    ''' <summary>The settings go where InicioTests puts them, whichever class touches them first.</summary>
+    Shared Sub New()
+        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(InicioTests).TypeHandle)
+    End Sub
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("ECF_STANDIN_ARQUIVO", Arquivo)
+        Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
+        MireriaConfig.NFCe_Ativado = False
+        MireriaConfig.SAT_Ativado = False
+        MireriaConfig.MEI_Ativado = False
+        MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
+        ECF.SetInstancia()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
+        File.Delete(Arquivo)
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a button of the menu while a timer answers the dialogs it opens: the report picker
+    ''' through escolher, the message boxes by closing them; answers the messages shown.
+    ''' </summary>
+    Private Shared Function Clicar(botao As Func(Of frmMenuFiscal, Button), Optional escolher As Action(Of frmMemoriaFiscal) = Nothing) As List(Of String)
+        Dim mensagens As New List(Of String)
+        Dim campo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Using menu As New frmMenuFiscal, relogio As New Timer With {.Interval = 100}
+            AddHandler relogio.Tick, Sub()
+                                         For Each janela In Application.OpenForms.Cast(Of Form)().ToList()
+                                             If campo.DeclaringType.IsInstanceOfType(janela) Then
+                                                 mensagens.Add(CStr(campo.GetValue(janela)))
+                                                 janela.Close()
+                                             ElseIf TypeOf janela Is frmMemoriaFiscal AndAlso escolher IsNot Nothing Then
+                                                 Dim picker = CType(janela, frmMemoriaFiscal)
+                                                 escolher(picker)
+                                                 escolher = Nothing
+                                                 ' Clicked after this tick: a message box it opens needs the timer free.
+                                                 picker.BeginInvoke(New Action(AddressOf picker.btnConfirmar.PerformClick))
+                                             End If
+                                         Next
+                                     End Sub
+            menu.Show()
+            relogio.Start()
+            botao(menu).PerformClick()
+            Application.DoEvents()
+        End Using
+        Return mensagens
+    End Function
+
+    <Fact>
+    Public Sub LeituraXDoMenuSaiNaImpressoraEDesligadaMostraOErro()
+        Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", "1")
+        Assert.Equal({"Erro de comunicação com o ECF."}, Clicar(Function(m) m.btnLeituraX))
+        Assert.DoesNotContain("LEITURA X", File.ReadAllText(Arquivo))
+
+        Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
+        Assert.Equal({"Concluído"}, Clicar(Function(m) m.btnLeituraX))
+        Assert.Matches("LEITURA X COO=\d{6}", File.ReadAllText(Arquivo))
+    End Sub
+
+    <Fact>
+    Public Sub MemoriaFiscalPorReducoesSaiNaImpressora()
+        Dim mensagens = Clicar(Function(m) m.btnMemoriaFiscal, Sub(f)
+                                                                  f.cbTipo.Text = "SIMPLES"
+                                                                  f.cbTipoIntervalo.Text = "CRZ"
+                                                                  f.nudInicial.Value = 3
+                                                                  f.nudFinal.Value = 7
+                                                              End Sub)
+        Assert.Equal({"Concluído."}, mensagens)
+        Assert.Contains("MEMORIA FISCAL 3 7", File.ReadAllText(Arquivo))
+    End Sub
+
+End Class

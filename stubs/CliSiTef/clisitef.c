@@ -16,6 +16,7 @@
 #include <string.h>
 #include <time.h>
 #include <pthread.h>
+#include "../TefCartao/luhn.h"
 
 #define MAX_VENDAS 256
 
@@ -53,19 +54,6 @@ static long ler_centavos(const char *valor)
     if (casas < 0) return inteiro;
     if (casas == 1) fracao *= 10;
     return inteiro * 100 + fracao;
-}
-
-static int luhn(const char *numero)
-{
-    int soma = 0, dobra = 0, n = (int)strlen(numero);
-    if (n < 13 || n > 19) return 0;
-    for (int i = n - 1; i >= 0; i--) {
-        if (!isdigit((unsigned char)numero[i])) return 0;
-        int d = numero[i] - '0';
-        if (dobra) { d *= 2; if (d > 9) d -= 9; }
-        soma += d; dobra = !dobra;
-    }
-    return soma % 10 == 0;
 }
 
 static void copiar(char *destino, const char *origem, size_t tamanho)

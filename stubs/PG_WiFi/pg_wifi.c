@@ -17,6 +17,7 @@
 #include <string.h>
 #include <time.h>
 #include <pthread.h>
+#include "../TefCartao/luhn.h"
 #include <sys/stat.h>
 
 #define RET_OK 0
@@ -99,19 +100,6 @@ static int sem_papel(int idx)
 {
     char arq[1200]; struct stat st; caminho(arq, sizeof arq, "sem_papel", idx);
     return stat(arq, &st) == 0;
-}
-
-static int luhn(const char *n)
-{
-    int soma = 0, dobra = 0, len = (int)strlen(n);
-    if (len < 13 || len > 19) return 0;
-    for (int i = len - 1; i >= 0; i--) {
-        if (!isdigit((unsigned char)n[i])) return 0;
-        int d = n[i] - '0';
-        if (dobra) { d *= 2; if (d > 9) d -= 9; }
-        soma += d; dobra = !dobra;
-    }
-    return soma % 10 == 0;
 }
 
 static long so_digitos(const char *v)

@@ -13,6 +13,7 @@
 #include <stdlib.h>
 #include <string.h>
 #include <pthread.h>
+#include "../TefCartao/luhn.h"
 
 #define ST_COLETA_PARCELAS 0xFC01
 #define ST_CUPOM 0xFC02
@@ -43,19 +44,6 @@ static void msg(const char *op1, const char *op2)
     snprintf(ultima.Op1, sizeof ultima.Op1, "%s", op1);
     snprintf(ultima.Op2, sizeof ultima.Op2, "%s", op2);
     snprintf(ultima.Cl2, sizeof ultima.Cl2, "%s", op2);
-}
-
-static int luhn(const char *n)
-{
-    int soma = 0, dobra = 0, len = (int)strlen(n);
-    if (len < 13 || len > 19) return 0;
-    for (int i = len - 1; i >= 0; i--) {
-        if (!isdigit((unsigned char)n[i])) return 0;
-        int d = n[i] - '0';
-        if (dobra) { d *= 2; if (d > 9) d -= 9; }
-        soma += d; dobra = !dobra;
-    }
-    return soma % 10 == 0;
 }
 
 static long digitos(const char *v) { long r = 0; for (; v && *v; v++) if (isdigit((unsigned char)*v)) r = r * 10 + (*v - '0'); return r; }

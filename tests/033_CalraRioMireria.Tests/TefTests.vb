@@ -161,10 +161,23 @@ Public Class TefTests
                                              End If
                                          Next
                                      End Sub
+            TelaNestaThread()
             relogio.Start()
             Return acao()
         End Using
     End Function
+
+    ''' <summary>
+    ''' The program has one UI thread; the tests run on pool threads. Mono's WindowsFormsSynchronizationContext
+    ''' posts through one control made on the first thread that made a control, so that control is made again
+    ''' here and the SiTef window's background worker reports back to the thread that shows it.
+    ''' </summary>
+    Private Shared Sub TelaNestaThread()
+        Dim controle As New Control()
+        controle.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, controle)
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+    End Sub
 
     <Fact>
     Public Sub GerenciadorParadoInterrompeAntesDaVenda()

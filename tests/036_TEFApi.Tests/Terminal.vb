@@ -26,10 +26,23 @@ Friend Module Terminal
                                              If janela.GetType().Assembly Is GetType(TEFApi.ITEF).Assembly Then responder(janela)
                                          Next
                                      End Sub
+            TelaNestaThread()
             relogio.Start()
             Return acao()
         End Using
     End Function
+
+    ''' <summary>
+    ''' The program has one UI thread; the tests run on pool threads. Mono's WindowsFormsSynchronizationContext
+    ''' posts through one control made on the first thread that made a control, so that control is made again
+    ''' here and the windows' background workers report back to the thread that shows them.
+    ''' </summary>
+    Private Sub TelaNestaThread()
+        Dim controle As New Control()
+        controle.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, controle)
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+    End Sub
 
     ''' <summary>Picks the terminal in the PG Wi-Fi terminal picker and confirms it.</summary>
     Public Function EscolherTerminal(indice As Integer) As Action(Of Form)

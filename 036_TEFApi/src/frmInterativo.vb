@@ -135,9 +135,9 @@ Public Class frmInterativo
     Private Sub New()
         ' This call is required by the designer.
         InitializeComponent()
-        ' Turns off the cross-thread check, because the worker thread sets label texts directly
-        ' through SetMenu, SetTituloMenu and SetMensagemOperador. Only the text box changes go
-        ' through Utils.InvokeAction.
+        ' Turns off the cross-thread check for what the worker thread still touches directly. The
+        ' label texts of SetMenu, SetTituloMenu and SetMensagemOperador and the text box changes go
+        ' through Utils.InvokeAction to the form's thread (Mono's drawing is not thread-safe).
         CheckForIllegalCrossThreadCalls = False
         ' Add any initialization after the InitializeComponent() call.
     End Sub
@@ -622,7 +622,7 @@ Public Class frmInterativo
     Private Sub SetMensagemCliente(msg As String)
     End Sub
     Private Sub SetMensagemOperador(msg As String)
-        lbMensagemOperador.Text = msg
+        Utils.InvokeAction(Me, Sub() lbMensagemOperador.Text = msg)
 
         ' The match is case-sensitive and only ever sets the flag; clearing it happens after the
         ' count is read.
@@ -632,7 +632,7 @@ Public Class frmInterativo
     End Sub
 
     Private Sub SetTituloMenu(msg As String)
-        lbMenu.Text = msg
+        Utils.InvokeAction(Me, Sub() lbMenu.Text = msg)
     End Sub
 
     ''' <summary>
@@ -674,7 +674,7 @@ Public Class frmInterativo
 
 
     Private Sub SetMenu(msg As String)
-        lbMenu.Text = msg
+        Utils.InvokeAction(Me, Sub() lbMenu.Text = msg)
     End Sub
 
     Private Sub SetValorInicialBuffer()
@@ -687,11 +687,11 @@ Public Class frmInterativo
     End Sub
 
     Private Sub PrcessamentoIniciadoSetLayout()
-        lbAtalhos.Text = String.Format("ESC - VOLTAR{0}F2 -CANCELAR{0}", vbCrLf)
+        Utils.InvokeAction(Me, Sub() lbAtalhos.Text = String.Format("ESC - VOLTAR{0}F2 -CANCELAR{0}", vbCrLf))
     End Sub
 
     Private Sub ProcessamentoFinalizadoSetLayout()
-        lbAtalhos.Text = String.Format("ESC - VOLTAR{0}F2 -CANCELAR{0}F4 -SAIR", vbCrLf)
+        Utils.InvokeAction(Me, Sub() lbAtalhos.Text = String.Format("ESC - VOLTAR{0}F2 -CANCELAR{0}F4 -SAIR", vbCrLf))
     End Sub
 
     Private Sub DefinirLayout()

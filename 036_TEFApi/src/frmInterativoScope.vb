@@ -681,11 +681,11 @@ Public Class frmInterativoScope
     End Sub
 
     Private Sub SetMenu(msg As String)
-        lbMenu.Text = msg
+        Util.Utils.InvokeAction(Me, Sub() lbMenu.Text = msg)
     End Sub
 
     Private Sub SetMensagemOperador(msg As String)
-        lbMensagemOperador.Text = msg
+        Util.Utils.InvokeAction(Me, Sub() lbMensagemOperador.Text = msg)
         ' The match is case-sensitive. Once set, mDigitacaoParcelas stays True for the rest of the
         ' dialog.
         If msg.Contains("numero de parcelas") Then
@@ -737,7 +737,7 @@ Public Class frmInterativoScope
 
 #Region "Ciclo de Vida do Form"
     Private Sub ProcessamentoFinalizadoSetLayout()
-        lbAtalhos.Text = String.Format("ESC - VOLTAR{0}F2 -CANCELAR{0}F4 -SAIR", vbNewLine)
+        Util.Utils.InvokeAction(Me, Sub() lbAtalhos.Text = String.Format("ESC - VOLTAR{0}F2 -CANCELAR{0}F4 -SAIR", vbNewLine))
     End Sub
     ''' <summary>
     ''' Must run before the worker starts. Non-sale types grow the form to 530 high and move it up

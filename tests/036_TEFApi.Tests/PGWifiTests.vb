@@ -5,6 +5,10 @@ Imports TEFApi.PGWifi.Configuracao
 ''' <summary>The PG Wi-Fi POS: the terminal's stand-in reads what the customer does from terminalN.txt.</summary>
 Public Class PGWifiTests
 
+    Shared Sub New()
+        AbrirTela()
+    End Sub
+
     Private ReadOnly mPasta As String = PastaTemporaria()
 
     Private Function Terminal(ParamArray acoes As String()) As PGWifiApi

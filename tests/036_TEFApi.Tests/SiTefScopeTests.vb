@@ -7,6 +7,10 @@ Imports TEFApi.Util.Backup
 ''' <summary>SiTef and Scope: the interactive windows driven through the client libraries' stand-ins.</summary>
 Public Class SiTefScopeTests
 
+    Shared Sub New()
+        AbrirTela()
+    End Sub
+
     Public Sub New()
         BackupWrapper.Pasta = Path.Combine(PastaTemporaria(), "backup")
     End Sub

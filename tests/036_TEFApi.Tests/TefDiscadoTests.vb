@@ -8,6 +8,10 @@ Imports TEFApi.Util.Backup
 Public Class TefDiscadoTests
     Implements IDisposable
 
+    Shared Sub New()
+        AbrirTela()
+    End Sub
+
     Private ReadOnly mPasta As String = PastaTemporaria()
     Private ReadOnly mGerenciador As GerenciadorPadrao
     Private ReadOnly mApi As Api

@@ -14,6 +14,14 @@ Friend Module Terminal
         objeto.GetType().GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(objeto, argumentos)
     End Sub
 
+    ''' <summary>
+    ''' Opens the display before a test class runs the stand-ins: opened only after them, Mono's first
+    ''' connection to Xvfb failed now and then in the window tests that followed.
+    ''' </summary>
+    Public Sub AbrirTela()
+        Call New Control().CreateControl()
+    End Sub
+
     Public Function Controle(Of T As Control)(janela As Form, nome As String) As T
         Return CType(janela.Controls.Find(nome, True).Single(), T)
     End Function

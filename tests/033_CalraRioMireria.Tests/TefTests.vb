@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports Mireria.Configuracao
 Imports Mireria.DataManager.Modelo
 Imports Mireria.DataManager.ModeloTEF
@@ -126,7 +125,7 @@ Public Class TefTests
         TEFApi.Util.Backup.BackupWrapper.Pasta = Path.Combine(mPasta, "backup")
         TefUtil.SetCloseApi()
 
-        Dim venda = NaJanelaSiTef(Function() TefUtil.GetTEFApi().Autorizar(18.4D), "1", "4111111111111111")
+        Dim venda = ComJanelas(Function() TefUtil.GetTEFApi().Autorizar(18.4D), Digitar({"1", "4111111111111111"}))
         Dim transacao As TransacaoTD = TefUtil.ConverterTransacaoPaygoParaTransacaoTd(venda)
         Assert.Equal("0", transacao.Status)
         TefUtil.GetTEFApi().Confirmar(transacao)
@@ -141,42 +140,6 @@ Public Class TefTests
         Assert.Contains("VALOR R$ 18,40", impresso)
         Assert.Contains("NSU: " & transacao.NSU & " AUT: " & transacao.CodigoAutorizacao, impresso)
         Assert.Contains("RELATORIO FECHADO", impresso)
-    End Sub
-
-    ''' <summary>
-    ''' Runs acao while a timer on the test's thread types each entry into the SiTef window when it
-    ''' waits for one, and presses Enter.
-    ''' </summary>
-    Private Shared Function NaJanelaSiTef(Of T)(acao As Func(Of T), ParamArray entradas As String()) As T
-        Dim fila As New Queue(Of String)(entradas)
-        Dim tipo = GetType(TEFApi.frmInterativo)
-        Using relogio As New Timer With {.Interval = 100}
-            AddHandler relogio.Tick, Sub()
-                                         For Each janela In Application.OpenForms.OfType(Of TEFApi.frmInterativo)().ToList()
-                                             Dim caixa = CType(janela.Controls.Find("txtCapturaEntrada", True).Single(), TextBox)
-                                             Dim lida = CBool(tipo.GetField("mEntradaLida", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(janela))
-                                             If fila.Count > 0 AndAlso caixa.Visible AndAlso Not lida Then
-                                                 caixa.Text = fila.Dequeue()
-                                                 tipo.GetMethod("txtCapturaEntrada_KeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(janela, {caixa, New KeyEventArgs(Keys.Enter)})
-                                             End If
-                                         Next
-                                     End Sub
-            TelaNestaThread()
-            relogio.Start()
-            Return acao()
-        End Using
-    End Function
-
-    ''' <summary>
-    ''' The program has one UI thread; the tests run on pool threads. Mono's WindowsFormsSynchronizationContext
-    ''' posts through one control made on the first thread that made a control, so that control is made again
-    ''' here and the SiTef window's background worker reports back to the thread that shows it.
-    ''' </summary>
-    Private Shared Sub TelaNestaThread()
-        Dim controle As New Control()
-        controle.CreateControl()
-        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, controle)
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
     End Sub
 
     <Fact>

@@ -18,9 +18,8 @@ Public Class InicioTests
 
     ''' <summary>The settings go to a mireria.xml of this run's own (Mono's LocalApplicationData).</summary>
     Shared Sub New()
-        ' Opens the display before anything else runs in the test process: opened only later, Mono's
-        ' first connection to Xvfb failed now and then.
-        Call New Control().CreateControl()
+        ' Before anything else runs in the test process (see Terminal.AbrirTela).
+        AbrirTela()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Pasta)
         ProvedorConfiguracao.PATH_COMPATIBILIDADEV1 = IO.Path.Combine(Pasta, "compartilhado", "mireria.xml")
     End Sub

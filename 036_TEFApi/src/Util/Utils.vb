@@ -1,6 +1,6 @@
 Namespace Util
     Public Class Utils
-        ''' <summary>Runs acao on the thread that owns the control (the interactive forms' worker sets the entry box through it).</summary>
+        ''' <summary>Runs acao on the thread that owns the control (the interactive forms' worker sets the entry box and the labels through it).</summary>
         Public Shared Sub InvokeAction(controle As Control, acao As Action)
             ' A control not shown yet has no handle, and Mono then answers InvokeRequired False on any
             ' thread: the nearest parent that has one is asked instead, as .NET does.

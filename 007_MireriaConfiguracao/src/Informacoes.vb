@@ -53,6 +53,11 @@ Public Class Informacoes
     ''' </summary>
     Public Shared Property BriveVoOnLine As Boolean
 
+    ''' <summary>
+    ''' True when the SEFAZ is known to be off line; 003's FormIteracaoServico reads it before sending an NFC-e.
+    ''' </summary>
+    Public Shared Property SefazOFFLINE As Boolean
+
     ' The PAF-ECF developer identification that the fiscal reports and the PAF files print. The
     ' program's files give none of it, so each is empty.
     Public Shared Function CNPJ() As String

@@ -139,10 +139,28 @@ Namespace Modelo
         Public Property NFCeData As Date?
         <IgnorarPropriedade>
         Public Property NFCeProtData As Object
+        ' The note and SEFAZ's answer of the last send (003's NFe classes, which hold XML nodes): kept out of
+        ' Clone's serialization, so a copy of a sent order has neither.
+        <NonSerialized> Private mNFCe_ReqNotaFiscal As Object
+        <NonSerialized> Private mNFCe_RetEventos As Object
         <IgnorarPropriedade>
         Public Property NFCe_ReqNotaFiscal As Object
+            Get
+                Return mNFCe_ReqNotaFiscal
+            End Get
+            Set(value As Object)
+                mNFCe_ReqNotaFiscal = value
+            End Set
+        End Property
         <IgnorarPropriedade>
         Public Property NFCe_RetEventos As Object
+            Get
+                Return mNFCe_RetEventos
+            End Get
+            Set(value As Object)
+                mNFCe_RetEventos = value
+            End Set
+        End Property
 
         <IgnorarPropriedade>
         Public Property MensagemAbastecimento As String

@@ -64,6 +64,9 @@ Namespace Modelo
         Public Property NFCe_ValorBaseICMS As Decimal
         Public Property NFCe_ValorICMS As Decimal
         Public Property NFCe_vICMSDeson As Decimal
+        ''' <summary>The product's ad rem rate of retained single-phase ICMS, copied by 003's Core when the note is built; not stored.</summary>
+        <IgnorarPropriedade>
+        Public Property ICMS_adRemICMSRet As Decimal
         Public Property NFCe_ValorBasePisCofins As Decimal
         Public Property NFCe_ValorPis As Decimal
         Public Property NFCe_ValorCofins As Decimal

@@ -7,7 +7,6 @@ using Mireria.Configuracao;
 using System.Windows.Forms;
 using Mireria.DataManager.Modelo;
 using Mireria.DataManager.Controle;
-using MIRERIA.InformacoesFiscais;
 using NFeManager.Impressao;
 using Mireria.ApiFiscalNFeManager.Util;
 using System.Linq;
@@ -22,10 +21,10 @@ using System.Threading.Tasks;
 using Mireria.ApiFiscalNFeManager.Emissao;
 using MensagensAjuda;
 using static Mireria.ApiFiscalNFeManager.Telemetria.Core;
+using Telemetria = Mireria.ApiFiscalNFeManager.Telemetria;
 using Mireria.Configuracao.Enuns;
 using System.Globalization;
 using System.Text.RegularExpressions;
-using Mireria.ApiFiscalNFeManager.Util.Gerenciadores;
 using System.Drawing;
 using PrintManager.PrintManager;
 
@@ -315,7 +314,7 @@ namespace ApiFiscalNFeManager
         private void EnviarContingencia(ref ReqNotaFiscal nota, ref Pedido pedido, ref RetEventos retornoEnvio)
         {
             nota.ContingenciaJustificativa = MireriaConfig.NFCe_MotivoContigencia;
-            nota.TipoEmissao = enumTipoEmissao.Contingecia_off_line_da_NFC_e;
+            nota.TipoEmissao = enumTipoEmissao.Emissao9;
             if (string.IsNullOrEmpty(MireriaConfig.NFCe_DataHoraContigencia) || MireriaConfig.NFCe_DataHoraContigencia == "  /  /    T  :  :")
             {
                 Pedido.NFCe_DataHoraContingencia = DateTime.Now;
@@ -450,7 +449,7 @@ namespace ApiFiscalNFeManager
             {
                 // An XSD error is stored as an empty cStat. An empty cStat hides the contingency
                 // button and is passed as the help-screen code.
-                _cstatAtual = ((NFeManager.Integracao.Models.RetBase)retornoEnvio).ListaErros.FirstOrDefault().Codigo == enumCodigoEventoCancelamento.XSD.ToString() ? string.Empty : ((NFeManager.Integracao.Models.RetBase)retornoEnvio).ListaErros.FirstOrDefault().Codigo;
+                _cstatAtual = ((NFeManager.Integracao.Models.RetBase)retornoEnvio).ListaErros.FirstOrDefault().Codigo == "XSD" ? string.Empty : ((NFeManager.Integracao.Models.RetBase)retornoEnvio).ListaErros.FirstOrDefault().Codigo;
             }
             else
             {
@@ -623,7 +622,7 @@ namespace ApiFiscalNFeManager
                 ReqNotaFiscal nota = ApiFiscalNFeManager.Emissao.Core.GerarDocumentoFiscal(ref pedido);
 
                 // Emissão em contingência
-                if (MireriaConfig.NFCe_TipoEmissao == (int)enumTipoEmissao.Contingecia_off_line_da_NFC_e)
+                if (MireriaConfig.NFCe_TipoEmissao == (int)enumTipoEmissao.Emissao9)
                 {
                     EnviarContingencia(ref nota, ref pedido, ref retornoEnvio);
                 }
@@ -755,7 +754,7 @@ namespace ApiFiscalNFeManager
         private void FluxoImpressao(ReqNotaFiscal reqNota, RetEventos retEventos)
         {
             //configura quantidade de caracteres para a impressora da NFCe
-            var _cpp = new Impressao(TipoImpressao.NFCe).QuantidadeCaracteresImprimiveis;
+            var _cpp = new PrintManager.PrintManager.Impressao(TipoImpressao.NFCe).QuantidadeCaracteresImprimiveis;
 
             try
             {
@@ -781,7 +780,7 @@ namespace ApiFiscalNFeManager
                     }
                     else if (MireriaConfig.NFCe_Imprimir_Bobina_58mm)
                     {
-                        impressao.ImprimirDanfe(reqNota, retEventos, (NFeManager.Integracao.Models.Enums.enumTipoAmbiente)MireriaConfig.NFCe_TipoAmbiente, null, null, true, null);
+                        impressao.ImprimirDanfe(reqNota, retEventos, MireriaConfig.NFCe_TipoAmbiente, null, null, true, null);
 
                         // In contingency with more than one copy configured, one extra DANFE is
                         // printed with the last argument false.
@@ -789,7 +788,7 @@ namespace ApiFiscalNFeManager
                         {
                             if (MireriaConfig.NFCe_ContingenciaQuantidadeViasImpressao > 1)
                             {
-                                impressao.ImprimirDanfe(reqNota, retEventos, (NFeManager.Integracao.Models.Enums.enumTipoAmbiente)MireriaConfig.NFCe_TipoAmbiente, null, null, false, null);
+                                impressao.ImprimirDanfe(reqNota, retEventos, MireriaConfig.NFCe_TipoAmbiente, null, null, false, null);
                             }
                         }
                         ApiFiscalNFeManager.Emissao.Core.PrintTEF(doccreator);
@@ -800,12 +799,12 @@ namespace ApiFiscalNFeManager
 
                         if (MireriaConfig.NFCe_DanfeReduzido)
                         {
-                            doccreator.DadosImpressao = printConfig.GerarImpressaoDanfeReduzida(reqNota, retEventos, (NFeManager.Integracao.Models.Enums.enumTipoAmbiente)MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, true, null);
+                            doccreator.DadosImpressao = printConfig.GerarImpressaoDanfeReduzida(reqNota, retEventos, MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, true, null);
                         }
 
                         if (!MireriaConfig.NFCe_DanfeReduzido)
                         {
-                            doccreator.DadosImpressao = printConfig.GerarImpressaoDanfe(reqNota, retEventos, (NFeManager.Integracao.Models.Enums.enumTipoAmbiente)MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, true, null);
+                            doccreator.DadosImpressao = printConfig.GerarImpressaoDanfe(reqNota, retEventos, MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, true, null);
                         }
 
                         ApiFiscalNFeManager.Emissao.Core.PrintDocument(doccreator);
@@ -814,9 +813,9 @@ namespace ApiFiscalNFeManager
                             if (MireriaConfig.NFCe_ContingenciaQuantidadeViasImpressao > 1)
                             {
                                 if (MireriaConfig.NFCe_DanfeReduzido)
-                                    doccreator.DadosImpressao = printConfig.GerarImpressaoDanfeReduzida(reqNota, retEventos, (NFeManager.Integracao.Models.Enums.enumTipoAmbiente)MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, false, null);
+                                    doccreator.DadosImpressao = printConfig.GerarImpressaoDanfeReduzida(reqNota, retEventos, MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, false, null);
                                 if (!MireriaConfig.NFCe_DanfeReduzido)
-                                    doccreator.DadosImpressao = printConfig.GerarImpressaoDanfe(reqNota, retEventos, (NFeManager.Integracao.Models.Enums.enumTipoAmbiente)MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, false, null);
+                                    doccreator.DadosImpressao = printConfig.GerarImpressaoDanfe(reqNota, retEventos, MireriaConfig.NFCe_TipoAmbiente, ApiFiscalNFeManager.Emissao.Core.getObservacaoAdicional(Pedido), null, false, null);
                                 ApiFiscalNFeManager.Emissao.Core.PrintDocument(doccreator);
                             }
                         }
@@ -947,7 +946,7 @@ namespace ApiFiscalNFeManager
         {
             // Valida acesso a Internet
             if (Informacoes.SefazOFFLINE == false && (Empresa.UF == "MS")) return true;
-            if (MireriaConfig.NFCe_TipoEmissao == (int)enumTipoEmissao.Normal)
+            if (MireriaConfig.NFCe_TipoEmissao == (int)enumTipoEmissao.Emissao1)
             {
                 // && binds tighter than ||. This reads as (authority marked offline and MS) or
                 // (not MT, not AM and the ping fails). MT and AM are never pinged.
@@ -1078,7 +1077,7 @@ namespace ApiFiscalNFeManager
         private NFeManager.Integracao.Models.RetEventos EmitirContingencia(ReqNotaFiscal nota)
         {
             nota.ContingenciaJustificativa = MireriaConfig.NFCe_MotivoContigencia;
-            nota.TipoEmissao = enumTipoEmissao.Contingecia_off_line_da_NFC_e;
+            nota.TipoEmissao = enumTipoEmissao.Emissao9;
             if (string.IsNullOrEmpty(MireriaConfig.NFCe_DataHoraContigencia) || MireriaConfig.NFCe_DataHoraContigencia == "  /  /    T  :  :")
             {
                 Pedido.NFCe_DataHoraContingencia = DateTime.Now;
@@ -1109,7 +1108,7 @@ namespace ApiFiscalNFeManager
             // This flag keeps a second prompt from opening while the first one is still on screen.
             if (flagConexaoServidor == true) return;
             //Servidor Local
-            if (MireriaConfig.NFCe_TipoEmissao == (int)enumTipoEmissao.Normal)
+            if (MireriaConfig.NFCe_TipoEmissao == (int)enumTipoEmissao.Emissao1)
             {
                 flagConexaoServidor = true;
                 DialogResult dialogContigencia = MessageBox.Show(this,
@@ -1223,7 +1222,7 @@ namespace ApiFiscalNFeManager
         }
         private void MudarParaContingencia()
         {
-            MireriaConfig.NFCe_TipoEmissao = (int)enumTipoEmissao.Contingecia_off_line_da_NFC_e;
+            MireriaConfig.NFCe_TipoEmissao = (int)enumTipoEmissao.Emissao9;
             this.Pedido.NFCe_TipoEmissao = 9;
             // This is written in the same format that ParseExact reads in the contingency
             // routines, so the stored time parses back exactly.
@@ -1233,7 +1232,7 @@ namespace ApiFiscalNFeManager
         {
             // This changes only the global mode. The order keeps NFCe_TipoEmissao 9 if it was sent
             // in contingency.
-            MireriaConfig.NFCe_TipoEmissao = (int)enumTipoEmissao.Normal;
+            MireriaConfig.NFCe_TipoEmissao = (int)enumTipoEmissao.Emissao1;
         }
         private void timerEnvio_Tick(object sender, EventArgs e)
         {

@@ -9,7 +9,6 @@ using ApiFiscalNFeManager.Emissao;
 using Mireria.ApiFiscalNFeManager.Emissao.Modelos;
 using Mireria.DataManager.Modelo;
 using Mireria.DataManager.Controle;
-using Mireria.DataManager.Acesso;
 using NFeManager.Integracao.Models;
 using Mireria.Configuracao;
 using Mireria.Configuracao.Enuns;
@@ -185,7 +184,7 @@ namespace ApiFiscalNFeManager
                     // A note that turned out to be authorized while the order was pending
                     // duplicity is cancelled here. Processing stops, and the normal digest/cStat
                     // update at the end is skipped.
-                    if (pedido.NFCe_Status == StatusNFCe.pendenteDuplicidade)
+                    if (pedido.NFCe_Status == StatusNFCe.Pendente_de_duplicidade)
                     {
                         if (cancelarPendenteDuplicidade)
                         {
@@ -283,7 +282,7 @@ namespace ApiFiscalNFeManager
                 // The method returns false when neither is available.
                 if (pedidoSubstituto != null)
                 {
-                    if (pedidoSubstituto.NFCe_Status == StatusNFCe.nFCeAutorizada || pedidoSubstituto.NFCe_Status == StatusNFCe.nFCeAutorizadaPendenteDuplicidade) //NFCeAutorizada || NFCeAutorizadaPendenteDuplicidade
+                    if (pedidoSubstituto.NFCe_Status == StatusNFCe.Autorizado || pedidoSubstituto.NFCe_Status == StatusNFCe.Autorizado_posterior) //NFCeAutorizada || NFCeAutorizadaPendenteDuplicidade
                     {
                         if (CancelarESubstituir(ref pedido, pedidoSubstituto.NFCe_Chave))
                             return true;
@@ -466,7 +465,7 @@ namespace ApiFiscalNFeManager
                 // Zero or a negative value means no item-level CFOP, so the value from the goods
                 // record is kept.
                 if (item.NFCe_CFOPItem > 0)
-                    item.Mercadoria.NFCe_CFOP = item.NFCe_CFOPItem;
+                    item.Mercadoria.NFCe_CFOP = (short)item.NFCe_CFOPItem;
 
                 if (!String.IsNullOrEmpty(item.Situacao))
                     item.Mercadoria.AliquotaCodigo = item.Situacao;

@@ -312,7 +312,7 @@ namespace ApiFiscalNFeManager.DocumentCreator
                 {
                     ChaveAcesso = pedido.NFCe_Chave,
                     DigestValueRetorno = pedido.NFCe_DigestValue,
-                    Contingencia = pedido.NFCe_Status != StatusNFCe.Homologada_ConfirmadaEmContingenciaOffLine,
+                    Contingencia = pedido.NFCe_Status != StatusNFCe.Autorizado_posterior,
                     DataHoraRetornoSucesso = null,
                     ProtocoloRetorno = pedido.NFCe_Protocolo
                 };
@@ -432,10 +432,9 @@ namespace ApiFiscalNFeManager.DocumentCreator
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Direita;
                 case Mireria.PrintManager.Enums.TipoAlinhamento.Esquerda:
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Esquerda;
-                case Mireria.PrintManager.Enums.TipoAlinhamento.Ignorar:
-                    return PrintManager.PrintManager.Enums.TipoAlinhamento.Ignorar;
                 case Mireria.PrintManager.Enums.TipoAlinhamento.Centro:
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Centro;
+                // 034's TipoAlinhamento has no Ignorar (the QR line sets 021's Ignorar itself).
                 // Any alignment value not listed maps to Centro.
                 default:
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Centro;

@@ -8,6 +8,8 @@ using System.Xml;
 using Newtonsoft.Json;
 using NFeManager.API.Controllers;
 using NFeManager.API.Models.XSD4;
+using NFeManager.API.Models.Debug;
+using CalraRio.ApiManager.Model;
 using NFeManager.Impressao;
 using NFeManager.Integracao.Controllers;
 using NFeManager.Integracao.Models;
@@ -16,7 +18,7 @@ using PrintManager;
 using PrintManager.PrintManager;
 using Alrarel.ConsRespTecnico.API;
 using Alrarel.ConsRespTecnico.API.Models;
-using Mireria.ApiFiscalNFeManager.CustomExtensions;
+using Mireria.DataManager.CustomExtensions;
 using ApiFiscalNFeManager.DocumentCreator;
 using Mireria.ApiFiscalNFeManager.Emissao.Modelos;
 using Mireria.ApiFiscalNFeManager.Util;
@@ -35,12 +37,12 @@ namespace ApiFiscalNFeManager.Emissao
 
     public static Empresa Empresa { get; set; }
 
-    public static NFeController GetEmissor()
+    public static NFeManager.Integracao.Controllers.NFeController GetEmissor()
     {
-      return new NFeController(Core.GetConfiguracaoNFe(), enumDocFiscal.NFCe, enumVersaoNFe.v400);
+      return new NFeManager.Integracao.Controllers.NFeController(Core.GetConfiguracaoNFe(), enumDocFiscal.NFCe, enumVersaoNFe.v4_00);
     }
 
-    public static void AtualizarUrls() => NFeController.AtualizarUrlsNFCe();
+    public static void AtualizarUrls() => NFeManager.Integracao.Controllers.NFeController.AtualizarUrlsNFCe();
 
     public static ConfigGlobais GetConfiguracaoNFe()
     {
@@ -49,14 +51,14 @@ namespace ApiFiscalNFeManager.Emissao
         Ambiente = (enumTipoAmbientes) Enum.Parse(typeof (enumTipoAmbientes), MireriaConfig.NFCe_TipoAmbiente.ToString()),
         Certificado = (object) MireriaConfig.NFCe_X509Certificado,
         CertificadoSenha = MireriaConfig.NFCe_CertificadoSenha,
-        CertificadoTipo = enumCertificadoTipo.A1,
+        CertificadoTipo = CertificadoController.CERTIFICADO_TYPE.X509Certificate2,
         UF = (enumCodigoUFs) Enum.Parse(typeof (enumCodigoUFs), Core.Empresa.UF.ToUpper()),
         PastaXMLsAutorizadas = Path.Combine(MireriaConfig.NFCe_PastaCNPJ + "\\Enviado\\Autorizados"),
         PastaXMLsDenegadas = Path.Combine(MireriaConfig.NFCe_PastaCNPJ + "\\Enviado\\Denegadas"),
         PastaXMLsBackup = MireriaConfig.NFCe_PastaBackup,
         PastaXMLReqResp = Path.Combine(MireriaConfig.NFCe_PastaCNPJ + "\\Temp"),
         PastaXMLsContingencias = Path.Combine(MireriaConfig.NFCe_PastaCNPJ + "\\Enviado\\Autorizados"),
-        WSProtocolType = (enumTipoProtocolo) MireriaConfig.NFCe_VersaoSSLTLS,
+        WSProtocolType = (WebServiceController.WSSecurityProtocolType) MireriaConfig.NFCe_VersaoSSLTLS,
         PastaOutput = MireriaConfig.SAT_DiretorioSalvamentoArquivosOutput,
         PastaInput = MireriaConfig.SAT_DiretorioSalvamentoArquivosInput,
         CNPJ = Core.Empresa.CNPJ
@@ -70,9 +72,9 @@ namespace ApiFiscalNFeManager.Emissao
     {
       pedido.NFCe_tpAmb = MireriaConfig.NFCe_TipoAmbiente.ToString();
       ReqNotaFiscal reqNotaFiscal = new ReqNotaFiscal();
-      reqNotaFiscal.IndicadorPagamento = enumIndicadorFormaPagamento.OutrosMeiosPagamento;
+      reqNotaFiscal.IndicadorPagamento = enumIndicadorFormaPagamento.IndicadorPagamento2;
       if (MireriaConfig.NT2020006_Ativada)
-        reqNotaFiscal.IndicadorIntermediario = new enumIndicadorIntermediario?(enumIndicadorIntermediario.PrimeiroPagamento);
+        reqNotaFiscal.IndicadorIntermediario = new enumIndicadorIntermediario?(enumIndicadorIntermediario.Intermediario0);
       reqNotaFiscal.NumeroNF = uint.Parse(pedido.NFCe_NRO.ToString());
       reqNotaFiscal.Serie = ushort.Parse(pedido.NFCe_Serie);
       // NFCe_DiferencaHora is in minutes and is taken off the sale time. The offset-formatted
@@ -84,9 +86,9 @@ namespace ApiFiscalNFeManager.Emissao
       reqNotaFiscal.CSC_Token = MireriaConfig.NFCe_OrdemCSC;
       reqNotaFiscal.CSC_Guid = MireriaConfig.NFCe_CSC;
       reqNotaFiscal.NaturezaOperacao = "VENDA DE MERCADORIA";
-      reqNotaFiscal.IndicaConsumidorFinal = enumIndicaConsumidorFinal.Consumidor;
+      reqNotaFiscal.IndicaConsumidorFinal = enumIndicaConsumidorFinal.Item1;
       reqNotaFiscal.TipoOperacao = enumTipoOperacao.Saida;
-      reqNotaFiscal.IndicadorPresencaComprador = enumIndicadorPresencaComprador.Presencial;
+      reqNotaFiscal.IndicadorPresencaComprador = enumIndicadorPresencaComprador.Presenca1;
       if (reqNotaFiscal.AutorizadoXMLCPF_CNPJ == null)
         reqNotaFiscal.AutorizadoXMLCPF_CNPJ = new List<string>();
       reqNotaFiscal.AutorizadoXMLCPF_CNPJ.Add(Informacoes.CNPJ().ToString());
@@ -229,7 +231,7 @@ namespace ApiFiscalNFeManager.Emissao
           reqNotaFiscal.destinatario = new Destinatario();
           reqNotaFiscal.destinatario.Nome_RazaoSocial = str5;
           reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
-          reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.NaoContribuinte;
+          reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
           if (!string.IsNullOrEmpty(pedido.Cliente.CEP))
             cliente.CEP = cliente.CEP.GetApenasNumeros();
           if (string.IsNullOrEmpty(pedido.Cliente.EnderecoNumero))
@@ -296,7 +298,7 @@ namespace ApiFiscalNFeManager.Emissao
                 reqNotaFiscal.destinatario = new Destinatario();
                 reqNotaFiscal.destinatario.Nome_RazaoSocial = str4;
                 reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
-                reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.NaoContribuinte;
+                reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
               }
             }
             else if (doc.Length == 14)
@@ -311,7 +313,7 @@ namespace ApiFiscalNFeManager.Emissao
                 // The CNPJ branch sends the client's registered CNPJ, not the validated order
                 // document.
                 reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = cliente.CNPJ ?? string.Empty;
-                reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.NaoContribuinte;
+                reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
               }
             }
           }
@@ -320,7 +322,7 @@ namespace ApiFiscalNFeManager.Emissao
             reqNotaFiscal.destinatario = new Destinatario();
             reqNotaFiscal.destinatario.Nome_RazaoSocial = str4;
             reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
-            reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.NaoContribuinte;
+            reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
             pedido.Cliente.CNPJ = pedido.NFCe_Documento;
           }
         }
@@ -436,12 +438,12 @@ namespace ApiFiscalNFeManager.Emissao
         itens.ValorUnitarioTributavel = pedidoItem.PrecoBruto;
         itens.ValorTotalTributos = new decimal?(pedidoItem.ValorTributos);
         if (pedidoItem.DescontoItem == 0.0m)
-          itens.InformarDescontoNaImpressao = new bool?(false);
-        itens.InformarAcrescimoNaImpressao = new bool?(false);
+          itens.InformarDescontoNaImpressao = false;
+        itens.InformarAcrescimoNaImpressao = false;
         if (MireriaConfig.ServidorTipo == TipoServidor.Prevenda && MireriaConfig.Modulos_Destacar_DescontoAcrecimo_Prevenda)
         {
-          itens.InformarAcrescimoNaImpressao = new bool?(true);
-          itens.InformarDescontoNaImpressao = new bool?(true);
+          itens.InformarAcrescimoNaImpressao = true;
+          itens.InformarDescontoNaImpressao = true;
         }
         itens.CodigoBeneficioFiscal = pedidoItem.Mercadoria.CodigoBeneficio;
         if (!pedidoItem.Mercadoria.IsServico)
@@ -485,7 +487,7 @@ namespace ApiFiscalNFeManager.Emissao
           itens.ISS.CodigoMunicipioFatoGerador = Core.Empresa.CodigoCidade.ToString();
           itens.ISS.AliquotaISS = pedidoItem.NFCe_AliquotaItem;
           itens.ISS.ValorISS = pedidoItem.NFCe_ValorICMS;
-          itens.ISS.IndicadorIncentivoFiscal = enumSimNao.Nao;
+          itens.ISS.IndicadorIncentivoFiscal = enumSimNao.NAO;
           itens.ISS.CodigoPaisServidoPrestado = (short) 1058;
           if (pedidoItem.NFCe_Desconto > 0M)
           {
@@ -502,20 +504,20 @@ namespace ApiFiscalNFeManager.Emissao
         int num11 = 0;
         if (itens.ICMS != null)
           num11 = (int) itens.ICMS.CST_CSOSN;
-        pedidoItem.NFCe_CST = Core.GetIdCST(num11, pedidoItem.Mercadoria.IsServico, reqNotaFiscal.emitente.CodCRT);
+        pedidoItem.NFCe_CST = Core.GetIdCST(num11, pedidoItem.Mercadoria.IsServico, reqNotaFiscal.emitente.CodCRT).ToString();
         if (pedidoItem.Mercadoria.TipoPIS == 1 || pedidoItem.Mercadoria.TipoPIS == 2)
         {
           itens.PIS = new ImpostosPIS();
           itens.COFINS = new ImpostosCOFINS();
           if (1 == pedidoItem.Mercadoria.TipoPIS)
           {
-            itens.PIS.CST = enumImpostosPISCOFINS.AliquotaBasica;
-            itens.COFINS.CST = enumImpostosPISCOFINS.AliquotaBasica;
+            itens.PIS.CST = enumImpostosPISCOFINS.Trib01;
+            itens.COFINS.CST = enumImpostosPISCOFINS.Trib01;
           }
           else
           {
-            itens.PIS.CST = enumImpostosPISCOFINS.AliquotaDiferenciada;
-            itens.COFINS.CST = enumImpostosPISCOFINS.AliquotaDiferenciada;
+            itens.PIS.CST = enumImpostosPISCOFINS.Trib02;
+            itens.COFINS.CST = enumImpostosPISCOFINS.Trib02;
           }
           itens.PIS.BasePIS = pedidoItem.NFCe_ValorBasePisCofins;
           itens.PIS.AliquotaPIS = pedidoItem.Mercadoria.PISAliq;
@@ -544,8 +546,8 @@ namespace ApiFiscalNFeManager.Emissao
         {
           itens.PIS = new ImpostosPIS();
           itens.COFINS = new ImpostosCOFINS();
-          itens.PIS.CST = enumImpostosPISCOFINS.QuantidadeBase;
-          itens.COFINS.CST = enumImpostosPISCOFINS.QuantidadeBase;
+          itens.PIS.CST = enumImpostosPISCOFINS.Trib03;
+          itens.COFINS.CST = enumImpostosPISCOFINS.Trib03;
           itens.PIS.BasePIS = pedidoItem.NFCe_ValorBasePisCofins;
           itens.PIS.AliquotaPIS = pedidoItem.Mercadoria.PISAliq;
           itens.PIS.ValorPIS = pedidoItem.NFCe_ValorPis;
@@ -573,13 +575,13 @@ namespace ApiFiscalNFeManager.Emissao
           itens.COFINS = new ImpostosCOFINS();
           if (pedidoItem.Mercadoria.TipoPIS == 10)
           {
-            itens.PIS.CST = enumImpostosPISCOFINS.OutrasOperacoes;
-            itens.COFINS.CST = enumImpostosPISCOFINS.OutrasOperacoes;
+            itens.PIS.CST = enumImpostosPISCOFINS.Trib99;
+            itens.COFINS.CST = enumImpostosPISCOFINS.Trib99;
           }
           else
           {
-            itens.PIS.CST = enumImpostosPISCOFINS.PISSTReducao;
-            itens.COFINS.CST = enumImpostosPISCOFINS.PISSTReducao;
+            itens.PIS.CST = enumImpostosPISCOFINS.Trib49;
+            itens.COFINS.CST = enumImpostosPISCOFINS.Trib49;
           }
           itens.PIS.BasePIS = pedidoItem.NFCe_ValorBasePisCofins;
           itens.PIS.AliquotaPIS = pedidoItem.Mercadoria.PISAliq;
@@ -609,24 +611,24 @@ namespace ApiFiscalNFeManager.Emissao
           switch (pedidoItem.Mercadoria.TipoPIS)
           {
             case 4:
-              itens.PIS.CST = enumImpostosPISCOFINS.ZeroAliquota;
-              itens.COFINS.CST = enumImpostosPISCOFINS.ZeroAliquota;
+              itens.PIS.CST = enumImpostosPISCOFINS.Trib04;
+              itens.COFINS.CST = enumImpostosPISCOFINS.Trib04;
               break;
             case 5:
-              itens.PIS.CST = enumImpostosPISCOFINS.NaoTributavelAliquota;
-              itens.COFINS.CST = enumImpostosPISCOFINS.NaoTributavelAliquota;
+              itens.PIS.CST = enumImpostosPISCOFINS.Trib06;
+              itens.COFINS.CST = enumImpostosPISCOFINS.Trib06;
               break;
             case 6:
-              itens.PIS.CST = enumImpostosPISCOFINS.ISENTOAliquota;
-              itens.COFINS.CST = enumImpostosPISCOFINS.ISENTOAliquota;
+              itens.PIS.CST = enumImpostosPISCOFINS.Trib07;
+              itens.COFINS.CST = enumImpostosPISCOFINS.Trib07;
               break;
             case 7:
-              itens.PIS.CST = enumImpostosPISCOFINS.SUSPENDIDOAliquota;
-              itens.COFINS.CST = enumImpostosPISCOFINS.SUSPENDIDOAliquota;
+              itens.PIS.CST = enumImpostosPISCOFINS.Trib08;
+              itens.COFINS.CST = enumImpostosPISCOFINS.Trib08;
               break;
             case 9:
-              itens.PIS.CST = enumImpostosPISCOFINS.NaoAplicavel;
-              itens.COFINS.CST = enumImpostosPISCOFINS.NaoAplicavel;
+              itens.PIS.CST = enumImpostosPISCOFINS.Trib09;
+              itens.COFINS.CST = enumImpostosPISCOFINS.Trib09;
               break;
             // Any other TipoPIS, including 0 and 8, leaves PIS and COFINS out of the item.
             default:
@@ -643,10 +645,10 @@ namespace ApiFiscalNFeManager.Emissao
         {
           // IndicadorLocalDestino is never set in this method, so only the SPED item type 9
           // decides this flag here.
-          bool comercioExteriorOuAtivoImobilizado = reqNotaFiscal.IndicadorLocalDestino == enumLocalDestinoOperacao.Exterior || pedidoItem.Mercadoria.SPED_TipoItem == 9;
+          bool comercioExteriorOuAtivoImobilizado = reqNotaFiscal.IndicadorLocalDestino == enumLocalDestinoOperacao.Destino3 || pedidoItem.Mercadoria.SPED_TipoItem == 9;
           itens.CFOP = Core.ValidarCfopSelecionado(pedidoItem, reqNotaFiscal.emitente.CodCRT, comercioExteriorOuAtivoImobilizado);
           if (itens.ICMS != null)
-            itens.CFOP = Core.ValidarCfopCsosn(itens.CFOP, itens.ICMS.CST_CSOSN, reqNotaFiscal.emitente.CodCRT);
+            itens.CFOP = Core.ValidarCfopCsosn((ushort) itens.CFOP, itens.ICMS.CST_CSOSN, reqNotaFiscal.emitente.CodCRT);
         }
         pedidoItem.NFCe_CFOPItem = (short) itens.CFOP;
         // Code "FF" items always get a CEST: the product's own, then one found from the NCM, then
@@ -690,7 +692,7 @@ namespace ApiFiscalNFeManager.Emissao
         // conversion.
         if (ncm == null || ncm.GetApenasNumeros().Length != 8)
         {
-          ncm = reqNotaFiscal.emitente.CodCRT != enumCRT.Normal ? "01019000" : "00000000";
+          ncm = reqNotaFiscal.emitente.CodCRT != enumCRT.CRT3 ? "01019000" : "00000000";
           ++MireriaConfig.NFCe_NcmQtdConversoes;
         }
         string str12 = ncm.Trim();
@@ -846,9 +848,9 @@ namespace ApiFiscalNFeManager.Emissao
       if (!string.IsNullOrEmpty(infCpl))
         reqNotaFiscal.InformacaoAdicionalInteresseContribuinteLista = Core.GetListaTexto(pedido.Mensagem, reqNotaFiscal);
       reqNotaFiscal.Transp = new Transporte();
-      reqNotaFiscal.Transp.ModalidadeFrete = enumModalidadeFrete.SemFrete;
+      reqNotaFiscal.Transp.ModalidadeFrete = enumModalidadeFrete.Item9;
       // The second assignment wins, so freight is always Outros.
-      reqNotaFiscal.Transp.ModalidadeFrete = enumModalidadeFrete.Outros;
+      reqNotaFiscal.Transp.ModalidadeFrete = enumModalidadeFrete.Item9;
       Core.PopularPagamentosNota(ref reqNotaFiscal, ref pedido);
       if (RespTecPers.ListagemResponsavelTecnico != null)
       {
@@ -877,7 +879,7 @@ namespace ApiFiscalNFeManager.Emissao
 
     private static string GetMensagemTributacaoMonofasica(Itens itemNota)
     {
-      if (itemNota.ICMS != null && itemNota.ICMS.CST_CSOSN == enumImpostosICMSCST_CSOSN.ICMSCobradoAnteriormente)
+      if (itemNota.ICMS != null && itemNota.ICMS.CST_CSOSN == enumImpostosICMSCST_CSOSN.Trib61)
         itemNota.InformacoesAdicionais += MENSAGEM_TRIBUTACAO_MONOFASICA;
       return itemNota.InformacoesAdicionais;
     }
@@ -929,20 +931,20 @@ namespace ApiFiscalNFeManager.Emissao
       // when relief generation is on.
       switch (iCMS.CST_CSOSN)
       {
-        case enumImpostosICMSCST_CSOSN.ComReducaoBaseCalculo:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Outros);
+        case enumImpostosICMSCST_CSOSN.Trib20:
+          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
           iCMS.ValorICMSDesonerado = new decimal?(num2);
           break;
-        case enumImpostosICMSCST_CSOSN.Isenta:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Outros);
+        case enumImpostosICMSCST_CSOSN.Trib40:
+          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
           iCMS.ValorICMSDesonerado = new decimal?(num1);
           break;
-        case enumImpostosICMSCST_CSOSN.NaoTributada:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Outros);
+        case enumImpostosICMSCST_CSOSN.Trib41:
+          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
           iCMS.ValorICMSDesonerado = new decimal?(num1);
           break;
-        case enumImpostosICMSCST_CSOSN.Outras:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Outros);
+        case enumImpostosICMSCST_CSOSN.Trib90:
+          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
           iCMS.ValorICMSDesonerado = new decimal?(num1);
           break;
       }
@@ -1003,17 +1005,17 @@ namespace ApiFiscalNFeManager.Emissao
     /// </summary>
     private static enumImpostosICMSCST_CSOSN ConveterCST(enumCRT regimeTributario, PedidoItem item)
     {
-      if (regimeTributario == enumCRT.Normal)
+      if (regimeTributario == enumCRT.CRT3)
       {
         if (item.Mercadoria.CST == 22)
-          return enumImpostosICMSCST_CSOSN.CobraçãoAnteriormente;
+          return enumImpostosICMSCST_CSOSN.Trib02;
         if (item.Mercadoria.CST == 23)
-          return enumImpostosICMSCST_CSOSN.EntradaCreditoSimples;
+          return enumImpostosICMSCST_CSOSN.Trib15;
         if (item.Mercadoria.CST == 24)
-          return enumImpostosICMSCST_CSOSN.MonofasicaDiferimento;
+          return enumImpostosICMSCST_CSOSN.Trib53;
         if (item.Mercadoria.CST == 25)
         {
-          return enumImpostosICMSCST_CSOSN.ICMSCobradoAnteriormente;
+          return enumImpostosICMSCST_CSOSN.Trib61;
         }
         else
         {
@@ -1021,61 +1023,61 @@ namespace ApiFiscalNFeManager.Emissao
           {
             item.Mercadoria.NFCe_Aliquota = 0M;
             item.NFCe_AliquotaItem = 0M;
-            return item.Mercadoria.CST == 15 ? enumImpostosICMSCST_CSOSN.Suspensao : enumImpostosICMSCST_CSOSN.IsentaOuNaoTributado;
+            return item.Mercadoria.CST == 15 ? enumImpostosICMSCST_CSOSN.Trib50 : enumImpostosICMSCST_CSOSN.Trib40;
           }
           else if (item.Mercadoria.AliquotaCodigo == "NN")
           {
             item.Mercadoria.NFCe_Aliquota = 0M;
             item.NFCe_AliquotaItem = 0M;
-            return enumImpostosICMSCST_CSOSN.NaoTributado;
+            return enumImpostosICMSCST_CSOSN.Trib41;
           }
           else
           {
             item.Mercadoria.NFCe_Aliquota = 0M;
             item.NFCe_AliquotaItem = 0M;
-            return enumImpostosICMSCST_CSOSN.Tributado;
+            return enumImpostosICMSCST_CSOSN.Trib00;
           }
         }
       }
       // For Simples Nacional, "FF" and CST 4 are checked only after "II" and "NN". Anything
       // unmatched becomes 0101.
-      if (regimeTributario == enumCRT.SNPrevisao || regimeTributario == enumCRT.SNExcessoSublimite)
+      if (regimeTributario == enumCRT.CRT1 || regimeTributario == enumCRT.CRT2)
       {
         if (item.Mercadoria.CST == 25)
-          return enumImpostosICMSCST_CSOSN.ICMSCobradoAnteriormente;
+          return enumImpostosICMSCST_CSOSN.Trib61;
 
         if (item.Mercadoria.AliquotaCodigo == "II")
         {
           item.Mercadoria.NFCe_Aliquota = 0M;
           item.NFCe_AliquotaItem = 0M;
-          return enumImpostosICMSCST_CSOSN.Isenta;
+          return enumImpostosICMSCST_CSOSN.Trib40;
         }
 
         if (item.Mercadoria.AliquotaCodigo == "NN")
         {
           item.Mercadoria.NFCe_Aliquota = 0M;
           item.NFCe_AliquotaItem = 0M;
-          return enumImpostosICMSCST_CSOSN.NaoTributada;
+          return enumImpostosICMSCST_CSOSN.Trib41;
         }
 
         if (item.Mercadoria.AliquotaCodigo == "FF")
         {
           item.Mercadoria.NFCe_Aliquota = 0M;
           item.NFCe_AliquotaItem = 0M;
-          return enumImpostosICMSCST_CSOSN.ICMSNaoTributadaST;
+          return enumImpostosICMSCST_CSOSN.Trib500;
         }
 
         if(item.Mercadoria.CST == 4)
-          return enumImpostosICMSCST_CSOSN.ComReducaoBaseCalculo;
+          return enumImpostosICMSCST_CSOSN.Trib20;
 
-        return enumImpostosICMSCST_CSOSN.N0101;
+        return enumImpostosICMSCST_CSOSN.Trib101;
       }
       // Any regime not handled above gets 0101.
-      if (regimeTributario != enumCRT.SNTipoMicroempreendedor)
-        return enumImpostosICMSCST_CSOSN.N0101;
+      if (regimeTributario != enumCRT.CRT4)
+        return enumImpostosICMSCST_CSOSN.Trib101;
       if (item.Mercadoria.CST == 25)
       {
-        return enumImpostosICMSCST_CSOSN.ICMSCobradoAnteriormente;
+        return enumImpostosICMSCST_CSOSN.Trib61;
       }
       else
       {
@@ -1084,16 +1086,16 @@ namespace ApiFiscalNFeManager.Emissao
           // For MEI in RJ or MG, exempt items are always reported as suspension, whatever the
           // product CST.
           if (Core.Empresa.UF == "RJ" || Core.Empresa.UF == "MG")
-            return enumImpostosICMSCST_CSOSN.Suspensao;
+            return enumImpostosICMSCST_CSOSN.Trib50;
           else
-            return item.Mercadoria.CST == 15 ? enumImpostosICMSCST_CSOSN.Suspensao : enumImpostosICMSCST_CSOSN.IsentaOuNaoTributado;
+            return item.Mercadoria.CST == 15 ? enumImpostosICMSCST_CSOSN.Trib50 : enumImpostosICMSCST_CSOSN.Trib40;
         }
         else if (item.Mercadoria.AliquotaCodigo == "FF")
         {
-          return enumImpostosICMSCST_CSOSN.CobradoAnteriormenteST;
+          return enumImpostosICMSCST_CSOSN.Trib60;
         }
         else
-          return item.Mercadoria.AliquotaCodigo == "NN" ? enumImpostosICMSCST_CSOSN.NaoTributado : enumImpostosICMSCST_CSOSN.Tributado;
+          return item.Mercadoria.AliquotaCodigo == "NN" ? enumImpostosICMSCST_CSOSN.Trib41 : enumImpostosICMSCST_CSOSN.Trib00;
       }
     }
 
@@ -1102,7 +1104,7 @@ namespace ApiFiscalNFeManager.Emissao
       enumCRT regimeTributario,
       bool comercioExteriorOuAtivoImobilizado)
     {
-      if (regimeTributario == enumCRT.Normal)
+      if (regimeTributario == enumCRT.CRT3)
       {
         short[] source = new short[11]
         {
@@ -1134,7 +1136,7 @@ namespace ApiFiscalNFeManager.Emissao
         if (((IEnumerable<short>) collection).Contains<short>(pedidoItem.Mercadoria.NFCe_CFOP))
           return (ushort) pedidoItem.Mercadoria.NFCe_CFOP;
       }
-      if (regimeTributario == enumCRT.SNPrevisao || regimeTributario == enumCRT.SNExcessoSublimite)
+      if (regimeTributario == enumCRT.CRT1 || regimeTributario == enumCRT.CRT2)
       {
         if (pedidoItem.Mercadoria.AliquotaCodigo == "01" && pedidoItem.Mercadoria.PercentualReducaoBaseICMS > 0M)
         {
@@ -1178,7 +1180,7 @@ namespace ApiFiscalNFeManager.Emissao
         if (pedidoItem.Mercadoria.NFCe_CFOP == 0)
           return 5102;
       }
-      if (regimeTributario == enumCRT.SNTipoMicroempreendedor && pedidoItem.Mercadoria.AliquotaCodigo == "FF" && !pedidoItem.Mercadoria.IsServico)
+      if (regimeTributario == enumCRT.CRT4 && pedidoItem.Mercadoria.AliquotaCodigo == "FF" && !pedidoItem.Mercadoria.IsServico)
       {
         if (MireriaConfig.NFCe_MFE_CE_Ativada)
         {
@@ -1204,9 +1206,9 @@ namespace ApiFiscalNFeManager.Emissao
       enumImpostosICMSCST_CSOSN csosn,
       enumCRT regimeTributario)
     {
-      if (regimeTributario == enumCRT.SNTipoMicroempreendedor)
+      if (regimeTributario == enumCRT.CRT4)
       {
-        if (csosn == enumImpostosICMSCST_CSOSN.Tributado || csosn == enumImpostosICMSCST_CSOSN.IsentaOuNaoTributado || csosn == enumImpostosICMSCST_CSOSN.Suspensao || csosn == enumImpostosICMSCST_CSOSN.NaoTributado)
+        if (csosn == enumImpostosICMSCST_CSOSN.Trib00 || csosn == enumImpostosICMSCST_CSOSN.Trib40 || csosn == enumImpostosICMSCST_CSOSN.Trib50 || csosn == enumImpostosICMSCST_CSOSN.Trib41)
         {
           if (MireriaConfig.NFCe_MFE_CE_Ativada)
           {
@@ -1237,7 +1239,7 @@ namespace ApiFiscalNFeManager.Emissao
           };
         FormaPagamento tag = (FormaPagamento) pedido.Pagamentos[index].Tag;
         if (tag.Descricao == "PIX OFF")
-          formasPagamento.FormaPagamento = !Core.Empresa.UF.Equals("CE") ? enumFormaPagamento.PIXOffLine : enumFormaPagamento.PIXEstatico;
+          formasPagamento.FormaPagamento = !Core.Empresa.UF.Equals("CE") ? enumFormaPagamento.Item18 : enumFormaPagamento.Item20;
         else
           formasPagamento.FormaPagamento = (enumFormaPagamento) int.Parse(tag.NFCe_tPag);
         // A card credit type of "c" means credit. Any other non-empty value means debit,
@@ -1245,9 +1247,9 @@ namespace ApiFiscalNFeManager.Emissao
         if (!string.IsNullOrEmpty(pedido.Pagamentos[index].tpCred))
         {
           if (pedido.Pagamentos[index].tpCred.Equals("c", StringComparison.OrdinalIgnoreCase))
-            formasPagamento.FormaPagamento = enumFormaPagamento.CartaoCredito;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item3;
           else
-            formasPagamento.FormaPagamento = enumFormaPagamento.CartaoDebito;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item4;
         }
         if (tag.NFCe_tPag == "01")
         {
@@ -1319,34 +1321,34 @@ namespace ApiFiscalNFeManager.Emissao
         if (MireriaConfig.NT2020006_Ativada)
         {
           if (string.IsNullOrEmpty(tag.NFCe_tPag))
-            formasPagamento.FormaPagamento = enumFormaPagamento.PIXEstatico;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item20;
           if (tag.NFCe_tPag == "99")
           {
-            formasPagamento.FormaPagamento = enumFormaPagamento.OutrosMeiosPagamento;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item99;
             formasPagamento.DescricaoPagamento = tag.Descricao;
           }
 
           if (tag.Descricao == "CARTÃO PRESENTE")
-            formasPagamento.FormaPagamento = enumFormaPagamento.ValePresente;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item12;
           if (tag.Descricao == "DUPLICATA" || tag.Descricao == "DUPLICATA EM CARTEIRA")
           {
-            formasPagamento.FormaPagamento = enumFormaPagamento.OutrosMeiosPagamento;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item99;
             formasPagamento.DescricaoPagamento = tag.Descricao;
           }
 
           if (tag.Descricao == "TICKET")
-            formasPagamento.FormaPagamento = enumFormaPagamento.ValesAlimentacao;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item10;
           if (tag.Descricao == "VALE")
-            formasPagamento.FormaPagamento = enumFormaPagamento.CreditoLoja;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item5;
           if (tag.Descricao == "TROCA")
-            formasPagamento.FormaPagamento = enumFormaPagamento.CreditoLoja;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item5;
           // In CE, PIX is reported as static.
           if (tag.Descricao == "PIX")
-            formasPagamento.FormaPagamento = !Core.Empresa.UF.Equals("CE") ? enumFormaPagamento.PIXInstantaneo : enumFormaPagamento.PIXEstatico;
+            formasPagamento.FormaPagamento = !Core.Empresa.UF.Equals("CE") ? enumFormaPagamento.Item17 : enumFormaPagamento.Item20;
           if (tag.Descricao == "ONLINE")
-            formasPagamento.FormaPagamento = enumFormaPagamento.OutrosMeiosPagamento;
+            formasPagamento.FormaPagamento = enumFormaPagamento.Item99;
         }
-        formasPagamento.IndicadorPagamento = tag.IndicadorPagamento != 1 ? new enumIndicadorFormaPagamento?(enumIndicadorFormaPagamento.PagamentoNoAto) : new enumIndicadorFormaPagamento?(enumIndicadorFormaPagamento.PagamentoAPrazo);
+        formasPagamento.IndicadorPagamento = tag.IndicadorPagamento != 1 ? new enumIndicadorFormaPagamento?(enumIndicadorFormaPagamento.IndicadorPagamento0) : new enumIndicadorFormaPagamento?(enumIndicadorFormaPagamento.IndicadorPagamento1);
         nota.FormaPagamento.Add(formasPagamento);
       }
     }
@@ -1376,31 +1378,31 @@ namespace ApiFiscalNFeManager.Emissao
 
     private static enumCartaoBandeira getBandeira(string mNomeBandeira)
     {
-      enumCartaoBandeira enumCartaoBandeira = enumCartaoBandeira.Desconhecida;
+      enumCartaoBandeira enumCartaoBandeira = enumCartaoBandeira.Item99;
       if (!string.IsNullOrEmpty(mNomeBandeira))
       {
         // Matching uses substrings in this order, so "visa" wins over "elo" and "express" is
         // checked before "diners".
         if (mNomeBandeira.ToLower().Contains("visa"))
-          enumCartaoBandeira = enumCartaoBandeira.Visa;
+          enumCartaoBandeira = enumCartaoBandeira.Item1;
         else if (mNomeBandeira.ToLower().Contains("mastercard") || mNomeBandeira.ToLower().Contains("maestro") || mNomeBandeira.ToLower().Contains("credcard"))
-          enumCartaoBandeira = enumCartaoBandeira.Mastercard;
+          enumCartaoBandeira = enumCartaoBandeira.Item2;
         else if (mNomeBandeira.ToLower().Contains("express"))
         {
-          enumCartaoBandeira = enumCartaoBandeira.AmericanExpress;
+          enumCartaoBandeira = enumCartaoBandeira.Item3;
         }
         else
         {
           if (mNomeBandeira.ToLower().Contains("sorocred"))
-            return enumCartaoBandeira.Sorocred;
+            return enumCartaoBandeira.Item4;
           if (mNomeBandeira.ToLower().Contains("diners"))
-            return enumCartaoBandeira.Diners;
+            return enumCartaoBandeira.Item5;
           if (mNomeBandeira.ToLower().Contains("elo"))
-            return enumCartaoBandeira.Elo;
+            return enumCartaoBandeira.Item6;
           if (mNomeBandeira.ToLower().Contains("hiper"))
-            return enumCartaoBandeira.Hipercard;
+            return enumCartaoBandeira.Item7;
           if (mNomeBandeira.ToLower().Contains("aura"))
-            return enumCartaoBandeira.Aura;
+            return enumCartaoBandeira.Item8;
         }
       }
       return enumCartaoBandeira;
@@ -1463,7 +1465,7 @@ namespace ApiFiscalNFeManager.Emissao
       {
         ChaveAcesso = pedido.NFCe_Chave,
         DigestValueRetorno = Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue).Normal,
-        Contingencia = (pedido.NFCe_Status == StatusNFCe.ContingenciaOffLine),
+        Contingencia = (pedido.NFCe_Status == StatusNFCe.Pendente_de_envio),
         ProtocoloRetorno = pedido.NFCe_Protocolo,
         DataHoraRetornoSucesso = pedido.NFCe_Data == null ? pedido.HoraVenda : DateTime.Parse(pedido.NFCe_Data),
         CodigoSucesso = pedido.NFCe_cStat,
@@ -1478,7 +1480,7 @@ namespace ApiFiscalNFeManager.Emissao
       {
         ChaveAcesso = pedido.NFCe_Chave,
         DigestValueRetorno = Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue).Normal,
-        Contingencia = (pedido.NFCe_Status == StatusNFCe.ContingenciaOffLine),
+        Contingencia = (pedido.NFCe_Status == StatusNFCe.Pendente_de_envio),
         ProtocoloRetorno = pedido.NFCe_Protocolo,
         DataHoraRetornoSucesso = pedido.NFCe_Data == null ? pedido.HoraVenda : DateTime.Parse(pedido.NFCe_Data),
         CodigoSucesso = pedido.NFCe_cStat
@@ -1531,7 +1533,7 @@ namespace ApiFiscalNFeManager.Emissao
         RetEventos retEventos = new RetEventos();
         retEventos.ChaveAcesso = pedido.NFCe_Chave;
         retEventos.DigestValueRetorno = pedido.NFCe_DigestValue;
-        retEventos.Contingencia = (pedido.NFCe_Status == StatusNFCe.Contingencia);
+        retEventos.Contingencia = (pedido.NFCe_Status == StatusNFCe.Pendente_de_envio);
         string s = null;
         
         if (string.IsNullOrEmpty(pedido.NFCe_Data))
@@ -1550,7 +1552,7 @@ namespace ApiFiscalNFeManager.Emissao
       }
       else
       {
-        using (DocCreator doc = new DocCreator(pedido, empresa, new Impressao(TipoImpressao.Escpos).QuantidadeCaracteresImprimiveis))
+        using (DocCreator doc = new DocCreator(pedido, empresa, new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos).QuantidadeCaracteresImprimiveis))
         {
           Core.PrintDocument(doc);
           if (pedido.NFCe_TipoEmissao == 9)
@@ -1568,7 +1570,7 @@ namespace ApiFiscalNFeManager.Emissao
     public static void PrintDocument(DocCreator doc)
     {
       doc.CreateDocument();
-      new Impressao(TipoImpressao.Escpos).Imprimir(doc.document, doc.documentCabecalho, true, 54);
+      new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos).Imprimir(doc.document, doc.documentCabecalho, true, 54);
     }
 
     private static void ImprimirPromocao(DocCreator doc)
@@ -1578,7 +1580,7 @@ namespace ApiFiscalNFeManager.Emissao
       {
         if (promocaoImpressao == null)
           return;
-        Impressao impressao = new Impressao(TipoImpressao.Escpos);
+        PrintManager.PrintManager.Impressao impressao = new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos);
         impressao.Imprimir(promocaoImpressao, new List<LinhaCabecalho>());
       }
       catch (Exception ex)
@@ -1592,7 +1594,7 @@ namespace ApiFiscalNFeManager.Emissao
       List<string> stringList = new List<string>();
       if (!string.IsNullOrEmpty(pedido.Veiculo_Placa))
         stringList.Add(string.Format("Placa: {0}", (object) pedido.Veiculo_Placa));
-      if (pedido.Veiculo_Km > 0)
+      if (int.TryParse(pedido.Veiculo_Km, out int km) && km > 0)
         stringList.Add(string.Format("Km: {0}", (object) pedido.Veiculo_Km));
       if (!string.IsNullOrEmpty(pedido.Veiculo_Marca))
         stringList.Add(string.Format("Marca: {0}", (object) pedido.Veiculo_Marca));
@@ -1611,10 +1613,10 @@ namespace ApiFiscalNFeManager.Emissao
       {
         if (doc.documentCartao == null)
           return;
-        int cols = new Impressao(TipoImpressao.Escpos).QuantidadeCaracteresImprimiveis;
+        int cols = new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos).QuantidadeCaracteresImprimiveis;
         if (MireriaConfig.NFCe_Imprimir_Bobina_58mm)
           cols = 36;
-        Impressao impressao = new Impressao(TipoImpressao.Escpos);
+        PrintManager.PrintManager.Impressao impressao = new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos);
         foreach (LinhaImpressao linhaImpressao1 in doc.documentCartao)
         {
           List<LinhaImpressao> list = new List<LinhaImpressao>();
@@ -1663,7 +1665,7 @@ namespace ApiFiscalNFeManager.Emissao
       int num = nota.ProdutosOuServicos.Count<Itens>((Func<Itens, bool>) (e =>
       {
         enumImpostosICMSCST_CSOSN? cstCsosn = e?.ICMS?.CST_CSOSN;
-        return cstCsosn.GetValueOrDefault() == enumImpostosICMSCST_CSOSN.ICMSCobradoAnteriormente;
+        return cstCsosn.GetValueOrDefault() == enumImpostosICMSCST_CSOSN.Trib61;
       }));
       // The single-phase notice is added once for the invoice when any item uses code 61.
       if (num > 0)
@@ -1678,11 +1680,11 @@ namespace ApiFiscalNFeManager.Emissao
       {
         switch (regimeTributario)
         {
-          case enumCRT.SNTipoMicroempreendedor:
+          case enumCRT.CRT4:
             codigoCST = 900;
             break;
-          case enumCRT.SNPrevisao:
-          case enumCRT.SNExcessoSublimite:
+          case enumCRT.CRT1:
+          case enumCRT.CRT2:
             codigoCST = 90;
             break;
         }

@@ -15,6 +15,15 @@ namespace Mireria.ApiFiscalNFeManager
             cParam = new ControleNFCeParametros(strConexaoLocal);
         }
 
+        /// <summary>The last NFC-e number emitted (the stored base); an empty table throws.</summary>
+        public int GetNumero()
+        {
+            lock (obj)
+            {
+                return cParam.BuscarTodos()[0].NumeroBaseEmissao;
+            }
+        }
+
         public void SetProximoNumero(int numero, int serie)
         {
             // The lock covers the whole read-modify-write, so two threads sharing this instance

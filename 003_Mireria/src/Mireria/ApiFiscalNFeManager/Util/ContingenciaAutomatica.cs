@@ -11,7 +11,7 @@ namespace Mireria.ApiFiscalNFeManager.Util
     {
         #region SETUP
 
-        private const string URL_LISTA_CODIGOS = "https://contingencia-api.example/api/Consultar/CodigosContingencia";
+        public static string URL_LISTA_CODIGOS = "https://contingencia-api.example/api/Consultar/CodigosContingencia";
 
         #endregion SETUP
 

@@ -1,5 +1,5 @@
 using Newtonsoft.Json;
-using Mireria.ApiFiscalNFeManager.CustomExtensions;
+using Mireria.DataManager.CustomExtensions;
 using Mireria.ApiFiscalNFeManager.Properties;
 using System;
 using System.Collections.Generic;

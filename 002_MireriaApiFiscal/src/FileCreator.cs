@@ -16,6 +16,16 @@ using System.Security.Cryptography.X509Certificates;
 using System.Text;
 using System.Windows.Forms;
 using System.Xml;
+// 017 has the event types both in Models.XSD and in Models.XSD.EventoCanc: the NF-e uses the first,
+// the cancel request (CriarSolicitacaoCancelamento) the second.
+using TAmb = NFeManager.API.v1.Models.XSD.TAmb;
+using SignatureType = NFeManager.API.v1.Models.XSD.SignatureType;
+using TEnvEvento = NFeManager.API.v1.Models.XSD.EventoCanc.TEnvEvento;
+using TEvento = NFeManager.API.v1.Models.XSD.EventoCanc.TEvento;
+using TEventoInfEvento = NFeManager.API.v1.Models.XSD.EventoCanc.TEventoInfEvento;
+using TEventoInfEventoDetEvento = NFeManager.API.v1.Models.XSD.EventoCanc.TEventoInfEventoDetEvento;
+using TCOrgaoIBGE = NFeManager.API.v1.Models.XSD.EventoCanc.TCOrgaoIBGE;
+using ItemChoiceType = NFeManager.API.v1.Models.XSD.EventoCanc.ItemChoiceType;
 
 namespace Mireria.ApiFiscal
 {
@@ -36,7 +46,7 @@ namespace Mireria.ApiFiscal
 
         }
 
-        public XmlNode CriarArquivoEnvio(Pedido pedido, Empresa empresa, bool recuperandoXml)
+        public XmlNode CriarArquivoEnvio(Pedido pedido, Empresa empresa, bool recuperandoXml = false)
         {
             if (pedido == null)
             {
@@ -150,7 +160,7 @@ namespace Mireria.ApiFiscal
             }
             retorno.infNFe.emit.enderEmit.CEP = cep;
             retorno.infNFe.emit.enderEmit.cPais = TEnderEmiCPais.Item1058;
-            retorno.infNFe.emit.enderEmit.xPais = TEnderEmiXPais.Brasil;
+            retorno.infNFe.emit.enderEmit.xPais = TEnderEmiXPais.BRASIL;
             retorno.infNFe.emit.enderEmit.fone = empresa.Fone != null ? empresa.Fone.GetApenasNumeros() : empresa.Fone;
 
             var documentoValido = false;
@@ -237,7 +247,7 @@ namespace Mireria.ApiFiscal
                             retorno.infNFe.dest.enderDest.UF = (TUf)XmlController.getEnum(typeof(TUf), pedido.Cliente.UF);
                             retorno.infNFe.dest.enderDest.CEP = pedido.Cliente.CEP.Trim();
                             retorno.infNFe.dest.enderDest.xPais = "BRASIL";
-                            retorno.infNFe.dest.enderDest.cPais = Tpais.Item57;
+                            retorno.infNFe.dest.enderDest.cPais = "1058";
                         }
 
 
@@ -341,7 +351,7 @@ namespace Mireria.ApiFiscal
             var diferencaDesconto = pedido.DescontoValor - (pedido.DescontoItemValorTotal - somatorioDosDescontosDosItens);
             if (diferencaDesconto != 0)
             {
-                var itemVendaDesconto = ((PedidoItem)pedido.Itens.OrderByDescending(x => x.NFCe_ValorProd).First()).Clone();
+                var itemVendaDesconto = (PedidoItem)pedido.Itens.OrderByDescending(x => x.NFCe_ValorProd).First().Clone();
                 itemVendaDesconto.DescontoValorDiferenca += diferencaDesconto;
                 if (itemVendaDesconto.DescontoValor < 0)
                 {
@@ -407,7 +417,7 @@ namespace Mireria.ApiFiscal
                 detalhamentoItemPedido.prod.cEANTrib = "";
                 detalhamentoItemPedido.prod.NCM = ncm;
                 detalhamentoItemPedido.prod.CFOP =
-                    (TCfop)XmlController.getEnum(typeof(TCfop), CFOP.ToString());
+                    CFOP.ToString();
 
                 if (item.QuantidadePecas > 0) detalhamentoItemPedido.infAdProd = string.Format("{0} peças", item.QuantidadePecas);
 
@@ -626,7 +636,7 @@ namespace Mireria.ApiFiscal
                     if (item.NFCe_Desconto > 0) impostoISSQN.vDescIncond = item.NFCe_Desconto.ToFormatoDecimal2NFe();
                     impostoISSQN.cMunFG = empresa.CodigoCidade.ToString();
                     impostoISSQN.indISS = TNFeInfNFeDetImpostoISSQNIndISS.Item1;
-                    impostoISSQN.cPais = Tpais.Item57;
+                    impostoISSQN.cPais = "1058";
                     impostoISSQN.indIncentivo = TNFeInfNFeDetImpostoISSQNIndIncentivo.Item2;
                     dadosListImposto.Add(impostoISSQN);
                     icmsTotalServico += valorBaseICMS;
@@ -1066,18 +1076,18 @@ namespace Mireria.ApiFiscal
                                                                                documentoValido ? pedido.Cliente.CNPJ : string.Empty, "100");
 
             retorno1.NFe = new List<TNFe> { retorno }.ToArray();
-            XmlNode doc = XmlController.CreateXmlDoc(retorno1, true);
+            XmlNode docEnvio = XmlController.CreateXmlDoc(retorno1, true);
 
             pedido.NFCe_Chave = chave;
 
             var d = new XmlDocument();
-            d.LoadXml(doc.OuterXml);
+            d.LoadXml(docEnvio.OuterXml);
             var namespaceAttribute = d.CreateAttribute("xmlns");
             namespaceAttribute.Value = "http://www.portalfiscal.inf.br/nfe";
             d.GetElementsByTagName("NFe")[0].Attributes.Append(namespaceAttribute);
 
-            doc = d;
-            return doc;
+            docEnvio = d;
+            return docEnvio;
         }
 
         public string GetChaveAcesso(string cUF, string dhEmissao, string cpfOuCnpj, string modelo, string serie, int numero, int tipoEmissao)

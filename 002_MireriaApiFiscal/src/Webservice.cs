@@ -19,6 +19,18 @@ namespace Mireria.ApiFiscal
         private const string URL_HOMOLOGACAO = "http://nfce-services.example/nfce_servicos_debug/wsnfce.asmx";
         private const string URL_PRODUCAO = "http://nfce-services.example/nfce_servicos_release/wsnfce.asmx";
 
+        /// <summary>
+        /// Address of the NFC-e time service (wsnfce.asmx); tests point it at the stand-in
+        /// (stubs/WsNFCe).
+        /// </summary>
+        public static string UrlWebService { get; set; } = URL_HOMOLOGACAO;
+
+        /// <summary>
+        /// Host that PingNetwork tries for the SEFAZ (over https); empty: the NFC-e host of the state
+        /// and environment (GetUrlSefazTeste). Tests point it at 127.0.0.1.
+        /// </summary>
+        public static string UrlSefazTeste { get; set; } = string.Empty;
+
         private wsNFCeSoapClient ws;
 
         [DllImport("wininet.dll", EntryPoint = "InternetGetConnectedState")]
@@ -30,7 +42,7 @@ namespace Mireria.ApiFiscal
             // The address set below replaces the configured one.
             ws = new wsNFCeSoapClient("wsNFCeSoap");
 
-            var address = new EndpointAddress(URL_HOMOLOGACAO);
+            var address = new EndpointAddress(UrlWebService);
 
             ws.Endpoint.Address = address;
         }
@@ -144,6 +156,7 @@ namespace Mireria.ApiFiscal
         /// <returns>URL</returns>
         public static string GetUrlSefazTeste()
         {
+            if (!string.IsNullOrEmpty(UrlSefazTeste)) return UrlSefazTeste;
             // Type 2 selects the homologation hosts and type 1 the production hosts. Any other
             // value returns null. States not listed fall to the shared svrs host.
             if (MireriaConfig.NFCe_TipoAmbiente == 2)

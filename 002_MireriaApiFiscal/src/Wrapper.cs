@@ -1,5 +1,4 @@
 using System;
-using Mireria.ApiFiscal.Win32;
 using System.Xml;
 using Mireria.DataManager.Modelo;
 using Mireria.Configuracao;

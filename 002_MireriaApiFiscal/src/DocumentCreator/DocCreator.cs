@@ -7,7 +7,6 @@ using System.Drawing;
 using System.Drawing.Text;
 using Mireria.DataManager.Modelo;
 using PrintManager.PrintManager.Enums;
-using DataManager.Interface.Tef;
 using System.IO;
 using System.Reflection;
 using Mireria.DataManager.ModeloTEF;

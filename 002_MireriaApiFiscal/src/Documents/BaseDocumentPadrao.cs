@@ -594,7 +594,7 @@ namespace Mireria.ApiFiscal.Documents
             var cUFEmitente = int.Parse(SettingsManager.GetCodigoUf(ufEmitente));
             // The lookup address depends on the issuer state and on the environment (production or
             // homologation).
-            var urlQrCode = NFeManager.API.v1.URLCreator.GetUrlByUF(cUFEmitente, true, MireriaConfig.NFCe_TipoAmbiente);
+            var urlQrCode = URLCreator.GetUrlByUF(cUFEmitente, true, MireriaConfig.NFCe_TipoAmbiente);
 
             blocoDadosNfce.AppendLine("Consulte pela Chave de Acesso em");
             blocoDadosNfce.AppendLine(urlQrCode);

@@ -1,9 +1,6 @@
 using Mireria.Configuracao;
 using Mireria.DataManager.Modelo;
-using Mireria.DataManager.Utils;
 using Mireria.ApiFiscal.Impressao;
-using Mireria.Negocio.ParametroNegocio;
-using Mireria.Utilidades.Utils;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -1,0 +1,60 @@
+// Stand-in for the NFC-e time web service (wsnfce.asmx) that 002's Webservice.GetDataHora calls
+// through wsNFCeSoapClient: SOAP 1.1 on 127.0.0.1, getDataHora (Brasília time) and
+// getDataHoraByUF (the time in the state's zone), as "dd/MM/yyyy HH:mm:ss"; an unknown state is
+// a SOAP fault.
+using System;
+using System.Linq;
+using System.Net;
+using System.Xml.Linq;
+using StandInHttp;
+
+namespace WsNFCe
+{
+    public class ServidorWsNFCe : ServidorHttp
+    {
+        private static readonly XNamespace Soap = "http://schemas.xmlsoap.org/soap/envelope/";
+        private static readonly XNamespace Ns = "http://tempuri.org/";
+        private static readonly string[] Ufs = { "AC", "AL", "AM", "AP", "BA", "CE", "DF", "ES", "GO", "MA", "MG", "MS", "MT", "PA", "PB",
+                                                 "PE", "PI", "PR", "RJ", "RN", "RO", "RR", "RS", "SC", "SE", "SP", "TO" };
+
+        public ServidorWsNFCe(int porta) : base(porta)
+        {
+            Url = "http://127.0.0.1:" + porta + "/nfce_servicos/wsnfce.asmx";
+        }
+
+        public string Url { get; private set; }
+
+        protected override void Responder(HttpListenerContext ctx)
+        {
+            XElement corpo;
+            int status = 200;
+            try
+            {
+                XElement operacao = XDocument.Parse(LerCorpo(ctx.Request)).Descendants()
+                    .FirstOrDefault(e => e.Name.LocalName == "getDataHora" || e.Name.LocalName == "getDataHoraByUF");
+                if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
+                string uf = operacao.Name.LocalName == "getDataHora" ? "DF"
+                          : (string)operacao.Elements().FirstOrDefault(e => e.Name.LocalName == "UF");
+                corpo = new XElement(Ns + (operacao.Name.LocalName + "Response"),
+                    new XElement(Ns + (operacao.Name.LocalName + "Result"), DataHora(uf).ToString("dd/MM/yyyy HH:mm:ss")));
+            }
+            catch (Exception e)
+            {
+                status = 500;
+                corpo = new XElement(Soap + "Fault", new XElement("faultcode", "soap:Server"), new XElement("faultstring", e.Message));
+            }
+            var envelope = new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", Soap.NamespaceName),
+                new XElement(Soap + "Body", corpo));
+            Escrever(ctx, status, "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting), "text/xml; charset=utf-8");
+        }
+
+        /// <summary>Brazilian zones without daylight saving: AC UTC-5; AM, MS, MT, RO, RR UTC-4; the others UTC-3.</summary>
+        public static DateTime DataHora(string uf)
+        {
+            uf = (uf ?? "").Trim().ToUpperInvariant();
+            if (!Ufs.Contains(uf)) throw new ArgumentException("UF inválida: " + uf);
+            int fuso = uf == "AC" ? -5 : new[] { "AM", "MS", "MT", "RO", "RR" }.Contains(uf) ? -4 : -3;
+            return DateTime.UtcNow.AddHours(fuso);
+        }
+    }
+}

@@ -1,0 +1,66 @@
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Driver
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Fiscal
+Imports CalraRio.Mireria.Util
+Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
+
+''' <summary>
+''' The credit voucher of a sale paid over its total with voucher-marked payments: recorded for the
+''' customer in the server database (with MySQL as the local one, the file ServidorEndereco names)
+''' under the NFC-e number of the sequence (002/003's GerenciadorNroNFCe), and printed on the
+''' cups-pdf queue.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub ValeDoPagamentoAcimaDoTotalFicaComOClienteNoNumeroDaNFCe()
+        MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
+        MireriaConfig.NFCe_Ativado = False
+        ECF.SetInstancia()
+        MireriaConfig.NFCe_Ativado = True
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        MireriaConfig.ServidorEndereco = IO.Path.Combine(Pasta, "servidor.sdf")
+        GenericDriver.Criar(StringConexaoFactory.GetDefaultStringConnectionRemoto()).CreateOrUpdateTableFromModel("A_CAIXA_CREDITO_CLIENTE", GetType(CreditoCliente), 90, 0)
+        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
+        Dim parametros As New ControleNFCeParametros(conexao)
+        If parametros.BuscarTodos().Count = 0 Then parametros.Inserir(New NFCeParametros())
+        Dim numeracao = parametros.BuscarTodos()(0)
+        numeracao.NumeroBaseEmissao = 57
+        parametros.Atualizar(numeracao)
+        Dim configuracoes As New ControleConfiguracaoGeral(conexao)
+        If configuracoes.BuscarTodos().Count = 0 Then configuracoes.Inserir(New ConfiguracaoGeral With {.TipoControleCredito = "VALE"})
+        Sessao.VendedorLogado = New Vendedor With {.Nome = "CAIXA"}
+        Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .CNPJ = "11222333000181"}
+        ' 150 in voucher-marked payments against 120 less a discount of 10: 40 becomes credit.
+        Dim pedido As New Pedido With {.ID = 4242, .ClienteID = 77, .Cliente = New Cliente With {.ID = 77, .RazaoSocial = "CLIENTE DO VALE"},
+            .ValorTotal = 120D, .ValorSubTotal = 120D, .DescontoValor = 10D,
+            .Pagamentos = New List(Of Pagamento) From {New Pagamento With {.ValorDigitado = 150D, .Tag = New FormaPagamento With {.PDV_ValeGerar = True}}}}
+        Dim resultado As DialogResult
+        Dim creditos As List(Of CreditoCliente) = Nothing
+
+        Dim janelas = Avisos(Sub()
+                                 Using tela As New frmControleCreditoGerar(pedido)
+                                     resultado = tela.ShowDialog()
+                                     creditos = tela.GetListaCretitosGerados()
+                                 End Using
+                             End Sub)
+
+        MireriaConfig.NFCe_Ativado = False
+        Assert.Empty(janelas)
+        Assert.Equal(DialogResult.OK, resultado)
+        Dim credito = creditos.Single()
+        Assert.True(credito.ID > 0)
+        Assert.Equal(40D, credito.Valor)
+        Assert.Equal(77, credito.CodigoCliente)
+        Assert.Equal("CLIENTE DO VALE", credito.NomeCliente)
+        Assert.Equal(4242, credito.Pedido)
+        Assert.Equal("57", credito.ResgistroFiscal)
+    End Sub
+
+End Class

@@ -9,10 +9,11 @@ namespace Mireria.PrintManager.Enums
         PADRAO = 1,
         DIREITA = 2,
         CENTRALIZADO = 3,
-        // Names the callers (025, 018) use.
+        // Names the callers (025, 018, 003) use; Ignorar, as in 021, leaves the placing to the printer.
         Esquerda = ESQUERDA,
         Direita = DIREITA,
         Centralizado = CENTRALIZADO,
-        Centro = CENTRALIZADO
+        Centro = CENTRALIZADO,
+        Ignorar = 5
     }
 }

@@ -432,9 +432,10 @@ namespace ApiFiscalNFeManager.DocumentCreator
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Direita;
                 case Mireria.PrintManager.Enums.TipoAlinhamento.Esquerda:
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Esquerda;
+                case Mireria.PrintManager.Enums.TipoAlinhamento.Ignorar:
+                    return PrintManager.PrintManager.Enums.TipoAlinhamento.Ignorar;
                 case Mireria.PrintManager.Enums.TipoAlinhamento.Centro:
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Centro;
-                // 034's TipoAlinhamento has no Ignorar (the QR line sets 021's Ignorar itself).
                 // Any alignment value not listed maps to Centro.
                 default:
                     return PrintManager.PrintManager.Enums.TipoAlinhamento.Centro;

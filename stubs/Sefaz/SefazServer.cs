@@ -271,7 +271,7 @@ namespace Sefaz
             string serieChave = cnpj + "|" + mod + "|" + serie;
             if (erro != 0) { cStat = erro.ToString(); xMotivo = MotivoAssinatura(erro); }
             else if (inutilizadas.Any(t => t.Item1 == serieChave && t.Item2 <= fim && ini <= t.Item3)) { cStat = "256"; xMotivo = "Rejeição: Uma NF-e da faixa já está inutilizada na Base de dados da SEFAZ"; }
-            else { cStat = "102"; xMotivo = "Inutilização de número homologado"; nProt = NovoNumero(cUF); inutilizadas.Add(Tuple.Create(serieChave, ini, fim)); }
+            else { cStat = "102"; xMotivo = "Inutilizacao de numero homologado"; nProt = NovoNumero(cUF); inutilizadas.Add(Tuple.Create(serieChave, ini, fim)); }
             return "<retInutNFe xmlns=\"" + NsNFe + "\" versao=\"" + versao + "\"><infInut><tpAmb>" + tpAmb + "</tpAmb><verAplic>" + VerAplic + "</verAplic><cStat>" + cStat +
                    "</cStat><xMotivo>" + xMotivo + "</xMotivo><cUF>" + cUF + "</cUF><ano>" + ano + "</ano><CNPJ>" + cnpj + "</CNPJ><mod>" + mod + "</mod><serie>" + serie +
                    "</serie><nNFIni>" + ini + "</nNFIni><nNFFin>" + fim + "</nNFFin><dhRecbto>" + Agora() + "</dhRecbto>" + (nProt != null ? "<nProt>" + nProt + "</nProt>" : "") + "</infInut></retInutNFe>";

@@ -286,8 +286,7 @@ namespace Mireria.ApiFiscal.Tests
             int ini = Interlocked.Add(ref numero, 3) - 2;
             var wrapper = new Wrapper();
 
-            // Only the exact texts of the real service are made friendlier; the stand-in's pass through as they come.
-            Assert.Contains("homologado", wrapper.InutilizarFaixa(ini, ini + 2, 1, "Numeracao pulada por falha no sistema"));
+            Assert.Equal("Inutilização realizada com sucesso", wrapper.InutilizarFaixa(ini, ini + 2, 1, "Numeracao pulada por falha no sistema"));
             Assert.False(string.IsNullOrEmpty(wrapper.DataEventoInutilizacao));
             Assert.Contains("já está inutilizada", wrapper.InutilizarFaixa(ini + 1, ini + 1, 1, "Numeracao pulada por falha no sistema"));
             Assert.Equal(string.Empty, wrapper.DataEventoInutilizacao);

@@ -11,7 +11,6 @@ namespace LicenseServer
 {
     public class ServidorLicenca : ServidorHttp
     {
-        private static readonly XNamespace Soap = "http://schemas.xmlsoap.org/soap/envelope/";
         private static readonly XNamespace Ns = "http://tempuri.org/";
 
         public ServidorLicenca(int porta) : base(porta)
@@ -26,17 +25,12 @@ namespace LicenseServer
 
         protected override void Responder(HttpListenerContext ctx)
         {
-            XElement corpo;
-            int status = 200;
-            try
+            ResponderSoap(ctx, operacao =>
             {
-                XElement operacao = XDocument.Parse(LerCorpo(ctx.Request)).Descendants()
-                    .FirstOrDefault(e => e.Name.LocalName == "getSetRegistro");
-                if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
                 string cnpj = operacao.Elements().FirstOrDefault(e => e.Name.LocalName == "CNPJ")?.Value ?? "";
                 lock (trava) Pedidos++;
                 string mensagem = "Licença não liberada" + (cnpj.Length > 0 ? " para o CNPJ " + cnpj : "") + ".";
-                corpo = new XElement(Ns + "getSetRegistroResponse",
+                return new XElement(Ns + "getSetRegistroResponse",
                     new XElement(Ns + "getSetRegistroResult",
                         new XElement(Ns + "cStatus", 1),
                         new XElement(Ns + "xStatus", "Recusado"),
@@ -45,15 +39,7 @@ namespace LicenseServer
                         new XElement(Ns + "Quit", true),
                         new XElement(Ns + "Save", false),
                         new XElement(Ns + "Sql", false)));
-            }
-            catch (Exception e)
-            {
-                status = 500;
-                corpo = new XElement(Soap + "Fault", new XElement("faultcode", "soap:Server"), new XElement("faultstring", e.Message));
-            }
-            var envelope = new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", Soap.NamespaceName),
-                new XElement(Soap + "Body", corpo));
-            Escrever(ctx, status, "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting), "text/xml; charset=utf-8");
+            }, "getSetRegistro");
         }
     }
 }

@@ -15,7 +15,6 @@ namespace MensagemAjudaSoap
 {
     public class ServidorMensagemAjuda : ServidorHttp
     {
-        private static readonly XNamespace Soap = "http://schemas.xmlsoap.org/soap/envelope/";
         private static readonly XNamespace Ns = "http://tempuri.org/";
 
         private readonly string arquivoDados;
@@ -30,28 +29,12 @@ namespace MensagemAjudaSoap
 
         protected override void Responder(HttpListenerContext ctx)
         {
-            XElement corpo;
-            int status = 200;
-            try
+            ResponderSoap(ctx, operacao =>
             {
-                string pedido = LerCorpo(ctx.Request);
-                XElement operacao = XDocument.Parse(pedido).Descendants().FirstOrDefault(e => e.Name.LocalName == "getMsgAjuda");
-                if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
                 string parametros = operacao.Elements().Select(e => e.Value).FirstOrDefault() ?? "";
-                corpo = new XElement(Ns + "getMsgAjudaResponse",
+                return new XElement(Ns + "getMsgAjudaResponse",
                     new XElement(Ns + "getMsgAjudaResult", GetMsgAjuda(parametros)));
-            }
-            catch (Exception e)
-            {
-                status = 500;
-                corpo = new XElement(Soap + "Fault",
-                    new XElement("faultcode", "soap:Server"),
-                    new XElement("faultstring", e.Message));
-            }
-
-            var envelope = new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", Soap.NamespaceName),
-                new XElement(Soap + "Body", corpo));
-            Escrever(ctx, status, "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting), "text/xml; charset=utf-8");
+            }, "getMsgAjuda");
         }
 
         /// <summary>

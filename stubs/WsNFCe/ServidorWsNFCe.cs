@@ -12,7 +12,6 @@ namespace WsNFCe
 {
     public class ServidorWsNFCe : ServidorHttp
     {
-        private static readonly XNamespace Soap = "http://schemas.xmlsoap.org/soap/envelope/";
         private static readonly XNamespace Ns = "http://tempuri.org/";
         private static readonly string[] Ufs = { "AC", "AL", "AM", "AP", "BA", "CE", "DF", "ES", "GO", "MA", "MG", "MS", "MT", "PA", "PB",
                                                  "PE", "PI", "PR", "RJ", "RN", "RO", "RR", "RS", "SC", "SE", "SP", "TO" };
@@ -26,26 +25,13 @@ namespace WsNFCe
 
         protected override void Responder(HttpListenerContext ctx)
         {
-            XElement corpo;
-            int status = 200;
-            try
+            ResponderSoap(ctx, operacao =>
             {
-                XElement operacao = XDocument.Parse(LerCorpo(ctx.Request)).Descendants()
-                    .FirstOrDefault(e => e.Name.LocalName == "getDataHora" || e.Name.LocalName == "getDataHoraByUF");
-                if (operacao == null) throw new InvalidOperationException("Operação não atendida.");
                 string uf = operacao.Name.LocalName == "getDataHora" ? "DF"
                           : (string)operacao.Elements().FirstOrDefault(e => e.Name.LocalName == "UF");
-                corpo = new XElement(Ns + (operacao.Name.LocalName + "Response"),
+                return new XElement(Ns + (operacao.Name.LocalName + "Response"),
                     new XElement(Ns + (operacao.Name.LocalName + "Result"), DataHora(uf).ToString("dd/MM/yyyy HH:mm:ss")));
-            }
-            catch (Exception e)
-            {
-                status = 500;
-                corpo = new XElement(Soap + "Fault", new XElement("faultcode", "soap:Server"), new XElement("faultstring", e.Message));
-            }
-            var envelope = new XElement(Soap + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", Soap.NamespaceName),
-                new XElement(Soap + "Body", corpo));
-            Escrever(ctx, status, "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + envelope.ToString(SaveOptions.DisableFormatting), "text/xml; charset=utf-8");
+            }, "getDataHora", "getDataHoraByUF");
         }
 
         /// <summary>Brazilian zones without daylight saving: AC UTC-5; AM, MS, MT, RO, RR UTC-4; the others UTC-3.</summary>

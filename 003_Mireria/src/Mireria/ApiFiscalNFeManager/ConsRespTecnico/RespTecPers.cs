@@ -45,21 +45,23 @@ namespace Alrarel.ConsRespTecnico.API
         public static void Consulta(string uf, string modelo, string pasta)
         {
             string arquivo = Path.Combine(pasta, "resptecnico_" + uf + "_" + modelo + ".json");
-            string json;
+            List<RespTecRoot> lista;
             try
             {
+                string json;
                 using (var cliente = new WebClient { Encoding = System.Text.Encoding.UTF8 })
                     json = cliente.DownloadString(UrlWebService + "?uf=" + Uri.EscapeDataString(uf) + "&modelo=" + Uri.EscapeDataString(modelo));
-                JsonConvert.DeserializeObject<List<RespTecRoot>>(json);
+                // Only an answer that reads as a list is kept as the copy.
+                lista = JsonConvert.DeserializeObject<List<RespTecRoot>>(json);
                 File.WriteAllText(arquivo, json);
             }
             catch (WebException)
             {
                 // No answer: the copy of the last look-up, when there is one.
                 if (!File.Exists(arquivo)) throw;
-                json = File.ReadAllText(arquivo);
+                lista = JsonConvert.DeserializeObject<List<RespTecRoot>>(File.ReadAllText(arquivo));
             }
-            ListagemResponsavelTecnico = JsonConvert.DeserializeObject<List<RespTecRoot>>(json);
+            ListagemResponsavelTecnico = lista;
         }
     }
 }

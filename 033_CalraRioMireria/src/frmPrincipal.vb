@@ -1,4 +1,4 @@
-Option Compare Text
+﻿Option Compare Text
 
 Imports System.Security.Principal
 Imports MensagensAjuda.Tasks
@@ -28,6 +28,13 @@ Imports CalraRio.Mireria.Util.Controles
 Partial Public Class frmPrincipal
     Inherits System.Windows.Forms.Form
 
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents imgKDS As System.Windows.Forms.PictureBox
+    Friend WithEvents btnTrocarCertificadoDigital As System.Windows.Forms.Button
+    Friend WithEvents lblCertificadoExpirando As System.Windows.Forms.Label
+    Friend WithEvents tbLayDicaOffline2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents pbDicaOffline As System.Windows.Forms.PictureBox
+    Friend WithEvents lblErroConexao As System.Windows.Forms.Label
     Friend WithEvents tblLayoutDadosCertificado As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents lblCertificadoExpirandoDias As System.Windows.Forms.Label
 
@@ -38,6 +45,144 @@ Partial Public Class frmPrincipal
     Private Const TAMANHO_CODIGO As Integer = 13
     Private Const TAMANHO_CODIGO12 As Integer = 12
     Private Const TAMANHO_CODIGO14 As Integer = 14
+
+    ''' <summary>
+    ''' The catalogue update thread (frmVendasCaixa's and frmMenuFiscal2's F6): one at a time for
+    ''' the whole program, so the promotions worker waits while it runs.
+    ''' </summary>
+    Public Shared atualizarCadastrosThread As Threading.Thread
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
+    ''' <summary>
+    ''' The NFC-e and certificate checks come first; a sale left open by a crash is offered last,
+    ''' once the settings it closes with are in place.
+    ''' </summary>
+    Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ExibirUsuarioLogado()
+        ValidarInformacoesNFCe()
+        CertificateCloudUpdate()
+        ValidarCertificado()
+        ConfigurarQueroBonus()
+        TesteHouveTravamentoVenda()
+    End Sub
+
+    ''' <summary>
+    ''' The version line at the foot of the window names the logged-in user and store.
+    ''' </summary>
+    Private Sub ExibirUsuarioLogado()
+        lbVersao.Text = $"Versão {Informacoes.Versao} - Usuário: {Sessao.VendedorLogado?.Nome} - Loja: {Sessao.EmpresaLogada?.Nome}"
+    End Sub
+
+    ''' <summary>
+    ''' The function keys the buttons name. A scanner types its code and Enter: the characters
+    ''' gather in codigoBarra (KeyPress) and Enter starts the sale of that item.
+    ''' </summary>
+    Private Sub frmPrincipal_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        Select Case e.KeyCode
+            Case Keys.F1
+                btnIniciarVenda_Click(btnIniciarVenda, EventArgs.Empty)
+            Case Keys.F3
+                btnMenuFiscal_Click(btnMenuFiscal, EventArgs.Empty)
+            Case Keys.F4
+                btnTrocarUsuario_Click(btnTrocarUsuario, EventArgs.Empty)
+            Case Keys.F5
+                btnConsultar_Click(btnConsultar, EventArgs.Empty)
+            Case Keys.F10
+                If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
+            Case Keys.F12
+                btnSair_Click(btnSair, EventArgs.Empty)
+            Case Keys.Enter
+                If Not String.IsNullOrEmpty(codigoBarra) Then
+                    ProcessarLeituraCodigoBarras()
+                    codigoBarra = String.Empty
+                End If
+            Case Else
+                Exit Sub
+        End Select
+        e.Handled = True
+    End Sub
+
+    Private Sub frmPrincipal_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
+        If Char.IsLetterOrDigit(e.KeyChar) Then codigoBarra &= e.KeyChar
+    End Sub
+
+    Private Sub btnIniciarVenda_Click(sender As Object, e As EventArgs) Handles btnIniciarVenda.Click
+        Using frm As New frmVendasCaixa
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub btnConsultar_Click(sender As Object, e As EventArgs) Handles btnConsultar.Click
+        Using frm As New frmPesquisa
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The sales of the day; the one chosen is only looked at here.
+    ''' </summary>
+    Private Sub btnVendas_Click(sender As Object, e As EventArgs) Handles btnVendas.Click
+        Using frm As New frmCarregarVenda(True)
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The fiscal printer's menu, only when no NFC-e, SAT or MEI mode is on (as frmPesquisa's F3).
+    ''' </summary>
+    Private Sub btnMenuFiscal_Click(sender As Object, e As EventArgs) Handles btnMenuFiscal.Click
+        If MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado Then
+            Return
+        End If
+        Using menu As New frmMenuFiscal
+            menu.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the database-offline tip under the buttons.
+    ''' </summary>
+    Private Sub btnExibirErro_Click(sender As Object, e As EventArgs) Handles btnExibirErro.Click
+        lblErroConexao.Text = "Não foi possível conectar ao banco de dados, favor verificar a conexão com o servidor!"
+        tbLayDicaOffline.Visible = Not tbLayDicaOffline.Visible
+    End Sub
+
+    Private Sub btnSair_Click(sender As Object, e As EventArgs) Handles btnSair.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Each tick checks the database server; the OFFLINE label and the button that shows the error
+    ''' stay while it cannot be reached.
+    ''' </summary>
+    Private Sub tmrOffLine_Tick(sender As Object, e As EventArgs) Handles tmrOffLine.Tick
+        Dim online = Utils.ConexaoServidorUtils.ConectaComServidor()
+        btnExibirErro.Visible = Not online
+        If online Then tbLayDicaOffline.Visible = False
+    End Sub
+
+    Private Sub btnTrocarUsuario_Click(sender As Object, e As EventArgs) Handles btnTrocarUsuario.Click
+        Using login As New frmLogin
+            If login.ShowDialog(Me) = DialogResult.OK Then ExibirUsuarioLogado()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The settings on their NFC-e page (as the closing screen's F12 opens them).
+    ''' </summary>
+    Private Sub AbrirFormConfigNFCe()
+        Using frmNFCeConfig As New Visao.Configuracoes.frmConfig With {.ConfiguracaoNFCe = True, .Tag = "NFCe"}
+            frmNFCeConfig.ShowDialog(Me)
+        End Using
+    End Sub
 
     ''' <summary>
     ''' Reopens the sale kept by the serializer after an interrupted sale. Goods are enqueued before
@@ -320,6 +465,34 @@ Partial Public Class frmPrincipal
         Return True
     End Function
 
+    ''' <summary>
+    ''' A certificate put on the store's record (back office) that lasts longer than the one in
+    ''' use replaces it in the settings, and the expiry banner goes.
+    ''' </summary>
+    Private Sub VerificarNovosCertificados()
+        Dim loja As Empresa = GetIntegrarLojasAtual()
+        If loja Is Nothing OrElse String.IsNullOrEmpty(loja.CertificadoDigital_Arquivo) OrElse loja.CertificadoDigital_Arquivo = MireriaConfig.NFCe_CertificadoArquivo Then
+            Return
+        End If
+        Dim certificado = CertificateCloudInfoController.GetCertificateCurrent(loja.CertificadoDigital_Arquivo, loja.CertificadoDigital_Senha)
+        If certificado Is Nothing OrElse certificado.NotAfter <= MireriaConfig.NFCe_X509CertificadoValidade Then
+            Return
+        End If
+        Try
+            MireriaConfig.NFCe_Certificado = certificado.Subject
+            MireriaConfig.NFCe_CertificadoArquivo = loja.CertificadoDigital_Arquivo
+            MireriaConfig.NFCe_CertificadoSenha = loja.CertificadoDigital_Senha
+            MireriaConfig.NFCe_X509Certificado = certificado
+            MireriaConfig.NFCe_X509CertificadoValidade = certificado.NotAfter
+            SalvarConfiguracaoBase()
+        Catch ex As Exception
+            LogException.Main(ex)
+        End Try
+        If DateDiff(DateInterval.Day, DateTime.Now, certificado.NotAfter) >= CInt(MireriaConfig.NFCe_CertificadoDiasParaExpirar) Then
+            tblLayoutDadosCertificado.Visible = False
+        End If
+    End Sub
+
     Private Sub ConfigurarQueroBonus()
         Dim compra As Empresa = GetIntegrarLojasAtual()
 
@@ -371,7 +544,7 @@ Partial Public Class frmPrincipal
             Exit Sub
         End If
 
-        Dim tipoPesquisa As String
+        Dim campoPesquisa As String
         Try
 
             If Not codigoBarra.Length = 8 Then
@@ -380,16 +553,16 @@ Partial Public Class frmPrincipal
 
             Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
             Select Case MireriaConfig.Vendas_TipoPesquisa
-                Case TipoPesquisa.ID
-                    tipoPesquisa = "ID"
+                Case TipoPesquisa.Codigo
+                    campoPesquisa = "ID"
                 Case TipoPesquisa.CodigoBarra
-                    tipoPesquisa = "CodigoBarra"
+                    campoPesquisa = "CodigoBarra"
                 Case TipoPesquisa.Referencia
-                    tipoPesquisa = "Referencia"
+                    campoPesquisa = "Referencia"
             End Select
 
             ' Only the first match is sold, as one unit at its sale price.
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
             If ids.Count < 1 Then
                 Exit Sub
@@ -419,7 +592,7 @@ Partial Public Class frmPrincipal
             Exit Sub
         End If
 
-        Dim tipoPesquisa As String
+        Dim campoPesquisa As String
         Try
 
             If Not codigoBarra.Length = TAMANHO_CODIGO Then
@@ -428,15 +601,15 @@ Partial Public Class frmPrincipal
 
             Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
             Select Case MireriaConfig.Vendas_TipoPesquisa
-                Case TipoPesquisa.ID
-                    tipoPesquisa = "ID"
+                Case TipoPesquisa.Codigo
+                    campoPesquisa = "ID"
                 Case TipoPesquisa.CodigoBarra
-                    tipoPesquisa = "CodigoBarra"
+                    campoPesquisa = "CodigoBarra"
                 Case TipoPesquisa.Referencia
-                    tipoPesquisa = "Referencia"
+                    campoPesquisa = "Referencia"
             End Select
 
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
             If ids.Count < 1 Then
                 Exit Sub
@@ -470,7 +643,7 @@ Partial Public Class frmPrincipal
         End If
 
         ' If the configured search type matches no case, this variant searches by Referencia.
-        Dim tipoPesquisa As String = "Referencia"
+        Dim campoPesquisa As String = "Referencia"
         Try
 
             If Not codigoBarra.Length = TAMANHO_CODIGO12 Then
@@ -479,15 +652,15 @@ Partial Public Class frmPrincipal
 
             Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
             Select Case MireriaConfig.Vendas_TipoPesquisa
-                Case TipoPesquisa.ID
-                    tipoPesquisa = "ID"
+                Case TipoPesquisa.Codigo
+                    campoPesquisa = "ID"
                 Case TipoPesquisa.CodigoBarra
-                    tipoPesquisa = "CodigoBarra"
+                    campoPesquisa = "CodigoBarra"
                 Case TipoPesquisa.Referencia
-                    tipoPesquisa = "Referencia"
+                    campoPesquisa = "Referencia"
             End Select
 
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
             If ids.Count < 1 Then
                 Exit Sub
@@ -517,7 +690,7 @@ Partial Public Class frmPrincipal
         End If
 
         ' If the configured search type matches no case, this variant searches by Referencia.
-        Dim tipoPesquisa As String = "Referencia"
+        Dim campoPesquisa As String = "Referencia"
         Try
 
             If (Not codigoBarra.Length = TAMANHO_CODIGO14) Then
@@ -526,15 +699,15 @@ Partial Public Class frmPrincipal
 
             Dim fabrica As New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal)
             Select Case MireriaConfig.Vendas_TipoPesquisa
-                Case TipoPesquisa.ID
-                    tipoPesquisa = "ID"
+                Case TipoPesquisa.Codigo
+                    campoPesquisa = "ID"
                 Case TipoPesquisa.CodigoBarra
-                    tipoPesquisa = "CodigoBarra"
+                    campoPesquisa = "CodigoBarra"
                 Case TipoPesquisa.Referencia
-                    tipoPesquisa = "Referencia"
+                    campoPesquisa = "Referencia"
             End Select
 
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(tipoPesquisa, codigoBarra)
+            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
             If ids.Count < 1 Then
                 Exit Sub

@@ -130,4 +130,12 @@ Public Class TabelaPrecoConversor
 End Class
 
 
+''' <summary>
+''' The program's code at the help-message service (033's My.Settings.Codigo_App), which its help
+''' messages carry as CodigoProduto.
+''' </summary>
+Public Enum Produto
+    Mireria = 6
+End Enum
+
 End Namespace

@@ -256,7 +256,7 @@ Public Class frmVendaRecuperar
                 selecionados = selecionados.Where(Function(p) (Not Information.IsNothing(p.PreVendaNumero) And p.PreVendaNumero > 0)).ToList()
 
                 mListaPedidos = New List(Of Pedido)
-                For Each pv In selecionados
+                For Each pv As Pedido In selecionados
                     If Information.IsNothing(pv.Itens) Then
                         pv.Itens = ControleFactory(Of PedidoItem).GetServer.BuscarByField("PedidoId", pv.ID)
                     End If

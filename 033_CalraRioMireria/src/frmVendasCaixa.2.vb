@@ -236,7 +236,7 @@ Partial Public Class frmVendasCaixa
 
                 If converterCodigoPesquisado Then
                     Select Case MireriaConfig.Vendas_TipoPesquisa
-                        Case TipoPesquisa.CodigoInterno
+                        Case TipoPesquisa.Codigo
                             fieldSearch = "ID"
                             Dim cod As Integer = 0
                             If Integer.TryParse(txtCodigo.Text, cod) Then 'Faz a conversão.caso consiga realizar retorna TRUE
@@ -344,7 +344,7 @@ Partial Public Class frmVendasCaixa
             ' A price profile not listed here leaves the price at 0, so it falls into the
             ' zero-price block.
             Select Case GetPerfilPreco()
-                Case Preco.Preco_Venda
+                Case Preco.PrecoVenda
 
                     valorPreco = mercadoria.PrecoVenda
                 Case Preco.PrecoA

@@ -43,14 +43,14 @@ Partial Public Class frmVendasCaixa
             If Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.Restaurante Then
                 If String.IsNullOrEmpty(mercadoria.Mercadoria.CodigoBarra) Then
                     ' Restaurant products without a barcode are matched by product ID only.
-                    itens = (From i In Mercadorias Where i.mercadoriaCodigo = mercadoria.Mercadoria.ID Select i).ToList
+                    itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID Select i).ToList
                     filtro = String.Format("[mercadoriaCodigo]={0} AND [loja]='{1}'",
                                                        DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
                                                        EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
                 Else
                     ' With a barcode, both the sale items and the stock row must match the product
                     ' ID and the barcode.
-                    itens = (From i In Mercadorias Where i.mercadoriaCodigo = mercadoria.Mercadoria.ID AndAlso
+                    itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID AndAlso
                                                           i.CodigoBarras = mercadoria.Mercadoria.CodigoBarra Select i).ToList
                     filtro = String.Format("[mercadoriaCodigo]={0} AND [CodigoBarras]='{1}' AND [loja]='{2}'",
                                                        DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
@@ -61,7 +61,7 @@ Partial Public Class frmVendasCaixa
             Else
                 ' In grid mode outside restaurants, the color and size must match as well as the
                 ' product.
-                itens = (From i In Mercadorias Where i.mercadoriaCodigo = mercadoria.Mercadoria.ID AndAlso
+                itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID AndAlso
                                           i.Cores = mercadoria.Cor AndAlso i.Tam = mercadoria.Tamanho Select i).ToList
                 filtro = String.Format("[mercadoriaCodigo]={0} AND [loja] ='{1}' AND Cores='{2}' AND Tam='{3}'",
                                        DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
@@ -72,7 +72,7 @@ Partial Public Class frmVendasCaixa
                 quantidadeVendida = itens.Sum(Function(f) f.Quantidade)
             End If
         Else
-            itens = (From i In Mercadorias Where i.mercadoriaCodigo = mercadoria.Mercadoria.ID Select i).ToList
+            itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID Select i).ToList
             filtro = String.Format("[mercadoriaCodigo]={0} AND [loja]='{1}'",
                                    DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
                                    EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
@@ -98,6 +98,7 @@ Partial Public Class frmVendasCaixa
     ''' </summary>
     Private Function FaturarItem(mercadoria As DataManager.Modelo.PedidoItem) As Boolean
         Try
+            AtualizarTotalItem(mercadoria)
             VerificarEstoque(mercadoria)
             mECF.VenderItem(mercadoria, CalcularQuebraDecimal(mPrecoBalanca, mercadoria.Quantidade, mercadoria.Preco))
 
@@ -279,6 +280,9 @@ Partial Public Class frmVendasCaixa
                 pedido.BloquearDecontoPedido = GetBloquearDescontoPedido(Mercadorias)
                 pedido.EntregadorCodigo = mEntregadorCodigo
                 pedido.Itens = Mercadorias.Where(Function(e) e.Cancelado = False).ToList
+                ' The order's totals are stored values: the lines' sum before the order discount.
+                pedido.ValorSubTotal = pedido.Itens.Sum(Function(i) i.Total)
+                pedido.ValorTotal = pedido.ValorSubTotal
                 If mCliente IsNot Nothing Then pedido.Cliente = mCliente
 
                 pedido.Mensagem = msgCupomFiscal

@@ -186,9 +186,8 @@ Partial Public Class frmVendasCaixa
             frmDescontoItem = New frmDescontoAcrescimoItem(Mercadorias)
 
             If frmDescontoItem.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ' Single throws unless exactly one sale line has the chosen MercadoriaID. A
-                ' product entered on two separate lines therefore fails here.
-                pedidoItem = (From item As Modelo.PedidoItem In Mercadorias Where item.MercadoriaID = frmDescontoItem.codigoItem).Single
+                ' The dialog answers the line number; cancelled lines are never chosen.
+                pedidoItem = (From item As Modelo.PedidoItem In Mercadorias Where item.Indice = frmDescontoItem.Indice And Not item.Cancelado).Single
 
                 Dim DescontoItemTotal As Decimal = 0
 
@@ -196,6 +195,7 @@ Partial Public Class frmVendasCaixa
                 ' to get the unit price. For example, PrecoBruto 10, Quantidade 4 and Desconto 8
                 ' give Preco 8. A negative Desconto raises the price.
                 pedidoItem.Preco = pedidoItem.PrecoBruto - (frmDescontoItem.Desconto / pedidoItem.Quantidade)
+                AtualizarTotalItem(pedidoItem)
 
 
                 If (frmDescontoItem.Desconto < 0) Then
@@ -274,7 +274,7 @@ Partial Public Class frmVendasCaixa
 
                 ' A client ID of zero or less means no client was chosen. The sale then falls back
                 ' to the client with ID 1.
-                If mCliente.ID > 0 Then
+                If mCliente IsNot Nothing AndAlso mCliente.ID > 0 Then
                     pedidoAImprimir.Cliente = mCliente
                 Else
                     pedidoAImprimir.Cliente = GetControleCliente.BuscarById(1)
@@ -395,6 +395,9 @@ Partial Public Class frmVendasCaixa
 
                 pedidoAImprimir.Itens = itensPedido
                 pedidoAImprimir.Pagamentos = New List(Of Modelo.Pagamento)
+                ' The order's totals are stored values: the lines' sum before the order discount.
+                pedidoAImprimir.ValorSubTotal = itensPedido.Sum(Function(i) i.Total)
+                pedidoAImprimir.ValorTotal = pedidoAImprimir.ValorSubTotal
 
                 ' The sale discount becomes a percentage of ValorTotal. For example, a discount of
                 ' 5 on a total of 50 gives 10.
@@ -540,11 +543,11 @@ Partial Public Class frmVendasCaixa
         End Select
     End Sub
 
-    Private Sub txtTotal_Enter(sender As Object, e As EventArgs)
+    Private Sub txtTotal_Enter(sender As Object, e As EventArgs) Handles txtTotal.Enter
         txtCodigo.Focus()
     End Sub
 
-    Private Sub txtVolumes_Enter(sender As Object, e As EventArgs)
+    Private Sub txtVolumes_Enter(sender As Object, e As EventArgs) Handles txtVolumes.Enter
         txtCodigo.Focus()
     End Sub
 

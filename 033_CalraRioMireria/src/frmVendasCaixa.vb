@@ -214,12 +214,12 @@ Partial Public Class frmVendasCaixa
     ''' Armazena um objeto com as configurações gerais do sistema.
     ''' </summary>
     Private Shared _configuracaoGeral As Global.Mireria.DataManager.Modelo.ConfiguracaoGeral
-    Private Property PreVendaOrigemID As Integer
+    Friend Property PreVendaOrigemID As Integer
     ''' <summary>
     ''' Holds items as Object, so each value taken from the queue has to be cast back to its real
     ''' type by the reader. It is Nothing until a queue is assigned.
     ''' </summary>
-    Private Property ItensParams As Queue(Of Object)
+    Friend Property ItensParams As Queue(Of Object)
     Private userClosing As Boolean
     Private mControlePostoBico As Global.Mireria.DataManager.Controle.ControlePostoBico
 End Class

@@ -103,6 +103,9 @@ Namespace Modelo
         End Property
         <IgnorarPropriedade>
         Public Property PedidoItemID As Integer
+        ''' <summary>The combo entries of this line, each naming the line (PedidoItemID) it goes with; not stored.</summary>
+        <IgnorarPropriedade>
+        Public Property Combo As List(Of PedidoItemCombo)
 
         ' Other names callers give to columns above (no column of their own).
         <IgnorarPropriedade>
@@ -153,5 +156,11 @@ Namespace Modelo
                 Return bf.Deserialize(ms)
             End Using
         End Function
+    End Class
+
+    ''' <summary>An entry of a sale line's combo: the line (PedidoItemID) of the accompaniment it stands for.</summary>
+    <Serializable>
+    Public Class PedidoItemCombo
+        Public Property AcompanhamentoPedidoItemID As Integer
     End Class
 End Namespace

@@ -596,7 +596,7 @@ Partial Public Class frmVendasCaixaFechamento
                     RotinaCheques(paramValor)
 
                     If Not IsNothing(mCheques) Then
-                        Dim lstCheques As New List(Of Object)
+                        Dim lstCheques As New List(Of Cheque)
 
                         Dim chques = From d As Cheque In mCheques
                                      Where d.Valor > 0

@@ -284,7 +284,6 @@ Partial Class frmVendasCaixaFechamento
         Me.btnCupomDesconto.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.btnCupomDesconto.UseVisualStyleBackColor = True
         Me.btnCupomDesconto.Visible = False
-        AddHandler Me.btnCupomDesconto.Click, AddressOf Me.btnCupomDesconto_Click
         '
         'btnQueroBonus
         '

@@ -206,7 +206,7 @@ Partial Public Class frmVendasCaixaFechamento
     Private empilhamentoX As Integer
     Private controleTabulacao As Integer
     Private listaControlesPagamento As List(Of System.Windows.Forms.Control)
-    Private listaTransacoesTemporaria As List(Of Global.Mireria.DataManager.ModeloTEF.TransacaoTD)
+    Private listaTransacoesTemporaria As New List(Of Global.Mireria.DataManager.ModeloTEF.TransacaoTD)
     Private formIteracao As Object
     Private lastSender As Object
     Private vData As String

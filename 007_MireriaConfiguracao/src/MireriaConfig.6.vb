@@ -893,6 +893,18 @@ Partial Public Class MireriaConfig
     End Property
 
     ''' <summary>
+    ''' Address of the VendaMais coupon service (VendasMaisUtil).
+    ''' </summary>
+    Public Shared Property CupomDescontoVendaMais_Url() As String
+        Get
+            Return My.Settings.CupomDescontoVendaMais_Url
+        End Get
+        Set(value As String)
+            My.Settings.CupomDescontoVendaMais_Url = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' The pre-sale checking options return to the marked export set, unlike the groups directly
     ''' above.
     ''' </summary>

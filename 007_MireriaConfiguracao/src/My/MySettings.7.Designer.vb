@@ -445,6 +445,21 @@ Namespace My
             End Set
         End Property
 
+        ' Address of the VendaMais coupon service that 033's VendasMaisUtil calls; it points at
+        ' this machine (stubs/VendaMais).
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Mireria.Configuracao.ProvedorConfiguracao)),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8152/")>  _
+        Public Property CupomDescontoVendaMais_Url() As String
+            Get
+                Return CType(Me("CupomDescontoVendaMais_Url"),String)
+            End Get
+            Set
+                Me("CupomDescontoVendaMais_Url") = value
+            End Set
+        End Property
+
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Mireria.Configuracao.ProvedorConfiguracao)),  _

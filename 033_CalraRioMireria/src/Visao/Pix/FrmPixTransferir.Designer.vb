@@ -29,7 +29,7 @@ Partial Class FrmPixTransferir
         Me.btnContinuar = New System.Windows.Forms.Button()
         Me.txtInformacao = New System.Windows.Forms.TextBox()
         Me.Label3 = New System.Windows.Forms.Label()
-        Me.txtValor = New CalraRio.Mireria.Visao.Controles.NumberTextBox()
+        Me.txtValor = New CalraRio.Mireria.NumberTextBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.cbConta = New System.Windows.Forms.ComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -140,7 +140,7 @@ Partial Class FrmPixTransferir
         Me.txtValor.Size = New System.Drawing.Size(362, 27)
         Me.txtValor.TabIndex = 0
         Me.txtValor.Text = "0,00"
-        Me.txtValor.TypeMasked = CalraRio.Mireria.Visao.Controles.NumberTextBox.TypeMasked_Enum.Currency
+        Me.txtValor.TypeMasked = CalraRio.Mireria.NumberTextBox.TypeMasked_Enum.Currency
         '
         'Label2
         '
@@ -199,7 +199,7 @@ Partial Class FrmPixTransferir
     Friend WithEvents Panel1 As Panel
     Friend WithEvents txtInformacao As TextBox
     Friend WithEvents Label3 As Label
-    Friend WithEvents txtValor As Visao.Controles.NumberTextBox
+    Friend WithEvents txtValor As Global.CalraRio.Mireria.NumberTextBox
     Friend WithEvents Label2 As Label
     Friend WithEvents cbConta As ComboBox
     Friend WithEvents Label1 As Label

@@ -85,7 +85,7 @@ namespace AlrarelQueroBonus.Api
 
         /// <summary>
         /// Tells the programme of a purchase; the coupon given is used up on it (it must be the
-        /// customer's, valid, and the purchase at least its minimum).
+        /// customer's, valid, and the purchase before its discount at least its minimum).
         /// </summary>
         public Order CreateOrder(OrderCreate body)
         {
@@ -101,7 +101,7 @@ namespace AlrarelQueroBonus.Api
                     if (cupom == null) throw Programa.Erro(404, "Coupon not found");
                     if (cupom.Usado) throw Programa.Erro(422, "Validation failed", "coupon_id", "Already used");
                     if (cupom.Validade.Date < DateTime.Today) throw Programa.Erro(422, "Validation failed", "coupon_id", "Expired");
-                    if (valor < cupom.Minimo) throw Programa.Erro(422, "Validation failed", "value", "Less than the coupon minimum order value");
+                    if (valor + cupom.Valor < cupom.Minimo) throw Programa.Erro(422, "Validation failed", "value", "Less than the coupon minimum order value");
                     cupom.Usado = true;
                     desconto = cupom.Valor;
                 }

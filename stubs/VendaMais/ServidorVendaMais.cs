@@ -4,11 +4,11 @@
 // "cupons"):
 //   POST auth/token             {"company_id"}                  -> 200 {"token"} | 401 {"error"}
 //   POST coupons/verify         {"code","order_value","new_customer","customer_id"} -> 200 {"data":{...}} | 4xx {"error"}
-//   POST coupons/redeem         (same body)                     -> 201 {"data":{"id",...}} | 4xx {"error"}
+//   POST coupons/redeem         (same body)                     -> 201 {"id",...} (the redemption) | 4xx {"error"}
 //   DELETE coupons/redeem/{id}                                  -> 204 | 404/422 {"error"}
 // coupons/* need "Authorization: Bearer <token>" (401 otherwise). A coupon is refused when it is
 // unknown or of another company (404), expired, below its minimum order, for first purchases only
-// and the customer is not new, or used up (422).
+// and the customer is said not to be new, or used up (422).
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -91,7 +91,7 @@ namespace VendaMais
                         resgate["order_value"] = pedido["order_value"];
                         resgates[(string)resgate["id"]] = resgate;
                         cupom["used"] = (int?)cupom["used"] + 1 ?? 1;
-                        Escrever(ctx, 201, new JObject { ["data"] = resgate });
+                        Escrever(ctx, 201, resgate);
                     }
                     return;
                 }
@@ -128,7 +128,7 @@ namespace VendaMais
             double minimo = (double?)cupom["min_order_value"] ?? 0;
             if (((double?)pedido["order_value"] ?? 0) < minimo)
                 return "O valor mínimo do pedido para este cupom é R$ " + minimo.ToString("N2", new CultureInfo("pt-BR")) + ".";
-            if (((bool?)cupom["first_purchase_only"] ?? false) && !((bool?)pedido["new_customer"] ?? false))
+            if (((bool?)cupom["first_purchase_only"] ?? false) && pedido["new_customer"] != null && !(bool)pedido["new_customer"])
                 return "Cupom válido somente para a primeira compra.";
             int limite = (int?)cupom["usage_limit"] ?? 0;
             if (limite > 0 && ((int?)cupom["used"] ?? 0) >= limite) return "Cupom esgotado.";

@@ -18,17 +18,18 @@ Partial Public Class InicioTests
     Private Shared ReadOnly CampoMensagem As FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
 
     ''' <summary>
-    ''' Runs acao while a timer answers the windows it opens: message boxes get the answer of
-    ''' resposta (closed when Nothing) and their texts are returned; other modal windows go to janela.
+    ''' Runs acao while a timer answers the windows it opens: message boxes get responder's answer to
+    ''' their text (closed without one) and their texts are returned; other modal windows go to janela.
     ''' </summary>
-    Private Shared Function Dialogos(acao As Action, Optional janela As Action(Of Form) = Nothing, Optional resposta As DialogResult = DialogResult.None) As List(Of String)
+    Private Shared Function Dialogos(acao As Action, Optional janela As Action(Of Form) = Nothing, Optional responder As Func(Of String, DialogResult) = Nothing) As List(Of String)
         Dim mensagens As New List(Of String)
         Using relogio As New Timer With {.Interval = 100}
             AddHandler relogio.Tick, Sub()
                                          For Each aberta In Application.OpenForms.Cast(Of Form)().ToList()
                                              If CampoMensagem.DeclaringType.IsInstanceOfType(aberta) Then
-                                                 mensagens.Add(CStr(CampoMensagem.GetValue(aberta)))
-                                                 If resposta = DialogResult.None Then aberta.Close() Else aberta.DialogResult = resposta
+                                                 Dim texto = CStr(CampoMensagem.GetValue(aberta))
+                                                 mensagens.Add(texto)
+                                                 If responder Is Nothing Then aberta.Close() Else aberta.DialogResult = responder(texto)
                                              ElseIf aberta.Modal AndAlso janela IsNot Nothing Then
                                                  janela(aberta)
                                              End If
@@ -168,7 +169,7 @@ Partial Public Class InicioTests
                                       Clicar(frm.btnBuscarContas)
                                       frm.cbConta.SelectedValue = contaB.Id
                                       Clicar(frm.btnSalvar)
-                                  End Sub, resposta:=DialogResult.Yes)
+                                  End Sub, responder:=Function(texto) DialogResult.Yes)
             Assert.Equal({"A conta principal do Alrarelpay será alterada! Tem certeza?"}, avisos)
             Assert.Equal(DialogResult.Yes, frm.DialogResult)
         End Using
@@ -178,21 +179,42 @@ Partial Public Class InicioTests
         Dim salvas = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of PixBank))(MireriaConfig.Pix_ContasBancarias)
         Assert.Contains(salvas, Function(c) c.Id = contaA.Id)
 
-        Dim cobranca = PixUtils.GetInstancia().GerarTransacao(25.5, "VENDA 1")
-        Assert.Equal(contaB.Id, cobranca.BankAccountId)
-        Assert.Equal(AlrarelPay.Api.Model.PixTransactionStatus.Pending, PixUtils.GetInstancia().ConsultarTransacao(cobranca.Id.Value).Status)
-        AlrarelPay.Api.Conta.Pagar(cobranca.Id.Value)
-        Dim paga = PixUtils.GetInstancia().ConsultarTransacao(cobranca.Id.Value)
+        ' The sale's Pix payment: the customer pays only after the cashier's first "paid".
+        Dim paga As AlrarelPay.Api.Model.PixTransaction = Nothing
+        Dim perguntas = 0
+        Dim cobrancaAvisos = Dialogos(Sub() paga = PixUtils.GetInstancia().ReceberPagamento(25.5D, "VENDA 1"),
+                                      responder:=Function(texto)
+                                         If Not texto.StartsWith("Cobrança Pix") Then Return DialogResult.OK
+                                         perguntas += 1
+                                         If perguntas = 2 Then AlrarelPay.Api.Conta.Pagar(IdDaCobranca(texto))
+                                         Return DialogResult.Yes
+                                     End Function)
+        Assert.Equal(3, cobrancaAvisos.Count)
+        Assert.Equal("O pagamento Pix ainda não foi confirmado.", cobrancaAvisos(1))
         Assert.Equal(AlrarelPay.Api.Model.PixTransactionStatus.Approved, paga.Status)
+        Assert.Equal(contaB.Id, paga.BankAccountId)
+        Assert.Equal(25.5, paga.Amount)
         Assert.Contains(contaB.BankName, paga.Receipt)
     End Sub
 
+    Private Shared Function IdDaCobranca(texto As String) As Integer
+        Return CInt(Text.RegularExpressions.Regex.Match(texto, "tx=(\d+)").Groups(1).Value)
+    End Function
+
     <Fact>
-    Public Sub PixCancelaAPendenteEstornaAPagaERecusaContaQueNaoExiste()
+    Public Sub PixDesistidaCancelaAPagaEstornaEContaQueNaoExisteERecusada()
         Dim conta = AlrarelPay.Api.Conta.AdicionarConta("BANCO C", "INSTITUICAO C")
         MireriaConfig.Pix_ContaPrincipalId = conta.Id
-        Dim pendente = PixUtils.GetInstancia().GerarTransacao(10, "VENDA 2")
-        Assert.Equal(AlrarelPay.Api.Model.PixTransactionStatus.Canceled, PixUtils.GetInstancia().IniciarCancelamentoTransacao(pendente.Id.Value, 10, "DESISTIU").Status)
+        ' The cashier gives up waiting: the charge is cancelled.
+        Dim desistida As AlrarelPay.Api.Model.PixTransaction = Nothing
+        Dim cobranca = 0
+        Dialogos(Sub() desistida = PixUtils.GetInstancia().ReceberPagamento(10D, "VENDA 2"),
+                 responder:=Function(texto)
+                                cobranca = IdDaCobranca(texto)
+                                Return DialogResult.No
+                            End Function)
+        Assert.Null(desistida)
+        Assert.Equal(AlrarelPay.Api.Model.PixTransactionStatus.Canceled, AlrarelPay.Api.Conta.Consultar(cobranca).Status)
         Dim paga = PixUtils.GetInstancia().GerarTransacao(12, "VENDA 3")
         AlrarelPay.Api.Conta.Pagar(paga.Id.Value)
         Assert.Equal(AlrarelPay.Api.Model.PixTransactionStatus.Refunded, PixUtils.GetInstancia().IniciarCancelamentoTransacao(paga.Id.Value, 12, "DESISTIU").Status)
@@ -266,7 +288,7 @@ Partial Public Class InicioTests
     Public Sub VendaMaisRemoverCupomResgatadoEstornaOResgate()
         Using servidor = ServidorVendaMais()
             Assert.True(VendasMaisUtil.GetToken())
-            Dim resgate = Newtonsoft.Json.Linq.JToken.Parse(VendasMaisUtil.ResgatarCupom("DEZ", 40, False, "5").Data)("data")("id").ToString()
+            Dim resgate = Newtonsoft.Json.Linq.JToken.Parse(VendasMaisUtil.ResgatarCupom("DEZ", 40, "5").Data)("id").ToString()
             Using frm As New frmVendaMaisCupomDesconto("5", 40, False, "DEZ", TipoDesconto.PERCENTAGE, 10, resgate)
                 Assert.Empty(Dialogos(Sub()
                                           frm.Show()

@@ -32,6 +32,25 @@ Namespace Utils.Pix
             Return Api().CreateTransaction(New PixTransactionCreate With {.Amount = valor, .BankAccountId = MireriaConfig.Pix_ContaPrincipalId, .Description = descricao})
         End Function
 
+        ''' <summary>
+        ''' The charge of a sale's Pix payment: its copy-and-paste code is shown for the customer, and each
+        ''' time the cashier says it was paid the charge is looked up, until it is Approved (returned). Giving
+        ''' up cancels the charge (refunds it if it was paid meanwhile) and returns Nothing.
+        ''' </summary>
+        Public Function ReceberPagamento(valor As Decimal, descricao As String) As PixTransaction
+            Dim transacao = GerarTransacao(CDbl(valor), descricao)
+            Do
+                If MsgUtils.MsgPergunta($"Cobrança Pix de {valor:C} gerada. Código Pix copia e cola:{vbCrLf}{transacao.QrCode}{vbCrLf}{vbCrLf}O cliente já pagou?") <> DialogResult.Yes Then
+                    IniciarCancelamentoTransacao(transacao.Id.Value, transacao.Amount.Value, "Pagamento Pix desistido")
+                    Return Nothing
+                End If
+                transacao = ConsultarTransacao(transacao.Id.Value)
+                If transacao.Status = PixTransactionStatus.Approved Then Return transacao
+                If transacao.Status <> PixTransactionStatus.Pending Then Return Nothing
+                MsgUtils.MsgAviso("O pagamento Pix ainda não foi confirmado.")
+            Loop
+        End Function
+
         Public Function ConsultarTransacao(id As Integer) As PixTransaction
             Return Api().GetTransaction(id)
         End Function

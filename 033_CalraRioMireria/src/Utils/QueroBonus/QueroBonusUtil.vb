@@ -1,6 +1,7 @@
 Imports AlrarelQueroBonus.Api
 Imports AlrarelQueroBonus.Client
 Imports AlrarelQueroBonus.Model
+Imports Mireria.DataManager.Modelo
 
 Namespace Utils.QueroBonus
     ''' <summary>
@@ -51,14 +52,17 @@ Namespace Utils.QueroBonus
             End Try
         End Function
 
-        ''' <summary>Tells the programme of the sale of the customer, using up the coupon chosen (if any).</summary>
-        Public Function RegistrarCompra(cliente As CustomerInfo, codigo As String, cupom As CustomerCoupon, valor As Double, pedidoId As String) As Order
+        ''' <summary>
+        ''' Tells the programme of the customer's sale (its total paid), using up the coupon chosen (if any)
+        ''' with the PIN it was chosen with.
+        ''' </summary>
+        Public Sub LancarVenda(cliente As CustomerInfo, pedido As Pedido, cupom As CustomerCoupon, codigo As String)
             Try
-                Return Api().CreateOrder(New OrderCreate With {.CustomerId = cliente.Id, .Code = codigo, .Value = valor, .CouponId = cupom?.Id, .ExternalId = pedidoId})
+                Api().CreateOrder(New OrderCreate With {.CustomerId = cliente.Id, .Code = codigo, .Value = CDbl(pedido.ValorTotal), .CouponId = cupom?.Id, .ExternalId = CStr(pedido.ID)})
             Catch ex As ApiException
                 Throw New Exception(ApiExeceptionComoString(ex.ErrorContent, ex.ErrorCode), ex)
             End Try
-        End Function
+        End Sub
 
         Public Shared Function ApiExeceptionComoString(conteudo As Object, codigo As Integer) As String
             Return ApiErros.Texto(conteudo, codigo)

@@ -24,21 +24,17 @@ Namespace Utils.Vendas.VendaMais
 
         ''' <summary>Whether the coupon may be used on this order: 200 with data.discount_type/discount_value, or {"error"}.</summary>
         Public Shared Function VerificarCupom(codigo As String, valorPedido As Double, clienteNovo As Boolean, clienteId As String) As VendasMaisRetorno
-            Return Enviar("coupons/verify", Method.POST, CorpoCupom(codigo, valorPedido, clienteNovo, clienteId))
+            Return Enviar("coupons/verify", Method.POST, New JObject From {{"code", codigo}, {"order_value", valorPedido}, {"new_customer", clienteNovo}, {"customer_id", clienteId}})
         End Function
 
-        ''' <summary>Uses the coupon on this order: 201 with data.id, the redemption's id (EstornarResgateCupom's).</summary>
-        Public Shared Function ResgatarCupom(codigo As String, valorPedido As Double, clienteNovo As Boolean, clienteId As String) As VendasMaisRetorno
-            Return Enviar("coupons/redeem", Method.POST, CorpoCupom(codigo, valorPedido, clienteNovo, clienteId))
+        ''' <summary>Uses the coupon checked on this order: 201 with the redemption, whose id EstornarResgateCupom takes.</summary>
+        Public Shared Function ResgatarCupom(codigo As String, valorPedido As Double, clienteId As String) As VendasMaisRetorno
+            Return Enviar("coupons/redeem", Method.POST, New JObject From {{"code", codigo}, {"order_value", valorPedido}, {"customer_id", clienteId}})
         End Function
 
         ''' <summary>Undoes a redemption: 204, or {"error"}.</summary>
         Public Shared Function EstornarResgateCupom(idResgate As String) As VendasMaisRetorno
             Return Enviar("coupons/redeem/" & Uri.EscapeDataString(If(idResgate, "")), Method.DELETE, Nothing)
-        End Function
-
-        Private Shared Function CorpoCupom(codigo As String, valorPedido As Double, clienteNovo As Boolean, clienteId As String) As JObject
-            Return New JObject From {{"code", codigo}, {"order_value", valorPedido}, {"new_customer", clienteNovo}, {"customer_id", clienteId}}
         End Function
 
         Private Shared Function Enviar(recurso As String, metodo As Method, corpo As JObject, Optional autenticar As Boolean = True) As VendasMaisRetorno

@@ -196,6 +196,7 @@ Partial Public Class frmVendasCaixaFechamento
     ''' </summary>
     Private Sub SalvarVenda(venda As Pedido)
         Servicos.SalvarVendaTask.GetInstance().SalvarVendaBancoDados(venda, Enuns.TipoLocal.Local, MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo)
+        Servicos.SalvarVendaTask.GetInstance().BaixarEstoque(Enuns.TipoLocal.Local, venda.Itens)
     End Sub
 
     ''' <summary>The coupons the sale used are spent: VendaMais' redeemed (its id goes with the sale).</summary>

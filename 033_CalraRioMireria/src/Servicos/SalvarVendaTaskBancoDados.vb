@@ -10,7 +10,8 @@ Partial Public Class SalvarVendaTask
     ''' <summary>
     ''' Saves the sale with its items in the database local names: the row with the same Chave is
     ''' updated (its items replaced), else the sale is inserted and takes that database's ID. A
-    ''' sale already sent through the API (enviadoPelaApi) is on the server already.
+    ''' sale already sent through the API (enviadoPelaApi) is on the server already. Its payments go
+    ''' with it, replacing those of the row updated.
     ''' </summary>
     Public Sub SalvarVendaBancoDados(pedido As Pedido, local As TipoLocal, enviadoPelaApi As Boolean)
         If enviadoPelaApi Then Return
@@ -19,6 +20,7 @@ Partial Public Class SalvarVendaTask
             Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, local)
             Dim controle As New ControlePedido(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
             Dim controleItens As New ControlePedidoItem(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
+            Dim controlePagamentos As New ControlePedidoPagamento(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
 
             Dim existente As Pedido = Nothing
             If Not String.IsNullOrEmpty(pedido.Chave) Then
@@ -30,6 +32,9 @@ Partial Public Class SalvarVendaTask
                 For Each antigo In controleItens.BuscarAlternativo("PedidoID = @pedido", New Dictionary(Of String, Object) From {{"@pedido", pedido.ID}})
                     controleItens.Deletar(String.Format("ID={0}", antigo.ID))
                 Next
+                For Each antigo In controlePagamentos.BuscarAlternativo("PedidoID = @pedido", New Dictionary(Of String, Object) From {{"@pedido", pedido.ID}})
+                    controlePagamentos.Deletar(String.Format("ID={0}", antigo.ID))
+                Next
             Else
                 pedido.ID = controle.Inserir(pedido)
             End If
@@ -38,6 +43,12 @@ Partial Public Class SalvarVendaTask
                 item.PedidoID = pedido.ID
                 item.ID = controleItens.Inserir(item)
             Next
+            If pedido.Pagamentos IsNot Nothing Then
+                For Each pagamento In pedido.Pagamentos
+                    pagamento.PedidoID = pedido.ID
+                    pagamento.ID = controlePagamentos.Inserir(pagamento)
+                Next
+            End If
         Finally
             Finalizando = False
         End Try

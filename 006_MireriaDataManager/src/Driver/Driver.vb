@@ -42,6 +42,13 @@ Namespace Driver
             Return TestarServidorOnline()
         End Function
 
+        ''' <summary>
+        ''' Inserts every item of the list into nomeTabela on this connection, keys kept.
+        ''' </summary>
+        Public Function Copiar(lista As IEnumerable, nomeTabela As String) As Boolean
+            Return mDriver.Copiar(lista, nomeTabela)
+        End Function
+
         Public Sub Mapear(lista As IList, dataTable As DataTable)
             SQLCreator.Mapear(lista, dataTable, GetType(T))
         End Sub

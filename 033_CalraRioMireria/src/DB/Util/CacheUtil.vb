@@ -128,19 +128,19 @@ Public Class CacheUtil
         ' "PADRAO" and any unknown value both give the Normal table.
         Select Case Sessao.EmpresaLogada.TipoPrecoAtacado
             Case "PADRAO"
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.Normal
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.Normal
             Case "A"
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.A
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.A
             Case "B"
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.B
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.B
             Case "C"
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.C
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.C
             Case "D"
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.D
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.D
             Case "E"
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.E
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.E
             Case Else
-                MireriaConfig.Vendas_TipoTabelaPreco = Modelos.Tipos.Preco.Normal
+                MireriaConfig.Vendas_TipoTabelaPreco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.Normal
         End Select
 
         If GetRepositorio().ConverterPromocao Then

@@ -1,11 +1,18 @@
 Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Driver
 Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
+Imports CalraRio.Mireria.DB.Util
 Imports CalraRio.Mireria.Util
 
 ''' <summary>
 ''' The NFC-e settings form (frmConfig, as the main window and the closing screen open it) and the
-''' sangria alert on the main window's badge.
+''' sangria alert on the main window's badge, and the catalogue refresh (CacheUtil) between two
+''' database files of this run (the server's and the terminal's, SQL CE files), so that the shared
+''' MariaDB is not emptied.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -152,6 +159,78 @@ Partial Public Class InicioTests
         Finally
             ValorEspecieAcumulado.ZerarAcumulado()
             janela.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An Access-type server: the terminal's database is cache/dados.sdf beside the program, the
+    ''' server's the file ServidorEndereco names.
+    ''' </summary>
+    Private Shared Sub UsarServidorDeArquivo(arquivo As String)
+        MireriaConfig.ServidorTipo = TipoServidor.ACCESS
+        MireriaConfig.Modulos_AtualizacaoCadastros = TipoAtualizacaoCadastro.BaseCopia
+        MireriaConfig.Modulos_HabilitarBar = False
+        MireriaConfig.ServidorEndereco = arquivo
+    End Sub
+
+    ''' <summary>Lets the in-memory cache reload that the refresh starts end before the next test.</summary>
+    Private Shared Sub AguardarCacheMemoria()
+        Dim trabalho = Utils.Inicializar.MemoryCache.MemoryCacheBackgroundWorker.GetInstance()
+        Dim limite = DateTime.Now.AddSeconds(30)
+        Do While trabalho.GetEmExecucao() AndAlso DateTime.Now < limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub AtualizarCadastrosCopiaOCatalogoDoServidorParaABaseLocal()
+        IO.Directory.CreateDirectory(Pasta)
+        UsarServidorDeArquivo(IO.Path.Combine(Pasta, "retaguarda.sdf"))
+        Try
+            Sessao.VendedorLogado = New Vendedor With {.Nome = "CAIXA", .Loja = "LOJA"}
+            Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .TipoPrecoAtacado = "B"}
+            Dim servidor = StringConexaoFactory.GetDefaultStringConnectionRemoto()
+            Dim local = StringConexaoFactory.GetDefaultStringConnectionLocal()
+            For Each conexao In {servidor, local}
+                Dim driver = GenericDriver.Criar(conexao)
+                driver.CreateOrUpdateTableFromModel(New ControleMercadoria(conexao).NomeTabelaBase, GetType(Mercadoria), 90, 0)
+                driver.CreateOrUpdateTableFromModel(New ControleMercadoriaLoja(conexao).NomeTabelaBase, GetType(MercadoriaLoja), 90, 0)
+                driver.CreateOrUpdateTableFromModel(New ControleEmpresa(conexao).NomeTabelaBase, GetType(Empresa), 90, 0)
+            Next
+            Dim nome = "M" & Guid.NewGuid().ToString("N").Substring(0, 12)
+            Dim novo As New Mercadoria With {.Descricao = nome, .FiltroMemoriaFiscalLoja = "LOJA", .PrecoVenda = 9.5D}
+            novo.ID = New ControleMercadoria(servidor).Inserir(novo)
+            Call New ControleMercadoriaLoja(servidor).Inserir(New MercadoriaLoja With {.MercadoriaCodigo = novo.ID, .Loja = "LOJA"})
+            Call New ControleMercadoria(local).Inserir(New Mercadoria With {.Descricao = "FORA DO CATALOGO"})
+
+            CacheUtil.AtualizarTodos(False)
+
+            Dim mercadorias = New ControleMercadoria(local).BuscarTodos()
+            Assert.Equal({nome}, mercadorias.Select(Function(m) m.Descricao).ToArray())
+            Assert.Equal(9.5D, mercadorias(0).PrecoVenda)
+            Assert.Equal(novo.ID, New ControleMercadoriaLoja(local).BuscarTodos().Single().MercadoriaCodigo)
+            Assert.Contains("Estoque atualizado", CacheUtil.LogAtualizacao)
+            Assert.Equal(Global.Mireria.Configuracao.Modelos.Tipos.Preco.B, MireriaConfig.Vendas_TipoTabelaPreco)
+        Finally
+            AguardarCacheMemoria()
+            MireriaConfig.ServidorTipo = TipoServidor.MySql
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AtualizarCadastrosSemServidorAvisaELancaQuandoPedido()
+        ' A server file under a plain file cannot be opened.
+        Dim arquivo = IO.Path.Combine(Pasta, "nao-e-pasta")
+        IO.Directory.CreateDirectory(Pasta)
+        IO.File.WriteAllText(arquivo, "")
+        UsarServidorDeArquivo(IO.Path.Combine(arquivo, "retaguarda.sdf"))
+        Try
+            Assert.False(CacheUtil.AtualizarTodos(False))
+            Assert.Equal("Servidor não disponível", CacheUtil.LogAtualizacao(0))
+            Assert.Throws(Of DataBaseOFFLineException)(Function() CacheUtil.AtualizarTodos(True))
+        Finally
+            MireriaConfig.ServidorTipo = TipoServidor.MySql
         End Try
     End Sub
 

@@ -465,7 +465,7 @@ Public Class CacheUtil
                                               Return Not listaMercadorias.Any(Function(m) CType(m.Codigo, Double) = promocao.MercadoriaID)
                                           End Function)
         End If
-        Dim listaMercadoriaPromocao As IEnumerable(Of Long) = listaTodasPromocoes.Select(Function(item) item.MercadoriaID)
+        Dim listaMercadoriaPromocao As IEnumerable(Of Long) = listaTodasPromocoes.Select(Function(item) CLng(item.MercadoriaID))
 
         For Each mercadoriaID In listaMercadoriaPromocao
             Dim vMercadoria As Mercadoria = ControleFactory(Of Mercadoria).GetLocal.BuscarById(mercadoriaID)

@@ -1,5 +1,6 @@
 Imports Mireria.Configuracao
 Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager
 Imports Mireria.DataManager.Controle
 Imports Mireria.DataManager.Driver
 Imports Mireria.DataManager.Modelo
@@ -187,6 +188,11 @@ Partial Public Class InicioTests
     Public Sub AtualizarCadastrosCopiaOCatalogoDoServidorParaABaseLocal()
         IO.Directory.CreateDirectory(Pasta)
         UsarServidorDeArquivo(IO.Path.Combine(Pasta, "retaguarda.sdf"))
+        ' Databases of today's versions: the server's products come with their promotions already.
+        Dim versaoRetaguarda = MireriaConfig.VersaoBancoRetaguarda
+        Dim versaoMemoriaFiscal = SQLCreator.VersaoMemoriaFiscal
+        MireriaConfig.VersaoBancoRetaguarda = 90
+        SQLCreator.VersaoMemoriaFiscal = 2
         Try
             Sessao.VendedorLogado = New Vendedor With {.Nome = "CAIXA", .Loja = "LOJA"}
             Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .TipoPrecoAtacado = "B"}
@@ -215,6 +221,8 @@ Partial Public Class InicioTests
         Finally
             AguardarCacheMemoria()
             MireriaConfig.ServidorTipo = TipoServidor.MySql
+            MireriaConfig.VersaoBancoRetaguarda = versaoRetaguarda
+            SQLCreator.VersaoMemoriaFiscal = versaoMemoriaFiscal
         End Try
     End Sub
 

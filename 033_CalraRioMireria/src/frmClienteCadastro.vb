@@ -68,4 +68,37 @@ Partial Public Class frmClienteCadastro
     Private mNome As String
     Private mTipoCadastro As TipoCadastro
 
+    ''' <summary>Who opens the register: the program's own screens, or QueroBonus's client sign-up.</summary>
+    Public Enum TipoCadastro
+        PADRAO
+        QUERO_BONUS
+    End Enum
+
+    ''' <summary>
+    ''' The register opened on a client (Nothing for a new one); cadastroRapido is the short form the
+    ''' sale's client picker (frmCliente) asks for.
+    ''' </summary>
+    Public Sub New(cliente As Cliente, cadastroRapido As Boolean)
+        InitializeComponent()
+        mCliente = cliente
+        mCadastroRapido = cadastroRapido
+    End Sub
+
+    ''' <summary>When set, the register closes with OK on the client it saved, for the caller to pick.</summary>
+    Public Property RetornarClienteCadastrado As Boolean
+        Get
+            Return mRetornarClienteCadastrado
+        End Get
+        Set(value As Boolean)
+            mRetornarClienteCadastrado = value
+        End Set
+    End Property
+
+    ''' <summary>The client the register shows or saved.</summary>
+    Public ReadOnly Property GetClienteSelecionado As Cliente
+        Get
+            Return mCliente
+        End Get
+    End Property
+
 End Class

@@ -151,6 +151,21 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub ComandasAbertasEntramNoPagamentoUmaVezSo()
+        Dim mesas As New List(Of Mesa) From {New Mesa With {.ID = 5, .NomeCliente = "ANA"}, New Mesa With {.ID = 7, .MesaFechada = True}, New Mesa With {.ID = 3}}
+        Using frm As New frmDetalheComanda(mesas, 3)
+            frm.Show()
+            Assert.Null(frm.AdicionarComanda("5"))
+            Assert.Equal("A comanda 5 já foi adicionada.", frm.AdicionarComanda("5"))
+            Assert.Equal("A comanda 3 já está nesta venda.", frm.AdicionarComanda("3"))
+            Assert.Equal("A comanda 7 não está aberta.", frm.AdicionarComanda("7"))
+            Assert.Equal("A comanda 9 não está aberta.", frm.AdicionarComanda("9"))
+            Assert.Equal({"5"}, frm.dgItens.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+            Assert.Equal("ANA", frm.dgItens.Rows(0).Cells(1).Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChequeLidoPeloLeitorPreencheBancoAgenciaEConta()
         Dim cheques As New List(Of Cheque) From {New Cheque With {.Valor = 150, .Vencimento = Date.Today, .Emitente = "FULANO"}}
         Using frm As New frmVendasCadastrarCheque(150, cheques)

@@ -100,6 +100,7 @@ Partial Public Class frmVendasCaixa
         Try
             AtualizarTotalItem(mercadoria)
             VerificarEstoque(mercadoria)
+            AbrirCupom()
             mECF.VenderItem(mercadoria, CalcularQuebraDecimal(mPrecoBalanca, mercadoria.Quantidade, mercadoria.Preco))
 
             Return True

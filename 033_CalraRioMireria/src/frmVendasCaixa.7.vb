@@ -148,6 +148,7 @@ Partial Public Class frmVendasCaixa
         mTotalTaxaServicoMesasLancadas = 0
         msgCupomFiscal = String.Empty
         mAbast = Nothing
+        cupomFoiAberto = False
         lvwMercadorias.Items.Clear()
         txtCodigo.Text = String.Empty
         txtQuantidade.Text = "1"
@@ -333,6 +334,13 @@ Partial Public Class frmVendasCaixa
         txtQuantidade.Text = "1"
         _usuarioAlterouQuantidade = False
         txtCodigo.Focus()
+    End Sub
+
+    ''' <summary>The sale's coupon is opened on the printer before its first item (for the client, when there is one).</summary>
+    Private Sub AbrirCupom()
+        If cupomFoiAberto Then Return
+        If mCliente Is Nothing Then mECF.AbrirCupomFiscal() Else mECF.AbrirCupomFiscal(mCliente)
+        cupomFoiAberto = True
     End Sub
 
     ''' <summary>

@@ -86,7 +86,7 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' Runs acao while, ten times a second, responder is given every window of the program that is
-    ''' open, and the toolkit's message boxes are answered (Sim where offered, else closed); answers
+    ''' open, and the toolkit's message boxes are answered (Sim, else OK); answers
     ''' the message boxes' texts.
     ''' </summary>
     Private Shared Function ComDialogos(acao As Action, Optional responder As Action(Of Form) = Nothing) As List(Of String)
@@ -100,7 +100,8 @@ Partial Public Class InicioTests
                                                  ' Mono's message box draws its text itself and keeps it in a field of its own.
                                                  mensagens.Add(String.Join(" ", janela.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
                                                      Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(janela)))) & " " & janela.Text)
-                                                 Dim sim = janela.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes)
+                                                 Dim botoes = janela.Controls.OfType(Of Button)().ToList()
+                                                 Dim sim = If(botoes.FirstOrDefault(Function(b) {"YES", "SIM"}.Contains(b.Text.Replace("&", "").ToUpper())), botoes.FirstOrDefault(Function(b) b.Text.Replace("&", "").ToUpper() = "OK"))
                                                  If sim IsNot Nothing Then sim.PerformClick() Else janela.Close()
                                              ElseIf responder IsNot Nothing AndAlso Not TypeOf janela Is frmVendasCaixa AndAlso pendentes.Add(janela) Then
                                                  ' Answered from the message loop, not inside the tick: a dialog the answer opens gets its own tick.
@@ -306,6 +307,42 @@ Partial Public Class InicioTests
             Assert.False(ECF.GetInstancia().VerificarStatusCupomFiscalAberto())
         Finally
             venda.Dispose()
+            FecharCupomAberto()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CodigoVazioQuantidadeZeroECodigoDesconhecidoSaoRecusados()
+        PrepararVenda()
+        LogarOperador()
+        Dim a = SentarMercadoria(10D)
+        Try
+            Dim venda As New frmVendasCaixa
+            Dim vazio = ComDialogos(Sub()
+                                        venda.Show()
+                                        Application.DoEvents()
+                                        Digitar(venda, "")
+                                    End Sub)
+            Assert.Empty(vazio)
+            Assert.Empty(venda.Mercadorias)
+
+            ' A sale with nothing in it is not closed.
+            Dim fechar = ComDialogos(Sub() Tecla(venda, Keys.F3))
+            Assert.Contains(fechar, Function(m) m.Contains("Venda não pode ser fechada"))
+
+            Dim zero = ComDialogos(Sub() venda.txtCodigo.Text = "0*")
+            Assert.Contains(zero, Function(m) m.Contains("Quantidade inválida"))
+            Assert.Equal("1", venda.txtQuantidade.Text)
+            Assert.Equal("", venda.txtCodigo.Text)
+
+            Dim desconhecido = ComDialogos(Sub() Digitar(venda, "999999999"))
+            Assert.Contains(desconhecido, Function(m) m.Contains("Mercadoria não foi encontrada"))
+            Assert.Empty(venda.Mercadorias)
+
+            Assert.Empty(ComDialogos(Sub() Digitar(venda, "3*" & a.ID)))
+            Assert.Equal(3D, venda.Mercadorias.Single().Quantidade)
+            venda.Dispose()
+        Finally
             FecharCupomAberto()
         End Try
     End Sub

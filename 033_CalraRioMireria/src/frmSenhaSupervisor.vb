@@ -41,6 +41,12 @@ Public Class frmSenhaSupervisor
         End Get
     End Property
 
+    ''' <summary>
+    ''' True when the approval came from the supervisor's card password instead of the typed one.
+    ''' This dialog reads no card, so it stays False and only OK approves.
+    ''' </summary>
+    Public Property SenhaCartaoValidou As Boolean
+
     ''' <summary>True when the dialog was left with Escape, so the caller ignores that key.</summary>
     Public Property PreventEscape As Boolean
 

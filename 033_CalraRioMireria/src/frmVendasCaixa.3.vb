@@ -22,6 +22,7 @@ Partial Public Class frmVendasCaixa
 #Region "Properties"
     Private Sub AutoIniciaImpressao(mVendas As Global.Mireria.DataManager.Modelo.Pedido, Optional AbrirCupom As Boolean = True, Optional ByVal mIndiceItemAtual As Integer = 1, Optional taxaPercentual As Decimal = 0)
         Dim tmpPedido As Global.Mireria.DataManager.Modelo.Pedido = New Global.Mireria.DataManager.Modelo.Pedido()
+        mVendas.Itens.ForEach(AddressOf CompletarItem)
         tmpPedido = mVendas.Clone
 
         Dim mLastPedidoItem As PedidoItem = Nothing

@@ -364,6 +364,16 @@ Partial Public Class frmVendasCaixa
     End Function
 
     ''' <summary>
+    ''' Lines brought in with only their product (a table's, a scanned code's on the main window)
+    ''' take the product's ID and description, which the sale groups and lists them by.
+    ''' </summary>
+    Private Shared Sub CompletarItem(item As PedidoItem)
+        If item.Mercadoria Is Nothing Then Return
+        If item.MercadoriaID = 0 Then item.MercadoriaID = item.Mercadoria.ID
+        If String.IsNullOrEmpty(item.DescricaoItem) Then item.DescricaoItem = item.Mercadoria.Descricao
+    End Sub
+
+    ''' <summary>
     ''' The line's stored values that the list, the totals and the printer read (SubTotal,
     ''' DescontoItem, PrecoCupomFiscal, QuantidadeTruncada), from its quantity and prices.
     ''' </summary>

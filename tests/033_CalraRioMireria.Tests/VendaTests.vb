@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
 Imports Mireria.Configuracao.Modelos.Tipos
 Imports Mireria.DataManager.Controle
 Imports Mireria.DataManager.Modelo
@@ -344,6 +345,53 @@ Partial Public Class InicioTests
             venda.Dispose()
         Finally
             FecharCupomAberto()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MesaAbertaEntraNaVendaComAltM()
+        PrepararVenda()
+        MireriaConfig.Modulos_HabilitarBar = True
+        Dim operador = LogarOperador()
+        Dim a = SentarMercadoria(10D)
+        Dim clientes As New ControleCliente(StringConexaoFactory.GetDefaultStringConnectionLocal)
+        If clientes.BuscarById(1) Is Nothing Then clientes.Inserir(New Cliente With {.ID = 1, .RazaoSocial = "CONSUMIDOR", .NomeFantasia = "CONSUMIDOR"}, True)
+        Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.LOCAL)
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas)
+        Dim itens As New ControleMesaItem(conexaoMesas)
+        Dim mesa As New Mesa With {.NomeCliente = "M" & Guid.NewGuid().ToString("N").Substring(0, 10), .COOGerencial = "", .CodigoAtendimento = CStr(operador.ID), .NomeAtendimento = operador.Nome}
+        mesa.ID = mesas.Inserir(mesa)
+        itens.Inserir(New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = a.ID, .Descricao = a.Descricao, .QuantidadeVendida = 2, .PrecoVendido = 10})
+        Try
+            Dim mensagens = ComDialogos(Sub()
+                                            Using venda As New frmVendasCaixa
+                                                venda.Show()
+                                                Application.DoEvents()
+                                                Tecla(venda, Keys.M Or Keys.Alt)
+                                                Application.DoEvents()
+                                                Dim item = venda.Mercadorias.Single()
+                                                Assert.Equal(a.ID, item.MercadoriaID)
+                                                Assert.Equal(2D, item.Quantidade)
+                                                Assert.Contains(a.Descricao, Linhas(venda)(0))
+                                                Assert.Equal((20D).ToString("N2"), venda.txtTotal.Text)
+                                            End Using
+                                        End Sub,
+                                        Sub(janela)
+                                            If TypeOf janela Is frmMesasAbertas Then
+                                                Dim abertas = DirectCast(janela, frmMesasAbertas)
+                                                Dim linha = abertas.dvMesas.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = CStr(mesa.ID))
+                                                abertas.dvMesas.ClearSelection()
+                                                linha.Selected = True
+                                                abertas.btnConfirmar.PerformClick()
+                                            End If
+                                        End Sub)
+            Assert.Empty(mensagens)
+            ' The table is sealed while its sale is open.
+            Assert.True(mesas.BuscarById(mesa.ID).Lacrar)
+        Finally
+            FecharCupomAberto()
+            itens.Deletar($"IDMesa = {mesa.ID}")
+            mesas.Deletar($"ID = {mesa.ID}")
         End Try
     End Sub
 

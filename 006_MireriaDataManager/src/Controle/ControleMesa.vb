@@ -11,6 +11,16 @@ Public Class ControleMesa
     End Sub
 
     ''' <summary>
+    ''' The table with its items (its rows of mesaitem), as the callers that close or bill a table
+    ''' read them.
+    ''' </summary>
+    Public Shadows Function BuscarById(id As Integer) As Mesa
+        Dim mesa = MyBase.BuscarById(id)
+        If mesa IsNot Nothing Then mesa.Itens = New ControleMesaItem(mStringConexao).BuscarByField("IDMesa", id)
+        Return mesa
+    End Function
+
+    ''' <summary>
     ''' The tables matching where, without their items (BuscarByWhere loads none).
     ''' </summary>
     Public Function BuscarByWhereSemItens(ByVal where As String) As List(Of Mesa)

@@ -148,6 +148,7 @@ Partial Public Class frmVendasCaixa
         mTotalTaxaServicoMesasLancadas = 0
         msgCupomFiscal = String.Empty
         mAbast = Nothing
+        cupomFoiAberto = False
         lvwMercadorias.Items.Clear()
         txtCodigo.Text = String.Empty
         txtQuantidade.Text = "1"
@@ -335,6 +336,13 @@ Partial Public Class frmVendasCaixa
         txtCodigo.Focus()
     End Sub
 
+    ''' <summary>The sale's coupon is opened on the printer before its first item (for the client, when there is one).</summary>
+    Private Sub AbrirCupom()
+        If cupomFoiAberto Then Return
+        If mCliente Is Nothing Then mECF.AbrirCupomFiscal() Else mECF.AbrirCupomFiscal(mCliente)
+        cupomFoiAberto = True
+    End Sub
+
     ''' <summary>
     ''' The price table of the sale: the item's table when the operator picks one per item, else
     ''' the client's, else the one the settings give.
@@ -354,6 +362,16 @@ Partial Public Class frmVendasCaixa
         If valorPreco = 0 Then Return mercadoria.PrecoVenda
         Return valorPreco
     End Function
+
+    ''' <summary>
+    ''' Lines brought in with only their product (a table's, a scanned code's on the main window)
+    ''' take the product's ID and description, which the sale groups and lists them by.
+    ''' </summary>
+    Private Shared Sub CompletarItem(item As PedidoItem)
+        If item.Mercadoria Is Nothing Then Return
+        If item.MercadoriaID = 0 Then item.MercadoriaID = item.Mercadoria.ID
+        If String.IsNullOrEmpty(item.DescricaoItem) Then item.DescricaoItem = item.Mercadoria.Descricao
+    End Sub
 
     ''' <summary>
     ''' The line's stored values that the list, the totals and the printer read (SubTotal,

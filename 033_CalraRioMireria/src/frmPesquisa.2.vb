@@ -13,7 +13,7 @@ Partial Public Class frmPesquisa
 
     ''' <summary>
     ''' Chains to the parameterless constructor so the controls exist before the price table is
-    ''' stored. Tabela picks the price column: "Preco1" or "A" picks VendaA, and so on; any other
+    ''' stored. Tabela picks the price column: "PrecoA" or "A" picks VendaA, and so on; any other
     ''' value, or none, shows PrecoVendaMercadoria.
     ''' </summary>
     Sub New(ByVal Tabela As String)
@@ -211,14 +211,14 @@ Partial Public Class frmPesquisa
                 Dim sufix As String = IIf(Configuracao.MireriaConfig.Modulos_PesquisaNaGrade, "Grade", String.Empty)
                 ' Option Compare Text makes these comparisons case-insensitive, so "a" also
                 ' selects VendaA.
-                If mTabela = Preco.Preco1.ToString Or mTabela = "A" Then
-                    txtPreco.Text = Formatar(gridView.CurrentRow.Cells($"VendaA{sufix}").Value, 2)
-                ElseIf mTabela = Preco.Preco2.ToString Or mTabela = "B" Then
-                    txtPreco.Text = Formatar(gridView.CurrentRow.Cells($"VendaB{sufix}").Value, 2)
-                ElseIf mTabela = Preco.Preco3.ToString Or mTabela = "C" Then
-                    txtPreco.Text = Formatar(gridView.CurrentRow.Cells($"VendaC{sufix}").Value, 2)
+                If mTabela = Preco.PrecoA.ToString Or mTabela = "A" Then
+                    txtPreco.Text = Formatacao.Formatar(gridView.CurrentRow.Cells($"VendaA{sufix}").Value, 2)
+                ElseIf mTabela = Preco.PrecoB.ToString Or mTabela = "B" Then
+                    txtPreco.Text = Formatacao.Formatar(gridView.CurrentRow.Cells($"VendaB{sufix}").Value, 2)
+                ElseIf mTabela = Preco.PrecoC.ToString Or mTabela = "C" Then
+                    txtPreco.Text = Formatacao.Formatar(gridView.CurrentRow.Cells($"VendaC{sufix}").Value, 2)
                 Else
-                    txtPreco.Text = Formatar(gridView.CurrentRow.Cells($"PrecoVendaMercadoria{sufix}").Value, 2)
+                    txtPreco.Text = Formatacao.Formatar(gridView.CurrentRow.Cells($"PrecoVendaMercadoria{sufix}").Value, 2)
                 End If
 
                 lbDescricao.Text = gridView.CurrentRow.Cells($"DescricaoMercadoria{sufix}").Value

@@ -303,13 +303,13 @@ Partial Public Class frmPesquisa
 
             ' Option Compare Text makes these comparisons case-insensitive, so "a" also selects
             ' table A.
-            If mTabela = Tipos.Preco.Tabela_A.ToString Or mTabela = "A" Then
+            If mTabela = Tipos.Preco.PrecoA.ToString Or mTabela = "A" Then
                 gridPesquisa.Columns("PrecoVendaMercadoria" & gridname).Visible = False
                 gridPesquisa.Columns("VendaA" & gridname).Visible = True
-            ElseIf mTabela = Tipos.Preco.Tabela_B.ToString Or mTabela = "B" Then
+            ElseIf mTabela = Tipos.Preco.PrecoB.ToString Or mTabela = "B" Then
                 gridPesquisa.Columns("PrecoVendaMercadoria" & gridname).Visible = False
                 gridPesquisa.Columns("VendaB" & gridname).Visible = True
-            ElseIf mTabela = Tipos.Preco.Tabela_C.ToString Or mTabela = "C" Then
+            ElseIf mTabela = Tipos.Preco.PrecoC.ToString Or mTabela = "C" Then
                 gridPesquisa.Columns("PrecoVendaMercadoria" & gridname).Visible = False
                 gridPesquisa.Columns("VendaC" & gridname).Visible = True
             Else
@@ -483,7 +483,7 @@ Partial Public Class frmPesquisa
 
         For Each item In mercadorias
 
-            For Each merclj In mercadoriasLojas.Where(Function(x) x.CodigoMercadoria = item.Id).ToList()
+            For Each merclj In mercadoriasLojas.Where(Function(x) x.MercadoriaCodigo = item.Id).ToList()
 
                 Dim newMercadoria = New Mercadoria
 

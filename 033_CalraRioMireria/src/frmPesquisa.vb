@@ -118,8 +118,6 @@ Partial Public Class frmPesquisa
         "FROM A_CAIXA_MERCADORIAS INNER JOIN A_CAIXA_MERCADORIAS_LOJAS ON A_CAIXA_MERCADORIAS.ID = A_CAIXA_MERCADORIAS_LOJAS.MercadoriaCodigo " &
         "WHERE (((A_CAIXA_MERCADORIAS_LOJAS.Loja)='{0}') AND ((A_CAIXA_MERCADORIAS.NaoVender)=0) AND ((A_CAIXA_MERCADORIAS.[Desativado])=0));"
 
-    Public Property LancarItemNaVenda As Boolean
-
     Private mConfiguracaoGeral As ConfiguracaoGeral
 
     ''' <summary>

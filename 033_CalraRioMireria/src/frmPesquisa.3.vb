@@ -31,7 +31,7 @@ Partial Public Class frmPesquisa
 
                     txtFCodigo.Focus()
 
-                Case Tipos.FocoInicial.DESCRICAO
+                Case Tipos.FocoInicial.CodigoBarras
 
                     txtFBarras.Focus()
 
@@ -454,7 +454,7 @@ Partial Public Class frmPesquisa
                 txtFCodigo.Text = mPesquisaInicial.ValorPesquisado
                 txtFCodigo.Select()
 
-            Case Tipos.FocoInicial.DESCRICAO
+            Case Tipos.FocoInicial.CodigoBarras
                 txtFBarras.Text = mPesquisaInicial.ValorPesquisado
                 txtFBarras.Select()
 

@@ -112,24 +112,26 @@ Partial Public Class InicioTests
     Public Sub ComboDaPromocaoAtivaRespeitaOLimitePorPedido()
         Dim promocoes As New ControleMercadoriaPromocao(StringConexaoFactory.GetDefaultStringConnectionLocal)
         Dim codigo = New Random().Next(900000000, 999999999)
-        ' 2 units for 15 (instead of 20), at most once per order; 3 units with 20% off; an inactive one.
+        ' 2 units for 15 (instead of 20), at most once per order; 3 units with 20% off; an inactive one; an ended one.
         promocoes.Inserir(New MercadoriaPromocao With {.MercadoriaID = codigo, .IDPromocao = codigo, .PromocaoCombo = True, .Ativa = True,
             .TipoPromocao = "PRECIO_FIJO", .QuantidadeCriterio = 2, .PrecoFixo = 15D, .LimitePromocoesPorPedido = 1, .PromocaoDataFim = Date.Today})
         promocoes.Inserir(New MercadoriaPromocao With {.MercadoriaID = codigo + 1, .IDPromocao = codigo + 1, .PromocaoCombo = True, .Ativa = True,
             .TipoPromocao = "DESCUENTO_VARIABLE", .QuantidadeCriterio = 3, .DescontoValor = 20D})
         promocoes.Inserir(New MercadoriaPromocao With {.MercadoriaID = codigo + 2, .IDPromocao = codigo + 2, .PromocaoCombo = True, .Ativa = False,
             .TipoPromocao = "PRECIO_FIJO", .QuantidadeCriterio = 1, .PrecoFixo = 1D})
+        promocoes.Inserir(New MercadoriaPromocao With {.MercadoriaID = codigo + 3, .IDPromocao = codigo + 3, .PromocaoCombo = True, .Ativa = True,
+            .TipoPromocao = "PRECIO_FIJO", .QuantidadeCriterio = 1, .PrecoFixo = 1D, .PromocaoDataFim = Date.Today.AddDays(-1)})
         Try
             PromocaoUtils.InvalideListaPromocoesAtivas()
             Dim itens As New List(Of PedidoItem) From {ItemDaVenda(codigo, 5, 10D, New Mercadoria), ItemDaVenda(codigo + 1, 4, 5D, New Mercadoria),
-                ItemDaVenda(codigo + 2, 1, 10D, New Mercadoria)}
+                ItemDaVenda(codigo + 2, 1, 10D, New Mercadoria), ItemDaVenda(codigo + 3, 1, 10D, New Mercadoria)}
 
             ' One kit of 2 saves 5 (the limit keeps the second out); 3 units of 5 at 20% off save 3.
             Assert.Equal(8D, PromocaoUtils.AplicarPromocaoCombo(itens))
-            Assert.Equal({5D, 3D, 0D}, itens.Select(Function(i) i.DescontoPromocaoValor).ToArray())
+            Assert.Equal({5D, 3D, 0D, 0D}, itens.Select(Function(i) i.DescontoPromocaoValor).ToArray())
             Assert.True(itens(0).TemPromocao)
         Finally
-            promocoes.Deletar($"IDPromocao BETWEEN {codigo} AND {codigo + 2}")
+            promocoes.Deletar($"IDPromocao BETWEEN {codigo} AND {codigo + 3}")
             PromocaoUtils.InvalideListaPromocoesAtivas()
         End Try
     End Sub

@@ -10,4 +10,20 @@ Partial Public Class frmClienteCadastro
         QUERO_BONUS = 1
     End Enum
 
+    ''' <summary>The register opened on a client, for the programme tipo names.</summary>
+    Public Sub New(cliente As Global.Mireria.DataManager.Modelo.Cliente, tipo As TipoCadastro)
+        Me.New(cliente, False)
+        mTipoCadastro = tipo
+    End Sub
+
+    ''' <summary>A new client with the phone, CPF and name the programme already holds.</summary>
+    Public Sub New(ddd As String, fone As String, cpf As String, nome As String, tipo As TipoCadastro)
+        Me.New(Nothing, False)
+        mDDDPreCadastro = ddd
+        mFonePreCadastro = fone
+        mCPF = cpf
+        mNome = nome
+        mTipoCadastro = tipo
+    End Sub
+
 End Class

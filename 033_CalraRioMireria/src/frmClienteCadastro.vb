@@ -68,12 +68,6 @@ Partial Public Class frmClienteCadastro
     Private mNome As String
     Private mTipoCadastro As TipoCadastro
 
-    ''' <summary>Who opens the register: the program's own screens, or QueroBonus's client sign-up.</summary>
-    Public Enum TipoCadastro
-        PADRAO
-        QUERO_BONUS
-    End Enum
-
     ''' <summary>
     ''' The register opened on a client (Nothing for a new one); cadastroRapido is the short form the
     ''' sale's client picker (frmCliente) asks for.

@@ -285,7 +285,8 @@ Partial Public Class frmVendasCaixaFechamento
                         If listaMesasReabrir.Count > 0 Then
                             MesasAdicionadasParaPagamento = listaMesasReabrir
                             If Not IsNothing(frm) Then
-                                frm.Reabrir(listaMesasReabrir, Keys.F8, mTaxaPercentual)
+                                ' Late-bound: frmBar.Reabrir comes with the table panel (frmBar.vb, not in the build yet).
+                                CType(frm, Object).Reabrir(listaMesasReabrir, Keys.F8, mTaxaPercentual)
                                 frm.Show()
                             End If
                         End If

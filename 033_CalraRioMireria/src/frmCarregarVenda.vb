@@ -17,7 +17,7 @@ Public Class frmCarregarVenda
     Friend WithEvents dgvVendas As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
         .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .RowHeadersVisible = False}
     Friend WithEvents lblItens As New Label With {.AutoSize = True}
-    Private WithEvents btnSelecionar As New Button With {.Text = "Selecionar", .AutoSize = True}
+    Friend WithEvents btnSelecionar As New Button With {.Text = "Selecionar", .AutoSize = True}
     Private WithEvents btnCancelar As New Button With {.Text = "Cancelar", .AutoSize = True, .DialogResult = DialogResult.Cancel}
 
     Private mVendas As New List(Of Pedido)

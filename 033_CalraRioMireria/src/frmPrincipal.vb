@@ -228,8 +228,9 @@ Partial Public Class frmPrincipal
                     Sessao.MensagemAjudaHelper().Mensagens.Mensagens.Add(item)
                 End If
             End If
+            ' Without the help messages (service out of reach) there is no message to show.
             Using frmMensagem As Form = Sessao.MensagemAjudaHelper().ExibirFormularioMensagem("CSC-9999")
-                frmMensagem.ShowDialog()
+                If frmMensagem IsNot Nothing Then frmMensagem.ShowDialog()
             End Using
 
             AbrirFormConfigNFCe()

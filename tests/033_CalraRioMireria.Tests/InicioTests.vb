@@ -32,6 +32,8 @@ Public Class InicioTests
         MireriaConfig.Mobilidade_ServidorUsuario = "mireria"
         MireriaConfig.Mobilidade_ServidorSenha = "mireria"
         SQLCreator.VersaoBanco = Versionamento.VersaoBanco.v90
+        ' A terminal without NFC-e, unless a test turns it on (with it on and no CSC the main window asks for the settings).
+        MireriaConfig.NFCe_Ativado = False
     End Sub
 
     ''' <summary>A user of a store of its own, seated in the users' table.</summary>

@@ -145,8 +145,32 @@ Partial Public Class frmVendasCaixaFechamento
             If pagamento.NumeroParcelas = 0 Then pagamento.NumeroParcelas = 1
         Next
         venda.Pagamentos = mListaPagamento.ToList()
+        venda.ValoresPagosPorForma = New Decimal(9) {}
+        For Each pagamento In venda.Pagamentos
+            venda.ValoresPagosPorForma(IndiceFormaECF(pagamento)) += pagamento.ValorPago
+        Next
 
         Return venda
+    End Function
+
+    ''' <summary>
+    ''' Where the coupon registers a payment (Pedido.ValoresPagosPorForma): 0 cash, 1 cheque, 2 TEF
+    ''' card, 3 duplicata, 4 POS card (TEF off), 5 other, 7 gift credit, 9 meal ticket.
+    ''' </summary>
+    Private Function IndiceFormaECF(pagamento As Pagamento) As Integer
+        Dim forma = TryCast(pagamento.Tag, FormaPagamento)
+        If forma Is Nothing Then Return 5
+        If pagamento.Descricao = NOME_FORMA_CARTAO_PRESENTE Then Return 7
+        If forma.PDV_GerarReceber Then Return 3
+        If IsTransacaoPOS(pagamento) Then Return 4
+        If IsTransacaoTEF(pagamento) Then Return 2
+        Select Case forma.NFCe_tPag
+            Case "01" : Return 0
+            Case "02" : Return 1
+            Case "03", "04" : Return 2
+            Case "10", "11", "12", "13" : Return 9
+        End Select
+        Return 5
     End Function
 
     ''' <summary>A payment the order brings (table, delivery) gets its payment form from the cache by name.</summary>

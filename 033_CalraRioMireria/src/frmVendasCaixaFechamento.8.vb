@@ -14,7 +14,7 @@ Partial Public Class frmVendasCaixaFechamento
     Private Sub HabilitarEdicaoPOS(ByVal mPagamento As DataManager.Modelo.Pagamento)
 
         Dim mLinha = (From mLinha1 As DataGridViewRow In dgvPagamento.Rows
-                      Where mLinha1.Cells("colunaPagamento_ID").Value = mPagamento.Tag.ID).FirstOrDefault
+                      Where mLinha1.DataBoundItem Is mPagamento).FirstOrDefault
 
         If (Not mLinha Is Nothing) Then
             Dim mBotaoPOS = CType(mLinha.Cells("btnPos"), CalraRio.Mireria.DataGridViewDisableButtonCell)
@@ -28,8 +28,7 @@ Partial Public Class frmVendasCaixaFechamento
 
     Private Sub EditarTransacaoPOS(ByVal mLinha As DataGridViewRow)
 
-        Dim mPagamento = (From mPagamento1 In mListaPagamento
-                          Where mPagamento1.Tag.ID = mLinha.Cells("colunaPagamento_ID").Value).FirstOrDefault
+        Dim mPagamento = CType(mLinha.DataBoundItem, DataManager.Modelo.Pagamento)
 
         If (Controle.MireriaConfig.SAT_Ativado Or Controle.MireriaConfig.NFCe_MFE_CE_Ativada) Then
             If (Not String.IsNullOrEmpty(CalraRio.Mireria.Util.Sessao.EmpresaLogada.UF)) Then

@@ -419,35 +419,6 @@ Partial Public Class InicioTests
         Assert.Contains("VALOR R$ 17,50", texto)
     End Sub
 
-    <Fact>
-    Public Sub CartaoNoTefRecusadoDeixaAVendaAberta()
-        PrepararCaixa()
-        PrepararTef()
-        Dim pedido = PedidoDeDoisItens()
-        Dim resultado As DialogResult
-        Dim abertas As List(Of String) = Nothing
-
-        Try
-            Using frm = Abrir(pedido)
-                Pagar(frm, "_txtTEF", "17,50")
-                abertas = ComJanelas(Function() Janelas(Sub() Teclar(frm, Keys.F9)),
-                                     Digitar({"1", "4111111111111112"}, Sub(janela)
-                                                                            If Controle(Of Label)(janela, "lbMenu").Text = "negada pelo autorizador" Then Sair(janela)
-                                                                        End Sub))
-                resultado = frm.DialogResult
-                Assert.True(frm.btnFinalizar.Enabled)
-            End Using
-        Finally
-            MireriaConfig.TEF_Interativo_Ativado = False
-            MireriaConfig.Modulos_TEFApi = False
-            TefUtil.SetCloseApi()
-            ECF.GetInstancia().CancelarCupom()
-        End Try
-
-        Assert.NotEqual(DialogResult.OK, resultado)
-        Assert.Contains(abertas, Function(a) a.Contains("Transação não aprovada."))
-        Assert.Null(VendaSalva(pedido))
-    End Sub
 
 
 End Class

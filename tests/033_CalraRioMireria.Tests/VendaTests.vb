@@ -79,7 +79,7 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>Types the text into the sale's code box and presses Enter there.</summary>
-    Private Shared Sub Digitar(venda As frmVendasCaixa, texto As String)
+    Private Shared Sub DigitarCodigo(venda As frmVendasCaixa, texto As String)
         venda.txtCodigo.Text = texto
         Tecla(venda.txtCodigo, Keys.Enter, True)
         Application.DoEvents()
@@ -147,8 +147,8 @@ Partial Public Class InicioTests
                                             Using venda As New frmVendasCaixa
                                                 venda.Show()
                                                 Application.DoEvents()
-                                                Digitar(venda, "2*" & refrigerante.ID)
-                                                Digitar(venda, CStr(queijo.ID))
+                                                DigitarCodigo(venda, "2*" & refrigerante.ID)
+                                                DigitarCodigo(venda, CStr(queijo.ID))
 
                                                 Dim texto = Linhas(venda)
                                                 Assert.Equal(6, texto.Count)
@@ -198,8 +198,8 @@ Partial Public Class InicioTests
                                             Using venda As New frmVendasCaixa
                                                 venda.Show()
                                                 Application.DoEvents()
-                                                Digitar(venda, "2*" & a.ID)
-                                                Digitar(venda, CStr(b.ID))
+                                                DigitarCodigo(venda, "2*" & a.ID)
+                                                DigitarCodigo(venda, CStr(b.ID))
                                                 Assert.Equal((25D).ToString("N2"), venda.txtTotal.Text)
 
                                                 Tecla(venda, Keys.F4)
@@ -239,7 +239,7 @@ Partial Public Class InicioTests
                                             Using venda As New frmVendasCaixa
                                                 venda.Show()
                                                 Application.DoEvents()
-                                                Digitar(venda, "2*" & a.ID)
+                                                DigitarCodigo(venda, "2*" & a.ID)
                                                 Tecla(venda, Keys.F4)
                                                 ' 3.00 off 20.00 is 15%: past the operator's 5%, within the supervisor's 50%.
                                                 Assert.Equal((17D).ToString("N2"), venda.txtTotal.Text)
@@ -283,8 +283,8 @@ Partial Public Class InicioTests
             Dim mensagens = ComDialogos(Sub()
                                             venda.Show()
                                             Application.DoEvents()
-                                            Digitar(venda, "2*" & a.ID)
-                                            Digitar(venda, CStr(b.ID))
+                                            DigitarCodigo(venda, "2*" & a.ID)
+                                            DigitarCodigo(venda, CStr(b.ID))
                                             Tecla(venda, Keys.F11)
                                             Dim texto = Linhas(venda)
                                             Assert.Contains("**CANCELADO**", texto(0))
@@ -322,7 +322,7 @@ Partial Public Class InicioTests
             Dim vazio = ComDialogos(Sub()
                                         venda.Show()
                                         Application.DoEvents()
-                                        Digitar(venda, "")
+                                        DigitarCodigo(venda, "")
                                     End Sub)
             Assert.Empty(vazio)
             Assert.Empty(venda.Mercadorias)
@@ -336,11 +336,11 @@ Partial Public Class InicioTests
             Assert.Equal("1", venda.txtQuantidade.Text)
             Assert.Equal("", venda.txtCodigo.Text)
 
-            Dim desconhecido = ComDialogos(Sub() Digitar(venda, "999999999"))
+            Dim desconhecido = ComDialogos(Sub() DigitarCodigo(venda, "999999999"))
             Assert.Contains(desconhecido, Function(m) m.Contains("Mercadoria não foi encontrada"))
             Assert.Empty(venda.Mercadorias)
 
-            Assert.Empty(ComDialogos(Sub() Digitar(venda, "3*" & a.ID)))
+            Assert.Empty(ComDialogos(Sub() DigitarCodigo(venda, "3*" & a.ID)))
             Assert.Equal(3D, venda.Mercadorias.Single().Quantidade)
             venda.Dispose()
         Finally

@@ -34,6 +34,9 @@ Public Class InicioTests
         SQLCreator.VersaoBanco = Versionamento.VersaoBanco.v90
         ' A terminal without NFC-e, unless a test turns it on (with it on and no CSC the main window asks for the settings).
         MireriaConfig.NFCe_Ativado = False
+        ' No sale in progress left by another test for the main window to recover (Serializador).
+        Dim vendaEmAndamento = IO.Path.Combine(Informacoes.PastaExecutavel(), "VendaEmAndamento")
+        If IO.Directory.Exists(vendaEmAndamento) Then IO.Directory.Delete(vendaEmAndamento, True)
     End Sub
 
     ''' <summary>A user of a store of its own, seated in the users' table.</summary>

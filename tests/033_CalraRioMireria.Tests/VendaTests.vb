@@ -31,6 +31,8 @@ Partial Public Class InicioTests
     ''' <summary>The sale's settings: code by ID, no scale, no quick search, NFC-e off, the Bematech stand-in.</summary>
     Private Shared Sub PrepararVenda()
         Directory.CreateDirectory(Pasta)
+        Dim configuracoes As New ControleConfiguracaoGeral(StringConexaoFactory.GetDefaultStringConnectionLocal)
+        If configuracoes.BuscarTodos().Count = 0 Then configuracoes.Inserir(New ConfiguracaoGeral)
         Environment.SetEnvironmentVariable("ECF_STANDIN_ARQUIVO", ArquivoEcf)
         Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
         MireriaConfig.NFCe_Ativado = False

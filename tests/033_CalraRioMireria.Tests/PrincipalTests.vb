@@ -30,10 +30,6 @@ Partial Public Class InicioTests
         Return abertas
     End Function
 
-    Private Shared Sub Tecla(frm As Form, tecla As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {New KeyEventArgs(tecla)})
-    End Sub
-
     <Fact>
     Public Sub TeclasDoPrincipalAbremSuasTelasEOMenuFiscalSoSemNFCeSATMEI()
         MireriaConfig.NFCe_Ativado = False

@@ -480,7 +480,8 @@ Partial Public Class frmVendasCaixaFechamento
     Private Sub RotinaCheques(valor As Decimal)
         mCheques = New List(Of Cheque)
         Using frm As New frmVendasCadastrarCheque(CDbl(valor), mCheques)
-            If frm.ShowDialog(Me) <> DialogResult.OK Then mCheques = Nothing
+            ' The dialog keeps the cheques typed in its own list.
+            mCheques = If(frm.ShowDialog(Me) = DialogResult.OK, frm.ChequeBindingSource.List.Cast(Of Cheque)().ToList(), Nothing)
         End Using
     End Sub
 

@@ -325,7 +325,7 @@ Partial Public Class frmVendasCaixaFechamento
         ' payment lines yet and no discount is applied.
         If Not MireriaConfig.QueroBonus_Ativado Then Exit Sub
 
-        If Not MireriaConfig.QueroBonus_ExibirEmPagamentos Then Exit Sub
+        If Not CBool(MireriaConfig.QueroBonus_ExibirEmPagamentos) Then Exit Sub
 
         If mListaPagamento IsNot Nothing Then
             If mListaPagamento.Count > 0 Then Exit Sub

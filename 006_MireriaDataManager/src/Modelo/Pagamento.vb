@@ -45,6 +45,8 @@ Namespace Modelo
         <IgnorarPropriedade> Public Property Transacao As ModeloTEF.TransacaoTD
         Public Property Prazo As Integer
         Public Property PosHabilitar As Boolean
+        ''' <summary>The AlrarelPay transaction as JSON (its receipt runs past 255 characters).</summary>
+        <MemoPropriedade>
         Public Property TransacaoPix As String
         Public Property GuidLancamento As String
         Public Property Lacrar As Boolean

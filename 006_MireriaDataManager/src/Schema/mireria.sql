@@ -919,7 +919,7 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA_PAGAMENTO` (
   `MFePOSID` int(11) DEFAULT NULL,
   `Prazo` int(11) DEFAULT NULL,
   `PosHabilitar` tinyint(1) DEFAULT NULL,
-  `TransacaoPix` varchar(255) DEFAULT NULL,
+  `TransacaoPix` text DEFAULT NULL,
   `GuidLancamento` varchar(255) DEFAULT NULL,
   `Lacrar` tinyint(1) DEFAULT NULL,
   `MFeOperacaoDigitada` tinyint(1) DEFAULT NULL,

@@ -21,6 +21,7 @@ Partial Public Class SalvarVendaTask
             Dim controle As New ControlePedido(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
             Dim controleItens As New ControlePedidoItem(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
             Dim controlePagamentos As New ControlePedidoPagamento(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
+            Dim controleReceber As New ControleContasReceber(conexao) With {.Servidor = MireriaConfig.ServidorTipo, .Local = local}
 
             Dim existente As Pedido = Nothing
             If Not String.IsNullOrEmpty(pedido.Chave) Then
@@ -47,6 +48,11 @@ Partial Public Class SalvarVendaTask
                 For Each pagamento In pedido.Pagamentos
                     pagamento.PedidoID = pedido.ID
                     pagamento.ID = controlePagamentos.Inserir(pagamento)
+                    ' A cheque payment's cheques are the sale's receivables (004 sends them as its payments).
+                    For Each cheque In If(pagamento.Cheques, New List(Of Cheque))
+                        controleReceber.Inserir(New ContasReceber With {.PedidoID = pedido.ID, .DataVenda = pedido.DataVenda, .Vencimento = cheque.Vencimento, .FormaPagamento = pagamento.Descricao, .ValorParcela = CDec(cheque.Valor),
+                            .ChequeBanco = cheque.NumeroBanco, .ChequeAgencia = cheque.NumeroAgencia, .ChequeConta = cheque.NumeroConta, .ChequeNumero = cheque.NumeroCheque, .ChequeEmitente = cheque.Emitente})
+                    Next
                 Next
             End If
         Finally

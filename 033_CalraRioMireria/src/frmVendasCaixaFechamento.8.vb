@@ -313,7 +313,8 @@ Partial Public Class frmVendasCaixaFechamento
 
         For Each mPagamento In (From p In mListaPagamento
                                 Where IsTransacaoTEFPedente(p))
-            Dim mForm As New frmVendasFecharCartoes(mPagamento.ValorPago, mPagamento.NomeCartao)
+            ' A dialog shown modally is the caller's to dispose (left to the finalizer, Mono's Dispose reaches its owner from that thread).
+            Using mForm As New frmVendasFecharCartoes(mPagamento.ValorPago, mPagamento.NomeCartao)
             mForm.txtValor.Enabled = False
             mForm.txtValorPago.Visible = False
             mForm.txtValorFalta.Visible = False
@@ -344,6 +345,7 @@ Partial Public Class frmVendasCaixaFechamento
             ' Reached on OK and on any other result that left transactions in the form, such as
             ' Cancel with one approved.
             listaTransacoesTemporaria.Add(mForm.Transacoes2(0))
+            End Using
 
         Next
 

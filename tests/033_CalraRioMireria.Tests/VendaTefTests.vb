@@ -1,0 +1,149 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports Mireria.DataManager.Modelo
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Fiscal
+Imports TefDiscadoHost
+Imports TefUtil = CalraRio.Mireria.TEF.Util
+
+''' <summary>
+''' The counter sale from the main window's F1 paid by card through the TEF the settings choose by
+''' default: with the interactive TEF (TEF_Interativo_Ativado) and the TEF API module (Modulos_TEFApi)
+''' both off, as 007's defaults have them, the closing sends each card to the TEF discado manager
+''' (frmVendasFecharCartoes, TEF.TEFDiscado), here its stand-in stubs/TefDiscadoHost; the coupon and
+''' the TEF receipt go to the ECF's stand-in (stubs/BemaFI32).
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>
+    ''' F1 on the main window: the sale screen gets two products (2 x 5.00 and 7.50) and is closed (F3),
+    ''' the closing takes the total on the card box and F9; the card dialog pays on rede. A closing or
+    ''' sale left open then is left as the operator leaves it (ESC, then F10 cancels the sale).
+    ''' Answers the message boxes; aberta tells whether the closing stayed open after F9.
+    ''' </summary>
+    Private Function VenderNoTefPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, rede As String, ByRef aberta As Boolean) As List(Of String)
+        Dim ficouAberta = False
+        Dim atendidas As New HashSet(Of Form)
+        Dim mensagens As List(Of String)
+        Using principal As New frmPrincipal
+            mensagens = ComDialogos(Sub()
+                                        principal.Show()
+                                        Application.DoEvents()
+                                        Tecla(principal, Keys.F1)
+                                    End Sub,
+                                    Sub(janela)
+                                        If Not atendidas.Add(janela) Then Return
+                                        If TypeOf janela Is frmVendasCaixa Then
+                                            Dim venda = DirectCast(janela, frmVendasCaixa)
+                                            DigitarCodigo(venda, "2*" & cafe.ID)
+                                            DigitarCodigo(venda, CStr(pao.ID))
+                                            Tecla(venda, Keys.F3)
+                                            If venda.Visible Then Tecla(venda, Keys.F10)
+                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
+                                            Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
+                                            Pagar(fechamento, "_txtTEF", "17,50")
+                                            Teclar(fechamento, Keys.F9)
+                                            ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
+                                            If fechamento.Visible Then fechamento.btnVoltar.PerformClick()
+                                        ElseIf TypeOf janela Is frmVendasFecharCartoes Then
+                                            Dim cartoes = DirectCast(janela, frmVendasFecharCartoes)
+                                            cartoes.cbCartao.SelectedItem = rede
+                                            cartoes.btnPagar.PerformClick()
+                                            If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
+                                        End If
+                                    End Sub)
+        End Using
+        aberta = ficouAberta
+        Return mensagens
+    End Function
+
+    ''' <summary>The sale saved with the product in it; Nothing when none was.</summary>
+    Private Shared Function VendaDoProduto(mercadoria As Mercadoria) As DataRow
+        Return Consultar("SELECT * FROM A_CAIXA_VENDA WHERE ID IN (SELECT PedidoID FROM A_CAIXA_VENDA_ITEM WHERE MercadoriaID = @valor)", mercadoria.ID).Rows.Cast(Of DataRow)().SingleOrDefault()
+    End Function
+
+    <Fact>
+    Public Sub VendaDoPrincipalNoCartaoAprovadoNoTefSalvaARedeEImprimeOComprovante()
+        PrepararVenda()
+        PrepararCaixa()
+        Dim pasta = Path.Combine(Path.GetTempPath(), "vendatef-" & Guid.NewGuid().ToString("N"))
+        PrepararTefDiscado(pasta)
+        Dim rede = CartaoPos()
+        Dim cafe = SentarMercadoria(5D)
+        Dim aberta As Boolean
+        Dim mensagens As List(Of String)
+        Using gerenciador As New GerenciadorPadrao(MireriaConfig.TEF_TDREQ, MireriaConfig.TEF_TDRESP)
+            mensagens = VenderNoTefPeloPrincipal(cafe, SentarMercadoria(7.5D), rede, aberta)
+
+            Assert.Empty(mensagens)
+            Assert.False(aberta)
+            Dim operacoes = gerenciador.Requisicoes.Select(Function(r) r("000-000")).Where(Function(o) o <> "ATV").ToList()
+            Assert.Equal({"CRT", "CNF"}, operacoes)
+            Assert.Equal("000000001750", gerenciador.Requisicoes.Single(Function(r) r("000-000") = "CRT")("003-000"))
+        End Using
+        Dim venda = VendaDoProduto(cafe)
+        Assert.Equal(17.5D, CDec(venda("ValorTotal")))
+        Dim cartao = PagamentosSalvos(venda).Single()
+        Assert.Equal("CARTÃO", cartao("Descricao"))
+        Assert.Equal(17.5D, CDec(cartao("ValorPago")))
+        Assert.Equal("REDE STAND-IN", cartao("NomeCartao"))
+        Dim impresso = File.ReadAllText(Path.Combine(pasta, "ecf.txt"))
+        Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=17\.50 PAGO=17\.50", impresso)
+        ' The TEF receipt, both copies, in the card's linked voucher after the coupon.
+        Assert.Matches("VINCULADO CARTAO 17\.50 [\s\S]*VALOR R\$ 17,50[\s\S]*CORTE[\s\S]*VALOR R\$ 17,50[\s\S]*VINCULADO FECHADO", impresso)
+    End Sub
+
+    <Fact>
+    Public Sub VendaDoPrincipalNoCartaoRecusadoNoTefFicaAbertaSemSalvar()
+        PrepararVenda()
+        PrepararCaixa()
+        PrepararTefDiscado(Path.Combine(Path.GetTempPath(), "vendatef-" & Guid.NewGuid().ToString("N")))
+        Dim rede = CartaoPos()
+        Dim cafe = SentarMercadoria(5D)
+        Dim aberta As Boolean
+        Using gerenciador As New GerenciadorPadrao(MireriaConfig.TEF_TDREQ, MireriaConfig.TEF_TDRESP) With {.Cartao = "4111111111111112"}
+            Dim mensagens = VenderNoTefPeloPrincipal(cafe, SentarMercadoria(7.5D), rede, aberta)
+
+            ' The operator is told by the card dialog (its caption TEF), the manager's reason in it.
+            Assert.Matches("^\s*TRANSACAO NEGADA: CARTAO INVALIDO\s+TEF$", mensagens.Single())
+            Assert.True(aberta)
+            Assert.Single(gerenciador.Requisicoes.Where(Function(r) r("000-000") = "CRT"))
+            Assert.DoesNotContain(gerenciador.Requisicoes, Function(r) r("000-000") = "CNF")
+        End Using
+        Assert.Null(VendaDoProduto(cafe))
+    End Sub
+
+    ''' <summary>
+    ''' The interactive TEF (SiTef, when the settings turn it on) refusing the card: its window shows
+    ''' the refusal and waits for the operator's F4 (Terminal.Sair: the sale tests' own Sair, which
+    ''' leaves a field, hides it inside this class); the closing then tells and stays open.
+    ''' </summary>
+    <Fact>
+    Public Sub CartaoNoTefInterativoRecusadoDeixaOFechamentoAberto()
+        PrepararCaixa()
+        PrepararTef()
+        Dim pedido = PedidoDeDoisItens()
+        Dim abertas As List(Of String) = Nothing
+
+        Try
+            Using frm = Abrir(pedido)
+                Pagar(frm, "_txtTEF", "17,50")
+                abertas = ComJanelas(Function() Janelas(Sub() Teclar(frm, Keys.F9)),
+                                     Digitar({"1", "4111111111111112"}, Sub(janela)
+                                                                            If Controle(Of Label)(janela, "lbMenu").Text = "negada pelo autorizador" Then Terminal.Sair(janela)
+                                                                        End Sub))
+                Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+                Assert.True(frm.btnFinalizar.Enabled)
+            End Using
+        Finally
+            MireriaConfig.TEF_Interativo_Ativado = False
+            MireriaConfig.Modulos_TEFApi = False
+            TefUtil.SetCloseApi()
+            ECF.GetInstancia().CancelarCupom()
+        End Try
+
+        Assert.Equal({"Aviso: Transação não aprovada."}, abertas)
+        Assert.Null(VendaSalva(pedido))
+    End Sub
+
+End Class

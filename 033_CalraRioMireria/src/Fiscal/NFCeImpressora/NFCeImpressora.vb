@@ -462,7 +462,7 @@ Namespace Fiscal.NFCeImpressora
             Dim mUsuario As String = Sessao.VendedorLogado.Nome
             If Not String.IsNullOrEmpty(pedido.CancelamentoUsuario) Then mUsuario = pedido.CancelamentoUsuario
             Dim mMensagem As String = String.Format("Cancelou a Venda {0}, Nome do Cliente {1} - Valor total: {2}", IIf(pedido.ID > 0, pedido.ID, String.Empty), Nome, pedido.ValorTotal.ToString("0.00"))
-            Util.Auditoria.Lancar(mMensagem, mUsuario)
+            Global.CalraRio.Mireria.Util.Auditoria.Lancar(mMensagem, mUsuario)
         End Sub
         ''' <summary>
         ''' Unlike GetPedidoCancelamento, this always uses the NFC-e series and does not filter by
@@ -1106,6 +1106,12 @@ aguardar:
         End Property
 
         Public ReadOnly Property InscricaoEstadualUsuario As String Implements [Interface].IECF_INFORMACOES.InscricaoEstadualUsuario
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property InscricaoMunicipal As String Implements [Interface].IECF_INFORMACOES.InscricaoMunicipal
             Get
                 Return Nothing
             End Get

@@ -8,5 +8,7 @@ Public Enum TipoRelatorio
 
     Vinculado
 
+    Conferencia
+
 End Enum
 End Namespace

@@ -20,6 +20,8 @@ Public Class InicioTests
     Shared Sub New()
         ' Before anything else runs in the test process (see Terminal.AbrirTela).
         AbrirTela()
+        ' The test assembly as the entry one, as the program's exe is (the settings' folder, the version 003 reports).
+        If Reflection.Assembly.GetEntryAssembly() Is Nothing Then AppDomain.CurrentDomain.ExecuteAssembly(GetType(InicioTests).Assembly.Location)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Pasta)
         ProvedorConfiguracao.PATH_COMPATIBILIDADEV1 = IO.Path.Combine(Pasta, "compartilhado", "mireria.xml")
     End Sub

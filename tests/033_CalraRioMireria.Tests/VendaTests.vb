@@ -106,7 +106,7 @@ Partial Public Class InicioTests
                                                  Dim botoes = janela.Controls.OfType(Of Button)().ToList()
                                                  Dim sim = If(botoes.FirstOrDefault(Function(b) {"YES", "SIM"}.Contains(b.Text.Replace("&", "").ToUpper())), botoes.FirstOrDefault(Function(b) b.Text.Replace("&", "").ToUpper() = "OK"))
                                                  If sim IsNot Nothing Then sim.PerformClick() Else janela.Close()
-                                             ElseIf responder IsNot Nothing AndAlso Not TypeOf janela Is frmVendasCaixa AndAlso pendentes.Add(janela) Then
+                                             ElseIf responder IsNot Nothing AndAlso Not (TypeOf janela Is frmVendasCaixa AndAlso Not janela.Modal) AndAlso pendentes.Add(janela) Then
                                                  ' Answered from the message loop, not inside the tick: a dialog the answer opens gets its own tick.
                                                  Dim atual = janela
                                                  atual.BeginInvoke(New MethodInvoker(Sub()

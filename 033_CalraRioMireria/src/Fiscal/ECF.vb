@@ -45,14 +45,11 @@ Public Class ECF
 
     ''' <summary>
     ''' The driver for the model. With NFC-e, SAT or MEI on, coupons are documents of those modes
-    ''' and print through NFCeImpressora, made by name so that the facade builds while that class
-    ''' is still out of the build.
+    ''' and print through NFCeImpressora.
     ''' </summary>
     Private Shared Function CriarDriver(modelo As ModeloImpressora) As IECF
         If modelo = ModeloImpressora.NFCeImpressora OrElse MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado Then
-            Dim tipo As Type = GetType(ECF).Assembly.GetType("CalraRio.Mireria.Fiscal.NFCeImpressora.NFCeImpressora")
-            If tipo Is Nothing Then Throw New NotSupportedException("A impressão de NFC-e/SAT (NFCeImpressora) não está neste programa.")
-            Return CType(Activator.CreateInstance(tipo), IECF)
+            Return New NFCeImpressora.NFCeImpressora()
         End If
         Select Case modelo
             Case ModeloImpressora.BEMATECH, ModeloImpressora.MODELO_ECF_PATY

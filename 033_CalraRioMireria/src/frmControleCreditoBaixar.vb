@@ -55,9 +55,9 @@ Public Class frmControleCreditoBaixar
                 Dim bindSource As New BindingSource
                 ' A new BindingSource over a fresh projection is needed on each call because List
                 ' does not raise change notifications. The ID and Valor names match the columns'
-                ' DataPropertyName.
-                bindSource.DataSource = From linha As Modelo.CreditoCliente In ListaCreditos
-                                        Select linha.ID, linha.Valor
+                ' DataPropertyName. A list: Mono's BindingSource resets an enumerable, which a query cannot.
+                bindSource.DataSource = (From linha As Modelo.CreditoCliente In ListaCreditos
+                                         Select linha.ID, linha.Valor).ToList()
                 If dgRegistros.Rows.Count > 0 Then
                     dgRegistros.Rows.Clear()
                 End If

@@ -221,6 +221,10 @@ Partial Public Class frmVendasCaixaFechamento
     Private Sub SalvarVenda(venda As Pedido)
         Servicos.SalvarVendaTask.GetInstance().SalvarVendaBancoDados(venda, Enuns.TipoLocal.Local, MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo)
         Servicos.SalvarVendaTask.GetInstance().BaixarEstoque(Enuns.TipoLocal.Local, venda.Itens)
+        ' The sale's vouchers on the server: those issued (filled in) and those redeemed (their Baixa).
+        For Each credito In If(mListaCreditoCliente, New List(Of CreditoCliente))
+            DataManager.Util.ControleFactory(Of CreditoCliente).GetServer().Atualizar(credito)
+        Next
     End Sub
 
     ''' <summary>The coupons the sale used are spent: VendaMais' redeemed (its id goes with the sale).</summary>

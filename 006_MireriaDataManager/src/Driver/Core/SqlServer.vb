@@ -103,7 +103,15 @@ Namespace Driver.Core
             Dim ds = New DataSet()
             ds.EnforceConstraints = False
             Try
-                ' Always uses SqlClient, whatever engine the connection text selects elsewhere.
+                ' SQL Server Compact by the same rule as the other methods (its parameters come from its own commands).
+                If GetTipoSql() = TipoSqlServer.CE Then
+                    Using cnx As New SqlCeConnection(StringConexao), cmd As New SqlCeCommand(sql, cnx)
+                        If paramCollection IsNot Nothing Then cmd.Parameters.AddRange(paramCollection)
+                        cnx.Open()
+                        ds.Tables.Add(nomeTabela).Load(cmd.ExecuteReader())
+                    End Using
+                    Return ds
+                End If
                 Using sqlCnx = New SqlClient.SqlConnection(StringConexao)
                     Using sqlCmd As New SqlCommand(sql, sqlCnx)
                         If paramCollection IsNot Nothing Then

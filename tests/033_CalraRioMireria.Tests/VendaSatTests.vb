@@ -1,0 +1,118 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports Mireria.DataManager.Driver
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The closing with the SAT on: the CF-e issued through 023 on the SAT device's stand-in
+''' (stubs/SATDevice, the emulator's SAT.dll), its receipt (025) printed on the cups-pdf queue;
+''' and a credit voucher of the client redeemed in the closing.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub ComSatAVendaEmiteOCFeEImprimeOCupom()
+        PrepararCaixa()
+        Dim pedido = PedidoDeDoisItens()
+        MireriaConfig.SAT_Ativado = True
+        MireriaConfig.SAT_Fabricante = Global.SAT.Api.Controller.Enum_SAT_Fabricantes.EMULADOR
+        ' First an activation code the device refuses.
+        MireriaConfig.SAT_CodigoAtivacao = "99999999"
+        MireriaConfig.SAT_DiretorioSalvamentoArquivos = Path.Combine(Pasta, "sat")
+        MireriaConfig.SAT_CNPJ = "11222333000181"
+        MireriaConfig.SAT_InscricaoEstadual = "111111111111"
+        MireriaConfig.SAT_NumeroCaixa = "1"
+        MireriaConfig.SAT_AssinaturaAplicativo = "SGR-SAT SISTEMA DE GESTAO E RETAGUARDA DO SAT"
+        MireriaConfig.NFCe_Impressora = "PDF"
+        ' 039's backup of the CF-e's XML: nothing listens there, so the XML stays in its local queue.
+        Global.XmlAzureBackup.XmlAzureBackup.AZURE_SERVIDOR = "http://127.0.0.1:" & StandInHttp.Portas.Livre() & "/"
+        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim antes = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim resultado As DialogResult
+
+        Dim abertas As List(Of String)
+        Try
+            abertas = Janelas(Sub()
+                                  Using frm = Abrir(pedido)
+                                      Pagar(frm, "_txtDINHEIRO", "20")
+                                      Teclar(frm, Keys.F9)
+                                      ' Refused: the closing stays open, nothing saved; F9 again once the code is right.
+                                      Assert.Null(VendaSalva(pedido))
+                                      Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+                                      MireriaConfig.SAT_CodigoAtivacao = "00000000"
+                                      Teclar(frm, Keys.F9)
+                                      resultado = frm.DialogResult
+                                  End Using
+                              End Sub)
+        Finally
+            MireriaConfig.SAT_Ativado = False
+            Fiscal.ECF.GetInstancia().CancelarCupom()
+        End Try
+
+        Assert.Equal({"Aviso: O SAT recusou a venda: Codigo de ativacao invalido"}, abertas)
+        Assert.Equal(DialogResult.OK, resultado)
+        Dim venda = VendaSalva(pedido)
+        Assert.Matches("^CFe\d{44}$", CStr(venda("Chave")))
+        Assert.Equal(CStr(venda("Chave")).Substring(34, 6), CStr(venda("NumeroCupomFiscal")).PadLeft(6, "0"c))
+        Dim novo As String = Nothing
+        For i = 1 To 100
+            novo = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).FirstOrDefault(), Nothing)
+            If novo IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.NotNull(novo)
+        Threading.Thread.Sleep(500)
+        File.Delete(novo)
+    End Sub
+
+    <Fact>
+    Public Sub ValeDoClienteResgatadoNoFechamentoFicaBaixado()
+        PrepararCaixa()
+        Global.Mireria.DataManager.MemoryCaching.CachingProvider(Of FormaPagamento).GetItem().Add(
+            New FormaPagamento With {.ID = 3, .Descricao = "VALE", .PDV_DescricaoPagamento = "VALE", .PDV_ValeUtilizar = True, .PDV_Exibir = True, .Ordem = 3, .NFCe_tPag = "99"})
+        ' The vouchers are in the server database (with MySQL as the local one, the file ServidorEndereco names).
+        MireriaConfig.ServidorEndereco = Path.Combine(Pasta, "servidor.sdf")
+        GenericDriver.Criar(StringConexaoFactory.GetDefaultStringConnectionRemoto()).CreateOrUpdateTableFromModel("A_CAIXA_CREDITO_CLIENTE", GetType(CreditoCliente), 90, 0)
+        Dim creditos = ControleFactory(Of CreditoCliente).GetServer()
+        ' The voucher's number of its own (the file's table has no identity column).
+        Dim vale As New CreditoCliente With {.ID = New Random().Next(1000, Integer.MaxValue), .Valor = 10D, .CodigoCliente = 77, .NomeCliente = "CLIENTE DO VALE", .Lancamento_DataHora = Date.Now}
+        creditos.Inserir(vale, True)
+        Dim pedido = PedidoDeDoisItens()
+        Dim resultado As DialogResult
+        Dim respondido = False
+
+        Dim abertas = Janelas(Sub()
+                                  Using frm = Abrir(pedido)
+                                      Pagar(frm, "_txtVALE", "10")
+                                      Assert.Equal("7,50", frm.lbValorRestanteValor.Text)
+                                      Pagar(frm, "_txtDINHEIRO", "7,50")
+                                      Teclar(frm, Keys.F9)
+                                      resultado = frm.DialogResult
+                                  End Using
+                              End Sub,
+                              Function(janela)
+                                  Dim baixar = TryCast(janela, frmControleCreditoBaixar)
+                                  If baixar Is Nothing Then Return False
+                                  ' Answered from the message loop: the voucher's number typed, its lookup on leaving the box.
+                                  If Not respondido Then baixar.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                  baixar.txtNumero.Text = CStr(vale.ID)
+                                                                                                  baixar.btnSalvar.Focus()
+                                                                                                  baixar.btnSalvar.PerformClick()
+                                                                                                  baixar.btnConfimar.PerformClick()
+                                                                                              End Sub))
+                                  respondido = True
+                                  Return True
+                              End Function)
+
+        Assert.Empty(abertas)
+        Assert.Equal(DialogResult.OK, resultado)
+        Dim pagamentos = PagamentosSalvos(VendaSalva(pedido))
+        Assert.Equal(10D, CDec(pagamentos.Single(Function(p) CStr(p("Descricao")) = "VALE")("ValorPago")))
+        Dim baixado = creditos.BuscarById(vale.ID)
+        Assert.NotEqual(Date.MinValue, baixado.Baixa_DataHora)
+        Assert.Equal("CAIXA", baixado.Baixa_Usuario)
+    End Sub
+
+End Class

@@ -43,6 +43,7 @@ Namespace Modelo
         Public Property LojaOrigem As String
         Public Property IntegracaoDelivery As String
         Public Property PreVenda As Boolean
+        <System.ComponentModel.Description("prevenda_numero")>
         Public Property PreVendaNumero As Integer
         Public Property NumeroCupomFiscal As String
         Public Property NFCe_NRO As Integer

@@ -741,7 +741,7 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_VENDA` (
   `LojaOrigem` varchar(255) DEFAULT NULL,
   `IntegracaoDelivery` varchar(255) DEFAULT NULL,
   `PreVenda` tinyint(1) DEFAULT NULL,
-  `PreVendaNumero` int(11) DEFAULT NULL,
+  `prevenda_numero` int(11) DEFAULT NULL,
   `NumeroCupomFiscal` varchar(255) DEFAULT NULL,
   `NFCe_NRO` int(11) DEFAULT NULL,
   `NFCe_Serie` varchar(255) DEFAULT NULL,

@@ -158,6 +158,8 @@ Namespace Util
 
             ' SqlCe reuses the local .sdf string.
             If tipoDriver = TipoServidor.SqlCe Then Return GetStringConexaoLocal(tipoDriver)
+            ' MySQL is a server already: the local string names the one database.
+            If tipoDriver = TipoServidor.MySql Then Return GetStringConexaoLocal(tipoDriver)
             ' Every other driver gets a Jet string that treats ServidorEndereco as the .mdb path.
             Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Persist Security Info=False;Data Source={0};Jet OLEDB:Database Password={1};", IIf(Database Is Nothing, MireriaConfig.ServidorEndereco, Database), MireriaConfig.ServidorSenha)
         End Function

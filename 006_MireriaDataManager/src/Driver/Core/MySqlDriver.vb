@@ -1,4 +1,5 @@
 Imports System.Text
+Imports System.Text.RegularExpressions
 Imports MySql.Data.MySqlClient
 
 Namespace Driver.Core
@@ -52,8 +53,11 @@ Namespace Driver.Core
         ''' <summary>
         ''' SQL written for SQL Server/Access names tables and columns in brackets ("[cadastro de
         ''' vendedores]"); MySQL quotes them with backticks. Brackets inside quoted text stay.
+        ''' Access's date literals (#12/31/2026 23:59:59#, month first) become MySQL's quoted
+        ''' '2026-12-31 23:59:59' (to MySQL a # starts a comment).
         ''' </summary>
         Private Shared Function CitarIdentificadores(sql As String) As String
+            sql = Regex.Replace(sql, "#(\d{1,2}/\d{1,2}/\d{4}(?: \d{1,2}:\d{2}(?::\d{2})?)?)#", Function(m) Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("\'yyyy-MM-dd HH:mm:ss\'"))
             Dim resultado As New StringBuilder(sql.Length)
             Dim emTexto As Boolean = False
             For Each c As Char In sql

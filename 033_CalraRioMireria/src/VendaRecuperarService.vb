@@ -59,7 +59,7 @@ Public Class VendaRecuperarService
             End If
 
             If Not isTEF Then
-                Dim controlePedido = New ControlePedido(MireriaConfig.ConnectionString)
+                Dim controlePedido = New ControlePedido(Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionRemoto)
                 Dim pedido As Pedido = controlePedido.BuscarById(PreVendaOrigemID)
                 If Not IsNothing(pedido) Then
                     pedido.PreVendaNumero = 0

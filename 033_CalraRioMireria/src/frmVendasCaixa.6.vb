@@ -268,8 +268,8 @@ Partial Public Class frmVendasCaixa
                 If MessageBox.Show("Deseja suspender a venda?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
-                Dim controlPedido As New Global.Mireria.DataManager.Controle.ControlePedido(MireriaConfig.ConnectionString)
-                Dim controlePedidoItem As New Global.Mireria.DataManager.Controle.ControlePedidoItem(MireriaConfig.ConnectionString)
+                Dim controlPedido As New Global.Mireria.DataManager.Controle.ControlePedido(Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionRemoto)
+                Dim controlePedidoItem As New Global.Mireria.DataManager.Controle.ControlePedidoItem(Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionRemoto)
                 Dim pedidoAImprimir = New Modelo.Pedido
 
                 ' A client ID of zero or less means no client was chosen. The sale then falls back

@@ -1,0 +1,83 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Fiscal
+Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
+
+''' <summary>
+''' A sale suspended in frmVendasCaixa (F9: the pre-sale saved in the database, mireria_test, and
+''' its receipt printed on the cups-pdf queue through VendaRecuperarService) and recovered in a new
+''' sale (F2: frmVendaRecuperar), its items back on the screen.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub VendaSuspensaImprimeAPreVendaEVoltaComOsItensNaVendaRecuperada()
+        PrepararVenda()
+        LogarOperador()
+        ' A non-fiscal printer: no fiscal coupon stays open for the suspended items.
+        MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.RESTAURANTE_DARUMA
+        ECF.SetInstancia()
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim cafe = SentarMercadoria(5D)
+        Dim pao = SentarMercadoria(7.5D)
+        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim antes = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim fechada As Boolean
+        Dim itens As List(Of String) = Nothing
+        Dim total As String = Nothing
+        Try
+            Dim suspensa = ComDialogos(Sub()
+                                           Using venda As New frmVendasCaixa
+                                               venda.Show()
+                                               Application.DoEvents()
+                                               DigitarCodigo(venda, "2*" & cafe.ID)
+                                               DigitarCodigo(venda, CStr(pao.ID))
+                                               Tecla(venda, Keys.F9)
+                                               fechada = venda.IsDisposed
+                                           End Using
+                                       End Sub)
+            Assert.Contains("Deseja suspender a venda?", suspensa.Single())
+            Assert.True(fechada)
+            Dim numero = CStr(MireriaConfig.VendaRecuperar_UltimoNumeroPreVenda)
+
+            Dim recuperada = ComDialogos(Sub()
+                                             Using venda As New frmVendasCaixa
+                                                 venda.Show()
+                                                 Application.DoEvents()
+                                                 Tecla(venda, Keys.F2)
+                                                 itens = Linhas(venda)
+                                                 total = venda.txtTotal.Text
+                                             End Using
+                                         End Sub,
+                                         Sub(janela)
+                                             Dim recuperar = TryCast(janela, frmVendaRecuperar)
+                                             If recuperar Is Nothing Then Return
+                                             recuperar.txtFiltroNumeroCaixa.Text = ""
+                                             recuperar.txtFiltroNumeroDocumento.Text = numero
+                                             recuperar.btnBuscar.PerformClick()
+                                             recuperar.dtgPedidos.Rows(0).Selected = True
+                                             Tecla(recuperar, Keys.F3, True)
+                                         End Sub)
+            Assert.Empty(recuperada)
+        Finally
+            MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
+            ECF.SetInstancia()
+        End Try
+        Assert.Contains(cafe.Descricao, String.Join("|", itens))
+        Assert.Contains(pao.Descricao, String.Join("|", itens))
+        Assert.Equal((17.5D).ToString("N2"), total)
+        Dim recibo As String = Nothing
+        For i = 1 To 100
+            recibo = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).FirstOrDefault(), Nothing)
+            If recibo IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.NotNull(recibo)
+        Threading.Thread.Sleep(500)
+        File.Delete(recibo)
+    End Sub
+
+End Class

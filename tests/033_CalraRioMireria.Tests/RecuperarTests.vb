@@ -8,7 +8,8 @@ Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
 ''' <summary>
 ''' A sale suspended in frmVendasCaixa (F9: the pre-sale saved in the database, mireria_test, and
 ''' its receipt printed on the cups-pdf queue through VendaRecuperarService) and recovered in a new
-''' sale (F2: frmVendaRecuperar), its items back on the screen.
+''' sale (F2: frmVendaRecuperar), its items back on the screen; suspended again, the first pre-sale
+''' leaves the list (its number 0).
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -28,6 +29,7 @@ Partial Public Class InicioTests
         Dim fechada As Boolean
         Dim itens As List(Of String) = Nothing
         Dim total As String = Nothing
+        Dim origem As Integer
         Try
             Dim suspensa = ComDialogos(Sub()
                                            Using venda As New frmVendasCaixa
@@ -50,6 +52,9 @@ Partial Public Class InicioTests
                                                  Tecla(venda, Keys.F2)
                                                  itens = Linhas(venda)
                                                  total = venda.txtTotal.Text
+                                                 origem = venda.PreVendaOrigemID
+                                                 ' Suspended again: the pre-sale it came from leaves the list.
+                                                 Tecla(venda, Keys.F9)
                                              End Using
                                          End Sub,
                                          Sub(janela)
@@ -61,7 +66,7 @@ Partial Public Class InicioTests
                                              recuperar.dtgPedidos.Rows(0).Selected = True
                                              Tecla(recuperar, Keys.F3, True)
                                          End Sub)
-            Assert.Empty(recuperada)
+            Assert.Contains("Deseja suspender a venda?", recuperada.Single())
         Finally
             MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
             ECF.SetInstancia()
@@ -69,15 +74,24 @@ Partial Public Class InicioTests
         Assert.Contains(cafe.Descricao, String.Join("|", itens))
         Assert.Contains(pao.Descricao, String.Join("|", itens))
         Assert.Equal((17.5D).ToString("N2"), total)
-        Dim recibo As String = Nothing
+        Dim numeroOrigem = Function() CInt(Consultar("SELECT prevenda_numero FROM A_CAIXA_VENDA WHERE ID = @valor", origem).Rows(0)(0))
+        For i = 1 To 50
+            If numeroOrigem() = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(0, numeroOrigem())
+        ' One receipt per suspension.
+        Dim recibos As String() = Nothing
         For i = 1 To 100
-            recibo = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).FirstOrDefault(), Nothing)
-            If recibo IsNot Nothing Then Exit For
+            recibos = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).ToArray(), New String() {})
+            If recibos.Length >= 2 Then Exit For
             Threading.Thread.Sleep(200)
         Next
-        Assert.NotNull(recibo)
+        Assert.Equal(2, recibos.Length)
         Threading.Thread.Sleep(500)
-        File.Delete(recibo)
+        For Each recibo In recibos
+            File.Delete(recibo)
+        Next
     End Sub
 
 End Class

@@ -1,0 +1,97 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Fiscal
+Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
+
+''' <summary>
+''' A sale suspended in frmVendasCaixa (F9: the pre-sale saved in the database, mireria_test, and
+''' its receipt printed on the cups-pdf queue through VendaRecuperarService) and recovered in a new
+''' sale (F2: frmVendaRecuperar), its items back on the screen; suspended again, the first pre-sale
+''' leaves the list (its number 0).
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub VendaSuspensaImprimeAPreVendaEVoltaComOsItensNaVendaRecuperada()
+        PrepararVenda()
+        LogarOperador()
+        ' A non-fiscal printer: no fiscal coupon stays open for the suspended items.
+        MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.RESTAURANTE_DARUMA
+        ECF.SetInstancia()
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim cafe = SentarMercadoria(5D)
+        Dim pao = SentarMercadoria(7.5D)
+        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim antes = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim fechada As Boolean
+        Dim itens As List(Of String) = Nothing
+        Dim total As String = Nothing
+        Dim origem As Integer
+        Try
+            Dim suspensa = ComDialogos(Sub()
+                                           Using venda As New frmVendasCaixa
+                                               venda.Show()
+                                               Application.DoEvents()
+                                               DigitarCodigo(venda, "2*" & cafe.ID)
+                                               DigitarCodigo(venda, CStr(pao.ID))
+                                               Tecla(venda, Keys.F9)
+                                               fechada = venda.IsDisposed
+                                           End Using
+                                       End Sub)
+            Assert.Contains("Deseja suspender a venda?", suspensa.Single())
+            Assert.True(fechada)
+            Dim numero = CStr(MireriaConfig.VendaRecuperar_UltimoNumeroPreVenda)
+
+            Dim recuperada = ComDialogos(Sub()
+                                             Using venda As New frmVendasCaixa
+                                                 venda.Show()
+                                                 Application.DoEvents()
+                                                 Tecla(venda, Keys.F2)
+                                                 itens = Linhas(venda)
+                                                 total = venda.txtTotal.Text
+                                                 origem = venda.PreVendaOrigemID
+                                                 ' Suspended again: the pre-sale it came from leaves the list.
+                                                 Tecla(venda, Keys.F9)
+                                             End Using
+                                         End Sub,
+                                         Sub(janela)
+                                             Dim recuperar = TryCast(janela, frmVendaRecuperar)
+                                             If recuperar Is Nothing Then Return
+                                             recuperar.txtFiltroNumeroCaixa.Text = ""
+                                             recuperar.txtFiltroNumeroDocumento.Text = numero
+                                             recuperar.btnBuscar.PerformClick()
+                                             recuperar.dtgPedidos.Rows(0).Selected = True
+                                             Tecla(recuperar, Keys.F3, True)
+                                         End Sub)
+            Assert.Contains("Deseja suspender a venda?", recuperada.Single())
+        Finally
+            MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
+            ECF.SetInstancia()
+        End Try
+        Assert.Contains(cafe.Descricao, String.Join("|", itens))
+        Assert.Contains(pao.Descricao, String.Join("|", itens))
+        Assert.Equal((17.5D).ToString("N2"), total)
+        Dim numeroOrigem = Function() CInt(Consultar("SELECT prevenda_numero FROM A_CAIXA_VENDA WHERE ID = @valor", origem).Rows(0)(0))
+        For i = 1 To 50
+            If numeroOrigem() = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(0, numeroOrigem())
+        ' One receipt per suspension.
+        Dim recibos As String() = Nothing
+        For i = 1 To 100
+            recibos = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).ToArray(), New String() {})
+            If recibos.Length >= 2 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Equal(2, recibos.Length)
+        Threading.Thread.Sleep(500)
+        For Each recibo In recibos
+            File.Delete(recibo)
+        Next
+    End Sub
+
+End Class

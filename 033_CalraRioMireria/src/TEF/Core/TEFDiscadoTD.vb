@@ -1069,9 +1069,9 @@ Namespace TEF.Core
                         transacao.ViaEstabelecimentoImpressa.AddRange(transacao.LinhasComprovante)
                     Else
                         If transacao.Header = TRANSACAO_CARTAO Then
-                            ' Any nonzero reduced-coupon size counts as true here, while the
+                            ' Any nonzero reduced-coupon size counts here (an empty field is none), while the
                             ' single-transaction version requires a value above zero.
-                            If transacao.TamanhoCupomReduzido Then
+                            If Val(transacao.TamanhoCupomReduzido) <> 0 Then
                                 ImprimirBuffer(transacao.CupomReduzido, gerencial, transacao.Header)
                                 transacao.ViaClienteImpressa.AddRange(transacao.CupomReduzido)
                                 SepararComprovantes(CType(IIf(gerencial, TipoRelatorio.Gerencial, TipoRelatorio.Vinculado), TipoRelatorio))

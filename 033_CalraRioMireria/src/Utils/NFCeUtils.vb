@@ -9,7 +9,14 @@ Namespace Utils
         ''' <summary>A cancelled sale leaves no receivables: its installments are removed.</summary>
         Public Shared Sub RotinaCancelamentoNFCeCancelarContasReceber(pedido As Pedido)
             If pedido Is Nothing OrElse pedido.ID = 0 Then Exit Sub
-            ControleFactory(Of ContasReceber).GetLocal.Deletar($"PedidoID = {pedido.ID}")
+            Dim controle = ControleFactory(Of ContasReceber).GetLocal
+            Dim cmd = controle.GetDriver().CreateCommand()
+            cmd.CommandText = "DELETE FROM " & controle.NomeTabelaBase & " WHERE PedidoID = @PedidoID"
+            Dim parametro = cmd.CreateParameter()
+            parametro.ParameterName = "@PedidoID"
+            parametro.Value = pedido.ID
+            cmd.Parameters.Add(parametro)
+            controle.GetDriver().ExecuteNoQuery(cmd)
         End Sub
 
     End Class

@@ -347,8 +347,7 @@ Partial Public Class InicioTests
         MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
         MireriaConfig.PMPorta = "PDF"
         Dim pedido = PedidoDeDoisItens()
-        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim antes = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim antes = PdfsNaFila()
 
         Dim abertas = Janelas(Sub()
                                   Using frm = Abrir(pedido)
@@ -360,16 +359,32 @@ Partial Public Class InicioTests
         MireriaConfig.MEI_Ativado = False
         Assert.Empty(abertas)
         Assert.NotNull(VendaSalva(pedido))
-        Dim novo As String = Nothing
+        Assert.NotEqual(0, NovosPdfs(antes))
+    End Sub
+
+    ''' <summary>The PDFs in ~/PDF, where the cups "PDF" queue (cups-pdf) writes what it prints.</summary>
+    Private Shared Function PdfsNaFila() As String()
+        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Return If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+    End Function
+
+    ''' <summary>
+    ''' Waits up to 20 s for quantos PDFs in the queue's folder beyond antes, removes those that came
+    ''' once written, and answers how many came.
+    ''' </summary>
+    Private Shared Function NovosPdfs(antes As String(), Optional quantos As Integer = 1) As Integer
+        Dim novos As String() = {}
         For i = 1 To 100
-            novo = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).FirstOrDefault(), Nothing)
-            If novo IsNot Nothing Then Exit For
+            novos = PdfsNaFila().Except(antes).ToArray()
+            If novos.Length >= quantos Then Exit For
             Threading.Thread.Sleep(200)
         Next
-        Assert.NotNull(novo)
-        Threading.Thread.Sleep(500)
-        File.Delete(novo)
-    End Sub
+        If novos.Length > 0 Then Threading.Thread.Sleep(500)
+        For Each novo In novos
+            File.Delete(novo)
+        Next
+        Return novos.Length
+    End Function
 
     ''' <summary>The TEF the settings name (interactive, SiTef's client library stand-in), the card typed in its window.</summary>
     Private Shared Sub PrepararTef()

@@ -24,8 +24,7 @@ Partial Public Class InicioTests
         MireriaConfig.PMPorta = "PDF"
         Dim cafe = SentarMercadoria(5D)
         Dim pao = SentarMercadoria(7.5D)
-        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim antes = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim antes = PdfsNaFila()
         Dim fechada As Boolean
         Dim itens As List(Of String) = Nothing
         Dim total As String = Nothing
@@ -81,17 +80,7 @@ Partial Public Class InicioTests
         Next
         Assert.Equal(0, numeroOrigem())
         ' One receipt per suspension.
-        Dim recibos As String() = Nothing
-        For i = 1 To 100
-            recibos = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).ToArray(), New String() {})
-            If recibos.Length >= 2 Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Assert.Equal(2, recibos.Length)
-        Threading.Thread.Sleep(500)
-        For Each recibo In recibos
-            File.Delete(recibo)
-        Next
+        Assert.Equal(2, NovosPdfs(antes, 2))
     End Sub
 
 End Class

@@ -86,8 +86,7 @@ Partial Public Class InicioTests
     ''' Answers the sale saved (found by its product); fails when no DANFE reached ~/PDF.
     ''' </summary>
     Private Function VenderPeloPrincipal(mercadoria As Mercadoria, ByRef mensagens As List(Of String), Optional antes As Action(Of Form) = Nothing) As Pedido
-        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim pdfs = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim pdfs = PdfsNaFila()
         Using principal As New frmPrincipal
             Dim vistas As New Dictionary(Of Form, Date)
             mensagens = ComDialogos(Sub()
@@ -123,17 +122,7 @@ Partial Public Class InicioTests
         End Using
         Dim id = Consultar("SELECT PedidoID FROM A_CAIXA_VENDA_ITEM WHERE MercadoriaID = @valor", mercadoria.ID).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).Distinct().SingleOrDefault()
         Dim venda = If(id = 0, Nothing, ControleFactory(Of Pedido).GetLocal().BuscarById(id))
-        Dim danfe As String = Nothing
-        For i = 1 To 100
-            danfe = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(pdfs).FirstOrDefault(), Nothing)
-            If danfe IsNot Nothing Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        If danfe IsNot Nothing Then
-            Threading.Thread.Sleep(500)
-            File.Delete(danfe)
-        End If
-        Assert.True(danfe IsNot Nothing, "no DANFE reached the queue")
+        Assert.True(NovosPdfs(pdfs) > 0, "no DANFE reached the queue")
         Return venda
     End Function
 

@@ -28,8 +28,7 @@ Partial Public Class InicioTests
         MireriaConfig.NFCe_Impressora = "PDF"
         ' 039's backup of the CF-e's XML: nothing listens there, so the XML stays in its local queue.
         Global.XmlAzureBackup.XmlAzureBackup.AZURE_SERVIDOR = "http://127.0.0.1:" & StandInHttp.Portas.Livre() & "/"
-        Dim saida = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim antes = If(Directory.Exists(saida), Directory.GetFiles(saida), New String() {})
+        Dim antes = PdfsNaFila()
         Dim resultado As DialogResult
 
         Dim abertas As List(Of String)
@@ -56,15 +55,7 @@ Partial Public Class InicioTests
         Dim venda = VendaSalva(pedido)
         Assert.Matches("^CFe\d{44}$", CStr(venda("Chave")))
         Assert.Equal(CStr(venda("Chave")).Substring(34, 6), CStr(venda("NumeroCupomFiscal")).PadLeft(6, "0"c))
-        Dim novo As String = Nothing
-        For i = 1 To 100
-            novo = If(Directory.Exists(saida), Directory.GetFiles(saida).Except(antes).FirstOrDefault(), Nothing)
-            If novo IsNot Nothing Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Assert.NotNull(novo)
-        Threading.Thread.Sleep(500)
-        File.Delete(novo)
+        Assert.NotEqual(0, NovosPdfs(antes))
     End Sub
 
     <Fact>

@@ -18,7 +18,7 @@ Public Class ComprovanteTroca
     Public Sub Imprimir(ByVal cred As DataManager.Modelo.CreditoCliente)
         Dim tamanhoTexto As Integer = 11
         Dim estiloTexto As FontStyle = FontStyle.Regular
-        Dim alinham As Bematech.Texto.TextoFormatado.TipoAlinhamento = Bematech.Texto.TextoFormatado.TipoAlinhamento.Centralizado
+        Dim alinham As PrintManager.PrintManager.Enums.TipoAlinhamento = PrintManager.PrintManager.Enums.TipoAlinhamento.Centralizado
 
         AdicionarLinha("VALE TROCA/DEVOLUCAO", tamanhoTexto, estiloTexto, alinham)
         AdicionarLinha(String.Format("CODIGO: {0}", cred?.ID), tamanhoTexto, estiloTexto, alinham)
@@ -35,7 +35,7 @@ Public Class ComprovanteTroca
         AdicionarLinhaSeparador("-", 8)
         AdicionarLinhaSeparador("-", 8)
 
-        GetImpressoraConferenciaSetor.Imprimir(ListaCorpo)
+        GetImpressoraConferenciaSetor(DataManager.Modelo.GerenciadorImpressao.ImpressoraConfigEnum.ImpressoraTicket).Imprimir(ListaCorpo)
 
     End Sub
 

@@ -16,23 +16,23 @@ Public Class Util
             ' automatic emission.
             Select Case Global.Mireria.Configuracao.MireriaConfig.MEI_AcaoPosVenda
                 Case "Nenhuma Ação"
-                    Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.NENHUMA_IMPRESSAO
+                    Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.NAO_IMPRIMIR
                 Case "Perguntar"
-                    Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.PERGUNTAR
+                    Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.PERGUNTAR
                 Case Else
-                    Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.EMISSAO_AUTOMATICA
+                    Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.IMPRIMIR
             End Select
         ElseIf Global.Mireria.Configuracao.MireriaConfig.NFCe_Ativado And String.IsNullOrEmpty(Global.Mireria.Configuracao.MireriaConfig.Impressoes_ComprovanteVendaTipoGeracao) Then
             Select Case Global.Mireria.Configuracao.MireriaConfig.NFCe_TipoEmissaoDANFE
                 Case Global.Mireria.Configuracao.Enuns.NFCe_TipoEmissaoDANFE.ENVIAR_EMAIL
-                    Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.NENHUMA_IMPRESSAO
+                    Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.NAO_IMPRIMIR
                 Case Global.Mireria.Configuracao.Enuns.NFCe_TipoEmissaoDANFE.PERGUNTAR
-                    Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.PERGUNTAR
+                    Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.PERGUNTAR
                 Case Else
-                    Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.EMISSAO_AUTOMATICA
+                    Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.IMPRIMIR
             End Select
         Else
-            Return Global.Mireria.Configuracao.Enuns.ImpressoesComprovanteVendaTipoGeracao.EMISSAO_AUTOMATICA
+            Return Global.Mireria.Configuracao.Enuns.Impressoes_ComprovanteVendaTipoGeracao.IMPRIMIR
         End If
     End Function
 

@@ -1,0 +1,70 @@
+Imports System.Reflection
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Modelo
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The cash register's closing (frmCaixaFuncoes, as F11's "Funções de Caixa" opens it) after sales
+''' closed through frmVendasCaixaFechamento, and the exchange of an earlier sale's item (frmTroca);
+''' the reports go to the cups "PDF" queue.
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>Waits up to 30 s, the messages running, for the window to close itself.</summary>
+    Private Shared Sub EsperarFechar(janela As Form)
+        Dim limite = Date.Now.AddSeconds(30)
+        Do While Not janela.IsDisposed AndAlso janela.Visible AndAlso Date.Now < limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub FechamentoDeCaixaComparaODinheiroContadoComAsVendasSalvaEImprime()
+        PrepararCaixa()
+        Dim operador = LogarOperador()
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        ' Two sales of 17.50 paid with 20.00 in cash: 35.00 stays in the drawer.
+        For i = 1 To 2
+            Dim pedido = PedidoDeDoisItens()
+            Assert.Empty(Janelas(Sub()
+                                     Using frm = Abrir(pedido)
+                                         Pagar(frm, "_txtDINHEIRO", "20")
+                                         Teclar(frm, Keys.F9)
+                                     End Using
+                                 End Sub))
+            Assert.NotNull(VendaSalva(pedido))
+        Next
+        Dim antes = PdfsNaFila()
+        Dim totais As Object = Nothing
+        Dim resultado As DialogResult
+
+        Dim abertas = Janelas(Sub()
+                                  Dim frm As New frmCaixaFuncoes(frmCaixaFuncoes.CaixaFuncoesTipo.Fechamento, 0)
+                                  frm.Show()
+                                  Application.DoEvents()
+                                  Assert.Equal(operador.Nome, frm.lbUsuarioNome.Text)
+                                  Dim especie = frm.dgDigitacao.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("pagamento").Value) = "ESPÉCIE")
+                                  especie.Cells("valor").Value = "30,00"
+                                  frm.btnSalvar.PerformClick()
+                                  totais = GetType(frmCaixaFuncoes).GetField("mTotalizador", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+                                  EsperarFechar(frm)
+                                  resultado = frm.DialogResult
+                              End Sub)
+
+        Assert.Empty(abertas)
+        Assert.Equal(DialogResult.OK, resultado)
+        Assert.Equal(2, totais.vendas_faturamento_total.total_quantidade_vendas)
+        Dim sistema = DirectCast(totais.vendas_forma_pagamento, IEnumerable).Cast(Of Object)().Single(Function(f) f.nome = "ESPÉCIE")
+        Assert.Equal(35D, CDec(sistema.valor))
+        Dim caixa = Consultar("SELECT * FROM A_CAIXA_REGISTRO WHERE Operador = @valor", operador.ID).Rows.Cast(Of DataRow)().Single()
+        Assert.True(CBool(caixa("Fechado")))
+        Assert.Equal("1", CStr(caixa("Turno")))
+        Dim contado = Consultar("SELECT * FROM A_CAIXA_REGISTRO_DIGITACAO WHERE Registro = @valor", caixa("ID")).Rows.Cast(Of DataRow)().Single(Function(r) CStr(r("Pagamento")) = "ESPÉCIE")
+        Assert.Equal(30D, CDec(contado("ValorInformado")))
+        Assert.NotEqual(0, NovosPdfs(antes))
+    End Sub
+
+End Class

@@ -67,4 +67,50 @@ Partial Public Class InicioTests
         Assert.NotEqual(0, NovosPdfs(antes))
     End Sub
 
+    <Fact>
+    Public Sub TrocaDeUmItemDeVendaAnteriorGeraValeDoSeuValor()
+        PrepararCaixa()
+        Dim operador = LogarOperador()
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim pedido = PedidoDeDoisItens()
+        Assert.Empty(Janelas(Sub()
+                                 Using frm = Abrir(pedido)
+                                     Pagar(frm, "_txtDINHEIRO", "20")
+                                     Teclar(frm, Keys.F9)
+                                 End Using
+                             End Sub))
+        Dim venda = VendaSalva(pedido)
+        Dim antes = PdfsNaFila()
+        Dim resultado As DialogResult
+
+        Dim abertas = Janelas(Sub()
+                                  Using troca As New frmTroca
+                                      troca.Show()
+                                      Application.DoEvents()
+                                      troca.cbTipoPesquisa.SelectedItem = "PEDIDO"
+                                      troca.txtFiltro.Text = CStr(venda("ID"))
+                                      Tecla(troca.txtFiltro, Keys.Enter, True)
+                                      Assert.Equal(2, troca.dgvMercadorias.Rows.Count)
+                                      ' One of the two coffees (2 x 5.00) comes back.
+                                      Dim cafe = troca.dgvMercadorias.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("Mercadoria").Value) = "CAFE")
+                                      cafe.Cells("QtdDevolver").Value = "1"
+                                      Chamar(troca, "dgvMercadorias_CellEndEdit", troca.dgvMercadorias, New DataGridViewCellEventArgs(cafe.Cells("QtdDevolver").ColumnIndex, cafe.Index))
+                                      Assert.Equal("5,00", troca.lbSaldo.Text)
+                                      Assert.False(troca.btnPagarDiferenca.Enabled)
+                                      troca.btnSalvaCredito.PerformClick()
+                                      resultado = troca.DialogResult
+                                  End Using
+                              End Sub)
+
+        Assert.Empty(abertas)
+        Assert.Equal(DialogResult.OK, resultado)
+        Dim credito = Consultar("SELECT * FROM A_CAIXA_CREDITO_CLIENTE WHERE Pedido = @valor", venda("ID")).Rows.Cast(Of DataRow)().Single()
+        Assert.Equal(5D, CDec(credito("Valor")))
+        Assert.Equal("TROCA", CStr(credito("Origem")))
+        Dim devolvido = Consultar("SELECT * FROM A_CAIXA_VENDA_ITEM WHERE PedidoID = @valor", venda("ID")).Rows.Cast(Of DataRow)().Single(Function(r) CStr(r("DescricaoItem")) = "CAFE")
+        Assert.Equal(1D, CDec(devolvido("QuantidadeDevolvida")))
+        Assert.NotEqual(0, NovosPdfs(antes))
+    End Sub
+
 End Class

@@ -243,6 +243,64 @@ Partial Public Class frmCaixaFuncoes
         Return lista
     End Function
 
+    Private Sub Digitacao_Enter(sender As Object, e As EventArgs) Handles dgDigitacao.Enter, txtSangria.Enter
+        lastSender = sender
+    End Sub
+
+    Private Sub dgDigitacao_CurrentCellChanged(sender As Object, e As EventArgs) Handles dgDigitacao.CurrentCellChanged
+        txtEnterAcioned = False
+    End Sub
+
+    ''' <summary>
+    ''' The touch keypad types into the sangria box when it was used last, else into the current
+    ''' form's amount (the first key replaces it); Nothing erases the last character.
+    ''' </summary>
+    Private Sub Digitar(tecla As String)
+        Dim texto As String
+        If lastSender Is txtSangria Then
+            texto = txtSangria.Text
+        ElseIf dgDigitacao.CurrentRow IsNot Nothing Then
+            texto = If(txtEnterAcioned, CStr(dgDigitacao.CurrentRow.Cells(valor.Index).Value), "")
+            txtEnterAcioned = True
+        Else
+            Return
+        End If
+        texto = If(tecla Is Nothing, If(texto.Length > 0, texto.Substring(0, texto.Length - 1), ""), texto & tecla)
+        If lastSender Is txtSangria Then
+            txtSangria.Text = texto
+        Else
+            dgDigitacao.CurrentRow.Cells(valor.Index).Value = texto
+            lbTotalValor.Text = $"Total: {GetDigitados().Sum(Function(d) d.ValorInformado):N2}"
+        End If
+    End Sub
+
+    Private Sub MeuTeclado_NumericPressionado(key As KeyEventArgs) Handles MeuTeclado.NumericPressionado
+        Digitar(CStr(key.KeyCode - Keys.D0))
+    End Sub
+
+    Private Sub MeuTeclado_DecimalPressionado() Handles MeuTeclado.DecimalPressionado
+        Digitar(",")
+    End Sub
+
+    Private Sub MeuTeclado_BackSpacePressionado() Handles MeuTeclado.BackSpacePressionado
+        Digitar(Nothing)
+    End Sub
+
+    Private Sub MeuTeclado_UpPressionado() Handles MeuTeclado.UpPressionado
+        MoverLinha(-1)
+    End Sub
+
+    Private Sub MeuTeclado_DownPressionado() Handles MeuTeclado.DownPressionado
+        MoverLinha(1)
+    End Sub
+
+    Private Sub MoverLinha(passo As Integer)
+        If dgDigitacao.CurrentRow Is Nothing Then Return
+        Dim linha = Math.Min(Math.Max(dgDigitacao.CurrentRow.Index + passo, 0), dgDigitacao.Rows.Count - 1)
+        dgDigitacao.CurrentCell = dgDigitacao.Rows(linha).Cells(valor.Index)
+        lastSender = dgDigitacao
+    End Sub
+
     Private Sub btnSalvar_Click(sender As Object, e As EventArgs) Handles btnSalvar.Click
         If caixaFechado Then Return
         If String.IsNullOrEmpty(cbTurno.Text) Then

@@ -194,6 +194,7 @@ Partial Public Class frmTroca
         txtFiltro.Enabled = Not avulso
         If avulso Then
             pedidoOrigemTroca = Nothing
+            IDVendaOriginal = 0
             pnldevolvidos.Enabled = True
         End If
     End Sub

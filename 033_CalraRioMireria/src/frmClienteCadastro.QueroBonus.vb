@@ -14,6 +14,7 @@ Partial Public Class frmClienteCadastro
     Public Sub New(cliente As Global.Mireria.DataManager.Modelo.Cliente, tipo As TipoCadastro)
         Me.New(cliente, False)
         mTipoCadastro = tipo
+        mRetornarAposCadastrarCliente = True
     End Sub
 
     ''' <summary>A new client with the phone, CPF and name the programme already holds.</summary>
@@ -24,6 +25,7 @@ Partial Public Class frmClienteCadastro
         mCPF = cpf
         mNome = nome
         mTipoCadastro = tipo
+        mRetornarAposCadastrarCliente = True
     End Sub
 
 End Class

@@ -95,6 +95,8 @@ Partial Public Class frmPrincipal
                 btnTrocarUsuario_Click(btnTrocarUsuario, EventArgs.Empty)
             Case Keys.F5
                 btnConsultar_Click(btnConsultar, EventArgs.Empty)
+            Case Keys.F6
+                btnClientes_Click(btnClientes, EventArgs.Empty)
             Case Keys.F10
                 If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
             Case Keys.F12
@@ -116,6 +118,13 @@ Partial Public Class frmPrincipal
 
     Private Sub btnIniciarVenda_Click(sender As Object, e As EventArgs) Handles btnIniciarVenda.Click
         Using frm As New frmVendasCaixa
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>The clients' register, with its searches (by code, phone and the list).</summary>
+    Private Sub btnClientes_Click(sender As Object, e As EventArgs) Handles btnClientes.Click
+        Using frm As New frmClienteCadastro(True)
             frm.ShowDialog(Me)
         End Using
     End Sub

@@ -32,7 +32,8 @@ Public Class frmBarSelecionarCliente
     End Sub
 
     Private Sub PreencherGrid()
-        BindingSourceClientes.DataSource = GetControle.BuscarByQuery(QUERY)
+        ' A table, whose view takes the filter expression of textFiltro (a list of models takes none).
+        BindingSourceClientes.DataSource = GetControle.GetDriver.GetDataTable(QUERY)
         datagridClientes.DataSource = BindingSourceClientes
         BindingSourceClientes.ResetBindings(False)
     End Sub
@@ -59,7 +60,7 @@ Public Class frmBarSelecionarCliente
         End Try
     End Sub
 
-    Private Sub btnCloseForm_Click(sender As Object, e As EventArgs)
+    Private Sub btnCloseForm_Click(sender As Object, e As EventArgs) Handles barraTitulo.OnCloseClick
         Me.Close()
     End Sub
 

@@ -276,16 +276,14 @@ Partial Public Class frmClienteCadastro
 
     Private Sub PesquisarCEP()
         Dim endereco = Utils.CEP.BuscarCEP(txtCEP.Text)
-        If endereco Is Nothing Then
-            txtCEP.Focus()
-            Return
-        End If
+        ' Asked once: an unknown CEP is told once, and the address may be typed by hand.
+        mCEPPesquisado = True
+        If endereco Is Nothing Then Return
         txtEndereco.Text = endereco.xLgr
         cbBairro.Text = endereco.xBairro
         ' The UF first: its change reloads the cities.
         cbUF.Text = endereco.uf.ToUpper()
         SelecionarCidade(endereco.xMun, endereco.cMun)
-        mCEPPesquisado = True
         txtNumero.Focus()
     End Sub
 

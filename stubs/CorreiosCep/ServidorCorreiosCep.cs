@@ -1,16 +1,14 @@
 // Stand-in for the postal-code (CEP) lookup SOAP web service (wsCorreios.asmx) that 033's
-// wsCorreiosBuscaCEP client calls (frmClienteCadastro, Utils.CEP). It answers SOAP 1.1 on
-// 127.0.0.1 from a JSON data file (ceps.json beside it: the cities by IBGE code and the CEPs with
-// street, district and city code): getEnderecoByCEP (ModeloCEP, Status 0 = found, 1 = unknown
-// CEP), getEnderecoByCEPJSON (the same address as JSON text), getCidadeByCodigo (ModeloCidade)
-// and getCidadesByUF (the cities of the state).
+// wsCorreiosBuscaCEP client calls through Utils.CEP (frmClienteCadastro, DeliveryEnderecoDeEntrega).
+// It answers SOAP 1.1 on 127.0.0.1 the operation the program calls, getEnderecoByCEP, from a JSON
+// data file (ceps.json beside it: the cities by IBGE code and the CEPs with street, district and
+// city code): a ModeloCEP with Status 0 and the address, or Status 1 for an unknown CEP.
 using System;
 using System.IO;
 using System.Linq;
 using System.Net;
 using System.Text;
 using System.Xml.Linq;
-using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using StandInHttp;
 
@@ -38,34 +36,10 @@ namespace CorreiosCep
             ResponderSoap(ctx, operacao =>
             {
                 JObject dados = JObject.Parse(File.ReadAllText(arquivoDados, Encoding.UTF8));
-                string argumento = operacao.Elements().Select(e => e.Value).FirstOrDefault() ?? "";
-                string nome = operacao.Name.LocalName;
-                switch (nome)
-                {
-                    case "getEnderecoByCEP":
-                        return Resposta(nome, Endereco(dados, argumento).Select(p => new XElement(Ns + p.Name, (string)p.Value)));
-                    case "getEnderecoByCEPJSON":
-                        return Resposta(nome, new JObject(Endereco(dados, argumento)).ToString(Formatting.None));
-                    case "getCidadeByCodigo":
-                        JObject cidade = Cidade(dados, argumento);
-                        if (cidade == null) return Resposta(nome);
-                        return Resposta(nome, new XElement(Ns + "Cidade", (string)cidade["Cidade"]), new XElement(Ns + "cCidade", (string)cidade["cCidade"]),
-                            new XElement(Ns + "xCidade", (string)cidade["Cidade"]), new XElement(Ns + "UF", (string)cidade["UF"]),
-                            new XElement(Ns + "cUF", (string)cidade["cUF"]), new XElement(Ns + "xUF", (string)cidade["xUF"]));
-                    default:
-                        return Resposta(nome, dados["Cidades"].Children<JObject>()
-                            .Where(c => string.Equals((string)c["UF"], argumento.Trim(), StringComparison.OrdinalIgnoreCase))
-                            .Select(c => new XElement(Ns + "getCidadesRet",
-                                new XElement(Ns + "cCidade", (string)c["cCidade"]), new XElement(Ns + "xCidade", (string)c["Cidade"]),
-                                new XElement(Ns + "Cidade", (string)c["Cidade"]), new XElement(Ns + "cUF", (string)c["cUF"]),
-                                new XElement(Ns + "xUF", (string)c["xUF"]), new XElement(Ns + "UF", (string)c["UF"]))));
-                }
-            }, "getEnderecoByCEP", "getEnderecoByCEPJSON", "getCidadeByCodigo", "getCidadesByUF");
-        }
-
-        private static XElement Resposta(string operacao, params object[] resultado)
-        {
-            return new XElement(Ns + (operacao + "Response"), new XElement(Ns + (operacao + "Result"), resultado));
+                string cep = operacao.Elements().Select(e => e.Value).FirstOrDefault() ?? "";
+                return new XElement(Ns + "getEnderecoByCEPResponse",
+                    new XElement(Ns + "getEnderecoByCEPResult", Endereco(dados, cep).Select(p => new XElement(Ns + p.Name, (string)p.Value))));
+            }, "getEnderecoByCEP");
         }
 
         private static JObject Cidade(JObject dados, string codigo)

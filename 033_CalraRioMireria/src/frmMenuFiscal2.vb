@@ -249,8 +249,6 @@ Public Class frmMenuFiscal2
         Catch ex As Exception
             MessageBox.Show("Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
-
-        frmPrincipal.atualizarCadastrosThread.Abort()
     End Sub
 
     ''' <summary>
@@ -282,7 +280,7 @@ Public Class frmMenuFiscal2
 
             ' The audit entry uses the number and series of the chosen order, which may differ
             ' from the ones offered.
-            Auditoria.Lancar("Reimprimiu a NFC-e número " & PedidoReimpresso.NFCe_NRO & " série " & PedidoReimpresso.NFCe_Serie, Usuario)
+            Util.Auditoria.Lancar("Reimprimiu a NFC-e número " & PedidoReimpresso.NFCe_NRO & " série " & PedidoReimpresso.NFCe_Serie, Usuario)
 
         End If
     End Sub
@@ -299,7 +297,7 @@ Public Class frmMenuFiscal2
         ElseIf MireriaConfig.SAT_Ativado Then
             ' The manufacturer is compared by enum member name, so renaming that member changes
             ' which branch runs.
-            If [Enum].GetName(GetType(SAT.Api.Controller.Enum_SAT_Fabricantes), MireriaConfig.SAT_Fabricante) = "MFE_GERAL" Then
+            If System.Enum.GetName(GetType(SAT.Api.Controller.Enum_SAT_Fabricantes), MireriaConfig.SAT_Fabricante) = "MFE_GERAL" Then
                 RotinaCancelamentoMFe()
             Else
                 RotinaCancelamentoSAT()
@@ -1205,7 +1203,7 @@ Public Class frmMenuFiscal2
 
         If MireriaConfig.SAT_Ativado Then
 
-            If [Enum].GetName(GetType(SAT.Api.Controller.Enum_SAT_Fabricantes), MireriaConfig.SAT_Fabricante) = "MFE_GERAL" Then
+            If System.Enum.GetName(GetType(SAT.Api.Controller.Enum_SAT_Fabricantes), MireriaConfig.SAT_Fabricante) = "MFE_GERAL" Then
                 btnCancelarCupom.Text = "Cancelar MF-e"
 
             Else

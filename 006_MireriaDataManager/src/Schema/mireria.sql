@@ -61,6 +61,20 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_CARTAO_CREDITO` (
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
+CREATE TABLE IF NOT EXISTS `A_CAIXA_CARTAO_PRESENTE` (
+  `CodigoMercadoria` int(11) DEFAULT NULL,
+  `NumeroCartao` varchar(255) DEFAULT NULL,
+  `ValorCreditado` double DEFAULT NULL,
+  `DataCredito` datetime DEFAULT NULL,
+  `Credito_Usuario` varchar(255) DEFAULT NULL,
+  `ValorUtilizado` double DEFAULT NULL,
+  `DataUtilizacao` datetime DEFAULT NULL,
+  `IDPedido` int(11) DEFAULT NULL,
+  `Baixa_Usuario` varchar(255) DEFAULT NULL,
+  `Baixa_DataHora` datetime DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
 CREATE TABLE IF NOT EXISTS `A_CAIXA_CARTAO_ADMINISTRADORAS` (
   `Administradora` varchar(255) DEFAULT NULL,
   `CNPJ` varchar(255) DEFAULT NULL,

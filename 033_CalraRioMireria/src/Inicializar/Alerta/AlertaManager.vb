@@ -89,13 +89,15 @@ Public Class AlertaManager
         Dim hj = GetDataCaixaAberto()
         Dim vFiltro As Object = GetFiltroSerie(mTipoFiltroAlerta.Venda)
         Dim vSql = GetFiltroAlerta(mTipoFiltroAlerta.Venda)
-        ' Each database needs its own date literal: MSSQL takes 'dd/MM/yyyy' and Access takes
-        ' #MM/dd/yyyy#. Other server types leave the placeholders in the filter.
+        ' Each database needs its own date literal: MSSQL takes 'dd/MM/yyyy', Access takes
+        ' #MM/dd/yyyy# and MySql 'yyyy-MM-dd'.
         Select Case MireriaConfig.ServidorTipo
             Case Enuns.TipoServidor.MSSQL
                 vSql = String.Format(vSql, "'" & hj.ToString("dd/MM/yyyy") & "'", vFiltro)
             Case Enuns.TipoServidor.ACCESS
                 vSql = String.Format(vSql, "#" & hj.ToString("MM/dd/yyyy") & "#", vFiltro)
+            Case Enuns.TipoServidor.MySql
+                vSql = String.Format(vSql, "'" & hj.ToString("yyyy-MM-dd") & "'", vFiltro)
         End Select
 
 
@@ -178,6 +180,8 @@ Public Class AlertaManager
                 vSql = String.Format(vSql, "'" & hj.ToString("dd/MM/yyyy") & "'", vFiltro)
             Case Enuns.TipoServidor.ACCESS
                 vSql = String.Format(vSql, "#" & hj.ToString("MM/dd/yyyy") & "#", vFiltro)
+            Case Enuns.TipoServidor.MySql
+                vSql = String.Format(vSql, "'" & hj.ToString("yyyy-MM-dd") & "'", vFiltro)
         End Select
         Dim vLista As List(Of CaixaLancamento) = ControleFactory(Of CaixaLancamento).GetServer.BuscarByWhere(vSql)
         ' Net cash is entries minus exits. An empty list gives 0.

@@ -17,5 +17,26 @@ Public Class Core2
         Return ControleFactory(Of Pedido).GetCacheTemporario().BuscarTodos().Count > 0
     End Function
 
+    ''' <summary>
+    ''' Set by Enviar when the cached sales all reached the server; the caller resets it after each
+    ''' attempt.
+    ''' </summary>
+    Public Property VendasEnviadas As Boolean
+
+    ''' <summary>
+    ''' Sends the cached sales to the server (Core.ChecarEnviarCache): True when none is left in the
+    ''' cache.
+    ''' </summary>
+    Public Function Enviar() As Boolean
+        Try
+            Call New Core().ChecarEnviarCache()
+            VendasEnviadas = Not ChecarCachePendente()
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+            VendasEnviadas = False
+        End Try
+        Return VendasEnviadas
+    End Function
+
 End Class
 End Namespace

@@ -1,0 +1,18 @@
+''' <summary>
+''' F11 FUNÇÕES: the cashier functions menu (frmMenuFiscal2).
+''' </summary>
+Partial Public Class frmPrincipal
+
+    Private Sub btnFuncoes_Click(sender As Object, e As EventArgs) Handles btnFuncoes.Click
+        Using menu As New frmMenuFiscal2
+            menu.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub btnFuncoes_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode <> Keys.F11 Then Return
+        btnFuncoes_Click(btnFuncoes, EventArgs.Empty)
+        e.Handled = True
+    End Sub
+
+End Class

@@ -56,31 +56,25 @@ Public Class FrmCaixaParcialFiltro
         If Not String.IsNullOrEmpty(Util.Sessao.VendedorLogado?.Turno) AndAlso cbTurno.Items.Contains(Util.Sessao.VendedorLogado.Turno) Then cbTurno.SelectedItem = Util.Sessao.VendedorLogado.Turno
     End Sub
 
-    Public ReadOnly Property DataSelecionada As Date
-        Get
-            Return dtpData.Value.Date
-        End Get
-    End Property
+    ''' <summary>The choice, kept when the filter closes with OK: the caller reads it after the form is disposed.</summary>
+    Private Sub FrmCaixaParcialFiltro_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If DialogResult <> DialogResult.OK Then Return
+        DataSelecionada = dtpData.Value.Date
+        Turno = If(cbTurno.SelectedIndex <= 0, String.Empty, CStr(cbTurno.SelectedItem))
+        Dim operador = TryCast(cbOperador.SelectedItem, Vendedor)
+        OperadorId = If(operador Is Nothing, 0, operador.ID)
+        OperadorNome = If(OperadorId = 0, String.Empty, operador.Nome)
+    End Sub
+
+    Public Property DataSelecionada As Date
 
     ''' <summary>Empty for all turns.</summary>
-    Public ReadOnly Property Turno As String
-        Get
-            Return If(cbTurno.SelectedIndex <= 0, String.Empty, CStr(cbTurno.SelectedItem))
-        End Get
-    End Property
+    Public Property Turno As String = String.Empty
 
     ''' <summary>0 for all operators.</summary>
-    Public ReadOnly Property OperadorId As Long
-        Get
-            Return If(TryCast(cbOperador.SelectedItem, Vendedor)?.ID, 0)
-        End Get
-    End Property
+    Public Property OperadorId As Long
 
-    Public ReadOnly Property OperadorNome As String
-        Get
-            Return If(OperadorId = 0, String.Empty, TryCast(cbOperador.SelectedItem, Vendedor).Nome)
-        End Get
-    End Property
+    Public Property OperadorNome As String = String.Empty
 
 End Class
 End Namespace

@@ -1,0 +1,99 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports Mireria.Configuracao
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Util
+
+''' <summary>
+''' F11 FUNÇÕES (frmMenuFiscal2) and its sangria: the amount is checked, the slip printed by the
+''' fiscal printer (the ECF stand-in's record) and the cash entry saved on MariaDB, where the sangria
+''' alert of the main window reads the day's cash back.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub F11AbreAsFuncoesDoCaixa()
+        PrepararCaixa()
+        Using principal As New frmPrincipal
+            principal.Show()
+            Application.DoEvents()
+            Assert.Equal({GetType(frmMenuFiscal2)}, Telas(principal, Sub() Tecla(principal, Keys.F11)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SangriaSemValorEhRecusadaEComValorEhImpressaERegistrada()
+        Dim impresso = PrepararCaixa()
+        Dim serieEcf = "SANG" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        MireriaConfig.PAF_ECF_NumeroFabricacao = serieEcf
+        MireriaConfig.Modulos_SolicitarSupervisorSangriaSuprimento = False
+        Dim tentativas = 0
+
+        Dim mensagens = ComDialogos(Sub()
+                                        Using menu As New frmMenuFiscal2
+                                            menu.Show()
+                                            Application.DoEvents()
+                                            menu.btnSangria.PerformClick()
+                                        End Using
+                                    End Sub,
+                                    Sub(janela)
+                                        Dim sangria = TryCast(janela, frmSangria_Suprimento)
+                                        If sangria Is Nothing Then Return
+                                        tentativas += 1
+                                        sangria.txtMotivo.Text = "DEPOSITO"
+                                        sangria.txtValor.Text = If(tentativas = 1, "", "50,00")
+                                        sangria.btnConfirmar.PerformClick()
+                                    End Sub)
+
+        Assert.Equal(2, tentativas)
+        Assert.Contains("Digite o valor da sangria", Assert.Single(mensagens))
+        Assert.Single(Regex.Matches(File.ReadAllText(impresso), "SANGRIA Dinheiro 50[.,]00"))
+        Dim lancamento = Consultar("SELECT * FROM A_CAIXA_LANCAMENTOS WHERE SerieECF = @valor", serieEcf).Rows.Cast(Of DataRow)().Single()
+        Assert.Equal(50D, CDec(lancamento("ValorSaida")))
+        Assert.Equal("ESPÉCIE", lancamento("Tipo"))
+        Assert.Equal("SANGRIA: DEPOSITO", lancamento("Historico"))
+    End Sub
+
+    ''' <summary>The day's cash sales of a series of this test's own, on the server's database (MySql).</summary>
+    <Fact>
+    Public Sub CaixaAcimaDoLimiteMostraOAlertaDeSangriaEASangriaOTira()
+        PrepararCaixa()
+        Dim serieNFCe = MireriaConfig.NFCe_Serie
+        MireriaConfig.NFCe_Serie = New Random().Next(5000, 30000)
+        MireriaConfig.PAF_ECF_NumeroFabricacao = "ALRT" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        MireriaConfig.Modulos_AtivarAlertaSangria = True
+        MireriaConfig.Modulos_ValorAlertaSangria = 300
+        Informacoes.SistemaOFFLINE = False
+        Dim venda As New Pedido With {.DataVenda = Date.Today, .HoraVenda = Now, .NFCe_Serie = MireriaConfig.NFCe_Serie.ToString(), .ValorTotal = 350D, .Observacao = "ALERTA"}
+        venda.ID = ControleFactory(Of Pedido).GetServer().Inserir(venda)
+        ControleFactory(Of Pagamento).GetServer().Inserir(New Pagamento With {.PedidoID = venda.ID, .DataVenda = Date.Today, .Descricao = "ESPÉCIE", .ValorPago = 350D})
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                Chamar(principal, "tmrAlertas_Tick", principal, EventArgs.Empty)
+                Assert.True(principal.AlertaSangria.Visible)
+
+                ComDialogos(Sub()
+                                Using sangria As New frmSangria_Suprimento With {.Tag = "SANGRIA"}
+                                    sangria.Show()
+                                    sangria.txtValor.Text = "100,00"
+                                    sangria.btnConfirmar.PerformClick()
+                                End Using
+                            End Sub)
+                ' As the main window's start reads it: the sangria saved comes back from the database.
+                Inicializar.Alerta.AlertaManager.Instance.InicializarValorCaixa()
+                Chamar(principal, "tmrAlertas_Tick", principal, EventArgs.Empty)
+                Assert.False(principal.AlertaSangria.Visible)
+            End Using
+        Finally
+            MireriaConfig.Modulos_AtivarAlertaSangria = False
+            MireriaConfig.NFCe_Serie = serieNFCe
+            Inicializar.Alerta.AlertaManager.Instance.AtualizarVenda(-350)
+            Inicializar.Alerta.AlertaManager.Instance.AtualizarCaixa(100)
+        End Try
+    End Sub
+
+End Class

@@ -218,6 +218,7 @@ Partial Public Class frmVendasCaixaFechamento
         mValorAcrescimo = CDec(Formatacao.Formatar(CDbl(vendaConstrutor.ValorAcrescimoItens), 2))
         mValorTroca = vendaConstrutor.ValorTroca
         mCodigoVendedor = vendaConstrutor.VendedorID
+        mMercadorias = vendaConstrutor.Itens.ConvertAll(Function(item) CType(ClonadorItem(item), PedidoItem))
         txtDescValor.Text = CStr(vendaConstrutor.DescontoValor)
         FormatarValorNumerico(txtDescValor)
         ' Totals are computed before the percentage is derived from the value discount, and

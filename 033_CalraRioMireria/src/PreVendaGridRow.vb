@@ -98,7 +98,7 @@ Public Class PreVendaGridRow
         End Get
     End Property
 
-    <Browsable(True), WidthColumn(0), ColumnVisible(False), DisplayName("EmPromocao")>
+    <Browsable(True), ColumnVisible(False), DisplayName("EmPromocao")>
     Public ReadOnly Property EmPromocao As Boolean
         Get
             Return PedidoItem.TemPromocao

@@ -219,6 +219,7 @@ Partial Public Class frmVendasCaixaFechamento
         mValorTroca = vendaConstrutor.ValorTroca
         mCodigoVendedor = vendaConstrutor.VendedorID
         mMercadorias = vendaConstrutor.Itens.ConvertAll(Function(item) CType(ClonadorItem(item), PedidoItem))
+        mObservacaoPedido = vendaConstrutor.Observacao
         txtDescValor.Text = CStr(vendaConstrutor.DescontoValor)
         FormatarValorNumerico(txtDescValor)
         ' Totals are computed before the percentage is derived from the value discount, and

@@ -95,6 +95,8 @@ Partial Public Class frmPrincipal
                 btnTrocarUsuario_Click(btnTrocarUsuario, EventArgs.Empty)
             Case Keys.F5
                 btnConsultar_Click(btnConsultar, EventArgs.Empty)
+            Case Keys.F9
+                btnNFCe_Click(btnNFCe, EventArgs.Empty)
             Case Keys.F10
                 If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
             Case Keys.F12
@@ -182,6 +184,42 @@ Partial Public Class frmPrincipal
         Using frmNFCeConfig As New Visao.Configuracoes.frmConfig With {.ConfiguracaoNFCe = True, .Tag = "NFCe"}
             frmNFCeConfig.ShowDialog(Me)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' F9: the NFC-e manager (the day's notes, sending the pending ones, cancelling, voiding,
+    ''' reprinting), when NFC-e is on.
+    ''' </summary>
+    Private Sub btnNFCe_Click(sender As Object, e As EventArgs) Handles btnNFCe.Click
+        If Not MireriaConfig.NFCe_Ativado Then Return
+        Using frm As New frmNFCeApi
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>The NFC-e manager on the notes still pending (issued in contingency, not sent yet).</summary>
+    Private Sub btnNFCePendente_Click(sender As Object, e As EventArgs) Handles btnNFCePendente.Click
+        Using frm As New frmNFCeApi(Utils.NFCeUtils.GetNotasPendentes())
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>The SEFAZ's status for the store's state, and whether the terminal issues in contingency.</summary>
+    Private Sub btnConsultarSefaz_Click(sender As Object, e As EventArgs) Handles btnConsultarSefaz.Click
+        Dim status As String
+        Try
+            Cursor = Cursors.WaitCursor
+            status = Utils.NFCeUtils.ConsultarStatusServico()
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+            status = ex.Message
+        Finally
+            Cursor = Cursors.Default
+        End Try
+        Dim contingencia = If(MireriaConfig.NFCe_TipoEmissao = 9,
+            String.Format("Emissão em contingência desde {0}: {1}", MireriaConfig.NFCe_DataHoraContigencia, MireriaConfig.NFCe_MotivoContigencia),
+            "Emissão normal (fora de contingência).")
+        MessageBox.Show(Me, "SEFAZ: " & status & Environment.NewLine & contingencia, "Status SEFAZ", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
     ''' <summary>

@@ -151,13 +151,18 @@ Partial Public Class frmNFCeApi
 
     Private Sub AdicionarFlagDatagrid()
         Dim ckSelecionado As New CheckBox With {.Name = CK_SELECIONADO, .BackColor = Color.White, .Size = New Size(18, 18)}
-        Dim coluna = dgNotas.Columns("Selecionado")
+        Dim coluna = ColunaDaPropriedade(NameOf(LinhaListaNotas.Selecionado))
         If coluna Is Nothing Then Return
         Dim displayRectangle = dgNotas.GetCellDisplayRectangle(coluna.Index, -1, True)
         ckSelecionado.Location = New Point(displayRectangle.Location.X + 6, displayRectangle.Location.Y + 2)
         AddHandler ckSelecionado.Click, AddressOf HeaderCheckBox_Clicked
         dgNotas.Controls.Add(ckSelecionado)
     End Sub
+
+    ''' <summary>The column bound to the row's property (its name is the caption on some toolkits).</summary>
+    Private Function ColunaDaPropriedade(propriedade As String) As DataGridViewColumn
+        Return dgNotas.Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) c.DataPropertyName = propriedade)
+    End Function
 
     Private Sub HeaderCheckBox_Clicked(sender As Object, e As EventArgs)
         Dim ckSelecionado = DirectCast(dgNotas.Controls(CK_SELECIONADO), CheckBox)
@@ -184,7 +189,7 @@ Partial Public Class frmNFCeApi
     ''' <summary>The "Ações" column opens the note's menu (print, e-mail, void, cancel, consumption slip).</summary>
     Private Sub dgNotas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgNotas.CellClick
         If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
-        If dgNotas.Columns(e.ColumnIndex).Name <> "Acoes" Then Return
+        If dgNotas.Columns(e.ColumnIndex).DataPropertyName <> NameOf(LinhaListaNotas.Acoes) Then Return
         dgNotas.CurrentCell = dgNotas.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Dim celula = dgNotas.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
         cmsDetalhesItens.Show(dgNotas, New Point(celula.Left, celula.Bottom))

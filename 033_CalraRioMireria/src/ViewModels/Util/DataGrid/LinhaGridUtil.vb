@@ -86,6 +86,11 @@ Namespace ViewModels.Util.DataGrid
 Public NotInheritable Class LinhaGridUtil(Of T As Class)
 
     Public Shared Sub DefineColumnsLayout(ByRef dg As DataGridView)
+        ' Bound columns are named after their properties, as the callers look them up (Mono's grid
+        ' names the columns it generates by their DisplayName).
+        For Each coluna As DataGridViewColumn In dg.Columns
+            If coluna.IsDataBound AndAlso Not String.IsNullOrEmpty(coluna.DataPropertyName) Then coluna.Name = coluna.DataPropertyName
+        Next
         Dim props() As PropertyInfo = GetType(T).GetProperties()
         For Each col In props
             ' Only the presence of a BrowsableAttribute is checked, not its value. Attribute types

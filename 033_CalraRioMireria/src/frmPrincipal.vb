@@ -89,6 +89,8 @@ Partial Public Class frmPrincipal
         Select Case e.KeyCode
             Case Keys.F1
                 btnIniciarVenda_Click(btnIniciarVenda, EventArgs.Empty)
+            Case Keys.F2
+                btnGerenciarTef_Click(btnGerenciarTef, EventArgs.Empty)
             Case Keys.F3
                 btnMenuFiscal_Click(btnMenuFiscal, EventArgs.Empty)
             Case Keys.F4
@@ -136,15 +138,53 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' The fiscal printer's menu, only when no NFC-e, SAT or MEI mode is on (as frmPesquisa's F3).
+    ''' The SAT's menu when the SAT is on; else the fiscal printer's menu, only when no NFC-e or MEI
+    ''' mode is on (as frmPesquisa's F3).
     ''' </summary>
     Private Sub btnMenuFiscal_Click(sender As Object, e As EventArgs) Handles btnMenuFiscal.Click
+        If MireriaConfig.SAT_Ativado Then
+            Using menuSat As New frmMenuSAT
+                menuSat.ShowDialog(Me)
+            End Using
+            Return
+        End If
         If MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado Then
             Return
         End If
         Using menu As New frmMenuFiscal
             menu.ShowDialog(Me)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The TEF's administrative menu, on the TEF the closing uses: the TEF API or the interactive
+    ''' TEF (PayGo Web on its own, the others through TEF.Util's provider), else the TEF discado's
+    ''' standard manager (its TEF_TDREQ/TEF_TDRESP folders: any network but HiperCard).
+    ''' </summary>
+    Private Sub btnGerenciarTef_Click(sender As Object, e As EventArgs) Handles btnGerenciarTef.Click
+        Try
+            If MireriaConfig.Modulos_TEFApi Or MireriaConfig.TEF_Interativo_Ativado Then
+                If MireriaConfig.TEF_Interativo_Ativado AndAlso MireriaConfig.TEF_InterativoTipo = "PAYGO" Then
+                    TEF.Util.IniciarTefAdmPaygo()
+                Else
+                    TEF.Util.IniciarTefAdm()
+                End If
+            Else
+                TEF.TEFDiscado.GetInstancia.IniciarAdministrativo(String.Empty)
+            End If
+        Catch ex As Exception
+            LogException.Main(ex)
+            MessageBox.Show(Me, ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The certificate is changed on the NFC-e settings; the expiry banner then follows the one
+    ''' saved.
+    ''' </summary>
+    Private Sub btnTrocarCertificadoDigital_Click(sender As Object, e As EventArgs) Handles btnTrocarCertificadoDigital.Click
+        AbrirFormConfigNFCe()
+        ValidarCertificado(False)
     End Sub
 
     ''' <summary>

@@ -60,12 +60,16 @@ static int uv_existe, uv_cancelada;
 static char *respostas[NRESP];
 static int sessoes[NRESP], proxima;
 
+static void agora(char *data, char *hora, char *ts);
+
 static void iniciar(void)
 {
     if (codigo[0]) return;
     srand((unsigned)time(NULL));
     const char *c = getenv("SAT_STANDIN_CODIGO_ATIVACAO");
     snprintf(codigo, sizeof codigo, "%s", c && *c ? c : "00000000");
+    /* until its first CF-e, the status reports the device's start as the last one's time */
+    agora(NULL, NULL, ultimo_dh);
 }
 
 static void agora(char *data, char *hora, char *ts)

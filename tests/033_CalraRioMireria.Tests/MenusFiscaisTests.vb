@@ -1,0 +1,70 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports CalraRio.Mireria
+Imports TefDiscadoHost
+
+''' <summary>
+''' The main window's fiscal menus: F3 with the SAT on opens the SAT's menu, which reads the
+''' device's status (stubs/SATDevice); F2 runs the TEF's administrative operation on the TEF
+''' discado manager's stand-in (stubs/TefDiscadoHost), its receipt printed on the ECF's stand-in.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub F3ComSatAbreOMenuDoSatQueLeOStatusDoEquipamento()
+        MireriaConfig.NFCe_Ativado = False
+        MireriaConfig.MEI_Ativado = False
+        MireriaConfig.SAT_Ativado = True
+        MireriaConfig.SAT_Fabricante = Global.SAT.Api.Controller.Enum_SAT_Fabricantes.EMULADOR
+        MireriaConfig.SAT_DiretorioSalvamentoArquivos = Path.Combine(Pasta, "sat")
+        Dim status As New List(Of String)
+        Dim responder = Sub(janela As Form)
+                            If TypeOf janela Is frmMenuSAT Then
+                                DirectCast(janela, frmMenuSAT).btnConsultaStatus.PerformClick()
+                                janela.Close()
+                            ElseIf TypeOf janela Is frmSATStatusOperacional Then
+                                Dim tela = DirectCast(janela, frmSATStatusOperacional)
+                                status.AddRange({tela.NumeroSerie.Text, tela.EstadoOperacaoSAT.Text, tela.StatusLan.Text})
+                                janela.Close()
+                            End If
+                        End Sub
+        Dim mensagens As List(Of String)
+        Dim recusado As List(Of String)
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                MireriaConfig.SAT_CodigoAtivacao = "00000000"
+                mensagens = ComDialogos(Sub() Tecla(principal, Keys.F3), responder)
+                ' An activation code the device refuses: the status window tells so and closes.
+                MireriaConfig.SAT_CodigoAtivacao = "99999999"
+                recusado = ComDialogos(Sub() Tecla(principal, Keys.F3), responder)
+            End Using
+        Finally
+            MireriaConfig.SAT_Ativado = False
+        End Try
+
+        Assert.Empty(mensagens)
+        Assert.Equal({"900004019", "Desbloqueado", "CONECTADO"}, status.Take(3))
+        Assert.Matches("Não foi possivel conectar ao CFe SAT", recusado.Single())
+    End Sub
+
+    <Fact>
+    Public Sub F2NoTefDiscadoFazAOperacaoAdministrativaEImprimeOComprovante()
+        Dim pasta = Path.Combine(Path.GetTempPath(), "admtef-" & Guid.NewGuid().ToString("N"))
+        PrepararTefDiscado(pasta)
+        MireriaConfig.Modulos_TEFApi = False
+        Dim mensagens As List(Of String)
+        Using gerenciador As New GerenciadorPadrao(MireriaConfig.TEF_TDREQ, MireriaConfig.TEF_TDRESP),
+              principal As New frmPrincipal
+            principal.Show()
+            Application.DoEvents()
+            mensagens = ComDialogos(Sub() Tecla(principal, Keys.F2))
+
+            Assert.Equal({"ADM", "CNF"}, gerenciador.Requisicoes.Select(Function(r) r("000-000")).Where(Function(o) o <> "ATV"))
+        End Using
+        Assert.Empty(mensagens)
+        Assert.Matches("RESUMO DE VENDAS[\s\S]*RELATORIO FECHADO", File.ReadAllText(Path.Combine(pasta, "ecf.txt")))
+    End Sub
+
+End Class

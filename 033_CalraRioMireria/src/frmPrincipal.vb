@@ -179,11 +179,17 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' The certificate is changed on the NFC-e settings; the expiry banner then follows the one
-    ''' saved.
+    ''' The certificate is changed on the NFC-e settings; the one they name then (its file, else the
+    ''' one installed under its subject) gives the validity the expiry banner follows.
     ''' </summary>
     Private Sub btnTrocarCertificadoDigital_Click(sender As Object, e As EventArgs) Handles btnTrocarCertificadoDigital.Click
         AbrirFormConfigNFCe()
+        Try
+            Dim certificado = If(CertificateCloudInfoController.GetCertificateCurrent(MireriaConfig.NFCe_CertificadoArquivo, MireriaConfig.NFCe_CertificadoSenha), MireriaConfig.NFCe_X509Certificado)
+            If certificado IsNot Nothing Then MireriaConfig.NFCe_X509CertificadoValidade = certificado.NotAfter
+        Catch ex As Exception
+            LogException.Main(ex)
+        End Try
         ValidarCertificado(False)
     End Sub
 

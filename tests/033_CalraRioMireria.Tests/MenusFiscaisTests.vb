@@ -1,12 +1,15 @@
 Imports System.IO
 Imports Mireria.Configuracao
+Imports Mireria.DataManager.Modelo
 Imports CalraRio.Mireria
+Imports CalraRio.Mireria.Util
 Imports TefDiscadoHost
 
 ''' <summary>
 ''' The main window's fiscal menus: F3 with the SAT on opens the SAT's menu, which reads the
 ''' device's status (stubs/SATDevice); F2 runs the TEF's administrative operation on the TEF
-''' discado manager's stand-in (stubs/TefDiscadoHost), its receipt printed on the ECF's stand-in.
+''' discado manager's stand-in (stubs/TefDiscadoHost), its receipt printed on the ECF's stand-in;
+''' the certificate banner's button changes the certificate on the NFC-e settings.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -65,6 +68,50 @@ Partial Public Class InicioTests
         End Using
         Assert.Empty(mensagens)
         Assert.Matches("RESUMO DE VENDAS[\s\S]*RELATORIO FECHADO", File.ReadAllText(Path.Combine(pasta, "ecf.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub CertificadoPertoDeVencerAvisaETrocadoNasConfiguracoesPassaAValerONovo()
+        Dim arquivo = Path.Combine(Informacoes.PastaExecutavel(), "Data", "teste-a1.pfx")
+        Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .CNPJ = "11222333000181"}
+        MireriaConfig.NFCe_Ativado = True
+        MireriaConfig.NFCe_IsCertificateCloud = False
+        MireriaConfig.NFCe_CNPJ = "11222333000181"
+        MireriaConfig.NFCe_CSC = "CSC0000000000001"
+        MireriaConfig.NFCe_OrdemCSC = "000001"
+        MireriaConfig.NFCe_CertificadoArquivo = ""
+        MireriaConfig.NFCe_CertificadoDiasParaExpirar = 30
+        MireriaConfig.NFCe_X509CertificadoValidade = Date.Now.AddDays(5)
+        Dim abertas As New List(Of Type)
+        Dim responder = Sub(janela As Form)
+                            If TypeOf janela Is frmPrincipal Then Return
+                            abertas.Add(janela.GetType())
+                            Dim config = TryCast(janela, Visao.Configuracoes.frmConfig)
+                            If config Is Nothing Then
+                                janela.Close()
+                                Return
+                            End If
+                            config.txtCertificadoArquivo.Text = arquivo
+                            config.txtCertificadoSenha.Text = "teste"
+                            config.btnSalvar.PerformClick()
+                        End Sub
+        Try
+            Using principal As New frmPrincipal
+                Assert.Empty(ComDialogos(Sub()
+                                             principal.Show()
+                                             Application.DoEvents()
+                                         End Sub, responder))
+                Assert.Equal({GetType(frmCertificadoValidacao)}, abertas)
+
+                Assert.Empty(ComDialogos(Sub() principal.btnTrocarCertificadoDigital.PerformClick(), responder))
+            End Using
+        Finally
+            MireriaConfig.NFCe_Ativado = False
+            MireriaConfig.NFCe_CertificadoArquivo = ""
+        End Try
+
+        Assert.Equal({GetType(frmCertificadoValidacao), GetType(Visao.Configuracoes.frmConfig)}, abertas)
+        Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(arquivo, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Mireria.Configuracao
 Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 Imports CalraRio.Mireria.Util
 Imports TefDiscadoHost
@@ -112,6 +113,39 @@ Partial Public Class InicioTests
 
         Assert.Equal({GetType(frmCertificadoValidacao), GetType(Visao.Configuracoes.frmConfig)}, abertas)
         Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(arquivo, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
+    End Sub
+
+    <Fact>
+    Public Sub ReimpressaoDoCfeRefazOCupomDaVendaGuardada()
+        PrepararCaixa()
+        MireriaConfig.NFCe_Impressora = "PDF"
+        MireriaConfig.SAT_CNPJ = "11222333000181"
+        Dim pedidos = ControleFactory(Of Pedido).GetLocal
+        Dim venda As New Pedido With {.DataVenda = Date.Now, .HoraVenda = Date.Now, .ValorTotal = 10D, .Troco = 2.5D, .NumeroCupomFiscal = "123",
+                                      .Chave = "CFe35" & Date.Today.ToString("yyMM") & "11222333000181" & "59" & "900004019" & "000123" & "4567890"}
+        venda.ID = pedidos.Inserir(venda)
+        Try
+            ControleFactory(Of PedidoItem).GetLocal.Inserir(New PedidoItem With {.PedidoID = venda.ID, .MercadoriaID = 1, .DescricaoItem = "CAFE", .Quantidade = 2D, .Preco = 5D, .PrecoBruto = 5D})
+            ControleFactory(Of Pagamento).GetLocal.Inserir(New Pagamento With {.PedidoID = venda.ID, .FormaPagamentoId = 1, .Descricao = "ESPÉCIE", .ValorPago = 12.5D})
+            Dim antes = PdfsNaFila()
+            Dim mensagens As List(Of String)
+            Using menu As New frmMenuSAT
+                menu.Show()
+                mensagens = ComDialogos(Sub() menu.btnReimprimirSAT.PerformClick(),
+                                        Sub(janela)
+                                            Dim lista = TryCast(janela, frmCarregarVenda)
+                                            If lista Is Nothing Then Return
+                                            lista.dgvVendas.CurrentCell = lista.dgvVendas.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells("ID").Value) = venda.ID).Cells(0)
+                                            lista.btnSelecionar.PerformClick()
+                                        End Sub)
+            End Using
+            Assert.Empty(mensagens)
+            Assert.Equal(1, NovosPdfs(antes))
+        Finally
+            ControleFactory(Of Pagamento).GetLocal.Deletar($"PedidoID = {venda.ID}")
+            ControleFactory(Of PedidoItem).GetLocal.Deletar($"PedidoID = {venda.ID}")
+            pedidos.Deletar($"ID = {venda.ID}")
+        End Try
     End Sub
 
 End Class

@@ -60,7 +60,7 @@ Namespace Inicializar.EnvioContingencia
         ''' True once no open form is named "frmPrincipal".
         ''' </summary>
         Private Function PodeParar() As Boolean
-            For Each fm As Form In My.Application.OpenForms
+            For Each fm As Form In Application.OpenForms
                 If fm.Name = "frmPrincipal" Then Return False
             Next
             Return True

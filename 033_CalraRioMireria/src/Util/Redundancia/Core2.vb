@@ -17,5 +17,37 @@ Public Class Core2
         Return ControleFactory(Of Pedido).GetCacheTemporario().BuscarTodos().Count > 0
     End Function
 
+    ''' <summary>
+    ''' The sales log (EnvioPedidoBgWorker): each local sale not yet logged on the server (VendaLog
+    ''' off) goes there with its items and payments, under the server's new ID, and is then marked
+    ''' VendaLog locally. A local database that is the server's own has nothing to send.
+    ''' </summary>
+    Public Sub EnviarLog()
+        Dim servidor = StringConexaoFactory.GetDefaultStringConnectionRemoto()
+        If StringConexaoFactory.GetDefaultStringConnectionLocal() = servidor Then Return
+
+        Dim pedidosLocal = ControleFactory(Of Pedido).GetLocal()
+        Dim itensLocal = ControleFactory(Of PedidoItem).GetLocal()
+        Dim pagamentosLocal = ControleFactory(Of Pagamento).GetLocal()
+        For Each pedido In pedidosLocal.BuscarByWhere("VendaLog = 0 OR VendaLog IS NULL")
+            Dim parametro As New Dictionary(Of String, Object) From {{"@PedidoID", pedido.ID}}
+            Dim itens = itensLocal.BuscarAlternativo("PedidoID = @PedidoID", parametro)
+            Dim pagamentos = pagamentosLocal.BuscarAlternativo("PedidoID = @PedidoID", parametro)
+
+            Dim idServidor = ControleFactory(Of Pedido).GetServer().Inserir(pedido)
+            For Each item In itens
+                item.PedidoID = idServidor
+                ControleFactory(Of PedidoItem).GetServer().Inserir(item)
+            Next
+            For Each pagamento In pagamentos
+                pagamento.PedidoID = idServidor
+                ControleFactory(Of Pagamento).GetServer().Inserir(pagamento)
+            Next
+
+            pedido.VendaLog = True
+            pedidosLocal.Atualizar(pedido)
+        Next
+    End Sub
+
 End Class
 End Namespace

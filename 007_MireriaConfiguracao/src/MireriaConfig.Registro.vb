@@ -29,6 +29,20 @@ Partial Public Class MireriaConfig
     End Property
 
     ''' <summary>
+    ''' Address of the error-report service (wsReportarErros' wsUpdateSoap) where 033's main window
+    ''' reports the errors it shows.
+    ''' </summary>
+    <JsonProperty>
+    Public Shared Property ReportarErros_UrlWebService As String
+        Get
+            Return My.Settings.ReportarErros_UrlWebService
+        End Get
+        Set(value As String)
+            My.Settings.ReportarErros_UrlWebService = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' DSN of the error-tracking service (Sentry); empty leaves the reporting off.
     ''' </summary>
     <JsonProperty>

@@ -148,11 +148,16 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Shows or hides the database-offline tip under the buttons.
+    ''' Shows or hides the database-offline tip under the buttons; the error shown is reported to
+    ''' the error-report service (wsReportarErros) apart from the window.
     ''' </summary>
     Private Sub btnExibirErro_Click(sender As Object, e As EventArgs) Handles btnExibirErro.Click
         lblErroConexao.Text = "Não foi possível conectar ao banco de dados, favor verificar a conexão com o servidor!"
         tbLayDicaOffline.Visible = Not tbLayDicaOffline.Visible
+        If tbLayDicaOffline.Visible Then
+            Dim tela = Name, erro = lblErroConexao.Text
+            Task.Run(Sub() wsReportarErros.ReportarErro.Enviar(tela, "btnExibirErro_Click", erro))
+        End If
     End Sub
 
     Private Sub btnSair_Click(sender As Object, e As EventArgs) Handles btnSair.Click

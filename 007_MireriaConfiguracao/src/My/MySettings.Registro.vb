@@ -32,6 +32,21 @@ Namespace My
             End Set
         End Property
 
+        ' Address of the error-report SOAP service (wsReportarErros' wsUpdateSoap) that 033's
+        ' wsReportarErros.ReportarErro calls; it points at this machine (stubs/ReportarErros).
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(ProvedorConfiguracao)),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8147/wsUpdate.asmx")>  _
+        Public Property ReportarErros_UrlWebService() As String
+            Get
+                Return CType(Me("ReportarErros_UrlWebService"),String)
+            End Get
+            Set
+                Me("ReportarErros_UrlWebService") = value
+            End Set
+        End Property
+
         ' DSN of the error-tracking service (Sentry) that 033's start hands to SentrySdk.Init;
         ' empty leaves the reporting off.
         <Global.System.Configuration.UserScopedSettingAttribute(),  _

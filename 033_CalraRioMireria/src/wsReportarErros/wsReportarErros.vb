@@ -148,7 +148,7 @@ Namespace wsReportarErros
         ''' This overload builds the request from three values and returns only getUpdateResult from
         ''' the response body.
         ''' </summary>
-        Public Function getUpdate(ByVal cProduto As Integer, ByVal VersaoAtual As Integer, ByVal CNPJ As String) As CalraRio.wsUpdate.ModUpdate
+        Public Function getUpdate(ByVal cProduto As Integer, ByVal VersaoAtual As Integer, ByVal CNPJ As String) As CalraRio.Mireria.wsReportarErros.ModUpdate
             Dim inValue As CalraRio.Mireria.wsReportarErros.getUpdateRequest = New CalraRio.Mireria.wsReportarErros.getUpdateRequest()
             inValue.Body = New CalraRio.Mireria.wsReportarErros.getUpdateRequestBody()
             inValue.Body.cProduto = cProduto

@@ -1,0 +1,62 @@
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+
+''' <summary>
+''' The background services the main window starts as it opens: the memory cache (lbWorker and
+''' ProgressBarWorker show it loading), the sales log to the server, the contingency NFC-e resend,
+''' the back office's connectivity check and sales send, the promotions refresh, the audit sender
+''' and the TEF transactions left pending by the last run.
+''' </summary>
+Partial Public Class frmPrincipal
+
+    Private Sub IniciarWorkers(sender As Object, e As EventArgs) Handles Me.Load
+        Dim cache = Utils.Inicializar.MemoryCache.MemoryCacheBackgroundWorker.GetInstance()
+        AddHandler cache.AtualizarStatus, AddressOf CacheAtualizarStatus
+        AddHandler cache.Finalizado, AddressOf CacheFinalizado
+        If Not cache.GetEmExecucao() Then cache.Executar()
+
+        ' An interval of 0 minutes leaves the periodic sends off.
+        If MireriaConfig.Modulos_IntervaloSincronizacaoPedidosLog > 0 Then Inicializar.EnvioPedidoBgWorker.GetInstancia().Iniciar()
+        If MireriaConfig.Promocoes_IntervaloSincronizacao > 0 Then AtualizacaoPromocoesWorker.GetInstancia().Iniciar()
+        If MireriaConfig.NFCe_Ativado Then Inicializar.EnvioContingencia.EnvioContingenciasWorker.GetInstancia().Iniciar()
+        If MireriaConfig.ServidorTipo = TipoServidor.BriveVo Then
+            Inicializar.BriveVo.VerificarConectividadeBriveVoWorker.GetInstancia().Iniciar()
+            Inicializar.BriveVo.EnvioPedidosBriveVoWorker.GetInstancia().Iniciar()
+        End If
+        Util.Auditoria.IniciarAcaoDeEnviarAuditoriasParaAPI()
+
+        If MireriaConfig.Modulos_TEFApi OrElse MireriaConfig.TEF_Interativo_Ativado Then
+            Try
+                Inicializar.InicialTef.TEFApiOperacoesPendentes()
+            Catch ex As Exception
+                LogException.Main(ex, "", True)
+            End Try
+        End If
+    End Sub
+
+    Private Sub CacheAtualizarStatus(valor As Integer, mensagem As String)
+        lbWorker.Text = mensagem
+        ProgressBarWorker.Value = Math.Max(ProgressBarWorker.Minimum, Math.Min(ProgressBarWorker.Maximum, valor))
+    End Sub
+
+    Private Sub CacheFinalizado()
+        lbWorker.Visible = False
+        ProgressBarWorker.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' The audit sender stops with the window (the other loops end with the program, or on their
+    ''' own once the main window is gone).
+    ''' </summary>
+    Private Sub PararWorkers(sender As Object, e As EventArgs) Handles Me.FormClosed
+        Dim cache = Utils.Inicializar.MemoryCache.MemoryCacheBackgroundWorker.GetInstance()
+        RemoveHandler cache.AtualizarStatus, AddressOf CacheAtualizarStatus
+        RemoveHandler cache.Finalizado, AddressOf CacheFinalizado
+        Try
+            Util.Auditoria.PararAcaoDeEnviarAuditorias()
+        Catch ex As AggregateException
+            LogException.Main(ex, "", True)
+        End Try
+    End Sub
+
+End Class

@@ -13,7 +13,9 @@ Partial Public Class frmPrincipal
         Dim cache = Utils.Inicializar.MemoryCache.MemoryCacheBackgroundWorker.GetInstance()
         AddHandler cache.AtualizarStatus, AddressOf CacheAtualizarStatus
         AddHandler cache.Finalizado, AddressOf CacheFinalizado
-        If Not cache.GetEmExecucao() Then cache.Executar()
+        ' Loaded once, as the program opens: a cache already there (a refresh of the catalogue
+        ' reloads it) is not read over.
+        If Not cache.GetEmExecucao() AndAlso CacheVazio() Then cache.Executar()
 
         ' An interval of 0 minutes leaves the periodic sends off.
         If MireriaConfig.Modulos_IntervaloSincronizacaoPedidosLog > 0 Then Inicializar.EnvioPedidoBgWorker.GetInstancia().Iniciar()
@@ -33,6 +35,13 @@ Partial Public Class frmPrincipal
             End Try
         End If
     End Sub
+
+    Private Shared Function CacheVazio() As Boolean
+        Return Global.Mireria.DataManager.MemoryCaching.CachingProvider(Of Global.Mireria.DataManager.Modelo.Mercadoria).GetItem() Is Nothing AndAlso
+            Global.Mireria.DataManager.MemoryCaching.CachingProvider(Of Global.Mireria.DataManager.Modelo.Cliente).GetItem() Is Nothing AndAlso
+            Global.Mireria.DataManager.MemoryCaching.CachingProvider(Of Global.Mireria.DataManager.Modelo.FormaPagamento).GetItem() Is Nothing AndAlso
+            Global.Mireria.DataManager.MemoryCaching.CachingProvider(Of Global.Mireria.DataManager.Modelo.Cartao).GetItem() Is Nothing
+    End Function
 
     Private Sub CacheAtualizarStatus(valor As Integer, mensagem As String)
         lbWorker.Text = mensagem

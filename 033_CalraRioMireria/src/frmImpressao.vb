@@ -49,14 +49,14 @@ Public Class frmImpressao
         Me.InitializeComponent()
     End Sub
 
-    Private mControleMesa As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
     ''' <summary>
     ''' Created on first use and reused afterwards. It always connects to the Bar location with the
     ''' configured BAR_TipoBanco.
     ''' </summary>
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Bar))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Bar))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = Enuns.TipoLocal.Bar
         End If
@@ -292,6 +292,7 @@ Public Class frmImpressao
     ''' mOrigemImpressao, so a closed instance cannot be shown again with the same origin.
     ''' </summary>
     Private Sub frmImpressao_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler Bar.Impressoes.GerenciadorSetoresImpressao.ImpressaoFinalizada, AddressOf SetFocus
 
         Me.mMesa = Nothing
         Me.mMesaItem = Nothing

@@ -26,6 +26,24 @@ Namespace PrintManager
         Public Property TamanhoFonteCabecalho As Integer
         Public Property TamanhoFonteCorpo As Integer
 
+        Private mNomeImpressora As String
+        ''' <summary>
+        ''' The printer of a restaurant sector in place of PMPorta: the Windows printer's name, or
+        ''' the port of the model the settings choose. Nothing or empty keeps PMPorta.
+        ''' </summary>
+        Public Property NomeImpressora As String
+            Get
+                Return If(String.IsNullOrEmpty(mNomeImpressora), MireriaConfig.PMPorta, mNomeImpressora)
+            End Get
+            Set(value As String)
+                mNomeImpressora = value
+                If Impressora Is Nothing OrElse String.IsNullOrEmpty(value) Then Return
+                Impressora.PortaIP = value
+                Impressora.NomeImpressora = value
+                Impressora.SalvarConfiguracao()
+            End Set
+        End Property
+
         Public Sub New(tipoImpressao As TipoImpressao)
             Me.TipoImpressao = tipoImpressao
             If MireriaConfig.PMTipoImpressao <> Enuns.TipoImpressao.DLL Then Return
@@ -92,7 +110,7 @@ Namespace PrintManager
 
         Public Function TestarConexao() As Boolean
             If Impressora IsNot Nothing Then Return Impressora.TestarConexao()
-            Return New PrinterSettings With {.PrinterName = MireriaConfig.PMPorta}.IsValid
+            Return New PrinterSettings With {.PrinterName = NomeImpressora}.IsValid
         End Function
 
         Public Sub ImprimirLogoMarca()
@@ -106,7 +124,7 @@ Namespace PrintManager
 
         ''' <summary>
         ''' Draws the header and body lines one under the other on the Windows printer named in
-        ''' PMPorta (the default printer when it is empty), new pages as they fill.
+        ''' NomeImpressora (the default printer when it is empty), new pages as they fill.
         ''' </summary>
         Private Sub ImprimirNoSpooler(documento As List(Of LinhaImpressao), cabecalho As List(Of LinhaCabecalho))
             Dim linhas As New List(Of Tuple(Of String, Font, TipoAlinhamento, Image))
@@ -118,8 +136,8 @@ Namespace PrintManager
             Next
 
             Using doc As New PrintDocument()
-                If Not String.IsNullOrEmpty(MireriaConfig.PMPorta) Then doc.PrinterSettings.PrinterName = MireriaConfig.PMPorta
-                If Not doc.PrinterSettings.IsValid Then Throw New Excecao.ErroNaImpressaoException($"Impressora {MireriaConfig.PMPorta} não encontrada, favor verificar a impressora")
+                If Not String.IsNullOrEmpty(NomeImpressora) Then doc.PrinterSettings.PrinterName = NomeImpressora
+                If Not doc.PrinterSettings.IsValid Then Throw New Excecao.ErroNaImpressaoException($"Impressora {NomeImpressora} não encontrada, favor verificar a impressora")
                 Dim proxima As Integer = 0
                 AddHandler doc.PrintPage, Sub(sender, e)
                                               Dim y As Single = e.MarginBounds.Top

@@ -13,14 +13,7 @@ Namespace Impressoes
         Public Shared Function ByIndiceSetor(setor As Int32) As PrintManager.PrintManager.Impressao
             Dim impressora As New PrintManager.PrintManager.Impressao(Global.Mireria.Configuracao.Enuns.TipoImpressao.Ticket)
             Dim setorImpressao = ControleFactory(Of RestauranteSetor).GetLocal().BuscarById(setor)
-            If setorImpressao Is Nothing OrElse String.IsNullOrWhiteSpace(setorImpressao.DescricaoImpressora) Then Return impressora
-            If impressora.Impressora IsNot Nothing Then
-                With impressora.Impressora
-                    .PortaIP = setorImpressao.DescricaoImpressora
-                    .NomeImpressora = setorImpressao.DescricaoImpressora
-                    .SalvarConfiguracao()
-                End With
-            End If
+            If setorImpressao IsNot Nothing Then impressora.NomeImpressora = setorImpressao.DescricaoImpressora
             Return impressora
         End Function
 

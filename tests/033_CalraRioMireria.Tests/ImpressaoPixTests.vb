@@ -1,0 +1,49 @@
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The kitchen/bar slips printed on their sector's printer (frmImpressao through the sector
+''' manager) and F8's Pix transfer with its printed receipt.
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>A table item whose product prints in a sector: its slip reaches the sector's printer (the cups "PDF" queue), not the program's.</summary>
+    <Fact>
+    Public Sub ItemDaMesaImprimeAViaNaImpressoraDoSetor()
+        LogarOperador()
+        Dim mercadoria = SentarMercadoria(12D)
+        Dim setores = ControleFactory(Of RestauranteSetor).GetLocal()
+        Dim setor As New RestauranteSetor With {.DescricaoSetor = "COZINHA " & Guid.NewGuid().ToString("N").Substring(0, 6), .DescricaoImpressora = "PDF"}
+        setor.ID = setores.Inserir(setor)
+        Dim ligacoes = New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal())
+        ligacoes.Inserir(New MercadoriaSetorImpressao With {.mercadoria_id = mercadoria.ID, .setor_impressao_id = setor.ID})
+        Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas)
+        Dim mesa As New Mesa With {.NomeCliente = "M" & Guid.NewGuid().ToString("N").Substring(0, 10), .COOGerencial = "", .DataHoraAbertura = Now}
+        mesa.ID = mesas.Inserir(mesa)
+        MireriaConfig.BAR_ImpressaoASync = False
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        ' The program's printer does not exist: only the sector's can print the slip.
+        MireriaConfig.PMPorta = "SEM-IMPRESSORA"
+        Dim antes = PdfsNaFila()
+        Try
+            Dim item As New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 2, .PrecoVendido = 12, .Observacao = "SEM CEBOLA"}
+            Using frm As New frmImpressao(item, "GARCOM")
+                frm.Show()
+                Application.DoEvents()
+                Assert.True(frm.IsDisposed)
+            End Using
+            Assert.Equal(1, NovosPdfs(antes))
+        Finally
+            MireriaConfig.PMPorta = "PDF"
+            mesas.Deletar($"ID = {mesa.ID}")
+            ligacoes.Deletar($"mercadoria_id = {mercadoria.ID}")
+            setores.Deletar($"ID = {setor.ID}")
+        End Try
+    End Sub
+
+End Class

@@ -95,6 +95,8 @@ Partial Public Class frmPrincipal
                 btnTrocarUsuario_Click(btnTrocarUsuario, EventArgs.Empty)
             Case Keys.F5
                 btnConsultar_Click(btnConsultar, EventArgs.Empty)
+            Case Keys.F8
+                If MireriaConfig.Pix_Ativado Then btnPix_Click(btnPix, EventArgs.Empty)
             Case Keys.F10
                 If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
             Case Keys.F12
@@ -118,6 +120,19 @@ Partial Public Class frmPrincipal
         Using frm As New frmVendasCaixa
             frm.ShowDialog(Me)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' A Pix transfer out of the store's AlrarelPay balance to a registered account, its receipt
+    ''' printed; a supervisor's password first when the settings ask for it.
+    ''' </summary>
+    Private Sub btnPix_Click(sender As Object, e As EventArgs) Handles btnPix.Click
+        If MireriaConfig.Pix_SolicitarSenhaTransferencia Then
+            Using senha As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.SUPERVISORES)
+                If senha.ShowDialog(Me) <> DialogResult.OK Then Return
+            End Using
+        End If
+        Visao.Pix.FrmPixTransferir.StartDialog()
     End Sub
 
     Private Sub btnConsultar_Click(sender As Object, e As EventArgs) Handles btnConsultar.Click

@@ -46,4 +46,44 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>F8: an amount sent by Pix to a registered cash-out account (the AlrarelPay stand-in), confirmed, and its receipt printed.</summary>
+    <Fact>
+    Public Sub F8TransfereUmValorPorPixEImprimeOComprovante()
+        LogarOperador()
+        Dim conta = Global.AlrarelPay.Api.Conta.AdicionarContaCashout("BANCO PIX", "TITULAR " & Guid.NewGuid().ToString("N").Substring(0, 6), "0001", "123456", "12345678909")
+        MireriaConfig.Pix_Ativado = True
+        MireriaConfig.Pix_SolicitarSenhaTransferencia = False
+        MireriaConfig.Pix_ImprimirTransferencia = True
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim antes = PdfsNaFila()
+        Dim mensagens As List(Of String)
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                mensagens = ComDialogos(Sub() Tecla(principal, Keys.F8),
+                                        Sub(janela)
+                                            If TypeOf janela Is Visao.Pix.FrmPixTransferir Then
+                                                Dim transferir = DirectCast(janela, Visao.Pix.FrmPixTransferir)
+                                                transferir.cbConta.SelectedItem = transferir.cbConta.Items.Cast(Of Global.AlrarelPay.Api.Model.PixCashoutBank)().First(Function(c) c.Id = conta.Id)
+                                                transferir.txtValor.Text = "25,50"
+                                                transferir.txtInformacao.Text = "ACERTO"
+                                                transferir.btnContinuar.PerformClick()
+                                            ElseIf TypeOf janela Is Visao.Pix.FrmPixTransfeirConfirmar Then
+                                                DirectCast(janela, Visao.Pix.FrmPixTransfeirConfirmar).btnConfirmar.PerformClick()
+                                            End If
+                                        End Sub)
+            End Using
+        Finally
+            MireriaConfig.Pix_Ativado = False
+        End Try
+        Assert.Contains(mensagens, Function(m) m.Contains("Transferência realizada com sucesso"))
+        ' The transfer is the service's next transaction after the account.
+        Dim transferencia = Global.AlrarelPay.Api.Conta.Consultar(conta.Id.Value + 1)
+        Assert.Equal(25.5, transferencia.Amount)
+        Assert.Equal("ACERTO", transferencia.Description)
+        Assert.Equal(1, NovosPdfs(antes))
+    End Sub
+
 End Class

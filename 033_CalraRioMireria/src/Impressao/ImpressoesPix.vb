@@ -37,8 +37,7 @@ Namespace Impressao
 
             Dim tamFonte = 54
 
-            ' ImpressoraPadrao matches neither case in GetImpressoraConferenciaSetor, so this
-            ' always goes to the ticket printer.
+            ' ImpressoraPadrao is the ticket printer.
             Dim impressaoTickt As PrintManager.PrintManager.Impressao = GetImpressoraConferenciaSetor(ImpressoraConfigEnum.ImpressoraPadrao)
             impressaoTickt.Imprimir(ListaCorpo, ListaLinhasCabecalho, False, tamFonte)
         End Sub

@@ -168,7 +168,7 @@ Public Class ServicoImpressao
                 For Each setor In mesaItem.ListaSetoresImpressao
                     ' If one sector fails, the remaining sectors for this item are skipped and the
                     ' error is only logged.
-                    GetImpressora.ByIndiceSetor(setor).Imprimir(New PrintManager.PrintManager.Layouts.Bar.CancelamentoItem(mesaItem).GetImpressao, Nothing, False, 54)
+                    Global.CalraRio.Mireria.Impressoes.GetImpressora.ByIndiceSetor(setor).Imprimir(New PrintManager.PrintManager.Layouts.Bar.CancelamentoItem(mesaItem).GetImpressao, Nothing, False, 54)
                 Next
             Catch ex As Exception
                 LogException.Main(ex, "", True)
@@ -189,7 +189,7 @@ Public Class ServicoImpressao
 
         Try
 
-            Dim cont As New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Bar))
+            Dim cont As New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Bar))
             cont.Servidor = MireriaConfig.BAR_TipoBanco
             Dim where As String = String.Format("( {0} <> 0 )", "SolicitadoConferencia")
             Dim mesas As List(Of Mesa) = cont.BuscarByWhere(where)

@@ -101,6 +101,8 @@ Partial Public Class frmPrincipal
                 btnClientes_Click(btnClientes, EventArgs.Empty)
             Case Keys.F9
                 btnNFCe_Click(btnNFCe, EventArgs.Empty)
+            Case Keys.F8
+                If MireriaConfig.Pix_Ativado Then btnPix_Click(btnPix, EventArgs.Empty)
             Case Keys.F10
                 If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
             Case Keys.F12
@@ -133,6 +135,17 @@ Partial Public Class frmPrincipal
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A Pix transfer out of the store's AlrarelPay balance to a registered account, its receipt
+    ''' printed; a supervisor's password first when the settings ask for it.
+    ''' </summary>
+    Private Sub btnPix_Click(sender As Object, e As EventArgs) Handles btnPix.Click
+        If MireriaConfig.Pix_SolicitarSenhaTransferencia Then
+            Using senha As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.SUPERVISORES)
+                If senha.ShowDialog(Me) <> DialogResult.OK Then Return
+            End Using
+        End If
+        Visao.Pix.FrmPixTransferir.StartDialog()
     Private Sub btnConsultar_Click(sender As Object, e As EventArgs) Handles btnConsultar.Click
         Using frm As New frmPesquisa
             frm.ShowDialog(Me)

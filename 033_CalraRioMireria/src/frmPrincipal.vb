@@ -146,6 +146,8 @@ Partial Public Class frmPrincipal
             End Using
         End If
         Visao.Pix.FrmPixTransferir.StartDialog()
+    End Sub
+
     Private Sub btnConsultar_Click(sender As Object, e As EventArgs) Handles btnConsultar.Click
         Using frm As New frmPesquisa
             frm.ShowDialog(Me)

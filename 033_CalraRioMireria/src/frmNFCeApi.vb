@@ -393,17 +393,26 @@ Partial Public Class frmNFCeApi
         End Using
     End Sub
 
-    ''' <summary>Brings the registrations (goods, clients, payment forms) from the server into the cache, as the closing screen's F6 does.</summary>
+    ''' <summary>
+    ''' Brings the registrations (goods, clients, payment forms) from the server into the cache on
+    ''' the program's one update thread (as the cashier menu's update), unless one is running.
+    ''' </summary>
     Private Sub btnAtualizarCadastros_Click(sender As Object, e As EventArgs) Handles btnAtualizarCadastros.Click
+        If frmPrincipal.atualizarCadastrosThread IsNot Nothing AndAlso frmPrincipal.atualizarCadastrosThread.IsAlive Then
+            MessageBox.Show(Me, "Existe uma atualização de cadastro sendo realizada no momento, aguarde até que a mesma seja finalizada.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+        frmPrincipal.atualizarCadastrosThread = New Threading.Thread(AddressOf AtualizarCadastros)
+        frmPrincipal.atualizarCadastrosThread.Start()
+    End Sub
+
+    Private Sub AtualizarCadastros()
         Try
-            Cursor = Cursors.WaitCursor
             DB.Util.CacheUtil.AtualizarTodos(False)
-            MessageBox.Show(Me, "Atualização dos cadastros concluída.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Atualização dos cadastros concluída.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             LogException.Main(ex, "", True)
-            MessageBox.Show(Me, "Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Finally
-            Cursor = Cursors.Default
+            MessageBox.Show("Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 

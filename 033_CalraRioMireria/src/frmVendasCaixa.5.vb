@@ -315,6 +315,7 @@ Partial Public Class frmVendasCaixa
                     ' Clearing PreVendaOrigemID keeps the next sale from carrying this pre-sale's
                     ' origin. On cancel the sale stays open.
                     If dg.ShowDialog(mParentOwner) = Windows.Forms.DialogResult.OK Then
+                        Serializacao.Binaria.Serializador.Salvar(CType(Nothing, List(Of DataManager.Modelo.PedidoItem)))
                         FecharMesas()
                         ImprimirComprovantePromocao()
                         PreVendaOrigemID = 0
@@ -340,6 +341,7 @@ Partial Public Class frmVendasCaixa
                 Using dg As New frmVendasCaixaFechamento(mVenda, mVendaDireta, taxaPercentual)
                     dg.PreVendaOrigemID = PreVendaOrigemID
                     If dg.ShowDialog(mParentOwner) = Windows.Forms.DialogResult.OK Then
+                        Serializacao.Binaria.Serializador.Salvar(CType(Nothing, List(Of DataManager.Modelo.PedidoItem)))
                         FecharMesas()
                         PreVendaOrigemID = 0
                         Me.Dispose()

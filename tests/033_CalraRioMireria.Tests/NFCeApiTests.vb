@@ -26,10 +26,6 @@ Partial Public Class InicioTests
     ''' that opens (the manager first) and closes the manager after it; answers the message boxes' texts.
     ''' </summary>
     Private Shared Function NoGerenciadorNFCe(abrir As Action(Of frmPrincipal), usar As Action(Of Form)) As List(Of String)
-        ' The sale just made is still kept as "in progress" (frmVendasCaixa closes after its closing
-        ' without emptying Serializador's files), which the main window's start would offer to recover.
-        Dim vendaEmAndamento = IO.Path.Combine(Informacoes.PastaExecutavel(), "VendaEmAndamento")
-        If IO.Directory.Exists(vendaEmAndamento) Then IO.Directory.Delete(vendaEmAndamento, True)
         Dim erro As Exception = Nothing
         Dim mensagens As List(Of String)
         Using principal As New frmPrincipal

@@ -1,0 +1,67 @@
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+
+''' <summary>
+''' A delivery order entered in frmDeliveryLancamento: the client found by phone with the address
+''' and the fee of the neighbourhood, two items, cash with change; refused with no items, then
+''' saved as a pending order with its items and payment, and printed.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub DeliveryLancadoComClienteBairroEDoisItensEhSalvo()
+        LogarOperador()
+        Dim mesas As New ControleMesaConfig(StringConexaoFactory.GetDefaultStringConnectionMesas)
+        If mesas.BuscarTodos().Count = 0 Then mesas.Inserir(New MesaConfig With {.VersaoBanco = 32})
+        MireriaConfig.BAR_HabilitarObservacao = False
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim fone = "11" & NovoCelular(), nomeBairro = "BAIRRO " & fone
+        Dim contexto As New DeliveryContextDB()
+        contexto.Bairros.Inserir(New Bairro With {.Bairro = nomeBairro, .TaxaEntrega = 6.5D})
+        Dim cliente As New Cliente With {.RazaoSocial = "CLIENTE DL " & fone, .NomeFantasia = "CLIENTE DL " & fone, .Fone = fone, .TipoPessoa = "F",
+                                         .Endereco = "RUA DAS FLORES", .EnderecoNumero = "12", .Bairro = nomeBairro, .Cidade = "SAO PAULO", .UF = "SP"}
+        cliente.ID = contexto.Clientes.Inserir(cliente)
+        Dim pizza = SentarMercadoria(10D), refrigerante = SentarMercadoria(7.5D)
+        Dim antes = PdfsNaFila()
+        Dim salvo As Global.Mireria.DataManager.Modelo.Delivery = Nothing
+
+        Dim mensagens = Dialogos(Sub()
+                                     Using frm As New frmDeliveryLancamento()
+                                         frm.Show()
+                                         Application.DoEvents()
+                                         frm.txtClienteTelefone.Text = fone
+                                         Tecla(frm.txtClienteTelefone, Keys.Enter)
+                                         Tecla(frm, Keys.F3)
+                                         For Each lancado In {(pizza, "2"), (refrigerante, "1")}
+                                             frm.txtProdutoCodigo.Text = CStr(lancado.Item1.ID)
+                                             Tecla(frm.txtProdutoCodigo, Keys.Enter)
+                                             frm.txtProdutoQuantidade.Text = lancado.Item2
+                                             Tecla(frm.txtProdutoQuantidade, Keys.Enter)
+                                         Next
+                                         frm.cbxFormaPagamento.SelectedIndex = 0
+                                         frm.txtTrocoPara.Text = "50,00"
+                                         Chamar(frm, "txtTrocoPara_Leave", frm.txtTrocoPara, EventArgs.Empty)
+                                         Assert.Equal({"34,00", "16,00", "6,50"}, {frm.lblTotal.Text, frm.lblTroco.Text, frm.txtTaxaEntregaValor.Text})
+                                         Tecla(frm, Keys.F3)
+                                         Assert.Equal(DialogResult.OK, frm.DialogResult)
+                                         salvo = frm.PedidoDelivery
+                                     End Using
+                                 End Sub)
+
+        Assert.Equal({"O pedido não tem itens."}, mensagens)
+        Dim pedido = contexto.Delivery.BuscarByField("Uuid", salvo.Uuid).Single()
+        Assert.Equal({CObj(cliente.ID), "RUA DAS FLORES", nomeBairro, 6.5, 34.0, CInt(Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.PENDENTE)},
+                     {CObj(pedido.ClienteId), pedido.EntregaEndereco, pedido.EntregaBairro, pedido.EntregaTaxa, pedido.Total, pedido.Status})
+        Dim itens = contexto.DeliveryItens.BuscarByField("DeliveryUuid", salvo.Uuid).OrderBy(Function(i) i.Ordem).ToList()
+        Assert.Equal({(pizza.ID, 2.0, 20.0), (refrigerante.ID, 1.0, 7.5)}, itens.Select(Function(i) (i.CodigoMercadoria, i.QuantidadeVendida, i.Total)))
+        Dim pagamento = contexto.DeliveryPagamentos.BuscarByField("DeliveryUuid", salvo.Uuid).Single()
+        Assert.Equal({CDbl(DeliveryPagamento.CodigoEnum.DIN), 34.0, 50.0, 16.0}, {CDbl(pagamento.Codigo), pagamento.Valor, pagamento.TrocoPara, pagamento.Troco})
+        Assert.NotEqual(0, NovosPdfs(antes))
+    End Sub
+
+End Class

@@ -53,9 +53,6 @@ Partial Public Class InicioTests
             sefaz.Start()
             MireriaConfig.NFCe_TempoEnvioContingencias = 0
             DescartarWorker(GetType(Inicializar.EnvioContingencia.EnvioContingenciasWorker))
-            ' No sale in progress for the window to recover (as at each test's start).
-            Dim vendaEmAndamento = IO.Path.Combine(Informacoes.PastaExecutavel(), "VendaEmAndamento")
-            If IO.Directory.Exists(vendaEmAndamento) Then IO.Directory.Delete(vendaEmAndamento, True)
             Using principal As New frmPrincipal
                 principal.Show()
                 Assert.True(Aguardar(Function() ControleFactory(Of Pedido).GetLocal().BuscarById(venda.ID).NFCe_cStat = "100", 60))

@@ -7,6 +7,7 @@ Public Class ControleMesa
         End Get
         Set(ByVal value As Short)
             mNumeroAgrupamento = value
+            lbNumeroAgrupamento.Text = IIf(value = 0, String.Empty, value)
         End Set
     End Property
     ''' <summary>
@@ -52,7 +53,18 @@ Public Class ControleMesa
             End If
         End Set
     End Property
-    Public Event OnMesaSelecionada(ByVal numero As Integer, ByVal setarFoco As Boolean)
+    ''' <summary>The table shown by the tile was chosen: id is its number (the tile's ID, not its place Numero).</summary>
+    Public Event OnMesaSelecionada(ByVal id As Integer, ByVal setarFoco As Boolean)
+    ''' <summary>The table's total, shown under its number.</summary>
+    Public Property Valor() As Decimal
+        Get
+            Return mValor
+        End Get
+        Set(ByVal value As Decimal)
+            mValor = value
+            lbValor.Text = IIf(mValor = 0, String.Empty, mValor.ToString("N2"))
+        End Set
+    End Property
     Private mTransferindo As Boolean
     Public Property Transferindo() As Boolean
         Get

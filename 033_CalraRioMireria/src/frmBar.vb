@@ -148,7 +148,7 @@ Partial Public Class frmBar
                 ' Single throws InvalidOperationException when no tile, or more than one, has
                 ' this number. The catch below swallows it silently and ends the loop, so the
                 ' remaining tables keep their old state.
-                Dim getControleMesa = Controls.OfType(Of ControleMesa).Where(Function(c) c.Numero = objMesa.ID).Select(Function(c As ControleMesa) c).Single
+                Dim getControleMesa = pnlPrincipal.Controls.OfType(Of ControleMesa).Where(Function(c) c.ID = objMesa.ID).Select(Function(c As ControleMesa) c).Single
                 getControleMesa.Bloqueado = objMesa.Lacrar
                 ' The alert is set only when every item is cancelled and none has
                 ' CodigoMercadoria 0. Example: 3 cancelled items with codes 5, 8, 9 alert, but
@@ -423,7 +423,7 @@ Partial Public Class frmBar
         End If
         ' Only tiles directly inside pnlPrincipal are searched, and exactly one must have this
         ' number or Single throws.
-        Dim ControleMesa = pnlPrincipal.Controls.OfType(Of ControleMesa).Where(Function(c) c.Numero = id).Single
+        Dim ControleMesa = pnlPrincipal.Controls.OfType(Of ControleMesa).Where(Function(c) c.ID = id).Single
         If mMesa Is Nothing Then
             mMesa = GetMesaByNumero(id)
         End If
@@ -451,8 +451,8 @@ Partial Public Class frmBar
     ''' <remarks></remarks>
     Private Sub SetTotalizadorMesas()
 
-        For Each controleMesa As ControleMesa In Me.Controls.OfType(Of ControleMesa)
-            If controleMesa.Numero = GetMesa().ID Then
+        For Each controleMesa As ControleMesa In pnlPrincipal.Controls.OfType(Of ControleMesa)
+            If controleMesa.ID = GetMesa().ID Then
                 controleMesa.NumeroAgrupamento = GetMesa().NumeroAgrupamento
                 If GetMesa().Itens.Count > 0 Then
                     If (GetMesa().Itens.Sum(Function(f) 1 - IIf(f.Cancelado, 1, 0)) = 0) Then
@@ -460,7 +460,7 @@ Partial Public Class frmBar
                     End If
                 End If
                 'transferencia ON OFF
-                If controleMesa.Numero = Me.numeroMesaDestino Then
+                If controleMesa.ID = Me.numeroMesaDestino Then
                     controleMesa.Transferindo = True
                 Else
                     controleMesa.Transferindo = False
@@ -480,8 +480,8 @@ Partial Public Class frmBar
     ''' Clears the transfer marker on the tile with this number and leaves the others unchanged.
     ''' </summary>
     Public Sub AtualizarMesaTransferida(ByVal mesa As Integer)
-        For Each controleMesa As ControleMesa In Me.Controls.OfType(Of ControleMesa)
-            If controleMesa.Numero = mesa Then
+        For Each controleMesa As ControleMesa In pnlPrincipal.Controls.OfType(Of ControleMesa)
+            If controleMesa.ID = mesa Then
                 controleMesa.Transferindo = False
             End If
         Next

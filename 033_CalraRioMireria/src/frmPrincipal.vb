@@ -120,6 +120,29 @@ Partial Public Class frmPrincipal
         End Using
     End Sub
 
+    ''' <summary>
+    ''' F10 PAINEL MESAS: the screen that BAR_TipoAberturaRestaurante names (the tables' panel by default).
+    ''' </summary>
+    Private Sub btnPainelMesas_Click(sender As Object, e As EventArgs) Handles btnPainelMesas.Click, BotaoSemFoco2.Click
+        Dim tela As Form
+        Select Case MireriaConfig.BAR_TipoAberturaRestaurante
+            Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.TelaApoio : tela = If(MireriaConfig.Modulos_TouchScreen, New frmBarTouchLancamento(frmBarTouchLancamento.TipoTelaLancamento.APOIO), CType(New frmBarLancamento(), Form))
+            Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelCozinha : tela = New frmCozinha()
+            Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada : tela = New frmPainelChamada()
+            Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelKDS : imgKDS_Click(sender, e) : Return
+            Case Else : tela = New frmBar()
+        End Select
+        Using tela
+            tela.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub imgKDS_Click(sender As Object, e As EventArgs) Handles imgKDS.Click
+        Using tela As New KDS.frmKDSPainel(New List(Of KDS.ViewModels.KDSPedidoViewModel))
+            tela.ShowDialog(Me)
+        End Using
+    End Sub
+
     Private Sub btnConsultar_Click(sender As Object, e As EventArgs) Handles btnConsultar.Click
         Using frm As New frmPesquisa
             frm.ShowDialog(Me)

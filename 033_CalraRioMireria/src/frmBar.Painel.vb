@@ -86,20 +86,20 @@ Partial Public Class frmBar
 
     Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.LOCAL))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Bar))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
-            mControleMesa.Local = Enuns.TipoLocal.LOCAL
+            mControleMesa.Local = Enuns.TipoLocal.Bar
         End If
         Return mControleMesa
     End Function
 
     Private Function GetControleMesaItem() As DataManager.Controle.ControleMesaItem
-        If mControleMesaItem Is Nothing Then mControleMesaItem = New DataManager.Controle.ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.LOCAL))
+        If mControleMesaItem Is Nothing Then mControleMesaItem = New DataManager.Controle.ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Bar))
         Return mControleMesaItem
     End Function
 
     Private Function GetControleMesaAdiantamento() As DataManager.Controle.ControleMesaAdiantamento
-        If mControleMesaAdiantamento Is Nothing Then mControleMesaAdiantamento = New DataManager.Controle.ControleMesaAdiantamento(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.LOCAL))
+        If mControleMesaAdiantamento Is Nothing Then mControleMesaAdiantamento = New DataManager.Controle.ControleMesaAdiantamento(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Bar))
         Return mControleMesaAdiantamento
     End Function
 
@@ -115,11 +115,14 @@ Partial Public Class frmBar
 
     ''' <summary>The table on screen, with its items; Nothing once it is closed.</summary>
     Private Function GetMesa() As Mesa
-        Return GetControleMesa().BuscarById(_numeroMesaAtual)
+        Return GetMesaByNumero(_numeroMesaAtual)
     End Function
 
+    ''' <summary>The table with its items, their service fee the company's (as the advance and the closing reckon it).</summary>
     Private Function GetMesaByNumero(numero As Integer) As Mesa
-        Return GetControleMesa().BuscarById(numero)
+        Dim mesa = GetControleMesa().BuscarById(numero)
+        mesa?.Itens.ForEach(Sub(i) i.PercentualServico = Sessao.GetTaxaServico())
+        Return mesa
     End Function
 
     ''' <summary>The open tables numbered from primeira to ultima, with their items; they become listaMesas.</summary>
@@ -127,6 +130,7 @@ Partial Public Class frmBar
         Dim mesas = GetControleMesa().BuscarByWhere($"ID BETWEEN {primeira} AND {ultima}")
         For Each mesa In mesas
             mesa.Itens = GetControleMesaItem().BuscarByField("IDMesa", mesa.ID)
+            mesa.Itens.ForEach(Sub(i) i.PercentualServico = Sessao.GetTaxaServico())
         Next
         listaMesas = mesas
         Return mesas
@@ -222,10 +226,11 @@ Partial Public Class frmBar
 
     ''' <summary>The table's sums: items, service fee, discount, advances and what is left to pay.</summary>
     Private Sub ExibirTotalMesa(id As String, naoSetarFoco As Boolean, mesa As Mesa)
+        Dim subTotal = CDec(mesa.Itens.Where(Function(i) Not i.Cancelado).Sum(Function(i) i.ValorSubTotalItem))
         Dim taxa = If(mesa.NaoCobrar10, 0D, mesa.ValorTotalServico)
-        Dim total = mesa.ValorTotal + taxa
+        Dim total = subTotal + taxa - mesa.DescontoValor
         Dim adiantamentos = GetValorAdiantamentos(CInt(id))
-        lbSubTotal.Text = mesa.ValorTotal.ToString("N2")
+        lbSubTotal.Text = subTotal.ToString("N2")
         lbValorServico.Text = taxa.ToString("N2")
         lbDesconto.Text = mesa.DescontoValor.ToString("N2")
         lbValorMesa.Text = total.ToString("N2")
@@ -382,6 +387,15 @@ Partial Public Class frmBar
 #End Region
 
 #Region " FECHAMENTO "
+
+    ''' <summary>Ctrl+A: the advances paid on the table (frmBarAdiantamento); its balance is shown again after.</summary>
+    Private Sub btnAdiantamento_Click(sender As Object, e As EventArgs) Handles btnAdiantamento.Click
+        If _numeroMesaAtual = 0 Then Return
+        Using frm As New frmBarAdiantamento(_numeroMesaAtual, GetAdiantamentos(_numeroMesaAtual))
+            frm.ShowDialog(Me)
+        End Using
+        AtualizarExibicaoMesa(CStr(_numeroMesaAtual))
+    End Sub
 
     Private Sub btnFecharMesa_Click(sender As Object, e As EventArgs) Handles btnFecharMesa.Click
         If _numeroMesaAtual <> 0 Then FecharMesas(New List(Of String) From {CStr(_numeroMesaAtual)}, If(GetMesa()?.NaoCobrar10, 0D, CDec(Sessao.GetTaxaServico())))

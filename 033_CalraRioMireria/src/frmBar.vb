@@ -294,8 +294,9 @@ Partial Public Class frmBar
                 AtualizarExibicaoMesa(id:=CStr(mesa.ID), lerMesaBD:=True, mesaTemp:=mesa)
                 ' Input fields reset only when the grid has rows. Cells(4) assumes the grid
                 ' has at least five columns.
+                ' The last row is asked for as the last visible one: Mono finds no row for DataGridViewElementStates.None.
                 If MesaItensDataGridView.RowCount > 0 Then
-                    MesaItensDataGridView.CurrentCell = MesaItensDataGridView.Rows(MesaItensDataGridView.Rows.GetLastRow(DataGridViewElementStates.None)).Cells(4)
+                    MesaItensDataGridView.CurrentCell = MesaItensDataGridView.Rows(MesaItensDataGridView.Rows.GetLastRow(DataGridViewElementStates.Visible)).Cells(4)
 
                     mQuantidadeBalanca = 1
                     Me.txtPesquisarMercadoria.Text = String.Empty

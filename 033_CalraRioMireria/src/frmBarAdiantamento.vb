@@ -40,8 +40,8 @@ Public Class frmBarAdiantamento
     Private Function GetControleMesaAdiantamentos() As ControleMesaAdiantamento
         Return New ControleMesaAdiantamento(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.BAR))
     End Function
-    Private Function GetControleMesa() As ControleMesa
-        Return New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.BAR))
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
+        Return New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.BAR))
     End Function
 
 #End Region
@@ -163,7 +163,7 @@ Public Class frmBarAdiantamento
         End If
         Dim tipoOrigem As String = IIf(MireriaConfig.Vendas_PesquisarPorComanda, "COMANDA", "MESA")
         Dim msg = $"Na {tipoOrigem} número {mAdiantamento.PedidoID} o adiantamento do cliente {mAdiantamento.ClienteNome} com forma de pagamento {mAdiantamento.Descricao} no valor de {mAdiantamento.ValorPago.ToString("0.00")}{formaCartao}, foi excluido."
-        Auditoria.Lancar(msg, vendedorCancelamento.Nome)
+        Util.Auditoria.Lancar(msg, vendedorCancelamento.Nome)
     End Sub
     ''' <summary>
     ''' Checks run in field order and stop at the first failure, focusing the offending control. TEF

@@ -24,5 +24,16 @@ Namespace Modelo
         Public Property ValorPagoTD As Decimal
         <IgnorarPropriedade>
         Public Property ValorPagoCartaoTD As Decimal
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A card payment (a table's advance by TEF): the brand, the amount, the installments and what the card paid.</summary>
+        Public Sub New(bandeira As String, valor As Decimal, parcelas As Integer, valorPagoCartao As Decimal)
+            Me.Bandeira = bandeira
+            Me.Valor = CStr(valor)
+            Me.Parcelas = parcelas
+            Me.ValorPagoCartaoTD = valorPagoCartao
+        End Sub
     End Class
 End Namespace

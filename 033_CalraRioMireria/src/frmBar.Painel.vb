@@ -226,6 +226,7 @@ Partial Public Class frmBar
 
     ''' <summary>The table's sums: items, service fee, discount, advances and what is left to pay.</summary>
     Private Sub ExibirTotalMesa(id As String, naoSetarFoco As Boolean, mesa As Mesa)
+        mesa.Itens.ForEach(Sub(i) i.PercentualServico = Sessao.GetTaxaServico())
         Dim subTotal = CDec(mesa.Itens.Where(Function(i) Not i.Cancelado).Sum(Function(i) i.ValorSubTotalItem))
         Dim taxa = If(mesa.NaoCobrar10, 0D, mesa.ValorTotalServico)
         Dim total = subTotal + taxa - mesa.DescontoValor
@@ -395,6 +396,25 @@ Partial Public Class frmBar
             frm.ShowDialog(Me)
         End Using
         AtualizarExibicaoMesa(CStr(_numeroMesaAtual))
+    End Sub
+
+    ''' <summary>Ctrl+D: the discount on the item chosen in the grid (frmBarDescontoItem); its price becomes the discounted one.</summary>
+    Private Sub btnDescontoItem_Click(sender As Object, e As EventArgs) Handles btnDescontoItem.Click
+        Dim item = TryCast(MesaItensDataGridView.CurrentRow?.DataBoundItem, MesaItem)
+        If item Is Nothing OrElse item.Cancelado Then Return
+        Using frm As New frmBarDescontoItem(item, CDec(item.PrecoVendido))
+            If frm.ShowDialog(Me) <> DialogResult.OK OrElse frm.Desconto = 0 Then Return
+            item.PrecoVendido = CDbl(frm.mPrecoBruto - frm.Desconto)
+        End Using
+        GetControleMesaItem().Atualizar(item)
+        AtualizarExibicaoMesa(CStr(_numeroMesaAtual))
+    End Sub
+
+    ''' <summary>Alt+M: the open tables (frmMesasAbertas), the one chosen shown here (ExibirMesaFromMesasAbertas).</summary>
+    Private Sub btnMesasAbertas_Click(sender As Object, e As EventArgs) Handles btnMesasAbertas.Click
+        Using frm As New frmMesasAbertas(GetControleMesa().BuscarTodos(), Me)
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub btnFecharMesa_Click(sender As Object, e As EventArgs) Handles btnFecharMesa.Click

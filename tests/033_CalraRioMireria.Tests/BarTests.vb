@@ -82,6 +82,8 @@ Partial Public Class InicioTests
     <Fact>
     Public Sub MesaAbertaNoPainelLancaDoisItensEFechaEmDinheiro()
         PrepararCaixa()
+        ' The table's attendant: a seller of the register (the order is his).
+        LogarOperador()
         Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
         Dim cafe = SentarMercadoria(5D), pao = SentarMercadoria(7.5D)
         Dim total As String = Nothing

@@ -70,7 +70,7 @@ Partial Public Class frmBarDelivery
     ''' <summary>
     ''' Orders use the Normal price table until another table is chosen.
     ''' </summary>
-    Private mTabelaPreco As Tipos.Preco = Tipos.Preco.Normal
+    Private mTabelaPreco As Global.Mireria.Configuracao.Modelos.Tipos.Preco = Global.Mireria.Configuracao.Modelos.Tipos.Preco.Normal
 
     Dim LiberarFoco As Boolean = True
 
@@ -104,8 +104,7 @@ Partial Public Class frmBarDelivery
     End Sub
 
     Private Sub ObterFoco()
-
-
+        Me.Focus()
     End Sub
 
 #Region "Controles"
@@ -245,6 +244,635 @@ Partial Public Class frmBarDelivery
 
         Return mControleMesaItemAcomp
     End Function
+
+#End Region
+
+#Region "Lançamento"
+
+    Private components As System.ComponentModel.IContainer
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Dim listaAtendentes As List(Of Vendedor)
+    Private mAtendente As Vendedor
+    Private mCliente As Cliente
+    Private mItens As New List(Of PedidoItem)
+    Private mMercadoria As Mercadoria
+    Private mUltimoPedido As Pedido
+
+    Private Sub frmBarDelivery_Load(sender As Object, e As EventArgs) Handles Me.Load
+        listaAtendentes = DataManager.Util.ControleFactory(Of Vendedor).GetLocal.BuscarTodos()
+        ' The deliverers are the staff of function 2, as frmBarDeliveryConfirmar offers them.
+        Dim entregadores As New List(Of Vendedor) From {New Vendedor With {.ID = 0, .Nome = String.Empty}}
+        entregadores.AddRange(listaAtendentes.Where(Function(f) f.CodigoFuncao = 2))
+        cbEntregador.DataSource = entregadores
+        cbEntregador.DisplayMember = "Nome"
+        cbEntregador.ValueMember = "ID"
+        cbTabelaPreco.SelectedIndex = 0
+        AtualizarCadastros()
+        IniciarIdentificadorChamadas()
+        AtualizarTotais()
+        txtAtendente.Select()
+    End Sub
+
+    ''' <summary>F6: the phones the phone box completes from.</summary>
+    Private Sub AtualizarCadastros()
+        txtTelefone.AutoCompleteCustomSource.Clear()
+        txtTelefone.AutoCompleteCustomSource.AddRange(DataManager.Util.ControleFactory(Of Cliente).GetLocal.BuscarTodos().Where(Function(c) Not String.IsNullOrEmpty(c.Fone)).Select(Function(c) c.Fone).ToArray())
+    End Sub
+
+    Private Sub IniciarIdentificadorChamadas()
+        If Not MireriaConfig.Modulos_IdentificadorChamadasHabilitar Then Return
+        objBina = New API()
+        objBina.Porta = MireriaConfig.Modulos_IdentificadorChamadasPorta
+        objBina.IniciarMonitoramento()
+    End Sub
+
+    Private Sub frmBarDelivery_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If confirmarCancelamento AndAlso mItens.Any(Function(i) Not i.Cancelado) AndAlso
+            MessageBox.Show("Cancelar o pedido em lançamento?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub frmBarDelivery_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler Fiscal.NFCeImpressora.NFCeImpressora.ImpresaoFinalizada, AddressOf ObterFoco
+        If objBina IsNot Nothing Then
+            objBina.FinalizarMonitoramento()
+            objBina.Desconectar()
+            objBina = Nothing
+        End If
+        ligacaoRecebidaNotify.Visible = False
+    End Sub
+
+    <Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function SetForegroundWindow(ByVal hWnd As IntPtr) As Boolean
+    End Function
+
+    <Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
+    End Function
+
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        ' As frmBarLancamento: the form comes back once after something sets LiberarFoco to False.
+        If LiberarFoco = False Then
+            Timer1.Enabled = False
+            SetForegroundWindow(Me.Handle)
+            ShowWindow(Me.Handle, 5)
+            LiberarFoco = True
+        End If
+    End Sub
+
+    Private Sub frmBarDelivery_Deactivate(sender As Object, e As EventArgs) Handles Me.Deactivate
+        Timer1.Enabled = True
+    End Sub
+
+    Private Sub frmBarDelivery_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        Select Case e.KeyCode
+            Case Keys.F3
+                btnFinalizarPedido_Click(btnFinalizarPedido, EventArgs.Empty)
+            Case Keys.F6
+                AtualizarCadastros()
+            Case Keys.F7
+                btnConsultaPreco_Click(btnConsultaPreco, EventArgs.Empty)
+            Case Keys.F10
+                txtObservacao.Select()
+            Case Keys.F12
+                ' The caller opens the delivery manager when the form closes with this flag on.
+                AbrirGerenciamento = True
+                Me.Close()
+            Case Else
+                Return
+        End Select
+        e.Handled = True
+    End Sub
+
+    Private Sub frmBarDelivery_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+        If e.Alt AndAlso e.KeyCode = Keys.B Then
+            Using frm As New frmBarBairroTaxaEntrega
+                If frm.ShowDialog(Me) = DialogResult.OK Then
+                    chTaxadeEntrega.Checked = False
+                    txtTaxadeEntrega.Text = frm.TaxaSelecionada.ToString("N2")
+                    AtualizarTotais()
+                End If
+            End Using
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub frmBarDelivery_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
+        ' Enter moves between the boxes (each box's own handler); the form swallows the beep.
+        If e.KeyChar = ChrW(Keys.Enter) Then e.Handled = True
+    End Sub
+
+    Private Sub txtEndenrecoEntrega_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtEndenrecoEntrega.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True
+            txtPontoReferencia.Select()
+        End If
+    End Sub
+
+    Private Sub txtPontoReferencia_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPontoReferencia.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True
+            txtMercadoria.Select()
+        End If
+    End Sub
+
+    Private Sub txtPontoReferencia_Leave(sender As Object, e As EventArgs) Handles txtPontoReferencia.Leave
+        txtPontoReferencia.Text = txtPontoReferencia.Text.Trim()
+    End Sub
+
+    Private Sub txtObservacao_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtObservacao.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True
+            txtQuantidade.Select()
+        End If
+    End Sub
+
+    Private Sub cbEntregador_KeyDown(sender As Object, e As KeyEventArgs) Handles cbEntregador.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            btnFinalizarPedido.Select()
+        End If
+    End Sub
+
+    Private Sub cbTabelaPreco_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbTabelaPreco.SelectedIndexChanged
+        Dim tabelas = {Global.Mireria.Configuracao.Modelos.Tipos.Preco.Normal, Global.Mireria.Configuracao.Modelos.Tipos.Preco.A,
+                       Global.Mireria.Configuracao.Modelos.Tipos.Preco.B, Global.Mireria.Configuracao.Modelos.Tipos.Preco.C}
+        mTabelaPreco = tabelas(Math.Max(cbTabelaPreco.SelectedIndex, 0))
+    End Sub
+
+#End Region
+
+#Region "Atendente"
+
+    ''' <summary>
+    ''' Looks the code up in the unfiltered list loaded on Load. An unknown code clears the text and
+    ''' sends focus back to the box.
+    ''' </summary>
+    Private Sub SelecionarAtendente(ByVal id As Integer)
+        Dim vendedores As List(Of Vendedor) = listaAtendentes.Where(Function(f) f.ID = id).ToList()
+
+        If vendedores.Count = 0 Then
+            MessageBox.Show("Não existe usuário cadastrado com o código informado, favor selecionar um código válido.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            txtAtendente.Text = String.Empty
+            txtAtendente.Focus()
+        Else
+            lbAtendenteNome.Text = vendedores.Item(0).Nome
+            mAtendente = vendedores.Item(0)
+            vendedores = Nothing
+        End If
+    End Sub
+
+    Private Sub txtAtendente_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtAtendente.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            If IsNumeric(txtAtendente.Text) Then
+                SelecionarAtendente(txtAtendente.Text)
+            End If
+        End If
+        ' Lets through only backspace (8) and the digits 0-9 (48-57). Enter is also swallowed
+        ' after the lookup above.
+        If ((Asc(e.KeyChar) <> 8) AndAlso ((Asc(e.KeyChar) < 48) Or (Asc(e.KeyChar) > 57))) Then
+            e.Handled = True
+        End If
+
+    End Sub
+
+    Private Sub txtAtendente_Leave(sender As Object, e As EventArgs) Handles txtAtendente.Leave
+        If IsNumeric(txtAtendente.Text) Then
+            SelecionarAtendente(txtAtendente.Text)
+        Else
+            MessageBox.Show("Selecione o atendente", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            txtAtendente.Focus()
+        End If
+
+    End Sub
+
+#End Region
+
+#Region "Cliente e identificador de chamadas"
+
+    ''' <summary>The client of the phone (DDD and number): its main phone, else one of its contacts.</summary>
+    Private Shared Function BuscarClientePorFone(fone As String) As Cliente
+        Dim cliente = DataManager.Util.ControleFactory(Of Cliente).GetLocal.BuscarByField("Fone", fone).FirstOrDefault()
+        If cliente Is Nothing AndAlso fone.Length > 2 Then
+            Dim contato = DataManager.Util.ControleFactory(Of ClienteFone).GetLocal.BuscarAlternativo("DDD = @ddd AND Fone = @fone",
+                New Dictionary(Of String, Object) From {{"@ddd", fone.Substring(0, 2)}, {"@fone", fone.Substring(2)}}).FirstOrDefault()
+            If contato IsNot Nothing Then cliente = DataManager.Util.ControleFactory(Of Cliente).GetLocal.BuscarById(contato.CodigoCliente)
+        End If
+        Return cliente
+    End Function
+
+    ''' <summary>Looks the phone's client up in the background (BgWorkerTelefoneChamado).</summary>
+    Private Sub PesquisarTelefone()
+        Dim fone = txtTelefone.Text.GetApenasNumeros().TrimStart("0"c)
+        If fone = String.Empty OrElse BgWorkerTelefoneChamado.IsBusy Then Return
+        BgWorkerTelefoneChamado.RunWorkerAsync(fone)
+    End Sub
+
+    Private Sub BgWorkerTelefoneChamado_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles BgWorkerTelefoneChamado.DoWork
+        Dim fone = CStr(e.Argument)
+        Dim cliente = BuscarClientePorFone(fone)
+        Dim ultimo As Pedido = Nothing
+        Dim itens As New List(Of PedidoItem)
+        If cliente IsNot Nothing Then
+            ultimo = GetControlePedido.BuscarAlternativo("ClienteID = @cliente AND TeleEntrega = @tele",
+                New Dictionary(Of String, Object) From {{"@cliente", cliente.ID}, {"@tele", True}}).OrderByDescending(Function(p) p.ID).FirstOrDefault()
+            If ultimo IsNot Nothing Then itens = GetControlePedidoItem.BuscarByField("PedidoID", ultimo.ID).Where(Function(i) Not i.Cancelado).ToList()
+        End If
+        Me.Invoke(New MethodInvoker(Sub() PreencherCliente(fone, cliente, ultimo, itens)))
+    End Sub
+
+    Private Sub PreencherCliente(fone As String, cliente As Cliente, ultimo As Pedido, itens As List(Of PedidoItem))
+        mCliente = cliente
+        mUltimoPedido = ultimo
+        dgUltimoPedido.Rows.Clear()
+        If cliente Is Nothing Then
+            txtCliente.Text = String.Empty
+            txtEndenrecoEntrega.Text = String.Empty
+            txtPontoReferencia.Text = String.Empty
+            txtCliente.Select()
+            Return
+        End If
+        txtTelefone.Text = fone
+        txtCliente.Text = cliente.NomeFantasia
+        txtEndenrecoEntrega.Text = String.Join(", ", {cliente.Endereco, cliente.EnderecoNumero, cliente.Bairro}.Where(Function(p) Not String.IsNullOrWhiteSpace(p)))
+        txtPontoReferencia.Text = cliente.PontoReferencia
+        ' The fee of the client's neighbourhood, as Alt+B would pick it.
+        Dim bairroCliente = DataManager.Util.ControleFactory(Of Bairro).GetLocal.BuscarByField(Bairro.Campos.Bairro, cliente.Bairro).FirstOrDefault()
+        If bairroCliente IsNot Nothing AndAlso Not chTaxadeEntrega.Checked AndAlso Not chClienteVemRetirar.Checked Then txtTaxadeEntrega.Text = bairroCliente.TaxaEntrega.ToString("N2")
+        For Each item In itens
+            dgUltimoPedido.Rows.Add(item.MercadoriaID, item.DescricaoItem, item.Quantidade)
+        Next
+        AtualizarTotais()
+        txtMercadoria.Select()
+    End Sub
+
+    Private Sub txtTelefone_KeyDown(sender As Object, e As KeyEventArgs) Handles txtTelefone.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            PesquisarTelefone()
+        End If
+    End Sub
+
+    Private Sub txtTelefone_KeyUp(sender As Object, e As KeyEventArgs) Handles txtTelefone.KeyUp
+        ' A new number forgets the client found for the old one.
+        If mCliente IsNot Nothing AndAlso txtTelefone.Text.GetApenasNumeros() <> mCliente.Fone Then
+            mCliente = Nothing
+            mUltimoPedido = Nothing
+            dgUltimoPedido.Rows.Clear()
+        End If
+    End Sub
+
+    Private Sub txtTelefone_Leave(sender As Object, e As EventArgs) Handles txtTelefone.Leave
+        If mCliente Is Nothing Then PesquisarTelefone()
+    End Sub
+
+    Private Sub txtCliente_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCliente.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            txtEndenrecoEntrega.Select()
+        End If
+    End Sub
+
+    Private Sub txtCliente_Leave(sender As Object, e As EventArgs) Handles txtCliente.Leave
+        txtCliente.Text = txtCliente.Text.Trim().ToUpper()
+    End Sub
+
+    Private Sub btnClienteEditar_Click(sender As Object, e As EventArgs) Handles btnClienteEditar.Click
+        Dim fone = txtTelefone.Text.GetApenasNumeros()
+        Using frm = If(mCliente IsNot Nothing, New frmClienteCadastro(mCliente, False),
+                       New frmClienteCadastro(If(fone.Length > 2, fone.Substring(0, 2), ""), If(fone.Length > 2, fone.Substring(2), fone), "", txtCliente.Text, frmClienteCadastro.TipoCadastro.NORMAL))
+            If frm.ShowDialog(Me) = DialogResult.OK AndAlso frm.GetClienteSelecionado IsNot Nothing Then
+                txtTelefone.Text = frm.GetClienteSelecionado.Fone
+                mCliente = Nothing
+                PesquisarTelefone()
+            End If
+        End Using
+    End Sub
+
+    Private Sub objBina_LigacaoRecebida(ligacao As Dictionary(Of String, String)) Handles objBina.LigacaoRecebida
+        Dim chave = MireriaConfig.Modulos_IdentificadorChamadas_TipoRetono.ToString()
+        Dim numero = If(ligacao.ContainsKey(chave), ligacao(chave), ligacao("telefoneCompleto")).TrimStart("0"c)
+        ' The device's thread: the grid and the balloon belong to the form's.
+        Me.BeginInvoke(New MethodInvoker(Sub()
+                                             dgLigacoesRecebidas.Rows.Insert(0, numero)
+                                             txtFoneIdentificador.Text = numero
+                                             ligacaoRecebidaNotify.BalloonTipTitle = "Ligação recebida"
+                                             ligacaoRecebidaNotify.BalloonTipText = numero
+                                             ligacaoRecebidaNotify.ShowBalloonTip(5000)
+                                         End Sub))
+    End Sub
+
+    Private Sub objBina_StatusRetorno(retorno As Dictionary(Of String, String)) Handles objBina.StatusRetorno
+        Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show(retorno("descricao"), "Identificador de chamadas", MessageBoxButtons.OK, MessageBoxIcon.Information)))
+    End Sub
+
+    Private Sub objBina_LogBufferIdetificadorChamadas(buffer As String) Handles objBina.LogBufferIdetificadorChamadas
+        If Not IsHandleCreated Then Return
+        Me.BeginInvoke(New MethodInvoker(Sub() txtBinaLOG.AppendText(buffer & Environment.NewLine)))
+    End Sub
+
+    Private Sub AtenderLigacao(numero As String)
+        If String.IsNullOrEmpty(numero) Then Return
+        txtTelefone.Text = numero
+        mCliente = Nothing
+        PesquisarTelefone()
+    End Sub
+
+    Private Sub dgLigacoesRecebidas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgLigacoesRecebidas.CellClick
+        If e.RowIndex < 0 Then Return
+        AtenderLigacao(CStr(dgLigacoesRecebidas.Rows(e.RowIndex).Cells(telefone.Index).Value))
+    End Sub
+
+    Private Sub ligacaoRecebidaNotify_Click(sender As Object, e As EventArgs) Handles ligacaoRecebidaNotify.Click
+        Me.Activate()
+        AtenderLigacao(txtFoneIdentificador.Text)
+    End Sub
+
+    Private Sub btnLigar_Click(sender As Object, e As EventArgs) Handles btnLigar.Click
+        If objBina Is Nothing Then
+            MessageBox.Show("O identificador de chamadas não está habilitado.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+        objBina.Discar(txtTelefone.Text.GetApenasNumeros())
+    End Sub
+
+#End Region
+
+#Region "Itens"
+
+    Private Function PrecoDaTabela(mercadoria As Mercadoria) As Decimal
+        Select Case mTabelaPreco
+            Case Global.Mireria.Configuracao.Modelos.Tipos.Preco.A : Return mercadoria.PrecoA
+            Case Global.Mireria.Configuracao.Modelos.Tipos.Preco.B : Return mercadoria.PrecoB
+            Case Global.Mireria.Configuracao.Modelos.Tipos.Preco.C : Return mercadoria.PrecoC
+            Case Else : Return mercadoria.PrecoVenda
+        End Select
+    End Function
+
+    Private Function BuscarMercadoria(codigo As String) As Mercadoria
+        codigo = codigo.Trim()
+        If codigo = String.Empty Then Return Nothing
+        If IsNumeric(codigo) AndAlso codigo.Length < 10 Then
+            Dim porId = GetControleMercadoriaRemoto.BuscarById(CInt(codigo))
+            If porId IsNot Nothing Then Return porId
+        End If
+        Return GetControleMercadoriaRemoto.BuscarByField("CodigoBarra", codigo).FirstOrDefault()
+    End Function
+
+    Private Sub txtMercadoria_KeyDown(sender As Object, e As KeyEventArgs) Handles txtMercadoria.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            If txtMercadoria.Text.Trim() = String.Empty Then
+                cbTipoPagamento.Select()
+            ElseIf SelecionarMercadoria() Then
+                txtQuantidade.Select()
+            End If
+        End If
+    End Sub
+
+    Private Sub txtMercadoria_Leave(sender As Object, e As EventArgs) Handles txtMercadoria.Leave
+        If txtMercadoria.Text.Trim() <> String.Empty AndAlso (mMercadoria Is Nothing OrElse CStr(mMercadoria.ID) <> txtMercadoria.Text.Trim()) Then SelecionarMercadoria()
+    End Sub
+
+    Private Function SelecionarMercadoria() As Boolean
+        mMercadoria = BuscarMercadoria(txtMercadoria.Text)
+        If mMercadoria Is Nothing Then
+            MessageBox.Show("Produto não encontrado.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            lbValorItem.Text = "0,00"
+            txtMercadoria.SelectAll()
+            Return False
+        End If
+        lbValorItem.Text = PrecoDaTabela(mMercadoria).ToString("N2")
+        ToolTip1.SetToolTip(txtMercadoria, mMercadoria.Descricao)
+        Return True
+    End Function
+
+    Private Sub txtQuantidade_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtQuantidade.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True
+            If mMercadoria Is Nothing AndAlso Not SelecionarMercadoria() Then Return
+            Dim quantidade As Decimal
+            If Not Decimal.TryParse(txtQuantidade.Text, quantidade) OrElse quantidade <= 0 Then
+                MessageBox.Show("Quantidade inválida.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Return
+            End If
+            AdicionarItem(mMercadoria, quantidade, txtObservacao.Text.Trim())
+            mMercadoria = Nothing
+            txtMercadoria.Text = String.Empty
+            txtObservacao.Text = String.Empty
+            txtQuantidade.Text = "1"
+            lbValorItem.Text = "0,00"
+            txtMercadoria.Select()
+        ElseIf Not Char.IsDigit(e.KeyChar) AndAlso e.KeyChar <> ChrW(Keys.Back) AndAlso e.KeyChar <> ","c Then
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub txtQuantidade_Leave(sender As Object, e As EventArgs) Handles txtQuantidade.Leave
+        Dim quantidade As Decimal
+        If Not Decimal.TryParse(txtQuantidade.Text, quantidade) OrElse quantidade <= 0 Then txtQuantidade.Text = "1"
+    End Sub
+
+    Private Sub AdicionarItem(mercadoria As Mercadoria, quantidade As Decimal, observacao As String)
+        Dim preco = PrecoDaTabela(mercadoria)
+        Dim item As New PedidoItem With {.MercadoriaID = mercadoria.ID, .DescricaoItem = mercadoria.Descricao, .Quantidade = quantidade,
+            .Preco = preco, .PrecoBruto = preco, .SubTotal = Math.Round(preco * quantidade, 2), .ObservacaoItem = observacao, .Observacao = observacao,
+            .guid_item = Guid.NewGuid().ToString(), .DataHoraDigitacao = Now, .TipoPrecoItem = cbTabelaPreco.Text, .Indice = mItens.Count + 1,
+            .AtendenteItemID = If(mAtendente Is Nothing, 0, mAtendente.ID), .AtendenteItemNome = If(mAtendente Is Nothing, Nothing, mAtendente.Nome), .Mercadoria = mercadoria}
+        mItens.Add(item)
+        dgMercadorias.Rows.Add(item.Indice, mercadoria.ID, item.DescricaoItem, quantidade, preco.ToString("N2"), item.SubTotal.ToString("N2"), False, Nothing, item.guid_item, observacao)
+        AtualizarTotais()
+    End Sub
+
+    Private Sub btnCancelarItem_Click(sender As Object, e As EventArgs) Handles btnCancelarItem.Click
+        If dgMercadorias.CurrentRow Is Nothing Then Return
+        Dim guid = CStr(dgMercadorias.CurrentRow.Cells(GUIDItem.Index).Value)
+        Dim item = mItens.FirstOrDefault(Function(i) i.guid_item = guid)
+        If item Is Nothing OrElse item.Cancelado Then Return
+        item.Cancelado = True
+        dgMercadorias.CurrentRow.Cells(Cancelado.Index).Value = True
+        dgMercadorias.CurrentRow.DefaultCellStyle.ForeColor = Color.Red
+        AtualizarTotais()
+    End Sub
+
+    Private Sub btnConsultaPreco_Click(sender As Object, e As EventArgs) Handles btnConsultaPreco.Click
+        Using frm As New frmPesquisa()
+            If frm.ShowDialog(Me) = DialogResult.OK AndAlso Not String.IsNullOrEmpty(frm.IDMercadoriaSelecionada) Then
+                txtMercadoria.Text = frm.IDMercadoriaSelecionada
+                If SelecionarMercadoria() Then txtQuantidade.Select()
+            End If
+        End Using
+    End Sub
+
+    Private Sub btnRepetirUltimoPedido_Click(sender As Object, e As EventArgs) Handles btnRepetirUltimoPedido.Click
+        For Each linha As DataGridViewRow In dgUltimoPedido.Rows
+            Dim mercadoria = GetControleMercadoriaRemoto.BuscarById(CInt(linha.Cells(codMercadoria.Index).Value))
+            If mercadoria IsNot Nothing Then AdicionarItem(mercadoria, CDec(linha.Cells(qtde.Index).Value), String.Empty)
+        Next
+    End Sub
+
+    Private Function TaxaEntrega() As Decimal
+        Dim taxa As Decimal
+        If chTaxadeEntrega.Checked OrElse chClienteVemRetirar.Checked OrElse Not Decimal.TryParse(txtTaxadeEntrega.Text, taxa) Then Return 0
+        Return taxa
+    End Function
+
+    Private Function SubTotal() As Decimal
+        Return mItens.Where(Function(i) Not i.Cancelado).Sum(Function(i) i.SubTotal)
+    End Function
+
+    Private Sub AtualizarTotais()
+        lbSubTotal.Text = "Sub Total:  " & SubTotal().ToString("N2")
+        lbTotalaPagar.Text = "Total a pagar " & (SubTotal() + TaxaEntrega()).ToString("N2")
+    End Sub
+
+    Private Sub txtTaxadeEntrega_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtTaxadeEntrega.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            e.Handled = True
+            AtualizarTotais()
+            txtMercadoria.Select()
+        ElseIf Not Char.IsDigit(e.KeyChar) AndAlso e.KeyChar <> ChrW(Keys.Back) AndAlso e.KeyChar <> ","c Then
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub txtTaxadeEntrega_Leave(sender As Object, e As EventArgs) Handles txtTaxadeEntrega.Leave
+        Dim taxa As Decimal
+        Decimal.TryParse(txtTaxadeEntrega.Text, taxa)
+        txtTaxadeEntrega.Text = taxa.ToString("N2")
+        AtualizarTotais()
+    End Sub
+
+    Private Sub chTaxadeEntrega_CheckedChanged(sender As Object, e As EventArgs) Handles chTaxadeEntrega.CheckedChanged
+        txtTaxadeEntrega.Enabled = Not chTaxadeEntrega.Checked AndAlso Not chClienteVemRetirar.Checked
+        AtualizarTotais()
+    End Sub
+
+    Private Sub chClienteVemRetirar_CheckedChanged(sender As Object, e As EventArgs) Handles chClienteVemRetirar.CheckedChanged
+        ' Picked up at the store: no address, no deliverer and no fee.
+        txtTaxadeEntrega.Enabled = Not chTaxadeEntrega.Checked AndAlso Not chClienteVemRetirar.Checked
+        txtEndenrecoEntrega.Enabled = Not chClienteVemRetirar.Checked
+        cbEntregador.Enabled = Not chClienteVemRetirar.Checked
+        AtualizarTotais()
+    End Sub
+
+#End Region
+
+#Region "Fechamento"
+
+    Private Sub cbTipoPagamento_KeyDown(sender As Object, e As KeyEventArgs) Handles cbTipoPagamento.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            If cbTipoPagamento.Text = "1" Then txtFechamentoValorPago.Select() Else cbEntregador.Select()
+        End If
+    End Sub
+
+    Private Sub cbTipoPagamento_Leave(sender As Object, e As EventArgs) Handles cbTipoPagamento.Leave
+        ' 1 - Dinheiro, 2 - Cartão: only cash asks what the change is for.
+        If cbTipoPagamento.Text <> "1" AndAlso cbTipoPagamento.Text <> "2" Then cbTipoPagamento.Text = "1"
+        txtFechamentoValorPago.Enabled = cbTipoPagamento.Text = "1"
+        If Not txtFechamentoValorPago.Enabled Then txtFechamentoValorPago.Text = String.Empty
+    End Sub
+
+    Private Sub txtFechamentoValorPago_KeyDown(sender As Object, e As KeyEventArgs) Handles txtFechamentoValorPago.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            cbEntregador.Select()
+        End If
+    End Sub
+
+    Private Sub txtFechamentoValorPago_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtFechamentoValorPago.KeyPress
+        If Not Char.IsDigit(e.KeyChar) AndAlso e.KeyChar <> ChrW(Keys.Back) AndAlso e.KeyChar <> ","c Then e.Handled = True
+    End Sub
+
+    Private Sub txtFechamentoValorPago_Leave(sender As Object, e As EventArgs) Handles txtFechamentoValorPago.Leave
+        Dim valor As Decimal
+        If txtFechamentoValorPago.Text.Trim() = String.Empty Then Return
+        If Not Decimal.TryParse(txtFechamentoValorPago.Text, valor) OrElse valor < SubTotal() + TaxaEntrega() Then
+            MessageBox.Show("O troco deve ser para um valor maior ou igual ao total do pedido.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            txtFechamentoValorPago.Text = String.Empty
+        Else
+            txtFechamentoValorPago.Text = valor.ToString("N2")
+        End If
+    End Sub
+
+    Private Sub btnFinalizarPedido_Click(sender As Object, e As EventArgs) Handles btnFinalizarPedido.Click
+        Dim aviso As String = Nothing
+        If mAtendente Is Nothing Then
+            aviso = "Informe o atendente."
+        ElseIf txtCliente.Text.Trim() = String.Empty Then
+            aviso = "Informe o cliente."
+        ElseIf Not chClienteVemRetirar.Checked AndAlso txtEndenrecoEntrega.Text.Trim() = String.Empty Then
+            aviso = "Informe o endereço de entrega."
+        ElseIf Not mItens.Any(Function(i) Not i.Cancelado) Then
+            aviso = "Lance ao menos um item."
+        End If
+        If aviso IsNot Nothing Then
+            MessageBox.Show(aviso, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+
+        ' frmBarDeliveryConfirmar confirms the deliverer (the one chosen here comes preselected).
+        Dim entregador = 0
+        If Not chClienteVemRetirar.Checked Then
+            Using frm As New frmBarDeliveryConfirmar(If(cbEntregador.SelectedValue Is Nothing, 0, CInt(cbEntregador.SelectedValue)))
+                If frm.ShowDialog(Me) <> DialogResult.OK Then Return
+                entregador = CInt(frm.GetAtendente())
+            End Using
+        End If
+
+        Dim total = SubTotal() + TaxaEntrega()
+        Dim pago As Decimal
+        Decimal.TryParse(txtFechamentoValorPago.Text, pago)
+        Dim pedido As New Pedido With {.ClienteID = If(mCliente Is Nothing, 0, mCliente.ID), .VendedorID = mAtendente.ID, .EntregadorCodigo = entregador,
+            .DataVenda = Today, .HoraVenda = Now, .DataFatura = Today, .TipoPrecoVenda = cbTabelaPreco.Text, .TeleEntrega = True,
+            .BarNomeCliente = txtCliente.Text.Trim(), .CNPJ_CPF = If(mCliente Is Nothing, Nothing, mCliente.CNPJ),
+            .Mensagem = String.Join(" - ", {txtEndenrecoEntrega.Text.Trim(), txtPontoReferencia.Text.Trim(), txtTelefone.Text.Trim()}.Where(Function(p) p <> String.Empty)),
+            .Acrescimo = TaxaEntrega(), .ValorProd = SubTotal(), .ValorTotal = total, .Troco = If(pago > total, pago - total, 0),
+            .LancamentoUsuario = mAtendente.Nome, .LancamentoDataHora = Now,
+            .Observacao = If(cbTipoPagamento.Text = "2", "2 - Cartão", "1 - Dinheiro")}
+        pedido.ID = GetControlePedido.Inserir(pedido)
+        For Each item In mItens
+            item.PedidoID = pedido.ID
+            GetControlePedidoItem.Inserir(item)
+        Next
+        mUltimoPedido = pedido
+        LimparPedido()
+    End Sub
+
+    Private Sub LimparPedido()
+        mItens.Clear()
+        dgMercadorias.Rows.Clear()
+        dgUltimoPedido.Rows.Clear()
+        mCliente = Nothing
+        mMercadoria = Nothing
+        For Each caixa In {txtTelefone, txtCliente, txtEndenrecoEntrega, txtPontoReferencia, txtMercadoria, txtObservacao, txtFechamentoValorPago}
+            caixa.Text = String.Empty
+        Next
+        txtQuantidade.Text = "1"
+        txtTaxadeEntrega.Text = "0,00"
+        chTaxadeEntrega.Checked = False
+        chClienteVemRetirar.Checked = False
+        cbTipoPagamento.Text = "1"
+        If cbEntregador.Items.Count > 0 Then cbEntregador.SelectedIndex = 0
+        AtualizarTotais()
+        txtTelefone.Select()
+    End Sub
+
+    Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
+        If confirmarCancelamento AndAlso mItens.Any() AndAlso
+            MessageBox.Show("Cancelar o pedido em lançamento?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Return
+        LimparPedido()
+    End Sub
 
 #End Region
 

@@ -72,7 +72,7 @@ Public Class frmBarDeliveryConfirmar
 
     Private Function GetControleVendedor() As ControleVendedor
         If mControleVendedor Is Nothing Then
-            mControleVendedor = New ControleVendedor(StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, TipoLocal.Servidor))
+            mControleVendedor = New ControleVendedor(StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, TipoLocal.Remoto))
         End If
 
         Return mControleVendedor
@@ -80,7 +80,7 @@ Public Class frmBarDeliveryConfirmar
 
     Private Function GetControleMercadoria() As ControleMercadoria
         If mControleMercadoria Is Nothing Then
-            mControleMercadoria = New ControleMercadoria(StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, TipoLocal.Servidor))
+            mControleMercadoria = New ControleMercadoria(StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, TipoLocal.Remoto))
         End If
 
 
@@ -89,28 +89,12 @@ Public Class frmBarDeliveryConfirmar
 
     Private Function GetControleCliente() As ControleCliente
         If mControleCliente Is Nothing Then
-            mControleCliente = New ControleCliente(StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, TipoLocal.Servidor))
+            mControleCliente = New ControleCliente(StringConexaoFactory.GetStringConexao(MireriaConfig.ServidorTipo, TipoLocal.Remoto))
         End If
 
         Return mControleCliente
     End Function
 
-    ''' <summary>
-    ''' Looks the code up in the unfiltered list loaded by the constructor. An unknown code clears
-    ''' the text and sends focus back to the combo.
-    ''' </summary>
-    Private Sub SelecionarAtendente(ByVal id As Integer)
-        Dim vendedores As List(Of Vendedor) = listaAtendentes.Where(Function(f) f.ID = id).ToList()
-
-        If vendedores.Count = 0 Then
-            MessageBox.Show("Não existe usuário cadastrado com o código informado, favor selecionar um código válido.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            cbAtendente.Text = String.Empty
-            cbAtendente.Focus()
-        Else
-            lbAtendenteNome.Text = vendedores.Item(0).Nome
-            vendedores = Nothing
-        End If
-    End Sub
     ''' <summary>
     ''' Returns the ID of the selected entry as text, because the combo's ValueMember is "ID"; the
     ''' blank first entry gives "0".
@@ -157,30 +141,6 @@ Public Class frmBarDeliveryConfirmar
         Else
             DialogResult = DialogResult.OK
         End If
-    End Sub
-
-    Private Sub txtAtendente_KeyPress_1(sender As Object, e As KeyPressEventArgs)
-        If e.KeyChar = ChrW(Keys.Enter) Then
-            If IsNumeric(cbAtendente.Text) Then
-                SelecionarAtendente(cbAtendente.Text)
-            End If
-        End If
-        ' Lets through only backspace (8) and the digits 0-9 (48-57). Enter is also swallowed
-        ' after the lookup above.
-        If ((Asc(e.KeyChar) <> 8) AndAlso ((Asc(e.KeyChar) < 48) Or (Asc(e.KeyChar) > 57))) Then
-            e.Handled = True
-        End If
-
-    End Sub
-
-    Private Sub txtAtendente_Leave_1(sender As Object, e As EventArgs)
-        If IsNumeric(cbAtendente.Text) Then
-            SelecionarAtendente(cbAtendente.Text)
-        Else
-            MessageBox.Show("Selecione o atendente", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            cbAtendente.Focus()
-        End If
-
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click

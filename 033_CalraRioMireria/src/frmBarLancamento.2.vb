@@ -368,7 +368,7 @@ Partial Public Class frmBarLancamento
                 dgMercadoriasNaMesa.EndEdit()
                 row = dgMercadoriasNaMesa.Rows.Cast(Of Object)() _
                 .Select(Function(linha) DirectCast(linha, DataGridViewRow)) _
-                .Where(Function(linha) linha.Cells(dgMercadoriasNaMesa_GUIDItem.Name).Value = item.GUIDItem) _
+                .Where(Function(linha) linha.Cells(GUIDItemMesa.Name).Value = item.GUIDItem) _
                 .Select(Function(linha) linha) _
                 .FirstOrDefault
                 grid = dgMercadoriasNaMesa
@@ -411,12 +411,12 @@ Partial Public Class frmBarLancamento
     End Function
 
     ''' <summary>
-    ''' Standard notes are matched by comparing RestauranteObservacao.Codigo with the product
-    ''' ID. An unloaded list counts as no notes.
+    ''' Standard notes are matched on the product's group, as the touch screen does. An unloaded
+    ''' list counts as no notes.
     ''' </summary>
     Private Function PossuiObservacaoPadrao(mercadoriaBuscada As Mercadoria) As Boolean
         If Not mListaObservacoesPadrao Is Nothing Then
-            If mListaObservacoesPadrao.Where(Function(c) c.Codigo = mercadoriaBuscada.ID).Count > 0 Then
+            If mListaObservacoesPadrao.Where(Function(c) c.Grupo = mercadoriaBuscada.Grupo).Count > 0 Then
                 Return True
             End If
         End If

@@ -62,7 +62,7 @@ Partial Public Class frmBarLancamento
     Private mBloqueado As Boolean = False
     Private mControleMesaConfig As ControleMesaConfig
     Private mControleMesaItem As ControleMesaItem
-    Private mControleMesa As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
     Private mControleMercadoriaLoja As ControleMercadoriaLoja
     Private mControleMercadoriaLojaRemoto As ControleMercadoriaLoja
     Private mControleMercadoriaRemoto As ControleMercadoria
@@ -81,8 +81,12 @@ Partial Public Class frmBarLancamento
     Private LiberarFoco As Boolean = True
     Private bloquearValidacaoAtendente As Boolean = False
 
-    Private Sub frmBar_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Declare Function SetForegroundWindow Lib "user32.dll" (ByVal hWnd As IntPtr) As Boolean
+    Private Declare Function ShowWindow Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
 
+    Private Sub frmBar_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        Timer1.Enabled = False
+        RemoveHandler Fiscal.NFCeImpressora.NFCeImpressora.ImpresaoFinalizada, AddressOf ObterFoco
     End Sub
 
     Public Property LogoutSolicitado As Boolean
@@ -154,9 +158,9 @@ Partial Public Class frmBarLancamento
         Return mControleMesaConfig
     End Function
 
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(
+            mControleMesa = New DataManager.Controle.ControleMesa(
                 StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Bar))
             With mControleMesa
                 .Servidor = MireriaConfig.BAR_TipoBanco

@@ -259,7 +259,7 @@ Partial Public Class frmBarLancamento
         End Select
     End Sub
 
-    Private Sub ZerarLancamento()
+    Private Sub ZerarLancamento(Optional focarMercadoria As Boolean = True)
         mercadoriaSelecionada = Nothing
         listaAcompTemp = Nothing
         txtPesquisarMercadoria.Text = String.Empty
@@ -268,7 +268,7 @@ Partial Public Class frmBarLancamento
         txtQuantidade.Text = "1"
         txtTara.Text = String.Empty
         lbValorItem.Text = "0,00"
-        If txtPesquisarMercadoria.CanFocus Then txtPesquisarMercadoria.Focus()
+        If focarMercadoria AndAlso txtPesquisarMercadoria.CanFocus Then txtPesquisarMercadoria.Focus()
     End Sub
 
     ''' <summary>Totals of the order being launched and of the table (items not cancelled).</summary>
@@ -294,7 +294,7 @@ Partial Public Class frmBarLancamento
         txtObsPedido.Text = String.Empty
         txtAtendenteSenha.Text = String.Empty
         mAtendenteValidado = False
-        ZerarLancamento()
+        ZerarLancamento(False)
         AtualizarValores()
         If txtID.CanFocus Then txtID.Focus()
     End Sub

@@ -99,6 +99,8 @@ Partial Public Class frmPrincipal
                 btnConsultar_Click(btnConsultar, EventArgs.Empty)
             Case Keys.F6
                 btnClientes_Click(btnClientes, EventArgs.Empty)
+            Case Keys.F7
+                btnDelivery_Click(btnDelivery, EventArgs.Empty)
             Case Keys.F9
                 btnNFCe_Click(btnNFCe, EventArgs.Empty)
             Case Keys.F8
@@ -126,6 +128,19 @@ Partial Public Class frmPrincipal
         Using frm As New frmVendasCaixa
             frm.ShowDialog(Me)
         End Using
+    End Sub
+
+    ''' <summary>F7: the delivery manager with the marketplaces under Modulos_DeliveryNovo, else the older phone-order screen.</summary>
+    Private Sub btnDelivery_Click(sender As Object, e As EventArgs) Handles btnDelivery.Click
+        If MireriaConfig.Modulos_DeliveryNovo Then
+            Using frm As New frmDeliveryManager
+                frm.ShowDialog(Me)
+            End Using
+        Else
+            Using frm As New frmBarDelivery
+                frm.ShowDialog(Me)
+            End Using
+        End If
     End Sub
 
     ''' <summary>The clients' register, with its searches (by code, phone and the list).</summary>

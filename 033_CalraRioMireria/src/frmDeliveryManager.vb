@@ -422,7 +422,9 @@ Partial Public Class frmDeliveryManager
     ''' <summary>Throws the marketplace's error when its answer failed.</summary>
     Private Shared Sub Verificar(resultado As Object)
         If resultado Is Nothing Then Return
-        If Not CBool(resultado.Sucess) Then Throw New Exception($"{resultado.CodeHttp} {resultado.MessageHttp} {resultado.MessageException}")
+        ' iFood's ResultModel says Sucess, AiqFome's Success.
+        Dim sucesso = If(resultado.GetType().GetProperty("Sucess"), resultado.GetType().GetProperty("Success"))
+        If Not CBool(sucesso.GetValue(resultado)) Then Throw New Exception($"{resultado.CodeHttp} {resultado.MessageHttp} {resultado.MessageException}")
     End Sub
 
     ''' <summary>Accept (pending orders), then ready (taken by the client) or dispatch; each sent to the order's marketplace.</summary>
@@ -475,6 +477,14 @@ Partial Public Class frmDeliveryManager
             AddHandler ifoodApi.TokenRefreshedEvents, Sub(s, data) MireriaConfig.IFOOD_Token = data
             If String.IsNullOrEmpty(ifoodConfig.Token) Then ifoodApi.GetToken()
         End If
+        If MireriaConfig.AiqFome_Ativado Then
+            mAiqFomeConfigModel = New AiqFome.Api.Models.ConfigModel With {
+                .AmbienteHomologacao = MireriaConfig.AiqFome_AmbienteTeste,
+                .UserName = MireriaConfig.AiqFome_UserName,
+                .Password = MireriaConfig.AiqFome_Password,
+                .StoreId = MireriaConfig.AiqFome_StoreId}
+            mAiqFomeController = New AiqFome.Api.Controller.ServiceController(mAiqFomeConfigModel)
+        End If
     End Sub
 
     Private Sub _timerIntegracoes_Tick(sender As Object, e As EventArgs) Handles _timerIntegracoes.Tick
@@ -492,6 +502,7 @@ Partial Public Class frmDeliveryManager
     Private Sub BuscarPedidosIntegracoes()
         Dim mudou = False
         If ifoodApi IsNot Nothing Then mudou = BuscarPedidosIFood() Or mudou
+        If mAiqFomeController IsNot Nothing Then mudou = BuscarPedidosAiqFome() Or mudou
         If mudou Then CarregarPedidos()
     End Sub
 
@@ -522,6 +533,67 @@ Partial Public Class frmDeliveryManager
         Next
         ifoodApi.SetOrdersEventsReceived(eventos.Select(Function(ev) ev.id).ToArray())
         Return eventos.Count > 0
+    End Function
+
+    Private Function BuscarPedidosAiqFome() As Boolean
+        Dim mudou = False
+        mAiqFomeResult = mAiqFomeController.GetNewOrders()
+        Verificar(mAiqFomeResult)
+        For Each simples In JsonConvert.DeserializeObject(Of AiqFome.Api.Models.ResultDataModel(Of List(Of AiqFome.Api.Models.AiqFomeModels.OrderManagement.OrderSimple)))(mAiqFomeResult.Data).data
+            If PedidoIntegracao(Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.AIQFOME, CStr(simples.order_id)) IsNot Nothing Then Continue For
+            Dim detalhes = mAiqFomeController.GetOrderDetails(CStr(simples.order_id))
+            Verificar(detalhes)
+            SalvarPedidoIntegracao(MapearAiqFome(JsonConvert.DeserializeObject(Of AiqFome.Api.Models.ResultDataModel(Of AiqFome.Api.Models.AiqFomeModels.OrderManagement.Order))(detalhes.Data).data))
+            mudou = True
+        Next
+        mAiqFomeResult = mAiqFomeController.GetOrdersCancelled()
+        Verificar(mAiqFomeResult)
+        For Each cancelado In JsonConvert.DeserializeObject(Of AiqFome.Api.Models.ResultDataModel(Of List(Of AiqFome.Api.Models.AiqFomeModels.OrderManagement.Canceled)))(mAiqFomeResult.Data).data
+            Dim pedido = PedidoIntegracao(Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.AIQFOME, CStr(cancelado.order_id))
+            If pedido Is Nothing OrElse pedido.Cancelado Then Continue For
+            MarcarCancelado(pedido, If(cancelado.cancelled_by = "user", Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.CLIENTE,
+                                       Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.RESTAURANTE), cancelado.reason)
+            mudou = True
+        Next
+        Return mudou
+    End Function
+
+    ''' <summary>AiqFome's order as a Delivery (items by their sku as the PDV code; unknown codes asked for).</summary>
+    Private Function MapearAiqFome(pedido As AiqFome.Api.Models.AiqFomeModels.OrderManagement.Order) As Global.Mireria.DataManager.Modelo.Delivery
+        Dim delivery As New Global.Mireria.DataManager.Modelo.Delivery() With {
+            .OrigemChoice = Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.AIQFOME,
+            .StatusChoice = Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.PENDENTE,
+            .ReferenciaId = pedido.id, .IntegracaoId = pedido.id, .DataHora = pedido.created_at,
+            .ClienteNome = Trim(pedido.user?.name & " " & pedido.user?.surname), .ClienteCpf = pedido.user?.document_receipt,
+            .ClienteTelefone = If(pedido.user?.mobile_phone, pedido.user?.phone_number), .Observacao = pedido.order_observations,
+            .EntregaTipoChoice = If(pedido.is_pickup, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.RETIRADA, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.DELIVERY),
+            .EntregadorOrigemChoice = If(pedido.aiqentrega Is Nothing, Global.Mireria.DataManager.Modelo.Delivery.EntregadorOrigemEnum.RESTAURANTE, Global.Mireria.DataManager.Modelo.Delivery.EntregadorOrigemEnum.AIQFOME)}
+        Dim endereco = pedido.user?.address
+        If endereco IsNot Nothing Then
+            delivery.EntregaEndereco = endereco.street_name : delivery.EntregaNumero = endereco.number
+            delivery.EntregaBairro = endereco.neighborhood_name : delivery.EntregaCidade = endereco.city_name
+            delivery.EntregaUf = endereco.state_uf : delivery.EntregaComplemento = endereco.complement
+            delivery.EntregaPontoReferencia = endereco.reference
+        End If
+        Dim ordem = 0
+        For Each item In pedido.items
+            ordem += 1
+            Dim preco = If(item.promotional_value, item.unit_value)
+            delivery.Itens.Add(NovoItemIntegracao(item.sku, item.name, item.quantity, preco, preco * item.quantity, item.observations, ordem))
+        Next
+        If pedido.payment_method IsNot Nothing Then
+            delivery.EntregaTaxa = pedido.payment_method.delivery_tax
+            delivery.Desconto = pedido.payment_method.coupon_value
+        End If
+        delivery.SetTotal()
+        If pedido.payment_method IsNot Nothing Then
+            Dim pagamento = pedido.payment_method
+            delivery.Pagamentos.Add(New DeliveryPagamento With {
+                .CodigoChoice = If(pagamento.change > 0, DeliveryPagamento.CodigoEnum.DIN, DeliveryPagamento.CodigoEnum.NENHUM),
+                .Descricao = pagamento.name, .Valor = pagamento.total, .PagoOnLine = pagamento.pre_paid,
+                .TrocoPara = pagamento.change, .Troco = If(pagamento.change > 0, pagamento.change - pagamento.total, 0)})
+        End If
+        Return delivery
     End Function
 
     Private Function PedidoIntegracao(origem As Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum, referencia As String) As Global.Mireria.DataManager.Modelo.Delivery

@@ -350,6 +350,12 @@ Partial Public Class frmDeliveryManager
         End Using
     End Sub
 
+    Private Sub btnStatusAberturaIfood_Click(sender As Object, e As EventArgs) Handles btnStatusAberturaIfood.Click
+        Using frm As New Delivery.IfoodSuperIntegradoras.frmSuperIntegradoraMenu()
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
     ''' <summary>F3: the order is paid through the sale's closing, and finished when it is.</summary>
     Private Sub btnFinalizar_Click(sender As Object, e As EventArgs) Handles btnFinalizar.Click
         Dim pedido = PedidoAtual()

@@ -279,7 +279,7 @@ Public Class UC_KDSTilePedido
         Else
             ' For orders still in progress, the elapsed preparation minutes are shown as hours and
             ' minutes.
-            Return Util.ConvertMinutesToHoursAndMinutes(_pedido.TempoDePreparoAtual)
+            Return Utils.Util.ConvertMinutesToHoursAndMinutes(_pedido.TempoDePreparoAtual)
         End If
     End Function
 

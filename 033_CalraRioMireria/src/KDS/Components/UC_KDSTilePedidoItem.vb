@@ -112,7 +112,7 @@ Public Class UC_KDSTilePedidoItem
         ' it measures and truncates that text.
         OrganizarControleAtendente()
 
-        Dim corPadraoDosBotoes = Util.GetStatusColor(Status.EmEspera)
+        Dim corPadraoDosBotoes = Utils.Util.GetStatusColor(Status.EmEspera)
 
         btnEmPreparo.BackColor = corPadraoDosBotoes
         btnPronto.BackColor = corPadraoDosBotoes
@@ -128,10 +128,10 @@ Public Class UC_KDSTilePedidoItem
 
         Select Case _item.Status
             Case Status.EmPreparo
-                btnEmPreparo.BackColor = Util.GetStatusColor(_item.Status)
+                btnEmPreparo.BackColor = Utils.Util.GetStatusColor(_item.Status)
                 imgEmPreparo.Visible = True
             Case Status.Pronto
-                btnPronto.BackColor = Util.GetStatusColor(_item.Status)
+                btnPronto.BackColor = Utils.Util.GetStatusColor(_item.Status)
                 imgPronto.Visible = True
                 ' Restores the text and color that the Entregue branch replaces.
                 btnPronto.Text = "F6 Pronto"

@@ -50,10 +50,10 @@ Public Class UC_KDSTilePedidoItemCombo
         End If
         Dim pnlItensHeight As Integer = pnlItens.Height
         Dim userControlHeight = Height
-        For Each item In _item.ItemAcompanhamentos
+        For Each itemCombo In _item.ItemAcompanhamentos
             ' Sub-items with no order id take the combo's.
-            If item.PedidoId = 0 Then item.PedidoId = _item.PedidoId
-            Dim ucItem = GetUcItem(i, item, BackColor)
+            If itemCombo.PedidoId = 0 Then itemCombo.PedidoId = _item.PedidoId
+            Dim ucItem = GetUcItem(i, itemCombo, BackColor)
             _ordemIdUltimo = i
             ' The tile's Tag and the index are joined as text: Tag 3, index 0 gives "30".
             ucItem.Tag = $"{Tag}{i}"

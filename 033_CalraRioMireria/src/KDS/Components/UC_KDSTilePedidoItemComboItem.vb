@@ -50,17 +50,17 @@ Public Class UC_KDSTilePedidoItemComboItem
     Private Sub SetPropriedadeDosControles()
         lblNome.Text = $"{_item.Quantidade}x {_item.Descricao}"
 
-        Dim bColorEspera As Color = Util.GetStatusColor(Status.EmEspera)
+        Dim bColorEspera As Color = Utils.Util.GetStatusColor(Status.EmEspera)
         btnEmPreparo.BackColor = bColorEspera
         btnPronto.BackColor = bColorEspera
         btnEntregue.BackColor = bColorEspera
 
         Select Case _item.Status
             Case Status.EmPreparo
-                btnEmPreparo.BackColor = Util.GetStatusColor(_item.Status)
+                btnEmPreparo.BackColor = Utils.Util.GetStatusColor(_item.Status)
                 imgEmPreparo.Visible = True
             Case Status.Pronto
-                btnPronto.BackColor = Util.GetStatusColor(_item.Status)
+                btnPronto.BackColor = Utils.Util.GetStatusColor(_item.Status)
                 imgPronto.Visible = True
                 btnPronto.Text = "F6 Pronto"
                 btnPronto.ForeColor = Color.White

@@ -19,10 +19,10 @@ Public Class frmBarPainelChamada
     End Function
 
 
-    Private mControleMesa As ControleMesa
-    Private Function GetControleMesa() As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Bar))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Bar))
             mControleMesa.Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = Configuracao.Enuns.TipoLocal.Bar
         End If

@@ -6,7 +6,7 @@ Imports Mireria.DataManager.Util
 Public Class frmCozinha
 
     Private mControleMesaConfig As ControleMesaConfig
-    Private mControleMesa As ControleMesa
+    Private mControleMesa As DataManager.Controle.ControleMesa
     Private mControleMesaItem As ControleMesaItem
     Private mControleMesaItemAcomp As ControleMesaItemAcomp
     Private mControleVendedor As ControleVendedor
@@ -19,21 +19,21 @@ Public Class frmCozinha
     ''' </summary>
     Private Function GetControleMesaConfig() As ControleMesaConfig
         If mControleMesaConfig Is Nothing Then
-            mControleMesaConfig = New ControleMesaConfig(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.LOCAL))
+            mControleMesaConfig = New ControleMesaConfig(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Mesas))
             With mControleMesaConfig
                 .Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
-                .Local = Configuracao.Enuns.TipoLocal.LOCAL
+                .Local = Configuracao.Enuns.TipoLocal.Mesas
             End With
         End If
         Return mControleMesaConfig
     End Function
 
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.LOCAL))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Mesas))
             With mControleMesa
                 .Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
-                .Local = Configuracao.Enuns.TipoLocal.LOCAL
+                .Local = Configuracao.Enuns.TipoLocal.Mesas
             End With
         End If
         Return mControleMesa
@@ -41,10 +41,10 @@ Public Class frmCozinha
 
     Private Function GetControleMesaItem() As ControleMesaItem
         If mControleMesaItem Is Nothing Then
-            mControleMesaItem = New ControleMesaItem(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.LOCAL))
+            mControleMesaItem = New ControleMesaItem(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Mesas))
             With mControleMesaItem
                 .Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
-                .Local = Configuracao.Enuns.TipoLocal.LOCAL
+                .Local = Configuracao.Enuns.TipoLocal.Mesas
             End With
         End If
         Return mControleMesaItem
@@ -52,10 +52,10 @@ Public Class frmCozinha
 
     Private Function GetControleMesaItemAcomp() As ControleMesaItemAcomp
         If mControleMesaItemAcomp Is Nothing Then
-            mControleMesaItemAcomp = New ControleMesaItemAcomp(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.LOCAL))
+            mControleMesaItemAcomp = New ControleMesaItemAcomp(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Mesas))
             With mControleMesaItemAcomp
                 .Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
-                .Local = Configuracao.Enuns.TipoLocal.LOCAL
+                .Local = Configuracao.Enuns.TipoLocal.Mesas
             End With
         End If
         Return mControleMesaItemAcomp
@@ -101,14 +101,14 @@ Public Class frmCozinha
             If filtro = 0 Then
                 bsProdutos.DataSource = itens
             Else
-                bsProdutos.DataSource = itens.Where(Function(p) p.NumeroMesa = filtro)
+                bsProdutos.DataSource = itens.Where(Function(p) p.IDMesa = filtro)
                 ' Returning here keeps a filtered reload from adding the table numbers to the list
                 ' again.
                 Return
             End If
 
             ' Each table number goes into the list once, even when that table has several items.
-            Dim mesas = itens.Select(Function(mesa) mesa.NumeroMesa).ToList()
+            Dim mesas = itens.Select(Function(mesa) mesa.IDMesa).ToList()
             For Each mesa In mesas.Distinct
                 cbFiltroMesa.Items.Add(mesa)
             Next

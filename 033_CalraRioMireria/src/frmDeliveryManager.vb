@@ -306,7 +306,7 @@ Partial Public Class frmDeliveryManager
     End Sub
 
     Private Sub btnLancamentoAntigo_Click(sender As Object, e As EventArgs) Handles btnLancamentoAntigo.Click
-        Using frm As New frmBarDelivery()
+        Using frm As New frmBarDelivery(TipoFormularioLancamento.Delivery)
             frm.ShowDialog(Me)
         End Using
         CarregarPedidos()

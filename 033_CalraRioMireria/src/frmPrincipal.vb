@@ -137,7 +137,7 @@ Partial Public Class frmPrincipal
                 frm.ShowDialog(Me)
             End Using
         Else
-            Using frm As New frmBarDelivery
+            Using frm As New frmBarDelivery(TipoFormularioLancamento.Delivery)
                 frm.ShowDialog(Me)
             End Using
         End If

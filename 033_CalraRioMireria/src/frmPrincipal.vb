@@ -181,7 +181,7 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub imgKDS_Click(sender As Object, e As EventArgs) Handles imgKDS.Click
-        Using tela As New KDS.frmKDSPainel(New List(Of KDS.ViewModels.KDSPedidoViewModel))
+        Using tela As New KDS.frmKDSPainel(KDS.Service.CarregarPedidos())
             tela.ShowDialog(Me)
         End Using
     End Sub

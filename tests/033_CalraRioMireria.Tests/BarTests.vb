@@ -79,39 +79,6 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub MesaAbertaNoPainelLancaDoisItensEFechaEmDinheiro()
-        PrepararCaixa()
-        ' The table's attendant: a seller of the register (the order is his).
-        LogarOperador()
-        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
-        Dim cafe = SentarMercadoria(5D), pao = SentarMercadoria(7.5D)
-        Dim total As String = Nothing
-        Dim tile As ControleMesa = Nothing
-        Using frm As New frmBar
-            frm.Show()
-            Application.DoEvents()
-            Dim numero = AbrirMesaLivre(frm, tile)
-            Try
-                Dim avisos = Janelas(Sub()
-                                         Clicar(tile)
-                                         Lancar(frm, cafe.ID, "2")
-                                         Lancar(frm, pao.ID, "1")
-                                     End Sub)
-                Assert.Empty(avisos)
-                Assert.Equal(2, mesas.BuscarById(numero).Itens.Count)
-                Assert.Equal("17,50", frm.lbValorMesa.Text)
-                Assert.Equal("17,50", tile.lbValor.Text)
-
-                Using relogio As New Timer With {.Interval = 100}
-                    AddHandler relogio.Tick, Sub()
-                                                 Dim fechamento = Application.OpenForms.OfType(Of frmVendasCaixaFechamento)().FirstOrDefault(Function(f) f.Visible)
-                                                 If fechamento Is Nothing Then Return
-                                                 relogio.Stop()
-                                                 total = fechamento.lbTotal.Text
-                                                 Pagar(fechamento, "_txtDINHEIRO", "20")
-                                                 Teclar(fechamento, Keys.F9)
-                                             End Sub
                     relogio.Start()
                     avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
                 End Using

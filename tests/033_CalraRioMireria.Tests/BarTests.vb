@@ -79,20 +79,4 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
-                    relogio.Start()
-                    avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
-                End Using
-                Assert.Empty(avisos)
-                Assert.Equal("17,50", total)
-                Assert.Null(mesas.BuscarById(numero))
-                Assert.False(tile.EmAtendimento)
-                Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE Mesa = @valor ORDER BY ID DESC LIMIT 1", numero).Rows(0)
-                Assert.Equal(17.5D, CDec(venda("ValorTotal")))
-                Assert.Equal(2.5D, CDec(venda("Troco")))
-            Finally
-                LiberarMesa(numero)
-            End Try
-        End Using
-    End Sub
-
 End Class

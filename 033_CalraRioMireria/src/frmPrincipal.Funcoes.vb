@@ -9,10 +9,4 @@ Partial Public Class frmPrincipal
         End Using
     End Sub
 
-    Private Sub btnFuncoes_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode <> Keys.F11 Then Return
-        btnFuncoes_Click(btnFuncoes, EventArgs.Empty)
-        e.Handled = True
-    End Sub
-
 End Class

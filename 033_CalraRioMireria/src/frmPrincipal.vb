@@ -101,12 +101,14 @@ Partial Public Class frmPrincipal
                 btnClientes_Click(btnClientes, EventArgs.Empty)
             Case Keys.F7
                 btnDelivery_Click(btnDelivery, EventArgs.Empty)
-            Case Keys.F9
-                btnNFCe_Click(btnNFCe, EventArgs.Empty)
             Case Keys.F8
                 If MireriaConfig.Pix_Ativado Then btnPix_Click(btnPix, EventArgs.Empty)
+            Case Keys.F9
+                btnNFCe_Click(btnNFCe, EventArgs.Empty)
             Case Keys.F10
                 If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
+            Case Keys.F11
+                btnFuncoes_Click(btnFuncoes, EventArgs.Empty)
             Case Keys.F12
                 btnSair_Click(btnSair, EventArgs.Empty)
             Case Keys.Enter

@@ -314,12 +314,11 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized resource of type System.Drawing.Bitmap.
+        '''  Looks up a localized resource of type System.IO.UnmanagedMemoryStream similar to System.IO.MemoryStream.
         '''</summary>
-        Friend ReadOnly Property NovoAlertaSonoro() As System.Drawing.Bitmap
+        Friend ReadOnly Property NovoAlertaSonoro() As System.IO.UnmanagedMemoryStream
             Get
-                Dim obj As Object = ResourceManager.GetObject("NovoAlertaSonoro", resourceCulture)
-                Return CType(obj, System.Drawing.Bitmap)
+                Return ResourceManager.GetStream("NovoAlertaSonoro", resourceCulture)
             End Get
         End Property
 

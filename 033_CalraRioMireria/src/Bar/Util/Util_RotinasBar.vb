@@ -12,7 +12,7 @@ Namespace Bar.Util
     Public Class Util_RotinasBar
 
 #Region "Variaveis"
-        Private Shared mControleMesa As ControleMesa
+        Private Shared mControleMesa As DataManager.Controle.ControleMesa
         Private Shared mControleMesaItem As ControleMesaItem
         Private Shared mControleMesaItemAcomp As ControleMesaItemAcomp
 
@@ -242,9 +242,9 @@ Namespace Bar.Util
         ''' Built once from the bar database type read at first call. Later changes to the config do
         ''' not reach the cached controller.
         ''' </summary>
-        Private Shared Function GetControleMesa() As ControleMesa
+        Private Shared Function GetControleMesa() As DataManager.Controle.ControleMesa
             If mControleMesa Is Nothing Then
-                mControleMesa = New ControleMesa(DataManager.Util.StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.TipoLocal_Bar))
+                mControleMesa = New DataManager.Controle.ControleMesa(DataManager.Util.StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.TipoLocal_Bar))
                 mControleMesa.Servidor = Configuracao.MireriaConfig.BAR_TipoBanco
                 mControleMesa.Local = Configuracao.Enuns.TipoLocal.TipoLocal_Bar
             End If

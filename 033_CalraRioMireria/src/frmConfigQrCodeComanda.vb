@@ -42,8 +42,9 @@ Public Class frmConfigQrCodeComanda
         End Try
     End Function
 
+    ''' <summary>The host alone: the port after the colon goes in servidorporta.</summary>
     Private Function ValidarEnderecoServidor(endereco As String) As String
-        Return endereco
+        Return endereco.Split(CChar(":"))(0)
     End Function
 
     Private Sub frmConfigQrCodeComanda_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load

@@ -4,8 +4,8 @@ Imports Mireria.Configuracao.Enuns
 ''' <summary>
 ''' The background services the main window starts as it opens: the memory cache (lbWorker and
 ''' ProgressBarWorker show it loading), the sales log to the server, the contingency NFC-e resend,
-''' the back office's connectivity check and sales send, the promotions refresh, the audit sender
-''' and the TEF transactions left pending by the last run.
+''' the back office's connectivity check and sales send, the promotions refresh, the audit sender,
+''' the restaurant's print manager and the TEF transactions left pending by the last run.
 ''' </summary>
 Partial Public Class frmPrincipal
 
@@ -26,6 +26,13 @@ Partial Public Class frmPrincipal
             Inicializar.BriveVo.EnvioPedidosBriveVoWorker.GetInstancia().Iniciar()
         End If
         Util.Auditoria.IniciarAcaoDeEnviarAuditoriasParaAPI()
+        ' The restaurant's print manager (its icon in the status bar): the tables' kitchen/bar and
+        ' cancellation slips and check requests, printed in the background.
+        pbGerenciadorImpressao.Visible = MireriaConfig.BAR_GerenciadorImpressao
+        If MireriaConfig.BAR_GerenciadorImpressao AndAlso Not Bar.Impressoes.ServicoImpressao.EmExecucao Then
+            Dim servicoImpressao As New Bar.Impressoes.ServicoImpressao()
+            Call New Bar.Util.TaskManager().RunTask(AddressOf servicoImpressao.Imprimir)
+        End If
 
         If MireriaConfig.Modulos_TEFApi OrElse MireriaConfig.TEF_Interativo_Ativado Then
             Try
@@ -54,13 +61,14 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' The audit sender stops with the window (the other loops end with the program, or on their
+    ''' The audit sender and the print manager stop with the window (the other loops end with the program, or on their
     ''' own once the main window is gone).
     ''' </summary>
     Private Sub PararWorkers(sender As Object, e As EventArgs) Handles Me.FormClosed
         Dim cache = Utils.Inicializar.MemoryCache.MemoryCacheBackgroundWorker.GetInstance()
         RemoveHandler cache.AtualizarStatus, AddressOf CacheAtualizarStatus
         RemoveHandler cache.Finalizado, AddressOf CacheFinalizado
+        If Bar.Impressoes.ServicoImpressao.EmExecucao Then Bar.Impressoes.ServicoImpressao.CancelarExecucao = True
         Try
             Util.Auditoria.PararAcaoDeEnviarAuditorias()
         Catch ex As AggregateException

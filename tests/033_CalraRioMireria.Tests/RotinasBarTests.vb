@@ -1,0 +1,142 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The tables' background printing (issue 19): the print manager the main window starts prints a
+''' table item's kitchen slip and, once it is cancelled, its cancellation slip; the order-ready
+''' call launched and shown on the call panel that F10 opens.
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>
+    ''' Under BAR_GerenciadorImpressao the main window's print manager prints the items a terminal
+    ''' left unprinted on a table (as the electronic comanda does) on their sector's printer, then
+    ''' the cancellation slip of the item cancelled there; it stops with the window.
+    ''' </summary>
+    <Fact>
+    Public Sub GerenciadorDeImpressaoImprimeAViaDaCozinhaEADeCancelamento()
+        LogarOperador()
+        Dim mercadoria = SentarMercadoria(12D)
+        Dim setores = ControleFactory(Of RestauranteSetor).GetLocal()
+        Dim setor As New RestauranteSetor With {.DescricaoSetor = "COZINHA " & Guid.NewGuid().ToString("N").Substring(0, 6), .DescricaoImpressora = "PDF"}
+        setor.ID = setores.Inserir(setor)
+        Dim ligacoes = New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal())
+        ligacoes.Inserir(New MercadoriaSetorImpressao With {.mercadoria_id = mercadoria.ID, .setor_impressao_id = setor.ID})
+        Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas)
+        Dim itens As New ControleMesaItem(conexaoMesas)
+        Dim mesa As New Mesa With {.NomeCliente = "M" & Guid.NewGuid().ToString("N").Substring(0, 10), .COOGerencial = "", .DataHoraAbertura = Now}
+        mesa.ID = mesas.Inserir(mesa)
+        Dim item As New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 2, .PrecoVendido = 12, .GUIDItem = Guid.NewGuid().ToString()}
+        Dim motivo = "DESISTIU " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        MireriaConfig.BAR_GerenciadorImpressao = True
+        MireriaConfig.BAR_GerenciadorImpressaoIntervalo = 0
+        MireriaConfig.BAR_ViaCancelamentoItem = True
+        MireriaConfig.BAR_HabilitarTaNoMenu = False
+        MireriaConfig.Modulos_CatracaEletronica = False
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        Dim antes = PdfsNaFila()
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                Esperar(Function() Bar.Impressoes.ServicoImpressao.EmExecucao)
+                item.ID = itens.Inserir(item)
+                Dim via = ViaImpressa(antes, mercadoria.Descricao)
+                Assert.NotNull(via)
+                Assert.Contains(setor.DescricaoSetor, via)
+                Assert.DoesNotContain("CANCELAMENTO", via)
+                Esperar(Function() itens.BuscarById(item.ID).Impresso)
+
+                Dim cancelado = itens.BuscarById(item.ID)
+                cancelado.Cancelado = True
+                cancelado.QuantidadeCancelada = 2
+                cancelado.CancelamentoMotivo = motivo
+                cancelado.Impresso = False
+                itens.Atualizar(cancelado)
+                Dim viaCancelamento = ViaImpressa(antes, motivo)
+                Assert.NotNull(viaCancelamento)
+                Assert.Contains("CANCELAMENTO", viaCancelamento)
+                Assert.Contains(mercadoria.Descricao, viaCancelamento)
+                principal.Close()
+            End Using
+            Esperar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao)
+        Finally
+            Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
+            MireriaConfig.BAR_GerenciadorImpressao = False
+            itens.Deletar($"IDMesa = {mesa.ID}")
+            mesas.Deletar($"ID = {mesa.ID}")
+            ligacoes.Deletar($"mercadoria_id = {mercadoria.ID}")
+            setores.Deletar($"ID = {setor.ID}")
+            For Each outro In PdfsNaFila().Except(antes)
+                File.Delete(outro)
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>An order number called from the launcher is the one F10's call panel (PainelChamada) shows large.</summary>
+    <Fact>
+    Public Sub PedidoLancadoApareceNoPainelDeChamada()
+        LogarOperador()
+        Dim numero = CStr(New Random().Next(100000, 999999))
+        Using lancar As New frmPainelChamadaLancar
+            lancar.Show()
+            lancar.txtPedido.Text = numero
+            lancar.btnChamar.PerformClick()
+            Assert.Equal("", lancar.txtPedido.Text)
+        End Using
+
+        MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada
+        Dim mostrado As String = Nothing
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                ComDialogos(Sub() Clicar(principal.BotaoSemFoco2),
+                            Sub(janela)
+                                If TypeOf janela IsNot frmPainelChamada Then Return
+                                Dim painel = DirectCast(janela, frmPainelChamada)
+                                Dim limite = DateTime.Now.AddSeconds(10)
+                                Do While painel.txtID.Text <> numero AndAlso DateTime.Now < limite
+                                    Application.DoEvents()
+                                    Threading.Thread.Sleep(50)
+                                Loop
+                                mostrado = painel.txtID.Text
+                                painel.Close()
+                            End Sub)
+            End Using
+        Finally
+            MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
+        End Try
+        Assert.Equal(numero, mostrado)
+    End Sub
+
+    ''' <summary>
+    ''' The text of the first PDF beyond antes in the "PDF" queue's folder that holds texto (waited
+    ''' for up to 20 s, then removed); Nothing when none came.
+    ''' </summary>
+    Private Shared Function ViaImpressa(antes As String(), texto As String) As String
+        Dim limite = DateTime.Now.AddSeconds(20)
+        Do While DateTime.Now < limite
+            For Each novo In PdfsNaFila().Except(antes)
+                Using pdftotext = Process.Start(New ProcessStartInfo("pdftotext", $"""{novo}"" -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                    Dim lido = pdftotext.StandardOutput.ReadToEnd()
+                    pdftotext.WaitForExit()
+                    If lido.Contains(texto) Then
+                        File.Delete(novo)
+                        Return lido
+                    End If
+                End Using
+            Next
+            Application.DoEvents()
+            Threading.Thread.Sleep(200)
+        Loop
+        Return Nothing
+    End Function
+
+End Class

@@ -164,7 +164,7 @@ Partial Public Class frmDeliveryManager
             IniciarIntegracoes()
             CarregarPedidos()
             MostrarDetalhes(Nothing)
-            If ifoodApi IsNot Nothing OrElse mAiqFomeController IsNot Nothing Then
+            If ifoodApi IsNot Nothing OrElse mAiqFomeController IsNot Nothing OrElse norteNexController IsNot Nothing OrElse mPedeaiController IsNot Nothing Then
                 _timerIntegracoes = New System.Windows.Forms.Timer With {.Interval = 30000}
                 _timerIntegracoes.Start()
             End If
@@ -405,6 +405,8 @@ Partial Public Class frmDeliveryManager
                     Verificar(ifoodApi?.SetOrderCancellation(pedido.ReferenciaId, IFood.API.Enums.StatusOrderCancellation.REQUEST_CANCELATION))
                 Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX
                     Verificar(mQuadeRixController?.SetOrderCancel(pedido.ReferenciaId, "Cancelado pelo restaurante"))
+                Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.NORTENEX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.PEDEAI
+                    CancelarNorteNexPedeAi(pedido)
             End Select
             MarcarCancelado(pedido, Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.RESTAURANTE, "")
             CarregarPedidos()
@@ -448,6 +450,8 @@ Partial Public Class frmDeliveryManager
                 End If
             Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX
                 If aceitar Then Verificar(mQuadeRixController?.SetOrderAccept(pedido.ReferenciaId))
+            Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.NORTENEX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.PEDEAI
+                AvancarNorteNexPedeAi(pedido, aceitar, pronto)
         End Select
         If aceitar Then
             pedido.StatusChoice = Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.COZINHA
@@ -491,6 +495,7 @@ Partial Public Class frmDeliveryManager
                 .StoreId = MireriaConfig.AiqFome_StoreId}
             mAiqFomeController = New AiqFome.Api.Controller.ServiceController(mAiqFomeConfigModel)
         End If
+        IniciarNorteNexPedeAi()
     End Sub
 
     Private Sub _timerIntegracoes_Tick(sender As Object, e As EventArgs) Handles _timerIntegracoes.Tick
@@ -509,6 +514,7 @@ Partial Public Class frmDeliveryManager
         Dim mudou = False
         If ifoodApi IsNot Nothing Then mudou = BuscarPedidosIFood() Or mudou
         If mAiqFomeController IsNot Nothing Then mudou = BuscarPedidosAiqFome() Or mudou
+        mudou = BuscarPedidosNorteNexPedeAi() Or mudou
         If mudou Then CarregarPedidos()
     End Sub
 

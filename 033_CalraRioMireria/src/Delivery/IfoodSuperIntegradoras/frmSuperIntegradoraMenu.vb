@@ -95,6 +95,25 @@ Public Class frmSuperIntegradoraMenu
         tela.ShowDialog()
     End Sub
 
+    ''' <summary>The store's opening status at iFood: opened (Yes) or closed with a reason (No).</summary>
+    Private Sub imgOpcaoTres_Click(sender As Object, e As EventArgs) Handles imgOpcaoTres.Click
+        Dim resposta = MessageBox.Show(Me, "Abrir a loja no iFood? (Sim: abrir, Não: fechar)", "Status de Abertura", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+        If resposta = DialogResult.Cancel Then Return
+        Dim motivo = ""
+        If resposta = DialogResult.No Then
+            motivo = InputBox("Motivo do fechamento:", "Status de Abertura")
+            If String.IsNullOrWhiteSpace(motivo) Then Return
+        End If
+        Try
+            Dim resultado = frmSuperIntegradoraHorarios.NovoController().SetMerchantStatus(If(resposta = DialogResult.Yes, IFood.API.Enums.StatusDisponibilidade.AVAILABLE,
+                                                                                              IFood.API.Enums.StatusDisponibilidade.UNAVAILABLE), motivo)
+            If Not resultado.Sucess Then Throw New Exception($"{resultado.CodeHttp} {resultado.MessageException}")
+            DeliveryUtils.ShowInfo(If(resposta = DialogResult.Yes, "Loja aberta no iFood.", "Loja fechada no iFood."))
+        Catch ex As Exception
+            DeliveryUtils.ShowErro(ex, "")
+        End Try
+    End Sub
+
     Private Sub imgOpcaoQuatro_Click(sender As Object, e As EventArgs) Handles imgOpcaoQuatro.Click
         Dim tela As New frmSuperIntegradoraInterrupcoes
         tela.ShowDialog()

@@ -1,0 +1,147 @@
+Imports Mireria.Configuracao
+Imports CalraRio.Mireria
+Imports NorteNex.Integracao.API.Controllers
+Imports NorteNex.Integracao.API.Models
+Imports NorteNex.Integracao.API.Models.Enums
+Imports NorteNexServer
+Imports PedeAiServer
+Imports Newtonsoft.Json.Linq
+Imports StandInHttp
+
+''' <summary>
+''' The delivery manager's NorteNex and Pede.ai orders over their stand-ins (stubs/NorteNexServer,
+''' stubs/PedeAiServer, each on a data file of its own): polled onto the manager's cards, accepted
+''' and dispatched there (the stand-in sees it), cancelled at the marketplace or from the manager.
+''' </summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub PedidosDoNorteNexEntramNoGerenciadorSaoAceitosDespachadosECancelados()
+        PrepararDelivery()
+        Dim pizza = SentarMercadoria(30D), suco = SentarMercadoria(8D)
+        Dim sufixo = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim pedido = Function(id As String) New JObject From {
+            {"merchantId", "mer-1"}, {"id", id}, {"shortId", id}, {"status", "PLACED"}, {"createdAt", "2030-03-05T19:00:00"},
+            {"customer", New JObject From {{"name", "CLIENTE " & id}, {"phoneDdd", "044"}, {"phoneNumber", "999990001"}}},
+            {"delivery", New JObject From {{"method", "merchant-delivery"}, {"address", New JObject From {{"street", "Rua das Flores"}, {"streetNumber", "200"}, {"neighborhood", "Zona 7"}}}}},
+            {"items", New JArray(New JObject From {{"code", CStr(pizza.ID)}, {"name", "Pizza"}, {"quantity", 1}, {"unitPrice", 30}, {"total", 30}},
+                                 New JObject From {{"code", CStr(suco.ID)}, {"name", "Suco"}, {"quantity", 2}, {"unitPrice", 8}, {"total", 16}})},
+            {"subtotal", 46}, {"deliveryFee", 5}, {"total", 51}, {"payments", New JArray(New JObject From {{"method", "CASH"}, {"value", 51}, {"changeFor", 100}})}}
+        Dim dados As New JObject From {
+            {"tokenExpiresIn", 3600}, {"users", JArray.Parse("[{""username"":""loja@nortenex.test"",""password"":""senha"",""id"":""mer-1"",""role"":""MERCHANT""}]")},
+            {"merchants", New JObject}, {"categories", New JArray}, {"products", New JArray}, {"orders", New JArray(pedido("A" & sufixo), pedido("B" & sufixo))}}
+        Dim arquivo = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(arquivo, dados.ToString())
+        MireriaConfig.NorteNex_Ativado = True
+        MireriaConfig.NorteNex_AmbienteTeste = True
+        MireriaConfig.NorteNex_Username = "loja@nortenex.test"
+        MireriaConfig.NorteNex_Password = "senha"
+        Using servidor As New ServidorNorteNex(Portas.Livre(), arquivo)
+            servidor.Start()
+            ApiController.BaseUrlHomo = servidor.Url
+            Dim plataforma As New ApiController(New ApiConfig With {.Username = "loja@nortenex.test", .Password = "senha"})
+            Dim statusNoNorteNex = Function(id As String) CStr(plataforma.GetOrder(Of JObject)(id).Data("status"))
+            Try
+                Dim mensagens = Janelas(
+                    Sub()
+                        Using frm As New frmDeliveryManager()
+                            frm.Show()
+                            Application.DoEvents()
+                            Chamar(frm, "BuscarPedidosIntegracoes")
+                            Dim cartao = Function(id As String) frm.DeliveryListControl1.Cartoes.Single(Function(c) CType(c.Tag, Global.Mireria.DataManager.Modelo.Delivery).ReferenciaId = id)
+                            Assert.Contains("CLIENTE A" & sufixo, cartao("A" & sufixo).Controls("lblLinha1").Text)
+                            Assert.Equal("INTEGRATED", statusNoNorteNex("A" & sufixo))
+                            CType(cartao("A" & sufixo).Controls("btnAcao"), Button).PerformClick()
+                            Assert.Equal("CONFIRMED", statusNoNorteNex("A" & sufixo))
+                            Assert.Equal("Despachar", cartao("A" & sufixo).Controls("btnAcao").Text)
+                            CType(cartao("A" & sufixo).Controls("btnAcao"), Button).PerformClick()
+                            Assert.Equal("DISPATCHED", statusNoNorteNex("A" & sufixo))
+                            ' The store cancels B on NorteNex's side: the manager shows it cancelled.
+                            Assert.True(plataforma.SetOrderStatus(Of Object)("B" & sufixo, OrderStatus.CANCELED, "Cliente desistiu").Sucess)
+                            Chamar(frm, "BuscarPedidosIntegracoes")
+                            Assert.StartsWith("CANCELADO", cartao("B" & sufixo).Controls("lblLinha2").Text)
+                        End Using
+                    End Sub)
+                Assert.Empty(mensagens)
+            Finally
+                MireriaConfig.NorteNex_Ativado = False
+            End Try
+        End Using
+        Dim contexto As New DeliveryContextDB()
+        Dim salvo = Function(id As String) contexto.Delivery.BuscarByField("ReferenciaId", id).Single()
+        Dim despachado = salvo("A" & sufixo)
+        Assert.Equal({CObj(CInt(Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.DESPACHADO)), 51.0, "Zona 7"}, {CObj(despachado.Status), despachado.Total, despachado.EntregaBairro})
+        Assert.Equal({(pizza.ID, 1.0), (suco.ID, 2.0)}, contexto.DeliveryItens.BuscarByField("DeliveryUuid", despachado.Uuid).OrderBy(Function(i) i.Ordem).Select(Function(i) (i.CodigoMercadoria, i.QuantidadeVendida)))
+        Dim cancelado = salvo("B" & sufixo)
+        Assert.Equal({True, CInt(Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.NORTENEX), "Cliente desistiu"},
+                     {cancelado.Cancelado, CObj(cancelado.CancelamentoOrigem), cancelado.CancelamentoMotivo})
+    End Sub
+
+    <Fact>
+    Public Sub PedidosDoPedeaiEntramNoGerenciadorSaoAceitosDespachadosERecusados()
+        PrepararDelivery()
+        Dim pizza = SentarMercadoria(30D)
+        Dim loja = Guid.NewGuid().ToString("N").Substring(0, 8), numero = CInt(DateTime.Now.Ticks Mod 1000000000)
+        Dim pedido = Function(id As Integer) New JObject From {
+            {"id", id}, {"merchant_id", loja}, {"client_name", "CLIENTE " & id}, {"order_date", "2030-03-05"}, {"order_time", "19:30"},
+            {"status", "pending"}, {"voucher_amount", 10}, {"voucher_type", "percentage"}, {"sub_total", 60}, {"delivery_charge", 6}, {"total", 60},
+            {"order_change", 100}, {"payment_method", "cod"}, {"payment_provider_name", "Dinheiro"}, {"trans_type", "delivery"}, {"leveai_enabled", True},
+            {"order_address", New JObject From {{"street", "Rua das Flores, 200"}, {"area_name", "Zona 7"}, {"city", "Maringá"}, {"state", "PR"}}},
+            {"items", New JArray(New JObject From {{"id", 1}, {"pdv_external_id", CStr(pizza.ID)}, {"name", "Pizza"}, {"price", 30}, {"qtd", 2}, {"discount", 0}, {"order_notes", "Sem cebola"},
+                                                   {"addon_categories", JArray.Parse("[{""id"":7,""name"":""Bordas"",""addons"":[[{""name"":""Catupiry"",""price"":0}]]}]")}})}}
+        Dim dados As New JObject From {
+            {"tokens", New JObject From {{"YOUR_SANDBOX_ACCESS_TOKEN", New JArray(loja)}}},
+            {"merchants", New JArray(New JObject From {{"id", loja}, {"name", "Loja"}, {"items", New JArray}})},
+            {"orders", New JArray(pedido(numero), pedido(numero + 1))}}
+        Dim arquivo = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(arquivo, dados.ToString())
+        MireriaConfig.Pedeai_Ativado = True
+        MireriaConfig.Pedeai_AmbienteTeste = True
+        MireriaConfig.Pedeai_MerchantId = loja
+        Using servidor As New ServidorPedeAi(Portas.Livre(), arquivo)
+            servidor.Start()
+            PedeAi.Api.Controller.ServiceController.UrlHomologacao = servidor.Url
+            Dim plataforma As New PedeAi.Api.Controller.ServiceController(New PedeAi.Api.Models.ConfigModel With {.MerchantId = loja, .AmbienteHomologacao = True})
+            Dim statusNoPedeai = Function(id As Integer) CStr(JObject.Parse(plataforma.GetOrderDetails(CStr(id)).Data)("order")("status"))
+            Try
+                Dim mensagens = Janelas(
+                    Sub()
+                        Using frm As New frmDeliveryManager()
+                            frm.Show()
+                            Application.DoEvents()
+                            Chamar(frm, "BuscarPedidosIntegracoes")
+                            Dim cartao = Function(id As Integer) frm.DeliveryListControl1.Cartoes.Single(Function(c) CType(c.Tag, Global.Mireria.DataManager.Modelo.Delivery).ReferenciaId = CStr(id))
+                            Assert.Contains("CLIENTE " & numero, cartao(numero).Controls("lblLinha1").Text)
+                            CType(cartao(numero).Controls("btnAcao"), Button).PerformClick()
+                            Assert.Equal("accepted", statusNoPedeai(numero))
+                            CType(cartao(numero).Controls("btnAcao"), Button).PerformClick()
+                            Assert.Equal("dispatched", statusNoPedeai(numero))
+                            ' The second is refused from the manager (F7, answered Yes).
+                            Chamar(frm, "MostrarDetalhes", CType(cartao(numero + 1).Tag, Global.Mireria.DataManager.Modelo.Delivery))
+                            frm.btnCancelar.PerformClick()
+                            Assert.Equal("refused", statusNoPedeai(numero + 1))
+                            Assert.StartsWith("CANCELADO", cartao(numero + 1).Controls("lblLinha2").Text)
+                        End Using
+                    End Sub,
+                    Function(janela)
+                        If Not If(TextoMensagem(janela), "").StartsWith("Cancelar o pedido") Then Return False
+                        janela.DialogResult = DialogResult.Yes
+                        Return True
+                    End Function)
+                Assert.Empty(mensagens)
+            Finally
+                MireriaConfig.Pedeai_Ativado = False
+            End Try
+            ' Leve Aí's driver was called on dispatch; the refusal carried the manager's reason.
+            Assert.Contains("""drive_call"" : true", servidor.Corpos(servidor.Requisicoes.LastIndexOf($"PUT /api/v1/orders/{numero}/statuses/advance")))
+            Assert.Contains("reason=Cancelado", servidor.Corpos(servidor.Requisicoes.IndexOf($"PUT /api/v1/orders/{numero + 1}/statuses/refuse")))
+        End Using
+        Dim contexto As New DeliveryContextDB()
+        Dim despachado = contexto.Delivery.BuscarByField("ReferenciaId", CStr(numero)).Single()
+        ' Two pizzas of 30, 10% off, 6 of delivery; the border chosen goes with the note.
+        Assert.Equal({CObj(CInt(Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.DESPACHADO)), 60.0, 6.0, 60.0}, {CObj(despachado.Status), despachado.Subtotal, despachado.Desconto, despachado.Total})
+        Assert.Equal("Sem cebola + Catupiry", contexto.DeliveryItens.BuscarByField("DeliveryUuid", despachado.Uuid).Single().Observacoes)
+        Assert.True(contexto.Delivery.BuscarByField("ReferenciaId", CStr(numero + 1)).Single().Cancelado)
+    End Sub
+
+End Class

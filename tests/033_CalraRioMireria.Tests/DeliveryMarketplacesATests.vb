@@ -91,7 +91,8 @@ Partial Public Class InicioTests
                                                    {"addon_categories", JArray.Parse("[{""id"":7,""name"":""Bordas"",""addons"":[[{""name"":""Catupiry"",""price"":0}]]}]")}})}}
         Dim dados As New JObject From {
             {"tokens", New JObject From {{"YOUR_SANDBOX_ACCESS_TOKEN", New JArray(loja)}}},
-            {"merchants", New JArray(New JObject From {{"id", loja}, {"name", "Loja"}, {"items", New JArray}})},
+            {"merchants", New JArray(New JObject From {{"id", loja}, {"name", "Loja"}, {"items", JArray.Parse(
+                "[{""id"":301,""pdv_external_id"":""PIZ"",""name"":""Pizza Calabresa"",""sequence"":1,""status"":""active"",""available"":true,""category_name"":""Pizzas"",""prices"":[{""price"":39.9,""size_id"":1}],""sub_categories"":[]}]")}})},
             {"orders", New JArray(pedido(numero), pedido(numero + 1))}}
         Dim arquivo = IO.Path.GetTempFileName()
         IO.File.WriteAllText(arquivo, dados.ToString())
@@ -102,6 +103,7 @@ Partial Public Class InicioTests
             servidor.Start()
             PedeAi.Api.Controller.ServiceController.UrlHomologacao = servidor.Url
             Dim plataforma As New PedeAi.Api.Controller.ServiceController(New PedeAi.Api.Models.ConfigModel With {.MerchantId = loja, .AmbienteHomologacao = True})
+            Dim cardapio = ""
             Dim statusNoPedeai = Function(id As Integer) CStr(JObject.Parse(plataforma.GetOrderDetails(CStr(id)).Data)("order")("status"))
             Try
                 Dim mensagens = Janelas(
@@ -121,9 +123,20 @@ Partial Public Class InicioTests
                             frm.btnCancelar.PerformClick()
                             Assert.Equal("refused", statusNoPedeai(numero + 1))
                             Assert.StartsWith("CANCELADO", cartao(numero + 1).Controls("lblLinha2").Text)
+                            ' F4: the menu, its item turned off from the action column.
+                            frm.btnCardapioPedeai.PerformClick()
                         End Using
                     End Sub,
                     Function(janela)
+                        Dim grid = TryCast(janela.Controls("gridCardapio"), DataGridView)
+                        If grid IsNot Nothing Then
+                            If grid.Rows.Count = 0 OrElse janela.Tag IsNot Nothing Then Return True
+                            janela.Tag = "respondida"
+                            cardapio = $"{grid.Rows(0).Cells("Descricao").Value} {grid.Rows(0).Cells("Preco").Value}"
+                            Chamar(grid, "OnCellClick", New DataGridViewCellEventArgs(grid.Columns("Acoes").Index, 0))
+                            janela.Close()
+                            Return True
+                        End If
                         If Not If(TextoMensagem(janela), "").StartsWith("Cancelar o pedido") Then Return False
                         janela.DialogResult = DialogResult.Yes
                         Return True
@@ -132,6 +145,8 @@ Partial Public Class InicioTests
             Finally
                 MireriaConfig.Pedeai_Ativado = False
             End Try
+            Assert.Equal("Pizza Calabresa 39,90", cardapio)
+            Assert.False(CBool(JObject.Parse(plataforma.GetMenus().Data)("items")(0)("available")))
             ' Leve Aí's driver was called on dispatch; the refusal carried the manager's reason.
             Assert.Contains("""drive_call"" : true", servidor.Corpos(servidor.Requisicoes.LastIndexOf($"PUT /api/v1/orders/{numero}/statuses/advance")))
             Assert.Contains("reason=Cancelado", servidor.Corpos(servidor.Requisicoes.IndexOf($"PUT /api/v1/orders/{numero + 1}/statuses/refuse")))
@@ -142,6 +157,46 @@ Partial Public Class InicioTests
         Assert.Equal({CObj(CInt(Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.DESPACHADO)), 60.0, 6.0, 60.0}, {CObj(despachado.Status), despachado.Subtotal, despachado.Desconto, despachado.Total})
         Assert.Equal("Sem cebola + Catupiry", contexto.DeliveryItens.BuscarByField("DeliveryUuid", despachado.Uuid).Single().Observacoes)
         Assert.True(contexto.Delivery.BuscarByField("ReferenciaId", CStr(numero + 1)).Single().Cancelado)
+    End Sub
+
+    <Fact>
+    Public Sub TerceiraOpcaoDoMenuIFoodAbreALoja()
+        Dim dados As New JObject From {
+            {"clientes", JArray.Parse("[{""clientId"":""YOUR_PROD_CLIENT_ID"",""clientSecret"":""YOUR_PROD_CLIENT_SECRET""}]")},
+            {"autorizacoes", JArray.Parse("[{""authorizationCode"":""CODIGO-LOJA-1"",""authorizationCodeVerifier"":""VERIFICADOR-LOJA-1""}]")},
+            {"motivosCancelamento", New JArray()}, {"pedidos", New JArray()},
+            {"lojas", JArray.Parse("[{""detalhes"":{""id"":""loja-1""},""status"":[{""operation"":""DELIVERY"",""available"":""false"",""state"":""CLOSED""}],""horarios"":[],""pausas"":[]}]")}}
+        Dim arquivo = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(arquivo, dados.ToString())
+        MireriaConfig.IFOOD_Homologacao = False
+        MireriaConfig.IFOOD_MerchanteId = "loja-1"
+        MireriaConfig.IFOOD_AtivationCode = "CODIGO-LOJA-1"
+        MireriaConfig.IFOOD_AutrizationCodeVerifier = "VERIFICADOR-LOJA-1"
+        MireriaConfig.IFOOD_Token = ""
+        Using servidor As New IFoodServer.ServidorIFood(Portas.Livre(), arquivo)
+            servidor.Start()
+            IFood.API.Controllers.ServiceController.URL_BASE = servidor.Url
+            Try
+                Dim mensagens = Janelas(
+                    Sub()
+                        Using menu As New Delivery.IfoodSuperIntegradoras.frmSuperIntegradoraMenu()
+                            menu.Show()
+                            Chamar(menu, "imgOpcaoTres_Click", menu, EventArgs.Empty)
+                        End Using
+                    End Sub,
+                    Function(janela)
+                        If Not If(TextoMensagem(janela), "").StartsWith("Abrir a loja no iFood?") Then Return False
+                        janela.DialogResult = DialogResult.Yes
+                        Return True
+                    End Function)
+                Assert.Equal({"Aviso: Loja aberta no iFood."}, mensagens)
+            Finally
+                MireriaConfig.IFOOD_Token = ""
+            End Try
+            Dim loja As New IFood.API.Controllers.ServiceController(New IFood.API.Models.ConfigModel With {.MerchantId = "loja-1", .AutorizationCode = "CODIGO-LOJA-1", .AutorizationCodeVerifier = "VERIFICADOR-LOJA-1"})
+            loja.GetToken()
+            Assert.Equal("true", CStr(JArray.Parse(loja.GetMerchantStatus().Data)(0)("available")))
+        End Using
     End Sub
 
 End Class

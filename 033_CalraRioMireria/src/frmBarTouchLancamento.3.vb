@@ -51,9 +51,9 @@ Partial Public Class frmBarTouchLancamento
     ''' <summary>
     ''' Each controller is created on first use and reused for the life of the form.
     ''' </summary>
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If mControleMesa Is Nothing Then
-            mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Servidor))
+            mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Servidor))
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = TipoLocal.Servidor
         End If
@@ -194,6 +194,7 @@ Partial Public Class frmBarTouchLancamento
             Dim mItensCombo As New List(Of PedidoItem)
             mItemLancado.ChaveSMobileItem = System.Guid.NewGuid().ToString()
             mItemLancado.Acompanhamentos = New List(Of MesaItemAcomp)
+            mItemLancado.Adicionais = New List(Of MesaItem)
 
             If mListaItensLancados Is Nothing Then mListaItensLancados = New List(Of PedidoItem)
 
@@ -234,7 +235,7 @@ Partial Public Class frmBarTouchLancamento
                 mQuantidade.IsFracionated = False) Then
 
                 Dim mItensJaExistentes = mListaItensLancados.Where(Function(x) x.Mercadoria.ID = mMercadoria.ID _
-                                                                    AndAlso x.CobrarTaxaServico = mMercadoria.NaoCobrarTaxaServico _
+                                                                    AndAlso x.CobrarTaxaServico = (Not mMercadoria.NaoCobrarTaxaServico AndAlso MireriaConfig.Modulos_HabilitarBar10PorCento AndAlso Not mNaoCobrar10) _
                                                                     AndAlso (x.Acompanhamentos Is Nothing OrElse x.Acompanhamentos.Count = 0) _
                                                                     AndAlso x.Adicionais.Count = 0)
 
@@ -352,6 +353,7 @@ Partial Public Class frmBarTouchLancamento
 
     Private Sub PopularPedidoItem(mItemLancado As PedidoItem, mMercadoria As Mercadoria)
         mItemLancado.Mercadoria = mMercadoria
+        mItemLancado.MercadoriaID = mMercadoria.ID
         If mItemLancado.Preco = 0 Then mItemLancado.Preco = mMercadoria.PrecoVenda
         mItemLancado.PrecoBruto = mItemLancado.Preco
         mItemLancado.DescricaoItem = mMercadoria.Descricao
@@ -419,7 +421,8 @@ Partial Public Class frmBarTouchLancamento
         End If
 
 
-        If mListaObservacoes.Where(Function(f) f.Grupo = mv.Mercadoria.Grupo).Count > 0 Or Bar.Impressoes.GerenciadorSetoresImpressao.PossuiSetorImpressao(mv.Mercadoria) Then
+        Dim grupo = mv.Mercadoria.Grupo
+        If (mListaObservacoes IsNot Nothing AndAlso mListaObservacoes.Where(Function(f) f.Grupo = grupo).Count > 0) Or Bar.Impressoes.GerenciadorSetoresImpressao.PossuiSetorImpressao(mv.Mercadoria) Then
             Dim mFormObservacao As frmBarObservacaoPadrao
             mFormObservacao = New frmBarObservacaoPadrao(mv.Mercadoria, mv.ObservacaoItem)
 

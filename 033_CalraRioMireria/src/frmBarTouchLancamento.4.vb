@@ -125,12 +125,11 @@ Partial Public Class frmBarTouchLancamento
         'Verificar se o item ja existe na lista de itens
         Dim mRow = From linha In mDataGridView.Rows.Cast(Of Object)()
                    Let dgLinha = DirectCast(linha, DataGridViewRow)
-                   Where dgLinha.Cells(1).Value = mItemLancado.MercadoriaID AndAlso
-                        (dgLinha.Cells(4).Value = mItemLancado.Quantidade)
+                   Where dgLinha.Cells(8).Value = mItemLancado.ChaveSMobileItem
                    Select dgLinha
 
-        ' An existing row is reused only in the new-items grid, and only when product and quantity
-        ' both match; the table grid always gets a new row.
+        ' An existing row is reused only in the new-items grid, when it holds the same line (its
+        ' key in cell 8, as a merged line); the table grid always gets a new row.
         If (mRow.Count > 0) And (itemJaLancadoNaMesa = False) Then
             mRow.FirstOrDefault.Cells(4).Value = mItemLancado.Quantidade
             mRow.FirstOrDefault.Cells(6).Value = mItemLancado.Total
@@ -142,7 +141,7 @@ Partial Public Class frmBarTouchLancamento
         End If
 
         'Formata para inserir com Itens cancelados
-        Dim mLinhaAdd As DataGridViewRow = mDataGridView.Rows(mDataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed))
+        Dim mLinhaAdd As DataGridViewRow = mDataGridView.Rows(mDataGridView.Rows.GetLastRow(DataGridViewElementStates.Visible))
         ' Cell 7 holds the cancelled flag that drives the row colour.
         DGFormatarItemCancelado(mLinhaAdd, mLinhaAdd.Cells(7).Value)
     End Sub
@@ -196,6 +195,7 @@ Partial Public Class frmBarTouchLancamento
 
         'abrir uma ação similar a calcular o total da mesa 
         For Each mItemMesa In (From f In mMesaAux.Itens Where Not f.Cancelado).ToList
+            mVolumes += CInt(Math.Ceiling(mItemMesa.QuantidadeVendida))
             ' The total is built from ValorItem, and the service amount is taken back out when
             ' service is not charged, so the rate must be set on each item before ValorItem is
             ' read.
@@ -380,10 +380,9 @@ Partial Public Class frmBarTouchLancamento
                 ' Return stops the whole selection loop at the first combo item.
                 If Not ValidarEdicaoItemNovo(mLinhaDG) Then Return
                 If MessageBox.Show("Deseja cancelar o item selecionado?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                    ' The list entry is matched by product ID, so the first entry of that product
-                    ' is removed.
+                    ' The list entry is matched by the line's key in cell 8.
                     Dim mMercadoriaDto = (From mProduto In mListaItensLancados
-                              Where mProduto.MercadoriaID = mLinhaDG.Cells(1).Value).FirstOrDefault
+                              Where mProduto.ChaveSMobileItem = mLinhaDG.Cells(8).Value).FirstOrDefault
 
                     'Remove da lista se exitir
                     If (mMercadoriaDto IsNot Nothing) Then
@@ -392,15 +391,14 @@ Partial Public Class frmBarTouchLancamento
 
                         'Caso seja combo(Mercadoria que o ID está presente em Adicional Item).
                         Dim mListaAdicionais = (From p In mListaItensLancados
-                                                Where p.AdicionalMesaItemGUID = mMercadoriaDto.ID).ToList
+                                                Where p.AdicionalMesaItemGUID = mMercadoriaDto.ChaveSMobileItem).ToList
                         For Each mAdicional In mListaAdicionais
                             mListaItensLancados.Remove(mAdicional)
 
                             'Remove do Grid 
                             Dim mRowAdicional = (From dgLinha In dgItensLancados.Rows.Cast(Of Object)()
                                                  Let mLinhaGrid = DirectCast(dgLinha, DataGridViewRow)
-                                                 Where mLinhaGrid.Cells(1).Value = mAdicional.MercadoriaID AndAlso
-                                                       mLinhaGrid.Cells(6).Value = mAdicional.QuantidadeVendida
+                                                 Where mLinhaGrid.Cells(8).Value = mAdicional.ChaveSMobileItem
                                                  Select mLinhaGrid).FirstOrDefault
                             dgItensLancados.Rows.Remove(mRowAdicional)
                         Next
@@ -421,7 +419,7 @@ Partial Public Class frmBarTouchLancamento
     ''' </summary>
     Private Function ValidarEdicaoItemNovo(ByVal linha As DataGridViewRow) As Boolean
         Dim mMercadoriaDto = (From mProduto In mListaItensLancados
-                              Where mProduto.MercadoriaID = linha.Cells(1).Value).FirstOrDefault
+                              Where mProduto.ChaveSMobileItem = linha.Cells(8).Value).FirstOrDefault
 
         'Valida pelo AdicionalMesaItemGUID.
         If (Not String.IsNullOrEmpty(mMercadoriaDto.AdicionalMesaItemGUID)) Then
@@ -460,10 +458,10 @@ Partial Public Class frmBarTouchLancamento
             End If
 
             'Atualizar o Cancelamento no Grid e Obter o ID
-            Dim mMercadoriaID As Integer = AtualizarCanceladoDataGrid(True)
-            If (mMercadoriaID > 0) Then
+            Dim mItemID As Integer = AtualizarCanceladoDataGrid(True)
+            If (mItemID > 0) Then
                 Dim mMercadoriaDto = (From mProduto In mListaItensLancadosMesa
-                                      Where mProduto.MercadoriaID = mMercadoriaID).FirstOrDefault
+                                      Where mProduto.ID = mItemID).FirstOrDefault
                 If (mMercadoriaDto IsNot Nothing) Then
                     mMercadoriaDto.Cancelado = Not mMercadoriaDto.Cancelado
                 End If
@@ -492,7 +490,7 @@ Partial Public Class frmBarTouchLancamento
             DGFormatarItemCancelado(mDataGridView.SelectedRows(0), Not mDataGridView.SelectedRows(0).Cells(7).Value)
         End If
 
-        'Retornar o valor: MercadoriaID
+        'Retornar o valor: o ID do item
         Return mDataGridView.SelectedRows(0).Cells(0).Value
 
     End Function

@@ -104,7 +104,7 @@ Partial Public Class frmBarTouchLancamento
         mMercadoria = Nothing
         quantidadeVendida = 0
         mQuantidadeBalanca = 0
-        QuantidadeBalanca = 0
+        Balanca.QuantidadeBalanca = 0
         ' Each new entry starts with a quantity of 1.
         txtQuantidade.Text = 1
         txtMercadoriaPesquisa.Text = String.Empty
@@ -176,16 +176,17 @@ Partial Public Class frmBarTouchLancamento
                     ' CDec throws on text that is not a number. On the Enter path,
                     ' ValidarLancamentoItem catches and logs it.
                     quantidadeVendida = CDec(txtQuantidade.Text)
+                    codigoFormatado = codigoBarras
                     If MireriaConfig.Vendas_UsarBalanca Then
                         ' With the scale on, the typed quantity goes to FormatarCodigo and is then
                         ' replaced by QuantidadeBalanca, both in the field and in
                         ' quantidadeVendida.
-                        codigoFormatado = FormatarCodigo(codigoBarras, quantidadeVendida)
-                        txtQuantidade.Text = QuantidadeBalanca.ToString()
-                        quantidadeVendida = QuantidadeBalanca
+                        codigoFormatado = Balanca.FormatarCodigo(codigoBarras, quantidadeVendida)
+                        txtQuantidade.Text = Balanca.QuantidadeBalanca.ToString()
+                        quantidadeVendida = Balanca.QuantidadeBalanca
                     End If
 
-                    Dim mercadoriaSelecionada = mListaMercadorias.Where(Function(f) f.GeraCodigoBarras = codigoFormatado)
+                    Dim mercadoriaSelecionada = mListaMercadorias.Where(Function(f) Conversao.GetCodigoPesquisa(f) = codigoFormatado)
                     ' When codes repeat, the first matching product wins. When nothing matches,
                     ' mMercadoria and the tare label are left unchanged.
                     If mercadoriaSelecionada.Count > 0 Then

@@ -152,7 +152,7 @@ Partial Public Class frmBarTouchLancamento
    Private mControleCliente As ControleCliente
    Private mControleVendedor As ControleVendedor
    Private mControleMercadoria As ControleMercadoria
-   Private mControleMesa As ControleMesa
+   Private mControleMesa As DataManager.Controle.ControleMesa
    Private mControleMesaItem As ControleMesaItem
    Private mControleRestauranteObservacao As ControleRestauranteObservacao
    Private mControleMesaItemAcompanhamento As ControleMesaItemAcomp

@@ -171,7 +171,7 @@ Partial Public Class frmPrincipal
     Private Sub btnPainelMesas_Click(sender As Object, e As EventArgs) Handles btnPainelMesas.Click, BotaoSemFoco2.Click
         Dim tela As Form
         Select Case MireriaConfig.BAR_TipoAberturaRestaurante
-            Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.TelaApoio : tela = New frmBarLancamento()
+            Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.TelaApoio : tela = If(MireriaConfig.Modulos_TouchScreen, New frmBarTouchLancamento(frmBarTouchLancamento.TipoTelaLancamento.APOIO, Operador:=If(Sessao.VendedorLogado?.ID, 0)), CType(New frmBarLancamento(), Form))
             Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelCozinha : tela = New frmCozinha()
             Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada : tela = New frmPainelChamada()
             Case Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelKDS : imgKDS_Click(sender, e) : Return

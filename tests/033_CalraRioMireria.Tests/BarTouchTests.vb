@@ -1,0 +1,89 @@
+Imports System.Reflection
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.Configuracao.Modelos.Tipos
+Imports Mireria.DataManager.Controle
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.Mireria
+Imports CalraRio.Mireria.View.Bar.Touch.Combo
+
+''' <summary>
+''' The touch launch (frmBarTouchLancamento) as the tables' support screen: products chosen by group
+''' and page on its keys, finished onto a table; a combo chosen in the combo dialog.
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>The touch screen's settings, and a product of the group (sold by ID) at the price.</summary>
+    Private Shared Function SentarMercadoriaTouch(grupo As String, descricao As String, preco As Decimal, Optional combo As Boolean = False) As Mercadoria
+        MireriaConfig.Vendas_TipoPesquisa = TipoPesquisa.Codigo
+        MireriaConfig.BAR_HabilitarObservacao = False
+        MireriaConfig.BAR_BloquearEstoque = False
+        MireriaConfig.Bar_FiltrarMesaGarcon = False
+        MireriaConfig.Modulos_HabilitarBar10PorCento = False
+        Dim mercadoria As New Mercadoria With {.Descricao = descricao, .Grupo = grupo, .PrecoVenda = preco, .Unidade = "UN", .AliquotaCodigo = "F",
+            .Referencia = "", .CodigoBarra = "", .NaoControlarEstoque = True, .TemAcompanhamento = combo}
+        mercadoria.ID = New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal).Inserir(mercadoria)
+        Return mercadoria
+    End Function
+
+    ''' <summary>The support screen on a free table of its own, shown.</summary>
+    Private Shared Function AbrirTouch(ByRef mesa As Integer) As frmBarTouchLancamento
+        mesa = 700000 + New Random().Next(100000)
+        Dim frm As New frmBarTouchLancamento(frmBarTouchLancamento.TipoTelaLancamento.APOIO, mesa, 0, 2)
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    Private Shared Function ItensDaMesa(mesa As Integer) As List(Of MesaItem)
+        Return New ControleMesaItem(StringConexaoFactory.GetDefaultStringConnectionMesas).BuscarByField(NameOf(MesaItem.IDMesa), mesa)
+    End Function
+
+    Private Shared Sub LiberarMesaTouch(mesa As Integer)
+        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionMesas
+        Call New ControleMesaItem(conexao).Deletar($"IDMesa = {mesa}")
+        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Deletar($"ID = {mesa}")
+    End Sub
+
+    <Fact>
+    Public Sub TouchLancaPorGrupoEPaginaDeProdutosNaMesa()
+        PrepararCaixa()
+        Dim grupo = "T" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim produtos = Enumerable.Range(1, 17).Select(Function(i) SentarMercadoriaTouch(grupo, $"{grupo} {i:00}", If(i = 17, 7.5D, 5D))).ToList()
+        Dim mesa As Integer
+        Try
+            Using frm = AbrirTouch(mesa)
+                Dim chaves = {frm.BotaoGrupoMercadoria1, frm.BotaoGrupoMercadoria2, frm.BotaoGrupoMercadoria3, frm.BotaoGrupoMercadoria4,
+                              frm.BotaoGrupoMercadoria5, frm.BotaoGrupoMercadoria6, frm.BotaoGrupoMercadoria7, frm.BotaoGrupoMercadoria8}
+                For pagina = 1 To 50
+                    If chaves.Any(Function(c) c.Ativar AndAlso c.Grupo = grupo) Then Exit For
+                    Clicar(frm.btnPaginacaoGrupoProxima)
+                Next
+                Clicar(chaves.Single(Function(c) c.Grupo = grupo))
+                Assert.Equal(produtos(0).ID, frm.BotaoGrupoMercadoria9.Mercadoria.ID)
+                Assert.True(frm.BotaoGrupoMercadoria24.Ativar)
+
+                ' The second page holds the 17th product alone.
+                Clicar(frm.btnPaginacaoMercadoriaProxima)
+                Assert.Equal(produtos(16).ID, frm.BotaoGrupoMercadoria9.Mercadoria.ID)
+                Assert.False(frm.BotaoGrupoMercadoria10.Ativar)
+                Clicar(frm.BotaoGrupoMercadoria9)
+                Clicar(frm.BotaoGrupoMercadoria9)
+                Clicar(frm.btnPaginacaoMercadoriaAnterior)
+                Clicar(frm.BotaoGrupoMercadoria10)
+                Assert.Equal(2, frm.dgItensLancados.Rows.Count)
+                Assert.Equal("20,00", frm.lbValorTotalItensLancados.Text)
+
+                Clicar(frm.btnFinalizarPedido)
+                Application.DoEvents()
+                Assert.False(frm.Visible)
+            End Using
+            Dim itens = ItensDaMesa(mesa)
+            Assert.Equal({$"2 {produtos(16).Descricao}", $"1 {produtos(1).Descricao}"}, itens.Select(Function(i) $"{i.QuantidadeVendida} {i.Descricao}"))
+        Finally
+            LiberarMesaTouch(mesa)
+        End Try
+    End Sub
+
+End Class

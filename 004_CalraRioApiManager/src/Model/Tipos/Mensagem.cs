@@ -12,8 +12,17 @@ namespace CalraRio.ApiManager.Model.Tipos
         MesaAdiantamento = 101,
         MesaFechamento = 102,
         MesaSolicitarPagamento = 103,
-        MesaSalvarPagamento = 104
+        MesaSalvarPagamento = 104,
+        MesaConta = 105,
 
+        // The names 033's table commands (ContaInterativaWebComandos) give the same types.
+        envio_mensagem = Mensagem,
+        envio_impressao = Impressao,
+        mesa_conta_parcial = MesaContaParcial,
+        mesa_conta = MesaConta,
+        mesa_fechamento = MesaFechamento,
+        mesa_solicitar_pagamento = MesaSolicitarPagamento,
+        mesa_salvar_pagamento = MesaSalvarPagamento
     }
     
     /// <summary>

@@ -44,6 +44,7 @@ namespace CalraRio.ApiManager.Controller.Modulos.Comandos {
                     cmd.parametro = adiantamento;
                     break;
                 case "102":
+                case "105":
                     Model.ComandoParametros.MesaFechamento fechamento = new Model.ComandoParametros.MesaFechamento();
                     fechamento.Convert(data);
                     cmd.parametro = fechamento;

@@ -37,13 +37,13 @@ Namespace Bar.Fechamento.Bluetooth
             Return mControleVendedor
         End Function
 
-        Private mControleMesa As ControleMesa
+        Private mControleMesa As DataManager.Controle.ControleMesa
         ''' <summary>
         ''' Created on first use from the bar database connection and reused after that.
         ''' </summary>
-        Private Function GetControleMesa() As ControleMesa
+        Private Function GetControleMesa() As DataManager.Controle.ControleMesa
             If (mControleMesa Is Nothing) Then
-                mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.LocalBAR))
+                mControleMesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.LocalBAR))
                 mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
                 mControleMesa.Local = Enuns.TipoLocal.LocalBAR
             End If

@@ -28,14 +28,14 @@ Public Class ContaInterativaWeb
         Return mControleVendedor
     End Function
 
-    Dim mControleMesa As ControleMesa
+    Dim mControleMesa As DataManager.Controle.ControleMesa
     ''' <summary>
     ''' Unlike the operator lookup, this uses the bar database and is created lazily on first use.
     ''' </summary>
-    Private Function GetControleMesa() As ControleMesa
+    Private Function GetControleMesa() As DataManager.Controle.ControleMesa
         If (mControleMesa Is Nothing) Then
             Dim xString = Global.Mireria.DataManager.Util.StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Enuns.TipoLocal.Bar)
-            mControleMesa = New ControleMesa(xString)
+            mControleMesa = New DataManager.Controle.ControleMesa(xString)
             mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = Enuns.TipoLocal.Bar
         End If
@@ -210,7 +210,7 @@ Public Class ContaInterativaWeb
             For Each item In xMesa.Itens
                 ' Each item's service percentage is overwritten with the current session rate
                 ' before the total is checked.
-                item.PercentualServico = Util.Sessao.GetTaxaServico
+                item.PercentualServico = Global.CalraRio.Mireria.Util.Sessao.GetTaxaServico
             Next
 
             If xMesa.ValorTotal <= 0 Then

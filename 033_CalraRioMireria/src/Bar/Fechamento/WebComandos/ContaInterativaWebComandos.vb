@@ -210,7 +210,7 @@ Namespace Bar.Fechamento.WebComandos
             Try
                 If String.IsNullOrEmpty(codigoBandeira) Then Return String.Empty
 
-                Dim bandeira As Bandeiras = [Enum].Parse(GetType(Bandeiras), CType(CInt(codigoBandeira), String))
+                Dim bandeira As Bandeiras = System.Enum.Parse(GetType(Bandeiras), CType(CInt(codigoBandeira), String))
                 Dim bandeiraNome As String = EnunUtil.GetEnumDescription(bandeira)
 
                 Return bandeiraNome
@@ -222,7 +222,7 @@ Namespace Bar.Fechamento.WebComandos
         Private Function TratamentoRedeCartao(codigoRede As String) As String
             If String.IsNullOrEmpty(codigoRede) Then Return String.Empty
 
-            Dim rede As Redes = [Enum].Parse(GetType(Redes), CType(CInt(codigoRede), String))
+            Dim rede As Redes = System.Enum.Parse(GetType(Redes), CType(CInt(codigoRede), String))
             Dim redeNome As String = EnunUtil.GetEnumDescription(rede)
 
             Return redeNome
@@ -367,7 +367,7 @@ Namespace Bar.Fechamento.WebComandos
         ''' </summary>
         Private Sub EmitirNota(ByRef pedido As Pedido, ByVal mesa As Modelo.Mesa, ByVal comando As Comando)
 
-            EnviarMensagem(comando.dispositivo_origem, "Aguarde a emissao da NFCe...", "Aviso", 5000, ComandoMensagemTipo.informacao)
+            EnviarMensagem(comando.dispositivo_origem, "Aguarde a emissao da NFCe...", "Aviso", 5000, ComandoMensagemTipo.info)
 
             If Not EmitirNFCe(pedido, mesa, comando) Then
                 ' Não exibir popup duplicado com instruções ao operador
@@ -527,13 +527,14 @@ Namespace Bar.Fechamento.WebComandos
         End Sub
 
         Private Sub PersistirDados(pedido As Pedido)
-            Dim tasks As New Servicos.SalvarVendaTask
+            Dim tasks = Servicos.SalvarVendaTask.GetInstance()
 
             ' Sinaliza delivery
             pedido.IntegracaoDelivery = "Restaurante"
 
             ' Salva a nfce
-            tasks.SalvarVenda(pedido, New List(Of ModeloPAF.R07), New List(Of CartaoPresente), New List(Of CreditoCliente), False)
+            tasks.SalvarVendaBancoDados(pedido, Enuns.TipoLocal.Local, MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo)
+            tasks.BaixarEstoque(Enuns.TipoLocal.Local, pedido.Itens)
         End Sub
 
         Private Sub RemoverMesaFinalizada(mesa As Modelo.Mesa)

@@ -164,14 +164,30 @@ Partial Public Class frmDeliveryManager
         Return delivery
     End Function
 
-    ''' <summary>The card's action at NorteNex (confirmed, ready, dispatched) or Pede.ai (each one advances the order; Leve Aí's driver called on dispatch).</summary>
+    ''' <summary>
+    ''' The card's action at NorteNex (confirmed, ready, dispatched) or Pede.ai (each one advances the
+    ''' order; Leve Aí's driver called on dispatch); the order printed on accept or dispatch as each one's settings ask.
+    ''' </summary>
     Private Sub AvancarNorteNexPedeAi(pedido As DeliveryModelo, aceitar As Boolean, pronto As Boolean)
+        Dim imprimir = False
         If pedido.OrigemChoice = DeliveryModelo.OrigemEnum.NORTENEX AndAlso norteNexController IsNot Nothing Then
             VerificarNorteNex(norteNexController.SetOrderStatus(Of Object)(pedido.ReferenciaId, If(aceitar, NorteNex.Integracao.API.Models.Enums.OrderStatus.CONFIRMED,
                 If(pronto, NorteNex.Integracao.API.Models.Enums.OrderStatus.READY, NorteNex.Integracao.API.Models.Enums.OrderStatus.DISPATCHED))))
+            imprimir = If(aceitar, MireriaConfig.NorteNex_ImprimirDeliveryAoAceitar, Not pronto AndAlso MireriaConfig.NorteNex_ImprimirDeliveryAoDespachar)
         ElseIf pedido.OrigemChoice = DeliveryModelo.OrigemEnum.PEDEAI AndAlso mPedeaiController IsNot Nothing Then
             Verificar(mPedeaiController.SetOrderStatus(pedido.ReferenciaId, PedeAi.Api.Enums.StatusStartPedido.UPDATE, "", Not aceitar AndAlso Not pronto AndAlso pedido.PedeaiLeveAi))
+            imprimir = If(aceitar, MireriaConfig.Pedeai_ImprimirAoAceitar, Not pronto AndAlso MireriaConfig.Pedeai_ImprimirAoDespachar)
         End If
+        If Not imprimir Then Return
+        Try
+            If pedido.Itens.Count = 0 Then
+                pedido.Itens = context.DeliveryItens.BuscarAlternativo("DeliveryUuid = @uuid ORDER BY Ordem", New Dictionary(Of String, Object) From {{"@uuid", pedido.Uuid}})
+                pedido.Pagamentos = context.DeliveryPagamentos.BuscarAlternativo("DeliveryUuid = @uuid", New Dictionary(Of String, Object) From {{"@uuid", pedido.Uuid}})
+            End If
+            Call New Impressao.ComprovanteDelivery().Imprimir(pedido)
+        Catch ex As Exception
+            DeliveryUtils.ShowErro(ex, "")
+        End Try
     End Sub
 
     ''' <summary>The manager's cancel at NorteNex (cancelled by the merchant) or Pede.ai (refused).</summary>

@@ -11,7 +11,7 @@ Imports StandInHttp
 ''' <summary>
 ''' The delivery manager's NorteNex and Pede.ai orders over their stand-ins (stubs/NorteNexServer,
 ''' stubs/PedeAiServer, each on a data file of its own): polled onto the manager's cards, accepted
-''' and dispatched there (the stand-in sees it), cancelled at the marketplace or from the manager.
+''' and dispatched there (the stand-in sees it; printed on accept), cancelled at the marketplace or from the manager.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -36,6 +36,10 @@ Partial Public Class InicioTests
         MireriaConfig.NorteNex_AmbienteTeste = True
         MireriaConfig.NorteNex_Username = "loja@nortenex.test"
         MireriaConfig.NorteNex_Password = "senha"
+        MireriaConfig.NorteNex_ImprimirDeliveryAoAceitar = True
+        MireriaConfig.PMTipoImpressao = Global.Mireria.Configuracao.Enuns.TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim antes = PdfsNaFila()
         Using servidor As New ServidorNorteNex(Portas.Livre(), arquivo)
             servidor.Start()
             ApiController.BaseUrlHomo = servidor.Url
@@ -53,6 +57,7 @@ Partial Public Class InicioTests
                             Assert.Equal("INTEGRATED", statusNoNorteNex("A" & sufixo))
                             CType(cartao("A" & sufixo).Controls("btnAcao"), Button).PerformClick()
                             Assert.Equal("CONFIRMED", statusNoNorteNex("A" & sufixo))
+                            Assert.Equal(1, NovosPdfs(antes))
                             Assert.Equal("Despachar", cartao("A" & sufixo).Controls("btnAcao").Text)
                             CType(cartao("A" & sufixo).Controls("btnAcao"), Button).PerformClick()
                             Assert.Equal("DISPATCHED", statusNoNorteNex("A" & sufixo))
@@ -65,6 +70,7 @@ Partial Public Class InicioTests
                 Assert.Empty(mensagens)
             Finally
                 MireriaConfig.NorteNex_Ativado = False
+                MireriaConfig.NorteNex_ImprimirDeliveryAoAceitar = False
             End Try
         End Using
         Dim contexto As New DeliveryContextDB()

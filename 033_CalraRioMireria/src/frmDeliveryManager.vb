@@ -401,12 +401,12 @@ Partial Public Class frmDeliveryManager
         If Utils.MsgUtils.MsgPergunta("Cancelar o pedido " & lblCodigo.Text & "?", False) <> DialogResult.Yes Then Return
         Try
             Select Case pedido.OrigemChoice
+                Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.NORTENEX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.PEDEAI
+                    CancelarNorteNexPedeAi(pedido)
                 Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.IFOOD
                     Verificar(ifoodApi?.SetOrderCancellation(pedido.ReferenciaId, IFood.API.Enums.StatusOrderCancellation.REQUEST_CANCELATION))
                 Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX
                     Verificar(mQuadeRixController?.SetOrderCancel(pedido.ReferenciaId, "Cancelado pelo restaurante"))
-                Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.NORTENEX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.PEDEAI
-                    CancelarNorteNexPedeAi(pedido)
             End Select
             MarcarCancelado(pedido, Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.RESTAURANTE, "")
             CarregarPedidos()
@@ -441,6 +441,8 @@ Partial Public Class frmDeliveryManager
         If acao = "" Then Return
         Dim aceitar = acao = "Aceitar", pronto = acao = "Pronto"
         Select Case pedido.OrigemChoice
+            Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.NORTENEX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.PEDEAI
+                AvancarNorteNexPedeAi(pedido, aceitar, pronto)
             Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.IFOOD
                 Verificar(ifoodApi?.SetOrderStatus(pedido.ReferenciaId, If(aceitar, IFood.API.Enums.StatusOrderEdit.CONFIRM,
                                                    If(pronto, IFood.API.Enums.StatusOrderEdit.READY_TO_PICKUP, IFood.API.Enums.StatusOrderEdit.DISPATCH))))
@@ -450,8 +452,6 @@ Partial Public Class frmDeliveryManager
                 End If
             Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX
                 If aceitar Then Verificar(mQuadeRixController?.SetOrderAccept(pedido.ReferenciaId))
-            Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.NORTENEX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.PEDEAI
-                AvancarNorteNexPedeAi(pedido, aceitar, pronto)
         End Select
         If aceitar Then
             pedido.StatusChoice = Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.COZINHA
@@ -472,6 +472,7 @@ Partial Public Class frmDeliveryManager
 
     ''' <summary>Builds the client of each marketplace its *_Ativado setting turns on.</summary>
     Private Sub IniciarIntegracoes()
+        IniciarNorteNexPedeAi()
         If MireriaConfig.IFOOD_Ativado Then
             ifoodConfig = New IFood.API.Models.ConfigModel With {
                 .MerchantId = MireriaConfig.IFOOD_MerchanteId,
@@ -495,7 +496,6 @@ Partial Public Class frmDeliveryManager
                 .StoreId = MireriaConfig.AiqFome_StoreId}
             mAiqFomeController = New AiqFome.Api.Controller.ServiceController(mAiqFomeConfigModel)
         End If
-        IniciarNorteNexPedeAi()
     End Sub
 
     Private Sub _timerIntegracoes_Tick(sender As Object, e As EventArgs) Handles _timerIntegracoes.Tick
@@ -511,10 +511,9 @@ Partial Public Class frmDeliveryManager
 
     ''' <summary>Polls each marketplace for new and cancelled orders and stores them.</summary>
     Private Sub BuscarPedidosIntegracoes()
-        Dim mudou = False
+        Dim mudou = BuscarPedidosNorteNexPedeAi()
         If ifoodApi IsNot Nothing Then mudou = BuscarPedidosIFood() Or mudou
         If mAiqFomeController IsNot Nothing Then mudou = BuscarPedidosAiqFome() Or mudou
-        mudou = BuscarPedidosNorteNexPedeAi() Or mudou
         If mudou Then CarregarPedidos()
     End Sub
 

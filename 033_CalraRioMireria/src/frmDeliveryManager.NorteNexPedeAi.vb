@@ -145,7 +145,7 @@ Partial Public Class frmDeliveryManager
             ordem += 1
             ' The chosen add-ons (flat or by category) go with the item's note.
             Dim adicionais = If(item.addons, New List(Of PedeAi.Api.Models.PedeAiModels.Orders.AddonModel)).Concat(
-                If(item.addon_categories, New List(Of PedeAi.Api.Models.PedeAiModels.Orders.AddonCategoryModel)).SelectMany(Function(c) c.addons.SelectMany(Function(a) a)))
+                If(item.addon_categories, New List(Of PedeAi.Api.Models.PedeAiModels.Orders.AddonCategoryModel)).SelectMany(Function(c) If(c.addons, New List(Of List(Of PedeAi.Api.Models.PedeAiModels.Orders.AddonModel))).SelectMany(Function(a) a)))
             Dim observacao = String.Join(" + ", {item.order_notes}.Concat(adicionais.Select(Function(a) a.name)).Where(Function(t) Not String.IsNullOrEmpty(t)))
             delivery.Itens.Add(NovoItemIntegracao(item.pdv_external_id, item.name, item.qtd, item.price, item.price * item.qtd - item.discount, observacao, ordem))
         Next

@@ -676,10 +676,10 @@ Partial Public Class MireriaConfig
     <JsonProperty>
     Public Shared ReadOnly Property TEF_PGWifi_PastaLog As String
         Get
-            ' CodeBase is a file URI. Taking its directory and converting it through Uri
-            ' yields a local folder path, the folder holding the executing assembly. This
-            ' property cannot be set.
-            Return New Uri(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().CodeBase)).LocalPath
+            ' CodeBase is a file URI. Converting it through Uri and taking the directory of that
+            ' local path yields the folder holding the executing assembly (the directory of the
+            ' URI itself is no URI off Windows). This property cannot be set.
+            Return Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().CodeBase).LocalPath)
         End Get
     End Property
 

@@ -29,6 +29,8 @@ Namespace Bar.Fechamento
                 If mImprimirConferencia Then ImprimirConferencia(mesa)
 
                 Dim pedido = Conversao.MesaToPedido(mesa, Sessao.EmpresaLogada, Nothing, True, True, 0)
+                ' The conversion leaves the sale's sums at 0: the items' (the service fee in them), the discount apart.
+                pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Quantidade * i.Preco) : pedido.ValorSubTotal = pedido.ValorProd : pedido.ValorTotal = pedido.ValorProd
                 pedido.Chave = Guid.NewGuid.ToString()
                 pedido.LojaOrigem = Sessao.EmpresaLogada.Nome
                 pedido.Pagamentos = GetControleMesaAdiantamento().BuscarByWhere($"PedidoID={mesa.ID} AND Cancelado=0").Select(AddressOf AdiantamentoToPagamento).ToList()

@@ -1,0 +1,126 @@
+Imports System.IO
+Imports Mireria.Configuracao
+Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
+Imports CalraRio.ApiManager.Controller
+Imports CalraRio.ApiManager.Controller.Modulos.Comandos
+Imports CalraRio.ApiManager.Model
+Imports CalraRio.ApiManager.Model.Tipos
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The table closing away from the panel (issue 19, Bar/Fechamento): a table's bill paid on a PG Wi-Fi
+''' terminal (stubs/PG_WiFi) through its waiter menu, and a table command of the back office
+''' (stubs/BackOfficeApi) executed; both start as frmBar opens.
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>A free table (901 on) with 2 x 5.00 and 1 x 7.50 of products of its own, opened by the operator.</summary>
+    Private Shared Function MesaDeDoisItens(operador As Vendedor) As Integer
+        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexao)
+        Dim numero = Enumerable.Range(901, 99).First(Function(n) mesas.BuscarById(n) Is Nothing)
+        mesas.Inserir(New Mesa With {.ID = numero, .COOGerencial = "", .NomeAtendimento = operador.Nome, .CodigoAtendimento = CStr(operador.ID), .DataHoraUltimoItem = Date.Now}, True)
+        For Each produto In {(SentarMercadoria(5D), 2D), (SentarMercadoria(7.5D), 1D)}
+            Call New Global.Mireria.DataManager.Controle.ControleMesaItem(conexao).Inserir(New MesaItem With {
+                .IDMesa = numero, .CodigoMercadoria = produto.Item1.ID, .Descricao = produto.Item1.Descricao, .PrecoVendido = CDbl(produto.Item1.PrecoVenda),
+                .QuantidadeVendida = CDbl(produto.Item2), .GUIDItem = Guid.NewGuid.ToString(), .DataHoraRegistro = Date.Now, .Mercadoria = produto.Item1})
+        Next
+        Return numero
+    End Function
+
+    Private Shared Sub EsperarAte(condicao As Func(Of Boolean))
+        Dim limite = Date.Now.AddSeconds(40)
+        Do Until condicao() OrElse Date.Now > limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub MesaFechadaNoTerminalEmDinheiroSalvaAVendaComTrocoELiberaAMesa()
+        PrepararCaixa()
+        Dim operador = LogarOperador()
+        Dim numero = MesaDeDoisItens(operador)
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        ' The PG Wi-Fi terminal 1 (its files in TEF_PGWifi_PastaLog): the waiter's code, "Fechar Conta",
+        ' the table, cash, 20,00.
+        Dim terminal = Path.Combine(MireriaConfig.TEF_PGWifi_PastaLog, "terminal1.txt")
+        File.WriteAllLines(terminal, {CStr(operador.ID), "2", CStr(numero), "0", "2000"})
+        MireriaConfig.BAR_HabilitarSolicitarFechamento = True
+        MireriaConfig.TEF_PGWifi_TipoDispositivo = TEF_POSWIFI_TIPO.BLUETOOTH
+        MireriaConfig.TEF_PGWifi_QuantidadeTerminais = 2
+        MireriaConfig.PGWifi_ListaTerminaisAtivos = "[1]"
+        MireriaConfig.Vendas_PesquisarPorComanda = False
+        TEF.Util.SetCloseApi()
+        Try
+            Using frm As New frmBar
+                frm.Show()
+                Application.DoEvents()
+                EsperarAte(Function() mesas.BuscarById(numero) Is Nothing)
+                ' Alt+F: the closings running, none by now.
+                Assert.Equal({GetType(frmStatusFechamento)}, Telas(frm, Sub() Clicar(frm.btnFechamentoInterativoStatus)))
+            End Using
+            Assert.Null(mesas.BuscarById(numero))
+            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE Mesa = @valor ORDER BY ID DESC LIMIT 1", numero).Rows(0)
+            Assert.Equal(17.5D, CDec(venda("ValorTotal")))
+            Assert.Equal(2.5D, CDec(venda("Troco")))
+            Assert.Equal(operador.Nome, CStr(venda("UsuarioCaixa")))
+            Assert.Empty(TEF.Util.FechamentoMesasSolicitados)
+        Finally
+            ' The menu goes on asking for a code: with the file gone the terminal is not connected.
+            File.Delete(terminal)
+            MireriaConfig.BAR_HabilitarSolicitarFechamento = False
+            TEF.Util.SetCloseApi()
+            LiberarMesaFechamento(numero)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ComandoRemotoDeFechamentoPedeAoDispositivoOTotalDaMesa()
+        PrepararCaixa()
+        Dim operador = LogarOperador()
+        Dim numero = MesaDeDoisItens(operador)
+        Dim garcom = "GARCOM-" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            Dim perfil As New ConfigBriveVo With {.URL = servidor.Url & "/api", .ClientID = "cliente-loja-1", .SecretID = "segredo-loja-1", .DeviceID = "PDV-01", .Device = "PDV-01"}
+            MireriaConfig.SELFHOST_Config = Nothing
+            ConfigSelfShostController.Add(perfil)
+            IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
+            ComandosController.SetConfig(perfil)
+            ' The waiter's device asks the PDV to close the table.
+            Dim comando As New Comando With {.descricao = "Fechar mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01",
+                .parametro = New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
+            comando.tipo = ComandoTipo.mesa_fechamento
+            Assert.True(ComandosController.EnviarComando(comando))
+            Try
+                Dim pedido As Comando = Nothing
+                Using frm As New frmBar
+                    frm.Show()
+                    EsperarAte(Function()
+                                   pedido = ComandosController.GetComandos().FirstOrDefault(Function(c) c.tipo = ComandoTipo.mesa_solicitar_pagamento AndAlso c.dispositivo_destino = garcom)
+                                   Return pedido IsNot Nothing
+                               End Function)
+                End Using
+                Assert.NotNull(pedido)
+                Dim solicitacao = CType(pedido.parametro, ComandoParametros.MesaSolicitarPagamento)
+                Assert.Equal(17.5D, solicitacao.total)
+                Assert.Equal(CStr(numero), solicitacao.mesa)
+                ' The table stays open until it is paid.
+                Assert.NotNull(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
+            Finally
+                MireriaConfig.SELFHOST_Config = Nothing
+                LiberarMesaFechamento(numero)
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Sub LiberarMesaFechamento(numero As Integer)
+        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Call New Global.Mireria.DataManager.Controle.ControleMesaItem(conexao).Deletar($"IDMesa = {numero}")
+        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Deletar($"ID = {numero}")
+    End Sub
+
+End Class

@@ -47,26 +47,27 @@ Partial Public Class InicioTests
         ' The PG Wi-Fi terminal 1 (its files in TEF_PGWifi_PastaLog): the waiter's code, "Fechar Conta",
         ' the table, cash, 20,00.
         Dim terminal = Path.Combine(MireriaConfig.TEF_PGWifi_PastaLog, "terminal1.txt")
-        File.WriteAllLines(terminal, {CStr(operador.ID), "2", CStr(numero), "0", "2000"})
-        MireriaConfig.BAR_HabilitarSolicitarFechamento = True
-        MireriaConfig.TEF_PGWifi_TipoDispositivo = TEF_POSWIFI_TIPO.BLUETOOTH
-        MireriaConfig.TEF_PGWifi_QuantidadeTerminais = 2
-        MireriaConfig.PGWifi_ListaTerminaisAtivos = "[1]"
-        MireriaConfig.Vendas_PesquisarPorComanda = False
-        TEF.Util.SetCloseApi()
         Try
+            File.WriteAllLines(terminal, {CStr(operador.ID), "2", CStr(numero), "0", "2000"})
+            MireriaConfig.BAR_HabilitarSolicitarFechamento = True
+            MireriaConfig.TEF_PGWifi_TipoDispositivo = TEF_POSWIFI_TIPO.BLUETOOTH
+            MireriaConfig.TEF_PGWifi_QuantidadeTerminais = 2
+            MireriaConfig.PGWifi_ListaTerminaisAtivos = "[1]"
+            MireriaConfig.Vendas_PesquisarPorComanda = False
+            TEF.Util.SetCloseApi()
             Using frm As New frmBar
                 frm.Show()
                 Application.DoEvents()
                 EsperarAte(Function() mesas.BuscarById(numero) Is Nothing)
-                ' Alt+F: the closings running, none by now.
+                ' The closings running (Status Fechamentos), none by now.
                 Assert.Equal({GetType(frmStatusFechamento)}, Telas(frm, Sub() Clicar(frm.btnFechamentoInterativoStatus)))
             End Using
             Assert.Null(mesas.BuscarById(numero))
-            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE Mesa = @valor ORDER BY ID DESC LIMIT 1", numero).Rows(0)
+            ' The sale of the table in the name of the waiter who closed it.
+            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
+            Assert.Equal(numero, CInt(venda("Mesa")))
             Assert.Equal(17.5D, CDec(venda("ValorTotal")))
             Assert.Equal(2.5D, CDec(venda("Troco")))
-            Assert.Equal(operador.Nome, CStr(venda("UsuarioCaixa")))
             Assert.Empty(TEF.Util.FechamentoMesasSolicitados)
         Finally
             ' The menu goes on asking for a code: with the file gone the terminal is not connected.
@@ -83,19 +84,19 @@ Partial Public Class InicioTests
         Dim operador = LogarOperador()
         Dim numero = MesaDeDoisItens(operador)
         Dim garcom = "GARCOM-" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
-            servidor.Start()
-            Dim perfil As New ConfigBriveVo With {.URL = servidor.Url & "/api", .ClientID = "cliente-loja-1", .SecretID = "segredo-loja-1", .DeviceID = "PDV-01", .Device = "PDV-01"}
-            MireriaConfig.SELFHOST_Config = Nothing
-            ConfigSelfShostController.Add(perfil)
-            IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
-            ComandosController.SetConfig(perfil)
-            ' The waiter's device asks the PDV to close the table.
-            Dim comando As New Comando With {.descricao = "Fechar mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01",
-                .parametro = New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
-            comando.tipo = ComandoTipo.mesa_fechamento
-            Assert.True(ComandosController.EnviarComando(comando))
-            Try
+        Try
+            Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+                servidor.Start()
+                Dim perfil As New ConfigBriveVo With {.URL = servidor.Url & "/api", .ClientID = "cliente-loja-1", .SecretID = "segredo-loja-1", .DeviceID = "PDV-01", .Device = "PDV-01"}
+                MireriaConfig.SELFHOST_Config = Nothing
+                ConfigSelfShostController.Add(perfil)
+                IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
+                ComandosController.SetConfig(perfil)
+                ' The waiter's device asks the PDV to close the table.
+                Dim comando As New Comando With {.descricao = "Fechar mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01",
+                    .parametro = New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
+                comando.tipo = ComandoTipo.mesa_fechamento
+                Assert.True(ComandosController.EnviarComando(comando))
                 Dim pedido As Comando = Nothing
                 Using frm As New frmBar
                     frm.Show()
@@ -110,11 +111,12 @@ Partial Public Class InicioTests
                 Assert.Equal(CStr(numero), solicitacao.mesa)
                 ' The table stays open until it is paid.
                 Assert.NotNull(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
-            Finally
-                MireriaConfig.SELFHOST_Config = Nothing
-                LiberarMesaFechamento(numero)
-            End Try
-        End Using
+            End Using
+        Finally
+            ' The commands' worker goes on: with no profile it does nothing more.
+            MireriaConfig.SELFHOST_Config = Nothing
+            LiberarMesaFechamento(numero)
+        End Try
     End Sub
 
     Private Shared Sub LiberarMesaFechamento(numero As Integer)

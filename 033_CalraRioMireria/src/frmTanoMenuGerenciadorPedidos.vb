@@ -61,7 +61,7 @@ Public Class frmTanoMenuGerenciadorPedidos
                                                                                          Dim pendente = DirectCast(r.DataBoundItem, TaNoMenuItemPendente)
                                                                                          Return If(String.IsNullOrEmpty(mGuidItem), mIdMesa = 0 OrElse pendente.Mesa = mIdMesa.ToString(), pendente.GuidItem = mGuidItem)
                                                                                      End Function)
-        If escolhido IsNot Nothing Then dgvPendentes.CurrentCell = escolhido.Cells(0)
+        If escolhido IsNot Nothing Then dgvPendentes.CurrentCell = escolhido.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
         ExibirPedido()
     End Sub
 
@@ -112,7 +112,7 @@ Public Class frmTanoMenuGerenciadorPedidos
             GetControleMesaItem().Atualizar(item)
         Next
         If Not MireriaConfig.BAR_GerenciadorImpressao Then
-            Dim mesa = ControleFactory(Of Mesa).GetMesas().BuscarById(CInt(pendente.Mesa))
+            Dim mesa = New DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, Configuracao.Enuns.TipoLocal.Bar)).BuscarById(CInt(pendente.Mesa))
             If mesa IsNot Nothing Then Bar.Util.Util_RotinasBar.ImprimirItensTanoMenu(mesa, pendente.GuidItem)
         End If
         CarregarPendentes()

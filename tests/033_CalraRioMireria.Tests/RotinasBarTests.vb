@@ -1,15 +1,17 @@
 Imports System.IO
 Imports Mireria.Configuracao
 Imports Mireria.Configuracao.Enuns
+Imports Mireria.DataManager
 Imports Mireria.DataManager.Controle
 Imports Mireria.DataManager.Modelo
 Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 
 ''' <summary>
-''' The tables' background printing (issue 19): the print manager the main window starts prints a
-''' table item's kitchen slip and, once it is cancelled, its cancellation slip; the order-ready
-''' call launched and shown on the call panel that F10 opens.
+''' The tables' printing and calls (issue 19): the print manager the main window starts prints a
+''' table item's kitchen slip and, once it is cancelled, its cancellation slip; an online menu's
+''' launch accepted in its manager; the order-ready call launched and shown on the call panel that
+''' F10 opens.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -20,18 +22,10 @@ Partial Public Class InicioTests
     ''' </summary>
     <Fact>
     Public Sub GerenciadorDeImpressaoImprimeAViaDaCozinhaEADeCancelamento()
-        LogarOperador()
-        Dim mercadoria = SentarMercadoria(12D)
-        Dim setores = ControleFactory(Of RestauranteSetor).GetLocal()
-        Dim setor As New RestauranteSetor With {.DescricaoSetor = "COZINHA " & Guid.NewGuid().ToString("N").Substring(0, 6), .DescricaoImpressora = "PDF"}
-        setor.ID = setores.Inserir(setor)
-        Dim ligacoes = New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal())
-        ligacoes.Inserir(New MercadoriaSetorImpressao With {.mercadoria_id = mercadoria.ID, .setor_impressao_id = setor.ID})
-        Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
-        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas)
-        Dim itens As New ControleMesaItem(conexaoMesas)
-        Dim mesa As New Mesa With {.NomeCliente = "M" & Guid.NewGuid().ToString("N").Substring(0, 10), .COOGerencial = "", .DataHoraAbertura = Now}
-        mesa.ID = mesas.Inserir(mesa)
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim mercadoria = MesaComProdutoNoSetor(setor, mesa)
+        Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
         Dim item As New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 2, .PrecoVendido = 12, .GUIDItem = Guid.NewGuid().ToString()}
         Dim motivo = "DESISTIU " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         MireriaConfig.BAR_GerenciadorImpressao = True
@@ -69,14 +63,69 @@ Partial Public Class InicioTests
         Finally
             Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
             MireriaConfig.BAR_GerenciadorImpressao = False
-            itens.Deletar($"IDMesa = {mesa.ID}")
-            mesas.Deletar($"ID = {mesa.ID}")
-            ligacoes.Deletar($"mercadoria_id = {mercadoria.ID}")
-            setores.Deletar($"ID = {setor.ID}")
-            For Each outro In PdfsNaFila().Except(antes)
-                File.Delete(outro)
-            Next
+            LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, antes)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A launch the online menu ("Tá no menu") left waiting on a table: its manager lists its
+    ''' product and Aceitar confirms it and prints its slip (no print manager on this terminal).
+    ''' </summary>
+    <Fact>
+    Public Sub PedidoDoTaNoMenuAceitoEhConfirmadoEImpresso()
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim mercadoria = MesaComProdutoNoSetor(setor, mesa)
+        Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim lancamento = Guid.NewGuid().ToString()
+        ' The launch's columns (V27) are those of the tables' database as its updater leaves it.
+        Dim versao = SQLCreator.VersaoBancoRestaurante
+        SQLCreator.VersaoBancoRestaurante = 32
+        Dim item As New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 12,
+            .GUIDItem = Guid.NewGuid().ToString(), .lancamento_guid = lancamento, .lancamento_origem = "ta_no_menu", .lancamento_confirmado = False, .Impresso = True}
+        item.ID = itens.Inserir(item)
+        MireriaConfig.BAR_GerenciadorImpressao = False
+        MireriaConfig.BAR_ImpressaoASync = False
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        Dim antes = PdfsNaFila()
+        Try
+            Using gerenciador As New frmTanoMenuGerenciadorPedidos(mesa.ID, lancamento)
+                gerenciador.Show()
+                Application.DoEvents()
+                Dim produtos = gerenciador.pnProdutos.Controls.OfType(Of ucProdutosSolicitados)().Single()
+                Assert.Equal(mercadoria.Descricao, produtos.dgvProdutos.Rows(0).Cells("Descricao").Value)
+                gerenciador.btnAceitar.PerformClick()
+            End Using
+            Assert.True(itens.BuscarById(item.ID).lancamento_confirmado)
+            Assert.NotNull(ViaImpressa(antes, mercadoria.Descricao))
+        Finally
+            SQLCreator.VersaoBancoRestaurante = versao
+            LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, antes)
+        End Try
+    End Sub
+
+    ''' <summary>A product printed in a sector of its own (the cups "PDF" queue) and an open table, the operator logged in.</summary>
+    Private Shared Function MesaComProdutoNoSetor(ByRef setor As RestauranteSetor, ByRef mesa As Mesa) As Mercadoria
+        LogarOperador()
+        Dim mercadoria = SentarMercadoria(12D)
+        setor = New RestauranteSetor With {.DescricaoSetor = "COZINHA " & Guid.NewGuid().ToString("N").Substring(0, 6), .DescricaoImpressora = "PDF"}
+        setor.ID = ControleFactory(Of RestauranteSetor).GetLocal().Inserir(setor)
+        Call New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal()).Inserir(New MercadoriaSetorImpressao With {.mercadoria_id = mercadoria.ID, .setor_impressao_id = setor.ID})
+        mesa = New Mesa With {.NomeCliente = "M" & Guid.NewGuid().ToString("N").Substring(0, 10), .COOGerencial = "", .DataHoraAbertura = Now}
+        mesa.ID = New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).Inserir(mesa)
+        Return mercadoria
+    End Function
+
+    ''' <summary>The table, its items, the sector and its link taken away, and the PDFs printed since antes.</summary>
+    Private Shared Sub LimparMesaComProdutoNoSetor(mercadoria As Mercadoria, setor As RestauranteSetor, mesa As Mesa, antes As String())
+        Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Call New ControleMesaItem(conexaoMesas).Deletar($"IDMesa = {mesa.ID}")
+        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas).Deletar($"ID = {mesa.ID}")
+        Call New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal()).Deletar($"mercadoria_id = {mercadoria.ID}")
+        ControleFactory(Of RestauranteSetor).GetLocal().Deletar($"ID = {setor.ID}")
+        For Each outro In PdfsNaFila().Except(antes)
+            File.Delete(outro)
+        Next
     End Sub
 
     ''' <summary>An order number called from the launcher is the one F10's call panel (PainelChamada) shows large.</summary>

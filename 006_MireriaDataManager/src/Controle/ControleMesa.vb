@@ -21,10 +21,22 @@ Public Class ControleMesa
     End Function
 
     ''' <summary>
-    ''' The tables matching where, without their items (BuscarByWhere loads none).
+    ''' The tables matching where, each with its items (as the print service's check requests read
+    ''' them); BuscarByWhereSemItens reads the tables alone.
+    ''' </summary>
+    Public Shadows Function BuscarByWhere(ByVal where As String) As List(Of Mesa)
+        Dim mesas = MyBase.BuscarByWhere(where)
+        For Each mesa In mesas
+            mesa.Itens = New ControleMesaItem(mStringConexao).BuscarByField("IDMesa", mesa.ID)
+        Next
+        Return mesas
+    End Function
+
+    ''' <summary>
+    ''' The tables matching where, without their items.
     ''' </summary>
     Public Function BuscarByWhereSemItens(ByVal where As String) As List(Of Mesa)
-        Return BuscarByWhere(where)
+        Return MyBase.BuscarByWhere(where)
     End Function
 
 End Class

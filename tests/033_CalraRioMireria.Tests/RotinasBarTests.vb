@@ -17,11 +17,12 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' Under BAR_GerenciadorImpressao the main window's print manager prints the items a terminal
-    ''' left unprinted on a table (as the electronic comanda does) on their sector's printer, then
-    ''' the cancellation slip of the item cancelled there; it stops with the window.
+    ''' left unprinted on a table (as the electronic comanda does) on their sector's printer, the
+    ''' table's check once it is asked for, then the cancellation slip of the item cancelled there;
+    ''' it stops with the window.
     ''' </summary>
     <Fact>
-    Public Sub GerenciadorDeImpressaoImprimeAViaDaCozinhaEADeCancelamento()
+    Public Sub GerenciadorDeImpressaoImprimeAViaDaCozinhaAConferenciaEACancelamento()
         Dim setor As RestauranteSetor = Nothing
         Dim mesa As Mesa = Nothing
         Dim mercadoria = MesaComProdutoNoSetor(setor, mesa)
@@ -34,6 +35,7 @@ Partial Public Class InicioTests
         MireriaConfig.BAR_HabilitarTaNoMenu = False
         MireriaConfig.Modulos_CatracaEletronica = False
         MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
         Dim antes = PdfsNaFila()
         Try
             Using principal As New frmPrincipal
@@ -46,6 +48,17 @@ Partial Public Class InicioTests
                 Assert.Contains(setor.DescricaoSetor, via)
                 Assert.DoesNotContain("CANCELAMENTO", via)
                 Esperar(Function() itens.BuscarById(item.ID).Impresso)
+
+                ' The bill asked for at the table: its check, with the table's items, and the table sealed.
+                Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+                Dim pedida = mesas.BuscarById(mesa.ID)
+                pedida.SolicitadoConferencia = True
+                mesas.Atualizar(pedida)
+                Dim conferencia = ViaImpressa(antes, "CONFERENCIA DE MESA")
+                Assert.NotNull(conferencia)
+                Assert.Contains($"MESA: {mesa.ID}", conferencia)
+                Assert.Contains((24D).ToString("0.00"), conferencia)
+                Esperar(Function() mesas.BuscarById(mesa.ID).Lacrar)
 
                 Dim cancelado = itens.BuscarById(item.ID)
                 cancelado.Cancelado = True

@@ -117,6 +117,23 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>The electronic comanda's QR code names the MySQL host alone and its port apart.</summary>
+    <Fact>
+    Public Sub QrCodeDaComandaSeparaOServidorDaPorta()
+        MireriaConfig.Mobilidade_Servidor = "127.0.0.1:3307"
+        Dim lido As String
+        Try
+            Using qr As New frmConfigQrCodeComanda
+                qr.Show()
+                Application.DoEvents()
+                lido = New ZXing.BarcodeReader().Decode(DirectCast(qr.pbConfiguracaoComanda.Image, Drawing.Bitmap)).Text
+            End Using
+        Finally
+            MireriaConfig.Mobilidade_Servidor = "127.0.0.1"
+        End Try
+        Assert.Contains("servidorendereco=127.0.0.1|servidorporta=3307|", lido)
+    End Sub
+
     ''' <summary>A product printed in a sector of its own (the cups "PDF" queue) and an open table, the operator logged in.</summary>
     Private Shared Function MesaComProdutoNoSetor(ByRef setor As RestauranteSetor, ByRef mesa As Mesa) As Mercadoria
         LogarOperador()

@@ -374,10 +374,25 @@ Partial Public Class frmDeliveryManager
                     .Preco = preco, .PrecoBruto = preco, .PrecoCupomFiscal = preco, .SubTotal = quantidade * preco, .NFCe_ValorProd = quantidade * preco,
                     .CodigoBarras = mercadoria.CodigoBarra, .Tamanho = mercadoria.Tamanho, .Cor = mercadoria.Cor, .Mercadoria = mercadoria})
             Next
+            ' The delivery fee is sold as the product marked as the delivery fee (Mercadoria.TaxaEntrega).
+            If pedido.EntregaTaxa > 0 Then
+                Dim taxa = context.Produtos.BuscarByField("TaxaEntrega", True).FirstOrDefault()
+                If taxa Is Nothing Then Throw New Exception("Nenhuma mercadoria cadastrada como taxa de entrega.")
+                Dim valorTaxa = CDec(pedido.EntregaTaxa)
+                itens.Add(New PedidoItem With {.MercadoriaID = taxa.ID, .DescricaoItem = taxa.Descricao, .Quantidade = 1D, .QuantidadeTruncada = 1D,
+                    .Preco = valorTaxa, .PrecoBruto = valorTaxa, .PrecoCupomFiscal = valorTaxa, .SubTotal = valorTaxa, .NFCe_ValorProd = valorTaxa,
+                    .CodigoBarras = taxa.CodigoBarra, .Tamanho = taxa.Tamanho, .Cor = taxa.Cor, .Mercadoria = taxa})
+            End If
             Dim subtotal = itens.Sum(Function(i) i.SubTotal)
-            Dim venda As New Pedido With {.Chave = Guid.NewGuid().ToString(), .ClienteID = pedido.ClienteId, .VendedorID = pedido.AtendenteId, .DataVenda = Date.Today,
+            ' The closing takes the sale's client from Cliente (ClienteID alone is not read).
+            Dim venda As New Pedido With {.Chave = Guid.NewGuid().ToString(), .ClienteID = pedido.ClienteId, .Cliente = If(pedido.ClienteId > 0, context.Clientes.BuscarById(pedido.ClienteId), Nothing), .VendedorID = pedido.AtendenteId, .DataVenda = Date.Today,
                 .Mensagem = String.Empty, .ValorProd = subtotal, .ValorSubTotal = subtotal, .ValorTotal = subtotal, .TeleEntrega = True,
                 .IntegracaoDelivery = DeliveryListControl.Descricao(pedido.OrigemChoice), .EntregadorCodigo = pedido.EntregadorId, .Observacao = pedido.Observacao, .Itens = itens}
+            If Not (MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado) Then
+                ' On the ECF the coupon is opened and the items sold before the payment, as the sale screen does.
+                Fiscal.ECF.GetInstancia().AbrirCupomFiscal()
+                itens.ForEach(Sub(i) Fiscal.ECF.GetInstancia().VenderItem(i, False))
+            End If
             Using fechamento As New frmVendasCaixaFechamento(venda, True, 0D)
                 If fechamento.ShowDialog(Me) <> DialogResult.OK Then Return
             End Using

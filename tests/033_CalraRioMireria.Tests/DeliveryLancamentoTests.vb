@@ -8,12 +8,13 @@ Imports CalraRio.Mireria
 ''' <summary>
 ''' A delivery order entered in frmDeliveryLancamento: the client found by phone with the address
 ''' and the fee of the neighbourhood, two items, cash with change; refused with no items, then
-''' saved as a pending order with its items and payment, and printed.
+''' saved as a pending order with its items and payment, and printed; then finalized from the
+''' manager (F3), paid in cash in the sale's closing with the fee as the delivery-fee product.
 ''' </summary>
 Partial Public Class InicioTests
 
     <Fact>
-    Public Sub DeliveryLancadoComClienteBairroEDoisItensEhSalvo()
+    Public Sub DeliveryLancadoComClienteBairroEDoisItensEhSalvoEFinalizado()
         LogarOperador()
         Dim mesas As New ControleMesaConfig(StringConexaoFactory.GetDefaultStringConnectionMesas)
         If mesas.BuscarTodos().Count = 0 Then mesas.Inserir(New MesaConfig With {.VersaoBanco = 32})
@@ -62,6 +63,37 @@ Partial Public Class InicioTests
         Dim pagamento = contexto.DeliveryPagamentos.BuscarByField("DeliveryUuid", salvo.Uuid).Single()
         Assert.Equal({CDbl(DeliveryPagamento.CodigoEnum.DIN), 34.0, 50.0, 16.0}, {CDbl(pagamento.Codigo), pagamento.Valor, pagamento.TrocoPara, pagamento.Troco})
         Assert.NotEqual(0, NovosPdfs(antes))
+
+        PrepararCaixa()
+        If contexto.Produtos.BuscarByField("TaxaEntrega", True).Count = 0 Then
+            ControleFactory(Of Mercadoria).GetLocal().Inserir(New Mercadoria With {.Descricao = "TAXA DE ENTREGA", .Unidade = "UN", .Grupo = "TESTE", .TaxaEntrega = True})
+        End If
+        Dim total As String = Nothing
+        mensagens = Dialogos(Sub()
+                                 Using gerenciador As New frmDeliveryManager()
+                                     gerenciador.Show()
+                                     Application.DoEvents()
+                                     Dim cartao = gerenciador.DeliveryListControl1.Cartoes.Single(Function(c) CType(c.Tag, Global.Mireria.DataManager.Modelo.Delivery).Uuid = salvo.Uuid)
+                                     Chamar(gerenciador.DeliveryListControl1, "Cartao_Click", cartao, EventArgs.Empty)
+                                     Tecla(gerenciador, Keys.F3)
+                                 End Using
+                             End Sub,
+                             Sub(janela)
+                                 Dim fechamento = TryCast(janela, frmVendasCaixaFechamento)
+                                 If fechamento Is Nothing OrElse fechamento.Tag IsNot Nothing Then Return
+                                 fechamento.Tag = "pago"
+                                 ' Paid from the message loop, not inside the timer's tick (a dialog the payment opens gets its own ticks).
+                                 fechamento.BeginInvoke(New MethodInvoker(Sub()
+                                                                              total = fechamento.lbTotal.Text
+                                                                              Pagar(fechamento, "_txtDINHEIRO", "50")
+                                                                              Teclar(fechamento, Keys.F9)
+                                                                          End Sub))
+                             End Sub, Function(texto) DialogResult.No)
+        Assert.Empty(mensagens)
+        Assert.Equal("34,00", total)
+        Assert.Equal(CInt(Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.FINALIZADO), contexto.Delivery.BuscarByField("Uuid", salvo.Uuid).Single().Status)
+        Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE ClienteID = @valor ORDER BY ID DESC LIMIT 1", cliente.ID).Rows(0)
+        Assert.Equal({34D, 16D}, {CDec(venda("ValorTotal")), CDec(venda("Troco"))})
     End Sub
 
 End Class

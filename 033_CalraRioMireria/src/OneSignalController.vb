@@ -51,7 +51,8 @@ Public Class OneSignalController
     End Property
 
     Private Function GetNotifications(limit As Int16) As ContentDto
-        Dim url As String = [String].Format("https://onesignal.com/api/v1/notifications?app_id={0}&limit={1}&offset=0", AppId, limit)
+        ' The service's address is the setting OneSignal_UrlApi (onesignal.com's v1 API by default).
+        Dim url As String = [String].Format("{0}/notifications?app_id={1}&limit={2}&offset=0", Global.Mireria.Configuracao.MireriaConfig.OneSignal_UrlApi.TrimEnd("/"c), AppId, limit)
         Dim client = New RestClient(url)
         client.Timeout = 5000
         Dim request = New RestRequest(Method.GET)

@@ -265,6 +265,8 @@ Partial Public Class frmBarDelivery
     Private mItens As New List(Of PedidoItem)
     Private mMercadoria As Mercadoria
     Private mUltimoPedido As Pedido
+    ''' <summary>The items of mUltimoPedido, for the reprints.</summary>
+    Private mUltimoItens As New List(Of PedidoItem)
 
     Private Sub frmBarDelivery_Load(sender As Object, e As EventArgs) Handles Me.Load
         listaAtendentes = DataManager.Util.ControleFactory(Of Vendedor).GetLocal.BuscarTodos()
@@ -311,20 +313,12 @@ Partial Public Class frmBarDelivery
         ligacaoRecebidaNotify.Visible = False
     End Sub
 
-    <Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function SetForegroundWindow(ByVal hWnd As IntPtr) As Boolean
-    End Function
-
-    <Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
-    End Function
-
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' As frmBarLancamento: the form comes back once after something sets LiberarFoco to False.
         If LiberarFoco = False Then
             Timer1.Enabled = False
-            SetForegroundWindow(Me.Handle)
-            ShowWindow(Me.Handle, 5)
+            frmBarLancamento.SetForegroundWindow(Me.Handle)
+            frmBarLancamento.ShowWindow(Me.Handle, 5)
             LiberarFoco = True
         End If
     End Sub
@@ -343,6 +337,8 @@ Partial Public Class frmBarDelivery
                 btnConsultaPreco_Click(btnConsultaPreco, EventArgs.Empty)
             Case Keys.F10
                 txtObservacao.Select()
+            Case Keys.F11
+                AcompanhamentosItem()
             Case Keys.F12
                 ' The caller opens the delivery manager when the form closes with this flag on.
                 AbrirGerenciamento = True
@@ -493,6 +489,7 @@ Partial Public Class frmBarDelivery
     Private Sub PreencherCliente(fone As String, cliente As Cliente, ultimo As Pedido, itens As List(Of PedidoItem))
         mCliente = cliente
         mUltimoPedido = ultimo
+        mUltimoItens = itens
         dgUltimoPedido.Rows.Clear()
         If cliente Is Nothing Then
             txtCliente.Text = String.Empty
@@ -704,6 +701,22 @@ Partial Public Class frmBarDelivery
         AtualizarTotais()
     End Sub
 
+    ''' <summary>F11: the chosen item's accompaniments and note, as the counter sale asks them (frmSelecionarAcomp).</summary>
+    Private Sub AcompanhamentosItem()
+        If dgMercadorias.CurrentRow Is Nothing Then Return
+        Dim guid = CStr(dgMercadorias.CurrentRow.Cells(GUIDItem.Index).Value)
+        Dim item = mItens.FirstOrDefault(Function(i) i.guid_item = guid)
+        If item Is Nothing OrElse item.Cancelado Then Return
+        Using frm As New frmSelecionarAcomp(item.Mercadoria)
+            frm.Observacao = item.ObservacaoItem
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Return
+            item.Acompanhamentos = frm.ListaAcomp
+            item.ObservacaoItem = frm.Observacao
+            item.Observacao = frm.Observacao
+        End Using
+        dgMercadorias.CurrentRow.Cells(observacao.Index).Value = String.Join(", ", item.Acompanhamentos.Select(Function(a) a.Descricao).Concat({item.ObservacaoItem}).Where(Function(t) Not String.IsNullOrWhiteSpace(t)))
+    End Sub
+
     Private Sub btnConsultaPreco_Click(sender As Object, e As EventArgs) Handles btnConsultaPreco.Click
         Using frm As New frmPesquisa()
             If frm.ShowDialog(Me) = DialogResult.OK AndAlso Not String.IsNullOrEmpty(frm.IDMercadoriaSelecionada) Then
@@ -846,6 +859,7 @@ Partial Public Class frmBarDelivery
             GetControlePedidoItem.Inserir(item)
         Next
         mUltimoPedido = pedido
+        mUltimoItens = mItens.ToList()
         LimparPedido()
     End Sub
 
@@ -867,6 +881,42 @@ Partial Public Class frmBarDelivery
         AtualizarTotais()
         txtTelefone.Select()
     End Sub
+
+    ''' <summary>Reprint of the last order's (the one just saved, or the client's last one) slips to the bar/kitchen sectors.</summary>
+    Private Sub btnViaBarCozinha_Click(sender As Object, e As EventArgs) Handles btnViaBarCozinha.Click
+        If mUltimoPedido Is Nothing Then Return
+        Dim itens = mUltimoItens.Where(Function(i) Not i.Cancelado).Select(Function(i) New MesaItem With {.IDMesa = mUltimoPedido.ID, .CodigoMercadoria = i.MercadoriaID,
+            .Descricao = i.DescricaoItem, .QuantidadeVendida = CDbl(i.Quantidade), .Observacao = i.ObservacaoItem, .AtendenteItemNome = i.AtendenteItemNome,
+            .BarClienteNome = mUltimoPedido.BarNomeCliente, .Acompanhamentos = If(i.Acompanhamentos, New List(Of MesaItemAcomp))}).ToList()
+        Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, True, "Reimpressão Delivery")
+    End Sub
+
+    ''' <summary>Reprint of the last order's delivery via (Impressao.ComprovanteDelivery).</summary>
+    Private Sub btnViaDelivery_Click(sender As Object, e As EventArgs) Handles btnViaDelivery.Click
+        If mUltimoPedido Is Nothing Then Return
+        Try
+            Call New Impressao.ComprovanteDelivery().Imprimir(ViaDelivery(mUltimoPedido, mUltimoItens))
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+            MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The order as the delivery via prints it: the address the screen saved (Mensagem), the client's
+    ''' neighbourhood and city, picked up when no deliverer took it, the payment and change.
+    ''' </summary>
+    Private Shared Function ViaDelivery(pedido As Pedido, itens As List(Of PedidoItem)) As Global.Mireria.DataManager.Modelo.Delivery
+        Dim cliente = If(pedido.ClienteID > 0, DataManager.Util.ControleFactory(Of Cliente).GetLocal.BuscarById(pedido.ClienteID), New Cliente)
+        Return New Global.Mireria.DataManager.Modelo.Delivery With {.ID = pedido.ID, .DataHora = pedido.HoraVenda, .ClienteNome = pedido.BarNomeCliente, .ClienteTelefone = cliente.Fone,
+            .EntregaTipoChoice = If(pedido.EntregadorCodigo = 0, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.RETIRADA, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.DELIVERY),
+            .EntregaEndereco = pedido.Mensagem, .EntregaBairro = cliente.Bairro, .EntregaCidade = cliente.Cidade, .EntregaUf = cliente.UF,
+            .Subtotal = CDbl(pedido.ValorProd), .EntregaTaxa = CDbl(pedido.Acrescimo), .Total = CDbl(pedido.ValorTotal), .AtendenteNome = pedido.LancamentoUsuario,
+            .Itens = itens.Where(Function(i) Not i.Cancelado).Select(Function(i) New DeliveryItem With {.Quantidade = CDbl(i.Quantidade), .Descricao = i.DescricaoItem, .Total = CDbl(i.SubTotal),
+                .Observacoes = i.ObservacaoItem, .SubItens = If(i.Acompanhamentos, New List(Of MesaItemAcomp)).Select(Function(a) New DeliverySubItem With {.Quantidade = CDbl(a.Quantidade), .Descricao = a.Descricao}).ToList()}).ToList(),
+            .Pagamentos = New List(Of DeliveryPagamento) From {New DeliveryPagamento With {.Descricao = pedido.Observacao, .Valor = CDbl(pedido.ValorTotal),
+                .TrocoPara = If(pedido.Troco > 0, CDbl(pedido.ValorTotal + pedido.Troco), 0), .Troco = CDbl(pedido.Troco)}}}
+    End Function
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         If confirmarCancelamento AndAlso mItens.Any() AndAlso

@@ -142,6 +142,12 @@ Partial Public Class frmPrincipal
             Using frm As New frmBarDelivery(TipoFormularioLancamento.Delivery)
                 frm.ShowDialog(Me)
             End Using
+            ' F12 on the phone-order screen closes it for the delivery manager.
+            If frmBarDelivery.AbrirGerenciamento Then
+                Using frm As New frmDeliveryManager
+                    frm.ShowDialog(Me)
+                End Using
+            End If
         End If
     End Sub
 

@@ -8,7 +8,8 @@ Imports CalraRio.Mireria
 ''' <summary>
 ''' The older phone-order screen (frmBarDelivery): a call rung on the caller-ID box's stand-in
 ''' (stubs/IcBox, through 009) finds the client, and the order taken is saved once the deliverer is
-''' confirmed in frmBarDeliveryConfirmar.
+''' confirmed in frmBarDeliveryConfirmar (an item's accompaniment asked by F11), and its delivery via
+''' reprinted; F12 there opens the delivery manager.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -69,13 +70,18 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
-    Public Sub PedidoPorTelefoneConfirmadoComOEntregadorESalvo()
+    Public Sub PedidoPorTelefoneConfirmadoComOEntregadorESalvoEReimpresso()
         MireriaConfig.Modulos_IdentificadorChamadasHabilitar = False
         Dim fone = "11" & NovoCelular()
         Dim cliente = SentarClienteDelivery(fone)
         Dim atendente = SentarVendedor("a", False)
         Dim entregador = SentarVendedor("e", False, 2)
         Dim mercadoria = SentarMercadoria(12.5D)
+        ' The product's group offers the products of its accompaniment group.
+        mercadoria.Grupo = "G" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper()
+        ControleFactory(Of Mercadoria).GetLocal.Atualizar(mercadoria)
+        ControleFactory(Of Grupo).GetLocal.Inserir(New Grupo With {.Grupo = mercadoria.Grupo, .GrupoAcompanhamento = mercadoria.Grupo & "A"})
+        ControleFactory(Of Mercadoria).GetLocal.Inserir(New Mercadoria With {.Descricao = "ARROZ " & mercadoria.Grupo, .Grupo = mercadoria.Grupo & "A", .Unidade = "UN", .AliquotaCodigo = "F", .Referencia = "", .CodigoBarra = ""})
         Using frm = AbrirBarDelivery(atendente)
             frm.txtTelefone.Text = fone
             Tecla(frm.txtTelefone, Keys.Enter)
@@ -85,6 +91,16 @@ Partial Public Class InicioTests
             frm.txtQuantidade.Text = "2"
             Chamar(frm, "txtQuantidade_KeyPress", frm.txtQuantidade, New KeyPressEventArgs(ChrW(Keys.Enter)))
             Assert.Equal("Total a pagar 32,50", frm.lbTotalaPagar.Text)
+            ' F11: the item's accompaniment chosen in frmSelecionarAcomp.
+            frm.dgMercadorias.CurrentCell = frm.dgMercadorias.Rows(0).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+            Dialogos(Sub() Tecla(frm, Keys.F11), Sub(janela)
+                                                     Dim acomp = TryCast(janela, frmSelecionarAcomp)
+                                                     If acomp Is Nothing OrElse acomp.Tag IsNot Nothing Then Return
+                                                     acomp.Tag = "escolhido"
+                                                     acomp.lstAcompanhamentos.SetItemChecked(0, True)
+                                                     acomp.btnOK.PerformClick()
+                                                 End Sub)
+            Assert.Equal("ARROZ " & mercadoria.Grupo, frm.dgMercadorias.Rows(0).Cells(frm.observacao.Index).Value)
             frm.cbEntregador.SelectedValue = entregador.ID
             Dim confirmacoes As New List(Of Object)
             Dim mensagens = Dialogos(Sub() Tecla(frm, Keys.F3),
@@ -98,11 +114,41 @@ Partial Public Class InicioTests
             Assert.Empty(mensagens)
             Assert.Equal({CObj(entregador.ID)}, confirmacoes)
             Assert.Equal(0, frm.dgMercadorias.Rows.Count)
+            ' The order just saved: its delivery via reprinted.
+            MireriaConfig.PMTipoImpressao = Enuns.TipoImpressao.Spooler
+            MireriaConfig.PMPorta = "PDF"
+            Dim antes = PdfsNaFila()
+            frm.btnViaDelivery.PerformClick()
+            Assert.NotEqual(0, NovosPdfs(antes))
         End Using
         Dim pedido = ControleFactory(Of Pedido).GetLocal.BuscarByField("ClienteID", cliente.ID).Single()
         Assert.Equal({CObj(True), atendente.ID, entregador.ID, 32.5D, 7.5D}, {pedido.TeleEntrega, pedido.VendedorID, pedido.EntregadorCodigo, pedido.ValorTotal, pedido.Acrescimo})
         Dim item = ControleFactory(Of PedidoItem).GetLocal.BuscarByField("PedidoID", pedido.ID).Single()
         Assert.Equal({CObj(mercadoria.ID), 2D, 12.5D}, {item.MercadoriaID, item.Quantidade, item.Preco})
+    End Sub
+
+    <Fact>
+    Public Sub F12DoPedidoPorTelefoneAbreOGerenciadorDeDelivery()
+        PrepararDelivery()
+        MireriaConfig.Modulos_DeliveryNovo = False
+        MireriaConfig.Modulos_IdentificadorChamadasHabilitar = False
+        MireriaConfig.IFOOD_Ativado = False
+        Dim abertas As New List(Of Type)
+        Using principal As New frmPrincipal, relogio As New Timer With {.Interval = 100}
+            principal.Show()
+            Application.DoEvents()
+            AddHandler relogio.Tick, Sub()
+                                         For Each janela In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot principal AndAlso f.Visible AndAlso f.Tag Is Nothing).ToList()
+                                             janela.Tag = "vista"
+                                             abertas.Add(janela.GetType())
+                                             ' From the message loop: F12 on the phone-order screen, any other window closed.
+                                             janela.BeginInvoke(New MethodInvoker(Sub() If TypeOf janela Is frmBarDelivery Then Tecla(janela, Keys.F12) Else janela.Close()))
+                                         Next
+                                     End Sub
+            relogio.Start()
+            Tecla(principal, Keys.F7)
+        End Using
+        Assert.Equal({GetType(frmBarDelivery), GetType(frmDeliveryManager)}, abertas)
     End Sub
 
 End Class

@@ -164,7 +164,7 @@ Partial Public Class frmDeliveryManager
             IniciarIntegracoes()
             CarregarPedidos()
             MostrarDetalhes(Nothing)
-            If ifoodApi IsNot Nothing OrElse mAiqFomeController IsNot Nothing Then
+            If ifoodApi IsNot Nothing OrElse mAiqFomeController IsNot Nothing OrElse mUberEatsController IsNot Nothing OrElse mQuadeRixController IsNot Nothing Then
                 _timerIntegracoes = New System.Windows.Forms.Timer With {.Interval = 30000}
                 _timerIntegracoes.Start()
             End If
@@ -403,8 +403,8 @@ Partial Public Class frmDeliveryManager
             Select Case pedido.OrigemChoice
                 Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.IFOOD
                     Verificar(ifoodApi?.SetOrderCancellation(pedido.ReferenciaId, IFood.API.Enums.StatusOrderCancellation.REQUEST_CANCELATION))
-                Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX
-                    Verificar(mQuadeRixController?.SetOrderCancel(pedido.ReferenciaId, "Cancelado pelo restaurante"))
+                Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.UBEREATS
+                    CancelarUberEatsQuadeRix(pedido)
             End Select
             MarcarCancelado(pedido, Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.RESTAURANTE, "")
             CarregarPedidos()
@@ -446,8 +446,8 @@ Partial Public Class frmDeliveryManager
                 If mAiqFomeController IsNot Nothing Then
                     Verificar(If(aceitar, mAiqFomeController.SetOrderAccept(pedido.ReferenciaId), mAiqFomeController.SetOrderReady(pedido.ReferenciaId)))
                 End If
-            Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX
-                If aceitar Then Verificar(mQuadeRixController?.SetOrderAccept(pedido.ReferenciaId))
+            Case Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.QUADERIX, Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.UBEREATS
+                AvancarUberEatsQuadeRix(pedido, aceitar, pronto)
         End Select
         If aceitar Then
             pedido.StatusChoice = Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.COZINHA
@@ -491,6 +491,7 @@ Partial Public Class frmDeliveryManager
                 .StoreId = MireriaConfig.AiqFome_StoreId}
             mAiqFomeController = New AiqFome.Api.Controller.ServiceController(mAiqFomeConfigModel)
         End If
+        IniciarUberEatsQuadeRix()
     End Sub
 
     Private Sub _timerIntegracoes_Tick(sender As Object, e As EventArgs) Handles _timerIntegracoes.Tick
@@ -509,6 +510,7 @@ Partial Public Class frmDeliveryManager
         Dim mudou = False
         If ifoodApi IsNot Nothing Then mudou = BuscarPedidosIFood() Or mudou
         If mAiqFomeController IsNot Nothing Then mudou = BuscarPedidosAiqFome() Or mudou
+        mudou = BuscarPedidosUberEatsQuadeRix() Or mudou
         If mudou Then CarregarPedidos()
     End Sub
 
@@ -584,7 +586,8 @@ Partial Public Class frmDeliveryManager
         Dim ordem = 0
         For Each item In pedido.items
             ordem += 1
-            Dim preco = If(item.promotional_value, item.unit_value)
+            ' The item's mandatory and additional choices are priced in it (the order's subtotal counts them).
+            Dim preco = If(item.promotional_value, item.unit_value) + If(item.order_mandatory_items?.Sum(Function(m) m.value), 0D) + If(item.order_additional_items?.Sum(Function(a) a.value), 0D)
             delivery.Itens.Add(NovoItemIntegracao(item.sku, item.name, item.quantity, preco, preco * item.quantity, item.observations, ordem))
         Next
         If pedido.payment_method IsNot Nothing Then

@@ -9,7 +9,8 @@
 //   PUT menu/{store}/items/{uuid}/toggle-status.
 // Every other call needs "Authorization: Bearer <token>": a missing or unknown token gets 401
 // "Unauthorized", an expired one 401 "Token is not active". Users, stores, menu and orders are
-// loaded from a JSON data file (aiqfome.json beside it) and kept in memory, so a status the client
+// loaded from a JSON data file (aiqfome.json beside it) and kept in memory (CancelarPedido cancels one
+// as the customer or AiqFome would), so a status the client
 // sets is what a later read returns. An unknown id gets 404, any other path 404.
 using System;
 using System.Collections.Generic;
@@ -48,6 +49,18 @@ namespace AiqFomeServer
         {
             lock (trava)
                 foreach (var t in tokens.Keys.ToList()) tokens[t] = false;
+        }
+
+        /// <summary>The marketplace's side of a cancellation: the order leaves the open list for the cancelled one.</summary>
+        public void CancelarPedido(string id, string motivo, string porQuem)
+        {
+            lock (trava)
+            {
+                var pedido = ((JArray)dados["pedidos"]).Cast<JObject>().Single(o => (string)o["id"] == id);
+                pedido["is_cancelled"] = true;
+                pedido["timeline"]["cancelled_at"] = DateTime.Now.ToString("yyyy-MM-ddTHH:mm:ss");
+                pedido["cancellation"] = new JObject(new JProperty("reason", motivo), new JProperty("cancelled_by", porQuem));
+            }
         }
 
         /// <summary>Forgets every refresh token, so a refresh is refused and a full login is needed.</summary>

@@ -27,7 +27,62 @@ Partial Public Class frmDeliveryManager
             End If
             mQuadeRixController = New QuadeRix.Api.Controller.UaiController(mQuadeRixConfigModel)
         End If
+        IniciarSoftDelivery()
     End Sub
+
+    ''' <summary>
+    ''' Disposing the form (as a Using block does) raises no FormClosed, which alone stopped the
+    ''' polling: its timers went on calling the marketplaces (with no time-out) from a disposed form.
+    ''' </summary>
+    Private Sub frmDeliveryManager_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _timerIntegracoes?.Dispose()
+        _softDeliveryTimer?.Dispose()
+    End Sub
+
+#Region "SoftDelivery"
+
+    ''' <summary>The courier service's client and its status timer, when SoftDelivery_HabilitarIntegracao is on.</summary>
+    Private Sub IniciarSoftDelivery()
+        If Not MireriaConfig.SoftDelivery_HabilitarIntegracao Then Return
+        _softDeliveryClientConfig = New alrarel.delivery.integration.Client.Configuration With {
+            .ClientId = MireriaConfig.SoftDelivery_ClientId, .ClientSecret = MireriaConfig.SoftDelivery_ClientSecret,
+            .AmbienteDeTestes = MireriaConfig.SoftDelivery_AmbienteDeTestes}
+        _softDeliveryApi = New alrarel.delivery.integration.Api.DeliveriesApi(_softDeliveryClientConfig)
+        ' Raised on this form's thread, once per interval (started again after each round).
+        _softDeliveryTimer = New System.Timers.Timer(30000) With {.SynchronizingObject = Me, .AutoReset = False}
+        _softDeliveryTimer.Start()
+    End Sub
+
+    Private Sub PararSoftDelivery(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        _softDeliveryTimer?.Stop()
+    End Sub
+
+    Private Sub _softDeliveryTimer_Elapsed(sender As Object, e As System.Timers.ElapsedEventArgs) Handles _softDeliveryTimer.Elapsed
+        Try
+            AtualizarStatusSoftDelivery()
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+        Finally
+            If Not IsDisposed Then _softDeliveryTimer?.Start()
+        End Try
+    End Sub
+
+    ''' <summary>The courier status of each listed order sent to SoftDelivery and not yet finished or cancelled there.</summary>
+    Private Sub AtualizarStatusSoftDelivery()
+        Dim mudou = False
+        For Each pedido In pedidos.Where(Function(p) Not String.IsNullOrEmpty(p.SoftDeliveryID) AndAlso
+                                             p.SoftDeliveryStatus <> SOFTDELIVERY_STATUS_FINISHED AndAlso p.SoftDeliveryStatus <> SOFTDELIVERY_STATUS_CANCELLED).ToList()
+            _softDeliveryPedido = _softDeliveryApi.GetDelivery(pedido.SoftDeliveryID)
+            If _softDeliveryPedido.Status = pedido.SoftDeliveryStatus Then Continue For
+            pedido.SoftDeliveryStatus = _softDeliveryPedido.Status
+            pedido.SoftDeliveryStatusDescription = _softDeliveryPedido.StatusDescription
+            context.Delivery.Atualizar(pedido)
+            mudou = True
+        Next
+        If mudou Then CarregarPedidos()
+    End Sub
+
+#End Region
 
     Private Function BuscarPedidosUberEatsQuadeRix() As Boolean
         Dim mudou = False

@@ -248,7 +248,7 @@ Partial Public Class frmDeliveryManager
         _pedidoSelecionado = pedido
         If pedido Is Nothing Then
             DataGridItens.DataSource = Nothing
-            For Each lbl In {lblCodigo, lblCliente, lblCpf, lblTelefone, lblCep, lblEndereco, lblComplemento, lblPontoReferencia, lblStatus, lbObservacao, lblFormaPagamento}
+            For Each lbl In {lblCodigo, lblCliente, lblCpf, lblTelefone, lblCep, lblEndereco, lblComplemento, lblPontoReferencia, lblStatus, lbObservacao, lblFormaPagamento, lblStatusEntregaValue}
                 lbl.Text = ""
             Next
             Return
@@ -270,6 +270,7 @@ Partial Public Class frmDeliveryManager
         lbObservacao.Text = pedido.Observacao
         lblRetiradaCliente.Text = If(pedido.EntregaTipoChoice = Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.RETIRADA, "Sim", "Não")
         lblNumeroLocalizador.Text = pedido.EntregadorLocalizador
+        lblStatusEntregaValue.Text = pedido.SoftDeliveryStatusDescription
         btnNomeEntregador.Text = If(String.IsNullOrEmpty(pedido.EntregadorNome), "Nome do Entregador", pedido.EntregadorNome)
         lblFormaPagamento.Text = String.Join(", ", pedido.Pagamentos.Select(Function(p) p.Descricao))
         lblSubtotal.Text = pedido.Subtotal.ToString("N2")

@@ -79,7 +79,10 @@ namespace AiqFomeServer
             lock (trava)
             {
                 Requisicoes.Add(metodo + " " + caminho);
-                status = Rotear(metodo, caminho, ctx.Request.Headers, corpo, out resposta);
+                // An order the data cannot answer for (an id that is no number, say) gets a 500: a request
+                // left unanswered would hold the client, which waits with no time-out, for good.
+                try { status = Rotear(metodo, caminho, ctx.Request.Headers, corpo, out resposta); }
+                catch (Exception e) { status = Erro(500, "internal_error", e.Message, out resposta); }
             }
 
             Escrever(ctx, status, resposta);

@@ -7,7 +7,8 @@ Imports PedidoDelivery = Mireria.DataManager.Modelo.Delivery
 ''' <summary>
 ''' The delivery manager's AiqFome, UberEats and QuadeRix orders, polled from their stand-ins
 ''' (stubs/AiqFomeServer, UberEatsServer, QuadeRixServer: their data files with this run's orders and
-''' products), accepted / made ready / cancelled there; and the catalogue buttons.
+''' products), accepted / made ready / cancelled there; the catalogue buttons; the courier status the
+''' SoftDelivery stand-in (stubs/AlrarelDeliveryIntegration, in memory) gives an order.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -190,6 +191,35 @@ Partial Public Class InicioTests
         End Using
         Assert.Equal({"PZ01 54,90", "BB01 12,00"}, grades("grdQuadeRix"))
         Assert.Equal({"101 29,90", "102 7,00", "301 5,00"}, grades("grdUberEats"))
+    End Sub
+
+    <Fact>
+    Public Sub StatusDoEntregadorNoSoftDeliveryChegaAoPedido()
+        PrepararDelivery()
+        Dim id = "S" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim pedido As New PedidoDelivery With {.StatusChoice = PedidoDelivery.StatusEnum.DESPACHADO, .DataHora = Date.Now, .IntegracaoId = id, .ReferenciaId = id, .ClienteNome = "CLIENTE " & id,
+                                               .SoftDeliveryID = id, .SoftDeliveryStatus = "PENDING", .SoftDeliveryStatusDescription = "Procurando entregador"}
+        pedido.ID = New DeliveryContextDB().Delivery.Inserir(pedido)
+        ' The courier reaches the store.
+        alrarel.delivery.integration.Api.Entregas.Atualizar(id, "ARRIVED_AT_STORE", "Entregador na loja")
+        MireriaConfig.SoftDelivery_HabilitarIntegracao = True
+        MireriaConfig.SoftDelivery_ClientId = "cliente"
+        MireriaConfig.SoftDelivery_ClientSecret = "segredo"
+        Try
+            Dim mensagens = Janelas(
+                Sub()
+                    NoGerenciador(
+                        Sub(frm, cartao)
+                            Chamar(frm, "_softDeliveryTimer_Elapsed", frm, Nothing)
+                            Chamar(cartao(id), "OnClick", EventArgs.Empty)
+                            Assert.Equal("Entregador na loja", frm.lblStatusEntregaValue.Text)
+                        End Sub)
+                End Sub)
+            Assert.Empty(mensagens)
+        Finally
+            MireriaConfig.SoftDelivery_HabilitarIntegracao = False
+        End Try
+        Assert.Equal("ARRIVED_AT_STORE", PedidoSalvo(id).SoftDeliveryStatus)
     End Sub
 
     ''' <summary>A stand-in's data file (beside the tests) as changed for this run, in a temporary file.</summary>

@@ -156,12 +156,20 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
-    Public Sub CardapiosDoQuadeRixEDoUberEatsMostramOsProdutosDaLoja()
+    Public Sub CardapiosDasIntegracoesMostramOsProdutosDaLoja()
         PrepararDelivery()
         Dim grades As New Dictionary(Of String, List(Of String))
-        Using uber As New UberEatsServer.ServidorUberEats(Portas.Livre()), qx As New QuadeRixServer.ServidorQuadeRix(Portas.Livre())
+        Using loja As New IFoodServer.ServidorIFood(Portas.Livre()), uber As New UberEatsServer.ServidorUberEats(Portas.Livre()), qx As New QuadeRixServer.ServidorQuadeRix(Portas.Livre())
+            loja.Start()
             uber.Start()
             qx.Start()
+            IFood.API.Controllers.ServiceController.URL_BASE = loja.Url
+            MireriaConfig.IFOOD_Ativado = True
+            MireriaConfig.IFOOD_Homologacao = False
+            MireriaConfig.IFOOD_MerchanteId = "loja-1"
+            MireriaConfig.IFOOD_AtivationCode = "CODIGO-LOJA-1"
+            MireriaConfig.IFOOD_AutrizationCodeVerifier = "VERIFICADOR-LOJA-1"
+            MireriaConfig.IFOOD_Token = ""
             PrepararUberEats()
             ApontarUberEats(uber)
             PrepararQuadeRix(qx)
@@ -171,8 +179,9 @@ Partial Public Class InicioTests
                         Using frm As New frmDeliveryManager()
                             frm.Show()
                             Application.DoEvents()
-                            Tecla(frm, Keys.F9)
+                            Tecla(frm, Keys.F5)
                             Tecla(frm, Keys.F6)
+                            Tecla(frm, Keys.F9)
                         End Using
                     End Sub,
                     Function(janela)
@@ -185,12 +194,15 @@ Partial Public Class InicioTests
                     End Function)
                 Assert.Empty(mensagens)
             Finally
+                MireriaConfig.IFOOD_Ativado = False
+                MireriaConfig.IFOOD_Token = ""
                 MireriaConfig.UberEats_Ativado = False
                 MireriaConfig.QuadeRix_Ativado = False
             End Try
         End Using
-        Assert.Equal({"PZ01 54,90", "BB01 12,00"}, grades("grdQuadeRix"))
+        Assert.Equal({"101 42,00", "102 39,90", "201 12,00"}, grades("grdiFood"))
         Assert.Equal({"101 29,90", "102 7,00", "301 5,00"}, grades("grdUberEats"))
+        Assert.Equal({"PZ01 54,90", "BB01 12,00"}, grades("grdQuadeRix"))
     End Sub
 
     <Fact>

@@ -6,7 +6,8 @@ Imports Mireria.DataManager.Modelo
 ''' <summary>
 ''' The manager's UberEats (038) and QuadeRix (037) side: their clients built from the settings,
 ''' their new and cancelled orders polled and stored as Delivery, accept / ready / cancel sent back;
-''' and the catalogue buttons (F5 iFood, F6 the online catalogue of AiqFome and UberEats, F9 QuadeRix).
+''' the catalogue buttons (F5 iFood, F6 the online catalogue of AiqFome and UberEats, F9 QuadeRix);
+''' the SoftDelivery courier status on _softDeliveryTimer.
 ''' </summary>
 Partial Public Class frmDeliveryManager
 

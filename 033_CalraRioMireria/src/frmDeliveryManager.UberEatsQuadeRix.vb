@@ -73,7 +73,13 @@ Partial Public Class frmDeliveryManager
         Dim mudou = False
         For Each pedido In pedidos.Where(Function(p) Not String.IsNullOrEmpty(p.SoftDeliveryID) AndAlso
                                              p.SoftDeliveryStatus <> SOFTDELIVERY_STATUS_FINISHED AndAlso p.SoftDeliveryStatus <> SOFTDELIVERY_STATUS_CANCELLED).ToList()
-            _softDeliveryPedido = _softDeliveryApi.GetDelivery(pedido.SoftDeliveryID)
+            Try
+                _softDeliveryPedido = _softDeliveryApi.GetDelivery(pedido.SoftDeliveryID)
+            Catch ex As Exception
+                ' One delivery the service does not answer for leaves the others' status to be read.
+                LogException.Main(ex, "SoftDelivery " & pedido.SoftDeliveryID, True)
+                Continue For
+            End Try
             If _softDeliveryPedido.Status = pedido.SoftDeliveryStatus Then Continue For
             pedido.SoftDeliveryStatus = _softDeliveryPedido.Status
             pedido.SoftDeliveryStatusDescription = _softDeliveryPedido.StatusDescription

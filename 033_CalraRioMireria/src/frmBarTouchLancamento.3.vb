@@ -201,7 +201,9 @@ Partial Public Class frmBarTouchLancamento
             mItemLancado.Mercadoria = mMercadoria
             mItemLancado.CobrarTaxaServico = Not mMercadoria.NaoCobrarTaxaServico
 
-            mItemLancado.Quantidade = Balanca.FormatarQuantidade(If(mItemLancado.Preco = 0, mMercadoria.PrecoVenda, mItemLancado.Preco))
+            ' The scale label's quantity (read only with the scale on: without it no label was read,
+            ' and a value label divides by the price, zero for a combo).
+            mItemLancado.Quantidade = If(MireriaConfig.Vendas_UsarBalanca, Balanca.FormatarQuantidade(If(mItemLancado.Preco = 0, mMercadoria.PrecoVenda, mItemLancado.Preco)), mQuantidade)
 
             Dim mQtdAtual As Decimal = mMercadoria.balanca_tara
 

@@ -86,4 +86,54 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TouchComboEscolhidoNoDialogoVaiParaAMesaComSuaComposicao()
+        PrepararCaixa()
+        Dim grupo = "C" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim combo = SentarMercadoriaTouch(grupo, $"{grupo} COMBO", 0D, True)
+        Dim suco = SentarMercadoriaTouch(grupo & "B", $"{grupo} SUCO", 6D)
+        Dim refri = SentarMercadoriaTouch(grupo & "B", $"{grupo} REFRI", 5D)
+        Dim bebida As New MercadoriaCombo With {.mercadoria_id = combo.ID, .descricao = "BEBIDA", .quantidade_minima = 1, .quantidade_maxima = 1, .ordem = 1}
+        bebida.ID = ControleFactory(Of MercadoriaCombo).GetLocal.Inserir(bebida)
+        For Each opcao In {suco, refri}
+            ControleFactory(Of MercadoriaComboItem).GetLocal.Inserir(New MercadoriaComboItem With {
+                .mercadoria_combo_id = bebida.ID, .mercadoria_id = opcao.ID, .preco_venda = opcao.PrecoVenda - 1, .quantidade = 1, .codigo_pdv = ""})
+        Next
+        Dim mesa As Integer
+        Try
+            Using frm = AbrirTouch(mesa)
+                Dim respondido = False
+                Dim avisos = Janelas(Sub()
+                                         For pagina = 1 To 50
+                                             If frm.BotaoGrupoMercadoria1.Grupo = grupo OrElse frm.BotaoGrupoMercadoria2.Grupo = grupo OrElse frm.BotaoGrupoMercadoria3.Grupo = grupo OrElse
+                                                frm.BotaoGrupoMercadoria4.Grupo = grupo OrElse frm.BotaoGrupoMercadoria5.Grupo = grupo OrElse frm.BotaoGrupoMercadoria6.Grupo = grupo OrElse
+                                                frm.BotaoGrupoMercadoria7.Grupo = grupo OrElse frm.BotaoGrupoMercadoria8.Grupo = grupo Then Exit For
+                                             Clicar(frm.btnPaginacaoGrupoProxima)
+                                         Next
+                                         Clicar(Todos(frm).OfType(Of BotaoGrupoMercadoria)().First(Function(b) b.Grupo = grupo))
+                                         Clicar(frm.BotaoGrupoMercadoria9)
+                                     End Sub,
+                                     Function(janela)
+                                         Dim dialogo = TryCast(janela, frmBarTouchLancamentoCombo)
+                                         If dialogo Is Nothing OrElse respondido Then Return False
+                                         respondido = True
+                                         Dim opcao = Todos(dialogo).OfType(Of UC_BarTouchLancamentoComboItem)().Single(Function(i) i.ComboItemSelecionado.Id = refri.ID)
+                                         Clicar(Todos(opcao).Single(Function(c) c.Name = "btnQuantidadeAdicionar"))
+                                         Clicar(dialogo.btnContinuar)
+                                         Return True
+                                     End Function)
+                Assert.Empty(avisos)
+                Assert.Equal("4,00", frm.lbValorTotalItensLancados.Text)
+                Clicar(frm.btnFinalizarPedido)
+            End Using
+            Dim item = ItensDaMesa(mesa).Single()
+            Assert.Equal($"{combo.ID} 4", $"{item.CodigoMercadoria} {item.PrecoVendido}")
+            Dim composicao = New ControleMesaItemAcomp(StringConexaoFactory.GetDefaultStringConnectionMesas).BuscarByField(NameOf(MesaItemAcomp.NumeroMesa), mesa).Single()
+            Assert.Equal($"{refri.ID} {item.GUIDItem}", $"{composicao.CodigoMercadoria} {composicao.GUIDItem}")
+        Finally
+            Call New ControleMesaItemAcomp(StringConexaoFactory.GetDefaultStringConnectionMesas).Deletar($"NumeroMesa = {mesa}")
+            LiberarMesaTouch(mesa)
+        End Try
+    End Sub
+
 End Class

@@ -112,6 +112,8 @@ Partial Public Class frmBarTouchLancamento
         ' Column layout shared by both grids: 0 ID, 1 MercadoriaID, 2 code, 3 description, 4
         ' quantity, 5 price, 6 total, 7 cancelled, 8 ChaveSMobileItem.
         Dim mDataGridView As DataGridView
+        ' The line's total (Total is SubTotal less its discount) from its quantity and price.
+        mItemLancado.SubTotal = mItemLancado.Quantidade * mItemLancado.Preco
 
 
         'Verifica se o Item ja esta lançado em alguma mesas e passa as variaveis para os respectivos data grid
@@ -276,6 +278,7 @@ Partial Public Class frmBarTouchLancamento
 
         With mLancamento
             .Quantidade += quantidade
+            .SubTotal = .Quantidade * .Preco
         End With
         ' Total is read after the quantity change so the cell shows the new value.
         mRow.Cells(6).Value = mLancamento.Total

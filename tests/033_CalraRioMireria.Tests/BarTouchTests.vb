@@ -72,7 +72,7 @@ Partial Public Class InicioTests
                 Clicar(frm.BotaoGrupoMercadoria9)
                 Clicar(frm.btnPaginacaoMercadoriaAnterior)
                 Clicar(frm.BotaoGrupoMercadoria10)
-                Assert.Equal(2, frm.dgItensLancados.Rows.Count)
+                Assert.Equal({15D, 5D}, frm.dgItensLancados.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDec(r.Cells(6).Value)))
                 Assert.Equal("20,00", frm.lbValorTotalItensLancados.Text)
 
                 Clicar(frm.btnFinalizarPedido)

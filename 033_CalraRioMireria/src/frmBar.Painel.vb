@@ -439,6 +439,20 @@ Partial Public Class frmBar
         For Each outra In mesas.Skip(1)
             pedido.Itens.AddRange(Conversao.MesaToPedido(outra, Sessao.EmpresaLogada, Nothing, True, True, 0).Itens)
         Next
+        ' MesaToPedido leaves the lines' stored values and the order's totals to the sale (as the
+        ' sale screen completes the tables it imports): the lines at their price, the fee folded in.
+        For Each item In pedido.Itens
+            item.MercadoriaID = item.Mercadoria.ID
+            item.DescricaoItem = item.Mercadoria.Descricao
+            item.SubTotal = Math.Round(item.Quantidade * item.PrecoBruto, 2, MidpointRounding.AwayFromZero)
+            item.DescontoItem = Math.Round(item.Quantidade * (item.PrecoBruto - item.Preco), 2, MidpointRounding.AwayFromZero)
+            item.NFCe_ValorProd = item.SubTotal
+            item.PrecoCupomFiscal = item.PrecoBruto
+            item.QuantidadeTruncada = Math.Truncate(item.Quantidade * 1000) / 1000
+        Next
+        pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Total)
+        pedido.ValorSubTotal = pedido.ValorProd
+        pedido.ValorTotal = pedido.ValorProd
         If Not (MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado) Then
             ' On the ECF the coupon is opened and the items sold before the payment, as the sale screen does.
             Fiscal.ECF.GetInstancia().AbrirCupomFiscal()

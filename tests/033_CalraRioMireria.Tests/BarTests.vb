@@ -6,7 +6,10 @@ Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 
 ''' <summary>
-''' The tables (issue 19): F10 PAINEL MESAS reaches the table panel.
+''' The tables (issue 19): F10 PAINEL MESAS reaches the table panel; a table is opened on its tile,
+''' takes items by code and quantity and is paid in cash through frmVendasCaixaFechamento; the waiter
+''' support screen launches onto a table for an attendant with his password; an advance lowers the
+''' table's balance.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -17,6 +20,199 @@ Partial Public Class InicioTests
             principal.Show()
             Application.DoEvents()
             Assert.Equal({GetType(frmBar)}, Telas(principal, Sub() Clicar(principal.BotaoSemFoco2)))
+        End Using
+    End Sub
+
+    ''' <summary>Enter typed in the box (KeyPress), as the toolkit raises it.</summary>
+    Private Shared Sub Confirmar(caixa As Control)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(caixa, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types the product's code, Enter, then the quantity and Enter, as the panel's user does.</summary>
+    Private Shared Sub Lancar(frm As frmBar, codigo As Integer, quantidade As String)
+        frm.txtPesquisarMercadoria.Text = CStr(codigo)
+        Confirmar(frm.txtPesquisarMercadoria)
+        frm.txtQuantidade.Text = quantidade
+        Tecla(frm.txtQuantidade, Keys.Enter, True)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A free table number of the panel's first page, and the table opened on its tile.</summary>
+    Private Shared Function AbrirMesaLivre(frm As frmBar, ByRef tile As ControleMesa) As Integer
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim numero = Enumerable.Range(1, 77).First(Function(n) mesas.BuscarById(n) Is Nothing)
+        tile = frm.pnlPrincipal.Controls.OfType(Of ControleMesa)().Single(Function(c) c.ID = numero)
+        Return numero
+    End Function
+
+    ''' <summary>A product as the back office hands it over: its code (Codigo, which the support screen launches by) is its ID.</summary>
+    Private Shared Function SentarMercadoriaComCodigo(preco As Decimal) As Mercadoria
+        Dim mercadoria = SentarMercadoria(preco)
+        Consultar("UPDATE A_CAIXA_MERCADORIAS SET Codigo = ID WHERE ID = @valor", mercadoria.ID)
+        mercadoria.Codigo = CStr(mercadoria.ID)
+        Return mercadoria
+    End Function
+
+    Private Shared Sub LiberarMesa(numero As Integer)
+        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Call New Global.Mireria.DataManager.Controle.ControleMesaAdiantamento(conexao).Deletar($"PedidoID = {numero}")
+        Call New Global.Mireria.DataManager.Controle.ControleMesaItem(conexao).Deletar($"IDMesa = {numero}")
+        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Deletar($"ID = {numero}")
+    End Sub
+
+    <Fact>
+    Public Sub MesaAbertaNoPainelLancaDoisItensEFechaEmDinheiro()
+        PrepararCaixa()
+        ' The table's attendant: a seller of the register (the order is his).
+        LogarOperador()
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim cafe = SentarMercadoria(5D), pao = SentarMercadoria(7.5D)
+        Dim total As String = Nothing
+        Dim tile As ControleMesa = Nothing
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim numero = AbrirMesaLivre(frm, tile)
+            Try
+                Dim avisos = Janelas(Sub()
+                                         Clicar(tile)
+                                         Lancar(frm, cafe.ID, "2")
+                                         Lancar(frm, pao.ID, "1")
+                                     End Sub)
+                Assert.Empty(avisos)
+                Assert.Equal(2, mesas.BuscarById(numero).Itens.Count)
+                Assert.Equal("17,50", frm.lbValorMesa.Text)
+                Assert.Equal("17,50", tile.lbValor.Text)
+
+                Using relogio As New Timer With {.Interval = 100}
+                    AddHandler relogio.Tick, Sub()
+                                                 Dim fechamento = Application.OpenForms.OfType(Of frmVendasCaixaFechamento)().FirstOrDefault(Function(f) f.Visible)
+                                                 If fechamento Is Nothing Then Return
+                                                 relogio.Stop()
+                                                 total = fechamento.lbTotal.Text
+                                                 Pagar(fechamento, "_txtDINHEIRO", "20")
+                                                 Teclar(fechamento, Keys.F9)
+                                                 ' A refused F9 leaves the closing open: it is closed, so the test fails on the message instead of hanging.
+                                                 If fechamento.Visible Then fechamento.Close()
+                                             End Sub
+                    relogio.Start()
+                    avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
+                End Using
+                Assert.Empty(avisos)
+                Assert.Equal("17,50", total)
+                Assert.Null(mesas.BuscarById(numero))
+                Assert.False(tile.EmAtendimento)
+                Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE Mesa = @valor ORDER BY ID DESC LIMIT 1", numero).Rows(0)
+                Assert.Equal(17.5D, CDec(venda("ValorTotal")))
+                Assert.Equal(2.5D, CDec(venda("Troco")))
+            Finally
+                LiberarMesa(numero)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApoioLancaNaMesaComASenhaDoAtendenteERecusaAErrada()
+        Dim atendente = LogarOperador()
+        MireriaConfig.Vendas_PesquisarPorComanda = False
+        MireriaConfig.Vendas_UsarBalanca = False
+        MireriaConfig.BAR_HabilitarObservacao = False
+        Dim cafe = SentarMercadoriaComCodigo(5D), pao = SentarMercadoriaComCodigo(7.5D)
+        Dim numero = 800000 + New Random().Next(90000)
+        Try
+            Using frm As New frmBarLancamento()
+                frm.Show()
+                Application.DoEvents()
+                Dim avisos = Janelas(Sub()
+                                         frm.txtID.Text = CStr(numero)
+                                         Tecla(frm.txtID, Keys.Enter)
+                                         frm.txtAtendente.Text = CStr(atendente.ID)
+                                         Tecla(frm.txtAtendente, Keys.Enter)
+                                         frm.txtAtendenteSenha.Text = "errada"
+                                         Tecla(frm.txtAtendenteSenha, Keys.Enter)
+                                         frm.txtPesquisarMercadoria.Text = CStr(cafe.ID)
+                                         Confirmar(frm.txtPesquisarMercadoria)
+                                         Confirmar(frm.txtQuantidade)
+                                     End Sub)
+                Assert.Equal({"Aviso: Senha do atendente inválida", "Aviso: Informe o atendente e a senha"}, avisos)
+                Assert.Equal(0, frm.dgMercadorias.Rows.Count)
+
+                avisos = Janelas(Sub()
+                                     frm.txtAtendenteSenha.Text = atendente.Senha
+                                     Tecla(frm.txtAtendenteSenha, Keys.Enter)
+                                     For Each lancado In {(cafe, "2"), (pao, "1")}
+                                         frm.txtPesquisarMercadoria.Text = CStr(lancado.Item1.ID)
+                                         Confirmar(frm.txtPesquisarMercadoria)
+                                         frm.txtQuantidade.Text = lancado.Item2
+                                         Confirmar(frm.txtQuantidade)
+                                     Next
+                                 End Sub)
+                Assert.Empty(avisos)
+                Assert.Equal(2, frm.dgMercadorias.Rows.Count)
+                Assert.Equal("17,50", frm.lbTotalaPagar.Text)
+
+                ' F3: the order goes onto the table, opened in the attendant's name; the table read again shows it.
+                avisos = Janelas(Sub() Tecla(frm, Keys.F3))
+                Assert.Empty(avisos)
+                Assert.Equal(0, frm.dgMercadorias.Rows.Count)
+                Dim mesa = New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero)
+                Assert.Equal(atendente.Nome, mesa.NomeAtendimento)
+                Assert.Equal({(cafe.ID, 2.0), (pao.ID, 1.0)}, mesa.Itens.OrderBy(Function(i) i.PrecoVendido).Select(Function(i) (i.CodigoMercadoria, i.QuantidadeVendida)))
+                frm.txtID.Text = CStr(numero)
+                Tecla(frm.txtID, Keys.Enter)
+                Assert.Equal(2, frm.dgMercadoriasNaMesa.Rows.Count)
+                Assert.Equal("17,50", frm.lbTotalaPagar.Text)
+            End Using
+        Finally
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AdiantamentoNaMesaBaixaOSaldo()
+        PrepararCaixa()
+        ' The table's attendant is a seller of a store: the receipt's header is that store's.
+        LogarOperador()
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim cafe = SentarMercadoria(10D)
+        Dim tile As ControleMesa = Nothing
+        Dim antes = PdfsNaFila()
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim numero = AbrirMesaLivre(frm, tile)
+            Try
+                Dim respondido = False
+                Dim avisos = Janelas(Sub()
+                                         Clicar(tile)
+                                         Lancar(frm, cafe.ID, "1")
+                                         Clicar(frm.btnAdiantamento)
+                                     End Sub,
+                                     Function(janela)
+                                         Dim adiantamento = TryCast(janela, frmBarAdiantamento)
+                                         If adiantamento Is Nothing Then Return False
+                                         If respondido Then Return True
+                                         respondido = True
+                                         adiantamento.txtClienteNome.Text = "CLIENTE"
+                                         adiantamento.txtValorAdiantamento.Text = "4"
+                                         adiantamento.cbForma.Text = "ESPÉCIE"
+                                         ' Saved from the message loop, not inside the tick: a message the saving shows gets its own tick.
+                                         adiantamento.BeginInvoke(New MethodInvoker(Sub()
+                                                                                        Chamar(adiantamento, "btnSalvar_Click", adiantamento.btnSalvar, EventArgs.Empty)
+                                                                                        adiantamento.Close()
+                                                                                    End Sub))
+                                         Return True
+                                     End Function)
+                Assert.Empty(avisos)
+                Assert.Equal("10,00", frm.lbValorMesa.Text)
+                Assert.Equal("4,00", frm.lbAdiantamento.Text)
+                Assert.Equal("6,00", frm.lblValorRestante.Text)
+                Assert.NotEqual(0, NovosPdfs(antes))
+            Finally
+                LiberarMesa(numero)
+            End Try
         End Using
     End Sub
 

@@ -496,6 +496,8 @@ Partial Public Class frmBar
         For Each mesa In mesas
             mesa.Itens = GetControleMesaItem().BuscarByField("IDMesa", mesa.ID)
         Next
+        ' The online menu's orders not yet confirmed: a notice on this screen (or accepted and printed at once).
+        If MireriaConfig.BAR_HabilitarTaNoMenu Then Bar.Util.Util_RotinasBar.VerificarNotificacoes(Me)
         bgwAtualizarMesas.ReportProgress(100, mesas)
     End Sub
 

@@ -654,9 +654,9 @@ Public Class frmInterativo
                 Exit While
             End If
         End While
-        mEntradaLida = False
-
+        ' Hidden before the flag is cleared, so an Enter in between is not taken as the next entry.
         Utils.InvokeAction(txtCapturaEntrada, Sub() txtCapturaEntrada.Visible = False)
+        mEntradaLida = False
     End Sub
     Private Sub SetMascaraEntrada(mTipoMascara As TipoMascaraEntrada)
 

@@ -13,6 +13,16 @@ Imports CalraRio.Mireria.Util
 ''' licence stand-in, and the error paths of the start.
 ''' </summary>
 Public Class InicioTests
+    Implements IDisposable
+
+    ''' <summary>After each test, 039's backup timer (started by a SAT or NFC-e send) is stopped: a send under way when the test domain unloads hangs Mono.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        PararBackupXml()
+    End Sub
+
+    Private Shared Sub PararBackupXml()
+        CType(GetType(XmlAzureBackup.XmlAzureBackupTimer).GetProperty("tm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timers.Timer)?.Stop()
+    End Sub
 
     Private Shared ReadOnly Pasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "mireria033-" & Guid.NewGuid().ToString("N"))
 

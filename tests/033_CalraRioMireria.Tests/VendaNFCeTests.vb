@@ -73,8 +73,7 @@ Partial Public Class InicioTests
 
     ''' <summary>Stops the stand-in and 019's backup timer (a send under way at unload hangs Mono), and turns NFC-e off.</summary>
     Private Shared Sub EncerrarNFCe(sefaz As Sefaz.SefazServer)
-        Dim backup = CType(GetType(XmlAzureBackup.XmlAzureBackupTimer).GetProperty("tm", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Timers.Timer)
-        backup?.Stop()
+        PararBackupXml()
         sefaz.Dispose()
         MireriaConfig.NFCe_Ativado = False
         ECF.SetInstancia()

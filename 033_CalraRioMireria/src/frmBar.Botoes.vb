@@ -1,0 +1,165 @@
+Imports Mireria.DataManager.Modelo
+Imports CalraRio.Mireria.Fiscal
+
+''' <summary>
+''' The panel's function keys (the key in each button's caption clicks it, also while the functions
+''' panel is hidden) and the buttons whose work the program already holds. Juntar (Alt+J), Desconto
+''' convênio (Alt+D), Mapa de Vendas (Alt+V), Atualizar Cadastros (Alt+A) and Solicitar Fechamento
+''' (Alt+S) have their work written nowhere and stay unjoined.
+''' </summary>
+Partial Public Class frmBar
+
+    Private Sub frmBar_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        Dim botao As Control = Nothing
+        Select Case e.KeyData
+            Case Keys.F1 : botao = btnAbrir
+            Case Keys.F2 : botao = btnTransferirItens
+            Case Keys.F3 : botao = btnConferenciaMesa
+            Case Keys.F5 : botao = btnFecharMesa
+            Case Keys.F6 : botao = btnCancelarItem
+            Case Keys.F7 : botao = btnConsultarPrecos
+            Case Keys.F8 : botao = btnAbrirGaveta
+            Case Keys.F9 : botao = btnCliente
+            Case Keys.F10 : botao = btnVendasDelivery
+            Case Keys.F11 : botao = btnFuncoes
+            Case Keys.Control Or Keys.A : botao = btnAdiantamento
+            Case Keys.Control Or Keys.D : botao = btnDescontoItem
+            Case Keys.Control Or Keys.R : botao = btnCancelarMesa
+            Case Keys.Control Or Keys.F4 : botao = btnFecharPainel
+            Case Keys.Control Or Keys.F5 : botao = btnAtualizarGrids
+            Case Keys.Alt Or Keys.A : botao = btnAtualizarCadastros
+            Case Keys.Alt Or Keys.D : botao = btnDescontoConvenio
+            Case Keys.Alt Or Keys.E : botao = btnRemoverTaxaServico
+            Case Keys.Alt Or Keys.J : botao = btnManipular
+            Case Keys.Alt Or Keys.L : botao = btnLacrarMesa
+            Case Keys.Alt Or Keys.M : botao = btnMesasAbertas
+            Case Keys.Alt Or Keys.R : botao = btnReimprimirMesa
+            Case Keys.Alt Or Keys.S : botao = btnSolicitarFechamento
+            Case Keys.Alt Or Keys.V : botao = btnMapaVenda
+            Case Else : Return
+        End Select
+        e.Handled = True
+        e.SuppressKeyPress = True
+        InvokeOnClick(botao, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>F11: the functions panel shown or hidden.</summary>
+    Private Sub btnFuncoes_Click(sender As Object, e As EventArgs) Handles btnFuncoes.Click
+        pnlFuncoes.Visible = Not pnlFuncoes.Visible
+    End Sub
+
+    ''' <summary>F2: the table's items go to the table asked for (opened if free), marked with their table of origin.</summary>
+    Private Sub btnTransferirItens_Click(sender As Object, e As EventArgs) Handles btnTransferirItens.Click
+        Dim origem = GetMesa(), destino As Integer
+        If origem Is Nothing OrElse Not Integer.TryParse(InputBox("Mesa de destino", STR_MESA), destino) OrElse destino <= 0 OrElse destino = origem.ID Then Return
+        If GetMesaByNumero(destino) Is Nothing Then GetControleMesa().Inserir(New Mesa With {.ID = destino, .COOGerencial = "", .NomeAtendimento = origem.NomeAtendimento,
+            .CodigoAtendimento = origem.CodigoAtendimento, .DataHoraUltimoItem = Date.Now}, True)
+        For Each item In origem.Itens
+            item.NumeroMesaOrigem = origem.ID
+            item.IDMesa = destino
+            GetControleMesaItem().Atualizar(item)
+        Next
+        GetControleMesa().Deletar($"ID={origem.ID}")
+        ZerarControleMesa(CStr(origem.ID))
+        AtualizarMesaTransferida(destino)
+        CacheAtualizarMesas(CStr(destino))
+    End Sub
+
+    ''' <summary>F3: the table's check printed (frmConferenciaMesa, on the table shown).</summary>
+    Private Sub btnConferenciaMesa_Click(sender As Object, e As EventArgs) Handles btnConferenciaMesa.Click
+        If _numeroMesaAtual = 0 Then Return
+        Using frm As New frmConferenciaMesa()
+            frm.FiltroMesa.Value = _numeroMesaAtual
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>F9: the table's client chosen (frmBarSelecionarCliente) and shown in its header.</summary>
+    Private Sub btnCliente_Click(sender As Object, e As EventArgs) Handles btnCliente.Click
+        Dim mesa = GetMesa()
+        If mesa Is Nothing Then Return
+        Using frm As New frmBarSelecionarCliente()
+            If frm.ShowDialog(Me) <> DialogResult.OK OrElse frm.Cliente Is Nothing Then Return
+            mesa.CodigoCliente = frm.Cliente.ID
+            mesa.NomeCliente = frm.Cliente.NomeFantasia
+        End Using
+        GetControleMesa().Atualizar(mesa)
+        AtualizarExibicaoMesa(CStr(mesa.ID))
+    End Sub
+
+    ''' <summary>F7: a product's price by its code.</summary>
+    Private Sub btnConsultarPrecos_Click(sender As Object, e As EventArgs) Handles btnConsultarPrecos.Click
+        Dim codigo As Integer
+        If Not Integer.TryParse(InputBox("Código da mercadoria", "Consulta de preço"), codigo) Then Return
+        Dim mercadoria = GetControleMercadoria().BuscarById(codigo)
+        If mercadoria Is Nothing Then
+            MessageBox.Show("Mercadoria não localizada", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Else
+            MessageBox.Show($"{mercadoria.Descricao}{vbCrLf}{mercadoria.PrecoVenda:N2}", "Consulta de preço", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
+    End Sub
+
+    ''' <summary>F8: the drawer opened through the printer, after a supervisor's password where Modulos_SenhaGaveta asks for it.</summary>
+    Private Sub btnAbrirGaveta_Click(sender As Object, e As EventArgs) Handles btnAbrirGaveta.Click
+        Try
+            If MireriaConfig.Modulos_SenhaGaveta Then
+                Using frmSenha As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.SUPERVISORES)
+                    If frmSenha.ShowDialog(Me) <> DialogResult.OK Then Return
+                End Using
+            End If
+            ECF.GetInstancia.AbrirGaveta()
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+            MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>Alt+L: the table's bill request and seal withdrawn; it takes launches again.</summary>
+    Private Sub btnLacrarMesa_Click(sender As Object, e As EventArgs) Handles btnLacrarMesa.Click
+        Dim mesa = GetMesa()
+        If mesa Is Nothing Then Return
+        mesa.SolicitadoConferencia = False
+        mesa.Lacrar = False
+        GetControleMesa().Atualizar(mesa)
+        AtualizarExibicaoMesa(CStr(mesa.ID))
+    End Sub
+
+    ''' <summary>Alt+R: the table's items sent again to their sectors' printers (bar/kitchen).</summary>
+    Private Sub btnReimprimirMesa_Click(sender As Object, e As EventArgs) Handles btnReimprimirMesa.Click
+        Dim mesa = GetMesa()
+        If mesa Is Nothing Then Return
+        Dim itens = mesa.Itens.Where(Function(i) Not i.Cancelado).ToList()
+        itens.ForEach(Sub(i) i.ListaSetoresImpressao = Bar.Impressoes.GerenciadorSetoresImpressao.GetSetor(i.CodigoMercadoria))
+        Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, True, "Reimpressão")
+    End Sub
+
+    ''' <summary>Ctrl+R: the table cancelled with the cancelling password (frmBarSenhaCancelamento); its items and advances go with it.</summary>
+    Private Sub btnCancelarMesa_Click(sender As Object, e As EventArgs) Handles btnCancelarMesa.Click
+        If _numeroMesaAtual = 0 Then Return
+        Using frm As New frmBarSenhaCancelamento(True, True, STR_MESA)
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Return
+        End Using
+        Dim numero = _numeroMesaAtual
+        GetControleMesaAdiantamento().Deletar($"PedidoID={numero}")
+        GetControleMesaItem().Deletar($"IDMesa={numero}")
+        GetControleMesa().Deletar($"ID={numero}")
+        ZerarControleMesa(CStr(numero))
+    End Sub
+
+    ''' <summary>Ctrl+F5: the tiles read again from the database.</summary>
+    Private Sub btnAtualizarGrids_Click(sender As Object, e As EventArgs) Handles btnAtualizarGrids.Click
+        AtualizarMesas()
+    End Sub
+
+    Private Sub btnFecharPainel_Click(sender As Object, e As EventArgs) Handles btnFecharPainel.Click
+        Close()
+    End Sub
+
+    ''' <summary>F10: a delivery sale (frmBarDelivery).</summary>
+    Private Sub btnVendasDelivery_Click(sender As Object, e As EventArgs) Handles btnVendasDelivery.Click
+        Using frm As New frmBarDelivery(TipoFormularioLancamento.Delivery)
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+End Class

@@ -216,4 +216,36 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F2TransfereOsItensDaMesaParaAMesaDigitada()
+        LogarOperador()
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim cafe = SentarMercadoria(5D)
+        Dim tile As ControleMesa = Nothing, outra As ControleMesa = Nothing
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim numero = AbrirMesaLivre(frm, tile), destino = 0
+            Try
+                Clicar(tile)
+                Lancar(frm, cafe.ID, "2")
+                destino = AbrirMesaLivre(frm, outra)
+                Dim avisos = Janelas(Sub() Tecla(frm, Keys.F2),
+                                     Function(janela)
+                                         Dim caixa = Todos(janela).OfType(Of TextBox)().FirstOrDefault()
+                                         If caixa Is Nothing Then Return False
+                                         caixa.Text = CStr(destino)
+                                         janela.AcceptButton.PerformClick()
+                                         Return True
+                                     End Function)
+                Assert.Empty(avisos)
+                Assert.Null(mesas.BuscarById(numero))
+                Assert.Equal({(cafe.ID, 2.0, numero)}, mesas.BuscarById(destino).Itens.Select(Function(i) (i.CodigoMercadoria, i.QuantidadeVendida, i.NumeroMesaOrigem)))
+            Finally
+                LiberarMesa(numero)
+                If destino <> 0 Then LiberarMesa(destino)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -48,7 +48,7 @@ Partial Public Class frmBar
         pnlFuncoes.Visible = Not pnlFuncoes.Visible
     End Sub
 
-    ''' <summary>F2: the table's items go to the table asked for (opened if free), marked with their table of origin.</summary>
+    ''' <summary>F2: the table's items (and its advances) go to the table asked for (opened if free), marked with their table of origin.</summary>
     Private Sub btnTransferirItens_Click(sender As Object, e As EventArgs) Handles btnTransferirItens.Click
         Dim origem = GetMesa(), destino As Integer
         If origem Is Nothing OrElse Not Integer.TryParse(InputBox("Mesa de destino", STR_MESA), destino) OrElse destino <= 0 OrElse destino = origem.ID Then Return
@@ -58,6 +58,10 @@ Partial Public Class frmBar
             item.NumeroMesaOrigem = origem.ID
             item.IDMesa = destino
             GetControleMesaItem().Atualizar(item)
+        Next
+        For Each adiantamento In GetAdiantamentos(origem.ID)
+            adiantamento.PedidoID = destino
+            GetControleMesaAdiantamento().Atualizar(adiantamento)
         Next
         GetControleMesa().Deletar($"ID={origem.ID}")
         ZerarControleMesa(CStr(origem.ID))

@@ -127,7 +127,7 @@ Partial Public Class frmBar
 
     ''' <summary>The open tables numbered from primeira to ultima, with their items; they become listaMesas.</summary>
     Private Function GetIntervaloMesas(primeira As Integer, ultima As Integer) As List(Of Mesa)
-        Dim mesas = GetControleMesa().BuscarByWhere($"ID BETWEEN {primeira} AND {ultima}")
+        Dim mesas = GetControleMesa().BuscarByWhereSemItens($"ID BETWEEN {primeira} AND {ultima}")
         For Each mesa In mesas
             mesa.Itens = GetControleMesaItem().BuscarByField("IDMesa", mesa.ID)
             mesa.Itens.ForEach(Sub(i) i.PercentualServico = Sessao.GetTaxaServico())
@@ -492,7 +492,7 @@ Partial Public Class frmBar
     Private Sub bgwAtualizarMesas_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwAtualizarMesas.DoWork
         Dim intervalo = CType(e.Argument, Integer())
         bgwAtualizarMesas.ReportProgress(0)
-        Dim mesas = GetControleMesa().BuscarByWhere($"ID BETWEEN {intervalo(0)} AND {intervalo(1)}")
+        Dim mesas = GetControleMesa().BuscarByWhereSemItens($"ID BETWEEN {intervalo(0)} AND {intervalo(1)}")
         For Each mesa In mesas
             mesa.Itens = GetControleMesaItem().BuscarByField("IDMesa", mesa.ID)
         Next

@@ -1,11 +1,11 @@
 Imports Mireria.DataManager.Modelo
 Imports CalraRio.Mireria.Fiscal
+Imports CalraRio.Mireria.Util
 
 ''' <summary>
 ''' The panel's function keys (the key in each button's caption clicks it, also while the functions
-''' panel is hidden) and the buttons whose work the program already holds. Juntar (Alt+J), Desconto
-''' convênio (Alt+D), Mapa de Vendas (Alt+V), Atualizar Cadastros (Alt+A) and Solicitar Fechamento
-''' (Alt+S) have their work written nowhere and stay unjoined.
+''' panel is hidden) and the buttons whose work the program already holds. Mapa de Vendas (Alt+V) has
+''' its work written nowhere and stays unjoined.
 ''' </summary>
 Partial Public Class frmBar
 
@@ -30,6 +30,7 @@ Partial Public Class frmBar
             Case Keys.Alt Or Keys.A : botao = btnAtualizarCadastros
             Case Keys.Alt Or Keys.D : botao = btnDescontoConvenio
             Case Keys.Alt Or Keys.E : botao = btnRemoverTaxaServico
+            Case Keys.Alt Or Keys.F : botao = btnFechamentoInterativoStatus
             Case Keys.Alt Or Keys.J : botao = btnManipular
             Case Keys.Alt Or Keys.L : botao = btnLacrarMesa
             Case Keys.Alt Or Keys.M : botao = btnMesasAbertas
@@ -157,6 +158,91 @@ Partial Public Class frmBar
 
     Private Sub btnFecharPainel_Click(sender As Object, e As EventArgs) Handles btnFecharPainel.Click
         Close()
+    End Sub
+
+    ''' <summary>
+    ''' F6: the items checked in the grid (else the one selected) cancelled with the cancelling password and
+    ''' a reason (frmBarSenhaCancelamento), their add-ons with them; left unprinted, so that the print
+    ''' manager sends their cancellation slip.
+    ''' </summary>
+    Private Sub btnCancelarItem_Click(sender As Object, e As EventArgs) Handles btnCancelarItem.Click
+        Dim itens = CType(MesaItensBindingSource.DataSource, List(Of MesaItem)).Where(Function(i) i.Selecionado AndAlso Not i.Cancelado).ToList()
+        Dim atual = TryCast(MesaItensDataGridView.CurrentRow?.DataBoundItem, MesaItem)
+        If itens.Count = 0 AndAlso atual IsNot Nothing AndAlso Not atual.Cancelado Then itens.Add(atual)
+        If itens.Count = 0 Then Return
+        Using frm As New frmBarSenhaCancelamento(MireriaConfig.BAR_ViaCancelamentoItem, MireriaConfig.Vendas_SolicitarSenhaCancelarVendaItem, "CancelarItem")
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Return
+            For Each item In itens
+                item.Cancelado = True
+                item.Selecionado = False
+                item.Impresso = False
+                item.QuantidadeCancelada = item.QuantidadeVendida
+                item.CancelamentoUsuario = frm.cbLogin.Text
+                item.CancelamentoMotivo = frm.MotivoCancelamento
+                item.CancelamentoDataHora = Date.Now
+                GetControleMesaItem().Atualizar(item)
+                Bar.Util.Util_RotinasBar.CancelarAdicionaisItem(item)
+            Next
+        End Using
+        AtualizarExibicaoMesa(CStr(_numeroMesaAtual))
+    End Sub
+
+    ''' <summary>Alt+E: the table's service fee removed, or charged again (Mesa.NaoCobrar10, which F5 reads).</summary>
+    Private Sub btnRemoverTaxaServico_Click(sender As Object, e As EventArgs) Handles btnRemoverTaxaServico.Click
+        Dim mesa = GetMesa()
+        If mesa Is Nothing Then Return
+        mesa.NaoCobrar10 = Not mesa.NaoCobrar10
+        GetControleMesa().Atualizar(mesa)
+        AtualizarExibicaoMesa(CStr(mesa.ID))
+    End Sub
+
+    ''' <summary>Alt+D: the agreement discount, a percentage typed on the keypad, on the table's items that take it (Mesa.Desconto).</summary>
+    Private Sub btnDescontoConvenio_Click(sender As Object, e As EventArgs) Handles btnDescontoConvenio.Click
+        Dim mesa = GetMesa(), percentual As Decimal
+        If mesa Is Nothing Then Return
+        Using teclado As New frmTecladoNumerico(CStr(mesa.Desconto), True)
+            If teclado.ShowDialog(Me) <> DialogResult.OK OrElse Not Decimal.TryParse(teclado.TextoEditado, percentual) OrElse percentual < 0 OrElse percentual > 100 Then Return
+        End Using
+        mesa.Desconto = percentual
+        GetControleMesa().Atualizar(mesa)
+        AtualizarExibicaoMesa(CStr(mesa.ID))
+    End Sub
+
+    ''' <summary>Alt+S: the table's bill asked for; the print manager prints its check and seals it (Alt+L withdraws it).</summary>
+    Private Sub btnSolicitarFechamento_Click(sender As Object, e As EventArgs) Handles btnSolicitarFechamento.Click
+        Dim mesa = GetMesa()
+        If mesa Is Nothing Then Return
+        mesa.SolicitadoConferencia = True
+        If Sessao.VendedorLogado IsNot Nothing Then mesa.SolicitadoConferenciaAtendenteID = Sessao.VendedorLogado.ID
+        GetControleMesa().Atualizar(mesa)
+    End Sub
+
+    ''' <summary>
+    ''' Alt+J: the table typed in joins the one shown. Both carry one group number (the shown one's, else
+    ''' its number), which their tiles show, and F5 receives the group together.
+    ''' </summary>
+    Private Sub btnManipular_Click(sender As Object, e As EventArgs) Handles btnManipular.Click
+        Dim mesa = GetMesa(), numero As Integer
+        If mesa Is Nothing OrElse Not Integer.TryParse(InputBox("Mesa a juntar", STR_MESA), numero) Then Return
+        Dim outra = GetMesaByNumero(numero)
+        If outra Is Nothing OrElse outra.ID = mesa.ID Then Return
+        If mesa.NumeroAgrupamento = 0 Then mesa.NumeroAgrupamento = CShort(mesa.ID)
+        outra.NumeroAgrupamento = mesa.NumeroAgrupamento
+        GetControleMesa().Atualizar(mesa)
+        GetControleMesa().Atualizar(outra)
+        GetControleMesa(outra.ID, True).NumeroAgrupamento = outra.NumeroAgrupamento
+        AtualizarExibicaoMesa(CStr(mesa.ID))
+    End Sub
+
+    ''' <summary>Alt+A: the registrations read again from the back office (CacheUtil.AtualizarTodos), as the sale screen's F6.</summary>
+    Private Sub btnAtualizarCadastros_Click(sender As Object, e As EventArgs) Handles btnAtualizarCadastros.Click
+        Try
+            DB.Util.CacheUtil.AtualizarTodos(False)
+            MessageBox.Show("Atualização dos cadastros concluída.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+            MessageBox.Show("Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
 
     ''' <summary>F10: a delivery sale (frmBarDelivery).</summary>

@@ -250,6 +250,7 @@ Partial Public Class frmBar
         lbAtendimento.Text = "Atendente: " & mesa.NomeAtendimento
         txtQtdPessoas.Text = CStr(Math.Max(1S, mesa.QtdPessoas))
         txtObsPedido.Text = mesa.ObsPedido
+        btnRemoverTaxaServico.Text = "[Alt+E]" & vbCrLf & If(mesa.NaoCobrar10, "Cobrar", "Remover") & " Taxa Serviço"
     End Sub
 
     ''' <summary>The tile of a table no longer open goes idle, and the screen is emptied.</summary>
@@ -417,8 +418,13 @@ Partial Public Class frmBar
         End Using
     End Sub
 
+    ''' <summary>F5: the table shown received, with the tables joined to it (Alt+J).</summary>
     Private Sub btnFecharMesa_Click(sender As Object, e As EventArgs) Handles btnFecharMesa.Click
-        If _numeroMesaAtual <> 0 Then FecharMesas(New List(Of String) From {CStr(_numeroMesaAtual)}, If(GetMesa()?.NaoCobrar10, 0D, CDec(Sessao.GetTaxaServico())))
+        Dim mesa = GetMesa()
+        If mesa Is Nothing Then Return
+        Dim numeros As New List(Of String) From {CStr(mesa.ID)}
+        If mesa.NumeroAgrupamento <> 0 Then numeros.AddRange(GetControleMesa().BuscarByField(NameOf(Mesa.NumeroAgrupamento), mesa.NumeroAgrupamento).Where(Function(m) m.ID <> mesa.ID).Select(Function(m) CStr(m.ID)))
+        FecharMesas(numeros, If(mesa.NaoCobrar10, 0D, CDec(Sessao.GetTaxaServico())))
     End Sub
 
     ''' <summary>frmVendasCaixaFechamento's F8: the tables chosen there are paid together with the one on screen.</summary>
@@ -435,12 +441,13 @@ Partial Public Class frmBar
     Private Sub FecharMesas(numeros As List(Of String), taxaPercentual As Decimal)
         Dim mesas = numeros.Select(Function(n) GetMesaByNumero(CInt(n))).Where(Function(m) m IsNot Nothing).ToList()
         If mesas.Count = 0 OrElse mesas.All(Function(m) m.Itens.All(Function(i) i.Cancelado)) Then Return
-        Dim pedido = Conversao.MesaToPedido(mesas(0), Sessao.EmpresaLogada, Nothing, True, True, 0)
+        Dim pedido = Conversao.MesaToPedido(mesas(0), Sessao.EmpresaLogada, Nothing, True, Not mesas(0).NaoCobrar10, 0)
         For Each outra In mesas.Skip(1)
-            pedido.Itens.AddRange(Conversao.MesaToPedido(outra, Sessao.EmpresaLogada, Nothing, True, True, 0).Itens)
+            pedido.Itens.AddRange(Conversao.MesaToPedido(outra, Sessao.EmpresaLogada, Nothing, True, Not outra.NaoCobrar10, 0).Itens)
         Next
         ' MesaToPedido leaves the lines' stored values and the order's totals to the sale (as the
-        ' sale screen completes the tables it imports): the lines at their price, the fee folded in.
+        ' sale screen completes the tables it imports): the lines at their price, the fee folded in
+        ' unless the table takes none (Alt+E).
         For Each item In pedido.Itens
             item.MercadoriaID = item.Mercadoria.ID
             item.DescricaoItem = item.Mercadoria.Descricao
@@ -453,6 +460,7 @@ Partial Public Class frmBar
         pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Total)
         pedido.ValorSubTotal = pedido.ValorProd
         pedido.ValorTotal = pedido.ValorProd
+        pedido.DescontoValor = mesas.Sum(Function(m) m.DescontoValor)
         If Not (MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado) Then
             ' On the ECF the coupon is opened and the items sold before the payment, as the sale screen does.
             Fiscal.ECF.GetInstancia().AbrirCupomFiscal()

@@ -43,11 +43,15 @@ namespace StandInHttp
                 try { ctx = listener.GetContext(); }
                 catch (Exception) { return; }
                 try { Responder(ctx); }
-                catch (Exception) { }
+                catch (Exception)
+                {
+                    try { Escrever(ctx, 500, null); }
+                    catch (Exception) { }
+                }
             }
         }
 
-        /// <summary>Answers one request (an exception drops it).</summary>
+        /// <summary>Answers one request (an exception answers 500).</summary>
         protected abstract void Responder(HttpListenerContext ctx);
 
         protected static string LerCorpo(HttpListenerRequest req)

@@ -1,4 +1,4 @@
-Imports System.Reflection
+﻿Imports System.Reflection
 Imports Mireria.Configuracao
 Imports Mireria.Configuracao.Enuns
 Imports Mireria.DataManager.Modelo
@@ -244,6 +244,114 @@ Partial Public Class InicioTests
             Finally
                 LiberarMesa(numero)
                 If destino <> 0 Then LiberarMesa(destino)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F6CancelaOItemMarcadoComASenhaEOMotivo()
+        Dim operador = LogarOperador()
+        MireriaConfig.Vendas_SolicitarSenhaCancelarVendaItem = True
+        Dim itens As New Global.Mireria.DataManager.Controle.ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim cafe = SentarMercadoria(5D), pao = SentarMercadoria(7.5D)
+        Dim tile As ControleMesa = Nothing
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim numero = AbrirMesaLivre(frm, tile)
+            Try
+                Clicar(tile)
+                Lancar(frm, cafe.ID, "2")
+                Lancar(frm, pao.ID, "1")
+                frm.MesaItensDataGridView.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CType(r.DataBoundItem, MesaItem)).Single(Function(i) i.CodigoMercadoria = cafe.ID).Selecionado = True
+                Dim avisos = Janelas(Sub() Tecla(frm, Keys.F6),
+                                     Function(janela)
+                                         Dim senha = TryCast(janela, frmBarSenhaCancelamento)
+                                         If senha Is Nothing Then Return False
+                                         senha.txtSenha.Text = operador.Senha
+                                         senha.txtMotivo.Text = "Desistiu"
+                                         senha.btnConfirmar.PerformClick()
+                                         Return True
+                                     End Function)
+                Assert.Empty(avisos)
+                Dim salvo = itens.BuscarByField("IDMesa", numero).Single(Function(i) i.CodigoMercadoria = cafe.ID)
+                Assert.Equal({CObj(True), 2.0, "Desistiu", operador.Nome, False}, {CObj(salvo.Cancelado), salvo.QuantidadeCancelada, salvo.CancelamentoMotivo, salvo.CancelamentoUsuario, salvo.Impresso})
+                Assert.False(itens.BuscarByField("IDMesa", numero).Single(Function(i) i.CodigoMercadoria = pao.ID).Cancelado)
+                Assert.Equal("7,50", frm.lbValorMesa.Text)
+            Finally
+                LiberarMesa(numero)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Alt+E takes the fee off, Alt+D gives the agreement discount, Alt+J joins a table; F5 receives both.</summary>
+    <Fact>
+    Public Sub TaxaRemovidaDescontoConvenioEMesaJuntadaSaoRecebidosJuntos()
+        PrepararCaixa()
+        LogarOperador()
+        CalraRio.Mireria.Util.Sessao.EmpresaLogada.TaxaServico = 10
+        ' With the fee module the sale's lines carry their fee: none for a table that takes none.
+        MireriaConfig.Modulos_HabilitarBar10PorCento = True
+        Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim cafe = SentarMercadoria(10D), pao = SentarMercadoria(10D)
+        Dim tile As ControleMesa = Nothing, outra As ControleMesa = Nothing
+        Dim total As String = Nothing
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim juntada = AbrirMesaLivre(frm, outra), numero = 0
+            Try
+                Clicar(outra)
+                Lancar(frm, pao.ID, "1")
+                numero = AbrirMesaLivre(frm, tile)
+                Clicar(tile)
+                Lancar(frm, cafe.ID, "1")
+                Assert.Equal("1,00", frm.lbValorServico.Text)
+                Dim avisos = Janelas(Sub()
+                                         Tecla(frm, Keys.Alt Or Keys.E)
+                                         Tecla(frm, Keys.Alt Or Keys.D)
+                                         Tecla(frm, Keys.Alt Or Keys.J)
+                                     End Sub,
+                                     Function(janela)
+                                         If TypeOf janela Is frmTecladoNumerico Then
+                                             CType(janela, frmTecladoNumerico).txtTextoEditado.Text = "10"
+                                             janela.DialogResult = DialogResult.OK
+                                             Return True
+                                         End If
+                                         Dim caixa = Todos(janela).OfType(Of TextBox)().FirstOrDefault()
+                                         If caixa Is Nothing Then Return False
+                                         caixa.Text = CStr(juntada)
+                                         janela.AcceptButton.PerformClick()
+                                         Return True
+                                     End Function)
+                Assert.Empty(avisos)
+                ' Mesa.DescontoValor takes the percentage of the items with their fee (11,00), also when the table takes none.
+                Assert.Equal({"0,00", "1,10", "8,90"}, {frm.lbValorServico.Text, frm.lbDesconto.Text, frm.lbValorMesa.Text})
+                Assert.Equal(CStr(numero), outra.lbNumeroAgrupamento.Text)
+
+                Using relogio As New Timer With {.Interval = 100}
+                    AddHandler relogio.Tick, Sub()
+                                                 Dim fechamento = Application.OpenForms.OfType(Of frmVendasCaixaFechamento)().FirstOrDefault(Function(f) f.Visible)
+                                                 If fechamento Is Nothing Then Return
+                                                 relogio.Stop()
+                                                 total = fechamento.lbTotal.Text
+                                                 Pagar(fechamento, "_txtDINHEIRO", "20")
+                                                 Teclar(fechamento, Keys.F9)
+                                                 If fechamento.Visible Then fechamento.Close()
+                                             End Sub
+                    relogio.Start()
+                    avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
+                End Using
+                Assert.Empty(avisos)
+                ' 10,00 without fee, 11,00 of the joined table (which keeps its fee), less the discount.
+                Assert.Equal("19,90", total)
+                Assert.Null(mesas.BuscarById(numero))
+                Assert.Null(mesas.BuscarById(juntada))
+            Finally
+                CalraRio.Mireria.Util.Sessao.EmpresaLogada.TaxaServico = 0
+                MireriaConfig.Modulos_HabilitarBar10PorCento = False
+                LiberarMesa(juntada)
+                If numero <> 0 Then LiberarMesa(numero)
             End Try
         End Using
     End Sub

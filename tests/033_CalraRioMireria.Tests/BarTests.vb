@@ -61,6 +61,27 @@ Partial Public Class InicioTests
         Call New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Deletar($"ID = {numero}")
     End Sub
 
+    ''' <summary>F5 on the panel: the closing's total read and 20,00 paid in cash; answers the messages shown.</summary>
+    Private Shared Function ReceberEmDinheiro(frm As frmBar, ByRef total As String) As List(Of String)
+        Dim lido As String = Nothing, avisos As List(Of String)
+        Using relogio As New Timer With {.Interval = 100}
+            AddHandler relogio.Tick, Sub()
+                                         Dim fechamento = Application.OpenForms.OfType(Of frmVendasCaixaFechamento)().FirstOrDefault(Function(f) f.Visible)
+                                         If fechamento Is Nothing Then Return
+                                         relogio.Stop()
+                                         lido = fechamento.lbTotal.Text
+                                         Pagar(fechamento, "_txtDINHEIRO", "20")
+                                         Teclar(fechamento, Keys.F9)
+                                         ' A refused F9 leaves the closing open: it is closed, so the test fails on the message instead of hanging.
+                                         If fechamento.Visible Then fechamento.Close()
+                                     End Sub
+            relogio.Start()
+            avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
+        End Using
+        total = lido
+        Return avisos
+    End Function
+
     <Fact>
     Public Sub MesaAbertaNoPainelLancaDoisItensEFechaEmDinheiro()
         PrepararCaixa()
@@ -85,20 +106,7 @@ Partial Public Class InicioTests
                 Assert.Equal("17,50", frm.lbValorMesa.Text)
                 Assert.Equal("17,50", tile.lbValor.Text)
 
-                Using relogio As New Timer With {.Interval = 100}
-                    AddHandler relogio.Tick, Sub()
-                                                 Dim fechamento = Application.OpenForms.OfType(Of frmVendasCaixaFechamento)().FirstOrDefault(Function(f) f.Visible)
-                                                 If fechamento Is Nothing Then Return
-                                                 relogio.Stop()
-                                                 total = fechamento.lbTotal.Text
-                                                 Pagar(fechamento, "_txtDINHEIRO", "20")
-                                                 Teclar(fechamento, Keys.F9)
-                                                 ' A refused F9 leaves the closing open: it is closed, so the test fails on the message instead of hanging.
-                                                 If fechamento.Visible Then fechamento.Close()
-                                             End Sub
-                    relogio.Start()
-                    avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
-                End Using
+                avisos = ReceberEmDinheiro(frm, total)
                 Assert.Empty(avisos)
                 Assert.Equal("17,50", total)
                 Assert.Null(mesas.BuscarById(numero))
@@ -329,19 +337,7 @@ Partial Public Class InicioTests
                 Assert.Equal({"0,00", "1,10", "8,90"}, {frm.lbValorServico.Text, frm.lbDesconto.Text, frm.lbValorMesa.Text})
                 Assert.Equal(CStr(numero), outra.lbNumeroAgrupamento.Text)
 
-                Using relogio As New Timer With {.Interval = 100}
-                    AddHandler relogio.Tick, Sub()
-                                                 Dim fechamento = Application.OpenForms.OfType(Of frmVendasCaixaFechamento)().FirstOrDefault(Function(f) f.Visible)
-                                                 If fechamento Is Nothing Then Return
-                                                 relogio.Stop()
-                                                 total = fechamento.lbTotal.Text
-                                                 Pagar(fechamento, "_txtDINHEIRO", "20")
-                                                 Teclar(fechamento, Keys.F9)
-                                                 If fechamento.Visible Then fechamento.Close()
-                                             End Sub
-                    relogio.Start()
-                    avisos = Janelas(Sub() Clicar(frm.btnFecharMesa))
-                End Using
+                avisos = ReceberEmDinheiro(frm, total)
                 Assert.Empty(avisos)
                 ' 10,00 without fee, 11,00 of the joined table (which keeps its fee), less the discount.
                 Assert.Equal("19,90", total)

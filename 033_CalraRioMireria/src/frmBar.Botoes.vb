@@ -234,15 +234,9 @@ Partial Public Class frmBar
         AtualizarExibicaoMesa(CStr(mesa.ID))
     End Sub
 
-    ''' <summary>Alt+A: the registrations read again from the back office (CacheUtil.AtualizarTodos), as the sale screen's F6.</summary>
+    ''' <summary>Alt+A: the registrations read again from the back office, on the program's one update thread.</summary>
     Private Sub btnAtualizarCadastros_Click(sender As Object, e As EventArgs) Handles btnAtualizarCadastros.Click
-        Try
-            DB.Util.CacheUtil.AtualizarTodos(False)
-            MessageBox.Show("Atualização dos cadastros concluída.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Catch ex As Exception
-            LogException.Main(ex, "", True)
-            MessageBox.Show("Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        End Try
+        frmPrincipal.IniciarAtualizacaoCadastros(Me)
     End Sub
 
     ''' <summary>F10: a delivery sale (frmBarDelivery).</summary>

@@ -398,22 +398,7 @@ Partial Public Class frmNFCeApi
     ''' the program's one update thread (as the cashier menu's update), unless one is running.
     ''' </summary>
     Private Sub btnAtualizarCadastros_Click(sender As Object, e As EventArgs) Handles btnAtualizarCadastros.Click
-        If frmPrincipal.atualizarCadastrosThread IsNot Nothing AndAlso frmPrincipal.atualizarCadastrosThread.IsAlive Then
-            MessageBox.Show(Me, "Existe uma atualização de cadastro sendo realizada no momento, aguarde até que a mesma seja finalizada.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Return
-        End If
-        frmPrincipal.atualizarCadastrosThread = New Threading.Thread(AddressOf AtualizarCadastros)
-        frmPrincipal.atualizarCadastrosThread.Start()
-    End Sub
-
-    Private Sub AtualizarCadastros()
-        Try
-            DB.Util.CacheUtil.AtualizarTodos(False)
-            MessageBox.Show("Atualização dos cadastros concluída.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Catch ex As Exception
-            LogException.Main(ex, "", True)
-            MessageBox.Show("Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        End Try
+        frmPrincipal.IniciarAtualizacaoCadastros(Me)
     End Sub
 
     ''' <summary>Mails the listed notes' XML (authorized and cancelled) to the accountant's address in the settings.</summary>

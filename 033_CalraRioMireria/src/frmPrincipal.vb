@@ -52,6 +52,29 @@ Partial Public Class frmPrincipal
     ''' </summary>
     Public Shared atualizarCadastrosThread As Threading.Thread
 
+    ''' <summary>
+    ''' The registrations (goods, clients, payment forms) brought from the server into the cache on
+    ''' atualizarCadastrosThread, unless an update is running (the NFC-e manager's and the table panel's button).
+    ''' </summary>
+    Public Shared Sub IniciarAtualizacaoCadastros(dono As IWin32Window)
+        If atualizarCadastrosThread IsNot Nothing AndAlso atualizarCadastrosThread.IsAlive Then
+            MessageBox.Show(dono, "Existe uma atualização de cadastro sendo realizada no momento, aguarde até que a mesma seja finalizada.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+        atualizarCadastrosThread = New Threading.Thread(AddressOf AtualizarCadastros)
+        atualizarCadastrosThread.Start()
+    End Sub
+
+    Private Shared Sub AtualizarCadastros()
+        Try
+            DB.Util.CacheUtil.AtualizarTodos(False)
+            MessageBox.Show("Atualização dos cadastros concluída.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+            MessageBox.Show("Não foi possivel atualizar os cadastros.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
+    End Sub
+
     Public Sub New()
         InitializeComponent()
     End Sub

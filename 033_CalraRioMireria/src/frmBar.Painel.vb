@@ -441,34 +441,7 @@ Partial Public Class frmBar
     Private Sub FecharMesas(numeros As List(Of String), taxaPercentual As Decimal)
         Dim mesas = numeros.Select(Function(n) GetMesaByNumero(CInt(n))).Where(Function(m) m IsNot Nothing).ToList()
         If mesas.Count = 0 OrElse mesas.All(Function(m) m.Itens.All(Function(i) i.Cancelado)) Then Return
-        Dim pedido = Conversao.MesaToPedido(mesas(0), Sessao.EmpresaLogada, Nothing, True, Not mesas(0).NaoCobrar10, 0)
-        For Each outra In mesas.Skip(1)
-            pedido.Itens.AddRange(Conversao.MesaToPedido(outra, Sessao.EmpresaLogada, Nothing, True, Not outra.NaoCobrar10, 0).Itens)
-        Next
-        ' MesaToPedido leaves the lines' stored values and the order's totals to the sale (as the
-        ' sale screen completes the tables it imports): the lines at their price, the fee folded in
-        ' unless the table takes none (Alt+E).
-        For Each item In pedido.Itens
-            item.MercadoriaID = item.Mercadoria.ID
-            item.DescricaoItem = item.Mercadoria.Descricao
-            item.SubTotal = Math.Round(item.Quantidade * item.PrecoBruto, 2, MidpointRounding.AwayFromZero)
-            item.DescontoItem = Math.Round(item.Quantidade * (item.PrecoBruto - item.Preco), 2, MidpointRounding.AwayFromZero)
-            item.NFCe_ValorProd = item.SubTotal
-            item.PrecoCupomFiscal = item.PrecoBruto
-            item.QuantidadeTruncada = Math.Truncate(item.Quantidade * 1000) / 1000
-        Next
-        pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Total)
-        pedido.ValorSubTotal = pedido.ValorProd
-        pedido.ValorTotal = pedido.ValorProd
-        pedido.DescontoValor = mesas.Sum(Function(m) m.DescontoValor)
-        If Not (MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado) Then
-            ' On the ECF the coupon is opened and the items sold before the payment, as the sale screen does.
-            Fiscal.ECF.GetInstancia().AbrirCupomFiscal()
-            pedido.Itens.ForEach(Sub(i) Fiscal.ECF.GetInstancia().VenderItem(i, False))
-        End If
-        Using frm As New frmVendasCaixaFechamento(pedido, False, taxaPercentual)
-            If frm.ShowDialog(Me) <> DialogResult.OK Then Return
-        End Using
+        If Not Bar.Util.Util_RotinasBar.ReceberMesas(Me, mesas, taxaPercentual) Then Return
         For Each mesa In mesas
             GetControleMesaAdiantamento().Deletar($"PedidoID={mesa.ID}")
             GetControleMesaItem().Deletar($"IDMesa={mesa.ID}")

@@ -217,16 +217,7 @@ Partial Public Class frmBarTouchLancamento
         Dim venda As New Mesa With {.Itens = Conversao.MercadoriasToItens(mListaItensLancados, False), .Desconto = mPercentualDescontoConcedido,
             .NaoCobrar10 = mNaoCobrar10, .QtdPessoas = CShort(mNumeroPessoas), .CodigoCliente = If(mCliente Is Nothing, 0, mCliente.ID)}
         venda.Itens.ForEach(Sub(i) i.PercentualServico = Sessao.GetTaxaServico())
-        Dim pedido = Conversao.MesaToPedido(venda, Sessao.EmpresaLogada, Nothing, True, Not mNaoCobrar10, 0)
-        pedido.DescontoValor = venda.DescontoValor
-        If Not (MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado OrElse MireriaConfig.MEI_Ativado) Then
-            ' On the ECF the coupon is opened and the items sold before the payment, as the sale screen does.
-            mECF.AbrirCupomFiscal()
-            pedido.Itens.ForEach(Sub(i) mECF.VenderItem(i, False))
-        End If
-        Using frm As New frmVendasCaixaFechamento(pedido, False, If(mNaoCobrar10, 0D, CDec(Sessao.GetTaxaServico())))
-            If frm.ShowDialog(Me) <> DialogResult.OK Then Return
-        End Using
+        If Not Bar.Util.Util_RotinasBar.ReceberMesas(Me, New List(Of Mesa) From {venda}, If(mNaoCobrar10, 0D, CDec(Sessao.GetTaxaServico()))) Then Return
         DialogResult = DialogResult.OK
         Close()
     End Sub

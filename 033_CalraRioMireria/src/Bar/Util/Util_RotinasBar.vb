@@ -24,6 +24,41 @@ Namespace Bar.Util
 #Region "Métodos Públicos"
 
         ''' <summary>
+        ''' The tables' sale (their items together, each table's fee folded into its lines unless it
+        ''' takes none, their discount) paid in frmVendasCaixaFechamento; on the ECF the coupon is opened
+        ''' and the items sold first, as the sale screen does. True once paid.
+        ''' </summary>
+        Public Shared Function ReceberMesas(dono As IWin32Window, mesas As List(Of Mesa), taxaPercentual As Decimal) As Boolean
+            Dim empresa = Global.CalraRio.Mireria.Util.Sessao.EmpresaLogada
+            Dim pedido = DataManager.Util.Conversao.MesaToPedido(mesas(0), empresa, Nothing, True, Not mesas(0).NaoCobrar10, 0)
+            For Each outra In mesas.Skip(1)
+                pedido.Itens.AddRange(DataManager.Util.Conversao.MesaToPedido(outra, empresa, Nothing, True, Not outra.NaoCobrar10, 0).Itens)
+            Next
+            ' MesaToPedido leaves the lines' stored values and the order's totals to the sale (as the
+            ' sale screen completes the tables it imports): the lines at their price, the fee folded in.
+            For Each item In pedido.Itens
+                item.MercadoriaID = item.Mercadoria.ID
+                item.DescricaoItem = item.Mercadoria.Descricao
+                item.SubTotal = Math.Round(item.Quantidade * item.PrecoBruto, 2, MidpointRounding.AwayFromZero)
+                item.DescontoItem = Math.Round(item.Quantidade * (item.PrecoBruto - item.Preco), 2, MidpointRounding.AwayFromZero)
+                item.NFCe_ValorProd = item.SubTotal
+                item.PrecoCupomFiscal = item.PrecoBruto
+                item.QuantidadeTruncada = Math.Truncate(item.Quantidade * 1000) / 1000
+            Next
+            pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Total)
+            pedido.ValorSubTotal = pedido.ValorProd
+            pedido.ValorTotal = pedido.ValorProd
+            pedido.DescontoValor = mesas.Sum(Function(m) m.DescontoValor)
+            If Not (Configuracao.MireriaConfig.NFCe_Ativado OrElse Configuracao.MireriaConfig.SAT_Ativado OrElse Configuracao.MireriaConfig.MEI_Ativado) Then
+                Fiscal.ECF.GetInstancia().AbrirCupomFiscal()
+                pedido.Itens.ForEach(Sub(i) Fiscal.ECF.GetInstancia().VenderItem(i, False))
+            End If
+            Using frm As New frmVendasCaixaFechamento(pedido, False, taxaPercentual)
+                Return frm.ShowDialog(dono) = DialogResult.OK
+            End Using
+        End Function
+
+        ''' <summary>
         ''' Does nothing for Nothing. Every side dish of the item gets the item's sold quantity.
         ''' CInt rounds to the nearest integer with ties to even, so 2.5 becomes 2 and 1.5 becomes
         ''' 2.

@@ -104,6 +104,8 @@ Partial Public Class frmBarLancamento
                 End If
 
                 mMesaItem = New MesaItem
+                ' The item carries its product from the start: the combo dialog reads it there.
+                mMesaItem.Mercadoria = mMercadoria
                 mMesaItem.CodigoMercadoria = CInt(mMercadoria.Codigo)
                 mMesaItem.CodigoPesquisa = Conversao.GetCodigoPesquisa(mMercadoria)
                 mMesaItem.CodigoMercadoria = CInt(mMercadoria.Codigo)
@@ -249,7 +251,6 @@ Partial Public Class frmBarLancamento
                         If taxaServ Then mMesaItem.Cobrar10 = taxaServ
                     End If
                 End If
-                mMesaItem.Mercadoria = mMercadoria
 
                 mMesaItem.IDMesa = CInt(txtID.Text)
                 mMesaItem.IDAuxiliar = txtMesa.Text

@@ -136,4 +136,76 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>A group of the product's combo with its options (product, price in the combo).</summary>
+    Private Shared Sub SentarGrupoCombo(produto As Mercadoria, descricao As String, minimo As Integer, maximo As Integer, ParamArray opcoes As Mercadoria())
+        Dim grupo As New MercadoriaCombo With {.mercadoria_id = produto.ID, .descricao = descricao, .quantidade_minima = minimo, .quantidade_maxima = maximo, .ordem = 1}
+        grupo.ID = ControleFactory(Of MercadoriaCombo).GetLocal.Inserir(grupo)
+        For Each opcao In opcoes
+            ControleFactory(Of MercadoriaComboItem).GetLocal.Inserir(New MercadoriaComboItem With {
+                .mercadoria_combo_id = grupo.ID, .mercadoria_id = opcao.ID, .preco_venda = opcao.PrecoVenda, .quantidade = 1, .codigo_pdv = ""})
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The support screen (frmBarLancamento) launches by code a combo priced by its choice and an item
+    ''' at its own price plus its add-ons (an optional group); F3 puts both on the table with their compositions.
+    ''' </summary>
+    <Fact>
+    Public Sub ApoioLancaComboEItemComAdicionaisPelasEscolhas()
+        Dim atendente = LogarOperador()
+        MireriaConfig.Vendas_PesquisarPorComanda = False
+        MireriaConfig.Vendas_UsarBalanca = False
+        Dim grupo = "A" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim combo = SentarMercadoriaTouch(grupo, $"{grupo} COMBO", 0D, True), lanche = SentarMercadoriaTouch(grupo, $"{grupo} X-BURGUER", 20D, True)
+        Dim suco = SentarMercadoriaTouch(grupo, "SUCO", 10D), refri = SentarMercadoriaTouch(grupo, "REFRI", 8D)
+        Dim bacon = SentarMercadoriaTouch(grupo, "BACON", 3D), ovo = SentarMercadoriaTouch(grupo, "OVO", 2D)
+        Consultar($"UPDATE A_CAIXA_MERCADORIAS SET Codigo = ID WHERE ID IN ({combo.ID}, {lanche.ID}) AND Grupo = @valor", grupo)
+        SentarGrupoCombo(combo, "BEBIDA", 1, 1, suco, refri)
+        SentarGrupoCombo(lanche, "ADICIONAIS", 0, 2, bacon, ovo)
+        Dim escolhas = {suco.ID, bacon.ID, ovo.ID}
+        Dim numero = 800000 + New Random().Next(90000)
+        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Try
+            Using frm As New frmBarLancamento()
+                frm.Show()
+                Application.DoEvents()
+                Dim respondidos As New List(Of Form)
+                Dim avisos = Janelas(Sub()
+                                         frm.txtID.Text = CStr(numero)
+                                         Tecla(frm.txtID, Keys.Enter)
+                                         frm.txtAtendente.Text = CStr(atendente.ID)
+                                         Tecla(frm.txtAtendente, Keys.Enter)
+                                         frm.txtAtendenteSenha.Text = atendente.Senha
+                                         Tecla(frm.txtAtendenteSenha, Keys.Enter)
+                                         For Each produto In {combo, lanche}
+                                             frm.txtPesquisarMercadoria.Text = CStr(produto.ID)
+                                             Confirmar(frm.txtPesquisarMercadoria)
+                                             frm.txtQuantidade.Text = "1"
+                                             Confirmar(frm.txtQuantidade)
+                                         Next
+                                         Tecla(frm, Keys.F3)
+                                     End Sub,
+                                     Function(janela)
+                                         Dim dialogo = TryCast(janela, frmBarTouchLancamentoCombo)
+                                         If dialogo Is Nothing OrElse respondidos.Contains(dialogo) Then Return dialogo IsNot Nothing
+                                         respondidos.Add(dialogo)
+                                         For Each opcao In Todos(dialogo).OfType(Of UC_BarTouchLancamentoComboItem)().Where(Function(i) escolhas.Contains(i.ComboItemSelecionado.Id)).ToList()
+                                             Clicar(Todos(opcao).Single(Function(c) c.Name = "btnQuantidadeAdicionar"))
+                                         Next
+                                         Clicar(dialogo.btnContinuar)
+                                         Return True
+                                     End Function)
+                Assert.Empty(avisos)
+                Assert.Equal(2, respondidos.Count)
+            End Using
+            Dim itens = New Global.Mireria.DataManager.Controle.ControleMesa(conexao).BuscarById(numero).Itens
+            Assert.Equal({(combo.ID, 10.0), (lanche.ID, 25.0)}, itens.OrderBy(Function(i) i.PrecoVendido).Select(Function(i) (i.CodigoMercadoria, i.PrecoVendido)))
+            Dim composicoes = New ControleMesaItemAcomp(conexao).BuscarByField(NameOf(MesaItemAcomp.NumeroMesa), numero)
+            Assert.Equal({suco.ID, bacon.ID, ovo.ID}.OrderBy(Function(i) i), composicoes.Select(Function(c) c.CodigoMercadoria).OrderBy(Function(i) i))
+        Finally
+            Call New ControleMesaItemAcomp(conexao).Deletar($"NumeroMesa = {numero}")
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
 End Class

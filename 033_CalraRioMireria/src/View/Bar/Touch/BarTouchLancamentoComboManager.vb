@@ -78,7 +78,7 @@ Namespace View.Bar.Touch
                 .Observacoes = New List(Of String),
                 .ObservacoesSelecionadas = item.ObservacaoItem,
                 .HabilitarObservacoes = possuiObservacao,
-                .PrecoInicial = If(combos.Count = 0, mercadoria.PrecoVenda, 0D),
+                .PrecoInicial = If(combos.Any(Function(c) c.restaurante_pizza), 0D, mercadoria.PrecoVenda),
                 .TituloPrincipal = mercadoria.Descricao
             }
             For Each grupoCombo In combos

@@ -4,8 +4,8 @@ Imports CalraRio.Mireria.Util
 
 ''' <summary>
 ''' The panel's function keys (the key in each button's caption clicks it, also while the functions
-''' panel is hidden) and the buttons whose work the program already holds. Mapa de Vendas (Alt+V) has
-''' its work written nowhere and stays unjoined.
+''' panel is hidden), the title's keys (Alt+I, Alt+P, Alt+C, Alt+T, F12) and the buttons whose work the
+''' program already holds. Mapa de Vendas (Alt+V) has its work written nowhere and stays unjoined.
 ''' </summary>
 Partial Public Class frmBar
 
@@ -37,11 +37,30 @@ Partial Public Class frmBar
             Case Keys.Alt Or Keys.R : botao = btnReimprimirMesa
             Case Keys.Alt Or Keys.S : botao = btnSolicitarFechamento
             Case Keys.Alt Or Keys.V : botao = btnMapaVenda
+            Case Keys.Alt Or Keys.I : AbrirTela(New frmBarLancamento())
+            Case Keys.Alt Or Keys.P : AbrirTela(New frmPainelChamadaLancar())
+            Case Keys.Alt Or Keys.C : AbrirTela(New frmCozinha())
+            Case Keys.Alt Or Keys.T : InformarTara()
+            Case Keys.F12 : If txtQuantidade.Enabled Then RegistrarItemWorker(e)
             Case Else : Return
         End Select
         e.Handled = True
         e.SuppressKeyPress = True
-        InvokeOnClick(botao, EventArgs.Empty)
+        If botao IsNot Nothing Then InvokeOnClick(botao, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>The title's keys: Alt+I the launch screen, Alt+P the call launcher, Alt+C the kitchen panel, over the panel.</summary>
+    Private Sub AbrirTela(tela As Form)
+        Using tela
+            tela.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>Alt+T: the scale's tare in grams (typed, or read with F12), taken off the next product sold by weight.</summary>
+    Private Sub InformarTara()
+        Using frm As New frmBarDescontoTara(True)
+            If frm.ShowDialog(Me) = DialogResult.OK Then txtTara.Text = frm.txtDescontoBalanca.Text
+        End Using
     End Sub
 
     ''' <summary>F11: the functions panel shown or hidden.</summary>

@@ -338,7 +338,8 @@ Partial Public Class frmBar
     End Sub
 
     Private Sub txtQuantidade_KeyUp(sender As Object, e As KeyEventArgs) Handles txtQuantidade.KeyUp
-        If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.F12 Then RegistrarItemWorker(e)
+        ' F12 (the scale's weight) is the window's key (frmBar_KeyDown).
+        If e.KeyCode = Keys.Enter Then RegistrarItemWorker(e)
     End Sub
 
     ''' <summary>

@@ -158,17 +158,28 @@ Partial Public Class InicioTests
         Next
     End Sub
 
-    ''' <summary>An order number called from the launcher is the one F10's call panel (PainelChamada) shows large.</summary>
+    ''' <summary>An order number called from frmBar's Alt+P (frmPainelChamadaLancar) is the one F10's call panel (PainelChamada) shows large.</summary>
     <Fact>
     Public Sub PedidoLancadoApareceNoPainelDeChamada()
         LogarOperador()
         Dim numero = CStr(New Random().Next(100000, 999999))
-        Using lancar As New frmPainelChamadaLancar
-            lancar.Show()
-            lancar.txtPedido.Text = numero
-            lancar.btnChamar.PerformClick()
-            Assert.Equal("", lancar.txtPedido.Text)
+        Dim chamado = False
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim avisos = Janelas(Sub() Tecla(frm, Keys.Alt Or Keys.P),
+                                 Function(janela)
+                                     Dim lancar = TryCast(janela, frmPainelChamadaLancar)
+                                     If lancar Is Nothing Then Return False
+                                     lancar.txtPedido.Text = numero
+                                     lancar.btnChamar.PerformClick()
+                                     chamado = lancar.txtPedido.Text = ""
+                                     lancar.Close()
+                                     Return True
+                                 End Function)
+            Assert.Empty(avisos)
         End Using
+        Assert.True(chamado)
 
         MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada
         Dim mostrado As String = Nothing

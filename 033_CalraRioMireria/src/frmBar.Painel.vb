@@ -154,6 +154,8 @@ Partial Public Class frmBar
             AddHandler tile.OnMesaSelecionada, AddressOf ControleMesa_OnMesaSelecionada
         Next
         PaginarMesas(1)
+        ' The tiles are read again every BAR_IntervaloAtualizacaoPainelMesas seconds.
+        TimerAtualizacaoMesas.Interval = Math.Max(1, MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas) * 1000
         TimerAtualizacaoMesas.Start()
     End Sub
 

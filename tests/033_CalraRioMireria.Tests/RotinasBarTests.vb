@@ -117,6 +117,49 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Two online-menu orders left unconfirmed on a table: frmBar's refresh (every second here) tells
+    ''' of them with one notice, not one a refresh.
+    ''' </summary>
+    <Fact>
+    Public Sub DoisPedidosDoTaNoMenuDaoUmAvisoNoPainel()
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim mercadoria = MesaComProdutoNoSetor(setor, mesa)
+        Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim versao = SQLCreator.VersaoBancoRestaurante
+        SQLCreator.VersaoBancoRestaurante = 32
+        For pedido = 1 To 2
+            itens.Inserir(New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 12,
+                .GUIDItem = Guid.NewGuid().ToString(), .lancamento_guid = Guid.NewGuid().ToString(), .lancamento_origem = "ta_no_menu", .lancamento_confirmado = False, .Impresso = True})
+        Next
+        MireriaConfig.BAR_HabilitarTaNoMenu = True
+        MireriaConfig.BAR_TaNoMenuAceiteAutomatico = False
+        MireriaConfig.Modulos_AlertarMesas = False
+        MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 1
+        Dim avisos As New HashSet(Of Form)
+        Try
+            Using frm As New frmBar
+                frm.Show()
+                Dim limite = Date.Now.AddSeconds(4)
+                Do While Date.Now < limite
+                    avisos.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Tá no menu"))
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                Loop
+            End Using
+        Finally
+            MireriaConfig.BAR_HabilitarTaNoMenu = False
+            MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 40
+            SQLCreator.VersaoBancoRestaurante = versao
+            For Each aviso In avisos
+                aviso.Close()
+            Next
+            LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, PdfsNaFila())
+        End Try
+        Assert.Equal(1, avisos.Count)
+    End Sub
+
     ''' <summary>The electronic comanda's QR code names the MySQL host alone and its port apart.</summary>
     <Fact>
     Public Sub QrCodeDaComandaSeparaOServidorDaPorta()

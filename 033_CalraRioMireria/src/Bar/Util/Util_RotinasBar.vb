@@ -15,6 +15,8 @@ Namespace Bar.Util
         Private Shared mControleMesa As DataManager.Controle.ControleMesa
         Private Shared mControleMesaItem As ControleMesaItem
         Private Shared mControleMesaItemAcomp As ControleMesaItemAcomp
+        ' The online menu's items already told of by a notice (VerificarNotificacoes).
+        Private Shared mItensNotificados As New List(Of Integer)
 
 
 #End Region
@@ -227,6 +229,11 @@ Namespace Bar.Util
                         End If
 
                     Else
+                        ' One notice for a set of new orders: items already told of are not told again.
+                        Dim mNovos = mNotificacoes.Select(Function(i) i.ID).Except(mItensNotificados).ToList
+                        If mNovos.Count = 0 Then Exit Sub
+                        mItensNotificados.AddRange(mNovos)
+
                         If Configuracao.MireriaConfig.Modulos_AlertarMesas Then
                             My.Computer.Audio.Play(My.Resources.NovoAlertaSonoro, Microsoft.VisualBasic.AudioPlayMode.Background)
                         End If

@@ -16,6 +16,7 @@
 //   POST /softauth/authentication/user (email, password): login;
 //   GET  /softauth/api/testserver;
 //   the cash register (api/api-financeiro/caixa-funcoes/abrir, fechar, aberto);
+//   GET api/comandos/comandos[/page/N]: the commands still pending for the asking device;
 //   every other /softauth/api/<resource> path as a collection kept in memory (section "v1"):
 //   GET <resource>[/page/N] in the V1 envelope {code, message, human, data, meta.page, date_sync},
 //   GET <resource>/id/N or <resource>/N for one record, GET <resource>/<field>/<value> filtered;
@@ -309,6 +310,17 @@ namespace BackOfficeApi
                 JObject aberto = Colecao("api-financeiro/caixa-funcoes").Cast<JObject>().FirstOrDefault(c => (string)c["status"] == "aberto");
                 var o = Envelope(1, aberto == null ? "Nenhum caixa aberto" : "Caixa aberto", null, aberto ?? (JToken)new JArray());
                 return new Resposta(200, o);
+            });
+
+            // The commands' listing: a device (its device_id header) gets those addressed to it that
+            // are still pending (no status, or "pendente"); received and finished ones are not listed again.
+            Rota("GET", @"^/softauth/api/comandos/comandos(/page/(?<n>\d+))?$", p =>
+            {
+                if (!TokenValido(p)) return SemToken();
+                string device = p.Cabecalhos["device_id"];
+                var pendentes = Colecao("comandos/comandos").Cast<JObject>().Where(c => (string)c["dispositivo_destino"] == device
+                    && (string.IsNullOrEmpty((string)c["status"]) || string.Equals((string)c["status"], "pendente", StringComparison.OrdinalIgnoreCase))).ToList();
+                return new Resposta(200, Pagina(pendentes, p.Match.Groups["n"].Success ? long.Parse(p.Match.Groups["n"].Value) : 1));
             });
         }
 

@@ -137,8 +137,8 @@ namespace CalraRio.ApiManager.Tests
             var comando = new Comando
             {
                 descricao = "Chamar garçom",
-                dispositivo_origem = "PDV-01",
-                dispositivo_destino = "TABLET-01",
+                dispositivo_origem = "TABLET-01",
+                dispositivo_destino = "PDV-01",
                 parametro = new Mensagem { titulo = "Mesa 4", mensagem = "Chamar garçom" },
             };
             comando.tipo = CalraRio.ApiManager.Model.Tipos.ComandoTipo.Mensagem;

@@ -16,8 +16,10 @@ Imports CalraRio.Mireria
 ''' </summary>
 Partial Public Class InicioTests
 
-    ''' <summary>A free table (901 on) with 2 x 5.00 and 1 x 7.50 of products of its own, opened by the operator.</summary>
+    ''' <summary>A free table (901 on) with 2 x 5.00 and 1 x 7.50 of products of its own, opened by the operator; the consumer (client 1) its sale goes to.</summary>
     Private Shared Function MesaDeDoisItens(operador As Vendedor) As Integer
+        Dim clientes As New Global.Mireria.DataManager.Controle.ControleCliente(StringConexaoFactory.GetDefaultStringConnectionLocal)
+        If clientes.BuscarById(1) Is Nothing Then clientes.Inserir(New Cliente With {.ID = 1, .RazaoSocial = "CONSUMIDOR", .NomeFantasia = "CONSUMIDOR"}, True)
         Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
         Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexao)
         Dim numero = Enumerable.Range(901, 99).First(Function(n) mesas.BuscarById(n) Is Nothing)
@@ -78,6 +80,16 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>The commands the back office holds pending for the device, listed as that device lists them.</summary>
+    Private Shared Function ComandosPendentes(servidor As BackOfficeApi.BackOfficeServer, dispositivo As String) As List(Of IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData)
+        Dim config As New IntegracaoBriveVo.Models.ConfigModel With {.StoreUrl = servidor.Url, .ClientID = "cliente-loja-1", .ClientSecret = "segredo-loja-1", .DeviceID = dispositivo}
+        Return New IntegracaoBriveVo.API.Controller.ControllerComando(config).GetAll().data
+    End Function
+
+    ''' <summary>
+    ''' A waiter's device asks the PDV for a table's partial bill, then to close it: each command is run
+    ''' once (the back office lists it no more), so the device gets one payment request and one print.
+    ''' </summary>
     <Fact>
     Public Sub ComandoRemotoDeFechamentoPedeAoDispositivoOTotalDaMesa()
         PrepararCaixa()
@@ -92,23 +104,28 @@ Partial Public Class InicioTests
                 ConfigSelfShostController.Add(perfil)
                 IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
                 ComandosController.SetConfig(perfil)
-                ' The waiter's device asks the PDV to close the table.
-                Dim comando As New Comando With {.descricao = "Fechar mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01",
-                    .parametro = New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
-                comando.tipo = ComandoTipo.mesa_fechamento
-                Assert.True(ComandosController.EnviarComando(comando))
-                Dim pedido As Comando = Nothing
+                Dim recebidos As List(Of IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData) = Nothing
                 Using frm As New frmBar
                     frm.Show()
-                    EsperarAte(Function()
-                                   pedido = ComandosController.GetComandos().FirstOrDefault(Function(c) c.tipo = ComandoTipo.mesa_solicitar_pagamento AndAlso c.dispositivo_destino = garcom)
-                                   Return pedido IsNot Nothing
-                               End Function)
+                    ' The partial bill, then (once its print has come) the closing.
+                    For Each parametro As ComandoParametros.IComandoParamentro In {
+                        New ComandoParametros.MesaContaParcial With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome, .divisao_conta = "2"},
+                        New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
+                        Dim comando As New Comando With {.descricao = "Mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01", .parametro = parametro}
+                        comando.tipo = If(TypeOf parametro Is ComandoParametros.MesaFechamento, ComandoTipo.mesa_fechamento, ComandoTipo.mesa_conta_parcial)
+                        Assert.True(ComandosController.EnviarComando(comando))
+                        Dim esperados = If(TypeOf parametro Is ComandoParametros.MesaFechamento, 2, 1)
+                        EsperarAte(Function() ComandosPendentes(servidor, garcom).Count >= esperados)
+                    Next
+                    ' Some more passes of the commands' worker.
+                    Threading.Thread.Sleep(4000)
+                    recebidos = ComandosPendentes(servidor, garcom)
                 End Using
-                Assert.NotNull(pedido)
-                Dim solicitacao = CType(pedido.parametro, ComandoParametros.MesaSolicitarPagamento)
-                Assert.Equal(17.5D, solicitacao.total)
-                Assert.Equal(CStr(numero), solicitacao.mesa)
+                Dim pedido = recebidos.Single(Function(c) c.comando_tipo = CStr(CInt(ComandoTipo.mesa_solicitar_pagamento)))
+                Assert.Equal(17.5D, pedido.parametros.total)
+                Assert.Equal(CStr(numero), pedido.parametros.mesa)
+                Assert.Contains("CONFERENCIA DE MESA", recebidos.Single(Function(c) c.comando_tipo = CStr(CInt(ComandoTipo.envio_impressao))).parametros.impressao)
+                Assert.Equal(2, recebidos.Count)
                 ' The table stays open until it is paid.
                 Assert.NotNull(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
             End Using

@@ -10,7 +10,8 @@ Imports CalraRio.Mireria.View.Bar.Touch.Combo
 
 ''' <summary>
 ''' The touch launch (frmBarTouchLancamento) as the tables' support screen: products chosen by group
-''' and page on its keys, finished onto a table; a combo chosen in the combo dialog.
+''' and page on its keys, finished onto a table; a combo chosen in the combo dialog, there and on the
+''' keyboard support screen (frmBarLancamento).
 ''' </summary>
 Partial Public Class InicioTests
 

@@ -90,6 +90,7 @@ Partial Public Class frmPrincipal
     ''' </summary>
     Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles Me.Load
         ExibirUsuarioLogado()
+        ExibirModulos()
         ValidarInformacoesNFCe()
         CertificateCloudUpdate()
         ValidarCertificado()
@@ -102,6 +103,98 @@ Partial Public Class frmPrincipal
     ''' </summary>
     Private Sub ExibirUsuarioLogado()
         lbVersao.Text = $"Versão {Informacoes.Versao} - Usuário: {Sessao.VendedorLogado?.Nome} - Loja: {Sessao.EmpresaLogada?.Nome}"
+    End Sub
+
+    ''' <summary>
+    ''' The buttons and signs that the settings turn on: with the restaurant module the tables'
+    ''' panel takes F10's place (and the KDS shows when the panel opens it), F8 PIX, the SEFAZ
+    ''' status with NFC-e, the MEI band, the pending NFC-e notes and the contingency signs; the
+    ''' foot shows the server and the back office's cache update as it runs.
+    ''' </summary>
+    Private Sub ExibirModulos()
+        btnPainelMesas.Visible = MireriaConfig.Modulos_HabilitarBar
+        btnVendas.Visible = Not MireriaConfig.Modulos_HabilitarBar
+        imgKDS.Visible = MireriaConfig.Modulos_HabilitarBar AndAlso MireriaConfig.BAR_TipoAberturaRestaurante = TipoAberturaRestaurante.PainelKDS
+        btnPix.Visible = MireriaConfig.Pix_Ativado
+        btnConsultarSefaz.Visible = MireriaConfig.NFCe_Ativado
+        pnlMei.Visible = MireriaConfig.MEI_Ativado
+        lbVersao_1.Text = $"Servidor: {MireriaConfig.ServidorTipo} - Versão do banco: {MireriaConfig.VersaoBancoRetaguarda}"
+        ExibirNFCePendentes()
+        ExibirContingencia()
+        AddHandler DB.Util.IntegracaoBriveVoWorker.StatusAtualizacaoCache, AddressOf BriveVoStatus
+        AddHandler DB.Util.IntegracaoBriveVoWorker.StatusProgressoGeral, AddressOf BriveVoProgressoGeral
+        AddHandler DB.Util.IntegracaoBriveVoWorker.AtualizacaoCacheFinalizada, AddressOf BriveVoFinalizado
+        AddHandler DB.Util.IntegracaoBriveVoWorker.AtualizacaoCacheCancelada, AddressOf BriveVoCancelado
+    End Sub
+
+    Private Sub PararExibicaoBriveVo(sender As Object, e As EventArgs) Handles Me.FormClosed
+        RemoveHandler DB.Util.IntegracaoBriveVoWorker.StatusAtualizacaoCache, AddressOf BriveVoStatus
+        RemoveHandler DB.Util.IntegracaoBriveVoWorker.StatusProgressoGeral, AddressOf BriveVoProgressoGeral
+        RemoveHandler DB.Util.IntegracaoBriveVoWorker.AtualizacaoCacheFinalizada, AddressOf BriveVoFinalizado
+        RemoveHandler DB.Util.IntegracaoBriveVoWorker.AtualizacaoCacheCancelada, AddressOf BriveVoCancelado
+    End Sub
+
+    ''' <summary>The step of the back office's update (raised on the worker's thread) and its count.</summary>
+    Private Sub BriveVoStatus(acaoAtual As String, percentual As Double, total As Long, style As ProgressBarStyle)
+        If InvokeRequired Then
+            BeginInvoke(Sub() BriveVoStatus(acaoAtual, percentual, total, style))
+            Return
+        End If
+        lbBriveVoStatus.Text = acaoAtual
+        lbBriveVoStatus.Visible = True
+        ProgressBarBriveVoStatus.Style = style
+        ProgressBarBriveVoStatus.Maximum = CInt(Math.Max(1, total))
+        ProgressBarBriveVoStatus.Value = CInt(Math.Max(0, Math.Min(ProgressBarBriveVoStatus.Maximum, percentual)))
+        ProgressBarBriveVoStatus.Visible = True
+    End Sub
+
+    Private Sub BriveVoProgressoGeral(percentual As Double, total As Long)
+        If InvokeRequired Then
+            BeginInvoke(Sub() BriveVoProgressoGeral(percentual, total))
+            Return
+        End If
+        ProgressBarBriveVoStatusGeral.Maximum = CInt(Math.Max(1, total))
+        ProgressBarBriveVoStatusGeral.Value = CInt(Math.Max(0, Math.Min(ProgressBarBriveVoStatusGeral.Maximum, percentual)))
+        ProgressBarBriveVoStatusGeral.Visible = True
+    End Sub
+
+    Private Sub BriveVoFinalizado()
+        If InvokeRequired Then
+            BeginInvoke(Sub() BriveVoFinalizado())
+            Return
+        End If
+        lbBriveVoStatus.Visible = False
+        ProgressBarBriveVoStatus.Visible = False
+        ProgressBarBriveVoStatusGeral.Visible = False
+    End Sub
+
+    ''' <summary>A cancelled update leaves its reason at the foot.</summary>
+    Private Sub BriveVoCancelado(erro As String)
+        If InvokeRequired Then
+            BeginInvoke(Sub() BriveVoCancelado(erro))
+            Return
+        End If
+        lbBriveVoStatus.Text = erro
+        lbBriveVoStatus.Visible = True
+        ProgressBarBriveVoStatus.Visible = False
+        ProgressBarBriveVoStatusGeral.Visible = False
+    End Sub
+
+    ''' <summary>The red button over the notes issued in contingency and not sent yet, with NFC-e on.</summary>
+    Private Sub ExibirNFCePendentes()
+        Try
+            btnNFCePendente.Visible = MireriaConfig.NFCe_Ativado AndAlso Utils.NFCeUtils.GetNotasPendentes().Any()
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+        End Try
+    End Sub
+
+    ''' <summary>The NFC-e in contingency (NFCe_TipoEmissao 9): its sign and SEFAZ OFFLINE.</summary>
+    Private Sub ExibirContingencia()
+        Dim contingencia = MireriaConfig.NFCe_Ativado AndAlso MireriaConfig.NFCe_TipoEmissao = 9
+        lbNFCeServidorOFFLINE.Visible = contingencia
+        lblOfflineSefaz.Visible = contingencia
+        pbAlertSefazOffline.Visible = contingencia
     End Sub
 
     ''' <summary>
@@ -129,7 +222,11 @@ Partial Public Class frmPrincipal
             Case Keys.F9
                 btnNFCe_Click(btnNFCe, EventArgs.Empty)
             Case Keys.F10
-                If btnVendas.Visible Then btnVendas_Click(btnVendas, EventArgs.Empty)
+                If btnPainelMesas.Visible Then
+                    btnPainelMesas_Click(btnPainelMesas, EventArgs.Empty)
+                ElseIf btnVendas.Visible Then
+                    btnVendas_Click(btnVendas, EventArgs.Empty)
+                End If
             Case Keys.F11
                 btnFuncoes_Click(btnFuncoes, EventArgs.Empty)
             Case Keys.F12
@@ -306,12 +403,14 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Each tick checks the database server; the OFFLINE label and the button that shows the error
-    ''' stay while it cannot be reached.
+    ''' Each tick checks the database server; the OFFLINE label, its sign and the button that shows
+    ''' the error stay while it cannot be reached. The contingency signs follow the NFC-e's state.
     ''' </summary>
     Private Sub tmrOffLine_Tick(sender As Object, e As EventArgs) Handles tmrOffLine.Tick
         Dim online = Utils.ConexaoServidorUtils.ConectaComServidor()
         btnExibirErro.Visible = Not online
+        pbAlertBDOffline.Visible = Not online
+        ExibirContingencia()
         If online Then tbLayDicaOffline.Visible = False
     End Sub
 
@@ -339,6 +438,7 @@ Partial Public Class frmPrincipal
         Using frm As New frmNFCeApi
             frm.ShowDialog(Me)
         End Using
+        ExibirNFCePendentes()
     End Sub
 
     ''' <summary>The NFC-e manager on the notes still pending (issued in contingency, not sent yet).</summary>
@@ -346,6 +446,7 @@ Partial Public Class frmPrincipal
         Using frm As New frmNFCeApi(Utils.NFCeUtils.GetNotasPendentes())
             frm.ShowDialog(Me)
         End Using
+        ExibirNFCePendentes()
     End Sub
 
     ''' <summary>The SEFAZ's status for the store's state, and whether the terminal issues in contingency.</summary>

@@ -51,6 +51,27 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub ComORestauranteF10AbreATelaDaAberturaEComPixOBotaoF8Aparece()
+        MireriaConfig.Modulos_HabilitarBar = True
+        MireriaConfig.Pix_Ativado = True
+        MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                Assert.True(principal.btnPainelMesas.Visible)
+                Assert.False(principal.btnVendas.Visible)
+                Assert.True(principal.btnPix.Visible)
+                Assert.Equal({GetType(frmPainelChamada)}, Telas(principal, Sub() Tecla(principal, Keys.F10)))
+            End Using
+        Finally
+            MireriaConfig.Modulos_HabilitarBar = False
+            MireriaConfig.Pix_Ativado = False
+            MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VendasListaAVendaDaNotaEDevolveAEscolhidaComOsItens()
         Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
         Dim serie = "T" & Guid.NewGuid().ToString("N").Substring(0, 6)

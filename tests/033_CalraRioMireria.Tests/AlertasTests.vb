@@ -27,4 +27,27 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub NotificacaoChegaAoBadgeDoPrincipalNumTick()
+        MireriaConfig.Modulos_AtivarAlertaSangria = False
+        MireriaConfig.Outros_UltimoIdLidoOneSignal = ""
+        CalraRio.Mireria.Util.Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .UF = "SP", .Cidade = "SAO PAULO"}
+        ' A controller of its own: the shared one keeps what an earlier test read for 90 s.
+        GetType(OneSignalController).GetField("_instance", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Using servidor As New OneSignal.ServidorOneSignal(Portas.Livre())
+            servidor.Start()
+            MireriaConfig.OneSignal_UrlApi = servidor.Url
+            servidor.Enviar(JObject.Parse("{""app_id"":""YOUR_ONESIGNAL_APP_ID"",""included_segments"":[""Subscribed Users""],""contents"":{""en"":""Aviso""},""data"":{""icon_type"":""Novidade""}}"))
+            Using principal As New frmPrincipal
+                principal.Show()
+                Dim limite = DateTime.Now.AddSeconds(10)
+                Do Until principal.AlertaSangria.Visible OrElse DateTime.Now > limite
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+                Assert.Equal("1", principal.AlertaSangria.lbCount.Text)
+            End Using
+        End Using
+    End Sub
+
 End Class

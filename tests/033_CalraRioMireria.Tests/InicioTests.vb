@@ -44,6 +44,8 @@ Public Class InicioTests
         MireriaConfig.Mobilidade_ServidorUsuario = "mireria"
         MireriaConfig.Mobilidade_ServidorSenha = "mireria"
         SQLCreator.VersaoBanco = Versionamento.VersaoBanco.v90
+        ' The main window's alerts tick asks the push service: no outside host, a port where nothing listens.
+        MireriaConfig.OneSignal_UrlApi = "http://127.0.0.1:" & StandInHttp.Portas.Livre()
         ' A terminal without NFC-e, unless a test turns it on (with it on and no CSC the main window asks for the settings).
         MireriaConfig.NFCe_Ativado = False
         ' No sale in progress left by another test for the main window to recover (Serializador).

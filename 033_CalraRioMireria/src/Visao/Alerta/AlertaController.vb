@@ -64,11 +64,16 @@ Public Class AlertaController
     End Sub
 
     ''' <summary>
-    ''' Lists the sangria alert beside the window; reading it there (FrmMensagem) hides the badge.
+    ''' Lists the sangria alert and the push notifications beside the window; reading them there
+    ''' (FrmMensagem) hides the badge.
     ''' </summary>
     Private Sub mControle_OnAlertaClick() Handles mControle.OnAlertaClick
         Dim mensagens As New List(Of AlertaMensagem)
         If SangriaPendente() Then mensagens.Add(AlertaManager.Instance.GetSangriaMensagem())
+        For Each notificacao In OneSignalController.Instance.Notifications
+            mensagens.Add(New AlertaMensagem With {.Id = notificacao.id, .Titulo = notificacao.headings?.en, .Mensagem = notificacao.contents?.en,
+                                                   .NomeIcone = notificacao.dataPayload?.iconType, .DataHoraDisplay = notificacao.DiplayTime})
+        Next
         Dim frm As New FrmMensagem(mensagens)
         AddHandler frm.FormClosed, Sub() AtualizarExibicao(False)
         frm.Show(mControle.FindForm())

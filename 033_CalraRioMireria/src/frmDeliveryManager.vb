@@ -487,7 +487,31 @@ Partial Public Class frmDeliveryManager
 #Region "Integrações"
 
     ''' <summary>Builds the client of each marketplace its *_Ativado setting turns on.</summary>
+    ''' <summary>
+    ''' The marketplaces' addresses from their settings (007's MireriaConfig.Servidores.vb); an empty
+    ''' one keeps the client's own (QuadeRix_UrlApi goes on its ConfigModel, in IniciarUberEatsQuadeRix).
+    ''' </summary>
+    Private Shared Sub AplicarEnderecosMarketplaces()
+        If Not String.IsNullOrEmpty(MireriaConfig.IFOOD_UrlApi) Then IFood.API.Controllers.ServiceController.URL_BASE = MireriaConfig.IFOOD_UrlApi
+        If Not String.IsNullOrEmpty(MireriaConfig.AiqFome_UrlApi) Then
+            AiqFome.Api.Controller.ServiceController.UrlHomologacao = MireriaConfig.AiqFome_UrlApi
+            AiqFome.Api.Controller.ServiceController.UrlProducao = MireriaConfig.AiqFome_UrlApi
+        End If
+        If Not String.IsNullOrEmpty(MireriaConfig.NorteNex_UrlApi) Then
+            NorteNex.Integracao.API.Controllers.ApiController.BaseUrlHomo = MireriaConfig.NorteNex_UrlApi
+            NorteNex.Integracao.API.Controllers.ApiController.BaseUrlProd = MireriaConfig.NorteNex_UrlApi
+        End If
+        If Not String.IsNullOrEmpty(MireriaConfig.Pedeai_UrlApi) Then
+            PedeAi.Api.Controller.ServiceController.UrlHomologacao = MireriaConfig.Pedeai_UrlApi
+            PedeAi.Api.Controller.ServiceController.UrlProducao = MireriaConfig.Pedeai_UrlApi
+        End If
+        If Not String.IsNullOrEmpty(MireriaConfig.UberEats_UrlApi) Then UberEats.Api.Controller.ServiceController.UBER_URL = MireriaConfig.UberEats_UrlApi
+        If Not String.IsNullOrEmpty(MireriaConfig.UberEats_UrlLogin) Then UberEats.Api.Controller.ServiceController.LOGIN_URL = MireriaConfig.UberEats_UrlLogin
+        If Not String.IsNullOrEmpty(MireriaConfig.UberEats_UrlGooglePlace) Then UberEats.Api.Controller.GooglePlaceAPI.BaseUrl = MireriaConfig.UberEats_UrlGooglePlace
+    End Sub
+
     Private Sub IniciarIntegracoes()
+        AplicarEnderecosMarketplaces()
         IniciarNorteNexPedeAi()
         If MireriaConfig.IFOOD_Ativado Then
             ifoodConfig = New IFood.API.Models.ConfigModel With {

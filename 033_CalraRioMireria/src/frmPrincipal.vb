@@ -89,6 +89,7 @@ Partial Public Class frmPrincipal
     ''' once the settings it closes with are in place.
     ''' </summary>
     Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AplicarEnderecosFiscais()
         ExibirUsuarioLogado()
         ExibirModulos()
         ValidarInformacoesNFCe()
@@ -96,6 +97,17 @@ Partial Public Class frmPrincipal
         ValidarCertificado()
         ConfigurarQueroBonus()
         TesteHouveTravamentoVenda()
+    End Sub
+
+    ''' <summary>
+    ''' The fiscal services' addresses from their settings (007's MireriaConfig.Servidores.vb), before
+    ''' any sale reaches them: the SEFAZ host 003's send dialogs ping, 029's NFC-e addresses, 039's XML
+    ''' backup; an empty one keeps the client's own.
+    ''' </summary>
+    Private Shared Sub AplicarEnderecosFiscais()
+        If Not String.IsNullOrEmpty(MireriaConfig.NFCe_UrlSefazTeste) Then Global.ApiFiscalNFeManager.Webservice.UrlSefazTeste = MireriaConfig.NFCe_UrlSefazTeste
+        If Not String.IsNullOrEmpty(MireriaConfig.NFCe_UrlConsultaUrlNfce) Then Global.Alrarel.ConsultaUrlNfce.Api.Consultar.UrlWebService = MireriaConfig.NFCe_UrlConsultaUrlNfce
+        If Not String.IsNullOrEmpty(MireriaConfig.XmlBackup_UrlApi) Then Global.XmlAzureBackup.XmlAzureBackup.AZURE_SERVIDOR = MireriaConfig.XmlBackup_UrlApi
     End Sub
 
     ''' <summary>

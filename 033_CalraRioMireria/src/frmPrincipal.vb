@@ -139,7 +139,8 @@ Partial Public Class frmPrincipal
         AddHandler DB.Util.IntegracaoBriveVoWorker.AtualizacaoCacheCancelada, AddressOf BriveVoCancelado
     End Sub
 
-    Private Sub PararExibicaoBriveVo(sender As Object, e As EventArgs) Handles Me.FormClosed
+    ''' <summary>The shared events let go of the window as it closes, or is disposed without closing.</summary>
+    Private Sub PararExibicaoBriveVo(sender As Object, e As EventArgs) Handles Me.FormClosed, Me.Disposed
         RemoveHandler DB.Util.IntegracaoBriveVoWorker.StatusAtualizacaoCache, AddressOf BriveVoStatus
         RemoveHandler DB.Util.IntegracaoBriveVoWorker.StatusProgressoGeral, AddressOf BriveVoProgressoGeral
         RemoveHandler DB.Util.IntegracaoBriveVoWorker.AtualizacaoCacheFinalizada, AddressOf BriveVoFinalizado

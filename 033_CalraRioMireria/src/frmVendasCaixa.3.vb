@@ -110,8 +110,7 @@ Partial Public Class frmVendasCaixa
 
         ' The order total is taken from the billed list, not from the original items, so merged
         ' lines and returned quantities decide ValorVenda.
-        tmpPedido.Itens = Mercadorias
-        Me.ValorVenda = tmpPedido.ValorTotal
+        Me.CalcularVenda()
 
         If AbrirCupom Then
             ' The caller's order only receives the billed items when the receipt was opened here.

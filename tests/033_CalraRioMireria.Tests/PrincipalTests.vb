@@ -51,6 +51,28 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub VendaIniciadaPeloCodigoDeBarrasNoPrincipalFechaEmDinheiro()
+        Dim sefaz = PrepararNFCe()
+        MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem = True
+        MireriaConfig.Vendas_TipoPesquisa = Global.Mireria.Configuracao.Modelos.Tipos.TipoPesquisa.CodigoBarra
+        Dim mercadoria = SentarMercadoria(12.5D)
+        ' An EAN-13 of this run, its check digit right.
+        Dim corpo = "789" & New Random().Next(100000000, 999999999)
+        Dim soma = corpo.Select(Function(c, i) (AscW(c) - 48) * If(i Mod 2 = 0, 1, 3)).Sum()
+        mercadoria.CodigoBarra = corpo & (10 - soma Mod 10) Mod 10
+        ControleFactory(Of Mercadoria).GetLocal.Atualizar(mercadoria)
+        Dim mensagens As List(Of String) = Nothing
+        Try
+            Dim venda = VenderPeloPrincipal(mercadoria, mensagens, leitura:=mercadoria.CodigoBarra)
+            Assert.Empty(mensagens)
+            Assert.Equal({CObj(12.5D), "100"}, {CObj(venda.ValorTotal), venda.NFCe_cStat})
+        Finally
+            MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem = False
+            EncerrarNFCe(sefaz)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VendasListaAVendaDaNotaEDevolveAEscolhidaComOsItens()
         Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
         Dim serie = "T" & Guid.NewGuid().ToString("N").Substring(0, 6)

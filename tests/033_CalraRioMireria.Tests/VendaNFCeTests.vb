@@ -81,17 +81,26 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' F1 on the main window; the sale screen gets a product of its own twice (2 + 1), is closed
-    ''' (F3) and paid in cash (F9). antes answers the closing's first windows (the CPF question).
-    ''' Answers the sale saved (found by its product); fails when no DANFE reached ~/PDF.
+    ''' (F3) and paid in cash (F9). With leitura, the scanner types that code on the main window
+    ''' instead, and Enter on the empty code closes the sale it opens. antes answers the closing's
+    ''' first windows (the CPF question). Answers the sale saved (found by its product); fails when
+    ''' no DANFE reached ~/PDF.
     ''' </summary>
-    Private Function VenderPeloPrincipal(mercadoria As Mercadoria, ByRef mensagens As List(Of String), Optional antes As Action(Of Form) = Nothing) As Pedido
+    Private Function VenderPeloPrincipal(mercadoria As Mercadoria, ByRef mensagens As List(Of String), Optional antes As Action(Of Form) = Nothing, Optional leitura As String = Nothing) As Pedido
         Dim pdfs = PdfsNaFila()
         Using principal As New frmPrincipal
             Dim vistas As New Dictionary(Of Form, Date)
             mensagens = ComDialogos(Sub()
                                         principal.Show()
                                         Application.DoEvents()
-                                        Tecla(principal, Keys.F1)
+                                        If leitura Is Nothing Then
+                                            Tecla(principal, Keys.F1)
+                                        Else
+                                            For Each digito In leitura
+                                                GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(principal, {New KeyPressEventArgs(digito)})
+                                            Next
+                                            Tecla(principal, Keys.Enter)
+                                        End If
                                     End Sub,
                                     Sub(janela)
                                         If vistas.ContainsKey(janela) Then
@@ -108,7 +117,9 @@ Partial Public Class InicioTests
                                         If TypeOf janela Is frmVendasCaixaFechamento AndAlso Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Modal AndAlso f IsNot janela AndAlso TypeOf f IsNot frmVendasCaixa) Then Return
                                         vistas(janela) = Date.Now
                                         If antes IsNot Nothing Then antes(janela)
-                                        If TypeOf janela Is frmVendasCaixa Then
+                                        If TypeOf janela Is frmVendasCaixa AndAlso leitura IsNot Nothing Then
+                                            DigitarCodigo(DirectCast(janela, frmVendasCaixa), "")
+                                        ElseIf TypeOf janela Is frmVendasCaixa Then
                                             Dim caixa = DirectCast(janela, frmVendasCaixa)
                                             DigitarCodigo(caixa, "2*" & mercadoria.ID)
                                             DigitarCodigo(caixa, CStr(mercadoria.ID))

@@ -306,6 +306,7 @@ Partial Public Class frmVendasCaixa
             .CodigoBarras = mercadoria.CodigoBarra,
             .Cor = mercadoria.Cor,
             .Tamanho = mercadoria.Tamanho,
+            .NFCe_CFOPItem = mercadoria.NFCe_CFOP,
             .DataHoraDigitacao = Now,
             .TemPromocao = mercadoria.PromocaoPreco > 0}
         item.Indice = If(mMercadorias.Count = 0, 1, mMercadorias.Max(Function(d) d.Indice) + 1)

@@ -12,14 +12,11 @@ Imports CalraRio.Mireria
 ''' </summary>
 Partial Public Class InicioTests
 
-    <Fact>
-    Public Sub ComSatAVendaEmiteOCFeEImprimeOCupom()
-        PrepararCaixa()
-        Dim pedido = PedidoDeDoisItens()
+    ''' <summary>The SAT on, the emulator's stand-in with the activation code given; the CF-e files under the run's folder (sat), the receipt on the cups queue.</summary>
+    Private Shared Sub LigarSat(codigoAtivacao As String)
         MireriaConfig.SAT_Ativado = True
         MireriaConfig.SAT_Fabricante = Global.SAT.Api.Controller.Enum_SAT_Fabricantes.EMULADOR
-        ' First an activation code the device refuses.
-        MireriaConfig.SAT_CodigoAtivacao = "99999999"
+        MireriaConfig.SAT_CodigoAtivacao = codigoAtivacao
         MireriaConfig.SAT_DiretorioSalvamentoArquivos = Path.Combine(Pasta, "sat")
         MireriaConfig.SAT_CNPJ = "11222333000181"
         MireriaConfig.SAT_InscricaoEstadual = "111111111111"
@@ -28,6 +25,14 @@ Partial Public Class InicioTests
         MireriaConfig.NFCe_Impressora = "PDF"
         ' 039's backup of the CF-e's XML: nothing listens there, so the XML stays in its local queue.
         Global.XmlAzureBackup.XmlAzureBackup.AZURE_SERVIDOR = "http://127.0.0.1:" & StandInHttp.Portas.Livre() & "/"
+    End Sub
+
+    <Fact>
+    Public Sub ComSatAVendaEmiteOCFeEImprimeOCupom()
+        PrepararCaixa()
+        Dim pedido = PedidoDeDoisItens()
+        ' First an activation code the device refuses.
+        LigarSat("99999999")
         Dim antes = PdfsNaFila()
         Dim resultado As DialogResult
 
@@ -56,6 +61,29 @@ Partial Public Class InicioTests
         Assert.Matches("^CFe\d{44}$", CStr(venda("Chave")))
         Assert.Equal(CStr(venda("Chave")).Substring(34, 6), CStr(venda("NumeroCupomFiscal")).PadLeft(6, "0"c))
         Assert.NotEqual(0, NovosPdfs(antes))
+    End Sub
+
+    <Fact>
+    Public Sub CFeDaVendaLevaOCfopDaMercadoria()
+        PrepararVenda()
+        PrepararCaixa()
+        Dim mercadoria = SentarMercadoria(10D)
+        mercadoria.NFCe_CFOP = 5102
+        mercadoria.NCM = "21069090"
+        ControleFactory(Of Mercadoria).GetLocal.Atualizar(mercadoria)
+        LigarSat("00000000")
+        Fiscal.ECF.SetInstancia()
+        Dim mensagens As List(Of String) = Nothing
+        Try
+            Dim venda = VenderPeloPrincipal(mercadoria, mensagens)
+            Assert.Empty(mensagens)
+            Dim cfe = Directory.GetFiles(Path.Combine(Pasta, "sat"), "AD" & venda.Chave.Replace("CFe", "") & ".xml", SearchOption.AllDirectories).Single()
+            Dim cfops = Text.RegularExpressions.Regex.Matches(File.ReadAllText(cfe), "<CFOP>(\d+)</CFOP>").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value)
+            Assert.Equal({"5102", "5102"}, cfops)
+        Finally
+            MireriaConfig.SAT_Ativado = False
+            Fiscal.ECF.SetInstancia()
+        End Try
     End Sub
 
     <Fact>

@@ -202,9 +202,9 @@ Partial Public Class frmVendasCaixaFechamento
                 vendaTemp.Cliente = Me.GetControleCliente.BuscarById(vendaTemp.ClienteID)
             End If
 
-            ' Only new sales get an origin label, and any table number above 0 marks it as a table
-            ' sale.
-            If vendaTemp.ID = 0 Then
+            ' Only new sales without an origin (a marketplace's, handed on by the delivery manager)
+            ' get an origin label, and any table number above 0 marks it as a table sale.
+            If vendaTemp.ID = 0 AndAlso String.IsNullOrEmpty(vendaTemp.IntegracaoDelivery) Then
                 vendaTemp.IntegracaoDelivery = "Venda Direta (Balcao)"
                 If vendaTemp.Mesa > 0 Then vendaTemp.IntegracaoDelivery = "Mesas (Salao)"
             End If

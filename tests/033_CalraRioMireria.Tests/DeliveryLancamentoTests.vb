@@ -13,6 +13,36 @@ Imports CalraRio.Mireria
 ''' </summary>
 Partial Public Class InicioTests
 
+    ''' <summary>
+    ''' The order's card picked in the manager and F3: the sale's closing paid with 50,00 in cash (F9).
+    ''' Answers the messages shown, and the closing's total in total.
+    ''' </summary>
+    Private Shared Function FinalizarNoGerenciador(uuid As String, ByRef total As String) As List(Of String)
+        Dim lido As String = Nothing
+        Dim mensagens = Dialogos(Sub()
+                                     Using gerenciador As New frmDeliveryManager()
+                                         gerenciador.Show()
+                                         Application.DoEvents()
+                                         Dim cartao = gerenciador.DeliveryListControl1.Cartoes.Single(Function(c) CType(c.Tag, Global.Mireria.DataManager.Modelo.Delivery).Uuid = uuid)
+                                         Chamar(gerenciador.DeliveryListControl1, "Cartao_Click", cartao, EventArgs.Empty)
+                                         Tecla(gerenciador, Keys.F3)
+                                     End Using
+                                 End Sub,
+                                 Sub(janela)
+                                     Dim fechamento = TryCast(janela, frmVendasCaixaFechamento)
+                                     If fechamento Is Nothing OrElse fechamento.Tag IsNot Nothing Then Return
+                                     fechamento.Tag = "pago"
+                                     ' Paid from the message loop, not inside the timer's tick (a dialog the payment opens gets its own ticks).
+                                     fechamento.BeginInvoke(New MethodInvoker(Sub()
+                                                                                  lido = fechamento.lbTotal.Text
+                                                                                  Pagar(fechamento, "_txtDINHEIRO", "50")
+                                                                                  Teclar(fechamento, Keys.F9)
+                                                                              End Sub))
+                                 End Sub, Function(texto) DialogResult.No)
+        total = lido
+        Return mensagens
+    End Function
+
     <Fact>
     Public Sub DeliveryLancadoComClienteBairroEDoisItensEhSalvoEFinalizado()
         LogarOperador()
@@ -69,26 +99,7 @@ Partial Public Class InicioTests
             ControleFactory(Of Mercadoria).GetLocal().Inserir(New Mercadoria With {.Descricao = "TAXA DE ENTREGA", .Unidade = "UN", .Grupo = "TESTE", .TaxaEntrega = True})
         End If
         Dim total As String = Nothing
-        mensagens = Dialogos(Sub()
-                                 Using gerenciador As New frmDeliveryManager()
-                                     gerenciador.Show()
-                                     Application.DoEvents()
-                                     Dim cartao = gerenciador.DeliveryListControl1.Cartoes.Single(Function(c) CType(c.Tag, Global.Mireria.DataManager.Modelo.Delivery).Uuid = salvo.Uuid)
-                                     Chamar(gerenciador.DeliveryListControl1, "Cartao_Click", cartao, EventArgs.Empty)
-                                     Tecla(gerenciador, Keys.F3)
-                                 End Using
-                             End Sub,
-                             Sub(janela)
-                                 Dim fechamento = TryCast(janela, frmVendasCaixaFechamento)
-                                 If fechamento Is Nothing OrElse fechamento.Tag IsNot Nothing Then Return
-                                 fechamento.Tag = "pago"
-                                 ' Paid from the message loop, not inside the timer's tick (a dialog the payment opens gets its own ticks).
-                                 fechamento.BeginInvoke(New MethodInvoker(Sub()
-                                                                              total = fechamento.lbTotal.Text
-                                                                              Pagar(fechamento, "_txtDINHEIRO", "50")
-                                                                              Teclar(fechamento, Keys.F9)
-                                                                          End Sub))
-                             End Sub, Function(texto) DialogResult.No)
+        mensagens = FinalizarNoGerenciador(salvo.Uuid, total)
         Assert.Empty(mensagens)
         Assert.Equal("34,00", total)
         Assert.Equal(CInt(Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.FINALIZADO), contexto.Delivery.BuscarByField("Uuid", salvo.Uuid).Single().Status)

@@ -94,6 +94,25 @@ Partial Public Class InicioTests
         Assert.Equal({True, CInt(Global.Mireria.DataManager.Modelo.Delivery.CancelamentoOrigemEnum.IFOOD)}, {cancelado.Cancelado, CObj(cancelado.CancelamentoOrigem)})
     End Sub
 
+    <Fact>
+    Public Sub PedidoDoIFoodFinalizadoNoGerenciadorESalvoComASuaOrigem()
+        PrepararDelivery()
+        PrepararCaixa()
+        MireriaConfig.IFOOD_Ativado = False
+        Dim pizza = SentarMercadoria(30D)
+        ' The order as the manager keeps an accepted iFood order.
+        Dim contexto As New DeliveryContextDB()
+        Dim pedido As New Global.Mireria.DataManager.Modelo.Delivery With {.OrigemChoice = Global.Mireria.DataManager.Modelo.Delivery.OrigemEnum.IFOOD,
+            .StatusChoice = Global.Mireria.DataManager.Modelo.Delivery.StatusEnum.COZINHA, .ClienteNome = "CLIENTE IFOOD", .Subtotal = 30, .Total = 30,
+            .Observacao = "IFOOD " & Guid.NewGuid().ToString("N").Substring(0, 12)}
+        pedido.ID = contexto.Delivery.Inserir(pedido)
+        contexto.DeliveryItens.Inserir(New DeliveryItem With {.DeliveryUuid = pedido.Uuid, .CodigoMercadoria = pizza.ID, .Descricao = pizza.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 30, .Total = 30, .Ordem = 1})
+        Dim total As String = Nothing
+        Assert.Empty(FinalizarNoGerenciador(pedido.Uuid, total))
+        Assert.Equal("30,00", total)
+        Assert.Equal("iFood", Consultar("SELECT IntegracaoDelivery FROM A_CAIXA_VENDA WHERE Observacao = @valor", pedido.Observacao).Rows.Cast(Of DataRow)().Single()(0))
+    End Sub
+
     ''' <summary>The deliveries' database (a MesaConfig row gives its version) and the logged-in operator.</summary>
     Private Shared Sub PrepararDelivery()
         LogarOperador()

@@ -114,6 +114,8 @@ Partial Public Class InicioTests
                 Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE Mesa = @valor ORDER BY ID DESC LIMIT 1", numero).Rows(0)
                 Assert.Equal(17.5D, CDec(venda("ValorTotal")))
                 Assert.Equal(2.5D, CDec(venda("Troco")))
+                ' A table without a client is billed to the consumer the shipped schema holds (client 1).
+                Assert.Equal(1, CInt(venda("ClienteID")))
             Finally
                 LiberarMesa(numero)
             End Try

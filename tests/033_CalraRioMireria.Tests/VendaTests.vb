@@ -356,8 +356,6 @@ Partial Public Class InicioTests
         MireriaConfig.Modulos_HabilitarBar = True
         Dim operador = LogarOperador()
         Dim a = SentarMercadoria(10D)
-        Dim clientes As New ControleCliente(StringConexaoFactory.GetDefaultStringConnectionLocal)
-        If clientes.BuscarById(1) Is Nothing Then clientes.Inserir(New Cliente With {.ID = 1, .RazaoSocial = "CONSUMIDOR", .NomeFantasia = "CONSUMIDOR"}, True)
         Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.LOCAL)
         Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas)
         Dim itens As New ControleMesaItem(conexaoMesas)

@@ -118,6 +118,8 @@ CREATE TABLE IF NOT EXISTS `A_CAIXA_CLIENTE` (
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
+-- Client 1: the consumer that a sale without a client is billed to.
+INSERT IGNORE INTO `A_CAIXA_CLIENTE` (`ID`, `RazaoSocial`, `NomeFantasia`, `TipoCliente`) VALUES (1, 'CONSUMIDOR FINAL', 'CONSUMIDOR FINAL', 'CONSUMIDOR');
 CREATE TABLE IF NOT EXISTS `A_CAIXA_CREDITO_CLIENTE_SALDO` (
   `Saldo` double DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,

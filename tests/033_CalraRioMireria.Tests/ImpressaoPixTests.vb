@@ -46,7 +46,7 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
-    ''' <summary>F8: an amount sent by Pix to a registered cash-out account (the AlrarelPay stand-in), confirmed, and its receipt printed.</summary>
+    ''' <summary>F8: an amount sent by Pix to a registered cash-out account (the AlrarelPay stand-in), confirmed, and its receipt printed; a missing value is asked again.</summary>
     <Fact>
     Public Sub F8TransfereUmValorPorPixEImprimeOComprovante()
         LogarOperador()
@@ -66,6 +66,13 @@ Partial Public Class InicioTests
                                         Sub(janela)
                                             If TypeOf janela Is Visao.Pix.FrmPixTransferir Then
                                                 Dim transferir = DirectCast(janela, Visao.Pix.FrmPixTransferir)
+                                                ' First without a value: refused, and the window stays for it.
+                                                If transferir.Tag Is Nothing Then
+                                                    transferir.Tag = "sem valor"
+                                                    transferir.txtValor.Text = ""
+                                                    transferir.btnContinuar.PerformClick()
+                                                    Return
+                                                End If
                                                 transferir.cbConta.SelectedItem = transferir.cbConta.Items.Cast(Of Global.AlrarelPay.Api.Model.PixCashoutBank)().First(Function(c) c.Id = conta.Id)
                                                 transferir.txtValor.Text = "25,50"
                                                 transferir.txtInformacao.Text = "ACERTO"
@@ -78,6 +85,7 @@ Partial Public Class InicioTests
         Finally
             MireriaConfig.Pix_Ativado = False
         End Try
+        Assert.Contains(mensagens, Function(m) m.Contains("O campo valor é obrigatório"))
         Assert.Contains(mensagens, Function(m) m.Contains("Transferência realizada com sucesso"))
         ' The transfer is the service's next transaction after the account.
         Dim transferencia = Global.AlrarelPay.Api.Conta.Consultar(conta.Id.Value + 1)

@@ -67,8 +67,7 @@ Public Class FrmPixTransfeirConfirmar
             Transferir()
             MsgUtils.MsgInfo("Transferência realizada com sucesso", Nothing)
 
-            ' Replaces the Cancel set by the button's own DialogResult, so StartDialog returns OK
-            ' only after the transfer returns without an exception.
+            ' StartDialog returns OK only after the transfer returns without an exception.
             DialogResult = DialogResult.OK
             Close()
         Catch ex As AlrarelPay.Api.Client.ApiException

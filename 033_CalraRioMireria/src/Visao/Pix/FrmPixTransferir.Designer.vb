@@ -97,7 +97,6 @@ Partial Class FrmPixTransferir
         'btnContinuar
         '
         Me.btnContinuar.BackColor = System.Drawing.Color.FromArgb(CType(CType(88, Byte), Integer), CType(CType(186, Byte), Integer), CType(CType(110, Byte), Integer))
-        Me.btnContinuar.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnContinuar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnContinuar.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnContinuar.ForeColor = System.Drawing.Color.White

@@ -72,7 +72,7 @@ Public Class FrmPixTransferir
     End Sub
 
     Private Sub FrmPixTransferir_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Closes caused only by a DialogResult, such as the Cancel set on both buttons, report
+        ' Closes caused only by a DialogResult, such as the Cancel set on btnVoltar, report
         ' CloseReason.None; cancelling them keeps the dialog open so that only explicit Close
         ' calls end it.
         If e.CloseReason = CloseReason.None Then e.Cancel = True

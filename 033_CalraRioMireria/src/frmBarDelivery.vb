@@ -903,14 +903,15 @@ Partial Public Class frmBarDelivery
     End Sub
 
     ''' <summary>
-    ''' The order as the delivery via prints it: the address the screen saved (Mensagem), the client's
-    ''' neighbourhood and city, picked up when no deliverer took it, the payment and change.
+    ''' The order as the delivery via prints it: the client's address, number, reference,
+    ''' neighbourhood and city as the screen shows them, picked up when no deliverer took it, the
+    ''' payment and change.
     ''' </summary>
     Private Shared Function ViaDelivery(pedido As Pedido, itens As List(Of PedidoItem)) As Global.Mireria.DataManager.Modelo.Delivery
         Dim cliente = If(pedido.ClienteID > 0, DataManager.Util.ControleFactory(Of Cliente).GetLocal.BuscarById(pedido.ClienteID), New Cliente)
         Return New Global.Mireria.DataManager.Modelo.Delivery With {.ID = pedido.ID, .DataHora = pedido.HoraVenda, .ClienteNome = pedido.BarNomeCliente, .ClienteTelefone = cliente.Fone,
             .EntregaTipoChoice = If(pedido.EntregadorCodigo = 0, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.RETIRADA, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.DELIVERY),
-            .EntregaEndereco = pedido.Mensagem, .EntregaBairro = cliente.Bairro, .EntregaCidade = cliente.Cidade, .EntregaUf = cliente.UF,
+            .EntregaEndereco = cliente.Endereco, .EntregaNumero = cliente.EnderecoNumero, .EntregaPontoReferencia = cliente.PontoReferencia, .EntregaBairro = cliente.Bairro, .EntregaCidade = cliente.Cidade, .EntregaUf = cliente.UF,
             .Subtotal = CDbl(pedido.ValorProd), .EntregaTaxa = CDbl(pedido.Acrescimo), .Total = CDbl(pedido.ValorTotal), .AtendenteNome = pedido.LancamentoUsuario,
             .Itens = itens.Where(Function(i) Not i.Cancelado).Select(Function(i) New DeliveryItem With {.Quantidade = CDbl(i.Quantidade), .Descricao = i.DescricaoItem, .Total = CDbl(i.SubTotal),
                 .Observacoes = i.ObservacaoItem, .SubItens = If(i.Acompanhamentos, New List(Of MesaItemAcomp)).Select(Function(a) New DeliverySubItem With {.Quantidade = CDbl(a.Quantidade), .Descricao = a.Descricao}).ToList()}).ToList(),

@@ -364,7 +364,7 @@ Partial Public Class frmBarLancamento
 
     ''' <summary>
     ''' F3: the order's items go onto the table (opened now when it is not), the sectors' slips are
-    ''' printed and the screen is cleared for the next order.
+    ''' printed (by the print manager when it is on) and the screen is cleared for the next order.
     ''' </summary>
     Private Function FinalizarPedido() As Boolean
         If mListaItens Is Nothing OrElse mListaItens.Count = 0 Then Return False
@@ -399,7 +399,8 @@ Partial Public Class frmBarLancamento
             Next
         Next
         Try
-            Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(mListaItens, True, "Apoio")
+            ' With the print manager on, it prints the items saved unprinted, each slip headed by its table.
+            If Not MireriaConfig.BAR_GerenciadorImpressao Then Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(mListaItens, False, "Apoio")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -459,7 +460,7 @@ Partial Public Class frmBarLancamento
         For Each item In itens
             item.ListaSetoresImpressao = Bar.Impressoes.GerenciadorSetoresImpressao.GetSetor(item.CodigoMercadoria)
         Next
-        Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, True, "Reimpressão")
+        Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, False, "Reimpressão")
     End Sub
 
     Private Sub frmBarLancamento_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown

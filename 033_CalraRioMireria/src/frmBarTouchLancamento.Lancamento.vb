@@ -159,7 +159,7 @@ Partial Public Class frmBarTouchLancamento
     ''' <summary>
     ''' Support screen: the new items go onto the table (opened now when it is not), with its people,
     ''' fee and discount; the table items cancelled here are saved cancelled; the sectors' slips are
-    ''' printed and the screen closes.
+    ''' printed (by the print manager when it is on) and the screen closes.
     ''' </summary>
     Private Sub FinalizarMesa()
         Dim novos = If(mListaItensLancados, New List(Of PedidoItem))
@@ -200,7 +200,8 @@ Partial Public Class frmBarTouchLancamento
         Next
 
         Try
-            If itens.Count > 0 Then Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, True, "Touch")
+            ' With the print manager on, it prints the items saved unprinted, each slip headed by its table.
+            If itens.Count > 0 AndAlso Not MireriaConfig.BAR_GerenciadorImpressao Then Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, False, "Touch")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

@@ -81,6 +81,82 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
+    ''' Issue 33: a table launched on the support screen (F3) and another on the touch screen, with
+    ''' the print manager on: the screens leave the slips to it, and one pass of it prints each table's
+    ''' items once, on a slip of their own headed by their table.
+    ''' </summary>
+    <Fact>
+    Public Sub ApoioETouchComGerenciadorSaemUmaViaPorMesa()
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim lanche = MesaComProdutoNoSetor(setor, mesa)
+        Dim atendente = Global.CalraRio.Mireria.Util.Sessao.VendedorLogado
+        Consultar("UPDATE A_CAIXA_MERCADORIAS SET Codigo = ID WHERE ID = @valor", lanche.ID)
+        Dim grupo = "S" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim suco = SentarMercadoriaTouch(grupo, grupo & " SUCO", 6D)
+        Dim ligacoes As New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal())
+        ligacoes.Inserir(New MercadoriaSetorImpressao With {.mercadoria_id = suco.ID, .setor_impressao_id = setor.ID})
+        MireriaConfig.BAR_GerenciadorImpressao = True
+        MireriaConfig.BAR_GerenciadorImpressaoIntervalo = 0
+        MireriaConfig.BAR_HabilitarTaNoMenu = False
+        MireriaConfig.Modulos_CatracaEletronica = False
+        MireriaConfig.BAR_ImprimirPorVia = False
+        MireriaConfig.Vendas_PesquisarPorComanda = False
+        MireriaConfig.Vendas_UsarBalanca = False
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim antes = PdfsNaFila()
+        Dim mesaTouch As Integer
+        Try
+            Using apoio As New frmBarLancamento()
+                apoio.Show()
+                Application.DoEvents()
+                Assert.Empty(Janelas(Sub()
+                                         apoio.txtID.Text = CStr(mesa.ID)
+                                         Tecla(apoio.txtID, Keys.Enter)
+                                         apoio.txtAtendente.Text = CStr(atendente.ID)
+                                         Tecla(apoio.txtAtendente, Keys.Enter)
+                                         apoio.txtAtendenteSenha.Text = atendente.Senha
+                                         Tecla(apoio.txtAtendenteSenha, Keys.Enter)
+                                         apoio.txtPesquisarMercadoria.Text = CStr(lanche.ID)
+                                         Confirmar(apoio.txtPesquisarMercadoria)
+                                         Confirmar(apoio.txtQuantidade)
+                                         Tecla(apoio, Keys.F3)
+                                     End Sub))
+            End Using
+            Using touch = AbrirTouch(mesaTouch)
+                For pagina = 1 To 50
+                    If Todos(touch).OfType(Of BotaoGrupoMercadoria)().Any(Function(b) b.Grupo = grupo) Then Exit For
+                    Clicar(touch.btnPaginacaoGrupoProxima)
+                Next
+                Clicar(Todos(touch).OfType(Of BotaoGrupoMercadoria)().First(Function(b) b.Grupo = grupo))
+                Clicar(touch.BotaoGrupoMercadoria9)
+                Clicar(touch.btnFinalizarPedido)
+            End Using
+            Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+            Using principal As New frmPrincipal
+                principal.Show()
+                Esperar(Function() itens.BuscarByWhere($"IDMesa IN ({mesa.ID}, {mesaTouch})").All(Function(i) i.Impresso))
+                principal.Close()
+            End Using
+            Esperar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao)
+            Dim viaApoio = ViaImpressa(antes, lanche.Descricao), viaTouch = ViaImpressa(antes, suco.Descricao)
+            Assert.Contains($"SERVICO{vbLf}Mesa: {mesa.ID}{vbLf}", viaApoio)
+            Assert.DoesNotContain(suco.Descricao, viaApoio)
+            Assert.Contains($"SERVICO{vbLf}Mesa: {mesaTouch}{vbLf}", viaTouch)
+            Assert.DoesNotContain(lanche.Descricao, viaTouch)
+            ' The queue prints in order: a slip the screens had printed would have come out before these.
+            Assert.Empty(PdfsNaFila().Except(antes))
+        Finally
+            Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
+            MireriaConfig.BAR_GerenciadorImpressao = False
+            ligacoes.Deletar($"mercadoria_id = {suco.ID}")
+            LiberarMesaTouch(mesaTouch)
+            LimparMesaComProdutoNoSetor(lanche, setor, mesa, antes)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A launch the online menu ("Tá no menu") left waiting on a table: its manager lists its
     ''' product and Aceitar confirms it and prints its slip (no print manager on this terminal).
     ''' </summary>

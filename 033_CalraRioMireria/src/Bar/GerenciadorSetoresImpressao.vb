@@ -31,20 +31,22 @@ Namespace Bar.Impressoes
 
         ''' <summary>
         ''' Prints each sector's slip of the items on that sector's printer: one slip per item with
-        ''' BAR_ImprimirPorVia, else one per sector, BAR_CozinhaQuantidadeVias copies of each.
+        ''' BAR_ImprimirPorVia, else one per table and sector, BAR_CozinhaQuantidadeVias copies of each.
         ''' vendaPelaMesa: the items are a counter sale's (IDMesa holds the coupon number).
         ''' </summary>
         Public Shared Sub ImprimirSetores(itens As List(Of MesaItem), vendaPelaMesa As Boolean, origem As String)
             For Each item In itens
                 If item.ListaSetoresImpressao Is Nothing Then item.ListaSetoresImpressao = GetSetor(item.CodigoMercadoria)
             Next
-            For Each setor In itens.SelectMany(Function(i) i.ListaSetoresImpressao).Distinct().ToList()
-                Dim doSetor = itens.Where(Function(i) i.ListaSetoresImpressao.Contains(setor)).ToList()
-                Dim vias = If(MireriaConfig.BAR_ImprimirPorVia, doSetor.Select(Function(i) New List(Of MesaItem) From {i}).ToList(), New List(Of List(Of MesaItem)) From {doSetor})
-                For Each via In vias
-                    For copia = 1 To Math.Max(1, MireriaConfig.BAR_CozinhaQuantidadeVias)
-                        Dim slip As New ViaSetor(setor, via, vendaPelaMesa, origem)
-                        Global.CalraRio.Mireria.Impressoes.GetImpressora.ByIndiceSetor(setor).Imprimir(slip.Corpo, slip.Cabecalho, False, 54)
+            For Each daMesa In itens.GroupBy(Function(i) i.IDMesa)
+                For Each setor In daMesa.SelectMany(Function(i) i.ListaSetoresImpressao).Distinct().ToList()
+                    Dim doSetor = daMesa.Where(Function(i) i.ListaSetoresImpressao.Contains(setor)).ToList()
+                    Dim vias = If(MireriaConfig.BAR_ImprimirPorVia, doSetor.Select(Function(i) New List(Of MesaItem) From {i}).ToList(), New List(Of List(Of MesaItem)) From {doSetor})
+                    For Each via In vias
+                        For copia = 1 To Math.Max(1, MireriaConfig.BAR_CozinhaQuantidadeVias)
+                            Dim slip As New ViaSetor(setor, via, vendaPelaMesa, origem)
+                            Global.CalraRio.Mireria.Impressoes.GetImpressora.ByIndiceSetor(setor).Imprimir(slip.Corpo, slip.Cabecalho, False, 54)
+                        Next
                     Next
                 Next
             Next

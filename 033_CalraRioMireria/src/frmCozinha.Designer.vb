@@ -60,7 +60,7 @@ Partial Class frmCozinha
         '
         'DataGridViewTextBoxColumn2
         '
-        Me.DataGridViewTextBoxColumn2.DataPropertyName = "NumeroMesa"
+        Me.DataGridViewTextBoxColumn2.DataPropertyName = "IDMesa"
         Me.DataGridViewTextBoxColumn2.HeaderText = "Mesa"
         Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
         Me.DataGridViewTextBoxColumn2.ReadOnly = True

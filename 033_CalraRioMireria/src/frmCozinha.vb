@@ -101,7 +101,7 @@ Public Class frmCozinha
             If filtro = 0 Then
                 bsProdutos.DataSource = itens
             Else
-                bsProdutos.DataSource = itens.Where(Function(p) p.IDMesa = filtro)
+                bsProdutos.DataSource = itens.Where(Function(p) p.IDMesa = filtro).ToList()
                 ' Returning here keeps a filtered reload from adding the table numbers to the list
                 ' again.
                 Return

@@ -55,4 +55,42 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' F10 with the kitchen panel set (frmCozinha): the table chosen in its filter lists that table's
+    ''' items alone (issue 33), without an error.
+    ''' </summary>
+    <Fact>
+    Public Sub CozinhaDoF10FiltradaPorMesaListaSoOsItensDela()
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim mercadoria = MesaComProdutoNoSetor(setor, mesa)
+        Dim itens As New ControleMesaItem(StringConexaoFactory.GetDefaultStringConnectionMesas)
+        Dim outra = 900000 + New Random().Next(90000)
+        For Each numero In {mesa.ID, outra}
+            itens.Inserir(New MesaItem With {.IDMesa = numero, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 12, .GUIDItem = Guid.NewGuid().ToString()})
+        Next
+        MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelCozinha
+        Dim mensagens As List(Of String), listadas As List(Of Integer) = Nothing
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                mensagens = ComDialogos(Sub() Clicar(principal.BotaoSemFoco2),
+                                        Sub(janela)
+                                            Dim cozinha = TryCast(janela, frmCozinha)
+                                            If cozinha Is Nothing Then Return
+                                            cozinha.cbFiltroMesa.SelectedItem = mesa.ID
+                                            listadas = cozinha.MesaItemDataGridView.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CInt(r.Cells(1).Value)).ToList()
+                                            cozinha.Close()
+                                        End Sub)
+            End Using
+        Finally
+            MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
+            itens.Deletar($"IDMesa = {outra}")
+            LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, PdfsNaFila())
+        End Try
+        Assert.Empty(mensagens)
+        Assert.Equal({mesa.ID}, listadas)
+    End Sub
+
 End Class

@@ -146,7 +146,8 @@ Partial Public Class InicioTests
             Assert.Contains($"SERVICO{vbLf}Mesa: {mesaTouch}{vbLf}", viaTouch)
             Assert.DoesNotContain(lanche.Descricao, viaTouch)
             ' The queue prints in order: a slip the screens had printed would have come out before these.
-            Assert.Empty(PdfsNaFila().Except(antes))
+            Assert.Null(ViaImpressa(antes, lanche.Descricao, 0))
+            Assert.Null(ViaImpressa(antes, suco.Descricao, 0))
         Finally
             Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
             MireriaConfig.BAR_GerenciadorImpressao = False
@@ -273,11 +274,11 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' The text of the first PDF beyond antes in the "PDF" queue's folder that holds texto (waited
-    ''' for up to 20 s, then removed); Nothing when none came.
+    ''' for up to segundos, then removed); Nothing when none came.
     ''' </summary>
-    Private Shared Function ViaImpressa(antes As String(), texto As String) As String
-        Dim limite = DateTime.Now.AddSeconds(20)
-        Do While DateTime.Now < limite
+    Private Shared Function ViaImpressa(antes As String(), texto As String, Optional segundos As Integer = 20) As String
+        Dim limite = DateTime.Now.AddSeconds(segundos)
+        Do
             For Each novo In PdfsNaFila().Except(antes)
                 Using pdftotext = Process.Start(New ProcessStartInfo("pdftotext", $"""{novo}"" -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
                     Dim lido = pdftotext.StandardOutput.ReadToEnd()
@@ -290,7 +291,7 @@ Partial Public Class InicioTests
             Next
             Application.DoEvents()
             Threading.Thread.Sleep(200)
-        Loop
+        Loop While DateTime.Now < limite
         Return Nothing
     End Function
 

@@ -154,7 +154,7 @@ Partial Public Class frmBar
         If mesa Is Nothing Then Return
         Dim itens = mesa.Itens.Where(Function(i) Not i.Cancelado).ToList()
         itens.ForEach(Sub(i) i.ListaSetoresImpressao = Bar.Impressoes.GerenciadorSetoresImpressao.GetSetor(i.CodigoMercadoria))
-        Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, True, "Reimpressão")
+        Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(itens, False, "Reimpressão")
     End Sub
 
     ''' <summary>Ctrl+R: the table cancelled with the cancelling password (frmBarSenhaCancelamento); its items and advances go with it.</summary>

@@ -71,7 +71,7 @@ Partial Public Class frmTelaCaixa
         CarregarPreVenda(preVenda.ID)
     End Sub
 
-    ''' <summary>The pre-sale with its client, seller, items (and their products) and payments on the screen.</summary>
+    ''' <summary>The pre-sale with its client, seller and items (and their products) on the screen.</summary>
     Private Sub CarregarPreVenda(id As Integer)
         Dim preVenda As Modelo.Pedido
         If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal Then
@@ -80,7 +80,6 @@ Partial Public Class frmTelaCaixa
             preVenda = GetControlePedido().BuscarById(id)
             If preVenda IsNot Nothing Then
                 preVenda.Itens = GetControlePedidoItem().BuscarByField("PedidoID", id)
-                preVenda.Pagamentos = New ControlePedidoPagamento(StringConexaoFactory.GetDefaultStringConnectionRemoto).BuscarByField("PedidoID", id)
                 preVenda.Cliente = ControleFactory(Of Modelo.Cliente).GetServer.BuscarById(preVenda.ClienteID)
                 preVenda.Vendedor = ControleFactory(Of Modelo.Vendedor).GetLocal.BuscarById(preVenda.VendedorID)
             End If
@@ -260,7 +259,9 @@ Partial Public Class frmTelaCaixa
         mVenda.ValorTotal = mVenda.ValorSubTotal
         mVenda.DescontoValor = mDescontoValorPedido
         mVenda.PreVenda = False
-        If mVenda.Pagamentos Is Nothing Then mVenda.Pagamentos = New List(Of Modelo.Pagamento)
+        ' The checkout's closing starts with no payment: the pre-sale's own (its PDV_PreVenda form)
+        ' would take the sale for a pre-sale again.
+        mVenda.Pagamentos = New List(Of Modelo.Pagamento)
 
         If mVenda.Cliente IsNot Nothing Then mECF.AbrirCupomFiscal(mVenda.Cliente) Else mECF.AbrirCupomFiscal()
         For Each item In mVenda.Itens

@@ -99,4 +99,73 @@ Partial Public Class InicioTests
         Assert.Equal(0, numeroSalvo())
     End Sub
 
+    ''' <summary>
+    ''' F11's Pré-Vendas: a pre-sale kept with its PDV_PreVenda payment, loaded from the list into
+    ''' frmTelaCaixa and paid in cash at its closing, is saved as the paid sale and leaves the list.
+    ''' </summary>
+    <Fact>
+    Public Sub PreVendaDaListaPagaEmDinheiroNoCaixaSaiDaLista()
+        PrepararCaixa()
+        MireriaConfig.ConferenciaPreVenda_Ativar = False
+        MireriaConfig.VersaoBancoRetaguarda = 75
+        Call New ControleFormaPagamento(StringConexaoFactory.GetDefaultStringConnectionLocal).Inserir(New FormaPagamento With {.Descricao = "PRÉ-VENDA", .PDV_PreVenda = True})
+        Dim cafe = SentarMercadoriaComCodigoBarra("CAFE", 5D)
+        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionRemoto
+        Dim preVenda As New Pedido With {.PreVenda = True, .PreVendaNumero = New Random().Next(100000000, 2000000000), .Chave = Guid.NewGuid().ToString(), .ClienteID = 1,
+            .Observacao = "LISTA " & Guid.NewGuid().ToString("N").Substring(0, 12), .DataVenda = Date.Today, .HoraVenda = Date.Now,
+            .ValorSubTotal = 10D, .ValorTotal = 10D, .Mensagem = String.Empty}
+        preVenda.ID = New ControlePedido(conexao).Inserir(preVenda)
+        Dim itemCafe = Item(cafe.ID, cafe.Descricao, 2D, 5D)
+        itemCafe.PedidoID = preVenda.ID
+        Call New ControlePedidoItem(conexao).Inserir(itemCafe)
+        Call New ControlePedidoPagamento(conexao).Inserir(New Pagamento With {.PedidoID = preVenda.ID, .Descricao = "PRÉ-VENDA", .ValorPago = 10D, .DataVenda = Date.Today})
+        Dim linha = Function(lista As frmListaPreVendasPDV) lista.dgvPreVendas.Rows.Cast(Of DataGridViewRow)().
+            FirstOrDefault(Function(r) CType(r.DataBoundItem, ViewModels.PreVendaPDV.LinhaListaPreVendaPDV).PedidoBase().ID = preVenda.ID)
+        Dim listada = False
+        Dim respondidas As New HashSet(Of Form)
+        Dim outras As New List(Of String)
+
+        Dim mensagens = ComDialogos(Sub()
+                                        Using menu As New frmMenuFiscal2
+                                            menu.Show()
+                                            Application.DoEvents()
+                                            menu.btnPreVendas.PerformClick()
+                                        End Using
+                                    End Sub,
+                                    Sub(janela)
+                                        ' Each answered once; one still open after its answer, or any other dialog (the operator's error window), is closed.
+                                        If Not respondidas.Add(janela) Then
+                                            If janela.Modal Then janela.Close()
+                                        ElseIf TypeOf janela Is frmListaPreVendasPDV Then
+                                            Dim lista = CType(janela, frmListaPreVendasPDV)
+                                            listada = linha(lista) IsNot Nothing
+                                            If listada Then lista.dgvPreVendas.CurrentCell = linha(lista).Cells(1)
+                                            lista.btnCarregar.PerformClick()
+                                        ElseIf TypeOf janela Is frmTelaCaixa Then
+                                            Tecla(janela, Keys.F9)
+                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
+                                            Pagar(janela, "_txtDINHEIRO", "20")
+                                            Teclar(janela, Keys.F9)
+                                        ElseIf janela.Modal Then
+                                            outras.Add(janela.Text)
+                                            janela.Close()
+                                        End If
+                                    End Sub)
+
+        Assert.Empty(outras)
+        Assert.Empty(mensagens)
+        Assert.True(listada)
+        Dim venda = VendaSalva(preVenda)
+        Assert.Equal(preVenda.ID, CInt(venda("ID")))
+        Assert.False(CBool(venda("PreVenda")))
+        Dim pagamento = PagamentosSalvos(venda).Single()
+        Assert.Equal("ESPÉCIE", pagamento("Descricao"))
+        Assert.Equal(20D, CDec(pagamento("ValorPago")))
+        Using lista As New frmListaPreVendasPDV
+            lista.Show()
+            Application.DoEvents()
+            Assert.Null(linha(lista))
+        End Using
+    End Sub
+
 End Class

@@ -39,6 +39,25 @@ Public Class frmControleCreditoBaixar
         Return mControleCreditoCliente
     End Function
 
+    ''' <summary>
+    ''' Set for a gift-card payment (frmVendasCaixaFechamento.ValideCartaoPresente): the number typed
+    ''' is a card's (sold by frmCartaoPresenteRecebimento), listed with its balance as its value.
+    ''' </summary>
+    Public Property CartaoPresente As Boolean
+
+    ''' <summary>The rows of a gift card's number (its sale and recharges) that still hold a balance.</summary>
+    Public Shared Function BuscarCartoesPresente(numero As String) As List(Of Modelo.CartaoPresente)
+        Return Global.Mireria.DataManager.Util.ControleFactory(Of Modelo.CartaoPresente).GetServer.BuscarAlternativo("NumeroCartao = @numero", New Dictionary(Of String, Object) From {{"@numero", numero}}).Where(Function(c) c.Saldo > 0).ToList()
+    End Function
+
+    ''' <summary>The gift card as a line of the list: its number and balance; Nothing when it holds none.</summary>
+    Private Function BuscarCartaoPresente(numero As String) As Modelo.CreditoCliente
+        Dim saldo = BuscarCartoesPresente(numero).Sum(Function(c) c.Saldo)
+        Dim id As Integer
+        If saldo <= 0 OrElse Not Integer.TryParse(numero, id) Then Return Nothing
+        Return New Modelo.CreditoCliente With {.ID = id, .Valor = saldo}
+    End Function
+
     Public ReadOnly Property ValorSelecionado As Decimal
         Get
             Dim valor As Decimal = 0
@@ -104,7 +123,7 @@ Public Class frmControleCreditoBaixar
                 Return Nothing
             End If
 
-            Dim novoCreditoCliente As Modelo.CreditoCliente = GetControleCreditoCliente().BuscarById(strId)
+            Dim novoCreditoCliente As Modelo.CreditoCliente = If(CartaoPresente, BuscarCartaoPresente(strId), GetControleCreditoCliente().BuscarById(strId))
 
             If novoCreditoCliente Is Nothing Then
                 MessageBox.Show("Recibo não encontrado, digite novamente", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -165,6 +184,7 @@ Public Class frmControleCreditoBaixar
         mListaCreditoCliente.Clear()
     End Sub
     Private Sub frmControleCreditoBaixar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If CartaoPresente Then Label16.Text = "Digite o número do cartão presente"
         CarregarLista(mListaCreditoCliente)
         AtualizarValoresTexto()
     End Sub

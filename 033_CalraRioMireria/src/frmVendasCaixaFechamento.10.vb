@@ -225,6 +225,11 @@ Partial Public Class frmVendasCaixaFechamento
         For Each credito In If(mListaCreditoCliente, New List(Of CreditoCliente))
             DataManager.Util.ControleFactory(Of CreditoCliente).GetServer().Atualizar(credito)
         Next
+        ' The gift cards it paid with: their use, under the sale.
+        For Each cartao In If(mListaCartoesPresente, New List(Of CartaoPresente))
+            cartao.IDPedido = venda.ID
+            DataManager.Util.ControleFactory(Of CartaoPresente).GetServer().Atualizar(cartao)
+        Next
     End Sub
 
     ''' <summary>The coupons the sale used are spent: VendaMais' redeemed (its id goes with the sale).</summary>
@@ -471,12 +476,27 @@ Partial Public Class frmVendasCaixaFechamento
         Return True
     End Function
 
-    ''' <summary>A gift-card payment: the cards picked must cover the value.</summary>
+    ''' <summary>
+    ''' A gift-card payment: the balance of the cards picked by their number must cover the value,
+    ''' which is taken from them; saving the sale records the use (SalvarVenda).
+    ''' </summary>
     Private Function ValideCartaoPresente(ByRef valor As Decimal) As Boolean
-        Dim creditos As List(Of CreditoCliente) = Nothing
-        Using frm As New frmControleCreditoBaixar(valor, creditos)
+        Dim cartoes As List(Of CreditoCliente) = Nothing
+        Using frm As New frmControleCreditoBaixar(valor, cartoes) With {.CartaoPresente = True}
             If frm.ShowDialog(Me) <> DialogResult.OK OrElse frm.ValorSelecionado < valor Then Return False
         End Using
+        If mListaCartoesPresente Is Nothing Then mListaCartoesPresente = New List(Of CartaoPresente)
+        Dim restante = valor
+        For Each cartao In cartoes.SelectMany(Function(c) frmControleCreditoBaixar.BuscarCartoesPresente(CStr(c.ID)))
+            Dim utilizado = Math.Min(cartao.Saldo, restante)
+            If utilizado <= 0 Then Exit For
+            cartao.ValorUtilizado += utilizado
+            cartao.DataUtilizacao = Now
+            cartao.Baixa_Usuario = Sessao.VendedorLogado.Nome
+            cartao.Baixa_DataHora = Now
+            mListaCartoesPresente.Add(cartao)
+            restante -= utilizado
+        Next
         Return True
     End Function
 

@@ -63,4 +63,55 @@ Partial Public Class InicioTests
         Assert.Equal("57", credito.ResgistroFiscal)
     End Sub
 
+    ''' <summary>
+    ''' A gift card sold for 15,00 (frmCartaoPresenteRecebimento's row) pays 10,00 of a sale at the
+    ''' closing, looked up by its number; the sale's save records its use.
+    ''' </summary>
+    <Fact>
+    Public Sub CartaoPresenteVendidoPagaAVendaEFicaComOValorUtilizado()
+        PrepararCaixa()
+        MireriaConfig.Modulos_CartaoPresente = True
+        Global.Mireria.DataManager.MemoryCaching.CachingProvider(Of FormaPagamento).GetItem().Add(
+            New FormaPagamento With {.ID = 4, .Descricao = "CARTÃO PRESENTE", .PDV_DescricaoPagamento = "PRESENTE", .Ordem = 4, .NFCe_tPag = "99"})
+        Dim numero = CStr(New Random().Next(10000000, 99999999))
+        Dim cartao As New CartaoPresente With {.NumeroCartao = numero, .ValorCreditado = 15D, .DataCredito = Now, .Credito_Usuario = "CAIXA"}
+        cartao.ID = ControleFactory(Of CartaoPresente).GetServer().Inserir(cartao)
+        Dim pedido = PedidoDeDoisItens()
+        Dim resultado As DialogResult
+        Dim respondido = False
+
+        Dim abertas = Janelas(Sub()
+                                  Using frm = Abrir(pedido)
+                                      Pagar(frm, "_txtPRESENTE", "10")
+                                      Assert.Equal("7,50", frm.lbValorRestanteValor.Text)
+                                      Pagar(frm, "_txtDINHEIRO", "7,50")
+                                      Teclar(frm, Keys.F9)
+                                      resultado = frm.DialogResult
+                                  End Using
+                              End Sub,
+                              Function(janela)
+                                  ' Answered once: still open after the answer, it is closed (and counted) as any other.
+                                  Dim baixar = TryCast(janela, frmControleCreditoBaixar)
+                                  If baixar Is Nothing OrElse respondido Then Return False
+                                  baixar.BeginInvoke(New MethodInvoker(Sub()
+                                                                           baixar.txtNumero.Text = numero
+                                                                           baixar.btnSalvar.Focus()
+                                                                           baixar.btnSalvar.PerformClick()
+                                                                           baixar.btnConfimar.PerformClick()
+                                                                       End Sub))
+                                  respondido = True
+                                  Return True
+                              End Function)
+
+        Assert.Empty(abertas)
+        Assert.Equal(DialogResult.OK, resultado)
+        Dim venda = VendaSalva(pedido)
+        Assert.Equal(10D, CDec(PagamentosSalvos(venda).Single(Function(p) CStr(p("Descricao")) = "CARTÃO PRESENTE")("ValorPago")))
+        Dim usado = ControleFactory(Of CartaoPresente).GetServer().BuscarById(cartao.ID)
+        Assert.Equal(10D, usado.ValorUtilizado)
+        Assert.Equal(5D, usado.Saldo)
+        Assert.Equal(CInt(venda("ID")), usado.IDPedido)
+        Assert.Equal("CAIXA", usado.Baixa_Usuario)
+    End Sub
+
 End Class

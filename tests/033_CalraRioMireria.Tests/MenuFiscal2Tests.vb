@@ -96,4 +96,59 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' F11's Caixa Parcial for the operator (the filter's choice): the cash of a 12,50 sale paid
+    ''' with 20,00 less its change, the unpaid pre-sale left out, the receivable and the gift card
+    ''' under their own kinds, all of them in the drawer's cash.
+    ''' </summary>
+    <Fact>
+    Public Sub CaixaParcialDaOTrocoDaEspecieSemAPreVendaECadaLancamentoNoSeuTipo()
+        Dim impresso = PrepararCaixa()
+        MireriaConfig.Modulos_CaixaParcialImprimir = True
+        MireriaConfig.Modulos_CaixaParcialSenhaSupervisor = False
+        Dim operador As New Vendedor With {.Nome = "PARCIAL " & Guid.NewGuid().ToString("N").Substring(0, 8)}
+        operador.ID = ControleFactory(Of Vendedor).GetLocal().Inserir(operador)
+        Sessao.VendedorLogado = operador
+        For Each venda In {New Pedido With {.ValorTotal = 12.5D, .Troco = 7.5D, .Pagamentos = New List(Of Pagamento) From {New Pagamento With {.Descricao = "ESPÉCIE", .ValorPago = 20D}}},
+                           New Pedido With {.ValorTotal = 35D, .PreVenda = True, .PreVendaNumero = 4321, .Pagamentos = New List(Of Pagamento) From {New Pagamento With {.Descricao = "PRÉ-VENDA", .ValorPago = 35D}}}}
+            venda.DataVenda = Date.Today
+            venda.UsuarioCaixaCod = operador.ID
+            venda.ID = ControleFactory(Of Pedido).GetServer().Inserir(venda)
+            For Each pagamento In venda.Pagamentos
+                pagamento.PedidoID = venda.ID
+                pagamento.DataVenda = Date.Today
+                ControleFactory(Of Pagamento).GetServer().Inserir(pagamento)
+            Next
+        Next
+        For Each historico In {"RECEBIMENTO: CLIENTE", "CARTÃO PRESENTE: 84913001"}
+            ControleFactory(Of CaixaLancamento).GetServer().Inserir(New CaixaLancamento With {.Tipo = "ESPÉCIE", .Historico = historico, .Data = Date.Today, .ValorEntrada = 10D, .Usuario = operador.ID})
+        Next
+
+        Dim mensagens = ComDialogos(Sub()
+                                        Using menu As New frmMenuFiscal2
+                                            menu.Show()
+                                            Application.DoEvents()
+                                            menu.btnCaixaParcial.PerformClick()
+                                            For i = 1 To 100
+                                                If File.ReadAllText(impresso).Contains("EM CAIXA") Then Exit For
+                                                Threading.Thread.Sleep(50)
+                                                Application.DoEvents()
+                                            Next
+                                        End Using
+                                    End Sub,
+                                    Sub(janela)
+                                        If TypeOf janela Is Visao.Impressao.FrmCaixaParcialFiltro Then CType(janela, Visao.Impressao.FrmCaixaParcialFiltro).btnOK.PerformClick()
+                                    End Sub)
+
+        Assert.Empty(mensagens)
+        Dim relatorio = File.ReadAllText(impresso)
+        Assert.Matches("ESPÉCIE +12[.,]50", relatorio)
+        Assert.DoesNotContain("PRÉ-VENDA", relatorio)
+        Assert.Matches("TOTAL VENDAS +12[.,]50", relatorio)
+        Assert.Matches("SUPRIMENTOS +0[.,]00", relatorio)
+        Assert.Matches("RECEBIMENTO +10[.,]00", relatorio)
+        Assert.Matches("CARTÃO PRESENTE +10[.,]00", relatorio)
+        Assert.Matches("ESPÉCIE EM CAIXA +32[.,]50", relatorio)
+    End Sub
+
 End Class

@@ -60,6 +60,8 @@ Public Class CaixaParcial
         Try
             Dim totais As New List(Of KeyValuePair(Of String, Decimal))
             Dim sangrias, suprimentos As Decimal
+            ' The cash entries of other kinds (receivables, gift cards...), each under its kind.
+            Dim outrosLancamentos As New List(Of KeyValuePair(Of String, Decimal))
             If MireriaConfig.ServidorTipo = Enuns.TipoServidor.Alrarel_ONLINE Then
                 Dim caixaId As Long = If(mCaixaIntegrado Is Nothing, 0, mCaixaIntegrado.IntegracaoId)
                 For Each l In ApiManagerController.Totalizador(caixaId, operadorId, turno, data.Date, data.Date)
@@ -73,7 +75,7 @@ Public Class CaixaParcial
                     End Select
                 Next
             Else
-                Dim filtro As String = "DataVenda = @data AND Cancelado = 0"
+                Dim filtro As String = "DataVenda = @data AND Cancelado = 0 AND PreVenda = 0"
                 Dim parametros As New Dictionary(Of String, Object) From {{"@data", data.Date}}
                 Dim filtroCaixa As String = "Data = @data"
                 If Not String.IsNullOrEmpty(turno) Then
@@ -86,14 +88,25 @@ Public Class CaixaParcial
                     filtroCaixa &= " AND Usuario = @operador"
                     parametros.Add("@operador", operadorId)
                 End If
-                Dim pedidos = New HashSet(Of Integer)(ControleFactory(Of Pedido).GetServer.BuscarAlternativo(filtro, parametros).Select(Function(p) p.ID))
+                Dim vendas = ControleFactory(Of Pedido).GetServer.BuscarAlternativo(filtro, parametros)
+                Dim pedidos = New HashSet(Of Integer)(vendas.Select(Function(p) p.ID))
                 Dim pagamentos = ControleFactory(Of Pagamento).GetServer.BuscarAlternativo("DataVenda = @data", New Dictionary(Of String, Object) From {{"@data", data.Date}})
                 For Each p In pagamentos.Where(Function(x) pedidos.Contains(x.PedidoID))
                     totais.Add(New KeyValuePair(Of String, Decimal)(p.Descricao, p.ValorPago))
                 Next
+                ' The change went back out of the drawer's cash.
+                Dim troco = vendas.Sum(Function(p) p.Troco)
+                If troco <> 0 Then totais.Add(New KeyValuePair(Of String, Decimal)("ESPÉCIE", -troco))
                 For Each l In ControleFactory(Of CaixaLancamento).GetServer.BuscarAlternativo(filtroCaixa, parametros)
-                    sangrias += l.ValorSaida
-                    suprimentos += l.ValorEntrada
+                    ' The entry's kind heads its history ("SANGRIA: motivo", "RECEBIMENTO: cliente").
+                    Dim tipo = If(l.Historico, String.Empty).Split(":"c)(0).Trim()
+                    If tipo = "SANGRIA" Then
+                        sangrias += l.ValorSaida
+                    ElseIf tipo = "SUPRIMENTO" Then
+                        suprimentos += l.ValorEntrada
+                    Else
+                        outrosLancamentos.Add(New KeyValuePair(Of String, Decimal)(tipo, l.ValorEntrada - l.ValorSaida))
+                    End If
                 Next
             End If
 
@@ -113,8 +126,11 @@ Public Class CaixaParcial
             linhas.Add(Linha("TOTAL VENDAS", porForma.Sum(Function(f) f.Value)))
             linhas.Add(New String("-"c, 40))
             linhas.Add(Linha("SUPRIMENTOS", suprimentos))
+            For Each lancamento In outrosLancamentos.GroupBy(Function(l) l.Key)
+                linhas.Add(Linha(lancamento.Key, lancamento.Sum(Function(l) l.Value)))
+            Next
             linhas.Add(Linha("SANGRIAS", sangrias))
-            linhas.Add(Linha("ESPÉCIE EM CAIXA", especie + suprimentos - sangrias))
+            linhas.Add(Linha("ESPÉCIE EM CAIXA", especie + suprimentos + outrosLancamentos.Sum(Function(l) l.Value) - sangrias))
 
             ' ECF printers take an explicit line break; the NFC-e/SAT printers take the text alone.
             Dim quebra As String = If(MireriaConfig.NFCe_Ativado Or MireriaConfig.SAT_Ativado, String.Empty, vbCrLf)

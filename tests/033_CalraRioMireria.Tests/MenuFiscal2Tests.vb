@@ -151,4 +151,40 @@ Partial Public Class InicioTests
         Assert.Matches("ESPÉCIE EM CAIXA +32[.,]50", relatorio)
     End Sub
 
+    ''' <summary>
+    ''' F11's Permitir Acesso Remoto: the remote-access program fetched from its address (the download
+    ''' stand-in) through Microsoft.XMLHTTP and ADODB.Stream onto the desktop, and started.
+    ''' </summary>
+    <Fact>
+    Public Sub AcessoRemotoBaixaOProgramaNaAreaDeTrabalhoEOInicia()
+        Dim areaDeTrabalho = Path.Combine(Pasta, "desktop-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(areaDeTrabalho)
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", areaDeTrabalho)
+        Try
+            Using servidor As New AcessoRemotoServer.ServidorAcessoRemoto(StandInHttp.Portas.Livre())
+                servidor.Start()
+                MireriaConfig.AcessoRemoto_UrlDownload = servidor.Url
+                Dim mensagens = ComDialogos(Sub()
+                                                Using menu As New frmMenuFiscal2
+                                                    menu.Show()
+                                                    Application.DoEvents()
+                                                    menu.btnAcessoRemoto.PerformClick()
+                                                End Using
+                                            End Sub)
+                Assert.Empty(mensagens)
+                Assert.Equal(1, servidor.Downloads)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Nothing)
+        End Try
+        Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AcessoRemotoStandIn.exe")),
+                     File.ReadAllBytes(Path.Combine(areaDeTrabalho, "ACESSO REMOTO.exe")))
+        Dim registro = Path.Combine(areaDeTrabalho, "acesso-remoto.log")
+        For i = 1 To 100
+            If File.Exists(registro) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Contains("acesso remoto iniciado", File.ReadAllText(registro))
+    End Sub
+
 End Class

@@ -1,6 +1,7 @@
 Option Compare Text
 
 Imports System.IO
+Imports Mireria.Configuracao
 
 Namespace Util.AcessoRemoto
 ''' <summary>
@@ -11,8 +12,9 @@ Public Class AcessoRemoto
 
     Public Shared Sub AbrirRemoto()
 
-        Dim url = "http://downloads.example/downloads/remoto.exe"
-        Dim SaveToPath = "\ACESSO REMOTO.exe"
+        Dim url = MireriaConfig.AcessoRemoto_UrlDownload
+        ' A name only: a rooted "\..." made Path.Combine drop the desktop folder.
+        Dim SaveToPath = "ACESSO REMOTO.exe"
         Dim caminho As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), SaveToPath)
 
         If (File.Exists(caminho)) Then

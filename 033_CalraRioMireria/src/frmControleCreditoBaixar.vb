@@ -50,12 +50,12 @@ Public Class frmControleCreditoBaixar
         Return Global.Mireria.DataManager.Util.ControleFactory(Of Modelo.CartaoPresente).GetServer.BuscarAlternativo("NumeroCartao = @numero", New Dictionary(Of String, Object) From {{"@numero", numero}}).Where(Function(c) c.Saldo > 0).ToList()
     End Function
 
-    ''' <summary>The gift card as a line of the list: its number and balance; Nothing when it holds none.</summary>
+    ''' <summary>The gift card as a line of the list: its number (also in Origem, as typed) and balance; Nothing when it holds none.</summary>
     Private Function BuscarCartaoPresente(numero As String) As Modelo.CreditoCliente
         Dim saldo = BuscarCartoesPresente(numero).Sum(Function(c) c.Saldo)
         Dim id As Integer
         If saldo <= 0 OrElse Not Integer.TryParse(numero, id) Then Return Nothing
-        Return New Modelo.CreditoCliente With {.ID = id, .Valor = saldo}
+        Return New Modelo.CreditoCliente With {.ID = id, .Valor = saldo, .Origem = numero}
     End Function
 
     Public ReadOnly Property ValorSelecionado As Decimal

@@ -487,7 +487,7 @@ Partial Public Class frmVendasCaixaFechamento
         End Using
         If mListaCartoesPresente Is Nothing Then mListaCartoesPresente = New List(Of CartaoPresente)
         Dim restante = valor
-        For Each cartao In cartoes.SelectMany(Function(c) frmControleCreditoBaixar.BuscarCartoesPresente(CStr(c.ID)))
+        For Each cartao In cartoes.SelectMany(Function(c) frmControleCreditoBaixar.BuscarCartoesPresente(c.Origem))
             Dim utilizado = Math.Min(cartao.Saldo, restante)
             If utilizado <= 0 Then Exit For
             cartao.ValorUtilizado += utilizado

@@ -116,6 +116,30 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub AtualizarCadastrosDoF9NoMariaDBMantemMercadoriasEClientes()
+        Dim sefaz = PrepararGerenciadorNFCe()
+        Dim mercadoria = SentarMercadoria(10D)
+        Dim contar = Function() (ControleFactory(Of Mercadoria).GetLocal().BuscarTodos().Count, ControleFactory(Of Cliente).GetLocal().BuscarTodos().Count)
+        Dim antes = contar()
+        Try
+            Dim mensagens = NoGerenciadorNFCe(Sub(principal) Tecla(principal, Keys.F9),
+                                              Sub(janela)
+                                                  If TypeOf janela IsNot frmNFCeApi Then Return
+                                                  DirectCast(janela, frmNFCeApi).btnAtualizarCadastros.PerformClick()
+                                                  Do While frmPrincipal.atualizarCadastrosThread.IsAlive
+                                                      Application.DoEvents()
+                                                  Loop
+                                              End Sub)
+
+            Assert.Contains(mensagens, Function(m) m.Contains("Atualização dos cadastros concluída."))
+            Assert.Equal(antes, contar())
+            Assert.NotNull(ControleFactory(Of Mercadoria).GetLocal().BuscarById(mercadoria.ID))
+        Finally
+            EncerrarNFCe(sefaz)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelarPelasAcoesDaNotaCancelaNaSefazEAVenda()
         Dim sefaz = PrepararGerenciadorNFCe()
         Dim mensagens As List(Of String) = Nothing

@@ -79,6 +79,13 @@ Public Class CacheUtil
             Return False
         End If
 
+        ' On MySql the local and the server connection name one database (006's
+        ' StringConexaoFactory): there is nothing to copy, and the steps below would empty it.
+        If StringConexaoFactory.GetDefaultStringConnectionLocal() = StringConexaoFactory.GetDefaultStringConnectionRemoto() Then
+            AtualizarAutoCompletesCache()
+            Return True
+        End If
+
         Dim vErrors As Int16 = 0
         If Not GetRepositorio().AtualizarEstoque() Then vErrors += 1
         If Not GetRepositorio().AtualizarEstoqueLojas Then vErrors += 1

@@ -100,12 +100,9 @@ namespace Mireria.ApiFiscalNFeManager.Util
                 smtp = null;
                 try
                 {
-                    if (anexos.Count > 0)
-                    {
-                        // The FullName of anexos[0] is passed as a directory path. A failed delete
-                        // is only logged, and true is still returned.
-                        Directory.Delete(new FileInfo(anexos[0]).FullName, true);
-                    }
+                    // The sent attachments (temporary files) are deleted. A failed delete is
+                    // only logged, and true is still returned.
+                    anexos.ForEach(File.Delete);
                 }
                 catch (Exception ex)
                 {

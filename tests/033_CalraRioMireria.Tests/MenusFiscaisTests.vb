@@ -116,6 +116,49 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub CertificadoSalvoNasConfiguracoesQueOPrincipalAbreGravaSuaValidade()
+        Dim arquivo = Path.Combine(Informacoes.PastaExecutavel(), "Data", "teste-a1.pfx")
+        Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .CNPJ = "11222333000181"}
+        MireriaConfig.NFCe_Ativado = True
+        MireriaConfig.NFCe_IsCertificateCloud = False
+        MireriaConfig.NFCe_CNPJ = "11222333000181"
+        MireriaConfig.NFCe_CSC = ""
+        MireriaConfig.NFCe_CertificadoArquivo = ""
+        MireriaConfig.NFCe_CertificadoDiasParaExpirar = 30
+        MireriaConfig.NFCe_X509CertificadoValidade = Nothing
+        Dim abertas As New List(Of Type)
+        Try
+            Using principal As New frmPrincipal
+                ComDialogos(Sub()
+                                principal.Show()
+                                Application.DoEvents()
+                            End Sub,
+                            Sub(janela)
+                                If TypeOf janela Is frmPrincipal Then Return
+                                abertas.Add(janela.GetType())
+                                Dim config = TryCast(janela, Visao.Configuracoes.frmConfig)
+                                If config Is Nothing Then
+                                    janela.Close()
+                                    Return
+                                End If
+                                config.txtCSC.Text = "CSC0000000000001"
+                                config.txtOrdemCSC.Text = "1"
+                                config.txtCertificadoArquivo.Text = arquivo
+                                config.txtCertificadoSenha.Text = "teste"
+                                config.btnSalvar.PerformClick()
+                            End Sub)
+                Assert.False(principal.tblLayoutDadosCertificado.Visible)
+            End Using
+        Finally
+            MireriaConfig.NFCe_Ativado = False
+            MireriaConfig.NFCe_CertificadoArquivo = ""
+        End Try
+
+        Assert.Equal({GetType(Visao.Configuracoes.frmConfig)}, abertas)
+        Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(arquivo, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
+    End Sub
+
+    <Fact>
     Public Sub ReimpressaoDoCfeRefazOCupomDaVendaGuardada()
         PrepararCaixa()
         MireriaConfig.NFCe_Impressora = "PDF"

@@ -79,8 +79,8 @@ Public Class frmConfig
         If Not LerNumero(txtSerie, "a série", serie) OrElse Not LerNumero(txtNumero, "o número da próxima NFC-e", numero) OrElse Not LerNumero(txtOrdemCSC, "o ID do CSC", ordemCSC) Then
             Return False
         End If
-        If Not String.IsNullOrEmpty(txtCertificadoArquivo.Text) AndAlso
-            CertificateCloud.CertificateCloudInfoController.GetCertificateCurrent(txtCertificadoArquivo.Text, txtCertificadoSenha.Text) Is Nothing Then
+        Dim certificado = CertificateCloud.CertificateCloudInfoController.GetCertificateCurrent(txtCertificadoArquivo.Text, txtCertificadoSenha.Text)
+        If Not String.IsNullOrEmpty(txtCertificadoArquivo.Text) AndAlso certificado Is Nothing Then
             MessageBox.Show(Me, "Não foi possível abrir o certificado digital com a senha informada.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtCertificadoSenha.Focus()
             Return False
@@ -97,6 +97,14 @@ Public Class frmConfig
         MireriaConfig.NFCe_Certificado = cbCertificado.Text
         MireriaConfig.NFCe_CertificadoArquivo = txtCertificadoArquivo.Text
         MireriaConfig.NFCe_CertificadoSenha = txtCertificadoSenha.Text
+        ' The validity the start's expiry warning follows: the file's certificate, else the one
+        ' installed under the subject.
+        Try
+            certificado = If(certificado, MireriaConfig.NFCe_X509Certificado)
+            If certificado IsNot Nothing Then MireriaConfig.NFCe_X509CertificadoValidade = certificado.NotAfter
+        Catch ex As Exception
+            LogException.Main(ex, "", True)
+        End Try
         Return True
     End Function
 

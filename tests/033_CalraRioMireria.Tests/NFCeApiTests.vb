@@ -90,7 +90,6 @@ Partial Public Class InicioTests
         Try
             Dim venda = VenderPeloPrincipal(SentarMercadoria(10D), mensagens)
             Assert.Equal("999", venda.NFCe_cStat)
-            MireriaConfig.NFCe_TipoEmissao = 1
 
             Dim pendentes As New List(Of StatusNFCe)
             mensagens = NoGerenciadorNFCe(Sub(principal) Clicar(principal.btnNFCePendente),
@@ -109,6 +108,10 @@ Partial Public Class InicioTests
             Assert.Equal(venda.NFCe_Chave, enviada.NFCe_Chave)
             Assert.False(String.IsNullOrEmpty(enviada.NFCe_Protocolo))
             Assert.Empty(Utils.NFCeUtils.GetNotasPendentes())
+            ' With SEFAZ answering the till has left contingency: the next sale goes out in normal emission.
+            Dim seguinte = VenderPeloPrincipal(SentarMercadoria(10D), mensagens)
+            Assert.Equal("100", seguinte.NFCe_cStat)
+            Assert.Equal(1, seguinte.NFCe_TipoEmissao)
         Finally
             MireriaConfig.NFCe_TipoEmissao = 1
             EncerrarNFCe(sefaz)

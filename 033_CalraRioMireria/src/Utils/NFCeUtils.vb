@@ -207,6 +207,9 @@ Namespace Utils
                 If retorno.DataHoraRetornoSucesso.HasValue Then pedido.NFCe_Data = retorno.DataHoraRetornoSucesso.Value.ToString("yyyy-MM-ddTHH:mm:sszzz")
                 pedido.NFCe_MsgErro = String.Empty
                 controle.Atualizar(pedido)
+                ' SEFAZ answers again: the till leaves contingency for normal emission (as 003's
+                ' send form does, MudarParaEnvioNormal).
+                MireriaConfig.NFCe_TipoEmissao = 1
                 Return retorno.MensagemSucesso
             End If
             Dim motivo = String.Join(" ", If(retorno.ListaErros, New List(Of NFeManager.Integracao.Models.Erro)).Select(Function(e) e.Descricao))

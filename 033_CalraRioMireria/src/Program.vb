@@ -28,7 +28,7 @@ Public Class Program
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
         ' Read before anything touches the settings, which makes the file.
-        Dim semConfiguracao As Boolean = Not IO.File.Exists(ProvedorConfiguracao.PATH)
+        Dim semConfiguracao As Boolean = PrimeiroUsoPendente()
         My.Application.IniciarAplicacao(Environment.GetCommandLineArgs().Skip(1).ToArray())
         Try
             Using splash As New frmSplashWorker
@@ -75,6 +75,21 @@ Public Class Program
     End Sub
 
     ''' <summary>
+    ''' Beside the settings file while the first-run setup has set nothing (dismissed, or its import
+    ''' or clone not done): the file the start writes then holds only the defaults.
+    ''' </summary>
+    Private Shared ReadOnly Property ArquivoPrimeiroUsoPendente As String
+        Get
+            Return ProvedorConfiguracao.PATH & ".primeiro-uso"
+        End Get
+    End Property
+
+    ''' <summary>The start offers the first-run setup: no settings file yet, or a setup that set nothing.</summary>
+    Public Shared Function PrimeiroUsoPendente() As Boolean
+        Return Not IO.File.Exists(ProvedorConfiguracao.PATH) OrElse IO.File.Exists(ArquivoPrimeiroUsoPendente)
+    End Function
+
+    ''' <summary>
     ''' First start of a terminal with no settings file: frmConfiguracaoInicial offers to clone the
     ''' configuration of another terminal kept on the server, or to import a settings file.
     ''' </summary>
@@ -87,7 +102,11 @@ Public Class Program
             LogException.Main(ex, "", False)
         End Try
         Using frm As New frmConfiguracaoInicial(lista)
-            frm.ShowDialog()
+            If frm.ShowDialog() <> DialogResult.OK Then
+                IO.File.WriteAllText(ArquivoPrimeiroUsoPendente, String.Empty)
+            Else
+                IO.File.Delete(ArquivoPrimeiroUsoPendente)
+            End If
         End Using
     End Sub
 End Class

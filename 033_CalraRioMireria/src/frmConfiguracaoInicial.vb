@@ -12,14 +12,14 @@ Public Class frmConfiguracaoInicial
     Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
 
         ' --> config inicial para apenas clonar
+        ' OK only when a configuration was cloned or imported; No (as dismissed) when that was
+        ' cancelled or refused.
         If rbClonarConfiguracao.Checked Then
-            Me.ClonarConfiguracao()
-            Me.DialogResult = DialogResult.OK
+            Me.DialogResult = If(Me.ClonarConfiguracao(), DialogResult.OK, DialogResult.No)
         End If
 
         If rbImportarConfiguracaoXML.Checked Then
-            Me.ImportarXML()
-            Me.DialogResult = DialogResult.OK
+            Me.DialogResult = If(Me.ImportarXML(), DialogResult.OK, DialogResult.No)
         End If
 
         If rbNovaConfiguracao.Checked Then
@@ -50,20 +50,15 @@ Public Class frmConfiguracaoInicial
 
     Private Sub frmConfiguracaoInicial_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        If IsNothing(Me.listaConfiguracoes) Then
+        If IsNothing(Me.listaConfiguracoes) OrElse Me.listaConfiguracoes.Count = 0 Then
 
             rbClonarConfiguracao.Enabled = False
             ' Clone starts checked in the designer, so the selection moves to XML import when
-            ' there is no list.
+            ' there is no other configuration.
             rbImportarConfiguracaoXML.Checked = True
 
             Exit Sub
 
-        End If
-
-        If Me.listaConfiguracoes.Count = 0 Then
-            rbClonarConfiguracao.Enabled = False
-            Exit Sub
         End If
 
     End Sub
@@ -76,25 +71,26 @@ Public Class frmConfiguracaoInicial
 
     End Sub
 
-    Private Sub ImportarXML()
+    Private Function ImportarXML() As Boolean
 
-        Visao.ConfiguracaoInicial.ConfiguracaoInicialUtils.ImportarConfiguracaoXML()
+        Return Visao.ConfiguracaoInicial.ConfiguracaoInicialUtils.ImportarConfiguracaoXML()
 
-    End Sub
+    End Function
 
-    Private Sub ClonarConfiguracao()
+    Private Function ClonarConfiguracao() As Boolean
 
-        ' Reached only with a non-null list, because Load moves the selection off cloning when the
-        ' list is Nothing.
+        ' Reached only with a non-empty list, because Load moves the selection off cloning when
+        ' there is none.
         Dim lista = Me.GetConfiguracoes(listaConfiguracoes)
         Dim frm As New frmConfiguracaoInicialListaConfiguracoes(lista)
 
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Visao.ConfiguracaoInicial.ConfiguracaoInicialUtils.ClonarConfiguracao(frm.Configuracao)
+            Return Visao.ConfiguracaoInicial.ConfiguracaoInicialUtils.ClonarConfiguracao(frm.Configuracao)
         End If
 
+        Return False
 
-    End Sub
+    End Function
 
     Private Function GetConfiguracoes(lista As List(Of ECFConfig)) As List(Of ViewModels.Configuracao.ConfiguracaoInicial.LinhaListaConfiguracaoInicial)
         Return lista.Select(Function(e) New ViewModels.Configuracao.ConfiguracaoInicial.LinhaListaConfiguracaoInicial(e)).ToList

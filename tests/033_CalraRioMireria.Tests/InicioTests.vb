@@ -152,12 +152,62 @@ Public Class InicioTests
 
     <Fact>
     Public Sub SemConfiguracaoOPrimeiroUsoSoOfereceImportarQuandoNaoHaConfiguracoesNoServidor()
-        Using frm As New frmConfiguracaoInicial(Nothing)
-            frm.Show()
-            Application.DoEvents()
-            Assert.False(frm.rbClonarConfiguracao.Enabled)
-            Assert.True(frm.rbImportarConfiguracaoXML.Checked)
-        End Using
+        ' No server (Nothing), or a server with no other terminal's configuration (empty).
+        For Each lista In {Nothing, New List(Of ECFConfig)}
+            Using frm As New frmConfiguracaoInicial(lista)
+                frm.Show()
+                Application.DoEvents()
+                Assert.False(frm.rbClonarConfiguracao.Enabled)
+                Assert.True(frm.rbImportarConfiguracaoXML.Checked)
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The start's first-run setup (no other terminal's configuration on the server): Sim imports
+    ''' the file chosen in the file dialog; with the dialog cancelled nothing is set, and the next
+    ''' start offers the setup again.
+    ''' </summary>
+    <Fact>
+    Public Sub PrimeiroUsoImportaOArquivoEOCanceladoEOferecidoNaProximaPartida()
+        Dim arquivo = IO.Path.Combine(Pasta, "importar.xml")
+        IO.Directory.CreateDirectory(Pasta)
+        MireriaConfig.Email_Assunto = "IMPORTADO"
+        IO.File.Copy(ProvedorConfiguracao.PATH, arquivo, True)
+        MireriaConfig.Email_Assunto = "LOCAL"
+        Dim escolher As String = Nothing
+        Dim setup = Sub(janela As Form)
+                        Dim frm = TryCast(janela, frmConfiguracaoInicial)
+                        If frm Is Nothing Then Return
+                        Assert.True(frm.rbImportarConfiguracaoXML.Checked)
+                        If escolher IsNot Nothing Then EscolherArquivo(escolher)
+                        frm.btnConfirmar.PerformClick()
+                    End Sub
+
+        ' The file dialog closed (cancelled), as the toolkit's windows are answered.
+        ComDialogos(Sub() Program.ConfigurarPrimeiroUso(), setup)
+        Assert.Equal("LOCAL", MireriaConfig.Email_Assunto)
+        Assert.True(Program.PrimeiroUsoPendente())
+
+        escolher = arquivo
+        ComDialogos(Sub() Program.ConfigurarPrimeiroUso(), setup)
+        Assert.Equal("IMPORTADO", MireriaConfig.Email_Assunto)
+        Assert.False(Program.PrimeiroUsoPendente())
+    End Sub
+
+    ''' <summary>Types the path into the toolkit's file dialog, when it opens, and presses its Open button.</summary>
+    Private Shared Sub EscolherArquivo(caminho As String)
+        Dim campo = Function(objeto As Object, tipo As Type, nome As String) tipo.GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objeto)
+        Dim relogio As New Timer With {.Interval = 10}
+        AddHandler relogio.Tick, Sub()
+                                     Dim dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                     If dialogo Is Nothing Then Return
+                                     relogio.Dispose()
+                                     Dim arquivos = DirectCast(campo(dialogo, dialogo.GetType(), "owner"), FileDialog)
+                                     DirectCast(campo(arquivos, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = caminho
+                                     DirectCast(campo(arquivos, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+                                 End Sub
+        relogio.Start()
     End Sub
 
     <Fact>

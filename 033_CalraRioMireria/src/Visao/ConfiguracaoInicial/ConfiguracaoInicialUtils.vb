@@ -10,21 +10,25 @@ Namespace Visao.ConfiguracaoInicial
 ''' </summary>
 Public Class ConfiguracaoInicialUtils
 
-    Public Shared Sub ImportarConfiguracaoXML()
+    ''' <summary>True when a settings file was chosen and copied in.</summary>
+    Public Shared Function ImportarConfiguracaoXML() As Boolean
         Using dialogo As New OpenFileDialog With {.Filter = "Configuração (*.xml)|*.xml", .Title = "Importar configuração"}
-            If dialogo.ShowDialog() <> DialogResult.OK Then Exit Sub
+            If dialogo.ShowDialog() <> DialogResult.OK Then Return False
             IO.File.Copy(dialogo.FileName, ProvedorConfiguracao.PATH, True)
         End Using
         Call New MireriaConfig().Reload()
-    End Sub
+        Return True
+    End Function
 
-    Public Shared Sub ClonarConfiguracao(configuracao As ECFConfig)
-        If String.IsNullOrEmpty(configuracao?.PDVConfig) Then Exit Sub
+    ''' <summary>True when the configuration held settings and they were copied.</summary>
+    Public Shared Function ClonarConfiguracao(configuracao As ECFConfig) As Boolean
+        If String.IsNullOrEmpty(configuracao?.PDVConfig) Then Return False
         ' The settings are saved once, when the switch is turned off after the copy.
         Dim mireriaConfig As New MireriaConfig With {.DoNotRaisePropertyChanged = True}
         JsonConvert.PopulateObject(configuracao.PDVConfig, mireriaConfig)
         mireriaConfig.DoNotRaisePropertyChanged = False
-    End Sub
+        Return True
+    End Function
 
 End Class
 End Namespace

@@ -269,6 +269,9 @@ Partial Public Class frmBarDelivery
     Private mUltimoItens As New List(Of PedidoItem)
 
     Private Sub frmBarDelivery_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Under Mono the transparent gbIdentificacao, last in pnLancamento's order (the back), is
+        ' stacked over the phone, client, address and reference boxes (as frmNFCeApi's pnContent).
+        pnLancamento.Controls.Cast(Of Control)().Reverse().ToList().ForEach(Sub(controle) controle.BringToFront())
         listaAtendentes = DataManager.Util.ControleFactory(Of Vendedor).GetLocal.BuscarTodos()
         ' The deliverers are the staff of function 2, as frmBarDeliveryConfirmar offers them.
         Dim entregadores As New List(Of Vendedor) From {New Vendedor With {.ID = 0, .Nome = String.Empty}}

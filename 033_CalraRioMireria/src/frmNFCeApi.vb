@@ -91,6 +91,10 @@ Partial Public Class frmNFCeApi
 
     ''' <summary>The day's notes of the terminal's series; the pending ones when the form was opened on them.</summary>
     Private Sub frmNFCeApi_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Under Mono the transparent pnContent, last in the designer's order (the back), is stacked
+        ' over the grid, the title bar and the functions' box, and Mono restacks a control only when
+        ' its index changes: the children are brought to the front in their own order.
+        Controls.Cast(Of Control)().Reverse().ToList().ForEach(Sub(controle) controle.BringToFront())
         dtDe.Value = Date.Today
         dtAte.Value = Date.Today
         txtSerie.Text = CStr(MireriaConfig.NFCe_Serie)

@@ -350,13 +350,18 @@ namespace Mireria.ApiFiscalNFeManager.Tests
                 var mail = new Util.Mail();
 
                 Assert.False(mail.EnviarEmail(string.Empty, "Segue a NFC-e", "1001", new List<string>(), "EMPRESA TESTE"));
-                Assert.True(mail.EnviarEmail("cliente@exemplo.com.br", "Segue a NFC-e", "1001", new List<string>(), "EMPRESA TESTE"));
+                // The note's XML goes as an attachment, a temporary file deleted after the send.
+                var anexo = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + "-nfce.xml");
+                File.WriteAllText(anexo, "<NFe/>");
+                Assert.True(mail.EnviarEmail("cliente@exemplo.com.br", "Segue a NFC-e", "1001", new List<string> { anexo }, "EMPRESA TESTE"));
+                Assert.False(File.Exists(anexo));
 
                 var mensagem = Assert.Single(smtp.Mensagens);
                 Assert.Equal(new[] { "cliente@exemplo.com.br" }, mensagem.Para);
                 Assert.Contains("caixa@empresa-teste.com.br", mensagem.De);
                 Assert.Contains("Subject: NFC-e EMPRESA TESTE", mensagem.Dados);
                 Assert.Contains("Segue a NFC-e", mensagem.Dados);
+                Assert.Contains(Path.GetFileName(anexo), mensagem.Dados);
             }
         }
 

@@ -71,31 +71,46 @@ Partial Public Class InicioTests
         Assert.Matches("RESUMO DE VENDAS[\s\S]*RELATORIO FECHADO", File.ReadAllText(Path.Combine(pasta, "ecf.txt")))
     End Sub
 
-    <Fact>
-    Public Sub CertificadoPertoDeVencerAvisaETrocadoNasConfiguracoesPassaAValerONovo()
-        Dim arquivo = Path.Combine(Informacoes.PastaExecutavel(), "Data", "teste-a1.pfx")
+    Private Shared ReadOnly Property CertificadoTeste As String
+        Get
+            Return Path.Combine(Informacoes.PastaExecutavel(), "Data", "teste-a1.pfx")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' NFC-e on for a store of the issuer's CNPJ, with the CSC and certificate validity given and no
+    ''' certificate file; answers the main window's responder: it records the windows opened, closes
+    ''' all but frmConfig, where it saves the CSC and 016's test certificate.
+    ''' </summary>
+    Private Shared Function PrepararCertificadoNFCe(csc As String, validade As Date, abertas As List(Of Type)) As Action(Of Form)
         Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .CNPJ = "11222333000181"}
         MireriaConfig.NFCe_Ativado = True
         MireriaConfig.NFCe_IsCertificateCloud = False
         MireriaConfig.NFCe_CNPJ = "11222333000181"
-        MireriaConfig.NFCe_CSC = "CSC0000000000001"
+        MireriaConfig.NFCe_CSC = csc
         MireriaConfig.NFCe_OrdemCSC = "000001"
         MireriaConfig.NFCe_CertificadoArquivo = ""
         MireriaConfig.NFCe_CertificadoDiasParaExpirar = 30
-        MireriaConfig.NFCe_X509CertificadoValidade = Date.Now.AddDays(5)
+        MireriaConfig.NFCe_X509CertificadoValidade = validade
+        Return Sub(janela As Form)
+                   If TypeOf janela Is frmPrincipal Then Return
+                   abertas.Add(janela.GetType())
+                   Dim config = TryCast(janela, Visao.Configuracoes.frmConfig)
+                   If config Is Nothing Then
+                       janela.Close()
+                       Return
+                   End If
+                   config.txtCSC.Text = "CSC0000000000001"
+                   config.txtCertificadoArquivo.Text = CertificadoTeste
+                   config.txtCertificadoSenha.Text = "teste"
+                   config.btnSalvar.PerformClick()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub CertificadoPertoDeVencerAvisaETrocadoNasConfiguracoesPassaAValerONovo()
         Dim abertas As New List(Of Type)
-        Dim responder = Sub(janela As Form)
-                            If TypeOf janela Is frmPrincipal Then Return
-                            abertas.Add(janela.GetType())
-                            Dim config = TryCast(janela, Visao.Configuracoes.frmConfig)
-                            If config Is Nothing Then
-                                janela.Close()
-                                Return
-                            End If
-                            config.txtCertificadoArquivo.Text = arquivo
-                            config.txtCertificadoSenha.Text = "teste"
-                            config.btnSalvar.PerformClick()
-                        End Sub
+        Dim responder = PrepararCertificadoNFCe("CSC0000000000001", Date.Now.AddDays(5), abertas)
         Try
             Using principal As New frmPrincipal
                 Assert.Empty(ComDialogos(Sub()
@@ -112,41 +127,20 @@ Partial Public Class InicioTests
         End Try
 
         Assert.Equal({GetType(frmCertificadoValidacao), GetType(Visao.Configuracoes.frmConfig)}, abertas)
-        Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(arquivo, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
+        Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(CertificadoTeste, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
     End Sub
 
+    ''' <summary>No CSC: the main window's Load opens the NFC-e settings; the certificate saved there gives the validity, and no expiry warning follows.</summary>
     <Fact>
     Public Sub CertificadoSalvoNasConfiguracoesQueOPrincipalAbreGravaSuaValidade()
-        Dim arquivo = Path.Combine(Informacoes.PastaExecutavel(), "Data", "teste-a1.pfx")
-        Sessao.EmpresaLogada = New Empresa With {.Nome = "LOJA", .CNPJ = "11222333000181"}
-        MireriaConfig.NFCe_Ativado = True
-        MireriaConfig.NFCe_IsCertificateCloud = False
-        MireriaConfig.NFCe_CNPJ = "11222333000181"
-        MireriaConfig.NFCe_CSC = ""
-        MireriaConfig.NFCe_CertificadoArquivo = ""
-        MireriaConfig.NFCe_CertificadoDiasParaExpirar = 30
-        MireriaConfig.NFCe_X509CertificadoValidade = Nothing
         Dim abertas As New List(Of Type)
+        Dim responder = PrepararCertificadoNFCe("", Nothing, abertas)
         Try
             Using principal As New frmPrincipal
                 ComDialogos(Sub()
                                 principal.Show()
                                 Application.DoEvents()
-                            End Sub,
-                            Sub(janela)
-                                If TypeOf janela Is frmPrincipal Then Return
-                                abertas.Add(janela.GetType())
-                                Dim config = TryCast(janela, Visao.Configuracoes.frmConfig)
-                                If config Is Nothing Then
-                                    janela.Close()
-                                    Return
-                                End If
-                                config.txtCSC.Text = "CSC0000000000001"
-                                config.txtOrdemCSC.Text = "1"
-                                config.txtCertificadoArquivo.Text = arquivo
-                                config.txtCertificadoSenha.Text = "teste"
-                                config.btnSalvar.PerformClick()
-                            End Sub)
+                            End Sub, responder)
                 Assert.False(principal.tblLayoutDadosCertificado.Visible)
             End Using
         Finally
@@ -155,7 +149,7 @@ Partial Public Class InicioTests
         End Try
 
         Assert.Equal({GetType(Visao.Configuracoes.frmConfig)}, abertas)
-        Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(arquivo, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
+        Assert.Equal(New Security.Cryptography.X509Certificates.X509Certificate2(CertificadoTeste, "teste").NotAfter, MireriaConfig.NFCe_X509CertificadoValidade)
     End Sub
 
     <Fact>

@@ -16,43 +16,76 @@ Imports TefUtil = CalraRio.Mireria.TEF.Util
 Partial Public Class InicioTests
 
     ''' <summary>
-    ''' F1 on the main window: the sale screen gets two products (2 x 5.00 and 7.50) and is closed (F3),
-    ''' the closing takes the total on the card box and F9; the card dialog pays on rede. A closing or
-    ''' sale left open then is left as the operator leaves it (ESC, then F10 cancels the sale).
-    ''' Answers the message boxes; aberta tells whether the closing stayed open after F9.
+    ''' F1 on the main window: the sale screen gets two products (2 x cafe and pao) and is closed (F3);
+    ''' every other window the program opens goes to responder until it answers True for it (the
+    ''' closing once the windows it opens first, the CPF question, are closed). A closing still open
+    ''' then is left (Voltar), the sale left open cancelled (F10), any other window still open closed.
+    ''' Answers the message boxes' texts.
+    ''' </summary>
+    Private Function VenderNoCaixaPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, responder As Func(Of Form, Boolean)) As List(Of String)
+        Dim atendidas As New HashSet(Of Form)
+        Using principal As New frmPrincipal
+            Return ComDialogos(Sub()
+                                   principal.Show()
+                                   Application.DoEvents()
+                                   Tecla(principal, Keys.F1)
+                               End Sub,
+                               Sub(janela)
+                                   ' The main window stays; the TEF's own windows are ComJanelas' to answer.
+                                   If TypeOf janela Is frmPrincipal OrElse janela.GetType().Assembly Is GetType(TEFApi.ITEF).Assembly Then Return
+                                   Dim fechamento = TryCast(janela, frmVendasCaixaFechamento)
+                                   If atendidas.Contains(janela) Then
+                                       ' A window still open once answered (an error kept it) is closed, so that the test fails instead of waiting.
+                                       janela.Close()
+                                       Return
+                                   End If
+                                   If fechamento IsNot Nothing AndAlso Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Modal AndAlso f IsNot janela AndAlso TypeOf f IsNot frmVendasCaixa) Then Return
+                                   If TypeOf janela Is frmVendasCaixa Then
+                                       atendidas.Add(janela)
+                                       Dim venda = DirectCast(janela, frmVendasCaixa)
+                                       DigitarCodigo(venda, "2*" & cafe.ID)
+                                       DigitarCodigo(venda, CStr(pao.ID))
+                                       Tecla(venda, Keys.F3)
+                                       If venda.Visible Then Tecla(venda, Keys.F10)
+                                   ElseIf responder(janela) Then
+                                       atendidas.Add(janela)
+                                       If fechamento IsNot Nothing AndAlso fechamento.Visible Then fechamento.btnVoltar.PerformClick()
+                                   End If
+                               End Sub)
+        End Using
+    End Function
+
+    ''' <summary>The closing paid with valor in the payment box and F9; the other windows left as they come.</summary>
+    Private Shared Function PagarNoFechamento(caixaPagamento As String, valor As String) As Func(Of Form, Boolean)
+        Return Function(janela)
+                   If TypeOf janela Is frmVendasCaixaFechamento Then
+                       Pagar(janela, caixaPagamento, valor)
+                       Teclar(janela, Keys.F9)
+                   End If
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>
+    ''' The sale of VenderNoCaixaPeloPrincipal (2 x 5.00 and 7.50) paid on the card box and F9; the
+    ''' card dialog pays on rede. aberta tells whether the closing stayed open after F9.
     ''' </summary>
     Private Function VenderNoTefPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, rede As String, ByRef aberta As Boolean) As List(Of String)
         Dim ficouAberta = False
-        Dim atendidas As New HashSet(Of Form)
-        Dim mensagens As List(Of String)
-        Using principal As New frmPrincipal
-            mensagens = ComDialogos(Sub()
-                                        principal.Show()
-                                        Application.DoEvents()
-                                        Tecla(principal, Keys.F1)
-                                    End Sub,
-                                    Sub(janela)
-                                        If Not atendidas.Add(janela) Then Return
-                                        If TypeOf janela Is frmVendasCaixa Then
-                                            Dim venda = DirectCast(janela, frmVendasCaixa)
-                                            DigitarCodigo(venda, "2*" & cafe.ID)
-                                            DigitarCodigo(venda, CStr(pao.ID))
-                                            Tecla(venda, Keys.F3)
-                                            If venda.Visible Then Tecla(venda, Keys.F10)
-                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                            Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
-                                            Pagar(fechamento, "_txtTEF", "17,50")
-                                            Teclar(fechamento, Keys.F9)
-                                            ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
-                                            If fechamento.Visible Then fechamento.btnVoltar.PerformClick()
-                                        ElseIf TypeOf janela Is frmVendasFecharCartoes Then
-                                            Dim cartoes = DirectCast(janela, frmVendasFecharCartoes)
-                                            cartoes.cbCartao.SelectedItem = rede
-                                            cartoes.btnPagar.PerformClick()
-                                            If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
-                                        End If
-                                    End Sub)
-        End Using
+        Dim mensagens = VenderNoCaixaPeloPrincipal(cafe, pao, Function(janela)
+                                                                  If TypeOf janela Is frmVendasCaixaFechamento Then
+                                                                      Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
+                                                                      Pagar(fechamento, "_txtTEF", "17,50")
+                                                                      Teclar(fechamento, Keys.F9)
+                                                                      ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
+                                                                  ElseIf TypeOf janela Is frmVendasFecharCartoes Then
+                                                                      Dim cartoes = DirectCast(janela, frmVendasFecharCartoes)
+                                                                      cartoes.cbCartao.SelectedItem = rede
+                                                                      cartoes.btnPagar.PerformClick()
+                                                                      If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
+                                                                  End If
+                                                                  Return True
+                                                              End Function)
         aberta = ficouAberta
         Return mensagens
     End Function
@@ -111,6 +144,33 @@ Partial Public Class InicioTests
             Assert.DoesNotContain(gerenciador.Requisicoes, Function(r) r("000-000") = "CNF")
         End Using
         Assert.Null(VendaDoProduto(cafe))
+    End Sub
+
+    ''' <summary>
+    ''' F1 on the main window with the interactive TEF (SiTef) on: the card typed in its window is
+    ''' approved, and the counter sale (no message of its own for the coupon) is saved with the card.
+    ''' </summary>
+    <Fact>
+    Public Sub VendaDoPrincipalNoCartaoAprovadoNoSiTefSalvaOPagamento()
+        PrepararVenda()
+        Dim impresso = PrepararCaixa()
+        PrepararTef()
+        Dim cafe = SentarMercadoria(10.5D)
+        Dim mensagens As List(Of String)
+        Try
+            mensagens = ComJanelas(Function() VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D), PagarNoFechamento("_txtTEF", "25,00")), Digitar({"1", "4111111111111111"}))
+        Finally
+            MireriaConfig.TEF_Interativo_Ativado = False
+            MireriaConfig.Modulos_TEFApi = False
+            TefUtil.SetCloseApi()
+        End Try
+
+        Assert.Empty(mensagens)
+        Dim cartao = PagamentosSalvos(VendaDoProduto(cafe)).Single()
+        Assert.Equal("CARTÃO", cartao("Descricao"))
+        Assert.Equal(25D, CDec(cartao("ValorPago")))
+        Assert.Equal("VISA", cartao("NomeCartao"))
+        Assert.Contains("VALOR R$ 25,00", File.ReadAllText(impresso))
     End Sub
 
     ''' <summary>

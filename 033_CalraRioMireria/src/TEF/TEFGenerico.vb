@@ -700,7 +700,7 @@ Namespace TEF
             Try
                 Dim mensagens As ArrayList = New ArrayList()
                 Dim msg As List(Of String) = New List(Of String)
-                msg = Sessao.MsgCupomFiscal.Split(vbCrLf).Where(Function(f) Len(f.ToString) > 2).ToList
+                msg = If(Sessao.MsgCupomFiscal, String.Empty).Split(vbCrLf).Where(Function(f) Len(f.ToString) > 2).ToList
                 TrataMensagem(msg)
                 If Sessao.MsgCupomFiscal = String.Empty Then
                     mensagens.Add(Informacoes.MD5 & Fiscal.ECF.STR_MSG_PADRAO)

@@ -500,7 +500,7 @@ Partial Public Class frmVendasCaixaFechamento
     Private Sub TEFApiExecutar(ByRef venda As Pedido)
         For Each pagamento In mListaPagamento.Where(Function(p) p.Tag IsNot Nothing AndAlso IsTransacaoTEFPedente(p)).ToList()
             Dim transacao As TransacaoTD = TEF.Util.ConverterTransacaoPaygoParaTransacaoTd(TEF.Util.GetTEFApi().Autorizar(pagamento.ValorPago, CStr(venda.NFCe_NRO)))
-            If transacao Is Nothing OrElse transacao.Status <> 0 Then
+            If transacao Is Nothing OrElse transacao.Status <> "0" Then
                 MessageBox.Show(Me, If(transacao?.TextoOperador, "Transação não aprovada."), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit For
             End If

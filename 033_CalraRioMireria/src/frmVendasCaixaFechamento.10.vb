@@ -105,6 +105,7 @@ Partial Public Class frmVendasCaixaFechamento
         venda.VendedorID = CInt(mCodigoVendedor)
         venda.Cliente = mCliente
         venda.ClienteID = If(mCliente Is Nothing, 0, mCliente.ID)
+        If mCliente IsNot Nothing Then venda.CNPJ_CPF = mCliente.CNPJ
         venda.CodigoIndicador = CInt(mIndicador)
         venda.ComissaoIndicador = mComissaoIndicador
         venda.EntregadorCodigo = CInt(mEntregadorCodigo)

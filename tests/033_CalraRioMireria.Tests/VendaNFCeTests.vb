@@ -170,6 +170,7 @@ Partial Public Class InicioTests
             Assert.Equal("100", venda.NFCe_cStat)
             Assert.Contains("<dest><CPF>52998224725</CPF>", venda.NFCe_XML)
             Assert.Equal("52998224725", venda.NFCe_Documento)
+            Assert.Equal("52998224725", venda.CNPJ_CPF)
         Finally
             MireriaConfig.DesejaInformarCPF = False
             EncerrarNFCe(sefaz)

@@ -134,7 +134,6 @@ Partial Public Class frmVendasCaixaFechamento
         venda.ValorAcrescimoItens = mValorAcrescimo
         venda.ValorTroca = mValorTroca
         venda.Troco = If(mValorTroco > 0, mValorTroco, 0D)
-        If mCodigoCupomDescontoVendaMaisUtilizado <> String.Empty Then venda.DescontoCupom = mValorDesconto
 
         venda.Itens = If(vendaFiscal, mMercadorias, mMercadorias.ConvertAll(Function(item) CType(ClonadorItem(item), PedidoItem)))
         venda.ValorProd = venda.Itens.Sum(Function(i) i.NFCe_ValorProd)
@@ -612,21 +611,22 @@ Partial Public Class frmVendasCaixaFechamento
     ''' <summary>The VendaMais coupon (F11 or the coupon button): its discount goes into the discount boxes.</summary>
     Private Sub SetVendaMaisCupomDesconto()
         PreventEscape = True
-        Dim frm As New frmVendaMaisCupomDesconto(If(mCliente IsNot Nothing AndAlso mCliente.ID > 1, CStr(mCliente.ID), Nothing), CDbl(mValorSubTotal),
-                                                 Not mClienteSelecionado, mCodigoCupomDescontoVendaMaisUtilizado, mTipoDescontoVendaMais,
-                                                 mValorCupomDescontoVendaMais, mIdCupomDescontoVendaMaisResgatado)
-        Dim resultado = frm.ShowDialog(Me)
-        If frm.mCupomEstornado Then mIdCupomDescontoVendaMaisResgatado = Nothing
-        If resultado = DialogResult.OK Then
-            mCodigoCupomDescontoVendaMaisUtilizado = frm.mCodigoCupom
-            mTipoDescontoVendaMais = frm.mTipoDesconto
-            mValorCupomDescontoVendaMais = frm.mDescontoCupom
-        ElseIf frm.mCupomEstornado OrElse String.IsNullOrEmpty(frm.mCodigoCupom) Then
-            mCodigoCupomDescontoVendaMaisUtilizado = Nothing
-            mValorCupomDescontoVendaMais = 0
-        Else
-            Exit Sub
-        End If
+        Using frm As New frmVendaMaisCupomDesconto(If(mCliente IsNot Nothing AndAlso mCliente.ID > 1, CStr(mCliente.ID), Nothing), CDbl(mValorSubTotal),
+                                                   Not mClienteSelecionado, mCodigoCupomDescontoVendaMaisUtilizado, mTipoDescontoVendaMais,
+                                                   mValorCupomDescontoVendaMais, mIdCupomDescontoVendaMaisResgatado)
+            Dim resultado = frm.ShowDialog(Me)
+            If frm.mCupomEstornado Then mIdCupomDescontoVendaMaisResgatado = Nothing
+            If resultado = DialogResult.OK Then
+                mCodigoCupomDescontoVendaMaisUtilizado = frm.mCodigoCupom
+                mTipoDescontoVendaMais = frm.mTipoDesconto
+                mValorCupomDescontoVendaMais = frm.mDescontoCupom
+            ElseIf frm.mCupomEstornado OrElse String.IsNullOrEmpty(frm.mCodigoCupom) Then
+                mCodigoCupomDescontoVendaMaisUtilizado = Nothing
+                mValorCupomDescontoVendaMais = 0
+            Else
+                Exit Sub
+            End If
+        End Using
         If mTipoDescontoVendaMais = Enuns.TipoDesconto.PERCENTAGE Then
             txtDescPercentual.Text = mValorCupomDescontoVendaMais.ToString("F2")
             CalcularDescontoValor()

@@ -142,51 +142,48 @@ Partial Public Class InicioTests
         Assert.Equal(12.5, compra.Value)
     End Sub
 
+    ''' <summary>
+    ''' F1 on the main window, the closing's F11: the VendaMais coupon (10 %) discounts the sale once,
+    ''' on the saved sale and on the printer's coupon, and its redemption goes with the sale.
+    ''' </summary>
     <Fact>
-    Public Sub CupomVendaMaisDescontaEOResgateVaiComAVenda()
-        PrepararCaixa()
-        Dim pedido = PedidoDeDoisItens()
-        Dim resultado As DialogResult
+    Public Sub CupomVendaMaisDescontaUmaVezEOResgateVaiComAVenda()
+        PrepararVenda()
+        Dim impresso = PrepararCaixa()
+        Dim cafe = SentarMercadoria(10.5D)
 
         Using servidor = ServidorVendaMais()
             MireriaConfig.CupomDescontoVendaMais_Ativado = True
             Dim abertas As List(Of String)
             Try
-                abertas = Janelas(Sub()
-                                      Using frm = Abrir(pedido)
-                                          Teclar(frm, Keys.F11)
-                                          Assert.Equal("1,75", frm.txtDescValor.Text)
-                                          Assert.Equal("15,75", frm.lbTotal.Text)
-                                          Pagar(frm, "_txtDINHEIRO", "15,75")
-                                          Teclar(frm, Keys.F9)
-                                          resultado = frm.DialogResult
-                                      End Using
-                                  End Sub,
-                                  Function(janela)
-                                      Dim cupom = TryCast(janela, frmVendaMaisCupomDesconto)
-                                      If cupom Is Nothing Then Return False
-                                      If cupom.Tag Is Nothing Then
-                                          cupom.Tag = "respondida"
-                                          cupom.BeginInvoke(New Action(Sub()
-                                                                           cupom.txtCodigo.Text = "DEZ"
-                                                                           Clicar(cupom.btnAplicarOuRemoverCupom)
-                                                                           Clicar(cupom.btnAvancar)
-                                                                       End Sub))
-                                      End If
-                                      Return True
-                                  End Function)
+                abertas = VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D),
+                                                     Function(janela)
+                                                         If TypeOf janela Is frmVendasCaixaFechamento Then
+                                                             Dim frm = DirectCast(janela, frmVendasCaixaFechamento)
+                                                             Teclar(frm, Keys.F11)
+                                                             Pagar(frm, "_txtDINHEIRO", "22,50")
+                                                             Teclar(frm, Keys.F9)
+                                                         ElseIf TypeOf janela Is frmVendaMaisCupomDesconto Then
+                                                             Dim cupom = DirectCast(janela, frmVendaMaisCupomDesconto)
+                                                             cupom.txtCodigo.Text = "DEZ"
+                                                             Clicar(cupom.btnAplicarOuRemoverCupom)
+                                                             Clicar(cupom.btnAvancar)
+                                                         End If
+                                                         Return True
+                                                     End Function)
             Finally
                 MireriaConfig.CupomDescontoVendaMais_Ativado = False
             End Try
 
             Assert.Empty(abertas)
-            Assert.Equal(DialogResult.OK, resultado)
             Dim resgate = servidor.Resgates.Single()
-            Dim venda = VendaSalva(pedido)
-            Assert.Equal(15.75D, CDec(venda("ValorTotal")))
-            Assert.Equal(1.75D, CDec(venda("DescontoValor")))
-            Assert.Equal(1.75D, CDec(venda("DescontoCupom")))
+            Dim venda = VendaDoProduto(cafe)
+            Assert.Equal(22.5D, CDec(venda("ValorTotal")))
+            Assert.Equal(2.5D, CDec(venda("DescontoValor")))
             Assert.Equal(resgate("id").ToString(), venda("vendamais_cupomdesconto_id"))
+            Dim texto = IO.File.ReadAllText(impresso)
+            Assert.Contains("DESCONTO=2.50 ACRESCIMO=0.00 TOTAL=22.50", texto)
+            Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=22\.50 PAGO=22\.50 TROCO=0\.00", texto)
         End Using
     End Sub
 

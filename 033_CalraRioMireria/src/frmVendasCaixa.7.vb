@@ -375,11 +375,12 @@ Partial Public Class frmVendasCaixa
 
     ''' <summary>
     ''' The line's stored values that the list, the totals and the printer read (SubTotal,
-    ''' DescontoItem, PrecoCupomFiscal, QuantidadeTruncada), from its quantity and prices.
+    ''' DescontoItem, NFCe_ValorProd, PrecoCupomFiscal, QuantidadeTruncada), from its quantity and prices.
     ''' </summary>
     Private Shared Sub AtualizarTotalItem(item As PedidoItem)
         item.SubTotal = Math.Round(item.Quantidade * item.PrecoBruto, 2, MidpointRounding.AwayFromZero)
         item.DescontoItem = Math.Round(item.Quantidade * (item.PrecoBruto - item.Preco), 2, MidpointRounding.AwayFromZero)
+        item.NFCe_ValorProd = item.SubTotal
         If item.PrecoCupomFiscal = 0 Then item.PrecoCupomFiscal = item.PrecoBruto
         If item.QuantidadeTruncada = 0 Then item.QuantidadeTruncada = Math.Truncate(item.Quantidade * 1000) / 1000
     End Sub

@@ -336,30 +336,36 @@ Partial Public Class InicioTests
         Assert.Equal(5, CInt(venda("Mesa")))
     End Sub
 
-    ''' <summary>MEI: no fiscal document; the sale's non-fiscal receipt goes to the printer (the cups-pdf queue).</summary>
+    ''' <summary>
+    ''' MEI, from F1: no fiscal document; the sale's non-fiscal receipt goes to the printer (the cups-pdf
+    ''' queue) with the sale's total.
+    ''' </summary>
     <Fact>
-    Public Sub MeiImprimeOComprovanteNaoFiscal()
+    Public Sub MeiImprimeOComprovanteNaoFiscalComOTotalDaVenda()
+        PrepararVenda()
         PrepararCaixa()
         Dim empresa As New Empresa With {.Nome = "LOJA " & Guid.NewGuid().ToString("N").Substring(0, 8), .RazaoSocial = "LOJA MEI LTDA", .CNPJ = "11222333000181"}
         ControleFactory(Of Empresa).GetLocal().Inserir(empresa)
         Sessao.VendedorLogado.Loja = empresa.Nome
         MireriaConfig.MEI_Ativado = True
+        ECF.SetInstancia()
         MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
         MireriaConfig.PMPorta = "PDF"
-        Dim pedido = PedidoDeDoisItens()
+        Dim cafe = SentarMercadoria(10.5D)
         Dim antes = PdfsNaFila()
+        Dim abertas As List(Of String)
+        Try
+            abertas = VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D), PagarNoFechamento("_txtDINHEIRO", "25,00"))
+        Finally
+            MireriaConfig.MEI_Ativado = False
+            ECF.SetInstancia()
+        End Try
 
-        Dim abertas = Janelas(Sub()
-                                  Using frm = Abrir(pedido)
-                                      Pagar(frm, "_txtDINHEIRO", "17,50")
-                                      Teclar(frm, Keys.F9)
-                                  End Using
-                              End Sub)
-
-        MireriaConfig.MEI_Ativado = False
         Assert.Empty(abertas)
-        Assert.NotNull(VendaSalva(pedido))
-        Assert.NotEqual(0, NovosPdfs(antes))
+        Assert.NotNull(VendaDoProduto(cafe))
+        Dim recibo = ViaImpressa(antes, "Valor a Pagar")
+        Assert.Matches("Valor Total R\$\s+25,00", recibo)
+        Assert.Matches("Valor a Pagar R\$\s+25,00", recibo)
     End Sub
 
     ''' <summary>The PDFs in ~/PDF, where the cups "PDF" queue (cups-pdf) writes what it prints.</summary>

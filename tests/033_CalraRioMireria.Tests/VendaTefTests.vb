@@ -206,4 +206,54 @@ Partial Public Class InicioTests
         Assert.Null(VendaSalva(pedido))
     End Sub
 
+    ''' <summary>
+    ''' PayGo (the interactive TEF of that type) refusing the card: its window shows the refusal and is
+    ''' answered OK; the closing then tells and stays open.
+    ''' </summary>
+    <Fact>
+    Public Sub CartaoRecusadoNoPayGoDeixaOFechamentoAberto()
+        PrepararCaixa()
+        PrepararTef()
+        MireriaConfig.TEF_InterativoTipo = "PAYGO"
+        MireriaConfig.TEF_PaygoPdc = "123456"
+        Environment.SetEnvironmentVariable("PGWEBLIB_NEGAR", "1")
+        Dim pedido = PedidoDeDoisItens()
+        Dim recusa As String = Nothing
+        Dim abertas As List(Of String) = Nothing
+
+        Try
+            Using frm = Abrir(pedido)
+                Pagar(frm, "_txtTEF", "17,50")
+                abertas = Janelas(Sub() Teclar(frm, Keys.F9),
+                                  Function(janela)
+                                      If TypeOf janela Is Global.Mireria.TEF.TEFs.Paygoweb.CustomClasses.FrmMenu Then
+                                          Dim opcoes = Controle(Of ListBox)(janela, "lstOpcoes")
+                                          opcoes.SelectedIndex = opcoes.Items.IndexOf("CREDITO")
+                                          Controle(Of Button)(janela, "btnOk").PerformClick()
+                                      ElseIf TypeOf janela Is Global.Mireria.Api.TEF.TEFs.Paygoweb.Visao.FrmPaygoweb Then
+                                          Dim ok = Controle(Of Button)(janela, "btnOk")
+                                          If ok.Visible Then
+                                              recusa = Controle(Of Label)(janela, "lbResponse").Text
+                                              ok.PerformClick()
+                                          End If
+                                      Else
+                                          Return False
+                                      End If
+                                      Return True
+                                  End Function)
+                Assert.True(frm.btnFinalizar.Enabled)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PGWEBLIB_NEGAR", Nothing)
+            MireriaConfig.TEF_Interativo_Ativado = False
+            MireriaConfig.Modulos_TEFApi = False
+            TefUtil.SetCloseApi()
+            ECF.GetInstancia().CancelarCupom()
+        End Try
+
+        Assert.StartsWith("TRANSACAO NAO AUTORIZADA", recusa)
+        Assert.Equal({"Aviso: Transação não aprovada."}, abertas)
+        Assert.Null(VendaSalva(pedido))
+    End Sub
+
 End Class

@@ -410,36 +410,11 @@ Partial Public Class InicioTests
         Next
     End Sub
 
-    <Fact>
-    Public Sub CartaoNoTefAprovadoFechaAVendaComOComprovante()
-        Dim impresso = PrepararCaixa()
-        PrepararTef()
-        Dim pedido = PedidoDeDoisItens()
-        Dim resultado As DialogResult
-        Dim abertas As List(Of String) = Nothing
-
-        Try
-            Using frm = Abrir(pedido)
-                Pagar(frm, "_txtTEF", "17,50")
-                abertas = ComJanelas(Function() Janelas(Sub() Teclar(frm, Keys.F9)), Digitar({"1", "4111111111111111"}))
-                resultado = frm.DialogResult
-            End Using
-        Finally
-            MireriaConfig.TEF_Interativo_Ativado = False
-            MireriaConfig.Modulos_TEFApi = False
-            TefUtil.SetCloseApi()
-        End Try
-
-        Assert.Empty(abertas)
-        Assert.Equal(DialogResult.OK, resultado)
-        Dim cartao = PagamentosSalvos(VendaSalva(pedido)).Single()
-        Assert.Equal("VISA", cartao("NomeCartao"))
-        Assert.False(String.IsNullOrEmpty(cartao("NumeroDocumento").ToString()))
-        Dim texto = File.ReadAllText(impresso)
-        Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=17\.50 PAGO=17\.50", texto)
-        Assert.Contains("VALOR R$ 17,50", texto)
+    ''' <summary>The interactive TEF off again (the TEF discado of the till), its API dropped.</summary>
+    Private Shared Sub DesligarTef()
+        MireriaConfig.TEF_Interativo_Ativado = False
+        MireriaConfig.Modulos_TEFApi = False
+        TefUtil.SetCloseApi()
     End Sub
-
-
 
 End Class

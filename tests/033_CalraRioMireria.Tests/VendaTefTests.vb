@@ -160,9 +160,7 @@ Partial Public Class InicioTests
         Try
             mensagens = ComJanelas(Function() VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D), PagarNoFechamento("_txtTEF", "25,00")), Digitar({"1", "4111111111111111"}))
         Finally
-            MireriaConfig.TEF_Interativo_Ativado = False
-            MireriaConfig.Modulos_TEFApi = False
-            TefUtil.SetCloseApi()
+            DesligarTef()
         End Try
 
         Assert.Empty(mensagens)
@@ -170,7 +168,10 @@ Partial Public Class InicioTests
         Assert.Equal("CARTÃO", cartao("Descricao"))
         Assert.Equal(25D, CDec(cartao("ValorPago")))
         Assert.Equal("VISA", cartao("NomeCartao"))
-        Assert.Contains("VALOR R$ 25,00", File.ReadAllText(impresso))
+        Assert.False(String.IsNullOrEmpty(cartao("NumeroDocumento").ToString()))
+        Dim texto = File.ReadAllText(impresso)
+        Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=25\.00 PAGO=25\.00", texto)
+        Assert.Contains("VALOR R$ 25,00", texto)
     End Sub
 
     ''' <summary>
@@ -196,9 +197,7 @@ Partial Public Class InicioTests
                 Assert.True(frm.btnFinalizar.Enabled)
             End Using
         Finally
-            MireriaConfig.TEF_Interativo_Ativado = False
-            MireriaConfig.Modulos_TEFApi = False
-            TefUtil.SetCloseApi()
+            DesligarTef()
             ECF.GetInstancia().CancelarCupom()
         End Try
 
@@ -245,9 +244,7 @@ Partial Public Class InicioTests
             End Using
         Finally
             Environment.SetEnvironmentVariable("PGWEBLIB_NEGAR", Nothing)
-            MireriaConfig.TEF_Interativo_Ativado = False
-            MireriaConfig.Modulos_TEFApi = False
-            TefUtil.SetCloseApi()
+            DesligarTef()
             ECF.GetInstancia().CancelarCupom()
         End Try
 

@@ -105,6 +105,7 @@ Partial Public Class frmVendasCaixaFechamento
         venda.VendedorID = CInt(mCodigoVendedor)
         venda.Cliente = mCliente
         venda.ClienteID = If(mCliente Is Nothing, 0, mCliente.ID)
+        If mCliente IsNot Nothing Then venda.CNPJ_CPF = mCliente.CNPJ
         venda.CodigoIndicador = CInt(mIndicador)
         venda.ComissaoIndicador = mComissaoIndicador
         venda.EntregadorCodigo = CInt(mEntregadorCodigo)
@@ -133,7 +134,6 @@ Partial Public Class frmVendasCaixaFechamento
         venda.ValorAcrescimoItens = mValorAcrescimo
         venda.ValorTroca = mValorTroca
         venda.Troco = If(mValorTroco > 0, mValorTroco, 0D)
-        If mCodigoCupomDescontoVendaMaisUtilizado <> String.Empty Then venda.DescontoCupom = mValorDesconto
 
         venda.Itens = If(vendaFiscal, mMercadorias, mMercadorias.ConvertAll(Function(item) CType(ClonadorItem(item), PedidoItem)))
         venda.ValorProd = venda.Itens.Sum(Function(i) i.NFCe_ValorProd)
@@ -520,7 +520,7 @@ Partial Public Class frmVendasCaixaFechamento
     Private Sub TEFApiExecutar(ByRef venda As Pedido)
         For Each pagamento In mListaPagamento.Where(Function(p) p.Tag IsNot Nothing AndAlso IsTransacaoTEFPedente(p)).ToList()
             Dim transacao As TransacaoTD = TEF.Util.ConverterTransacaoPaygoParaTransacaoTd(TEF.Util.GetTEFApi().Autorizar(pagamento.ValorPago, CStr(venda.NFCe_NRO)))
-            If transacao Is Nothing OrElse transacao.Status <> 0 Then
+            If transacao Is Nothing OrElse transacao.Status <> "0" Then
                 MessageBox.Show(Me, If(transacao?.TextoOperador, "Transação não aprovada."), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit For
             End If
@@ -631,21 +631,22 @@ Partial Public Class frmVendasCaixaFechamento
     ''' <summary>The VendaMais coupon (F11 or the coupon button): its discount goes into the discount boxes.</summary>
     Private Sub SetVendaMaisCupomDesconto()
         PreventEscape = True
-        Dim frm As New frmVendaMaisCupomDesconto(If(mCliente IsNot Nothing AndAlso mCliente.ID > 1, CStr(mCliente.ID), Nothing), CDbl(mValorSubTotal),
-                                                 Not mClienteSelecionado, mCodigoCupomDescontoVendaMaisUtilizado, mTipoDescontoVendaMais,
-                                                 mValorCupomDescontoVendaMais, mIdCupomDescontoVendaMaisResgatado)
-        Dim resultado = frm.ShowDialog(Me)
-        If frm.mCupomEstornado Then mIdCupomDescontoVendaMaisResgatado = Nothing
-        If resultado = DialogResult.OK Then
-            mCodigoCupomDescontoVendaMaisUtilizado = frm.mCodigoCupom
-            mTipoDescontoVendaMais = frm.mTipoDesconto
-            mValorCupomDescontoVendaMais = frm.mDescontoCupom
-        ElseIf frm.mCupomEstornado OrElse String.IsNullOrEmpty(frm.mCodigoCupom) Then
-            mCodigoCupomDescontoVendaMaisUtilizado = Nothing
-            mValorCupomDescontoVendaMais = 0
-        Else
-            Exit Sub
-        End If
+        Using frm As New frmVendaMaisCupomDesconto(If(mCliente IsNot Nothing AndAlso mCliente.ID > 1, CStr(mCliente.ID), Nothing), CDbl(mValorSubTotal),
+                                                   Not mClienteSelecionado, mCodigoCupomDescontoVendaMaisUtilizado, mTipoDescontoVendaMais,
+                                                   mValorCupomDescontoVendaMais, mIdCupomDescontoVendaMaisResgatado)
+            Dim resultado = frm.ShowDialog(Me)
+            If frm.mCupomEstornado Then mIdCupomDescontoVendaMaisResgatado = Nothing
+            If resultado = DialogResult.OK Then
+                mCodigoCupomDescontoVendaMaisUtilizado = frm.mCodigoCupom
+                mTipoDescontoVendaMais = frm.mTipoDesconto
+                mValorCupomDescontoVendaMais = frm.mDescontoCupom
+            ElseIf frm.mCupomEstornado OrElse String.IsNullOrEmpty(frm.mCodigoCupom) Then
+                mCodigoCupomDescontoVendaMaisUtilizado = Nothing
+                mValorCupomDescontoVendaMais = 0
+            Else
+                Exit Sub
+            End If
+        End Using
         If mTipoDescontoVendaMais = Enuns.TipoDesconto.PERCENTAGE Then
             txtDescPercentual.Text = mValorCupomDescontoVendaMais.ToString("F2")
             CalcularDescontoValor()

@@ -315,6 +315,7 @@ namespace AutoUpdaterDotNET
             if (appCastStream != null)
             {
                 xmlDocument.Load(appCastStream);
+                webResponse.Close();
             }
             else
             {

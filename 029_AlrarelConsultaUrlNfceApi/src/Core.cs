@@ -54,7 +54,7 @@ namespace Alrarel.ConsultaUrlNfce.Api
                 Match nfeMatchSub = Regex.Match((qrcode.ToLower().Replace("consulta.nfce", "nfce.consulta")), pattern);
                 if (nfeMatchSub.Success)
                 {
-                    return nfeMatchSub.Value.Replace("//", "/");
+                    return Regex.Replace(nfeMatchSub.Value, "(?<!:)//", "/");
                 }
 
                 return nfeMatch.Value.Trim().Replace(".consulta.nfce", ".nfce.consulta");
@@ -119,7 +119,7 @@ namespace Alrarel.ConsultaUrlNfce.Api
             Match nfeMatch = Regex.Match((urlQrcode.ToLower().Replace("consulta.nfce", "nfce.consulta")), pattern);
             if (nfeMatch.Success)
             {
-                return nfeMatch.Value.Replace("//", "/");
+                return Regex.Replace(nfeMatch.Value, "(?<!:)//", "/");
             }
 
             return "";
@@ -141,7 +141,7 @@ namespace Alrarel.ConsultaUrlNfce.Api
 
             if (nfeMatch.Success)
             {
-                return nfeMatch.Value.Replace("//", "/");
+                return Regex.Replace(nfeMatch.Value, "(?<!:)//", "/");
             }
 
             return "";

@@ -69,11 +69,9 @@ namespace AutoUpdaterDotNET.Tests
                 Assert.Equal("abc123", AutoUpdater.MD5File);
 
                 Assert.Equal(false, Check(server.BaseUrl + "igual.xml"));
+                // A third check on the same server: the earlier ones gave back their connections.
+                Assert.Equal(false, Check(server.BaseUrl + "atualizacoes.xml"));
             }
-            // The check leaves its responses open, which holds this client's two connections to a
-            // server: the failing request gets a server of its own.
-            using (var empty = new UpdateServer())
-                Assert.Equal(false, Check(empty.BaseUrl + "atualizacoes.xml"));
         }
 
         [Theory]

@@ -75,5 +75,12 @@ namespace Alrarel.ConsultaUrlNfce.Api.Tests
             Consultar.BuscarURls("AC");
             Assert.Equal("http://www.sefaznet.ac.gov.br/nfce/qrcode?", Consultar.GetUrls("AC").UrlProducaoQrcode);
         }
+
+        [Fact]
+        public void QrCodeLink_GivesTheConsultationUrlWithItsScheme()
+        {
+            const string link = "https://hnfce.fazenda.mg.gov.br/portalnfce/sistema/qrcode.xhtml?p=31201212345678000190650010000000011000000010|2|2|1|ABC";
+            Assert.Equal("https://hnfce.fazenda.mg.gov.br/portalnfce/sistema/qrcode", Core.getURLConsultaByQRCode(link));
+        }
     }
 }

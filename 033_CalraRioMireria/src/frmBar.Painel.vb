@@ -358,7 +358,9 @@ Partial Public Class frmBar
             .Descricao = mercadoria.Descricao, .PrecoVendido = CDbl(If(mPrecoBalanca > 0, mPrecoBalanca, mercadoria.PrecoVenda)),
             .QuantidadeVendida = CDbl(quantidade), .Cobrar10 = Not mercadoria.NaoCobrarTaxaServico, .PercentualServico = Sessao.GetTaxaServico(),
             .AtendenteItem = CInt(atendenteID), .AtendenteItemNome = atendenteNome, .Observacao = observacao, .GUIDItem = If(guidItemOrigem, Guid.NewGuid.ToString),
-            .NaoAgrupar = naoAgrupar OrElse mercadoria.ConverterEmKg, .DataHoraRegistro = Date.Now, .Mercadoria = mercadoria}
+            .NaoAgrupar = naoAgrupar OrElse mercadoria.ConverterEmKg, .DataHoraRegistro = Date.Now, .Mercadoria = mercadoria,
+            .lancamento_guid = Guid.NewGuid.ToString}
+        Bar.Util.Util_RotinasBar.SetProximaSequencia(item)
         item.ID = GetControleMesaItem().Inserir(item)
         mesa.Itens.Add(item)
         mesa.DataHoraUltimoItem = Date.Now

@@ -388,8 +388,11 @@ Partial Public Class frmBarLancamento
             mesa.DataHoraUltimoItem = Date.Now
             GetControleMesa.Atualizar(mesa)
         End If
+        Dim lancamento = Guid.NewGuid.ToString
         For Each item In mListaItens
             item.IDMesa = numero
+            item.lancamento_guid = lancamento
+            Bar.Util.Util_RotinasBar.SetProximaSequencia(item, mListaItens)
             If String.IsNullOrEmpty(item.Observacao) AndAlso txtObsPedido.Text <> String.Empty Then item.Observacao = txtObsPedido.Text
             item.ID = GetControleMesaItem.Inserir(item)
             For Each acomp In If(item.Acompanhamentos, New List(Of MesaItemAcomp))

@@ -181,8 +181,11 @@ Partial Public Class frmBarTouchLancamento
         If nova Then GetControleMesa.Inserir(mesa, True) Else GetControleMesa.Atualizar(mesa)
 
         Dim itens = Conversao.MercadoriasToItens(novos, False)
+        Dim lancamento = Guid.NewGuid.ToString
         For Each item In itens
             item.IDMesa = mIDLancamento
+            item.lancamento_guid = lancamento
+            Bar.Util.Util_RotinasBar.SetProximaSequencia(item, itens)
             item.PercentualServico = Sessao.GetTaxaServico()
             item.ID = GetControleMesaItem.Inserir(item)
             For Each acomp In If(item.Acompanhamentos, New List(Of MesaItemAcomp))

@@ -287,16 +287,43 @@ Partial Public Class frmDeliveryManager
                         linhas.AddRange(JsonConvert.DeserializeObject(Of AiqFome.Api.Models.ResultDataModel(Of List(Of AiqFome.Api.Models.AiqFomeModels.ItemManagement.Item)))(itens.Data).data _
                                         .Select(Function(i) New Delivery.ViewModel.DeliveryCardapioAiqFomeGridRow(i)))
                     Next
-                    AbaCardapio(frm, "Aiqfome", linhas)
+                    Dim gradeAiqFome = AbaCardapio(frm, "Aiqfome", linhas)
+                    ' A click on the action column turns the item on or off at AiqFome.
+                    AddHandler gradeAiqFome.CellClick,
+                        Sub(s, ev)
+                            If ev.RowIndex < 0 OrElse gradeAiqFome.Columns(ev.ColumnIndex).DataPropertyName <> "Acoes" Then Return
+                            Dim linha = CType(gradeAiqFome.Rows(ev.RowIndex).DataBoundItem, Delivery.ViewModel.DeliveryCardapioAiqFomeGridRow)
+                            Try
+                                Verificar(mAiqFomeController.SetItemToggleStatus(linha.ProdutoBase.uuid))
+                                linha.ProdutoBase.is_block = Not linha.ProdutoBase.is_block
+                                gradeAiqFome.InvalidateRow(ev.RowIndex)
+                            Catch ex As Exception
+                                DeliveryUtils.ShowErro(ex, "")
+                            End Try
+                        End Sub
                 End If
                 If mUberEatsController IsNot Nothing Then
                     Dim menus = mUberEatsController.GetMenus()
                     Verificar(menus)
                     Dim cardapio = JsonConvert.DeserializeObject(Of UberEats.Api.Models.UberEatsModel.Menus.MenusRootModel)(menus.Data)
                     Dim agora = DateTimeOffset.UtcNow.ToUnixTimeSeconds()
-                    AbaCardapio(frm, "UberEats", cardapio.items.Select(Function(i) New Delivery.ViewModel.DeliveryCatalogoUberEatsGridRow(New Delivery.ViewModel.DeliveryUberEatsItemModel(i) With {
+                    Dim gradeUberEats = AbaCardapio(frm, "UberEats", cardapio.items.Select(Function(i) New Delivery.ViewModel.DeliveryCatalogoUberEatsGridRow(New Delivery.ViewModel.DeliveryUberEatsItemModel(i) With {
                         .CategoriaItem = cardapio.categories?.Where(Function(c) c.entities IsNot Nothing AndAlso c.entities.Any(Function(en) en.id = i.id)).Select(Function(c) c.title?.translations?.en).FirstOrDefault(),
                         .ItemAtivado = If(i.suspension_info?.suspension?.suspend_until, 0L) <= agora})).ToList())
+                    ' A click on the action column suspends the item at UberEats, or puts it back on line.
+                    AddHandler gradeUberEats.CellClick,
+                        Sub(s, ev)
+                            If ev.RowIndex < 0 OrElse gradeUberEats.Columns(ev.ColumnIndex).DataPropertyName <> "Acoes" Then Return
+                            Dim linha = CType(gradeUberEats.Rows(ev.RowIndex).DataBoundItem, Delivery.ViewModel.DeliveryCatalogoUberEatsGridRow)
+                            Try
+                                Verificar(mUberEatsController.SetProductStatus(If(linha.ProdutoBase.ItemAtivado, UberEats.Api.Enums.StatusDisponibilidade.PAUSED,
+                                                                                 UberEats.Api.Enums.StatusDisponibilidade.ONLINE), linha.ProdutoBase.id))
+                                linha.ProdutoBase.ItemAtivado = Not linha.ProdutoBase.ItemAtivado
+                                gradeUberEats.InvalidateRow(ev.RowIndex)
+                            Catch ex As Exception
+                                DeliveryUtils.ShowErro(ex, "")
+                            End Try
+                        End Sub
                 End If
                 frm.ShowDialog(Me)
             End Using
@@ -330,15 +357,16 @@ Partial Public Class frmDeliveryManager
         Return frm
     End Function
 
-    ''' <summary>A tab of the catalogue window with its rows bound to a grid as DeliveryUtils binds grid rows.</summary>
-    Private Shared Sub AbaCardapio(Of T As Class)(frm As Form, nome As String, linhas As List(Of T))
+    ''' <summary>A tab of the catalogue window with its rows bound to a grid as DeliveryUtils binds grid rows; the grid is returned.</summary>
+    Private Shared Function AbaCardapio(Of T As Class)(frm As Form, nome As String, linhas As List(Of T)) As DataGridView
         Dim grade As New DataGridView With {.Name = "grd" & nome, .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
                                             .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect}
         Dim pagina As New TabPage(nome)
         pagina.Controls.Add(grade)
         CType(frm.Controls("tabCardapios"), TabControl).TabPages.Add(pagina)
         DeliveryUtils.DataGridPopulate(grade, linhas)
-    End Sub
+        Return grade
+    End Function
 
 #End Region
 

@@ -212,6 +212,8 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub imgKDS_Click(sender As Object, e As EventArgs) Handles imgKDS.Click
+        ' The panel and its configuration read the sectors' KDS panels from BAR_SetoresImpressao: the sectors the program holds.
+        MireriaConfig.BAR_SetoresImpressao = JsonConvert.SerializeObject(DataManager.Util.ControleFactory(Of DataManager.Modelo.RestauranteSetor).GetLocal.BuscarTodos())
         Using tela As New KDS.frmKDSPainel(KDS.Service.CarregarPedidos())
             tela.ShowDialog(Me)
         End Using

@@ -128,6 +128,12 @@ Partial Public Class InicioTests
         MireriaConfig.BAR_HabilitarObservacao = False
         Dim cafe = SentarMercadoriaComCodigo(5D), pao = SentarMercadoriaComCodigo(7.5D)
         Dim numero = 800000 + New Random().Next(90000)
+        ' The tables' database at a version with the KDS order's columns (GUID, sequence).
+        Dim versao = Global.Mireria.DataManager.SQLCreator.VersaoBancoRestaurante
+        Global.Mireria.DataManager.SQLCreator.VersaoBancoRestaurante = 32
+        Dim configuracoes As New Global.Mireria.DataManager.Controle.ControleMesaConfig(StringConexaoFactory.GetDefaultStringConnectionMesas)
+        Dim configuracao = configuracoes.BuscarTodos().FirstOrDefault()
+        If configuracao Is Nothing Then configuracoes.Inserir(New MesaConfig With {.VersaoBanco = 32}) Else configuracao.VersaoBanco = 32 : configuracoes.Atualizar(configuracao)
         Try
             Using frm As New frmBarLancamento()
                 frm.Show()
@@ -167,6 +173,11 @@ Partial Public Class InicioTests
                 Dim mesa = New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero)
                 Assert.Equal(atendente.Nome, mesa.NomeAtendimento)
                 Assert.Equal({(cafe.ID, 2.0), (pao.ID, 1.0)}, mesa.Itens.OrderBy(Function(i) i.PrecoVendido).Select(Function(i) (i.CodigoMercadoria, i.QuantidadeVendida)))
+                ' The kitchen display shows the launch as one order of both items, numbered, at the time of the launch.
+                Dim pedido = KDS.Service.CarregarPedidos().Single(Function(p) p.Mesa = numero)
+                Assert.Equal(2, pedido.Itens.Count)
+                Assert.True(pedido.Sequencia > 0)
+                Assert.All(mesa.Itens, Sub(i) Assert.True(Math.Abs((i.DataHoraRegistro - Date.Now).TotalMinutes) < 5))
                 frm.txtID.Text = CStr(numero)
                 Tecla(frm.txtID, Keys.Enter)
                 Assert.Equal(2, frm.dgMercadoriasNaMesa.Rows.Count)
@@ -174,6 +185,7 @@ Partial Public Class InicioTests
             End Using
         Finally
             LiberarMesa(numero)
+            Global.Mireria.DataManager.SQLCreator.VersaoBancoRestaurante = versao
         End Try
     End Sub
 

@@ -166,12 +166,12 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
-    Public Sub TerceiraOpcaoDoMenuIFoodAbreALoja()
+    Public Sub MenuIFoodAbreALojaESalvaSeusHorarios()
         Dim dados As New JObject From {
             {"clientes", JArray.Parse("[{""clientId"":""YOUR_PROD_CLIENT_ID"",""clientSecret"":""YOUR_PROD_CLIENT_SECRET""}]")},
             {"autorizacoes", JArray.Parse("[{""authorizationCode"":""CODIGO-LOJA-1"",""authorizationCodeVerifier"":""VERIFICADOR-LOJA-1""}]")},
             {"motivosCancelamento", New JArray()}, {"pedidos", New JArray()},
-            {"lojas", JArray.Parse("[{""detalhes"":{""id"":""loja-1""},""status"":[{""operation"":""DELIVERY"",""available"":""false"",""state"":""CLOSED""}],""horarios"":[],""pausas"":[]}]")}}
+            {"lojas", JArray.Parse("[{""detalhes"":{""id"":""loja-1""},""status"":[{""operation"":""DELIVERY"",""available"":""false"",""state"":""CLOSED""}],""horarios"":[{""id"":""6f1c2b7e-0d4a-4c55-9a61-1b2c3d4e5f60"",""dayOfWeek"":""MONDAY"",""start"":""08:00:00"",""duration"":240}],""pausas"":[]}]")}}
         Dim arquivo = IO.Path.GetTempFileName()
         IO.File.WriteAllText(arquivo, dados.ToString())
         MireriaConfig.IFOOD_Homologacao = False
@@ -188,20 +188,34 @@ Partial Public Class InicioTests
                         Using menu As New Delivery.IfoodSuperIntegradoras.frmSuperIntegradoraMenu()
                             menu.Show()
                             Chamar(menu, "imgOpcaoTres_Click", menu, EventArgs.Empty)
+                            Chamar(menu, "imgOpcaoDois_Click", menu, EventArgs.Empty)
                         End Using
                     End Sub,
                     Function(janela)
+                        Dim horarios = TryCast(janela, Delivery.IfoodSuperIntegradoras.frmSuperIntegradoraHorarios)
+                        If horarios IsNot Nothing Then
+                            If horarios.Tag IsNot Nothing Then Return True
+                            horarios.Tag = "respondida"
+                            ' A shift changed and one added, then saved.
+                            Dim turnos = CType(horarios.gridHorarios.DataSource, ComponentModel.BindingList(Of IFood.API.IFoodModels.ShiftModel))
+                            turnos(0).Start = "10:00:00"
+                            turnos.Add(New IFood.API.IFoodModels.ShiftModel With {.DayOfWeek = "SATURDAY", .Start = "18:00:00", .Duration = 300})
+                            horarios.BeginInvoke(Sub() horarios.btnSalvar.PerformClick())
+                            Return True
+                        End If
                         If Not If(TextoMensagem(janela), "").StartsWith("Abrir a loja no iFood?") Then Return False
                         janela.DialogResult = DialogResult.Yes
                         Return True
                     End Function)
-                Assert.Equal({"Aviso: Loja aberta no iFood."}, mensagens)
+                Assert.Equal({"Aviso: Loja aberta no iFood.", "Aviso: Horários salvos."}, mensagens)
             Finally
                 MireriaConfig.IFOOD_Token = ""
             End Try
             Dim loja As New IFood.API.Controllers.ServiceController(New IFood.API.Models.ConfigModel With {.MerchantId = "loja-1", .AutorizationCode = "CODIGO-LOJA-1", .AutorizationCodeVerifier = "VERIFICADOR-LOJA-1"})
             loja.GetToken()
             Assert.Equal("true", CStr(JArray.Parse(loja.GetMerchantStatus().Data)(0)("available")))
+            Assert.Equal({"MONDAY 10:00:00 240", "SATURDAY 18:00:00 300"},
+                         JObject.Parse(loja.GetMerchantOpeningHours().Data)("shifts").Select(Function(t) $"{t("dayOfWeek")} {t("start")} {t("duration")}"))
         End Using
     End Sub
 

@@ -159,10 +159,18 @@ Partial Public Class InicioTests
     Public Sub CardapiosDasIntegracoesMostramOsProdutosDaLoja()
         PrepararDelivery()
         Dim grades As New Dictionary(Of String, List(Of String))
-        Using loja As New IFoodServer.ServidorIFood(Portas.Livre()), uber As New UberEatsServer.ServidorUberEats(Portas.Livre()), qx As New QuadeRixServer.ServidorQuadeRix(Portas.Livre())
+        Using loja As New IFoodServer.ServidorIFood(Portas.Livre()), uber As New UberEatsServer.ServidorUberEats(Portas.Livre()), qx As New QuadeRixServer.ServidorQuadeRix(Portas.Livre()),
+              servidorAiqFome As New AiqFomeServer.ServidorAiqFome(Portas.Livre())
             loja.Start()
             uber.Start()
             qx.Start()
+            servidorAiqFome.Start()
+            AiqFome.Api.Controller.ServiceController.UrlHomologacao = servidorAiqFome.Url
+            MireriaConfig.AiqFome_Ativado = True
+            MireriaConfig.AiqFome_AmbienteTeste = True
+            MireriaConfig.AiqFome_UserName = "pizzaria@teste.example"
+            MireriaConfig.AiqFome_Password = "senha123"
+            MireriaConfig.AiqFome_StoreId = "101"
             IFood.API.Controllers.ServiceController.URL_BASE = loja.Url
             MireriaConfig.IFOOD_Ativado = True
             MireriaConfig.IFOOD_Homologacao = False
@@ -187,6 +195,9 @@ Partial Public Class InicioTests
                     Function(janela)
                         If janela.Name <> "frmDeliveryCardapio" Then Return False
                         For Each grade In Todos(janela).OfType(Of DataGridView)()
+                            ' F6's action column turns the first item off at AiqFome and suspends it at UberEats.
+                            If grade.Name = "grdAiqfome" OrElse grade.Name = "grdUberEats" Then Chamar(grade, "OnCellClick", New DataGridViewCellEventArgs(grade.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.DataPropertyName = "Acoes").Index, 0))
+                            If grade.Name = "grdAiqfome" Then Continue For
                             grades(grade.Name) = grade.Rows.Cast(Of DataGridViewRow)().Select(Function(r) $"{r.DataBoundItem.Codigo} {r.DataBoundItem.Preco}").ToList()
                         Next
                         janela.Close()
@@ -198,7 +209,11 @@ Partial Public Class InicioTests
                 MireriaConfig.IFOOD_Token = ""
                 MireriaConfig.UberEats_Ativado = False
                 MireriaConfig.QuadeRix_Ativado = False
+                MireriaConfig.AiqFome_Ativado = False
             End Try
+            Dim aiq As New AiqFome.Api.Controller.ServiceController(New AiqFome.Api.Models.ConfigModel With {.AmbienteHomologacao = True, .UserName = "pizzaria@teste.example", .Password = "senha123", .StoreId = "101"})
+            Assert.True(CBool(JObject.Parse(aiq.GetMenuItemsByCategories("1").Data)("data")(0)("is_block")))
+            Assert.Single(uber.Requisicoes, Function(r) r.StartsWith("POST /v2/eats/stores/loja-1/menus/items/"))
         End Using
         Assert.Equal({"101 42,00", "102 39,90", "201 12,00"}, grades("grdiFood"))
         Assert.Equal({"101 29,90", "102 7,00", "301 5,00"}, grades("grdUberEats"))

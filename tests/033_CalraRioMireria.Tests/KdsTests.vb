@@ -55,4 +55,49 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub KdsConfigurarAbreNoPadraoESalvaOSetorEscolhido()
+        ' The panel's setting as shipped (every sector shown).
+        Dim configuracao = CType(GetType(MireriaConfig).Assembly.GetType("Mireria.Configuracao.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        MireriaConfig.KDS_PainelKDS = CStr(configuracao.Properties("KDS_PainelKDS").DefaultValue)
+        MireriaConfig.KDS_AtualizacaoAutomaticaDoPainel = False
+        MireriaConfig.KDS_HabilitarBipeParaNovosPedidos = False
+        Dim setores = ControleFactory(Of RestauranteSetor).GetLocal
+        Dim painel = "KDS " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim id = setores.Inserir(New RestauranteSetor With {.DescricaoSetor = "COZINHA", .kds_painel = painel})
+        Dim marcado As Boolean?, configurado = False
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                Dim mensagens = Janelas(
+                    Sub() Chamar(principal, "imgKDS_Click", principal, EventArgs.Empty),
+                    Function(janela)
+                        If TypeOf janela Is frmKDSConfig Then
+                            Dim linha = CType(janela, frmKDSConfig).dgvPainelKDS.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) CStr(r.Cells("Setor").Value) = painel)
+                            marcado = linha IsNot Nothing AndAlso CBool(linha.Cells("Selecionado").Value)
+                            CType(janela, frmKDSConfig).btnSalvar.PerformClick()
+                            Return True
+                        End If
+                        If TypeOf janela IsNot frmKDSPainel Then Return False
+                        ' Alt+S: Configurar, from the panel's own loop; the panel is closed once the configuration is saved.
+                        If Not configurado Then
+                            configurado = True
+                            janela.BeginInvoke(Sub()
+                                                   Tecla(janela, Keys.S Or Keys.Alt, True)
+                                                   janela.Close()
+                                               End Sub)
+                        End If
+                        Return True
+                    End Function)
+                Assert.Empty(mensagens)
+            End Using
+            Assert.True(marcado)
+            Assert.Contains(painel, MireriaConfig.KDS_PainelKDS)
+        Finally
+            setores.Deletar($"ID = {id}")
+            MireriaConfig.KDS_PainelKDS = "[]"
+        End Try
+    End Sub
+
 End Class

@@ -684,7 +684,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Mireria.Configuracao.ProvedorConfiguracao)),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("(TODOS)")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("[]")>  _
         Public Property KDS_PainelKDS() As String
             Get
                 Return CType(Me("KDS_PainelKDS"),String)

@@ -122,9 +122,8 @@ Namespace Bar.Util
             If IsNothing(item) Then Return item
             'pegar configuracao
             Dim controleConfig = DataManager.Util.ControleFactory(Of MesaConfig).GetMesas
-            ' Needs at least one MesaConfig row, and only the first row is used.
+            ' Only the first MesaConfig row is used; with none the version below is 0 and no number is given.
             Dim config = controleConfig.BuscarTodos.FirstOrDefault
-            Dim numeroPedido As Integer = config.pedido_sequencia_ultimo_numero + 1
             ' Starts as a blank item so the sequence check below can run when no lookup replaces
             ' it.
             Dim mItemExistente As MesaItem = New MesaItem()
@@ -146,7 +145,7 @@ Namespace Bar.Util
             ' At database version 28 or lower, the item is returned without a sequence and the
             ' config is left unchanged.
             If KDS.Service.GetVersaoBancoMesasConfig() > 28 Then
-
+                Dim numeroPedido As Integer = config.pedido_sequencia_ultimo_numero + 1
                 If Not IsNothing(mItemExistente) Then
                     If mItemExistente.pedido_sequencia > 0 Then numeroPedido = mItemExistente.pedido_sequencia
                 End If

@@ -58,8 +58,8 @@ Public Class frmSuperIntegradoraHorarios
             For Each turno In horarios.Shifts.Where(Function(t) t.Id = Guid.Empty)
                 turno.Id = Guid.NewGuid()
             Next
-            Dim resultado = controller.SetMerchantOpeningHours(JsonConvert.SerializeObject(New With {.storeId = horarios.StoreId,
-                .shifts = horarios.Shifts.Select(Function(t) New With {.id = t.Id, .dayOfWeek = t.DayOfWeek, .start = t.Start, .duration = t.Duration})}))
+            ' The client takes the shifts' array and adds the store itself.
+            Dim resultado = controller.SetMerchantOpeningHours(JsonConvert.SerializeObject(horarios.Shifts))
             If Not resultado.Sucess Then Throw New Exception($"{resultado.CodeHttp} {resultado.MessageException}")
             DeliveryUtils.ShowInfo("Horários salvos.")
             Close()

@@ -154,6 +154,8 @@ Partial Public Class frmBar
             AddHandler tile.OnMesaSelecionada, AddressOf ControleMesa_OnMesaSelecionada
         Next
         PaginarMesas(1)
+        ' The tiles are read again every BAR_IntervaloAtualizacaoPainelMesas seconds.
+        TimerAtualizacaoMesas.Interval = Math.Max(1, MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas) * 1000
         TimerAtualizacaoMesas.Start()
     End Sub
 
@@ -338,7 +340,8 @@ Partial Public Class frmBar
     End Sub
 
     Private Sub txtQuantidade_KeyUp(sender As Object, e As KeyEventArgs) Handles txtQuantidade.KeyUp
-        If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.F12 Then RegistrarItemWorker(e)
+        ' F12 (the scale's weight) is the window's key (frmBar_KeyDown).
+        If e.KeyCode = Keys.Enter Then RegistrarItemWorker(e)
     End Sub
 
     ''' <summary>

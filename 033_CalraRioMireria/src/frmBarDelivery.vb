@@ -269,6 +269,9 @@ Partial Public Class frmBarDelivery
     Private mUltimoItens As New List(Of PedidoItem)
 
     Private Sub frmBarDelivery_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Under Mono the transparent gbIdentificacao, last in pnLancamento's order (the back), is
+        ' stacked over the phone, client, address and reference boxes (as frmNFCeApi's pnContent).
+        pnLancamento.Controls.Cast(Of Control)().Reverse().ToList().ForEach(Sub(controle) controle.BringToFront())
         listaAtendentes = DataManager.Util.ControleFactory(Of Vendedor).GetLocal.BuscarTodos()
         ' The deliverers are the staff of function 2, as frmBarDeliveryConfirmar offers them.
         Dim entregadores As New List(Of Vendedor) From {New Vendedor With {.ID = 0, .Nome = String.Empty}}
@@ -903,14 +906,15 @@ Partial Public Class frmBarDelivery
     End Sub
 
     ''' <summary>
-    ''' The order as the delivery via prints it: the address the screen saved (Mensagem), the client's
-    ''' neighbourhood and city, picked up when no deliverer took it, the payment and change.
+    ''' The order as the delivery via prints it: the client's address, number, reference,
+    ''' neighbourhood and city as the screen shows them, picked up when no deliverer took it, the
+    ''' payment and change.
     ''' </summary>
     Private Shared Function ViaDelivery(pedido As Pedido, itens As List(Of PedidoItem)) As Global.Mireria.DataManager.Modelo.Delivery
         Dim cliente = If(pedido.ClienteID > 0, DataManager.Util.ControleFactory(Of Cliente).GetLocal.BuscarById(pedido.ClienteID), New Cliente)
         Return New Global.Mireria.DataManager.Modelo.Delivery With {.ID = pedido.ID, .DataHora = pedido.HoraVenda, .ClienteNome = pedido.BarNomeCliente, .ClienteTelefone = cliente.Fone,
             .EntregaTipoChoice = If(pedido.EntregadorCodigo = 0, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.RETIRADA, Global.Mireria.DataManager.Modelo.Delivery.EntregaTipoEnum.DELIVERY),
-            .EntregaEndereco = pedido.Mensagem, .EntregaBairro = cliente.Bairro, .EntregaCidade = cliente.Cidade, .EntregaUf = cliente.UF,
+            .EntregaEndereco = cliente.Endereco, .EntregaNumero = cliente.EnderecoNumero, .EntregaPontoReferencia = cliente.PontoReferencia, .EntregaBairro = cliente.Bairro, .EntregaCidade = cliente.Cidade, .EntregaUf = cliente.UF,
             .Subtotal = CDbl(pedido.ValorProd), .EntregaTaxa = CDbl(pedido.Acrescimo), .Total = CDbl(pedido.ValorTotal), .AtendenteNome = pedido.LancamentoUsuario,
             .Itens = itens.Where(Function(i) Not i.Cancelado).Select(Function(i) New DeliveryItem With {.Quantidade = CDbl(i.Quantidade), .Descricao = i.DescricaoItem, .Total = CDbl(i.SubTotal),
                 .Observacoes = i.ObservacaoItem, .SubItens = If(i.Acompanhamentos, New List(Of MesaItemAcomp)).Select(Function(a) New DeliverySubItem With {.Quantidade = CDbl(a.Quantidade), .Descricao = a.Descricao}).ToList()}).ToList(),

@@ -105,6 +105,7 @@ Partial Public Class frmVendasCaixaFechamento
         venda.VendedorID = CInt(mCodigoVendedor)
         venda.Cliente = mCliente
         venda.ClienteID = If(mCliente Is Nothing, 0, mCliente.ID)
+        If mCliente IsNot Nothing Then venda.CNPJ_CPF = mCliente.CNPJ
         venda.CodigoIndicador = CInt(mIndicador)
         venda.ComissaoIndicador = mComissaoIndicador
         venda.EntregadorCodigo = CInt(mEntregadorCodigo)
@@ -133,7 +134,6 @@ Partial Public Class frmVendasCaixaFechamento
         venda.ValorAcrescimoItens = mValorAcrescimo
         venda.ValorTroca = mValorTroca
         venda.Troco = If(mValorTroco > 0, mValorTroco, 0D)
-        If mCodigoCupomDescontoVendaMaisUtilizado <> String.Empty Then venda.DescontoCupom = mValorDesconto
 
         venda.Itens = If(vendaFiscal, mMercadorias, mMercadorias.ConvertAll(Function(item) CType(ClonadorItem(item), PedidoItem)))
         venda.ValorProd = venda.Itens.Sum(Function(i) i.NFCe_ValorProd)
@@ -224,6 +224,11 @@ Partial Public Class frmVendasCaixaFechamento
         ' The sale's vouchers on the server: those issued (filled in) and those redeemed (their Baixa).
         For Each credito In If(mListaCreditoCliente, New List(Of CreditoCliente))
             DataManager.Util.ControleFactory(Of CreditoCliente).GetServer().Atualizar(credito)
+        Next
+        ' The gift cards it paid with: their use, under the sale.
+        For Each cartao In If(mListaCartoesPresente, New List(Of CartaoPresente))
+            cartao.IDPedido = venda.ID
+            DataManager.Util.ControleFactory(Of CartaoPresente).GetServer().Atualizar(cartao)
         Next
     End Sub
 
@@ -471,12 +476,27 @@ Partial Public Class frmVendasCaixaFechamento
         Return True
     End Function
 
-    ''' <summary>A gift-card payment: the cards picked must cover the value.</summary>
+    ''' <summary>
+    ''' A gift-card payment: the balance of the cards picked by their number must cover the value,
+    ''' which is taken from them; saving the sale records the use (SalvarVenda).
+    ''' </summary>
     Private Function ValideCartaoPresente(ByRef valor As Decimal) As Boolean
-        Dim creditos As List(Of CreditoCliente) = Nothing
-        Using frm As New frmControleCreditoBaixar(valor, creditos)
+        Dim cartoes As List(Of CreditoCliente) = Nothing
+        Using frm As New frmControleCreditoBaixar(valor, cartoes) With {.CartaoPresente = True}
             If frm.ShowDialog(Me) <> DialogResult.OK OrElse frm.ValorSelecionado < valor Then Return False
         End Using
+        If mListaCartoesPresente Is Nothing Then mListaCartoesPresente = New List(Of CartaoPresente)
+        Dim restante = valor
+        For Each cartao In cartoes.SelectMany(Function(c) frmControleCreditoBaixar.BuscarCartoesPresente(c.Origem))
+            Dim utilizado = Math.Min(cartao.Saldo, restante)
+            If utilizado <= 0 Then Exit For
+            cartao.ValorUtilizado += utilizado
+            cartao.DataUtilizacao = Now
+            cartao.Baixa_Usuario = Sessao.VendedorLogado.Nome
+            cartao.Baixa_DataHora = Now
+            mListaCartoesPresente.Add(cartao)
+            restante -= utilizado
+        Next
         Return True
     End Function
 
@@ -500,7 +520,7 @@ Partial Public Class frmVendasCaixaFechamento
     Private Sub TEFApiExecutar(ByRef venda As Pedido)
         For Each pagamento In mListaPagamento.Where(Function(p) p.Tag IsNot Nothing AndAlso IsTransacaoTEFPedente(p)).ToList()
             Dim transacao As TransacaoTD = TEF.Util.ConverterTransacaoPaygoParaTransacaoTd(TEF.Util.GetTEFApi().Autorizar(pagamento.ValorPago, CStr(venda.NFCe_NRO)))
-            If transacao Is Nothing OrElse transacao.Status <> 0 Then
+            If transacao Is Nothing OrElse transacao.Status <> "0" Then
                 MessageBox.Show(Me, If(transacao?.TextoOperador, "Transação não aprovada."), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit For
             End If
@@ -611,21 +631,22 @@ Partial Public Class frmVendasCaixaFechamento
     ''' <summary>The VendaMais coupon (F11 or the coupon button): its discount goes into the discount boxes.</summary>
     Private Sub SetVendaMaisCupomDesconto()
         PreventEscape = True
-        Dim frm As New frmVendaMaisCupomDesconto(If(mCliente IsNot Nothing AndAlso mCliente.ID > 1, CStr(mCliente.ID), Nothing), CDbl(mValorSubTotal),
-                                                 Not mClienteSelecionado, mCodigoCupomDescontoVendaMaisUtilizado, mTipoDescontoVendaMais,
-                                                 mValorCupomDescontoVendaMais, mIdCupomDescontoVendaMaisResgatado)
-        Dim resultado = frm.ShowDialog(Me)
-        If frm.mCupomEstornado Then mIdCupomDescontoVendaMaisResgatado = Nothing
-        If resultado = DialogResult.OK Then
-            mCodigoCupomDescontoVendaMaisUtilizado = frm.mCodigoCupom
-            mTipoDescontoVendaMais = frm.mTipoDesconto
-            mValorCupomDescontoVendaMais = frm.mDescontoCupom
-        ElseIf frm.mCupomEstornado OrElse String.IsNullOrEmpty(frm.mCodigoCupom) Then
-            mCodigoCupomDescontoVendaMaisUtilizado = Nothing
-            mValorCupomDescontoVendaMais = 0
-        Else
-            Exit Sub
-        End If
+        Using frm As New frmVendaMaisCupomDesconto(If(mCliente IsNot Nothing AndAlso mCliente.ID > 1, CStr(mCliente.ID), Nothing), CDbl(mValorSubTotal),
+                                                   Not mClienteSelecionado, mCodigoCupomDescontoVendaMaisUtilizado, mTipoDescontoVendaMais,
+                                                   mValorCupomDescontoVendaMais, mIdCupomDescontoVendaMaisResgatado)
+            Dim resultado = frm.ShowDialog(Me)
+            If frm.mCupomEstornado Then mIdCupomDescontoVendaMaisResgatado = Nothing
+            If resultado = DialogResult.OK Then
+                mCodigoCupomDescontoVendaMaisUtilizado = frm.mCodigoCupom
+                mTipoDescontoVendaMais = frm.mTipoDesconto
+                mValorCupomDescontoVendaMais = frm.mDescontoCupom
+            ElseIf frm.mCupomEstornado OrElse String.IsNullOrEmpty(frm.mCodigoCupom) Then
+                mCodigoCupomDescontoVendaMaisUtilizado = Nothing
+                mValorCupomDescontoVendaMais = 0
+            Else
+                Exit Sub
+            End If
+        End Using
         If mTipoDescontoVendaMais = Enuns.TipoDesconto.PERCENTAGE Then
             txtDescPercentual.Text = mValorCupomDescontoVendaMais.ToString("F2")
             CalcularDescontoValor()

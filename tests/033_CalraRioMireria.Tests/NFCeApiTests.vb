@@ -90,7 +90,6 @@ Partial Public Class InicioTests
         Try
             Dim venda = VenderPeloPrincipal(SentarMercadoria(10D), mensagens)
             Assert.Equal("999", venda.NFCe_cStat)
-            MireriaConfig.NFCe_TipoEmissao = 1
 
             Dim pendentes As New List(Of StatusNFCe)
             mensagens = NoGerenciadorNFCe(Sub(principal) Clicar(principal.btnNFCePendente),
@@ -109,8 +108,36 @@ Partial Public Class InicioTests
             Assert.Equal(venda.NFCe_Chave, enviada.NFCe_Chave)
             Assert.False(String.IsNullOrEmpty(enviada.NFCe_Protocolo))
             Assert.Empty(Utils.NFCeUtils.GetNotasPendentes())
+            ' With SEFAZ answering the till has left contingency: the next sale goes out in normal emission.
+            Dim seguinte = VenderPeloPrincipal(SentarMercadoria(10D), mensagens)
+            Assert.Equal("100", seguinte.NFCe_cStat)
+            Assert.Equal(1, seguinte.NFCe_TipoEmissao)
         Finally
             MireriaConfig.NFCe_TipoEmissao = 1
+            EncerrarNFCe(sefaz)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AtualizarCadastrosDoF9NoMariaDBMantemMercadoriasEClientes()
+        Dim sefaz = PrepararGerenciadorNFCe()
+        Dim mercadoria = SentarMercadoria(10D)
+        Dim contar = Function() (ControleFactory(Of Mercadoria).GetLocal().BuscarTodos().Count, ControleFactory(Of Cliente).GetLocal().BuscarTodos().Count)
+        Dim antes = contar()
+        Try
+            Dim mensagens = NoGerenciadorNFCe(Sub(principal) Tecla(principal, Keys.F9),
+                                              Sub(janela)
+                                                  If TypeOf janela IsNot frmNFCeApi Then Return
+                                                  DirectCast(janela, frmNFCeApi).btnAtualizarCadastros.PerformClick()
+                                                  Do While frmPrincipal.atualizarCadastrosThread.IsAlive
+                                                      Application.DoEvents()
+                                                  Loop
+                                              End Sub)
+
+            Assert.Contains(mensagens, Function(m) m.Contains("Atualização dos cadastros concluída."))
+            Assert.Equal(antes, contar())
+            Assert.NotNull(ControleFactory(Of Mercadoria).GetLocal().BuscarById(mercadoria.ID))
+        Finally
             EncerrarNFCe(sefaz)
         End Try
     End Sub

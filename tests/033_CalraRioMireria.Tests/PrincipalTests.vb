@@ -51,6 +51,49 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub ComORestauranteF10AbreATelaDaAberturaEComPixOBotaoF8Aparece()
+        MireriaConfig.Modulos_HabilitarBar = True
+        MireriaConfig.Pix_Ativado = True
+        MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada
+        Try
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                Assert.True(principal.btnPainelMesas.Visible)
+                Assert.False(principal.btnVendas.Visible)
+                Assert.True(principal.btnPix.Visible)
+                Assert.Equal({GetType(frmPainelChamada)}, Telas(principal, Sub() Tecla(principal, Keys.F10)))
+            End Using
+        Finally
+            MireriaConfig.Modulos_HabilitarBar = False
+            MireriaConfig.Pix_Ativado = False
+            MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VendaIniciadaPeloCodigoDeBarrasNoPrincipalFechaEmDinheiro()
+        Dim sefaz = PrepararNFCe()
+        MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem = True
+        MireriaConfig.Vendas_TipoPesquisa = Global.Mireria.Configuracao.Modelos.Tipos.TipoPesquisa.CodigoBarra
+        Dim mercadoria = SentarMercadoria(12.5D)
+        ' An EAN-13 of this run, its check digit right.
+        Dim corpo = "789" & New Random().Next(100000000, 999999999)
+        Dim soma = corpo.Select(Function(c, i) (AscW(c) - 48) * If(i Mod 2 = 0, 1, 3)).Sum()
+        mercadoria.CodigoBarra = corpo & (10 - soma Mod 10) Mod 10
+        ControleFactory(Of Mercadoria).GetLocal.Atualizar(mercadoria)
+        Dim mensagens As List(Of String) = Nothing
+        Try
+            Dim venda = VenderPeloPrincipal(mercadoria, mensagens, leitura:=mercadoria.CodigoBarra)
+            Assert.Empty(mensagens)
+            Assert.Equal({CObj(12.5D), "100"}, {CObj(venda.ValorTotal), venda.NFCe_cStat})
+        Finally
+            MireriaConfig.Vendas_IniciarAutomaticamenteDetectarItem = False
+            EncerrarNFCe(sefaz)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VendasListaAVendaDaNotaEDevolveAEscolhidaComOsItens()
         Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
         Dim serie = "T" & Guid.NewGuid().ToString("N").Substring(0, 6)

@@ -81,6 +81,83 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
+    ''' Issue 33: a table launched on the support screen (F3) and another on the touch screen, with
+    ''' the print manager on: the screens leave the slips to it, and one pass of it prints each table's
+    ''' items once, on a slip of their own headed by their table.
+    ''' </summary>
+    <Fact>
+    Public Sub ApoioETouchComGerenciadorSaemUmaViaPorMesa()
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim lanche = MesaComProdutoNoSetor(setor, mesa)
+        Dim atendente = Global.CalraRio.Mireria.Util.Sessao.VendedorLogado
+        Consultar("UPDATE A_CAIXA_MERCADORIAS SET Codigo = ID WHERE ID = @valor", lanche.ID)
+        Dim grupo = "S" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim suco = SentarMercadoriaTouch(grupo, grupo & " SUCO", 6D)
+        Dim ligacoes As New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal())
+        ligacoes.Inserir(New MercadoriaSetorImpressao With {.mercadoria_id = suco.ID, .setor_impressao_id = setor.ID})
+        MireriaConfig.BAR_GerenciadorImpressao = True
+        MireriaConfig.BAR_GerenciadorImpressaoIntervalo = 0
+        MireriaConfig.BAR_HabilitarTaNoMenu = False
+        MireriaConfig.Modulos_CatracaEletronica = False
+        MireriaConfig.BAR_ImprimirPorVia = False
+        MireriaConfig.Vendas_PesquisarPorComanda = False
+        MireriaConfig.Vendas_UsarBalanca = False
+        MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
+        MireriaConfig.PMPorta = "PDF"
+        Dim antes = PdfsNaFila()
+        Dim mesaTouch As Integer
+        Try
+            Using apoio As New frmBarLancamento()
+                apoio.Show()
+                Application.DoEvents()
+                Assert.Empty(Janelas(Sub()
+                                         apoio.txtID.Text = CStr(mesa.ID)
+                                         Tecla(apoio.txtID, Keys.Enter)
+                                         apoio.txtAtendente.Text = CStr(atendente.ID)
+                                         Tecla(apoio.txtAtendente, Keys.Enter)
+                                         apoio.txtAtendenteSenha.Text = atendente.Senha
+                                         Tecla(apoio.txtAtendenteSenha, Keys.Enter)
+                                         apoio.txtPesquisarMercadoria.Text = CStr(lanche.ID)
+                                         Confirmar(apoio.txtPesquisarMercadoria)
+                                         Confirmar(apoio.txtQuantidade)
+                                         Tecla(apoio, Keys.F3)
+                                     End Sub))
+            End Using
+            Using touch = AbrirTouch(mesaTouch)
+                For pagina = 1 To 50
+                    If Todos(touch).OfType(Of BotaoGrupoMercadoria)().Any(Function(b) b.Grupo = grupo) Then Exit For
+                    Clicar(touch.btnPaginacaoGrupoProxima)
+                Next
+                Clicar(Todos(touch).OfType(Of BotaoGrupoMercadoria)().First(Function(b) b.Grupo = grupo))
+                Clicar(touch.BotaoGrupoMercadoria9)
+                Clicar(touch.btnFinalizarPedido)
+            End Using
+            Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+            Using principal As New frmPrincipal
+                principal.Show()
+                Esperar(Function() itens.BuscarByWhere($"IDMesa IN ({mesa.ID}, {mesaTouch})").All(Function(i) i.Impresso))
+                principal.Close()
+            End Using
+            Esperar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao)
+            Dim viaApoio = ViaImpressa(antes, lanche.Descricao), viaTouch = ViaImpressa(antes, suco.Descricao)
+            Assert.Contains($"SERVICO{vbLf}Mesa: {mesa.ID}{vbLf}", viaApoio)
+            Assert.DoesNotContain(suco.Descricao, viaApoio)
+            Assert.Contains($"SERVICO{vbLf}Mesa: {mesaTouch}{vbLf}", viaTouch)
+            Assert.DoesNotContain(lanche.Descricao, viaTouch)
+            ' The queue prints in order: a slip the screens had printed would have come out before these.
+            Assert.Null(ViaImpressa(antes, lanche.Descricao, 0))
+            Assert.Null(ViaImpressa(antes, suco.Descricao, 0))
+        Finally
+            Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
+            MireriaConfig.BAR_GerenciadorImpressao = False
+            ligacoes.Deletar($"mercadoria_id = {suco.ID}")
+            LiberarMesaTouch(mesaTouch)
+            LimparMesaComProdutoNoSetor(lanche, setor, mesa, antes)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A launch the online menu ("Tá no menu") left waiting on a table: its manager lists its
     ''' product and Aceitar confirms it and prints its slip (no print manager on this terminal).
     ''' </summary>
@@ -115,6 +192,49 @@ Partial Public Class InicioTests
             SQLCreator.VersaoBancoRestaurante = versao
             LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, antes)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Two online-menu orders left unconfirmed on a table: frmBar's refresh (every second here) tells
+    ''' of them with one notice, not one a refresh.
+    ''' </summary>
+    <Fact>
+    Public Sub DoisPedidosDoTaNoMenuDaoUmAvisoNoPainel()
+        Dim setor As RestauranteSetor = Nothing
+        Dim mesa As Mesa = Nothing
+        Dim mercadoria = MesaComProdutoNoSetor(setor, mesa)
+        Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
+        Dim versao = SQLCreator.VersaoBancoRestaurante
+        SQLCreator.VersaoBancoRestaurante = 32
+        For pedido = 1 To 2
+            itens.Inserir(New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 12,
+                .GUIDItem = Guid.NewGuid().ToString(), .lancamento_guid = Guid.NewGuid().ToString(), .lancamento_origem = "ta_no_menu", .lancamento_confirmado = False, .Impresso = True})
+        Next
+        MireriaConfig.BAR_HabilitarTaNoMenu = True
+        MireriaConfig.BAR_TaNoMenuAceiteAutomatico = False
+        MireriaConfig.Modulos_AlertarMesas = False
+        MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 1
+        Dim avisos As New HashSet(Of Form)
+        Try
+            Using frm As New frmBar
+                frm.Show()
+                Dim limite = Date.Now.AddSeconds(4)
+                Do While Date.Now < limite
+                    avisos.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Tá no menu"))
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                Loop
+            End Using
+        Finally
+            MireriaConfig.BAR_HabilitarTaNoMenu = False
+            MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 40
+            SQLCreator.VersaoBancoRestaurante = versao
+            For Each aviso In avisos
+                aviso.Close()
+            Next
+            LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, PdfsNaFila())
+        End Try
+        Assert.Equal(1, avisos.Count)
     End Sub
 
     ''' <summary>The electronic comanda's QR code names the MySQL host alone and its port apart.</summary>
@@ -158,17 +278,28 @@ Partial Public Class InicioTests
         Next
     End Sub
 
-    ''' <summary>An order number called from the launcher is the one F10's call panel (PainelChamada) shows large.</summary>
+    ''' <summary>An order number called from frmBar's Alt+P (frmPainelChamadaLancar) is the one F10's call panel (PainelChamada) shows large.</summary>
     <Fact>
     Public Sub PedidoLancadoApareceNoPainelDeChamada()
         LogarOperador()
         Dim numero = CStr(New Random().Next(100000, 999999))
-        Using lancar As New frmPainelChamadaLancar
-            lancar.Show()
-            lancar.txtPedido.Text = numero
-            lancar.btnChamar.PerformClick()
-            Assert.Equal("", lancar.txtPedido.Text)
+        Dim chamado = False
+        Using frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim avisos = Janelas(Sub() Tecla(frm, Keys.Alt Or Keys.P),
+                                 Function(janela)
+                                     Dim lancar = TryCast(janela, frmPainelChamadaLancar)
+                                     If lancar Is Nothing Then Return False
+                                     lancar.txtPedido.Text = numero
+                                     lancar.btnChamar.PerformClick()
+                                     chamado = lancar.txtPedido.Text = ""
+                                     lancar.Close()
+                                     Return True
+                                 End Function)
+            Assert.Empty(avisos)
         End Using
+        Assert.True(chamado)
 
         MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelChamada
         Dim mostrado As String = Nothing
@@ -197,11 +328,11 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' The text of the first PDF beyond antes in the "PDF" queue's folder that holds texto (waited
-    ''' for up to 20 s, then removed); Nothing when none came.
+    ''' for up to segundos, then removed); Nothing when none came.
     ''' </summary>
-    Private Shared Function ViaImpressa(antes As String(), texto As String) As String
-        Dim limite = DateTime.Now.AddSeconds(20)
-        Do While DateTime.Now < limite
+    Private Shared Function ViaImpressa(antes As String(), texto As String, Optional segundos As Integer = 20) As String
+        Dim limite = DateTime.Now.AddSeconds(segundos)
+        Do
             For Each novo In PdfsNaFila().Except(antes)
                 Using pdftotext = Process.Start(New ProcessStartInfo("pdftotext", $"""{novo}"" -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
                     Dim lido = pdftotext.StandardOutput.ReadToEnd()
@@ -214,7 +345,7 @@ Partial Public Class InicioTests
             Next
             Application.DoEvents()
             Threading.Thread.Sleep(200)
-        Loop
+        Loop While DateTime.Now < limite
         Return Nothing
     End Function
 

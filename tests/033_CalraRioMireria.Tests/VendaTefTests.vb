@@ -16,43 +16,76 @@ Imports TefUtil = CalraRio.Mireria.TEF.Util
 Partial Public Class InicioTests
 
     ''' <summary>
-    ''' F1 on the main window: the sale screen gets two products (2 x 5.00 and 7.50) and is closed (F3),
-    ''' the closing takes the total on the card box and F9; the card dialog pays on rede. A closing or
-    ''' sale left open then is left as the operator leaves it (ESC, then F10 cancels the sale).
-    ''' Answers the message boxes; aberta tells whether the closing stayed open after F9.
+    ''' F1 on the main window: the sale screen gets two products (2 x cafe and pao) and is closed (F3);
+    ''' every other window the program opens goes to responder until it answers True for it (the
+    ''' closing once the windows it opens first, the CPF question, are closed). A closing still open
+    ''' then is left (Voltar), the sale left open cancelled (F10), any other window still open closed.
+    ''' Answers the message boxes' texts.
+    ''' </summary>
+    Private Function VenderNoCaixaPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, responder As Func(Of Form, Boolean)) As List(Of String)
+        Dim atendidas As New HashSet(Of Form)
+        Using principal As New frmPrincipal
+            Return ComDialogos(Sub()
+                                   principal.Show()
+                                   Application.DoEvents()
+                                   Tecla(principal, Keys.F1)
+                               End Sub,
+                               Sub(janela)
+                                   ' The main window stays; the TEF's own windows are ComJanelas' to answer.
+                                   If TypeOf janela Is frmPrincipal OrElse janela.GetType().Assembly Is GetType(TEFApi.ITEF).Assembly Then Return
+                                   Dim fechamento = TryCast(janela, frmVendasCaixaFechamento)
+                                   If atendidas.Contains(janela) Then
+                                       ' A window still open once answered (an error kept it) is closed, so that the test fails instead of waiting.
+                                       janela.Close()
+                                       Return
+                                   End If
+                                   If fechamento IsNot Nothing AndAlso Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Modal AndAlso f IsNot janela AndAlso TypeOf f IsNot frmVendasCaixa) Then Return
+                                   If TypeOf janela Is frmVendasCaixa Then
+                                       atendidas.Add(janela)
+                                       Dim venda = DirectCast(janela, frmVendasCaixa)
+                                       DigitarCodigo(venda, "2*" & cafe.ID)
+                                       DigitarCodigo(venda, CStr(pao.ID))
+                                       Tecla(venda, Keys.F3)
+                                       If venda.Visible Then Tecla(venda, Keys.F10)
+                                   ElseIf responder(janela) Then
+                                       atendidas.Add(janela)
+                                       If fechamento IsNot Nothing AndAlso fechamento.Visible Then fechamento.btnVoltar.PerformClick()
+                                   End If
+                               End Sub)
+        End Using
+    End Function
+
+    ''' <summary>The closing paid with valor in the payment box and F9; the other windows left as they come.</summary>
+    Private Shared Function PagarNoFechamento(caixaPagamento As String, valor As String) As Func(Of Form, Boolean)
+        Return Function(janela)
+                   If TypeOf janela Is frmVendasCaixaFechamento Then
+                       Pagar(janela, caixaPagamento, valor)
+                       Teclar(janela, Keys.F9)
+                   End If
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>
+    ''' The sale of VenderNoCaixaPeloPrincipal (2 x 5.00 and 7.50) paid on the card box and F9; the
+    ''' card dialog pays on rede. aberta tells whether the closing stayed open after F9.
     ''' </summary>
     Private Function VenderNoTefPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, rede As String, ByRef aberta As Boolean) As List(Of String)
         Dim ficouAberta = False
-        Dim atendidas As New HashSet(Of Form)
-        Dim mensagens As List(Of String)
-        Using principal As New frmPrincipal
-            mensagens = ComDialogos(Sub()
-                                        principal.Show()
-                                        Application.DoEvents()
-                                        Tecla(principal, Keys.F1)
-                                    End Sub,
-                                    Sub(janela)
-                                        If Not atendidas.Add(janela) Then Return
-                                        If TypeOf janela Is frmVendasCaixa Then
-                                            Dim venda = DirectCast(janela, frmVendasCaixa)
-                                            DigitarCodigo(venda, "2*" & cafe.ID)
-                                            DigitarCodigo(venda, CStr(pao.ID))
-                                            Tecla(venda, Keys.F3)
-                                            If venda.Visible Then Tecla(venda, Keys.F10)
-                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                            Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
-                                            Pagar(fechamento, "_txtTEF", "17,50")
-                                            Teclar(fechamento, Keys.F9)
-                                            ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
-                                            If fechamento.Visible Then fechamento.btnVoltar.PerformClick()
-                                        ElseIf TypeOf janela Is frmVendasFecharCartoes Then
-                                            Dim cartoes = DirectCast(janela, frmVendasFecharCartoes)
-                                            cartoes.cbCartao.SelectedItem = rede
-                                            cartoes.btnPagar.PerformClick()
-                                            If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
-                                        End If
-                                    End Sub)
-        End Using
+        Dim mensagens = VenderNoCaixaPeloPrincipal(cafe, pao, Function(janela)
+                                                                  If TypeOf janela Is frmVendasCaixaFechamento Then
+                                                                      Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
+                                                                      Pagar(fechamento, "_txtTEF", "17,50")
+                                                                      Teclar(fechamento, Keys.F9)
+                                                                      ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
+                                                                  ElseIf TypeOf janela Is frmVendasFecharCartoes Then
+                                                                      Dim cartoes = DirectCast(janela, frmVendasFecharCartoes)
+                                                                      cartoes.cbCartao.SelectedItem = rede
+                                                                      cartoes.btnPagar.PerformClick()
+                                                                      If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
+                                                                  End If
+                                                                  Return True
+                                                              End Function)
         aberta = ficouAberta
         Return mensagens
     End Function
@@ -114,6 +147,34 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
+    ''' F1 on the main window with the interactive TEF (SiTef) on: the card typed in its window is
+    ''' approved, and the counter sale (no message of its own for the coupon) is saved with the card.
+    ''' </summary>
+    <Fact>
+    Public Sub VendaDoPrincipalNoCartaoAprovadoNoSiTefSalvaOPagamento()
+        PrepararVenda()
+        Dim impresso = PrepararCaixa()
+        PrepararTef()
+        Dim cafe = SentarMercadoria(10.5D)
+        Dim mensagens As List(Of String)
+        Try
+            mensagens = ComJanelas(Function() VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D), PagarNoFechamento("_txtTEF", "25,00")), Digitar({"1", "4111111111111111"}))
+        Finally
+            DesligarTef()
+        End Try
+
+        Assert.Empty(mensagens)
+        Dim cartao = PagamentosSalvos(VendaDoProduto(cafe)).Single()
+        Assert.Equal("CARTÃO", cartao("Descricao"))
+        Assert.Equal(25D, CDec(cartao("ValorPago")))
+        Assert.Equal("VISA", cartao("NomeCartao"))
+        Assert.False(String.IsNullOrEmpty(cartao("NumeroDocumento").ToString()))
+        Dim texto = File.ReadAllText(impresso)
+        Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=25\.00 PAGO=25\.00", texto)
+        Assert.Contains("VALOR R$ 25,00", texto)
+    End Sub
+
+    ''' <summary>
     ''' The interactive TEF (SiTef, when the settings turn it on) refusing the card: its window shows
     ''' the refusal and waits for the operator's F4 (Terminal.Sair: the sale tests' own Sair, which
     ''' leaves a field, hides it inside this class); the closing then tells and stays open.
@@ -136,12 +197,58 @@ Partial Public Class InicioTests
                 Assert.True(frm.btnFinalizar.Enabled)
             End Using
         Finally
-            MireriaConfig.TEF_Interativo_Ativado = False
-            MireriaConfig.Modulos_TEFApi = False
-            TefUtil.SetCloseApi()
+            DesligarTef()
             ECF.GetInstancia().CancelarCupom()
         End Try
 
+        Assert.Equal({"Aviso: Transação não aprovada."}, abertas)
+        Assert.Null(VendaSalva(pedido))
+    End Sub
+
+    ''' <summary>
+    ''' PayGo (the interactive TEF of that type) refusing the card: its window shows the refusal and is
+    ''' answered OK; the closing then tells and stays open.
+    ''' </summary>
+    <Fact>
+    Public Sub CartaoRecusadoNoPayGoDeixaOFechamentoAberto()
+        PrepararCaixa()
+        PrepararTef()
+        MireriaConfig.TEF_InterativoTipo = "PAYGO"
+        MireriaConfig.TEF_PaygoPdc = "123456"
+        Environment.SetEnvironmentVariable("PGWEBLIB_NEGAR", "1")
+        Dim pedido = PedidoDeDoisItens()
+        Dim recusa As String = Nothing
+        Dim abertas As List(Of String) = Nothing
+
+        Try
+            Using frm = Abrir(pedido)
+                Pagar(frm, "_txtTEF", "17,50")
+                abertas = Janelas(Sub() Teclar(frm, Keys.F9),
+                                  Function(janela)
+                                      If TypeOf janela Is Global.Mireria.TEF.TEFs.Paygoweb.CustomClasses.FrmMenu Then
+                                          Dim opcoes = Controle(Of ListBox)(janela, "lstOpcoes")
+                                          opcoes.SelectedIndex = opcoes.Items.IndexOf("CREDITO")
+                                          Controle(Of Button)(janela, "btnOk").PerformClick()
+                                      ElseIf TypeOf janela Is Global.Mireria.Api.TEF.TEFs.Paygoweb.Visao.FrmPaygoweb Then
+                                          Dim ok = Controle(Of Button)(janela, "btnOk")
+                                          If ok.Visible Then
+                                              recusa = Controle(Of Label)(janela, "lbResponse").Text
+                                              ok.PerformClick()
+                                          End If
+                                      Else
+                                          Return False
+                                      End If
+                                      Return True
+                                  End Function)
+                Assert.True(frm.btnFinalizar.Enabled)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PGWEBLIB_NEGAR", Nothing)
+            DesligarTef()
+            ECF.GetInstancia().CancelarCupom()
+        End Try
+
+        Assert.StartsWith("TRANSACAO NAO AUTORIZADA", recusa)
         Assert.Equal({"Aviso: Transação não aprovada."}, abertas)
         Assert.Null(VendaSalva(pedido))
     End Sub

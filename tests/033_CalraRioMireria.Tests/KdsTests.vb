@@ -100,6 +100,8 @@ Partial Public Class InicioTests
         MireriaConfig.KDS_PainelKDS = CStr(configuracao.Properties("KDS_PainelKDS").DefaultValue)
         MireriaConfig.KDS_AtualizacaoAutomaticaDoPainel = False
         MireriaConfig.KDS_HabilitarBipeParaNovosPedidos = False
+        MireriaConfig.Modulos_HabilitarBar = True
+        MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelKDS
         Dim setores = ControleFactory(Of RestauranteSetor).GetLocal
         Dim painel = "KDS " & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim id = setores.Inserir(New RestauranteSetor With {.DescricaoSetor = "COZINHA", .kds_painel = painel})
@@ -109,7 +111,7 @@ Partial Public Class InicioTests
                 principal.Show()
                 Application.DoEvents()
                 Dim mensagens = Janelas(
-                    Sub() Chamar(principal, "imgKDS_Click", principal, EventArgs.Empty),
+                    Sub() Tecla(principal, Keys.F10),
                     Function(janela)
                         If TypeOf janela Is frmKDSConfig Then
                             Dim linha = CType(janela, frmKDSConfig).dgvPainelKDS.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) CStr(r.Cells("Setor").Value) = painel)
@@ -135,6 +137,8 @@ Partial Public Class InicioTests
         Finally
             setores.Deletar($"ID = {id}")
             MireriaConfig.KDS_PainelKDS = "[]"
+            MireriaConfig.Modulos_HabilitarBar = False
+            MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
         End Try
     End Sub
 

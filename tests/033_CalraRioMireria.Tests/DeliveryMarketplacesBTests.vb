@@ -26,14 +26,9 @@ Partial Public Class InicioTests
                 pedidos(1)("id") = retirada : pedidos(1)("items")(0)("sku") = CStr(pizza.ID)
                 For Each p In pedidos : p("created_at") = Date.Now.ToString("yyyy-MM-ddTHH:mm:ss") : Next
             End Sub)
-        MireriaConfig.AiqFome_Ativado = True
-        MireriaConfig.AiqFome_AmbienteTeste = True
-        MireriaConfig.AiqFome_UserName = "pizzaria@teste.example"
-        MireriaConfig.AiqFome_Password = "senha123"
-        MireriaConfig.AiqFome_StoreId = "101"
         Using servidor As New AiqFomeServer.ServidorAiqFome(Portas.Livre(), arquivo)
             servidor.Start()
-            AiqFome.Api.Controller.ServiceController.UrlHomologacao = servidor.Url
+            PrepararAiqFome(servidor)
             Dim aiq As New AiqFome.Api.Controller.ServiceController(New AiqFome.Api.Models.ConfigModel With {.AmbienteHomologacao = True, .UserName = "pizzaria@teste.example", .Password = "senha123"})
             Dim noAiqFome = Function(id As String) JObject.Parse(aiq.GetOrderDetails(id).Data)("data")
             Try
@@ -165,12 +160,7 @@ Partial Public Class InicioTests
             uber.Start()
             qx.Start()
             servidorAiqFome.Start()
-            AiqFome.Api.Controller.ServiceController.UrlHomologacao = servidorAiqFome.Url
-            MireriaConfig.AiqFome_Ativado = True
-            MireriaConfig.AiqFome_AmbienteTeste = True
-            MireriaConfig.AiqFome_UserName = "pizzaria@teste.example"
-            MireriaConfig.AiqFome_Password = "senha123"
-            MireriaConfig.AiqFome_StoreId = "101"
+            PrepararAiqFome(servidorAiqFome)
             IFood.API.Controllers.ServiceController.URL_BASE = loja.Url
             MireriaConfig.IFOOD_Ativado = True
             MireriaConfig.IFOOD_Homologacao = False
@@ -277,6 +267,16 @@ Partial Public Class InicioTests
     Private Shared Function PedidoSalvo(referencia As String) As PedidoDelivery
         Return New DeliveryContextDB().Delivery.BuscarByField("ReferenciaId", referencia).Single()
     End Function
+
+    ''' <summary>The AiqFome integration on, its test environment at the stand-in.</summary>
+    Private Shared Sub PrepararAiqFome(servidor As AiqFomeServer.ServidorAiqFome)
+        AiqFome.Api.Controller.ServiceController.UrlHomologacao = servidor.Url
+        MireriaConfig.AiqFome_Ativado = True
+        MireriaConfig.AiqFome_AmbienteTeste = True
+        MireriaConfig.AiqFome_UserName = "pizzaria@teste.example"
+        MireriaConfig.AiqFome_Password = "senha123"
+        MireriaConfig.AiqFome_StoreId = "101"
+    End Sub
 
     Private Shared Sub PrepararUberEats()
         MireriaConfig.UberEats_Ativado = True

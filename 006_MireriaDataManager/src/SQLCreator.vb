@@ -809,6 +809,13 @@ Public Class SQLCreator
                 listaRetorno.Add(campo)
             End If
         Next
+        ' Without an IdTabela property the ID column is the key, as GetComandoParaAtualizar takes it.
+        Dim indiceID = If(listaRetorno.Any(Function(c) c.IsID), -1, listaRetorno.FindIndex(Function(c) c.NomeCampo.Equals("ID", StringComparison.OrdinalIgnoreCase)))
+        If indiceID >= 0 Then
+            Dim campoID = listaRetorno(indiceID)
+            campoID.IsID = True
+            listaRetorno(indiceID) = campoID
+        End If
         Return listaRetorno
     End Function
 
@@ -907,7 +914,7 @@ Public Class SQLCreator
     End Sub
     ''' <summary>
     ''' One entry per usable column. NomeCampo is the Description or the property name, IsID
-    ''' marks IdTabela, and SQLCampo starts empty.
+    ''' marks IdTabela (else the ID column), and SQLCampo starts empty.
     ''' </summary>
     Public Structure CampoValido
         Public NomeCampo As String

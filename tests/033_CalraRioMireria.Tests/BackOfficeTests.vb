@@ -51,4 +51,22 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
+    ''' <summary>The cache file of a fresh terminal in a back-office mode (the splash builds it).</summary>
+    Private Shared Sub UsarCacheNovo(tipo As Enuns.TipoServidor)
+        MireriaConfig.ServidorTipo = tipo
+        Global.Mireria.DataManager.SQLCreator.VersaoBanco = MireriaConfig.VersaoBanco
+        Dim cache = IO.Path.Combine(Informacoes.PastaExecutavel(), "cache", "dados.sdf")
+        If IO.File.Exists(cache) Then IO.File.Delete(cache)
+    End Sub
+
+    <Fact>
+    Public Sub NoModoBriveVoOCacheDoSplashDeixaEntrarUmUsuarioSentado()
+        UsarCacheNovo(Enuns.TipoServidor.BriveVo)
+        AbrirComPerfil("http://127.0.0.1:1/softauth")
+        Dim vendedor = SentarUsuario("4321")
+        Dim mensagem As String = Nothing
+        Assert.Equal(DialogResult.OK, Entrar(vendedor.Nome, "4321", mensagem))
+        Assert.Equal(vendedor.ID, Util.Sessao.VendedorLogado.ID)
+    End Sub
+
 End Class

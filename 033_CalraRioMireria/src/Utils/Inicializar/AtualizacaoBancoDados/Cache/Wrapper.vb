@@ -8,7 +8,7 @@ Namespace Utils.Inicializar.AtualizacaoBancoDados.Cache
 ''' <summary>
 ''' Brings the local cache database (the data layer's local connection) up to the models of the
 ''' data layer: each controller not marked IgnorarControleCache gets its table created or its
-''' missing columns added. The splash (frmSplashWorker) follows the run through the events.
+''' missing columns added, and the login's view made. The splash (frmSplashWorker) follows the run through the events.
 ''' </summary>
 Public Class Wrapper
 
@@ -39,6 +39,13 @@ Public Class Wrapper
                     atualizado = False
                 End Try
             Next
+            ' The login's view (ControleVendedorViewLogin, out of the loop) over the users' table, as mireria.sql makes it.
+            Try
+                motor.ExecuteNoQuery($"CREATE VIEW IF NOT EXISTS {New ControleVendedorViewLogin(stringConexao).NomeTabelaBase} AS SELECT ID, Nome, Senha FROM {New ControleVendedor(stringConexao).NomeTabelaBase}")
+            Catch ex As Exception
+                LogException.Main(ex, "", True)
+                atualizado = False
+            End Try
         Finally
             RaiseEvent FinalizadaAtualizacaoCache(atualizado)
         End Try

@@ -38,7 +38,8 @@ Public Class frmListaPreVendasPDV
     Private Sub frmListaPreVendasPDV_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             Dim preVendas As List(Of Pedido)
-            If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal Then
+            ' The back-office modes read the back office's pre-sales; the others the server database.
+            If {Enuns.TipoServidor.ApiFiscal, Enuns.TipoServidor.BriveVo, Enuns.TipoServidor.WebServer}.Contains(MireriaConfig.ServidorTipo) Then
                 preVendas = BriveVo.Requests.ApiPedidos.GetPreVendas(Date.Today.AddDays(-30), Date.Today, pre_venda_pdv:=True)
             Else
                 Dim controle As New ControlePedido(StringConexaoFactory.GetDefaultStringConnectionRemoto)

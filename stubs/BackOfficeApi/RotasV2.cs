@@ -8,8 +8,9 @@
 // otherwise). GET <resource> answers a page {current_page, data, first_page_url, from, last_page,
 // last_page_url, next_page_url (null on the last page), path, per_page, prev_page_url, to, total,
 // date_sync} for page / per_page (or perPage); any other query field filters on the record's field
-// of that name (empty values ignored), ultima_sincronizacao=N keeps the records written after the
-// unix time N. nfenfce/vinculos-fiscais answers the older envelope {code, message, data, meta.page
+// of that name (empty values ignored), data_inicial/data_final (yyyy-MM-dd) keep the sales whose
+// api_data_hora_venda falls on those days or between them, ultima_sincronizacao=N keeps the
+// records written after the unix time N. nfenfce/vinculos-fiscais answers the older envelope {code, message, data, meta.page
 // {current, prev, next, count}, date_sync}. <resource>/N is one record (clientes/clientes/
 // ultima_sincronizacao/N the incremental list). Sales: POST vendas stores the JSON body with a new
 // id (answering data [{id}]), pre-vendas lists them, completa/{id} reads one (bloquear=true locks
@@ -60,11 +61,21 @@ namespace BackOfficeApi
         private List<JObject> Filtrar(string recurso, Dictionary<string, string> query)
         {
             IEnumerable<JObject> itens = ColecaoV2(recurso).Cast<JObject>();
-            foreach (var kv in query.Where(kv => !ParametrosPagina.Contains(kv.Key) && kv.Value != ""))
+            foreach (var kv in query.Where(kv => !ParametrosPagina.Contains(kv.Key) && !kv.Key.StartsWith("data_") && kv.Value != ""))
                 itens = itens.Where(i => string.Equals(i[kv.Key]?.ToString(), kv.Value, StringComparison.OrdinalIgnoreCase));
+            // data_inicial / data_final: the sale's day (api_data_hora_venda) within the range.
+            if (query.TryGetValue("data_inicial", out var inicio) && DateTime.TryParse(inicio, CultureInfo.InvariantCulture, DateTimeStyles.None, out var desdeDia))
+                itens = itens.Where(i => DiaVenda(i) >= desdeDia.Date);
+            if (query.TryGetValue("data_final", out var fim) && DateTime.TryParse(fim, CultureInfo.InvariantCulture, DateTimeStyles.None, out var ateDia))
+                itens = itens.Where(i => DiaVenda(i) <= ateDia.Date);
             if (query.TryGetValue("ultima_sincronizacao", out var ts) && long.TryParse(ts, out var desde))
                 itens = itens.Where(i => ((long?)i["date_sync"] ?? 0) > desde);
             return itens.ToList();
+        }
+
+        private static DateTime DiaVenda(JObject venda)
+        {
+            return DateTime.TryParse((string)venda["api_data_hora_venda"], CultureInfo.InvariantCulture, DateTimeStyles.None, out var d) ? d.Date : DateTime.MinValue;
         }
 
         private JObject PaginaV2(string caminho, List<JObject> itens, Dictionary<string, string> query)

@@ -69,4 +69,35 @@ Partial Public Class InicioTests
         Assert.Equal(vendedor.ID, Util.Sessao.VendedorLogado.ID)
     End Sub
 
+    <Fact>
+    Public Sub NoModoBriveVoAListaDePreVendasMostraAsDoBackOfficeComSeusValores()
+        Dim preVenda = Function(id As Integer, dia As Date, valor As String) New Newtonsoft.Json.Linq.JObject From {{"id", id}, {"api_guid", "PV" & id},
+            {"pre_venda_pdv", True}, {"valor", valor}, {"api_data_hora_venda", dia.ToString("yyyy-MM-dd 10:00:00")}}
+        Dim dados = DadosDoStandIn("backoffice.json", Sub(d) d("v2")("colecoes")("vendas") = New Newtonsoft.Json.Linq.JArray(
+            preVenda(1, Date.Today, "12.50"), preVenda(2, Date.Today.AddDays(-10), "30.00"), preVenda(3, Date.Today.AddDays(-40), "7.00")))
+        Dim valores As New List(Of String)
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre(), dados)
+            servidor.Start()
+            MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo
+            ' A back office of today's version, where F11 offers the pre-sales.
+            Dim versaoRetaguarda = MireriaConfig.VersaoBancoRetaguarda
+            MireriaConfig.VersaoBancoRetaguarda = 90
+            AbrirComPerfil(servidor.Url)
+            ComDialogos(Sub()
+                            Dim menu As New frmMenuFiscal2
+                            menu.Show()
+                            Application.DoEvents()
+                            menu.btnPreVendas.PerformClick()
+                        End Sub,
+                        Sub(janela)
+                            Dim lista = TryCast(janela, frmListaPreVendasPDV)
+                            If lista Is Nothing Then Return
+                            valores.AddRange(lista.dgvPreVendas.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CType(r.DataBoundItem, ViewModels.PreVendaPDV.LinhaListaPreVendaPDV).ValorTotal))
+                            lista.Close()
+                        End Sub)
+            MireriaConfig.VersaoBancoRetaguarda = versaoRetaguarda
+        End Using
+        Assert.Equal({12.5D.ToString("N"), 30D.ToString("N")}, valores)
+    End Sub
+
 End Class

@@ -71,6 +71,8 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
                     return null;
                 }))
                 .ForMember(d => d.Itens, m => m.MapFrom(s => new List<PedidoItem> { new PedidoItem { Quantidade = 1, Preco = s.Valor.ToDecimalSafe(0) } }))
+                .ForMember(d => d.ValorSubTotal, m => m.MapFrom(s => s.Valor.ToDecimalSafe(0)))
+                .ForMember(d => d.ValorTotal, m => m.MapFrom(s => s.Valor.ToDecimalSafe(0)))
                 .ForMember(d => d.CancelamentoUsuario, m => m.MapFrom(s => s.cancelado ? Util.GetUsuarioNomeByMireriaId(s.UsuarioCancelamentoId) : null))
                 .ForMember(d => d.CancelamentoDataHora, m => m.MapFrom(s => s.cancelado ? s.DataHoraCancelamento.ToDateTimeSafe() : (Nullable<DateTime>)null))
             ;

@@ -21,7 +21,7 @@ Partial Public Class frmPrincipal
         If MireriaConfig.Modulos_IntervaloSincronizacaoPedidosLog > 0 Then Inicializar.EnvioPedidoBgWorker.GetInstancia().Iniciar()
         If MireriaConfig.Promocoes_IntervaloSincronizacao > 0 Then AtualizacaoPromocoesWorker.GetInstancia().Iniciar()
         If MireriaConfig.NFCe_Ativado Then Inicializar.EnvioContingencia.EnvioContingenciasWorker.GetInstancia().Iniciar()
-        If MireriaConfig.ServidorTipo = TipoServidor.BriveVo Then
+        If DB.Util.CacheUtil.ModoBackOffice() Then
             Inicializar.BriveVo.VerificarConectividadeBriveVoWorker.GetInstancia().Iniciar()
             Inicializar.BriveVo.EnvioPedidosBriveVoWorker.GetInstancia().Iniciar()
         End If

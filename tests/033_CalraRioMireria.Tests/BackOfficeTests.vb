@@ -17,6 +17,7 @@ Partial Public Class InicioTests
             .SecretID = "segredo-loja-1", .DeviceID = "PDV-01", .Device = "PDV-01", .Empresa = "1"}
         ConfigBriveVoController.Add(perfil)
         ControllerBase.SetConfig(Nothing)
+        IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
         Using splash As New frmSplashWorker
             splash.Show()
             Application.DoEvents()
@@ -51,22 +52,47 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
-    ''' <summary>The cache file of a fresh terminal in a back-office mode (the splash builds it).</summary>
-    Private Shared Sub UsarCacheNovo(tipo As Enuns.TipoServidor)
+    ''' <summary>A terminal in a back-office mode: its local database is the cache file the splash builds.</summary>
+    Private Shared Sub UsarBackOffice(tipo As Enuns.TipoServidor)
         MireriaConfig.ServidorTipo = tipo
         Global.Mireria.DataManager.SQLCreator.VersaoBanco = MireriaConfig.VersaoBanco
-        Dim cache = IO.Path.Combine(Informacoes.PastaExecutavel(), "cache", "dados.sdf")
-        If IO.File.Exists(cache) Then IO.File.Delete(cache)
     End Sub
 
     <Fact>
     Public Sub NoModoBriveVoOCacheDoSplashDeixaEntrarUmUsuarioSentado()
-        UsarCacheNovo(Enuns.TipoServidor.BriveVo)
+        UsarBackOffice(Enuns.TipoServidor.BriveVo)
         AbrirComPerfil("http://127.0.0.1:1/softauth")
         Dim vendedor = SentarUsuario("4321")
         Dim mensagem As String = Nothing
         Assert.Equal(DialogResult.OK, Entrar(vendedor.Nome, "4321", mensagem))
         Assert.Equal(vendedor.ID, Util.Sessao.VendedorLogado.ID)
+    End Sub
+
+    <Fact>
+    Public Sub NoModoBriveVoAAtualizacaoDosCadastrosTrazProdutoEClienteDoBackOffice()
+        UsarBackOffice(Enuns.TipoServidor.BriveVo)
+        Dim mensagens As List(Of String)
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            HealthCheck.WsUrl = servidor.Url.Replace("/softauth", "/monitor/")
+            AbrirComPerfil(servidor.Url)
+            Util.Sessao.VendedorLogado = New Global.Mireria.DataManager.Modelo.Vendedor With {.Nome = "CAIXA", .Loja = "LOJA"}
+            Util.Sessao.EmpresaLogada = New Global.Mireria.DataManager.Modelo.Empresa With {.Nome = "LOJA"}
+            Informacoes.BriveVoOnLine = False
+            mensagens = ComDialogos(Sub()
+                                        ' The main window starts the back office's connectivity check as it opens.
+                                        Using principal As New frmPrincipal
+                                            principal.Show()
+                                            Assert.True(Aguardar(Function() Informacoes.BriveVoOnLine, 20))
+                                            frmPrincipal.IniciarAtualizacaoCadastros(principal)
+                                            Assert.True(Aguardar(Function() Not frmPrincipal.atualizarCadastrosThread.IsAlive, 120))
+                                        End Using
+                                    End Sub)
+        End Using
+        Dim local = Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionLocal
+        Assert.Contains("Atualização dos cadastros concluída", Assert.Single(mensagens))
+        Assert.Contains(New Global.Mireria.DataManager.Controle.ControleMercadoria(local).BuscarTodos(), Function(m) m.Descricao = "REFRIGERANTE LATA")
+        Assert.Contains(New Global.Mireria.DataManager.Controle.ControleCliente(local).BuscarTodos(), Function(c) c.NomeFantasia = "MARIA SOUZA")
     End Sub
 
     <Fact>

@@ -33,12 +33,15 @@ Public Class CacheUtil
     Private Shared mDriver As New Driver(Of Object)(StringConexaoFactory.GetDefaultStringConnectionRemoto())
 
     ''' <summary>
-    ''' The repository is built lazily. A SQL Server with BaseCopia uses BaseCopia, and any other
+    ''' The repository is built lazily. The back-office modes use the back office's worker
+    ''' (IntegracaoBriveVoWorker). A SQL Server with BaseCopia uses BaseCopia, and any other
     ''' server type with BaseCopia uses BaseComparer. Any other update setting leaves it Nothing.
     ''' </summary>
     Private Shared Function GetRepositorio() As IAtualizacao
         If mRepositorio Is Nothing Then
-            If MireriaConfig.ServidorTipo = Enuns.TipoServidor.SQLServer Then
+            If ModoBackOffice() Then
+                mRepositorio = IntegracaoBriveVoWorker.GetInstancia()
+            ElseIf MireriaConfig.ServidorTipo = Enuns.TipoServidor.SQLServer Then
                 Select Case MireriaConfig.Modulos_AtualizacaoCadastros
                     Case Enuns.TipoAtualizacaoCadastro.BaseCopia
                         mRepositorio = New BaseCopia
@@ -59,11 +62,16 @@ Public Class CacheUtil
     ''' Each step runs even after an earlier one fails, and each failure adds one error. The result
     ''' is True only when no step failed.
     ''' </summary>
+    ''' <summary>The back office's modes (BriveVo, WebServer): the registrations come from its API.</summary>
+    Public Shared Function ModoBackOffice() As Boolean
+        Return MireriaConfig.ServidorTipo = Enuns.TipoServidor.WebServer OrElse MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo
+    End Function
+
     Public Shared Function AtualizarTodos(Optional lancarExcacao As Boolean = False) As Boolean
         LogAtualizacao.Clear()
 
-        If MireriaConfig.ServidorTipo = Enuns.TipoServidor.WebServer Then
-            ' In web-server mode all work is delegated and the result is always True.
+        If ModoBackOffice() Then
+            ' In the back-office modes all work is delegated and the result is always True.
             IntegracaoBriveVoWorker.GetInstancia().AtualizarTodos(False)
             Return True
         End If
@@ -394,8 +402,6 @@ Public Class CacheUtil
     ''' <param name="listaMercadoria"></param>
     ''' <remarks></remarks>
     Public Shared Function ConverterPromocao(listaMercadoria As List(Of MercadoriaPromocao), listaMercadorias As List(Of Mercadoria)) As List(Of Mercadoria)
-        Dim mVersaoBanco As Integer = SQLCreator.VersaoBanco
-        Dim mVersaoMireRia As Integer = ControleFactory(Of ConfiguracaoGeral).GetLocal.BuscarTodos.FirstOrDefault.VersaoBancoCache
         mTempoDecorrido = Date.Now
         'Limpando a lista de promocoes
         PromocaoUtils.InvalideListaPromocoesAtivas()

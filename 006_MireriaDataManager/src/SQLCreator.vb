@@ -449,9 +449,10 @@ Public Class SQLCreator
                             Else
                                 ' Convert.ChangeType cannot target Nullable(Of T), so the
                                 ' underlying type is used. A column bound to Integer? converts
-                                ' to Integer. An enum property (e.g. Pedido.NFCe_Status) takes the stored number.
+                                ' to Integer. An enum property (e.g. Pedido.NFCe_Status) takes the stored number, also
+                                ' when the cache's text column holds it ("0").
                                 Dim type As Type = If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType)
-                                dbValue = If(type.IsEnum AndAlso Not TypeOf row(col.ColumnName) Is String, [Enum].ToObject(type, Convert.ToInt64(row(col.ColumnName))), Convert.ChangeType(row(col.ColumnName), type))
+                                dbValue = If(type.IsEnum, If(TypeOf row(col.ColumnName) Is String, [Enum].Parse(type, CStr(row(col.ColumnName))), [Enum].ToObject(type, Convert.ToInt64(row(col.ColumnName)))), Convert.ChangeType(row(col.ColumnName), type))
                             End If
 
                             ' Decimal properties are rounded to four places, so 12.34567

@@ -216,10 +216,15 @@ Partial Public Class frmVendasCaixaFechamento
 
     ''' <summary>
     ''' The sale and its items and payments into the database, the stock taken off; a sale saved
-    ''' before (pre-sale) is updated instead.
+    ''' before (pre-sale) is updated instead. In the back-office modes the database is the cache,
+    ''' from which the back office's sender (IntegracaoBriveVoWorker) sends the sale at once.
     ''' </summary>
     Private Sub SalvarVenda(venda As Pedido)
-        Servicos.SalvarVendaTask.GetInstance().SalvarVendaBancoDados(venda, Enuns.TipoLocal.Local, MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo)
+        Dim backOffice = DB.Util.CacheUtil.ModoBackOffice()
+        ' The back office takes the sale by its key (guid), which a counter sale has none of yet.
+        If backOffice AndAlso String.IsNullOrEmpty(venda.Chave) Then venda.Chave = Guid.NewGuid().ToString()
+        Servicos.SalvarVendaTask.GetInstance().SalvarVendaBancoDados(venda, Enuns.TipoLocal.Local, False)
+        If backOffice Then DB.Util.IntegracaoBriveVoWorker.GetInstancia().EnviarPedidos()
         Servicos.SalvarVendaTask.GetInstance().BaixarEstoque(Enuns.TipoLocal.Local, venda.Itens)
         ' The sale's vouchers on the server: those issued (filled in) and those redeemed (their Baixa).
         For Each credito In If(mListaCreditoCliente, New List(Of CreditoCliente))

@@ -18,6 +18,8 @@ Partial Public Class InicioTests
         ConfigBriveVoController.Add(perfil)
         ControllerBase.SetConfig(Nothing)
         IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
+        ' 032's client signs in again with the new profile, as at the program's start.
+        GetType(DorvoTia.Lib.Core.DorvoTiaClient).GetField("_isInitialized", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(DorvoTia.Lib.Core.DorvoTiaClient.Instance, False)
         Using splash As New frmSplashWorker
             splash.Show()
             Application.DoEvents()
@@ -93,6 +95,32 @@ Partial Public Class InicioTests
         Assert.Contains("Atualização dos cadastros concluída", Assert.Single(mensagens))
         Assert.Contains(New Global.Mireria.DataManager.Controle.ControleMercadoria(local).BuscarTodos(), Function(m) m.Descricao = "REFRIGERANTE LATA")
         Assert.Contains(New Global.Mireria.DataManager.Controle.ControleCliente(local).BuscarTodos(), Function(c) c.NomeFantasia = "MARIA SOUZA")
+    End Sub
+
+    <Fact>
+    Public Sub NoModoBriveVoAVendaFechadaChegaAoBackOffice()
+        PrepararCaixa()
+        UsarBackOffice(Enuns.TipoServidor.BriveVo)
+        MireriaConfig.BRIVEVO_ApiVendas_V2 = True
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            AbrirComPerfil(servidor.Url)
+            ' The cash payment form, as the registrations refresh brings it into the cache.
+            Dim formas = Global.Mireria.DataManager.Util.ControleFactory(Of Global.Mireria.DataManager.Modelo.FormaPagamento).GetLocal()
+            If Not formas.BuscarByField("Descricao", "ESPÉCIE").Any() Then formas.Inserir(New Global.Mireria.DataManager.Modelo.FormaPagamento With {.Descricao = "ESPÉCIE", .NFCe_tPag = "01"})
+            Dim pedido = PedidoDeDoisItens()
+            Assert.Empty(Janelas(Sub()
+                                     Using frm = Abrir(pedido)
+                                         Pagar(frm, "_txtDINHEIRO", "20")
+                                         Teclar(frm, Keys.F9)
+                                     End Using
+                                 End Sub))
+            ' The stand-in's sales, as it keeps what the back office's sender posted.
+            Dim vendas = CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), Newtonsoft.Json.Linq.JObject)("v2")("colecoes")("vendas")
+            Assert.True(Aguardar(Function() vendas.Any(), 30))
+            Assert.False(String.IsNullOrEmpty(CStr(Assert.Single(vendas)("guid"))))
+        End Using
+        MireriaConfig.BRIVEVO_ApiVendas_V2 = False
     End Sub
 
     <Fact>

@@ -95,6 +95,7 @@ Partial Public Class InicioTests
         Assert.Contains("Atualização dos cadastros concluída", Assert.Single(mensagens))
         Assert.Contains(New Global.Mireria.DataManager.Controle.ControleMercadoria(local).BuscarTodos(), Function(m) m.Descricao = "REFRIGERANTE LATA")
         Assert.Contains(New Global.Mireria.DataManager.Controle.ControleCliente(local).BuscarTodos(), Function(c) c.NomeFantasia = "MARIA SOUZA")
+        Assert.Contains(Global.Mireria.DataManager.Util.ControleFactory(Of Global.Mireria.DataManager.Modelo.BriveVoFormaPagamento).GetLocal().BuscarTodos(), Function(f) f.Nome = "ESPÉCIE")
     End Sub
 
     <Fact>

@@ -82,10 +82,10 @@ Partial Public Class InicioTests
             Util.Sessao.EmpresaLogada = New Global.Mireria.DataManager.Modelo.Empresa With {.Nome = "LOJA"}
             Informacoes.BriveVoOnLine = False
             mensagens = ComDialogos(Sub()
-                                        ' The main window starts the back office's connectivity check as it opens.
+                                        ' The main window starts the back office's connectivity check as it opens (it checks every 30 s).
                                         Using principal As New frmPrincipal
                                             principal.Show()
-                                            Assert.True(Aguardar(Function() Informacoes.BriveVoOnLine, 20))
+                                            Assert.True(Aguardar(Function() Informacoes.BriveVoOnLine, 45))
                                             frmPrincipal.IniciarAtualizacaoCadastros(principal)
                                             Assert.True(Aguardar(Function() Not frmPrincipal.atualizarCadastrosThread.IsAlive, 120))
                                         End Using

@@ -58,15 +58,15 @@ Public Class CacheUtil
         Return mRepositorio
     End Function
 
-    ''' <summary>
-    ''' Each step runs even after an earlier one fails, and each failure adds one error. The result
-    ''' is True only when no step failed.
-    ''' </summary>
     ''' <summary>The back office's modes (BriveVo, WebServer): the registrations come from its API.</summary>
     Public Shared Function ModoBackOffice() As Boolean
         Return MireriaConfig.ServidorTipo = Enuns.TipoServidor.WebServer OrElse MireriaConfig.ServidorTipo = Enuns.TipoServidor.BriveVo
     End Function
 
+    ''' <summary>
+    ''' Each step runs even after an earlier one fails, and each failure adds one error. The result
+    ''' is True only when no step failed.
+    ''' </summary>
     Public Shared Function AtualizarTodos(Optional lancarExcacao As Boolean = False) As Boolean
         LogAtualizacao.Clear()
 

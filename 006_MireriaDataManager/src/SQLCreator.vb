@@ -449,9 +449,10 @@ Public Class SQLCreator
                             Else
                                 ' Convert.ChangeType cannot target Nullable(Of T), so the
                                 ' underlying type is used. A column bound to Integer? converts
-                                ' to Integer. An enum property (e.g. Pedido.NFCe_Status) takes the stored number.
+                                ' to Integer. An enum property (e.g. Pedido.NFCe_Status) takes the stored number, also
+                                ' when the cache's text column holds it ("0").
                                 Dim type As Type = If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType)
-                                dbValue = If(type.IsEnum AndAlso Not TypeOf row(col.ColumnName) Is String, [Enum].ToObject(type, Convert.ToInt64(row(col.ColumnName))), Convert.ChangeType(row(col.ColumnName), type))
+                                dbValue = If(type.IsEnum, If(TypeOf row(col.ColumnName) Is String, [Enum].Parse(type, CStr(row(col.ColumnName))), [Enum].ToObject(type, Convert.ToInt64(row(col.ColumnName)))), Convert.ChangeType(row(col.ColumnName), type))
                             End If
 
                             ' Decimal properties are rounded to four places, so 12.34567
@@ -809,6 +810,13 @@ Public Class SQLCreator
                 listaRetorno.Add(campo)
             End If
         Next
+        ' Without an IdTabela property the ID column is the key, as GetComandoParaAtualizar takes it.
+        Dim indiceID = If(listaRetorno.Any(Function(c) c.IsID), -1, listaRetorno.FindIndex(Function(c) c.NomeCampo.Equals("ID", StringComparison.OrdinalIgnoreCase)))
+        If indiceID >= 0 Then
+            Dim campoID = listaRetorno(indiceID)
+            campoID.IsID = True
+            listaRetorno(indiceID) = campoID
+        End If
         Return listaRetorno
     End Function
 
@@ -907,7 +915,7 @@ Public Class SQLCreator
     End Sub
     ''' <summary>
     ''' One entry per usable column. NomeCampo is the Description or the property name, IsID
-    ''' marks IdTabela, and SQLCampo starts empty.
+    ''' marks IdTabela (else the ID column), and SQLCampo starts empty.
     ''' </summary>
     Public Structure CampoValido
         Public NomeCampo As String

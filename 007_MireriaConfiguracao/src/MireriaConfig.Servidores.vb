@@ -116,4 +116,15 @@ Partial Public Class MireriaConfig
         End Set
     End Property
 
+    ''' <summary>Address of the back office's health-check service (004's HealthCheck.WsUrl, its stand-in stubs/BackOfficeApi's /monitor/), read by the back-office modes' connectivity check.</summary>
+    <JsonProperty>
+    Public Shared Property BRIVEVO_UrlMonitor As String
+        Get
+            Return My.Settings.BRIVEVO_UrlMonitor
+        End Get
+        Set(value As String)
+            My.Settings.BRIVEVO_UrlMonitor = value
+        End Set
+    End Property
+
 End Class

@@ -22,6 +22,8 @@ Partial Public Class frmPrincipal
         If MireriaConfig.Promocoes_IntervaloSincronizacao > 0 Then AtualizacaoPromocoesWorker.GetInstancia().Iniciar()
         If MireriaConfig.NFCe_Ativado Then Inicializar.EnvioContingencia.EnvioContingenciasWorker.GetInstancia().Iniciar()
         If DB.Util.CacheUtil.ModoBackOffice() Then
+            ' The connectivity check asks the back office's health-check service at its setting (empty: the code's address).
+            If Not String.IsNullOrEmpty(MireriaConfig.BRIVEVO_UrlMonitor) Then Global.CalraRio.ApiManager.Util.HealthCheck.WsUrl = MireriaConfig.BRIVEVO_UrlMonitor
             Inicializar.BriveVo.VerificarConectividadeBriveVoWorker.GetInstancia().Iniciar()
             Inicializar.BriveVo.EnvioPedidosBriveVoWorker.GetInstancia().Iniciar()
         End If

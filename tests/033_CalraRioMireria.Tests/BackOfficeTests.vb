@@ -76,7 +76,8 @@ Partial Public Class InicioTests
         Dim mensagens As List(Of String)
         Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
             servidor.Start()
-            HealthCheck.WsUrl = servidor.Url.Replace("/softauth", "/monitor/")
+            ' The health-check service's setting, which the main window hands to 004 as it starts its workers.
+            MireriaConfig.BRIVEVO_UrlMonitor = servidor.Url.Replace("/softauth", "/monitor/")
             AbrirComPerfil(servidor.Url)
             Util.Sessao.VendedorLogado = New Global.Mireria.DataManager.Modelo.Vendedor With {.Nome = "CAIXA", .Loja = "LOJA"}
             Util.Sessao.EmpresaLogada = New Global.Mireria.DataManager.Modelo.Empresa With {.Nome = "LOJA"}
@@ -90,6 +91,7 @@ Partial Public Class InicioTests
                                             Assert.True(Aguardar(Function() Not frmPrincipal.atualizarCadastrosThread.IsAlive, 120))
                                         End Using
                                     End Sub)
+            MireriaConfig.BRIVEVO_UrlMonitor = ""
         End Using
         Dim local = Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionLocal
         Assert.Contains("Atualização dos cadastros concluída", Assert.Single(mensagens))

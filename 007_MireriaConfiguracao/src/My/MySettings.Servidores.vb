@@ -134,5 +134,18 @@ Namespace My
             End Set
         End Property
 
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(ProvedorConfiguracao)),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public Property BRIVEVO_UrlMonitor() As String
+            Get
+                Return CType(Me("BRIVEVO_UrlMonitor"),String)
+            End Get
+            Set
+                Me("BRIVEVO_UrlMonitor") = value
+            End Set
+        End Property
+
     End Class
 End Namespace

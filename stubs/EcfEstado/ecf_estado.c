@@ -6,6 +6,7 @@
 #include <stdlib.h>
 #include <string.h>
 #include <ctype.h>
+#include <time.h>
 #include "ecf_estado.h"
 
 EcfEstado ecf;
@@ -80,6 +81,14 @@ void ecf_numero(char *buffer, long long valor, int digitos)
     char b[40];
     snprintf(b, sizeof b, "%0*lld", digitos, valor);
     ecf_copiar(buffer, b);
+}
+
+void ecf_agora(char *buffer, const char *formato)
+{
+    char t[32];
+    time_t s = time(NULL);
+    strftime(t, sizeof t, formato, localtime(&s));
+    ecf_copiar(buffer, t);
 }
 
 static int documento_aberto(void)

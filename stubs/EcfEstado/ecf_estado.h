@@ -38,6 +38,7 @@ long long ecf_valor(const char *texto, int casas); /* "12,34", "12.34", or digit
 long long ecf_subtotal(void);               /* items - discount + surcharge */
 void ecf_copiar(char *buffer, const char *texto);  /* into a caller's preset buffer, never past its length */
 void ecf_numero(char *buffer, long long valor, int digitos);
+void ecf_agora(char *buffer, const char *formato);  /* the printer's clock, strftime's formato */
 
 int ecf_abrir_cupom(const char *consumidor);
 int ecf_vender(const char *codigo, const char *descricao, const char *aliquota, long long quantidade, long long preco);

@@ -168,24 +168,25 @@ int EPSON_Obter_Estado_Impressora(char *b)
 int EPSON_Obter_Tabela_Pagamentos(char *b) { ecf_copiar(b, "01Dinheiro        02Cheque          03Cartao          04Ticket          "); return ok(); }
 int EPSON_Obter_Tabela_Aliquotas(char *b) { ecf_copiar(b, "01T1800 02T1200 03T0700 "); return ok(); }
 int EPSON_Obter_Tabela_Relatorios_Gerenciais(char *b) { ecf_copiar(b, "01GERAL "); return ok(); }
+/* the counters, six digits each, in the 100 characters the driver cuts at fixed places: COO at 0, CRZ 6,
+ * CRO 12, GNF 18, CDC 24, GRG 36, CCF 42, the last coupon's COO at 72; zeros where it reads nothing */
 int EPSON_Obter_Contadores(char *b)
 {
-    char t[128];
-    snprintf(t, sizeof t, "%06d%06d%06d%06d%04d%04d%06d", ecf.coo, ecf.gnf, ecf.ccf, ecf.grg, ecf.cro, ecf.crz, ecf.cdc);
+    const struct { int posicao, valor; } campos[] = { {0, ecf.coo}, {6, ecf.crz}, {12, ecf.cro}, {18, ecf.gnf}, {24, ecf.cdc}, {36, ecf.grg}, {42, ecf.ccf}, {72, ecf.coo} };
+    char t[101], n[16];
+    memset(t, '0', 100);
+    t[100] = 0;
+    for (size_t i = 0; i < sizeof campos / sizeof campos[0]; i++) {
+        snprintf(n, sizeof n, "%06d", campos[i].valor);
+        memcpy(t + campos[i].posicao, n, 6);
+    }
     ecf_copiar(b, t);
     return ok();
 }
 int EPSON_Obter_GT(char *b) { ecf_numero(b, ecf.grande_total / 10, 18); return ok(); }
 int EPSON_Obter_Venda_Bruta(char *v, char *g) { ecf_numero(v, ecf.venda_bruta_dia / 10, 14); ecf_numero(g, ecf.grande_total / 10, 18); return ok(); }
-static void agora(char *b, const char *formato)
-{
-    char t[32];
-    time_t s = time(NULL);
-    strftime(t, sizeof t, formato, localtime(&s));
-    ecf_copiar(b, t);
-}
-int EPSON_Obter_Hora_Relogio(char *b) { agora(b, "%d%m%Y%H%M%S"); return ok(); }
-int EPSON_Obter_Data_Hora_Jornada(char *b) { agora(b, "%d%m%Y%H%M%S"); return ok(); }
+int EPSON_Obter_Hora_Relogio(char *b) { ecf_agora(b, "%d%m%Y%H%M%S"); return ok(); }
+int EPSON_Obter_Data_Hora_Jornada(char *b) { ecf_agora(b, "%d%m%Y%H%M%S"); return ok(); }
 /* these two fill a StringBuilder of 109 and 68 characters */
 int EPSON_Obter_Dados_Impressora(char *b) { snprintf(b, 109, "%-20s%-20s%-20s", "EP000000000000000001", "EPSON", "TM-T81 FBIII"); return ok(); }
 int EPSON_Obter_Dados_Jornada(char *b)
@@ -201,4 +202,4 @@ int EPSON_Obter_Dados_Usuario(char *b) { ecf_copiar(b, "00000000000191ISENTO"); 
 int EPSON_Obter_Informacao_Ultimo_Documento(char *b) { ecf_numero(b, ecf.coo, 6); return ok(); }
 int EPSON_Obter_Numero_ECF_Loja(char *b) { ecf_numero(b, 1, 3); return ok(); }
 int EPSON_Obter_Numero_Usuario(char *b) { ecf_numero(b, 1, 2); return ok(); }
-int EPSON_Obter_Versao_SWBasicoEX(char *v, char *d, char *data) { ecf_copiar(v, "01.00.00"); agora(data, "%d%m%y"); return ok(); }
+int EPSON_Obter_Versao_SWBasicoEX(char *v, char *d, char *data) { ecf_copiar(v, "01.00.00"); ecf_agora(data, "%d%m%y"); return ok(); }

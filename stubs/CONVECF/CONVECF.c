@@ -2,7 +2,8 @@
  * the Sweda driver (033 Fiscal/Sweda) calls it for a coupon, reports and status. The coupon state
  * and the printed lines come from ../EcfEstado (written to $ECF_STANDIN_ARQUIVO;
  * ECF_STANDIN_DESLIGADA=1 turns the printer off). Return codes as the driver's ProcessarRetorno
- * reads them: 1 done, 0 printer off, -27 refused with the reason as ST3 of ECF_RetornoImpressoraMFD. */
+ * reads them: 1 done, 0 printer off, -27 refused with the reason as ST3 of ECF_RetornoImpressoraMFD.
+ * The counters and dates the closing reads (COO, CCF, clock, movement date) answer from the same state. */
 #include <stdlib.h>
 #include <string.h>
 #include "../EcfEstado/ecf_estado.h"
@@ -69,6 +70,10 @@ int ECF_LeituraX(void) { return retorno(ecf_leitura_x(NULL)); }
 int ECF_ReducaoZ(const char *data, const char *hora) { return retorno(ecf_reducao_z()); }
 int ECF_AcionaGaveta(void) { return retorno(ecf_gaveta()); }
 int ECF_AtivaDesativaCorteProximoMFD(void) { if (ecf_ligada()) ecf_registrar("CORTE"); return ligada(); }
+int ECF_NumeroCupom(char *b) { ecf_numero(b, ecf.coo, 6); return ligada(); }
+int ECF_ContadorCupomFiscalMFD(char *b) { ecf_numero(b, ecf.ccf, 6); return ligada(); }
+int ECF_DataHoraImpressora(char *data, char *hora) { ecf_agora(data, "%d%m%y"); ecf_agora(hora, "%H%M%S"); return ligada(); }
+int ECF_DataMovimento(char *data) { ecf_agora(data, "%d%m%y"); return ligada(); }
 int ECF_RetornoImpressoraMFD(int *ack, int *st1, int *st2, int *s3)
 {
     *ack = 6; *st1 = 0; *st2 = 0; *s3 = st3;

@@ -56,21 +56,19 @@ Public Class EcfTests
     End Function
 
     ''' <summary>Two items (2 x 10.50 and 1.5 x 4.00: 27.00) paid with 30.00 in cash.</summary>
-    Private Shared Sub VenderCupom(ecf As ECF, Optional aliquota As String = "F")
+    Private Shared Sub VenderCupom(ecf As ECF)
         ecf.AbrirCupomFiscal()
-        ecf.VenderItem(Item(1, "REFRIGERANTE", 2D, 10.5D, aliquota), False)
-        ecf.VenderItem(Item(2, "QUEIJO KG", 1.5D, 4D, aliquota), False)
+        ecf.VenderItem(Item(1, "REFRIGERANTE", 2D, 10.5D), False)
+        ecf.VenderItem(Item(2, "QUEIJO KG", 1.5D, 4D), False)
         ecf.IniciarFechamento(0D, 0D)
         ecf.EfetuarPagamento("Dinheiro", 30D)
         ecf.TerminarFechamento(New ArrayList From {"VOLTE SEMPRE"})
     End Sub
 
-    ''' <summary>FiscNet on the emulated port, its channel opened as the driver's AbrirPorta does.</summary>
+    ''' <summary>FiscNet on the emulated port (the facade opens the driver's channel).</summary>
     Private Shared Function UsarFiscNet() As ECF
         MireriaConfig.TEF_PortaImpressora = "EMUL"
-        Dim ecf = Usar(ModeloImpressora.FISCNET)
-        ecf.AbrirPorta()
-        Return ecf
+        Return Usar(ModeloImpressora.FISCNET)
     End Function
 
     Private Function Impresso() As String
@@ -135,8 +133,7 @@ Public Class EcfTests
     Public Sub CupomNaFiscNetPassaPeloCanalDoDriver()
         Dim ecf = UsarFiscNet()
 
-        ' FiscNet takes the product's tax code as the printers give it (FF), not the short one.
-        VenderCupom(ecf, "FF")
+        VenderCupom(ecf)
 
         Assert.False(ecf.VerificarStatusCupomFiscalAberto())
         Dim texto = Impresso()

@@ -59,7 +59,10 @@ Public Class ECF
             Case ModeloImpressora.SWEDA
                 Return New Sweda.SwedaClass()
             Case ModeloImpressora.FISCNET, ModeloImpressora.URANO
-                Return New FiscNet.FiscNetClass()
+                ' Its driver talks over a channel that only AbrirPorta opens.
+                Dim fiscNet As New FiscNet.FiscNetClass()
+                fiscNet.AbrirPorta()
+                Return fiscNet
             Case ModeloImpressora.DARUMA, ModeloImpressora.DARUMAFS600, ModeloImpressora.DarumaMFD_A02_RS232, ModeloImpressora.DarumaMFD_A02_USB
                 Return New DarumaFS600Class()
             Case ModeloImpressora.RESTAURANTE_BEMATECH

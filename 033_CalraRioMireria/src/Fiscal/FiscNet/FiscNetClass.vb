@@ -1161,7 +1161,7 @@ Public Class FiscNetClass
         DLLG2_AdicionaParam(DLLG2Handle, "AliquotaICMS", 0, 0)
 
         'CodAliquota
-        DLLG2_AdicionaParam(DLLG2Handle, "CodAliquota", ConverterSituacao(mercadoria.Mercadoria.AliquotaCodigo), 4)
+        DLLG2_AdicionaParam(DLLG2Handle, "CodAliquota", ConverterSituacao(ECF.ConverterAliquota(mercadoria.Mercadoria.AliquotaCodigo)), 4)
 
         Dim strNome As String
         ' Reference printing wins over barcode printing when both settings are on. With neither

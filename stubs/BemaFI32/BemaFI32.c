@@ -182,7 +182,18 @@ int Bematech_FI_StatusEstendidoMFD(int *status)
 int Bematech_FI_VerificaRelatorioGerencialMFD(char *b) { ecf_copiar(b, ""); return ligada(); }
 int Bematech_FI_VerificaZPendente(char *b) { ecf_copiar(b, "0"); return ligada(); }
 int Bematech_FI_ReducoesRestantesMFD(char *b) { ecf_copiar(b, "9999"); return ligada(); }
-int Bematech_FI_VerificaTotalizadoresParciaisMFD(char *b) { ecf_copiar(b, ""); return ligada(); }
+/* comma-separated fields as the driver splits them: thirteen it skips, then field 13 of thirty 14-digit
+ * totals in cents, the day's sales first; the non-fiscal ones (blocks 28 and 29) stay 0, as the
+ * coupon state keeps none */
+int Bematech_FI_VerificaTotalizadoresParciaisMFD(char *b)
+{
+    char t[700], *p = t;
+    for (int i = 0; i < 13; i++) p += sprintf(p, "%014d,", 0);
+    p += sprintf(p, "%014lld", ecf.venda_bruta_dia / 10);
+    for (int i = 1; i < 30; i++) p += sprintf(p, "%014d", 0);
+    ecf_copiar(b, t);
+    return ligada();
+}
 
 /* counters and data */
 int Bematech_FI_NumeroCupom(char *b) { ecf_numero(b, ecf.coo, 6); return ligada(); }

@@ -24,6 +24,29 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub ReducaoZDoF11ConfirmadaSaiNaImpressora()
+        Dim impresso = PrepararCaixa()
+        Dim mensagens As List(Of String)
+        Using principal As New frmPrincipal
+            mensagens = ComDialogos(Sub()
+                                        principal.Show()
+                                        Application.DoEvents()
+                                        Tecla(principal, Keys.F11)
+                                    End Sub,
+                                    Sub(janela)
+                                        If TypeOf janela IsNot frmMenuFiscal2 Then Return
+                                        DirectCast(janela, frmMenuFiscal2).btnReducaoZ.PerformClick()
+                                        janela.Close()
+                                    End Sub)
+        End Using
+
+        Assert.Equal(2, mensagens.Count)
+        Assert.Contains("Confirmar?", mensagens(0))
+        Assert.Contains("Concluído.", mensagens(1))
+        Assert.Matches("REDUCAO Z COO=\d{6} CRZ=\d{6}", File.ReadAllText(impresso))
+    End Sub
+
+    <Fact>
     Public Sub SangriaSemValorEhRecusadaEComValorEhImpressaERegistrada()
         Dim impresso = PrepararCaixa()
         Dim serieEcf = "SANG" & Guid.NewGuid().ToString("N").Substring(0, 12)

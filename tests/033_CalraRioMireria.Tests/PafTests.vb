@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports Mireria.Configuracao
 Imports CalraRio.Mireria
 Imports CalraRio.Mireria.Fiscal
+Imports CalraRio.Mireria.Util
 Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
 
 ''' <summary>
@@ -40,7 +41,7 @@ Public Class PafTests
     ''' Clicks a button of the menu while a timer answers the dialogs it opens: the report picker
     ''' through escolher, the message boxes by closing them; answers the messages shown.
     ''' </summary>
-    Private Shared Function Clicar(botao As Func(Of frmMenuFiscal, Button), Optional escolher As Action(Of frmMemoriaFiscal) = Nothing) As List(Of String)
+    Friend Shared Function Clicar(botao As Func(Of frmMenuFiscal, Button), Optional escolher As Action(Of frmMemoriaFiscal) = Nothing) As List(Of String)
         Dim mensagens As New List(Of String)
         Dim campo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Using menu As New frmMenuFiscal, relogio As New Timer With {.Interval = 100}
@@ -87,6 +88,35 @@ Public Class PafTests
                                                               End Sub)
         Assert.Equal({"Concluído."}, mensagens)
         Assert.Contains("MEMORIA FISCAL 3 7", File.ReadAllText(Arquivo))
+    End Sub
+
+End Class
+
+''' <summary>The menu's jobs that read the PAF-ECF tables of the database (on InicioTests' MariaDB settings).</summary>
+Partial Public Class InicioTests
+
+    <Fact>
+    Public Sub RegistrosDoPafEcfGravamOArquivoDoPeriodo()
+        Dim pasta = Path.Combine(Path.GetTempPath(), "paf-" & Guid.NewGuid().ToString("N"))
+        MireriaConfig.PAF_PastaDemaisArquivos = pasta
+        MireriaConfig.PAF_ECF_Codigo = "BE0101"
+        MireriaConfig.PAF_ECF_NumeroFabricacao = "BE000000000000000001"
+        MireriaConfig.PAF_ECF_SW_Data = New Date(2026, 1, 2)
+        MireriaConfig.PAF_ECF_SW_Hora = New Date(2026, 1, 2, 10, 30, 0)
+        LogarOperador()
+        PAFCore.GetInstancia().SalvarRegistroR01()
+        Try
+            Dim mensagens = PafTests.Clicar(Function(m) m.btnTabProd, Sub(f)
+                                                                         f.dtpInicial.Value = Date.Today
+                                                                         f.dtpFinal.Value = Date.Today
+                                                                     End Sub)
+
+            Assert.Equal({"Concluído."}, mensagens)
+            Dim arquivo = Path.Combine(pasta, "BE010100000000000001" & Date.Today.ToString("ddMMyyyy") & ".txt")
+            Assert.StartsWith("R01", File.ReadAllText(arquivo))
+        Finally
+            If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
+        End Try
     End Sub
 
 End Class

@@ -115,6 +115,11 @@ Partial Public Class frmVendasCaixa
         txtCodigo.Focus()
     End Sub
 
+    ''' <summary>At a fuel station the sale opens on the pumps' pending dispenses (frmBicos).</summary>
+    Private Sub frmVendasCaixa_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        IniciarModoPosto()
+    End Sub
+
     ''' <summary>
     ''' Brings the queued items (and client) into the sale: each item is billed and listed after
     ''' the lines already on screen.

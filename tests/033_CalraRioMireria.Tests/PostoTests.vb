@@ -1,3 +1,4 @@
+Imports Mireria.Configuracao
 Imports Mireria.DataManager.Controle
 Imports Mireria.DataManager.Modelo
 Imports Mireria.DataManager.Util
@@ -6,7 +7,8 @@ Imports CalraRio.Mireria.Fiscal.Posto
 
 ''' <summary>
 ''' The fuel pumps: frmBicos reads the pending dispenses off the concentrator (stubs/companytec, its
-''' queue file named by COMPANYTEC_ABASTECIMENTOS), keeps them in the local table and lists them.
+''' queue file named by COMPANYTEC_ABASTECIMENTOS), keeps them in the local table and lists them;
+''' with the fuel mode on, the counter sale opens on that list and sells the dispense chosen.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -69,6 +71,41 @@ Partial Public Class InicioTests
             Assert.Equal(1, listados)
         Finally
             abastecimentos.Deletar("Bico = 38")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AbastecimentoEscolhidoNosBicosAoAbrirAVendaEhVendidoPeloVolumeEValor()
+        PrepararVenda()
+        Dim impresso = PrepararCaixa()
+        Dim gasolina = SentarMercadoria(6D)
+        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
+        Dim bicos As New ControlePostoBico(conexao)
+        Dim abastecimentos As New ControlePostoAbastecimento(conexao)
+        bicos.Inserir(New PostoBico With {.Bico = 39, .Bomba = 5, .CodigoMercadoria = gasolina.ID})
+        FilaCompanytec("39;12.50;75.00;2000.00")
+        MireriaConfig.Modulos_AtivarModoPosto = True
+        Dim itens As List(Of PedidoItem) = Nothing
+        Try
+            Dim mensagens = VenderEmDinheiroPeloPrincipal(Sub(venda) itens = venda.Mercadorias.ToList(),
+                                                          Sub(janela)
+                                                              Dim pendentes = TryCast(janela, frmBicos)
+                                                              If pendentes Is Nothing Then Return
+                                                              pendentes.dgPendentes.CurrentCell = pendentes.dgPendentes.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells("bico").Value) = 39).Cells("bico")
+                                                              pendentes.btnConfirmar.PerformClick()
+                                                          End Sub)
+
+            Assert.Empty(mensagens)
+            Dim item = Assert.Single(itens)
+            Assert.Equal(gasolina.ID, item.MercadoriaID)
+            Assert.Equal(12.5D, item.Quantidade)
+            Assert.Contains("QTD=12.500 PRECO=6.00 TOTAL=75.00", IO.File.ReadAllText(impresso))
+            Assert.Equal(75D, CDec(VendaDoProduto(gasolina)("ValorTotal")))
+        Finally
+            MireriaConfig.Modulos_AtivarModoPosto = False
+            FecharCupomAberto()
+            bicos.Deletar("Bico = 39")
+            abastecimentos.Deletar("Bico = 39")
         End Try
     End Sub
 

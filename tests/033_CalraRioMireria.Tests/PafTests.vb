@@ -103,6 +103,9 @@ Partial Public Class InicioTests
         MireriaConfig.PAF_ECF_NumeroFabricacao = "BE000000000000000001"
         MireriaConfig.PAF_ECF_SW_Data = New Date(2026, 1, 2)
         MireriaConfig.PAF_ECF_SW_Hora = New Date(2026, 1, 2, 10, 30, 0)
+        ' The file is signed as a Daruma's is (its framework's stand-in takes it; Bematech's signing
+        ' library needs the maker's key, which can't be had).
+        MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.DARUMA
         LogarOperador()
         PAFCore.GetInstancia().SalvarRegistroR01()
         Try

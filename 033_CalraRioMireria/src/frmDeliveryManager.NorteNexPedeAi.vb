@@ -217,20 +217,13 @@ Partial Public Class frmDeliveryManager
                                                    .SelectionMode = DataGridViewSelectionMode.FullRowSelect}
                 frm.Controls.Add(grid)
                 AddHandler frm.Shown, Sub() DeliveryUtils.DataGridPopulate(grid, codigos.Keys.ToList())
-                AddHandler grid.CellClick,
-                    Sub(s, ev)
-                        If ev.RowIndex < 0 OrElse grid.Columns(ev.ColumnIndex).DataPropertyName <> "Acoes" Then Return
-                        Dim linha = CType(grid.Rows(ev.RowIndex).DataBoundItem, Delivery.PedeAi.DeliveryCardapioPedeaiGridRow)
-                        Try
-                            Dim resultado = mPedeaiController.SetProductStatus(If(linha.ProdutoBase.ItemAtivado, PedeAi.Api.Enums.StatusDisponibilidade.UNAVAILABLE,
-                                                                                  PedeAi.Api.Enums.StatusDisponibilidade.AVAILABLE), codigos(linha))
-                            Verificar(resultado)
-                            linha.ProdutoBase.ItemAtivado = Not linha.ProdutoBase.ItemAtivado
-                            grid.InvalidateRow(ev.RowIndex)
-                        Catch ex As Exception
-                            DeliveryUtils.ShowErro(ex, "")
-                        End Try
-                    End Sub
+                AoClicarAcoes(Of Delivery.PedeAi.DeliveryCardapioPedeaiGridRow)(grid,
+                    Sub(linha)
+                        Dim resultado = mPedeaiController.SetProductStatus(If(linha.ProdutoBase.ItemAtivado, PedeAi.Api.Enums.StatusDisponibilidade.UNAVAILABLE,
+                                                                              PedeAi.Api.Enums.StatusDisponibilidade.AVAILABLE), codigos(linha))
+                        Verificar(resultado)
+                        linha.ProdutoBase.ItemAtivado = Not linha.ProdutoBase.ItemAtivado
+                    End Sub)
                 frm.ShowDialog(Me)
             End Using
         Catch ex As Exception

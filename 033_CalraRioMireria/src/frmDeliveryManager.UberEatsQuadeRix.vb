@@ -289,18 +289,11 @@ Partial Public Class frmDeliveryManager
                     Next
                     Dim gradeAiqFome = AbaCardapio(frm, "Aiqfome", linhas)
                     ' A click on the action column turns the item on or off at AiqFome.
-                    AddHandler gradeAiqFome.CellClick,
-                        Sub(s, ev)
-                            If ev.RowIndex < 0 OrElse gradeAiqFome.Columns(ev.ColumnIndex).DataPropertyName <> "Acoes" Then Return
-                            Dim linha = CType(gradeAiqFome.Rows(ev.RowIndex).DataBoundItem, Delivery.ViewModel.DeliveryCardapioAiqFomeGridRow)
-                            Try
-                                Verificar(mAiqFomeController.SetItemToggleStatus(linha.ProdutoBase.uuid))
-                                linha.ProdutoBase.is_block = Not linha.ProdutoBase.is_block
-                                gradeAiqFome.InvalidateRow(ev.RowIndex)
-                            Catch ex As Exception
-                                DeliveryUtils.ShowErro(ex, "")
-                            End Try
-                        End Sub
+                    AoClicarAcoes(Of Delivery.ViewModel.DeliveryCardapioAiqFomeGridRow)(gradeAiqFome,
+                        Sub(linha)
+                            Verificar(mAiqFomeController.SetItemToggleStatus(linha.ProdutoBase.uuid))
+                            linha.ProdutoBase.is_block = Not linha.ProdutoBase.is_block
+                        End Sub)
                 End If
                 If mUberEatsController IsNot Nothing Then
                     Dim menus = mUberEatsController.GetMenus()
@@ -311,19 +304,12 @@ Partial Public Class frmDeliveryManager
                         .CategoriaItem = cardapio.categories?.Where(Function(c) c.entities IsNot Nothing AndAlso c.entities.Any(Function(en) en.id = i.id)).Select(Function(c) c.title?.translations?.en).FirstOrDefault(),
                         .ItemAtivado = If(i.suspension_info?.suspension?.suspend_until, 0L) <= agora})).ToList())
                     ' A click on the action column suspends the item at UberEats, or puts it back on line.
-                    AddHandler gradeUberEats.CellClick,
-                        Sub(s, ev)
-                            If ev.RowIndex < 0 OrElse gradeUberEats.Columns(ev.ColumnIndex).DataPropertyName <> "Acoes" Then Return
-                            Dim linha = CType(gradeUberEats.Rows(ev.RowIndex).DataBoundItem, Delivery.ViewModel.DeliveryCatalogoUberEatsGridRow)
-                            Try
-                                Verificar(mUberEatsController.SetProductStatus(If(linha.ProdutoBase.ItemAtivado, UberEats.Api.Enums.StatusDisponibilidade.PAUSED,
-                                                                                 UberEats.Api.Enums.StatusDisponibilidade.ONLINE), linha.ProdutoBase.id))
-                                linha.ProdutoBase.ItemAtivado = Not linha.ProdutoBase.ItemAtivado
-                                gradeUberEats.InvalidateRow(ev.RowIndex)
-                            Catch ex As Exception
-                                DeliveryUtils.ShowErro(ex, "")
-                            End Try
-                        End Sub
+                    AoClicarAcoes(Of Delivery.ViewModel.DeliveryCatalogoUberEatsGridRow)(gradeUberEats,
+                        Sub(linha)
+                            Verificar(mUberEatsController.SetProductStatus(If(linha.ProdutoBase.ItemAtivado, UberEats.Api.Enums.StatusDisponibilidade.PAUSED,
+                                                                             UberEats.Api.Enums.StatusDisponibilidade.ONLINE), linha.ProdutoBase.id))
+                            linha.ProdutoBase.ItemAtivado = Not linha.ProdutoBase.ItemAtivado
+                        End Sub)
                 End If
                 frm.ShowDialog(Me)
             End Using
@@ -367,6 +353,24 @@ Partial Public Class frmDeliveryManager
         DeliveryUtils.DataGridPopulate(grade, linhas)
         Return grade
     End Function
+
+    ''' <summary>
+    ''' A catalogue's action column: a click runs alternar on the row's item (the marketplace's on/off
+    ''' call and the row's flag), then redraws the row; an error is shown.
+    ''' </summary>
+    Private Shared Sub AoClicarAcoes(Of T)(grade As DataGridView, alternar As Action(Of T))
+        AddHandler grade.CellClick,
+            Sub(s, ev)
+                If ev.RowIndex < 0 OrElse grade.Columns(ev.ColumnIndex).DataPropertyName <> "Acoes" Then Return
+                Dim linha = CType(grade.Rows(ev.RowIndex).DataBoundItem, T)
+                Try
+                    alternar(linha)
+                    grade.InvalidateRow(ev.RowIndex)
+                Catch ex As Exception
+                    DeliveryUtils.ShowErro(ex, "")
+                End Try
+            End Sub
+    End Sub
 
 #End Region
 

@@ -486,7 +486,6 @@ Partial Public Class frmDeliveryManager
 
 #Region "Integrações"
 
-    ''' <summary>Builds the client of each marketplace its *_Ativado setting turns on.</summary>
     ''' <summary>
     ''' The marketplaces' addresses from their settings (007's MireriaConfig.Servidores.vb); an empty
     ''' one keeps the client's own (QuadeRix_UrlApi goes on its ConfigModel, in IniciarUberEatsQuadeRix).
@@ -510,6 +509,7 @@ Partial Public Class frmDeliveryManager
         If Not String.IsNullOrEmpty(MireriaConfig.UberEats_UrlGooglePlace) Then UberEats.Api.Controller.GooglePlaceAPI.BaseUrl = MireriaConfig.UberEats_UrlGooglePlace
     End Sub
 
+    ''' <summary>Builds the client of each marketplace its *_Ativado setting turns on.</summary>
     Private Sub IniciarIntegracoes()
         AplicarEnderecosMarketplaces()
         IniciarNorteNexPedeAi()

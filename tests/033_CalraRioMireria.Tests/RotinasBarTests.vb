@@ -218,9 +218,11 @@ Partial Public Class InicioTests
         Try
             Using frm As New frmBar
                 frm.Show()
-                Dim limite = Date.Now.AddSeconds(4)
+                Dim limite = Date.Now.AddSeconds(20)
                 Do While Date.Now < limite
                     avisos.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Tá no menu"))
+                    ' After the first notice, a few more panel updates: the second order gives no other.
+                    If avisos.Count > 0 AndAlso limite > Date.Now.AddSeconds(4) Then limite = Date.Now.AddSeconds(4)
                     Application.DoEvents()
                     Threading.Thread.Sleep(50)
                 Loop

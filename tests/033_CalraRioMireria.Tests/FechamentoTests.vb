@@ -355,7 +355,7 @@ Partial Public Class InicioTests
         Dim antes = PdfsNaFila()
         Dim abertas As List(Of String)
         Try
-            abertas = VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D), PagarNoFechamento("_txtDINHEIRO", "25,00"))
+            VenderPeloPrincipal(cafe, abertas, outra:=SentarMercadoria(4D))
         Finally
             MireriaConfig.MEI_Ativado = False
             ECF.SetInstancia()

@@ -156,21 +156,17 @@ Partial Public Class InicioTests
             MireriaConfig.CupomDescontoVendaMais_Ativado = True
             Dim abertas As List(Of String)
             Try
-                abertas = VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D),
-                                                     Function(janela)
-                                                         If TypeOf janela Is frmVendasCaixaFechamento Then
-                                                             Dim frm = DirectCast(janela, frmVendasCaixaFechamento)
-                                                             Teclar(frm, Keys.F11)
-                                                             Pagar(frm, "_txtDINHEIRO", "22,50")
-                                                             Teclar(frm, Keys.F9)
-                                                         ElseIf TypeOf janela Is frmVendaMaisCupomDesconto Then
-                                                             Dim cupom = DirectCast(janela, frmVendaMaisCupomDesconto)
-                                                             cupom.txtCodigo.Text = "DEZ"
-                                                             Clicar(cupom.btnAplicarOuRemoverCupom)
-                                                             Clicar(cupom.btnAvancar)
-                                                         End If
-                                                         Return True
-                                                     End Function)
+                VenderPeloPrincipal(cafe, abertas, Sub(janela)
+                                                       Dim cupom = TryCast(janela, frmVendaMaisCupomDesconto)
+                                                       If cupom Is Nothing Then Return
+                                                       cupom.txtCodigo.Text = "DEZ"
+                                                       Clicar(cupom.btnAplicarOuRemoverCupom)
+                                                       Clicar(cupom.btnAvancar)
+                                                   End Sub, outra:=SentarMercadoria(4D), fechar:=Sub(frm)
+                                                                                                 Teclar(frm, Keys.F11)
+                                                                                                 Pagar(frm, "_txtDINHEIRO", "22,50")
+                                                                                                 Teclar(frm, Keys.F9)
+                                                                                             End Sub)
             Finally
                 MireriaConfig.CupomDescontoVendaMais_Ativado = False
             End Try

@@ -87,13 +87,13 @@ Partial Public Class InicioTests
         MireriaConfig.Modulos_AtivarModoPosto = True
         Dim itens As List(Of PedidoItem) = Nothing
         Try
-            Dim mensagens = VenderEmDinheiroPeloPrincipal(Sub(venda) itens = venda.Mercadorias.ToList(),
-                                                          Sub(janela)
-                                                              Dim pendentes = TryCast(janela, frmBicos)
-                                                              If pendentes Is Nothing Then Return
-                                                              pendentes.dgPendentes.CurrentCell = pendentes.dgPendentes.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells("bico").Value) = 39).Cells("bico")
-                                                              pendentes.btnConfirmar.PerformClick()
-                                                          End Sub)
+            Dim mensagens As List(Of String) = Nothing
+            VenderPeloPrincipal(gasolina, mensagens, Sub(janela)
+                                                         Dim pendentes = TryCast(janela, frmBicos)
+                                                         If pendentes Is Nothing Then Return
+                                                         pendentes.dgPendentes.CurrentCell = pendentes.dgPendentes.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells("bico").Value) = 39).Cells("bico")
+                                                         pendentes.btnConfirmar.PerformClick()
+                                                     End Sub, vender:=Sub(venda) itens = venda.Mercadorias.ToList())
 
             Assert.Empty(mensagens)
             Dim item = Assert.Single(itens)

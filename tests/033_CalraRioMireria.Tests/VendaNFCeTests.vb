@@ -80,13 +80,17 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
-    ''' F1 on the main window; the sale screen gets a product of its own twice (2 + 1), is closed
-    ''' (F3) and paid in cash (F9). With leitura, the scanner types that code on the main window
-    ''' instead, and Enter on the empty code closes the sale it opens. antes answers the closing's
-    ''' first windows (the CPF question). Answers the sale saved (found by its product); fails when
-    ''' no DANFE reached ~/PDF.
+    ''' F1 on the main window; the sale screen gets the product twice (2 + 1; with outra, 2 + 1 of
+    ''' that one), or what vender gives it, and is closed (F3); the closing is paid by fechar (100,00
+    ''' in cash, F9). With leitura, the scanner types that code on the main window instead, and Enter
+    ''' on the empty code closes the sale it opens. responder answers the other windows (the CPF
+    ''' question, the card dialog, the pumps' list) first; the sale screen and the closing wait for
+    ''' those they open first; the TEF's own windows are left to ComJanelas. A closing or sale left
+    ''' open is left as the operator leaves it (Voltar, then F10). Answers the sale saved (found by its
+    ''' product), Nothing when none was; with NFC-e or SAT on, fails when no DANFE reached ~/PDF.
     ''' </summary>
-    Private Function VenderPeloPrincipal(mercadoria As Mercadoria, ByRef mensagens As List(Of String), Optional antes As Action(Of Form) = Nothing, Optional leitura As String = Nothing) As Pedido
+    Private Function VenderPeloPrincipal(mercadoria As Mercadoria, ByRef mensagens As List(Of String), Optional responder As Action(Of Form) = Nothing, Optional leitura As String = Nothing,
+                                         Optional outra As Mercadoria = Nothing, Optional vender As Action(Of frmVendasCaixa) = Nothing, Optional fechar As Action(Of frmVendasCaixaFechamento) = Nothing) As Pedido
         Dim pdfs = PdfsNaFila()
         Using principal As New frmPrincipal
             Dim vistas As New Dictionary(Of Form, Date)
@@ -103,6 +107,7 @@ Partial Public Class InicioTests
                                         End If
                                     End Sub,
                                     Sub(janela)
+                                        If TypeOf janela Is frmPrincipal OrElse janela.GetType().Assembly Is GetType(TEFApi.ITEF).Assembly Then Return
                                         If vistas.ContainsKey(janela) Then
                                             ' A window still open once answered (an error kept it) is closed, so that the test fails instead of waiting;
                                             ' 003's send dialog is given the minute its own tests give it.
@@ -110,29 +115,40 @@ Partial Public Class InicioTests
                                                 If Date.Now < vistas(janela).AddMinutes(1) Then Return
                                                 GetType(Global.ApiFiscalNFeManager.FormIteracaoServico).GetField("buttonClose", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(janela, True)
                                             End If
-                                            If TypeOf janela IsNot frmPrincipal Then janela.Close()
+                                            janela.Close()
                                             Return
                                         End If
-                                        ' The closing is paid once the windows it opens first (the CPF question) are answered.
-                                        If TypeOf janela Is frmVendasCaixaFechamento AndAlso Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Modal AndAlso f IsNot janela AndAlso TypeOf f IsNot frmVendasCaixa) Then Return
+                                        ' The sale screen and the closing are answered once the windows they open first are.
+                                        If (TypeOf janela Is frmVendasCaixa OrElse TypeOf janela Is frmVendasCaixaFechamento) AndAlso Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Modal AndAlso f IsNot janela AndAlso TypeOf f IsNot frmVendasCaixa) Then Return
                                         vistas(janela) = Date.Now
-                                        If antes IsNot Nothing Then antes(janela)
-                                        If TypeOf janela Is frmVendasCaixa AndAlso leitura IsNot Nothing Then
-                                            DigitarCodigo(DirectCast(janela, frmVendasCaixa), "")
-                                        ElseIf TypeOf janela Is frmVendasCaixa Then
+                                        If responder IsNot Nothing Then responder(janela)
+                                        If TypeOf janela Is frmVendasCaixa Then
                                             Dim caixa = DirectCast(janela, frmVendasCaixa)
-                                            DigitarCodigo(caixa, "2*" & mercadoria.ID)
-                                            DigitarCodigo(caixa, CStr(mercadoria.ID))
-                                            Tecla(caixa, Keys.F3)
+                                            If leitura IsNot Nothing Then
+                                                DigitarCodigo(caixa, "")
+                                            ElseIf vender IsNot Nothing Then
+                                                vender(caixa)
+                                            Else
+                                                DigitarCodigo(caixa, "2*" & mercadoria.ID)
+                                                DigitarCodigo(caixa, CStr(If(outra, mercadoria).ID))
+                                            End If
+                                            If caixa.Visible AndAlso leitura Is Nothing Then Tecla(caixa, Keys.F3)
+                                            If caixa.Visible Then Tecla(caixa, Keys.F10)
                                         ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                            Pagar(janela, "_txtDINHEIRO", "50")
-                                            Teclar(janela, Keys.F9)
+                                            Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
+                                            If fechar IsNot Nothing Then
+                                                fechar(fechamento)
+                                            Else
+                                                Pagar(fechamento, "_txtDINHEIRO", "100")
+                                                Teclar(fechamento, Keys.F9)
+                                            End If
+                                            If fechamento.Visible Then fechamento.btnVoltar.PerformClick()
                                         End If
                                     End Sub)
         End Using
-        Dim id = Consultar("SELECT PedidoID FROM A_CAIXA_VENDA_ITEM WHERE MercadoriaID = @valor", mercadoria.ID).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).Distinct().SingleOrDefault()
-        Dim venda = If(id = 0, Nothing, ControleFactory(Of Pedido).GetLocal().BuscarById(id))
-        Assert.True(NovosPdfs(pdfs) > 0, "no DANFE reached the queue")
+        Dim salva = VendaDoProduto(mercadoria)
+        Dim venda = If(salva Is Nothing, Nothing, ControleFactory(Of Pedido).GetLocal().BuscarById(CInt(salva("ID"))))
+        If MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado Then Assert.True(NovosPdfs(pdfs) > 0, "no DANFE reached the queue")
         Return venda
     End Function
 

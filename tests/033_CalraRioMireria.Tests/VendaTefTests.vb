@@ -16,76 +16,23 @@ Imports TefUtil = CalraRio.Mireria.TEF.Util
 Partial Public Class InicioTests
 
     ''' <summary>
-    ''' F1 on the main window: the sale screen gets two products (2 x cafe and pao) and is closed (F3);
-    ''' every other window the program opens goes to responder until it answers True for it (the
-    ''' closing once the windows it opens first, the CPF question, are closed). A closing still open
-    ''' then is left (Voltar), the sale left open cancelled (F10), any other window still open closed.
-    ''' Answers the message boxes' texts.
-    ''' </summary>
-    Private Function VenderNoCaixaPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, responder As Func(Of Form, Boolean)) As List(Of String)
-        Dim atendidas As New HashSet(Of Form)
-        Using principal As New frmPrincipal
-            Return ComDialogos(Sub()
-                                   principal.Show()
-                                   Application.DoEvents()
-                                   Tecla(principal, Keys.F1)
-                               End Sub,
-                               Sub(janela)
-                                   ' The main window stays; the TEF's own windows are ComJanelas' to answer.
-                                   If TypeOf janela Is frmPrincipal OrElse janela.GetType().Assembly Is GetType(TEFApi.ITEF).Assembly Then Return
-                                   Dim fechamento = TryCast(janela, frmVendasCaixaFechamento)
-                                   If atendidas.Contains(janela) Then
-                                       ' A window still open once answered (an error kept it) is closed, so that the test fails instead of waiting.
-                                       janela.Close()
-                                       Return
-                                   End If
-                                   If fechamento IsNot Nothing AndAlso Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Modal AndAlso f IsNot janela AndAlso TypeOf f IsNot frmVendasCaixa) Then Return
-                                   If TypeOf janela Is frmVendasCaixa Then
-                                       atendidas.Add(janela)
-                                       Dim venda = DirectCast(janela, frmVendasCaixa)
-                                       DigitarCodigo(venda, "2*" & cafe.ID)
-                                       DigitarCodigo(venda, CStr(pao.ID))
-                                       Tecla(venda, Keys.F3)
-                                       If venda.Visible Then Tecla(venda, Keys.F10)
-                                   ElseIf responder(janela) Then
-                                       atendidas.Add(janela)
-                                       If fechamento IsNot Nothing AndAlso fechamento.Visible Then fechamento.btnVoltar.PerformClick()
-                                   End If
-                               End Sub)
-        End Using
-    End Function
-
-    ''' <summary>The closing paid with valor in the payment box and F9; the other windows left as they come.</summary>
-    Private Shared Function PagarNoFechamento(caixaPagamento As String, valor As String) As Func(Of Form, Boolean)
-        Return Function(janela)
-                   If TypeOf janela Is frmVendasCaixaFechamento Then
-                       Pagar(janela, caixaPagamento, valor)
-                       Teclar(janela, Keys.F9)
-                   End If
-                   Return True
-               End Function
-    End Function
-
-    ''' <summary>
-    ''' The sale of VenderNoCaixaPeloPrincipal (2 x 5.00 and 7.50) paid on the card box and F9; the
+    ''' The sale of VenderPeloPrincipal (2 x 5.00 and 7.50) paid on the card box and F9; the
     ''' card dialog pays on rede. aberta tells whether the closing stayed open after F9.
     ''' </summary>
     Private Function VenderNoTefPeloPrincipal(cafe As Mercadoria, pao As Mercadoria, rede As String, ByRef aberta As Boolean) As List(Of String)
         Dim ficouAberta = False
-        Dim mensagens = VenderNoCaixaPeloPrincipal(cafe, pao, Function(janela)
-                                                                  If TypeOf janela Is frmVendasCaixaFechamento Then
-                                                                      Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
-                                                                      Pagar(fechamento, "_txtTEF", "17,50")
-                                                                      Teclar(fechamento, Keys.F9)
-                                                                      ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
-                                                                  ElseIf TypeOf janela Is frmVendasFecharCartoes Then
-                                                                      Dim cartoes = DirectCast(janela, frmVendasFecharCartoes)
-                                                                      cartoes.cbCartao.SelectedItem = rede
-                                                                      cartoes.btnPagar.PerformClick()
-                                                                      If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
-                                                                  End If
-                                                                  Return True
-                                                              End Function)
+        Dim mensagens As List(Of String) = Nothing
+        VenderPeloPrincipal(cafe, mensagens, Sub(janela)
+                                                 Dim cartoes = TryCast(janela, frmVendasFecharCartoes)
+                                                 If cartoes Is Nothing Then Return
+                                                 cartoes.cbCartao.SelectedItem = rede
+                                                 cartoes.btnPagar.PerformClick()
+                                                 If cartoes.DialogResult <> DialogResult.OK Then Tecla(cartoes, Keys.Escape)
+                                             End Sub, outra:=pao, fechar:=Sub(fechamento)
+                                                                               Pagar(fechamento, "_txtTEF", "17,50")
+                                                                               Teclar(fechamento, Keys.F9)
+                                                                               ficouAberta = fechamento.Visible AndAlso fechamento.btnFinalizar.Enabled
+                                                                           End Sub)
         aberta = ficouAberta
         Return mensagens
     End Function
@@ -158,7 +105,10 @@ Partial Public Class InicioTests
         Dim cafe = SentarMercadoria(10.5D)
         Dim mensagens As List(Of String)
         Try
-            mensagens = ComJanelas(Function() VenderNoCaixaPeloPrincipal(cafe, SentarMercadoria(4D), PagarNoFechamento("_txtTEF", "25,00")), Digitar({"1", "4111111111111111"}))
+            ComJanelas(Function() VenderPeloPrincipal(cafe, mensagens, outra:=SentarMercadoria(4D), fechar:=Sub(fechamento)
+                                                                                                         Pagar(fechamento, "_txtTEF", "25,00")
+                                                                                                         Teclar(fechamento, Keys.F9)
+                                                                                                     End Sub), Digitar({"1", "4111111111111111"}))
         Finally
             DesligarTef()
         End Try

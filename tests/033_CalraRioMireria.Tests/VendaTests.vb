@@ -396,40 +396,6 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' F1 on the main window: vender fills the sale screen, which is closed (F3) and paid 100,00 in
-    ''' cash (F9); a closing or sale left open is left as the operator leaves it (Voltar, then F10).
-    ''' outras answers the other windows; the sale waits for the pumps' list it opens with. Answers
-    ''' the message boxes.
-    ''' </summary>
-    Private Function VenderEmDinheiroPeloPrincipal(vender As Action(Of frmVendasCaixa), Optional outras As Action(Of Form) = Nothing) As List(Of String)
-        Dim atendidas As New HashSet(Of Form)
-        Using principal As New frmPrincipal
-            Return ComDialogos(Sub()
-                                   principal.Show()
-                                   Application.DoEvents()
-                                   Tecla(principal, Keys.F1)
-                               End Sub,
-                               Sub(janela)
-                                   If TypeOf janela Is frmVendasCaixa AndAlso Application.OpenForms.OfType(Of frmBicos)().Any() Then Return
-                                   If Not atendidas.Add(janela) Then Return
-                                   If TypeOf janela Is frmVendasCaixa Then
-                                       Dim venda = DirectCast(janela, frmVendasCaixa)
-                                       vender(venda)
-                                       Tecla(venda, Keys.F3)
-                                       If venda.Visible Then Tecla(venda, Keys.F10)
-                                   ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                       Dim fechamento = DirectCast(janela, frmVendasCaixaFechamento)
-                                       Pagar(fechamento, "_txtDINHEIRO", "100")
-                                       Teclar(fechamento, Keys.F9)
-                                       If fechamento.Visible Then fechamento.btnVoltar.PerformClick()
-                                   ElseIf outras IsNot Nothing Then
-                                       outras(janela)
-                                   End If
-                               End Sub)
-        End Using
-    End Function
-
     ''' <summary>The models whose closing reads the coupon's counters and dates off the printer.</summary>
     <Theory>
     <InlineData(ModeloImpressora.EPSON)>
@@ -443,10 +409,8 @@ Partial Public Class InicioTests
         ECF.SetInstancia()
         Dim mercadoria = SentarMercadoria(10D)
         Try
-            Dim mensagens = VenderEmDinheiroPeloPrincipal(Sub(venda)
-                                                              DigitarCodigo(venda, "2*" & mercadoria.ID)
-                                                              DigitarCodigo(venda, CStr(mercadoria.ID))
-                                                          End Sub)
+            Dim mensagens As List(Of String) = Nothing
+            VenderPeloPrincipal(mercadoria, mensagens)
 
             Assert.Empty(mensagens)
             Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=30\.00 PAGO=100\.00 TROCO=70\.00", File.ReadAllText(impresso))

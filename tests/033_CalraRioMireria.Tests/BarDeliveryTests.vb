@@ -23,15 +23,6 @@ Partial Public Class InicioTests
         Return cliente
     End Function
 
-    Private Shared Sub Esperar(condicao As Func(Of Boolean))
-        Dim relogio = Stopwatch.StartNew()
-        While Not condicao() AndAlso relogio.ElapsedMilliseconds < 10000
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Assert.True(condicao(), "esperou 10 s")
-    End Sub
-
     ''' <summary>The screen, open with the attendant entered (its first box: leaving it empty is refused).</summary>
     Private Shared Function AbrirBarDelivery(atendente As Vendedor) As frmBarDelivery
         Dim frm As New frmBarDelivery(TipoFormularioLancamento.Delivery)
@@ -53,10 +44,10 @@ Partial Public Class InicioTests
         Try
             Using frm = AbrirBarDelivery(SentarVendedor("a", False))
                 aparelho.Tocar(fone)
-                Esperar(Function() frm.txtFoneIdentificador.Text <> String.Empty)
+                Assert.True(Aguardar(Function() frm.txtFoneIdentificador.Text <> String.Empty, 10))
                 Assert.Equal(fone, frm.dgLigacoesRecebidas.Rows(0).Cells(0).Value)
                 GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgLigacoesRecebidas, {New DataGridViewCellEventArgs(0, 0)})
-                Esperar(Function() frm.txtCliente.Text <> String.Empty)
+                Assert.True(Aguardar(Function() frm.txtCliente.Text <> String.Empty, 10))
                 Assert.Equal({fone, cliente.NomeFantasia, "RUA DO PEDIDO, 10, " & cliente.Bairro, "7,50"},
                              {frm.txtTelefone.Text, frm.txtCliente.Text, frm.txtEndenrecoEntrega.Text, frm.txtTaxadeEntrega.Text})
                 ' FormClosed stops the monitoring and frees the port.
@@ -85,7 +76,7 @@ Partial Public Class InicioTests
         Using frm = AbrirBarDelivery(atendente)
             frm.txtTelefone.Text = fone
             Tecla(frm.txtTelefone, Keys.Enter)
-            Esperar(Function() frm.txtCliente.Text <> String.Empty)
+            Assert.True(Aguardar(Function() frm.txtCliente.Text <> String.Empty, 10))
             frm.txtMercadoria.Text = CStr(mercadoria.ID)
             Tecla(frm.txtMercadoria, Keys.Enter)
             frm.txtQuantidade.Text = "2"

@@ -41,12 +41,6 @@ Partial Public Class InicioTests
         Return New ControleMesaItem(StringConexaoFactory.GetDefaultStringConnectionMesas).BuscarByField(NameOf(MesaItem.IDMesa), mesa)
     End Function
 
-    Private Shared Sub LiberarMesaTouch(mesa As Integer)
-        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionMesas
-        Call New ControleMesaItem(conexao).Deletar($"IDMesa = {mesa}")
-        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Deletar($"ID = {mesa}")
-    End Sub
-
     <Fact>
     Public Sub TouchLancaPorGrupoEPaginaDeProdutosNaMesa()
         PrepararCaixa()
@@ -83,7 +77,7 @@ Partial Public Class InicioTests
             Dim itens = ItensDaMesa(mesa)
             Assert.Equal({$"2 {produtos(16).Descricao}", $"1 {produtos(1).Descricao}"}, itens.Select(Function(i) $"{i.QuantidadeVendida} {i.Descricao}"))
         Finally
-            LiberarMesaTouch(mesa)
+            LiberarMesa(mesa)
         End Try
     End Sub
 
@@ -133,7 +127,7 @@ Partial Public Class InicioTests
             Assert.Equal($"{refri.ID} {item.GUIDItem}", $"{composicao.CodigoMercadoria} {composicao.GUIDItem}")
         Finally
             Call New ControleMesaItemAcomp(StringConexaoFactory.GetDefaultStringConnectionMesas).Deletar($"NumeroMesa = {mesa}")
-            LiberarMesaTouch(mesa)
+            LiberarMesa(mesa)
         End Try
     End Sub
 

@@ -11,15 +11,6 @@ Imports CalraRio.Mireria
 ''' </summary>
 Partial Public Class InicioTests
 
-    ''' <summary>Waits up to 30 s, the messages running, for the window to close itself.</summary>
-    Private Shared Sub EsperarFechar(janela As Form)
-        Dim limite = Date.Now.AddSeconds(30)
-        Do While Not janela.IsDisposed AndAlso janela.Visible AndAlso Date.Now < limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        Loop
-    End Sub
-
     <Fact>
     Public Sub FechamentoDeCaixaComparaODinheiroContadoComAsVendasSalvaEImprime()
         PrepararCaixa()
@@ -50,7 +41,7 @@ Partial Public Class InicioTests
                                   especie.Cells("valor").Value = "30,00"
                                   frm.btnSalvar.PerformClick()
                                   totais = GetType(frmCaixaFuncoes).GetField("mTotalizador", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
-                                  EsperarFechar(frm)
+                                  Aguardar(Function() frm.IsDisposed OrElse Not frm.Visible, 30)
                                   resultado = frm.DialogResult
                               End Sub)
 

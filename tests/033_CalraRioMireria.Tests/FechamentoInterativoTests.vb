@@ -32,14 +32,6 @@ Partial Public Class InicioTests
         Return numero
     End Function
 
-    Private Shared Sub EsperarAte(condicao As Func(Of Boolean))
-        Dim limite = Date.Now.AddSeconds(40)
-        Do Until condicao() OrElse Date.Now > limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(100)
-        Loop
-    End Sub
-
     <Fact>
     Public Sub MesaFechadaNoTerminalEmDinheiroSalvaAVendaComTrocoELiberaAMesa()
         PrepararCaixa()
@@ -60,7 +52,7 @@ Partial Public Class InicioTests
             Using frm As New frmBar
                 frm.Show()
                 Application.DoEvents()
-                EsperarAte(Function() mesas.BuscarById(numero) Is Nothing)
+                Aguardar(Function() mesas.BuscarById(numero) Is Nothing, 40)
                 ' The closings running (Status Fechamentos), none by now.
                 Assert.Equal({GetType(frmStatusFechamento)}, Telas(frm, Sub() Clicar(frm.btnFechamentoInterativoStatus)))
             End Using
@@ -76,7 +68,7 @@ Partial Public Class InicioTests
             File.Delete(terminal)
             MireriaConfig.BAR_HabilitarSolicitarFechamento = False
             TEF.Util.SetCloseApi()
-            LiberarMesaFechamento(numero)
+            LiberarMesa(numero)
         End Try
     End Sub
 
@@ -115,7 +107,7 @@ Partial Public Class InicioTests
                         comando.tipo = If(TypeOf parametro Is ComandoParametros.MesaFechamento, ComandoTipo.mesa_fechamento, ComandoTipo.mesa_conta_parcial)
                         Assert.True(ComandosController.EnviarComando(comando))
                         Dim esperados = If(TypeOf parametro Is ComandoParametros.MesaFechamento, 2, 1)
-                        EsperarAte(Function() ComandosPendentes(servidor, garcom).Count >= esperados)
+                        Aguardar(Function() ComandosPendentes(servidor, garcom).Count >= esperados, 40)
                     Next
                     ' Some more passes of the commands' worker.
                     Threading.Thread.Sleep(4000)
@@ -132,14 +124,8 @@ Partial Public Class InicioTests
         Finally
             ' The commands' worker goes on: with no profile it does nothing more.
             MireriaConfig.SELFHOST_Config = Nothing
-            LiberarMesaFechamento(numero)
+            LiberarMesa(numero)
         End Try
-    End Sub
-
-    Private Shared Sub LiberarMesaFechamento(numero As Integer)
-        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
-        Call New Global.Mireria.DataManager.Controle.ControleMesaItem(conexao).Deletar($"IDMesa = {numero}")
-        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Deletar($"ID = {numero}")
     End Sub
 
 End Class

@@ -41,13 +41,13 @@ Partial Public Class InicioTests
             Using principal As New frmPrincipal
                 principal.Show()
                 Application.DoEvents()
-                Esperar(Function() Bar.Impressoes.ServicoImpressao.EmExecucao)
+                Assert.True(Aguardar(Function() Bar.Impressoes.ServicoImpressao.EmExecucao, 10))
                 item.ID = itens.Inserir(item)
                 Dim via = ViaImpressa(antes, mercadoria.Descricao)
                 Assert.NotNull(via)
                 Assert.Contains(setor.DescricaoSetor, via)
                 Assert.DoesNotContain("CANCELAMENTO", via)
-                Esperar(Function() itens.BuscarById(item.ID).Impresso)
+                Assert.True(Aguardar(Function() itens.BuscarById(item.ID).Impresso, 10))
 
                 ' The bill asked for at the table: its check, with the table's items, and the table sealed.
                 Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
@@ -58,7 +58,7 @@ Partial Public Class InicioTests
                 Assert.NotNull(conferencia)
                 Assert.Contains($"MESA: {mesa.ID}", conferencia)
                 Assert.Contains((24D).ToString("0.00"), conferencia)
-                Esperar(Function() mesas.BuscarById(mesa.ID).Lacrar)
+                Assert.True(Aguardar(Function() mesas.BuscarById(mesa.ID).Lacrar, 10))
 
                 Dim cancelado = itens.BuscarById(item.ID)
                 cancelado.Cancelado = True
@@ -72,7 +72,7 @@ Partial Public Class InicioTests
                 Assert.Contains(mercadoria.Descricao, viaCancelamento)
                 principal.Close()
             End Using
-            Esperar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao)
+            Assert.True(Aguardar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao, 10))
         Finally
             Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
             MireriaConfig.BAR_GerenciadorImpressao = False
@@ -136,10 +136,10 @@ Partial Public Class InicioTests
             Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
             Using principal As New frmPrincipal
                 principal.Show()
-                Esperar(Function() itens.BuscarByWhere($"IDMesa IN ({mesa.ID}, {mesaTouch})").All(Function(i) i.Impresso))
+                Assert.True(Aguardar(Function() itens.BuscarByWhere($"IDMesa IN ({mesa.ID}, {mesaTouch})").All(Function(i) i.Impresso), 10))
                 principal.Close()
             End Using
-            Esperar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao)
+            Assert.True(Aguardar(Function() Not Bar.Impressoes.ServicoImpressao.EmExecucao, 10))
             Dim viaApoio = ViaImpressa(antes, lanche.Descricao), viaTouch = ViaImpressa(antes, suco.Descricao)
             Assert.Contains($"SERVICO{vbLf}Mesa: {mesa.ID}{vbLf}", viaApoio)
             Assert.DoesNotContain(suco.Descricao, viaApoio)
@@ -152,7 +152,7 @@ Partial Public Class InicioTests
             Bar.Impressoes.ServicoImpressao.CancelarExecucao = Bar.Impressoes.ServicoImpressao.EmExecucao
             MireriaConfig.BAR_GerenciadorImpressao = False
             ligacoes.Deletar($"mercadoria_id = {suco.ID}")
-            LiberarMesaTouch(mesaTouch)
+            LiberarMesa(mesaTouch)
             LimparMesaComProdutoNoSetor(lanche, setor, mesa, antes)
         End Try
     End Sub
@@ -268,9 +268,7 @@ Partial Public Class InicioTests
 
     ''' <summary>The table, its items, the sector and its link taken away, and the PDFs printed since antes.</summary>
     Private Shared Sub LimparMesaComProdutoNoSetor(mercadoria As Mercadoria, setor As RestauranteSetor, mesa As Mesa, antes As String())
-        Dim conexaoMesas = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
-        Call New ControleMesaItem(conexaoMesas).Deletar($"IDMesa = {mesa.ID}")
-        Call New Global.Mireria.DataManager.Controle.ControleMesa(conexaoMesas).Deletar($"ID = {mesa.ID}")
+        LiberarMesa(mesa.ID)
         Call New ControleMercadoriaSetorImpressao(StringConexaoFactory.GetDefaultStringConnectionLocal()).Deletar($"mercadoria_id = {mercadoria.ID}")
         ControleFactory(Of RestauranteSetor).GetLocal().Deletar($"ID = {setor.ID}")
         For Each outro In PdfsNaFila().Except(antes)

@@ -188,8 +188,7 @@ Partial Public Class InicioTests
                                                 ElseIf TypeOf janela Is frmClienteCGCValidate Then
                                                     Dim cpf = DirectCast(janela, frmClienteCGCValidate)
                                                     cpf.TextBox1.Text = "529.982.247-25"
-                                                    ' Its buttons never take the focus (BotaoSemFoco): the click is raised directly.
-                                                    GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cpf.btnAvancar, {EventArgs.Empty})
+                                                    Clicar(cpf.btnAvancar)
                                                 End If
                                             End Sub)
 

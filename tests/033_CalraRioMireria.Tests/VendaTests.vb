@@ -57,10 +57,7 @@ Partial Public Class InicioTests
         MireriaConfig.Modulos_HabilitarBar = False
         MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
         ECF.SetInstancia()
-        Try
-            If ECF.GetInstancia().VerificarStatusCupomFiscalAberto() Then ECF.GetInstancia().CancelarCupom()
-        Catch
-        End Try
+        FecharCupomAberto()
         File.WriteAllText(ArquivoEcf, String.Empty)
     End Sub
 

@@ -558,8 +558,9 @@ Partial Public Class frmVendasCaixa
     End Sub
 
     Private Sub txtCodigo_Leave(sender As Object, e As EventArgs) Handles txtCodigo.Leave
-        ' Focus is held on the code field unless per-item price tables are enabled.
-        If MireriaConfig.Vendas_TabelaPrecoItem Then Return
+        ' Focus is held on the code field unless per-item price tables are enabled, or the manual
+        ' fuel mode takes a fuel's value in the price box.
+        If MireriaConfig.Vendas_TabelaPrecoItem OrElse MireriaConfig.Modulos_ModoPostoManual Then Return
         txtCodigo.Focus()
     End Sub
 

@@ -227,6 +227,22 @@ Partial Public Class frmVendasCaixa
     End Sub
 
     ''' <summary>
+    ''' In the manual fuel mode the value of a fuel sold by value is typed in the price box: Enter
+    ''' asks its nozzle and sells the nozzle's fuel at that value (CriarAbastecimento).
+    ''' </summary>
+    Private Sub txtPreco_KeyUp(sender As Object, e As KeyEventArgs) Handles txtPreco.KeyUp
+        If e.KeyCode <> Keys.Enter OrElse Not MireriaConfig.Modulos_ModoPostoManual OrElse Not Decimal.TryParse(txtPreco.Text, mValorTotalItem) Then Return
+        Try
+            CriarAbastecimento()
+        Catch ex As Exception
+            ' CriarAbastecimento has shown its message already.
+            LogException.Main(ex)
+        Finally
+            mValorTotalItem = 0
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' "3*" typed in the code box sets the quantity of the next item: the number before the star
     ''' goes to the quantity box and the box keeps what follows it. A zero quantity is refused.
     ''' </summary>
@@ -297,7 +313,7 @@ Partial Public Class frmVendasCaixa
         End Select
         valorPreco = ValidarPrecoSelecionado(valorPreco, mercadoria)
 
-        Dim quantidade As Decimal = If(converterCodigoPesquisado, FormatarQuantidade(valorPreco), mQuantidadeBalanca)
+        Dim quantidade As Decimal = If(converterCodigoPesquisado OrElse mValorTotalItem <> 0, FormatarQuantidade(valorPreco), mQuantidadeBalanca)
 
         Dim item As New PedidoItem With {
             .Mercadoria = mercadoria,

@@ -109,4 +109,45 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ModoPostoManualVendeOCombustivelPeloValorDigitadoNoBicoInformado()
+        PrepararVenda()
+        Dim impresso = PrepararCaixa()
+        Dim gasolina = SentarMercadoria(6D)
+        Dim bicos As New ControlePostoBico(StringConexaoFactory.GetDefaultStringConnectionLocal)
+        bicos.Deletar("Bico = 36")
+        bicos.Inserir(New PostoBico With {.Bico = 36, .Bomba = 3, .CodigoMercadoria = gasolina.ID})
+        MireriaConfig.Modulos_ModoPostoManual = True
+        Dim itens As List(Of PedidoItem) = Nothing
+        Try
+            ' The nozzle's input box is a plain toolkit form, which the dialogs' helper would answer
+            ' empty (and the sale asks again): a quicker clock types the nozzle first.
+            Dim mensagens = VenderEmDinheiroPeloPrincipal(Sub(venda)
+                                                              Using bico As New Timer With {.Interval = 1}
+                                                                  AddHandler bico.Tick, Sub()
+                                                                                            Dim janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "Bico")
+                                                                                            If janela Is Nothing Then Return
+                                                                                            Todos(janela).OfType(Of TextBox)().First().Text = "36"
+                                                                                            janela.AcceptButton.PerformClick()
+                                                                                        End Sub
+                                                                  bico.Start()
+                                                                  venda.txtPreco.Text = "50,00"
+                                                                  Tecla(venda.txtPreco, Keys.Enter, True)
+                                                              End Using
+                                                              itens = venda.Mercadorias.ToList()
+                                                          End Sub)
+
+            Assert.All(mensagens, Sub(m) Assert.EndsWith(" Bico", m))
+            Dim item = Assert.Single(itens)
+            Assert.Equal(gasolina.ID, item.MercadoriaID)
+            Assert.Equal(8.333D, item.Quantidade)
+            Assert.Contains("QTD=8.333 PRECO=6.00 TOTAL=50.00", IO.File.ReadAllText(impresso))
+            Assert.Equal(50D, CDec(VendaDoProduto(gasolina)("ValorTotal")))
+        Finally
+            MireriaConfig.Modulos_ModoPostoManual = False
+            FecharCupomAberto()
+            bicos.Deletar("Bico = 36")
+        End Try
+    End Sub
+
 End Class

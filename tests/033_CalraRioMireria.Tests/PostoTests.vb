@@ -122,7 +122,8 @@ Partial Public Class InicioTests
         Try
             ' The nozzle's input box is a plain toolkit form, which the dialogs' helper would answer
             ' empty (and the sale asks again): a quicker clock types the nozzle first.
-            Dim mensagens = VenderEmDinheiroPeloPrincipal(Sub(venda)
+            Dim mensagens As List(Of String) = Nothing
+            VenderPeloPrincipal(gasolina, mensagens, vender:=Sub(venda)
                                                               Using bico As New Timer With {.Interval = 1}
                                                                   AddHandler bico.Tick, Sub()
                                                                                             Dim janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "Bico")

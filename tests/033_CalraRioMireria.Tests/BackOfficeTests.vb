@@ -98,6 +98,10 @@ Partial Public Class InicioTests
         Assert.Contains(New Global.Mireria.DataManager.Controle.ControleMercadoria(local).BuscarTodos(), Function(m) m.Descricao = "REFRIGERANTE LATA")
         Assert.Contains(New Global.Mireria.DataManager.Controle.ControleCliente(local).BuscarTodos(), Function(c) c.NomeFantasia = "MARIA SOUZA")
         Assert.Contains(Global.Mireria.DataManager.Util.ControleFactory(Of Global.Mireria.DataManager.Modelo.BriveVoFormaPagamento).GetLocal().BuscarTodos(), Function(f) f.Nome = "ESPÉCIE")
+        ' The till's own payment forms, made from them: cash as it is, the cards as the one CARTÃO.
+        Dim formas = Global.Mireria.DataManager.Util.ControleFactory(Of Global.Mireria.DataManager.Modelo.FormaPagamento).GetLocal().BuscarTodos()
+        Assert.Equal({"CARTÃO", "ESPÉCIE"}, formas.Select(Function(f) f.Descricao).OrderBy(Function(d) d))
+        Assert.True(formas.Single(Function(f) f.Descricao = "ESPÉCIE").Avista)
     End Sub
 
     <Fact>
@@ -109,8 +113,7 @@ Partial Public Class InicioTests
             servidor.Start()
             AbrirComPerfil(servidor.Url)
             ' The cash payment form, as the registrations refresh brings it into the cache.
-            Dim formas = Global.Mireria.DataManager.Util.ControleFactory(Of Global.Mireria.DataManager.Modelo.FormaPagamento).GetLocal()
-            If Not formas.BuscarByField("Descricao", "ESPÉCIE").Any() Then formas.Inserir(New Global.Mireria.DataManager.Modelo.FormaPagamento With {.Descricao = "ESPÉCIE", .NFCe_tPag = "01"})
+            Assert.True(DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarFormasDePagamento())
             Dim pedido = PedidoDeDoisItens()
             Assert.Empty(Janelas(Sub()
                                      Using frm = Abrir(pedido)

@@ -8,7 +8,7 @@ Namespace Utils.Inicializar.AtualizacaoBancoDados.Cache
 ''' <summary>
 ''' Brings the local cache database (the data layer's local connection) up to the models of the
 ''' data layer: each controller not marked IgnorarControleCache gets its table created or its
-''' missing columns added, and the login's view made. The splash (frmSplashWorker) follows the run through the events.
+''' missing columns added, the login's view made and the kinds of payment loaded. The splash (frmSplashWorker) follows the run through the events.
 ''' </summary>
 Public Class Wrapper
 
@@ -42,6 +42,19 @@ Public Class Wrapper
             ' The login's view (ControleVendedorViewLogin, out of the loop) over the users' table, as mireria.sql makes it.
             Try
                 motor.ExecuteNoQuery($"CREATE VIEW IF NOT EXISTS {New ControleVendedorViewLogin(stringConexao).NomeTabelaBase} AS SELECT ID, Nome, Senha FROM {New ControleVendedor(stringConexao).NomeTabelaBase}")
+            Catch ex As Exception
+                LogException.Main(ex, "", True)
+                atualizado = False
+            End Try
+            ' The kinds of payment that IntegracaoBriveVoWorker makes the back office's payment forms into
+            ' local ones by (ID 1: the combined CARTÃO), shipped as TiposPagamento.json, into an empty table.
+            Try
+                Dim tipos As New ControleBriveVoTipoPagamento(stringConexao)
+                If Not tipos.BuscarTodos().Any() Then
+                    Using leitor As New IO.StreamReader(GetType(Wrapper).Assembly.GetManifestResourceStream("CalraRio.Mireria.TiposPagamento.json"))
+                        Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of BriveVoTipoPagamento))(leitor.ReadToEnd()).ForEach(Sub(tipo) tipos.Inserir(tipo, True))
+                    End Using
+                End If
             Catch ex As Exception
                 LogException.Main(ex, "", True)
                 atualizado = False

@@ -94,7 +94,7 @@ Namespace Driver.Core
         End Function
 
         Public Overrides Function ExecuteNoQuery(commandText As String) As Integer
-            Using cmd As New MySqlCommand(commandText)
+            Using cmd As New MySqlCommand(CitarIdentificadores(commandText))
                 Return ExecuteNoQuery(cmd)
             End Using
         End Function

@@ -96,11 +96,7 @@ Partial Public Class InicioTests
                                                      End Sub, vender:=Sub(venda) itens = venda.Mercadorias.ToList())
 
             Assert.Empty(mensagens)
-            Dim item = Assert.Single(itens)
-            Assert.Equal(gasolina.ID, item.MercadoriaID)
-            Assert.Equal(12.5D, item.Quantidade)
-            Assert.Contains("QTD=12.500 PRECO=6.00 TOTAL=75.00", IO.File.ReadAllText(impresso))
-            Assert.Equal(75D, CDec(VendaDoProduto(gasolina)("ValorTotal")))
+            CombustivelVendido(itens, gasolina, 12.5D, "QTD=12.500 PRECO=6.00 TOTAL=75.00", impresso, 75D)
         Finally
             MireriaConfig.Modulos_AtivarModoPosto = False
             FecharCupomAberto()
@@ -139,16 +135,21 @@ Partial Public Class InicioTests
                                                           End Sub)
 
             Assert.All(mensagens, Sub(m) Assert.EndsWith(" Bico", m))
-            Dim item = Assert.Single(itens)
-            Assert.Equal(gasolina.ID, item.MercadoriaID)
-            Assert.Equal(8.333D, item.Quantidade)
-            Assert.Contains("QTD=8.333 PRECO=6.00 TOTAL=50.00", IO.File.ReadAllText(impresso))
-            Assert.Equal(50D, CDec(VendaDoProduto(gasolina)("ValorTotal")))
+            CombustivelVendido(itens, gasolina, 8.333D, "QTD=8.333 PRECO=6.00 TOTAL=50.00", impresso, 50D)
         Finally
             MireriaConfig.Modulos_ModoPostoManual = False
             FecharCupomAberto()
             bicos.Deletar("Bico = 36")
         End Try
+    End Sub
+
+    ''' <summary>The fuel alone in the sale, at its volume, on the printer's line and in the sale stored.</summary>
+    Private Sub CombustivelVendido(itens As List(Of PedidoItem), combustivel As Mercadoria, volume As Decimal, linha As String, impresso As String, valor As Decimal)
+        Dim item = Assert.Single(itens)
+        Assert.Equal(combustivel.ID, item.MercadoriaID)
+        Assert.Equal(volume, item.Quantidade)
+        Assert.Contains(linha, IO.File.ReadAllText(impresso))
+        Assert.Equal(valor, CDec(VendaDoProduto(combustivel)("ValorTotal")))
     End Sub
 
 End Class

@@ -115,12 +115,7 @@ Partial Public Class InicioTests
             ' The cash payment form, as the registrations refresh brings it into the cache.
             Assert.True(DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarFormasDePagamento())
             Dim pedido = PedidoDeDoisItens()
-            Assert.Empty(Janelas(Sub()
-                                     Using frm = Abrir(pedido)
-                                         Pagar(frm, "_txtDINHEIRO", "20")
-                                         Teclar(frm, Keys.F9)
-                                     End Using
-                                 End Sub))
+            FecharEmDinheiro(pedido)
             ' The stand-in's sales, as it keeps what the back office's sender posted.
             Dim vendas = CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), Newtonsoft.Json.Linq.JObject)("v2")("colecoes")("vendas")
             Assert.True(Aguardar(Function() vendas.Any(), 30))

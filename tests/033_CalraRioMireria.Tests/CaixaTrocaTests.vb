@@ -20,12 +20,7 @@ Partial Public Class InicioTests
         ' Two sales of 17.50 paid with 20.00 in cash: 35.00 stays in the drawer.
         For i = 1 To 2
             Dim pedido = PedidoDeDoisItens()
-            Assert.Empty(Janelas(Sub()
-                                     Using frm = Abrir(pedido)
-                                         Pagar(frm, "_txtDINHEIRO", "20")
-                                         Teclar(frm, Keys.F9)
-                                     End Using
-                                 End Sub))
+            FecharEmDinheiro(pedido)
             Assert.NotNull(VendaSalva(pedido))
         Next
         Dim antes = PdfsNaFila()
@@ -65,12 +60,7 @@ Partial Public Class InicioTests
         MireriaConfig.PMTipoImpressao = TipoImpressao.Spooler
         MireriaConfig.PMPorta = "PDF"
         Dim pedido = PedidoDeDoisItens()
-        Assert.Empty(Janelas(Sub()
-                                 Using frm = Abrir(pedido)
-                                     Pagar(frm, "_txtDINHEIRO", "20")
-                                     Teclar(frm, Keys.F9)
-                                 End Using
-                             End Sub))
+        FecharEmDinheiro(pedido)
         Dim venda = VendaSalva(pedido)
         Dim antes = PdfsNaFila()
         Dim resultado As DialogResult

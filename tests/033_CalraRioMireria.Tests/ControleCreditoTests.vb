@@ -76,13 +76,28 @@ Partial Public Class InicioTests
         Dim numero = CStr(New Random().Next(10000000, 99999999))
         Dim cartao As New CartaoPresente With {.NumeroCartao = numero, .ValorCreditado = 15D, .DataCredito = Now, .Credito_Usuario = "CAIXA"}
         cartao.ID = ControleFactory(Of CartaoPresente).GetServer().Inserir(cartao)
+        Dim venda = FecharComCreditoBaixado("_txtPRESENTE", numero)
+        Assert.Equal(10D, CDec(PagamentosSalvos(venda).Single(Function(p) CStr(p("Descricao")) = "CARTÃO PRESENTE")("ValorPago")))
+        Dim usado = ControleFactory(Of CartaoPresente).GetServer().BuscarById(cartao.ID)
+        Assert.Equal(10D, usado.ValorUtilizado)
+        Assert.Equal(5D, usado.Saldo)
+        Assert.Equal(CInt(venda("ID")), usado.IDPedido)
+        Assert.Equal("CAIXA", usado.Baixa_Usuario)
+    End Sub
+
+    ''' <summary>
+    ''' The two-item sale (17,50) closed with 10,00 in the payment box campo, whose
+    ''' frmControleCreditoBaixar is answered once with the number given (a voucher's or a gift card's), and
+    ''' 7,50 in cash; answers the sale saved.
+    ''' </summary>
+    Private Function FecharComCreditoBaixado(campo As String, numero As String) As DataRow
         Dim pedido = PedidoDeDoisItens()
         Dim resultado As DialogResult
         Dim respondido = False
 
         Dim abertas = Janelas(Sub()
                                   Using frm = Abrir(pedido)
-                                      Pagar(frm, "_txtPRESENTE", "10")
+                                      Pagar(frm, campo, "10")
                                       Assert.Equal("7,50", frm.lbValorRestanteValor.Text)
                                       Pagar(frm, "_txtDINHEIRO", "7,50")
                                       Teclar(frm, Keys.F9)
@@ -90,7 +105,8 @@ Partial Public Class InicioTests
                                   End Using
                               End Sub,
                               Function(janela)
-                                  ' Answered once: still open after the answer, it is closed (and counted) as any other.
+                                  ' Answered once from the message loop (the number typed, its lookup on leaving the box);
+                                  ' still open after the answer, it is closed (and counted) as any other.
                                   Dim baixar = TryCast(janela, frmControleCreditoBaixar)
                                   If baixar Is Nothing OrElse respondido Then Return False
                                   baixar.BeginInvoke(New MethodInvoker(Sub()
@@ -105,13 +121,7 @@ Partial Public Class InicioTests
 
         Assert.Empty(abertas)
         Assert.Equal(DialogResult.OK, resultado)
-        Dim venda = VendaSalva(pedido)
-        Assert.Equal(10D, CDec(PagamentosSalvos(venda).Single(Function(p) CStr(p("Descricao")) = "CARTÃO PRESENTE")("ValorPago")))
-        Dim usado = ControleFactory(Of CartaoPresente).GetServer().BuscarById(cartao.ID)
-        Assert.Equal(10D, usado.ValorUtilizado)
-        Assert.Equal(5D, usado.Saldo)
-        Assert.Equal(CInt(venda("ID")), usado.IDPedido)
-        Assert.Equal("CAIXA", usado.Baixa_Usuario)
-    End Sub
+        Return VendaSalva(pedido)
+    End Function
 
 End Class

@@ -135,6 +135,16 @@ Partial Public Class InicioTests
         Return CType(frm.Controls.Find(nome, True).Single(), T)
     End Function
 
+    ''' <summary>The order closed with 20,00 in cash (F9), with no other window opened.</summary>
+    Private Shared Sub FecharEmDinheiro(pedido As Pedido)
+        Assert.Empty(Janelas(Sub()
+                                 Using frm = Abrir(pedido)
+                                     Pagar(frm, "_txtDINHEIRO", "20")
+                                     Teclar(frm, Keys.F9)
+                                 End Using
+                             End Sub))
+    End Sub
+
     ''' <summary>Types the value into a payment box and presses Enter on it.</summary>
     Private Shared Sub Pagar(frm As Form, caixaPagamento As String, valor As String)
         Dim box = Caixa(Of TextBox)(frm, caixaPagamento)

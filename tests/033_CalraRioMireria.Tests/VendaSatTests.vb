@@ -98,36 +98,7 @@ Partial Public Class InicioTests
         ' The voucher's number of its own (the file's table has no identity column).
         Dim vale As New CreditoCliente With {.ID = New Random().Next(1000, Integer.MaxValue), .Valor = 10D, .CodigoCliente = 77, .NomeCliente = "CLIENTE DO VALE", .Lancamento_DataHora = Date.Now}
         creditos.Inserir(vale, True)
-        Dim pedido = PedidoDeDoisItens()
-        Dim resultado As DialogResult
-        Dim respondido = False
-
-        Dim abertas = Janelas(Sub()
-                                  Using frm = Abrir(pedido)
-                                      Pagar(frm, "_txtVALE", "10")
-                                      Assert.Equal("7,50", frm.lbValorRestanteValor.Text)
-                                      Pagar(frm, "_txtDINHEIRO", "7,50")
-                                      Teclar(frm, Keys.F9)
-                                      resultado = frm.DialogResult
-                                  End Using
-                              End Sub,
-                              Function(janela)
-                                  Dim baixar = TryCast(janela, frmControleCreditoBaixar)
-                                  If baixar Is Nothing Then Return False
-                                  ' Answered from the message loop: the voucher's number typed, its lookup on leaving the box.
-                                  If Not respondido Then baixar.BeginInvoke(New MethodInvoker(Sub()
-                                                                                                  baixar.txtNumero.Text = CStr(vale.ID)
-                                                                                                  baixar.btnSalvar.Focus()
-                                                                                                  baixar.btnSalvar.PerformClick()
-                                                                                                  baixar.btnConfimar.PerformClick()
-                                                                                              End Sub))
-                                  respondido = True
-                                  Return True
-                              End Function)
-
-        Assert.Empty(abertas)
-        Assert.Equal(DialogResult.OK, resultado)
-        Dim pagamentos = PagamentosSalvos(VendaSalva(pedido))
+        Dim pagamentos = PagamentosSalvos(FecharComCreditoBaixado("_txtVALE", CStr(vale.ID)))
         Assert.Equal(10D, CDec(pagamentos.Single(Function(p) CStr(p("Descricao")) = "VALE")("ValorPago")))
         Dim baixado = creditos.BuscarById(vale.ID)
         Assert.NotEqual(Date.MinValue, baixado.Baixa_DataHora)

@@ -156,9 +156,7 @@ Partial Public Class frmPrincipal
         lbBriveVoStatus.Text = acaoAtual
         lbBriveVoStatus.Visible = True
         ProgressBarBriveVoStatus.Style = style
-        ProgressBarBriveVoStatus.Maximum = CInt(Math.Max(1, total))
-        ProgressBarBriveVoStatus.Value = CInt(Math.Max(0, Math.Min(ProgressBarBriveVoStatus.Maximum, percentual)))
-        ProgressBarBriveVoStatus.Visible = True
+        MostrarProgresso(ProgressBarBriveVoStatus, percentual, total)
     End Sub
 
     Private Sub BriveVoProgressoGeral(percentual As Double, total As Long)
@@ -166,9 +164,14 @@ Partial Public Class frmPrincipal
             BeginInvoke(Sub() BriveVoProgressoGeral(percentual, total))
             Return
         End If
-        ProgressBarBriveVoStatusGeral.Maximum = CInt(Math.Max(1, total))
-        ProgressBarBriveVoStatusGeral.Value = CInt(Math.Max(0, Math.Min(ProgressBarBriveVoStatusGeral.Maximum, percentual)))
-        ProgressBarBriveVoStatusGeral.Visible = True
+        MostrarProgresso(ProgressBarBriveVoStatusGeral, percentual, total)
+    End Sub
+
+    ''' <summary>A bar of the back office's update at percentual of total (kept within its bounds), shown.</summary>
+    Private Shared Sub MostrarProgresso(barra As ProgressBar, percentual As Double, total As Long)
+        barra.Maximum = CInt(Math.Max(1, total))
+        barra.Value = CInt(Math.Max(0, Math.Min(barra.Maximum, percentual)))
+        barra.Visible = True
     End Sub
 
     Private Sub BriveVoFinalizado()

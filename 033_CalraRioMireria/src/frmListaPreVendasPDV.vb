@@ -39,7 +39,7 @@ Public Class frmListaPreVendasPDV
         Try
             Dim preVendas As List(Of Pedido)
             ' The back-office modes read the back office's pre-sales; the others the server database.
-            If {Enuns.TipoServidor.ApiFiscal, Enuns.TipoServidor.BriveVo, Enuns.TipoServidor.WebServer}.Contains(MireriaConfig.ServidorTipo) Then
+            If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal OrElse DB.Util.CacheUtil.ModoBackOffice() Then
                 preVendas = BriveVo.Requests.ApiPedidos.GetPreVendas(Date.Today.AddDays(-30), Date.Today, pre_venda_pdv:=True)
             Else
                 Dim controle As New ControlePedido(StringConexaoFactory.GetDefaultStringConnectionRemoto)

@@ -40,11 +40,7 @@ Partial Public Class InicioTests
             servidor.Enviar(JObject.Parse("{""app_id"":""YOUR_ONESIGNAL_APP_ID"",""included_segments"":[""Subscribed Users""],""contents"":{""en"":""Aviso""},""data"":{""icon_type"":""Novidade""}}"))
             Using principal As New frmPrincipal
                 principal.Show()
-                Dim limite = DateTime.Now.AddSeconds(10)
-                Do Until principal.AlertaSangria.Visible OrElse DateTime.Now > limite
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                Loop
+                Aguardar(Function() principal.AlertaSangria.Visible, 10)
                 Assert.Equal("1", principal.AlertaSangria.lbCount.Text)
             End Using
         End Using

@@ -122,11 +122,7 @@ Public Class InicioTests
         AddHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
         Try
             AtivacaoBackgroundWorker.GetInstancia().Iniciar()
-            Dim limite = DateTime.Now.AddSeconds(30)
-            Do Until bloquear.HasValue OrElse DateTime.Now > limite
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
+            Aguardar(Function() bloquear.HasValue, 30)
         Finally
             RemoveHandler AtivacaoBackgroundWorker.GetInstancia().RetornoAtivacao, retorno
         End Try

@@ -149,11 +149,7 @@ Partial Public Class InicioTests
         Try
             Using principal As New frmPrincipal
                 principal.Show()
-                Dim limite = DateTime.Now.AddSeconds(10)
-                Do Until principal.btnExibirErro.Visible OrElse DateTime.Now > limite
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                Loop
+                Aguardar(Function() principal.btnExibirErro.Visible, 10)
                 Assert.True(principal.btnExibirErro.Visible)
                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(principal.btnExibirErro, {EventArgs.Empty})
                 Assert.True(principal.tbLayDicaOffline.Visible)

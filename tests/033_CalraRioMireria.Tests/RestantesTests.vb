@@ -177,11 +177,7 @@ Partial Public Class InicioTests
     ''' <summary>Lets the in-memory cache reload that the refresh starts end before the next test.</summary>
     Private Shared Sub AguardarCacheMemoria()
         Dim trabalho = Utils.Inicializar.MemoryCache.MemoryCacheBackgroundWorker.GetInstance()
-        Dim limite = DateTime.Now.AddSeconds(30)
-        Do While trabalho.GetEmExecucao() AndAlso DateTime.Now < limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Aguardar(Function() Not trabalho.GetEmExecucao(), 30)
     End Sub
 
     <Fact>

@@ -311,11 +311,7 @@ Partial Public Class InicioTests
                             Sub(janela)
                                 If TypeOf janela IsNot frmPainelChamada Then Return
                                 Dim painel = DirectCast(janela, frmPainelChamada)
-                                Dim limite = DateTime.Now.AddSeconds(10)
-                                Do While painel.txtID.Text <> numero AndAlso DateTime.Now < limite
-                                    Application.DoEvents()
-                                    Threading.Thread.Sleep(50)
-                                Loop
+                                Aguardar(Function() painel.txtID.Text = numero, 10)
                                 mostrado = painel.txtID.Text
                                 painel.Close()
                             End Sub)

@@ -152,11 +152,7 @@ Partial Public Class InicioTests
                                             menu.Show()
                                             Application.DoEvents()
                                             menu.btnCaixaParcial.PerformClick()
-                                            For i = 1 To 100
-                                                If File.ReadAllText(impresso).Contains("EM CAIXA") Then Exit For
-                                                Threading.Thread.Sleep(50)
-                                                Application.DoEvents()
-                                            Next
+                                            Aguardar(Function() File.ReadAllText(impresso).Contains("EM CAIXA"), 5)
                                         End Using
                                     End Sub,
                                     Sub(janela)
@@ -203,10 +199,7 @@ Partial Public Class InicioTests
         Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AcessoRemotoStandIn.exe")),
                      File.ReadAllBytes(Path.Combine(areaDeTrabalho, "ACESSO REMOTO.exe")))
         Dim registro = Path.Combine(areaDeTrabalho, "acesso-remoto.log")
-        For i = 1 To 100
-            If File.Exists(registro) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Aguardar(Function() File.Exists(registro), 10)
         Assert.Contains("acesso remoto iniciado", File.ReadAllText(registro))
     End Sub
 

@@ -74,10 +74,7 @@ Partial Public Class InicioTests
         Assert.Contains(pao.Descricao, String.Join("|", itens))
         Assert.Equal((17.5D).ToString("N2"), total)
         Dim numeroOrigem = Function() CInt(Consultar("SELECT prevenda_numero FROM A_CAIXA_VENDA WHERE ID = @valor", origem).Rows(0)(0))
-        For i = 1 To 50
-            If numeroOrigem() = 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Aguardar(Function() numeroOrigem() = 0, 5)
         Assert.Equal(0, numeroOrigem())
         ' One receipt per suspension.
         Assert.Equal(2, NovosPdfs(antes, 2))

@@ -92,10 +92,7 @@ Partial Public Class InicioTests
         Assert.Matches("CUPOM FECHADO COO=\d{6} CCF=\d{6} TOTAL=17\.50 PAGO=20\.00 TROCO=2\.50", File.ReadAllText(impresso))
         ' Paid, it leaves the pre-sales (its number cleared).
         Dim numeroSalvo = Function() CInt(Consultar("SELECT prevenda_numero FROM A_CAIXA_VENDA WHERE ID = @valor", preVenda.ID).Rows(0)(0))
-        For i = 1 To 50
-            If numeroSalvo() = 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Aguardar(Function() numeroSalvo() = 0, 5)
         Assert.Equal(0, numeroSalvo())
     End Sub
 

@@ -1044,6 +1044,10 @@ Public Class frmMenuFiscal2
 
             MessageBox.Show("Alguns modelos de ECF só permitem cadastrar relatórios por meio de intervenção técnica." & vbCrLf & "Para os demais é necessário que não tenha ocorrido nenhum movimento fiscal no dia antes de executar este comando.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+            ' The PAF-ECF's R01 (the till's printer, the program and the store, from the settings) that
+            ' the Registros do PAF-ECF file starts with; written before the printer's own step, which
+            ' some models refuse.
+            PAFCore.GetInstancia.SalvarRegistroR01()
             Fiscal.ECF.GetInstancia.ConfigurarRelatorios()
             MessageBox.Show("Concluído.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
 

@@ -95,8 +95,13 @@ End Class
 ''' <summary>The menu's jobs that read the PAF-ECF tables of the database (on InicioTests' MariaDB settings).</summary>
 Partial Public Class InicioTests
 
+    ''' <summary>
+    ''' F3's Registros do PAF-ECF of the day asks for F11's Configurar until it has run, which writes
+    ''' the till's R01: then the file starts with its R01 line (the printer's number, the store's CNPJ).
+    ''' </summary>
     <Fact>
-    Public Sub RegistrosDoPafEcfGravamOArquivoDoPeriodo()
+    Public Sub RegistrosDoPafEcfGravamOArquivoDoPeriodoDepoisDoConfigurar()
+        PrepararCaixa()
         Dim pasta = Path.Combine(Path.GetTempPath(), "paf-" & Guid.NewGuid().ToString("N"))
         MireriaConfig.PAF_PastaDemaisArquivos = pasta
         MireriaConfig.PAF_ECF_Codigo = "BE0101"
@@ -107,16 +112,33 @@ Partial Public Class InicioTests
         ' library needs the maker's key, which can't be had).
         MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.DARUMA
         LogarOperador()
-        PAFCore.GetInstancia().SalvarRegistroR01()
+        Consultar("DELETE FROM PAFECF_R01 WHERE Tipo = @valor", "R01")
         Try
-            Dim mensagens = PafTests.Clicar(Function(m) m.btnTabProd, Sub(f)
-                                                                         f.dtpInicial.Value = Date.Today
-                                                                         f.dtpFinal.Value = Date.Today
-                                                                     End Sub)
+            Dim mensagens As List(Of String)
+            Using principal As New frmPrincipal
+                mensagens = ComDialogos(Sub()
+                                            principal.Show()
+                                            Application.DoEvents()
+                                            Tecla(principal, Keys.F3)
+                                            Tecla(principal, Keys.F11)
+                                            Tecla(principal, Keys.F3)
+                                        End Sub,
+                                        Sub(janela)
+                                            If TypeOf janela Is frmPrincipal Then Return
+                                            If TypeOf janela Is frmMenuFiscal Then DirectCast(janela, frmMenuFiscal).btnTabProd.PerformClick()
+                                            If TypeOf janela Is frmMenuFiscal2 Then DirectCast(janela, frmMenuFiscal2).btnConfigurarECF.PerformClick()
+                                            If TypeOf janela Is frmMemoriaFiscal Then DirectCast(janela, frmMemoriaFiscal).btnConfirmar.PerformClick()
+                                            janela.Close()
+                                        End Sub)
+            End Using
 
-            Assert.Equal({"Concluído."}, mensagens)
-            Dim arquivo = Path.Combine(pasta, "BE010100000000000001" & Date.Today.ToString("ddMMyyyy") & ".txt")
-            Assert.StartsWith("R01", File.ReadAllText(arquivo))
+            Assert.Equal(5, mensagens.Count)
+            Assert.Contains("Execute o comando [Configurar]", mensagens(0))
+            Assert.Contains("O arquivo não foi gerado.", mensagens(1))
+            Assert.Contains("Concluído.", mensagens(4))
+            Dim r01 = File.ReadLines(Path.Combine(pasta, "BE010100000000000001" & Date.Today.ToString("ddMMyyyy") & ".txt")).First()
+            Assert.StartsWith("R01BE000000000000000001", r01)
+            Assert.Contains("11222333000181", r01)
         Finally
             If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
         End Try

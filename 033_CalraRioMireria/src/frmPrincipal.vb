@@ -422,7 +422,8 @@ Partial Public Class frmPrincipal
 
     ''' <summary>
     ''' Each tick checks the database server; the OFFLINE label, its sign and the button that shows
-    ''' the error stay while it cannot be reached. The contingency signs follow the NFC-e's state.
+    ''' the error stay while it cannot be reached. The contingency signs and the pending notes'
+    ''' button follow the NFC-e's state.
     ''' </summary>
     Private Sub tmrOffLine_Tick(sender As Object, e As EventArgs) Handles tmrOffLine.Tick
         Dim online = Utils.ConexaoServidorUtils.ConectaComServidor()
@@ -430,6 +431,7 @@ Partial Public Class frmPrincipal
         pbAlertBDOffline.Visible = Not online
         ExibirContingencia()
         If online Then tbLayDicaOffline.Visible = False
+        If online Then ExibirNFCePendentes()
     End Sub
 
     Private Sub btnTrocarUsuario_Click(sender As Object, e As EventArgs) Handles btnTrocarUsuario.Click

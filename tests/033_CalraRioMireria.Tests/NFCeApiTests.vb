@@ -87,12 +87,18 @@ Partial Public Class InicioTests
         MireriaConfig.NFCe_DataHoraContigencia = ""
         MireriaConfig.NFCe_ContingenciaQuantidadeViasImpressao = 1
         Dim mensagens As List(Of String) = Nothing
+        Dim venda As Pedido = Nothing
+        Dim botao As New List(Of Boolean)
         Try
-            Dim venda = VenderPeloPrincipal(SentarMercadoria(10D), mensagens)
-            Assert.Equal("999", venda.NFCe_cStat)
-
             Dim pendentes As New List(Of StatusNFCe)
-            mensagens = NoGerenciadorNFCe(Sub(principal) Clicar(principal.btnNFCePendente),
+            ' The main window open since before the sale (F1, on the window the sale helper opens)
+            ' shows the pending notes' button once the note is left pending; the button opens the manager.
+            mensagens = NoGerenciadorNFCe(Sub(principal)
+                                              botao.Add(principal.btnNFCePendente.Visible)
+                                              venda = VenderPeloPrincipal(SentarMercadoria(10D), mensagens)
+                                              botao.Add(Aguardar(Function() principal.btnNFCePendente.Visible, 5))
+                                              Clicar(principal.btnNFCePendente)
+                                          End Sub,
                                           Sub(janela)
                                               If TypeOf janela IsNot frmNFCeApi Then Return
                                               Dim frm = DirectCast(janela, frmNFCeApi)
@@ -101,6 +107,8 @@ Partial Public Class InicioTests
                                               frm.btnEnviar.PerformClick()
                                           End Sub)
 
+            Assert.Equal({False, True}, botao.ToArray())
+            Assert.Equal("999", venda.NFCe_cStat)
             Assert.Empty(mensagens)
             Assert.Equal({StatusNFCe.Pendente_de_envio}, pendentes.ToArray())
             Dim enviada = ControleFactory(Of Pedido).GetLocal().BuscarById(venda.ID)

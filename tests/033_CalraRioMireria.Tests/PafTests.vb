@@ -114,23 +114,18 @@ Partial Public Class InicioTests
         LogarOperador()
         Consultar("DELETE FROM PAFECF_R01 WHERE Tipo = @valor", "R01")
         Try
-            Dim mensagens As List(Of String)
-            Using principal As New frmPrincipal
-                mensagens = ComDialogos(Sub()
-                                            principal.Show()
-                                            Application.DoEvents()
-                                            Tecla(principal, Keys.F3)
-                                            Tecla(principal, Keys.F11)
-                                            Tecla(principal, Keys.F3)
-                                        End Sub,
-                                        Sub(janela)
-                                            If TypeOf janela Is frmPrincipal Then Return
-                                            If TypeOf janela Is frmMenuFiscal Then DirectCast(janela, frmMenuFiscal).btnTabProd.PerformClick()
-                                            If TypeOf janela Is frmMenuFiscal2 Then DirectCast(janela, frmMenuFiscal2).btnConfigurarECF.PerformClick()
-                                            If TypeOf janela Is frmMemoriaFiscal Then DirectCast(janela, frmMemoriaFiscal).btnConfirmar.PerformClick()
-                                            janela.Close()
-                                        End Sub)
-            End Using
+            ' On NoGerenciadorNFCe's main window: F3, F11, F3 again, their windows answered.
+            Dim mensagens = NoGerenciadorNFCe(Sub(principal)
+                                                  Tecla(principal, Keys.F3)
+                                                  Tecla(principal, Keys.F11)
+                                                  Tecla(principal, Keys.F3)
+                                              End Sub,
+                                              Sub(janela)
+                                                  If TypeOf janela Is frmMenuFiscal Then DirectCast(janela, frmMenuFiscal).btnTabProd.PerformClick()
+                                                  If TypeOf janela Is frmMenuFiscal2 Then DirectCast(janela, frmMenuFiscal2).btnConfigurarECF.PerformClick()
+                                                  If TypeOf janela Is frmMemoriaFiscal Then DirectCast(janela, frmMemoriaFiscal).btnConfirmar.PerformClick()
+                                                  janela.Close()
+                                              End Sub)
 
             Assert.Equal(5, mensagens.Count)
             Assert.Contains("Execute o comando [Configurar]", mensagens(0))

@@ -159,6 +159,11 @@ Partial Public Class frmBar
         TimerAtualizacaoMesas.Start()
     End Sub
 
+    ''' <summary>The refresh stops with the panel: a closed panel's would take the online menu's notices.</summary>
+    Private Sub PararAtualizacaoMesas(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        TimerAtualizacaoMesas.Stop()
+    End Sub
+
     ''' <summary>The page of tiles that starts at the table primeira (1, 78, 155…).</summary>
     Private Sub PaginarMesas(primeira As Integer)
         For Each tile In pnlPrincipal.Controls.OfType(Of ControleMesa)()

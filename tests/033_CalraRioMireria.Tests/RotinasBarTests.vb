@@ -195,8 +195,10 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
-    ''' Two online-menu orders left unconfirmed on a table: frmBar's refresh (every second here) tells
-    ''' of them with one notice, not one a refresh.
+    ''' Issue 46: the tables' panel opened by F10 and closed, then two online-menu orders left
+    ''' unconfirmed on a table while the user is elsewhere: the panel opened again (its refresh every
+    ''' second here) tells of them with one notice, not none (the closed panel's refresh took them)
+    ''' nor one a refresh.
     ''' </summary>
     <Fact>
     Public Sub DoisPedidosDoTaNoMenuDaoUmAvisoNoPainel()
@@ -206,28 +208,38 @@ Partial Public Class InicioTests
         Dim itens As New ControleMesaItem(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
         Dim versao = SQLCreator.VersaoBancoRestaurante
         SQLCreator.VersaoBancoRestaurante = 32
-        For pedido = 1 To 2
-            itens.Inserir(New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 12,
-                .GUIDItem = Guid.NewGuid().ToString(), .lancamento_guid = Guid.NewGuid().ToString(), .lancamento_origem = "ta_no_menu", .lancamento_confirmado = False, .Impresso = True})
-        Next
+        MireriaConfig.Modulos_HabilitarBar = True
         MireriaConfig.BAR_HabilitarTaNoMenu = True
         MireriaConfig.BAR_TaNoMenuAceiteAutomatico = False
         MireriaConfig.Modulos_AlertarMesas = False
         MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 1
         Dim avisos As New HashSet(Of Form)
+        Dim contar = Function()
+                         avisos.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Tá no menu"))
+                         Return avisos.Count
+                     End Function
         Try
-            Using frm As New frmBar
-                frm.Show()
-                Dim limite = Date.Now.AddSeconds(20)
-                Do While Date.Now < limite
-                    avisos.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Tá no menu"))
-                    ' After the first notice, a few more panel updates: the second order gives no other.
-                    If avisos.Count > 0 AndAlso limite > Date.Now.AddSeconds(4) Then limite = Date.Now.AddSeconds(4)
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(50)
-                Loop
+            Using principal As New frmPrincipal
+                principal.Show()
+                Application.DoEvents()
+                ComDialogos(Sub() Tecla(principal, Keys.F10), Sub(janela) If TypeOf janela Is frmBar Then janela.Close())
+                For pedido = 1 To 2
+                    itens.Inserir(New MesaItem With {.IDMesa = mesa.ID, .CodigoMercadoria = mercadoria.ID, .Descricao = mercadoria.Descricao, .QuantidadeVendida = 1, .PrecoVendido = 12,
+                        .GUIDItem = Guid.NewGuid().ToString(), .lancamento_guid = Guid.NewGuid().ToString(), .lancamento_origem = "ta_no_menu", .lancamento_confirmado = False, .Impresso = True})
+                Next
+                ' Some seconds elsewhere, in which a closed panel's refresh would run.
+                Aguardar(Function() False, 3)
+                ComDialogos(Sub() Tecla(principal, Keys.F10),
+                            Sub(janela)
+                                If TypeOf janela IsNot frmBar Then Return
+                                ' After the first notice, a few more panel updates: the second order gives no other.
+                                Aguardar(Function() contar() > 0, 20)
+                                Aguardar(Function() contar() > 1, 4)
+                                janela.Close()
+                            End Sub)
             End Using
         Finally
+            MireriaConfig.Modulos_HabilitarBar = False
             MireriaConfig.BAR_HabilitarTaNoMenu = False
             MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 40
             SQLCreator.VersaoBancoRestaurante = versao

@@ -231,7 +231,6 @@ Namespace Bar.Util
                         ' One notice for a set of new orders: items already told of are not told again.
                         Dim mNovos = mNotificacoes.Select(Function(i) i.ID).Except(mItensNotificados).ToList
                         If mNovos.Count = 0 Then Exit Sub
-                        mItensNotificados.AddRange(mNovos)
 
                         If Configuracao.MireriaConfig.Modulos_AlertarMesas Then
                             My.Computer.Audio.Play(My.Resources.NovoAlertaSonoro, Microsoft.VisualBasic.AudioPlayMode.Background)
@@ -260,6 +259,8 @@ Namespace Bar.Util
                                                               mAcaoNotificacao)
 
                                     End Sub)
+                        ' Told only once shown: a closed form's Invoke fails and leaves them to the next check.
+                        mItensNotificados.AddRange(mNovos)
 
                     End If
 

@@ -79,8 +79,9 @@ Partial Public Class InicioTests
     End Function
 
     ''' <summary>
-    ''' A waiter's device asks the PDV for a table's partial bill, then to close it: each command is run
-    ''' once (the back office lists it no more), so the device gets one payment request and one print.
+    ''' A waiter's device asks the PDV for a table's partial bill, then to close it, then to close table 99,
+    ''' which is not open: each command is run once (the back office lists it no more), so the device gets
+    ''' one print, one payment request and the notice that table 99 was not found.
     ''' </summary>
     <Fact>
     Public Sub ComandoRemotoDeFechamentoPedeAoDispositivoOTotalDaMesa()
@@ -99,14 +100,16 @@ Partial Public Class InicioTests
                 Dim recebidos As List(Of IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData) = Nothing
                 Using frm As New frmBar
                     frm.Show()
-                    ' The partial bill, then (once its print has come) the closing.
+                    ' The partial bill, then (once its print has come) the closing, then table 99's; each gets one answer.
+                    Dim esperados = 0
                     For Each parametro As ComandoParametros.IComandoParamentro In {
                         New ComandoParametros.MesaContaParcial With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome, .divisao_conta = "2"},
-                        New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
+                        New ComandoParametros.MesaFechamento With {.mesa = CStr(numero), .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome},
+                        New ComandoParametros.MesaFechamento With {.mesa = "99", .codigo_atendente = CStr(operador.ID), .operador_id = CStr(operador.ID), .operador = operador.Nome}}
                         Dim comando As New Comando With {.descricao = "Mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01", .parametro = parametro}
                         comando.tipo = If(TypeOf parametro Is ComandoParametros.MesaFechamento, ComandoTipo.mesa_fechamento, ComandoTipo.mesa_conta_parcial)
                         Assert.True(ComandosController.EnviarComando(comando))
-                        Dim esperados = If(TypeOf parametro Is ComandoParametros.MesaFechamento, 2, 1)
+                        esperados += 1
                         Aguardar(Function() ComandosPendentes(servidor, garcom).Count >= esperados, 40)
                     Next
                     ' Some more passes of the commands' worker.
@@ -117,7 +120,8 @@ Partial Public Class InicioTests
                 Assert.Equal(17.5D, pedido.parametros.total)
                 Assert.Equal(CStr(numero), pedido.parametros.mesa)
                 Assert.Contains("CONFERENCIA DE MESA", recebidos.Single(Function(c) c.comando_tipo = CStr(CInt(ComandoTipo.envio_impressao))).parametros.impressao)
-                Assert.Equal(2, recebidos.Count)
+                Assert.Contains("encontrada!", recebidos.Single(Function(c) c.comando_tipo = CStr(CInt(ComandoTipo.envio_mensagem))).parametros.mensagem)
+                Assert.Equal(3, recebidos.Count)
                 ' The table stays open until it is paid.
                 Assert.NotNull(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
             End Using

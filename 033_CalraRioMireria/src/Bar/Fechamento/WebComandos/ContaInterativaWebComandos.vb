@@ -304,7 +304,8 @@ Namespace Bar.Fechamento.WebComandos
         Public Sub RotinaMesaFechamento(comando As Comando)
             'Realiza validações
             Dim mesa As Modelo.Mesa = GetMesa(comando)
-            If Not ValidarInformacoesMesa(comando, mesa) Then Exit Sub
+            ' The device told why, the command ends (as a failed command does in ExecutarComandos).
+            If Not ValidarInformacoesMesa(comando, mesa) Then SetComandoConcluido(comando) : Exit Sub
 
             'SOBE A COD DO ATENDENTE DO COMANDO
             mesa.CodigoAtendimento = comando.parametro.codigo_atendente
@@ -720,6 +721,8 @@ Namespace Bar.Fechamento.WebComandos
         Private Function GetMesa(comando As Comando) As Modelo.Mesa
             Try
                 Dim mMesa As Modelo.Mesa = GetControleMesa().BuscarById(CInt(comando.parametro.mesa))
+                ' A table not open is Nothing: ValidarInformacoesMesa tells the device.
+                If mMesa Is Nothing Then Return Nothing
                 For Each item As Modelo.MesaItem In mMesa.Itens
                     item.PercentualServico = Sessao.GetTaxaServico
                 Next

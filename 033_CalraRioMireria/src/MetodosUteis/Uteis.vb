@@ -117,10 +117,11 @@ Public Class Uteis
 
     ''' <summary>
     ''' True when the module is on, when the store says "ativada", or when the store says "padrao"
-    ''' and the general configuration enables it.
+    ''' and the general configuration enables it; a cache with no configuration row (the back
+    ''' office's modes) reads as the default one.
     ''' </summary>
     Public Shared Function PrecoPorGrade() As Boolean
-        Dim config As ConfiguracaoGeral = ControleFactory(Of ConfiguracaoGeral).GetLocal.BuscarTodos.FirstOrDefault
+        Dim config As ConfiguracaoGeral = If(ControleFactory(Of ConfiguracaoGeral).GetLocal.BuscarTodos.FirstOrDefault, New ConfiguracaoGeral)
         Dim empresaConfig As String = Util.Sessao.EmpresaLogada.tabela_preco_empresa
         Return (MireriaConfig.Modulos_PrecoPorGrade Or empresaConfig = "ativada") Or (empresaConfig = "padrao" And config.tabela_preco_empresa)
     End Function

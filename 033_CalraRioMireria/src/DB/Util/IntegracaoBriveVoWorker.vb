@@ -1607,8 +1607,10 @@ Namespace DB.Util
             Try
                 'deletar os pedidos
                 ControleFactory(Of Pedido).GetLocal.Deletar(String.Format("Chave='{0}'", pedidoRemover.Chave))
-                ControleFactory(Of PedidoItem).GetLocal.Deletar(String.Format("CacheID='{0}'", pedidoRemover.Chave))
-                ControleFactory(Of Pagamento).GetLocal.Deletar(String.Format("CacheID='{0}'", pedidoRemover.Chave))
+                ' The lines and payments the send read back (by the sale's cache ID, which a next sale may be
+                ' given again, and which the V2 send replaces with the back office's): each by its own ID.
+                pedidoRemover.Itens.ForEach(Sub(item) ControleFactory(Of PedidoItem).GetLocal.Deletar(String.Format("ID={0}", item.ID)))
+                pedidoRemover.Pagamentos.ForEach(Sub(pagto) ControleFactory(Of Pagamento).GetLocal.Deletar(String.Format("ID={0}", pagto.ID)))
                 ControleFactory(Of ContasReceber).GetLocal.Deletar(String.Format("CacheID='{0}'", pedidoRemover.Chave))
 
                 If pedidoTroca IsNot Nothing Then

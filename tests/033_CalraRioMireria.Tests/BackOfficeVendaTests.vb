@@ -1,0 +1,90 @@
+Imports Mireria.Configuracao
+Imports Newtonsoft.Json.Linq
+Imports CalraRio.Mireria
+
+''' <summary>
+''' The F1 sale in the back office's modes against its stand-in (stubs/BackOfficeApi), the cache as
+''' the splash and the registrations refresh leave it (no general configuration in it).
+''' </summary>
+Partial Public Class InicioTests
+
+    ''' <summary>The till in the mode, its cache refreshed from the stand-in; answers the sales the stand-in receives.</summary>
+    Private Function AbrirBackOffice(servidor As BackOfficeApi.BackOfficeServer, tipo As Enuns.TipoServidor) As JArray
+        PrepararVenda()
+        PrepararCaixa()
+        UsarBackOffice(tipo)
+        MireriaConfig.BRIVEVO_ApiVendas_V2 = True
+        MireriaConfig.BRIVEVO_UrlMonitor = servidor.Url.Replace("/softauth", "/monitor/")
+        AbrirComPerfil(servidor.Url)
+        Informacoes.BriveVoOnLine = True
+        DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarTodos(False)
+        Return CType(CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), JObject)("v2")("colecoes")("vendas"), JArray)
+    End Function
+
+    ''' <summary>
+    ''' F1; 987654 (no such product), 2*1 (REFRIGERANTE LATA 6,50) and 2 (X-SALADA 22,90) typed, F3;
+    ''' 50,00 in cash, F9; then waits for the back office to hold one sale more and the sender to be done.
+    ''' Answers the messages shown.
+    ''' </summary>
+    Private Shared Function VenderNoF1(vendas As JArray) As List(Of String)
+        Dim vistas As New HashSet(Of Form)
+        Dim antes = vendas.Count
+        Dim mensagens = ComDialogos(Sub()
+                                        Using principal As New frmPrincipal
+                                            principal.Show()
+                                            Application.DoEvents()
+                                            Tecla(principal, Keys.F1)
+                                        End Using
+                                    End Sub,
+                                    Sub(janela)
+                                        ' A window answered once and still open is closed, so that the test fails instead of waiting.
+                                        If Not vistas.Add(janela) Then
+                                            janela.Close()
+                                        ElseIf TypeOf janela Is frmVendasCaixa Then
+                                            For Each codigo In {"987654", "2*1", "2"}
+                                                DigitarCodigo(DirectCast(janela, frmVendasCaixa), codigo)
+                                            Next
+                                            Tecla(janela, Keys.F3)
+                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
+                                            Pagar(janela, "_txtESPÉCIE", "50")
+                                            Teclar(janela, Keys.F9)
+                                        End If
+                                    End Sub)
+        Assert.True(Aguardar(Function() vendas.Count > antes AndAlso Not DB.Util.IntegracaoBriveVoWorker.GetInstancia().EnviarPedidosIsBusy(), 30))
+        Return mensagens
+    End Function
+
+    ''' <summary>The sale as the back office keeps it: its products (code × quantity), their total and its payments.</summary>
+    Private Shared Sub AssertVendaRecebida(venda As JToken)
+        Assert.Equal({"1×2", "2×1"}, venda("produtos").Select(Function(p) $"{p("produto_id")}×{p("quantidade")}"))
+        Assert.Equal(35.9D, venda("produtos").Sum(Function(p) CDec(p("preco")) * CDec(p("quantidade"))))
+        Assert.Equal({"ESPÉCIE 50"}, venda("pagamentos").Select(Function(p) $"{p("api_nome_pagamento")} {p("valor_pagamento")}"))
+    End Sub
+
+    <Fact>
+    Public Sub NoModoBriveVoAVendaDoF1ChegaAoBackOffice()
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            Dim vendas = AbrirBackOffice(servidor, Enuns.TipoServidor.BriveVo)
+            Assert.StartsWith("Mercadoria não foi encontrada.", Assert.Single(VenderNoF1(vendas)))
+            AssertVendaRecebida(Assert.Single(vendas))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A sale closed under WebServer, then one under BriveVo: the cache gives the second the first's
+    ''' ID again, and the second must reach the back office with its own lines and payment alone.
+    ''' </summary>
+    <Fact>
+    Public Sub NoBackOfficeAVendaSeguinteChegaSemAsLinhasDaAnterior()
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            Dim vendas = AbrirBackOffice(servidor, Enuns.TipoServidor.WebServer)
+            VenderNoF1(vendas)
+            UsarBackOffice(Enuns.TipoServidor.BriveVo)
+            VenderNoF1(vendas)
+            Assert.All(vendas, AddressOf AssertVendaRecebida)
+        End Using
+    End Sub
+
+End Class

@@ -8,18 +8,22 @@ Imports CalraRio.Mireria
 ''' </summary>
 Partial Public Class InicioTests
 
-    ''' <summary>The till in the mode, its cache refreshed from the stand-in; answers the sales the stand-in receives.</summary>
-    Private Function AbrirBackOffice(servidor As BackOfficeApi.BackOfficeServer, tipo As Enuns.TipoServidor) As JArray
+    ''' <summary>The till in the mode, its cache refreshed from a stand-in that runs acao, given the sales it receives.</summary>
+    Private Sub NoBackOffice(tipo As Enuns.TipoServidor, acao As Action(Of JArray))
         PrepararVenda()
         PrepararCaixa()
         UsarBackOffice(tipo)
         MireriaConfig.BRIVEVO_ApiVendas_V2 = True
-        MireriaConfig.BRIVEVO_UrlMonitor = servidor.Url.Replace("/softauth", "/monitor/")
-        AbrirComPerfil(servidor.Url)
-        Informacoes.BriveVoOnLine = True
-        DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarTodos(False)
-        Return CType(CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), JObject)("v2")("colecoes")("vendas"), JArray)
-    End Function
+        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
+            servidor.Start()
+            MireriaConfig.BRIVEVO_UrlMonitor = servidor.Url.Replace("/softauth", "/monitor/")
+            AbrirComPerfil(servidor.Url)
+            Informacoes.BriveVoOnLine = True
+            DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarTodos(False)
+            acao(CType(CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), JObject)("v2")("colecoes")("vendas"), JArray))
+        End Using
+        MireriaConfig.BRIVEVO_UrlMonitor = ""
+    End Sub
 
     ''' <summary>
     ''' F1; 987654 (no such product), 2*1 (REFRIGERANTE LATA 6,50) and 2 (X-SALADA 22,90) typed, F3;
@@ -63,12 +67,10 @@ Partial Public Class InicioTests
 
     <Fact>
     Public Sub NoModoBriveVoAVendaDoF1ChegaAoBackOffice()
-        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
-            servidor.Start()
-            Dim vendas = AbrirBackOffice(servidor, Enuns.TipoServidor.BriveVo)
-            Assert.StartsWith("Mercadoria não foi encontrada.", Assert.Single(VenderNoF1(vendas)))
-            AssertVendaRecebida(Assert.Single(vendas))
-        End Using
+        NoBackOffice(Enuns.TipoServidor.BriveVo, Sub(vendas)
+                                                     Assert.StartsWith("Mercadoria não foi encontrada.", Assert.Single(VenderNoF1(vendas)))
+                                                     AssertVendaRecebida(Assert.Single(vendas))
+                                                 End Sub)
     End Sub
 
     ''' <summary>
@@ -77,14 +79,12 @@ Partial Public Class InicioTests
     ''' </summary>
     <Fact>
     Public Sub NoBackOfficeAVendaSeguinteChegaSemAsLinhasDaAnterior()
-        Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre())
-            servidor.Start()
-            Dim vendas = AbrirBackOffice(servidor, Enuns.TipoServidor.WebServer)
-            VenderNoF1(vendas)
-            UsarBackOffice(Enuns.TipoServidor.BriveVo)
-            VenderNoF1(vendas)
-            Assert.All(vendas, AddressOf AssertVendaRecebida)
-        End Using
+        NoBackOffice(Enuns.TipoServidor.WebServer, Sub(vendas)
+                                                       VenderNoF1(vendas)
+                                                       UsarBackOffice(Enuns.TipoServidor.BriveVo)
+                                                       VenderNoF1(vendas)
+                                                       Assert.All(vendas, AddressOf AssertVendaRecebida)
+                                                   End Sub)
     End Sub
 
 End Class

@@ -35,11 +35,20 @@ Public Class frmListaPreVendasPDV
         Controls.Add(botoes)
     End Sub
 
+    ''' <summary>
+    ''' The modes whose pre-sales are the back office's, read through its API (ApiFiscal and
+    ''' CacheUtil.ModoBackOffice's): the list, the checkout (frmTelaCaixa), the recovery
+    ''' (frmVendaRecuperar) and the paid pre-sale's clearing ask this.
+    ''' </summary>
+    Friend Shared Function PreVendasDoBackOffice() As Boolean
+        Return MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal OrElse DB.Util.CacheUtil.ModoBackOffice()
+    End Function
+
     Private Sub frmListaPreVendasPDV_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             Dim preVendas As List(Of Pedido)
             ' The back-office modes read the back office's pre-sales; the others the server database.
-            If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal OrElse DB.Util.CacheUtil.ModoBackOffice() Then
+            If PreVendasDoBackOffice() Then
                 preVendas = BriveVo.Requests.ApiPedidos.GetPreVendas(Date.Today.AddDays(-30), Date.Today, pre_venda_pdv:=True)
             Else
                 Dim controle As New ControlePedido(StringConexaoFactory.GetDefaultStringConnectionRemoto)

@@ -54,7 +54,7 @@ Partial Public Class frmTelaCaixa
             Exit Sub
         End If
         Dim encontradas As List(Of Modelo.Pedido)
-        If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal Then
+        If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
             If mCampo = "NumeroDav" Then
                 encontradas = BriveVo.Requests.ApiPedidos.GetPreVendas(numero_documento:=numero)
             Else
@@ -74,7 +74,7 @@ Partial Public Class frmTelaCaixa
     ''' <summary>The pre-sale with its client, seller and items (and their products) on the screen.</summary>
     Private Sub CarregarPreVenda(id As Integer)
         Dim preVenda As Modelo.Pedido
-        If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal Then
+        If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
             preVenda = BriveVo.Requests.ApiPedidos.GetVendaCompleta(id, True)
         Else
             preVenda = GetControlePedido().BuscarById(id)

@@ -197,7 +197,7 @@ Public Class frmVendaRecuperar
         ' blocked.
         mLoading = True
         Try
-            If (Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.ApiFiscal) Then
+            If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
                 If Not String.IsNullOrEmpty(txtFiltroNumeroDocumento.Text) Then
                     Dim pedidosApi = BriveVo.Requests.ApiPedidos.GetPreVendas(Nothing, Nothing, Me.txtFiltroNumeroCaixa.Text, Nothing, True, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing, Me.txtFiltroNumeroDocumento.Text, Nothing)
 
@@ -218,7 +218,7 @@ Public Class frmVendaRecuperar
                     mListaPedidos = mListaPedidos.Where(Function(p) p.ClienteID = clienteID).ToList()
                 End If
             End If
-            If Not (Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.ApiFiscal) Then
+            If Not frmListaPreVendasPDV.PreVendasDoBackOffice() Then
 
                 Dim Filtro As String = ""
                 If (Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.SqlCe) Then
@@ -283,7 +283,7 @@ Public Class frmVendaRecuperar
 
         dtgPedidos.Rows.Clear()
         dtgPedidoItens.Rows.Clear()
-        Dim isApi = (Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.ApiFiscal)
+        Dim isApi = frmListaPreVendasPDV.PreVendasDoBackOffice()
 
         If (isApi) Then
             ' lista still refers to the list passed in, so replacing mListaPedidos does not empty
@@ -386,11 +386,11 @@ Public Class frmVendaRecuperar
         ' so later selections and Confirmar use it.
         If Information.IsNothing(itens) OrElse itens.FirstOrDefault().MercadoriaID = 0 Then
             Do
-                If (Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.ApiFiscal) Then
+                If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
                     Dim pedidoCompleto = BriveVo.Requests.ApiPedidos.GetVendaCompleta(pedidoId, False)
                     itens = pedidoCompleto.Itens
                 End If
-                If Not (Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.ApiFiscal) Then
+                If Not frmListaPreVendasPDV.PreVendasDoBackOffice() Then
                     itens = ControleFactory(Of PedidoItem).GetServer.BuscarByField("PedidoId", pedidoId)
                 End If
                 mListaPedidos.FirstOrDefault(Function(p) p.ID = pedidoId).Itens = itens
@@ -487,7 +487,7 @@ Public Class frmVendaRecuperar
         dtpFiltroDataFinal.Value = DateTime.Now
 
         ' In API mode without MEI, the register filter and column become the NFCe series.
-        If ((Configuracao.MireriaConfig.ServidorTipo = Configuracao.Enuns.TipoServidor.ApiFiscal) And Not Configuracao.MireriaConfig.MEI_Ativado) Then
+        If (frmListaPreVendasPDV.PreVendasDoBackOffice() And Not Configuracao.MireriaConfig.MEI_Ativado) Then
             Me.lblFiltroNumeroCaixa.Text = "Série"
             dtgPedidos.Columns(1).HeaderText = "Série"
             txtFiltroNumeroCaixa.Text = Configuracao.MireriaConfig.NFCe_Serie

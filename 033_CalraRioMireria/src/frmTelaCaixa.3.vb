@@ -76,6 +76,11 @@ Partial Public Class frmTelaCaixa
         Dim preVenda As Modelo.Pedido
         If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
             preVenda = BriveVo.Requests.ApiPedidos.GetVendaCompleta(id, True)
+            ' The back office's lines come without their name and amounts: the name is their product's, the amounts their quantity at their price.
+            For Each item In If(preVenda?.Itens, New List(Of Modelo.PedidoItem))
+                item.DescricaoItem = item.Mercadoria.Descricao
+                AtualizarValoresItem(item)
+            Next
         Else
             preVenda = GetControlePedido().BuscarById(id)
             If preVenda IsNot Nothing Then

@@ -55,6 +55,7 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
                 .ForMember(dest => dest.QuantidadeDevolvida, opt => opt.MapFrom<decimal>(src => src.QuantidadeTroca.ToDecimalSafe(0.00M)))
                 .ForMember(dest => dest.ChaveSMobileItem, opt => opt.MapFrom<string>(src => Guid.NewGuid().ToString()))
                 .ForMember(dest => dest.DescontoPromocaoValor, opt => opt.MapFrom<decimal>(src => src.ValorDescontoPromocao.ToDecimalSafe(0.00M)))
+                .ForMember(dest => dest.MercadoriaID, opt => opt.MapFrom(src => src.ProdutoId))
                 .ForMember(dest => dest.Mercadoria, opt => opt.MapFrom<Mercadoria>(src => new Mercadoria()
                 {
                     ID = src.ProdutoId,

@@ -44,7 +44,8 @@ Public Class VendaRecuperarService
                 Return False
             End If
 
-            Dim isTEF = MireriaConfig.ServidorTipo = Enuns.TipoServidor.TEF
+            ' The back office's pre-sales (those the pre-sale list reads through its API) are cleared there, as TEF's.
+            Dim isTEF = MireriaConfig.ServidorTipo = Enuns.TipoServidor.TEF OrElse frmListaPreVendasPDV.PreVendasDoBackOffice()
             If isTEF Then
                 ' The three-second pause runs on the caller's thread, which is a background thread
                 ' when this is reached through CancelarPreVendaSuspensaAsync.
@@ -54,7 +55,8 @@ Public Class VendaRecuperarService
                     ' Cancelling a suspended pre-sale keeps the order and only clears its pre-sale
                     ' number to 0.
                     pedido.PreVendaNumero = 0
-                    BriveVo.Requests.ApiPedidos.EnviarPedido(pedido, Nothing, Nothing, Sessao.EmpresaLogada, Nothing, Nothing, Nothing)
+                    ' The back office's payment forms, which its sender's mapping names the payments by, as IntegracaoBriveVoWorker hands them on.
+                    BriveVo.Requests.ApiPedidos.EnviarPedido(pedido, Nothing, Nothing, Sessao.EmpresaLogada, Global.Mireria.DataManager.Util.ControleFactory(Of BriveVoFormaPagamento).GetLocal.BuscarTodos(), Nothing, Nothing)
                 End If
             End If
 

@@ -15,7 +15,8 @@
 // ultima_sincronizacao/N the incremental list). Sales: POST vendas stores the JSON body with a new
 // id (answering data [{id}]), pre-vendas lists them, completa/{id} reads one (bloquear=true locks
 // it; a locked one answers 423 {error}), desbloquear/{guid} unlocks, consultar/{guid} tells whether
-// the sale and its note exist, totalizador sums a cash register's payments.
+// the sale and its note exist, totalizador sums a cash register's payments. A POST under the guid of
+// a pre-sale still numbered pays it (FecharPreVenda).
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -109,6 +110,29 @@ namespace BackOfficeApi
             return ColecaoV2("vendas").Cast<JObject>().FirstOrDefault(v => (string)v["id"] == chave || (string)v["api_guid"] == chave);
         }
 
+        /// <summary>
+        /// A sale posted under the guid of a pre-sale whose number (numero_pre_venda) is not cleared
+        /// is that pre-sale paid at a till: the fields sent replace its own (its lines and payments
+        /// also under the names completa answers them by), and it stays in the tills' pre-sale list
+        /// (pre_venda_pdv) until a post clears its number. False for any other sale.
+        /// </summary>
+        private bool FecharPreVenda(JObject preVenda, JObject venda)
+        {
+            Func<JObject, bool> numerada = v => long.TryParse((string)v["numero_pre_venda"], out var n) && n > 0;
+            if (!numerada(preVenda)) return false;
+            foreach (JObject produto in venda["produtos"].OfType<JObject>())
+            {
+                produto["valor_inicial"] = produto["preco"];
+                produto["valor_liquido_unitario"] = produto["preco"];
+            }
+            foreach (JObject pagamento in venda["pagamentos"].OfType<JObject>())
+                pagamento["forma_pagamento_nome"] = pagamento["api_nome_pagamento"];
+            preVenda.Merge(venda, new JsonMergeSettings { MergeArrayHandling = MergeArrayHandling.Replace });
+            preVenda["pre_venda_pdv"] = numerada(preVenda);
+            preVenda["date_sync"] = Agora();
+            return true;
+        }
+
         partial void RegistrarRotasV2()
         {
             Rota("GET", @"^/softauth/api/v2/nfenfce/vinculos-fiscais$", V2(p =>
@@ -149,7 +173,10 @@ namespace BackOfficeApi
                         erros[campo] = new JArray("O campo " + campo + " é obrigatório.");
                 if (erros.HasValues)
                     return new Resposta(422, new JObject { ["errors"] = erros });
-                if (Venda((string)venda["guid"]) != null)
+                JObject existente = Venda((string)venda["guid"]);
+                if (existente != null && FecharPreVenda(existente, venda))
+                    return new Resposta(200, new JObject { ["current_page"] = 1, ["data"] = new JArray(new JObject { ["id"] = existente["id"] }), ["last_page"] = 1 });
+                if (existente != null)
                     return new Resposta(422, new JObject { ["error"] = "Venda finalizada e não disponível para alteração." });
                 JArray vendas = ColecaoV2("vendas");
                 venda["id"] = vendas.Select(v => (long?)v["id"] ?? 0).DefaultIfEmpty(0).Max() + 1;

@@ -1,4 +1,6 @@
 Imports Mireria.Configuracao
+Imports Mireria.DataManager.Modelo
+Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 Imports Newtonsoft.Json.Linq
 
@@ -15,20 +17,25 @@ Partial Public Class InicioTests
         MireriaConfig.ConferenciaPreVenda_Ativar = False
         UsarBackOffice(Enuns.TipoServidor.BriveVo)
         MireriaConfig.BRIVEVO_ApiVendas_V2 = True
+        ' A new terminal: the refresh brings every product, not those changed since an earlier one, and the cache holds
+        ' no sale lines or payments that an earlier sale left behind (the sender's clean-up misses them: job 3 of issue 44).
+        MireriaConfig.BRIVEVO_MercadoriasTimeStamp = ""
+        ControleFactory(Of PedidoItem).GetLocal().Deletar()
+        ControleFactory(Of Pagamento).GetLocal().Deletar()
         Dim versaoRetaguarda = MireriaConfig.VersaoBancoRetaguarda
         MireriaConfig.VersaoBancoRetaguarda = 90
         Dim linha = Function(produto As Integer, nome As String, quantidade As String, preco As String) New JObject From {{"produto_id", produto},
-            {"nome", nome}, {"nome_grade", nome}, {"quantidade", quantidade}, {"preco", preco}, {"valor_inicial", preco}, {"valor_liquido_unitario", preco}}
-        Dim preVenda = Function(id As Integer, numero As Integer, valor As String, itens As JObject()) New JObject From {{"id", id}, {"api_guid", "PV" & id},
-            {"pre_venda_pdv", True}, {"numero_pre_venda", CStr(numero)}, {"valor", valor}, {"api_data_hora_venda", Date.Today.ToString("yyyy-MM-dd 10:00:00")},
+            {"nome_grade", nome}, {"quantidade", quantidade}, {"preco", preco}, {"valor_inicial", preco}, {"valor_liquido_unitario", preco}}
+        Dim preVenda = Function(id As Integer, numero As Integer, itens As JObject()) New JObject From {{"id", id}, {"api_guid", "PV" & id},
+            {"pre_venda_pdv", True}, {"numero_pre_venda", CStr(numero)}, {"api_data_hora_venda", Date.Today.ToString("yyyy-MM-dd 10:00:00")},
             {"cliente", New JObject From {{"id", 4}, {"nome", "ANA RETAGUARDA"}, {"pessoa", "FISICA"}}}, {"produtos", New JArray(itens)}, {"pagamentos", New JArray()}}
         Dim cadastro = Function(id As Integer, nome As String, preco As Decimal) New JObject From {{"id", id}, {"produto_id", CStr(id)}, {"nome", nome},
             {"preco_venda", preco}, {"grupo_id", "1"}, {"vender", True}, {"vinculos_fiscais", New JArray(New JObject From {{"vinculo_id", 1}})}}
         Dim dados = DadosDoStandIn("backoffice.json", Sub(d)
                                                           d("v2")("colecoes")("produtos/produtos") = New JArray(cadastro(201, "CAFE COADO RTG", 4.5D), cadastro(202, "PAO DE QUEIJO RTG", 6.25D))
                                                           d("v2")("colecoes")("vendas") = New JArray(
-                                                              preVenda(501, 77, "19.50", {linha(201, "CAFE COADO RTG", "1", "4.50"), linha(202, "PAO DE QUEIJO RTG", "2.4", "6.25")}),
-                                                              preVenda(502, 78, "6.25", {linha(202, "PAO DE QUEIJO RTG", "1", "6.25")}))
+                                                              preVenda(501, 77, {linha(201, "CAFE COADO RTG", "1", "4.50"), linha(202, "PAO DE QUEIJO RTG", "2.4", "6.25")}),
+                                                              preVenda(502, 78, {linha(202, "PAO DE QUEIJO RTG", "1", "6.25")}))
                                                       End Sub)
         Dim linhas As New List(Of String)
         Dim outras As New List(Of String)

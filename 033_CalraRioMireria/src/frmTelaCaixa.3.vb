@@ -54,7 +54,7 @@ Partial Public Class frmTelaCaixa
             Exit Sub
         End If
         Dim encontradas As List(Of Modelo.Pedido)
-        If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal Then
+        If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
             If mCampo = "NumeroDav" Then
                 encontradas = BriveVo.Requests.ApiPedidos.GetPreVendas(numero_documento:=numero)
             Else
@@ -74,8 +74,13 @@ Partial Public Class frmTelaCaixa
     ''' <summary>The pre-sale with its client, seller and items (and their products) on the screen.</summary>
     Private Sub CarregarPreVenda(id As Integer)
         Dim preVenda As Modelo.Pedido
-        If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ApiFiscal Then
+        If frmListaPreVendasPDV.PreVendasDoBackOffice() Then
             preVenda = BriveVo.Requests.ApiPedidos.GetVendaCompleta(id, True)
+            ' The back office's lines come without their name and amounts: the name is their product's, the amounts their quantity at their price.
+            For Each item In If(preVenda?.Itens, New List(Of Modelo.PedidoItem))
+                item.DescricaoItem = item.Mercadoria.Descricao
+                AtualizarValoresItem(item)
+            Next
         Else
             preVenda = GetControlePedido().BuscarById(id)
             If preVenda IsNot Nothing Then

@@ -55,8 +55,9 @@ Public Class VendaRecuperarService
                     ' Cancelling a suspended pre-sale keeps the order and only clears its pre-sale
                     ' number to 0.
                     pedido.PreVendaNumero = 0
-                    ' The back office's payment forms, which its sender's mapping names the payments by, as IntegracaoBriveVoWorker hands them on.
-                    BriveVo.Requests.ApiPedidos.EnviarPedido(pedido, Nothing, Nothing, Sessao.EmpresaLogada, Global.Mireria.DataManager.Util.ControleFactory(Of BriveVoFormaPagamento).GetLocal.BuscarTodos(), Nothing, Nothing)
+                    ' The back office's payment forms in its cache, which its sender's mapping names the payments by, as IntegracaoBriveVoWorker hands them on.
+                    Dim formas = If(DB.Util.CacheUtil.ModoBackOffice(), Global.Mireria.DataManager.Util.ControleFactory(Of BriveVoFormaPagamento).GetLocal.BuscarTodos(), Nothing)
+                    BriveVo.Requests.ApiPedidos.EnviarPedido(pedido, Nothing, Nothing, Sessao.EmpresaLogada, formas, Nothing, Nothing)
                 End If
             End If
 

@@ -17,11 +17,8 @@ Partial Public Class InicioTests
         MireriaConfig.ConferenciaPreVenda_Ativar = False
         UsarBackOffice(Enuns.TipoServidor.BriveVo)
         MireriaConfig.BRIVEVO_ApiVendas_V2 = True
-        ' A new terminal: the refresh brings every product, not those changed since an earlier one, and the cache holds
-        ' no sale lines or payments that an earlier sale left behind (the sender's clean-up misses them: job 3 of issue 44).
+        ' A new terminal: the refresh brings every product, not those changed since an earlier one.
         MireriaConfig.BRIVEVO_MercadoriasTimeStamp = ""
-        ControleFactory(Of PedidoItem).GetLocal().Deletar()
-        ControleFactory(Of Pagamento).GetLocal().Deletar()
         Dim versaoRetaguarda = MireriaConfig.VersaoBancoRetaguarda
         MireriaConfig.VersaoBancoRetaguarda = 90
         Dim linha = Function(produto As Integer, nome As String, quantidade As String, preco As String) New JObject From {{"produto_id", produto},
@@ -77,12 +74,8 @@ Partial Public Class InicioTests
                                             Tecla(tela.txtPesquisarCodigo, Keys.Enter, True)
                                             naTela(tela)
                                             Tecla(tela, Keys.F9)
-                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                            Pagar(janela, "_txtESPÉCIE", "20")
-                                            Teclar(janela, Keys.F9)
-                                        ElseIf janela.Modal Then
-                                            outras.Add(janela.Text)
-                                            janela.Close()
+                                        Else
+                                            PagarVinteOuFechar(janela, "_txtESPÉCIE", outras)
                                         End If
                                     End Sub)
             ' The stand-in's record of 501, as the sale posted under its guid left it.

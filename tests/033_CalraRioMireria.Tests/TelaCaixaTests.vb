@@ -140,12 +140,8 @@ Partial Public Class InicioTests
                                             lista.btnCarregar.PerformClick()
                                         ElseIf TypeOf janela Is frmTelaCaixa Then
                                             Tecla(janela, Keys.F9)
-                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                            Pagar(janela, "_txtDINHEIRO", "20")
-                                            Teclar(janela, Keys.F9)
-                                        ElseIf janela.Modal Then
-                                            outras.Add(janela.Text)
-                                            janela.Close()
+                                        Else
+                                            PagarVinteOuFechar(janela, "_txtDINHEIRO", outras)
                                         End If
                                     End Sub)
 
@@ -163,6 +159,17 @@ Partial Public Class InicioTests
             Application.DoEvents()
             Assert.Null(linha(lista))
         End Using
+    End Sub
+
+    ''' <summary>The closing paid 20,00 in the given box; any other modal window is noted and closed.</summary>
+    Private Shared Sub PagarVinteOuFechar(janela As Form, campo As String, outras As List(Of String))
+        If TypeOf janela Is frmVendasCaixaFechamento Then
+            Pagar(janela, campo, "20")
+            Teclar(janela, Keys.F9)
+        ElseIf janela.Modal Then
+            outras.Add(janela.Text)
+            janela.Close()
+        End If
     End Sub
 
 End Class

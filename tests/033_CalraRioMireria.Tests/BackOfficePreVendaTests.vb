@@ -79,7 +79,7 @@ Partial Public Class InicioTests
                                         End If
                                     End Sub)
             ' The stand-in's record of 501, as the sale posted under its guid left it.
-            paga = CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), JObject)("v2")("colecoes")("vendas")(0)
+            paga = VendasDoStandIn(servidor)(0)
             Assert.True(Aguardar(Function() paga("guid") IsNot Nothing, 30))
             Dim naLista = Function() BriveVo.Requests.ApiPedidos.GetPreVendas(Date.Today.AddDays(-30), Date.Today, pre_venda_pdv:=True).Select(Function(p) p.ID).ToList()
             Aguardar(Function() Not naLista().Contains(501), 15)

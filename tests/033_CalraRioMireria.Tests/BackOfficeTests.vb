@@ -104,6 +104,11 @@ Partial Public Class InicioTests
         Assert.True(formas.Single(Function(f) f.Descricao = "ESPÉCIE").Avista)
     End Sub
 
+    ''' <summary>The stand-in's v2 sales, as it keeps what the back office's sender posted.</summary>
+    Private Shared Function VendasDoStandIn(servidor As BackOfficeApi.BackOfficeServer) As Newtonsoft.Json.Linq.JArray
+        Return CType(CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), Newtonsoft.Json.Linq.JObject)("v2")("colecoes")("vendas"), Newtonsoft.Json.Linq.JArray)
+    End Function
+
     <Fact>
     Public Sub NoModoBriveVoAVendaFechadaChegaAoBackOffice()
         PrepararCaixa()
@@ -116,8 +121,7 @@ Partial Public Class InicioTests
             Assert.True(DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarFormasDePagamento())
             Dim pedido = PedidoDeDoisItens()
             FecharEmDinheiro(pedido)
-            ' The stand-in's sales, as it keeps what the back office's sender posted.
-            Dim vendas = CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), Newtonsoft.Json.Linq.JObject)("v2")("colecoes")("vendas")
+            Dim vendas = VendasDoStandIn(servidor)
             Assert.True(Aguardar(Function() vendas.Any(), 30))
             Assert.False(String.IsNullOrEmpty(CStr(Assert.Single(vendas)("guid"))))
         End Using

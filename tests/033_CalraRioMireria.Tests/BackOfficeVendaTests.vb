@@ -20,39 +20,28 @@ Partial Public Class InicioTests
             AbrirComPerfil(servidor.Url)
             Informacoes.BriveVoOnLine = True
             DB.Util.IntegracaoBriveVoWorker.GetInstancia().AtualizarTodos(False)
-            acao(CType(CType(GetType(BackOfficeApi.BackOfficeServer).GetField("dados", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(servidor), JObject)("v2")("colecoes")("vendas"), JArray))
+            acao(VendasDoStandIn(servidor))
         End Using
         MireriaConfig.BRIVEVO_UrlMonitor = ""
     End Sub
 
     ''' <summary>
-    ''' F1; 987654 (no such product), 2*1 (REFRIGERANTE LATA 6,50) and 2 (X-SALADA 22,90) typed, F3;
-    ''' 50,00 in cash, F9; then waits for the back office to hold one sale more and the sender to be done.
-    ''' Answers the messages shown.
+    ''' The F1 sale (VenderPeloPrincipal) of 987654 (no such product), 2*1 (REFRIGERANTE LATA 6,50) and 2
+    ''' (X-SALADA 22,90), paid 50,00 in cash; then waits for the back office to hold one sale more and the
+    ''' sender to be done. Answers the messages shown.
     ''' </summary>
-    Private Shared Function VenderNoF1(vendas As JArray) As List(Of String)
-        Dim vistas As New HashSet(Of Form)
+    Private Function VenderNoF1(vendas As JArray) As List(Of String)
         Dim antes = vendas.Count
-        Dim mensagens = ComDialogos(Sub()
-                                        Using principal As New frmPrincipal
-                                            principal.Show()
-                                            Application.DoEvents()
-                                            Tecla(principal, Keys.F1)
-                                        End Using
+        Dim mensagens As List(Of String) = Nothing
+        VenderPeloPrincipal(Nothing, mensagens,
+                            vender:=Sub(caixa)
+                                        For Each codigo In {"987654", "2*1", "2"}
+                                            DigitarCodigo(caixa, codigo)
+                                        Next
                                     End Sub,
-                                    Sub(janela)
-                                        ' A window answered once and still open is closed, so that the test fails instead of waiting.
-                                        If Not vistas.Add(janela) Then
-                                            janela.Close()
-                                        ElseIf TypeOf janela Is frmVendasCaixa Then
-                                            For Each codigo In {"987654", "2*1", "2"}
-                                                DigitarCodigo(DirectCast(janela, frmVendasCaixa), codigo)
-                                            Next
-                                            Tecla(janela, Keys.F3)
-                                        ElseIf TypeOf janela Is frmVendasCaixaFechamento Then
-                                            Pagar(janela, "_txtESPÉCIE", "50")
-                                            Teclar(janela, Keys.F9)
-                                        End If
+                            fechar:=Sub(fechamento)
+                                        Pagar(fechamento, "_txtESPÉCIE", "50")
+                                        Teclar(fechamento, Keys.F9)
                                     End Sub)
         Assert.True(Aguardar(Function() vendas.Count > antes AndAlso Not DB.Util.IntegracaoBriveVoWorker.GetInstancia().EnviarPedidosIsBusy(), 30))
         Return mensagens

@@ -87,7 +87,8 @@ Partial Public Class InicioTests
     ''' question, the card dialog, the pumps' list) first; the sale screen and the closing wait for
     ''' those they open first; the TEF's own windows are left to ComJanelas. A closing or sale left
     ''' open is left as the operator leaves it (Voltar, then F10). Answers the sale saved (found by its
-    ''' product), Nothing when none was; with NFC-e or SAT on, fails when no DANFE reached ~/PDF.
+    ''' product; with no product given, vender sells), Nothing when none was; with NFC-e or SAT on, fails
+    ''' when no DANFE reached ~/PDF.
     ''' </summary>
     Private Function VenderPeloPrincipal(mercadoria As Mercadoria, ByRef mensagens As List(Of String), Optional responder As Action(Of Form) = Nothing, Optional leitura As String = Nothing,
                                          Optional outra As Mercadoria = Nothing, Optional vender As Action(Of frmVendasCaixa) = Nothing, Optional fechar As Action(Of frmVendasCaixaFechamento) = Nothing) As Pedido
@@ -146,7 +147,7 @@ Partial Public Class InicioTests
                                         End If
                                     End Sub)
         End Using
-        Dim salva = VendaDoProduto(mercadoria)
+        Dim salva = If(mercadoria Is Nothing, Nothing, VendaDoProduto(mercadoria))
         Dim venda = If(salva Is Nothing, Nothing, ControleFactory(Of Pedido).GetLocal().BuscarById(CInt(salva("ID"))))
         If MireriaConfig.NFCe_Ativado OrElse MireriaConfig.SAT_Ativado Then Assert.True(NovosPdfs(pdfs) > 0, "no DANFE reached the queue")
         Return venda

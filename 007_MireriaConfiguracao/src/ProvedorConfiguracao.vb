@@ -7,6 +7,10 @@ Imports System.Reflection
 Public Class ProvedorConfiguracao
     Inherits SettingsProvider
 
+    ' The file is read and saved whole on each access; the program's threads (a worker saving its
+    ' timestamp, the screen saving a setting) take turns, so none reads it half written.
+    Private Shared ReadOnly Arquivo As New Object
+
     Public Shared PATH_COMPATIBILIDADEV1 As String = IO.Path.Combine(Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "mireria.xml")
     Public Shared ReadOnly Property PATH As String
         Get
@@ -148,6 +152,7 @@ Public Class ProvedorConfiguracao
         Dim xNAME As String = "/" & propertyName
 
         Dim doc As New XmlDocument
+        SyncLock Arquivo
         doc.Load(PATH)
 
         Dim softhopElement As XmlElement = doc.DocumentElement
@@ -175,6 +180,7 @@ Public Class ProvedorConfiguracao
         doc.Save(PATH)
 
         _result = propNode.InnerXml
+        End SyncLock
 
         ' Values are written with InnerText and read as InnerXml, so decoding restores escaped
         ' text: "a<b" is stored as "a&lt;b" and returned as "a<b".
@@ -184,6 +190,7 @@ Public Class ProvedorConfiguracao
 
     Public Overrides Sub SetPropertyValues(ByVal context As SettingsContext, ByVal collection As SettingsPropertyValueCollection)
         Try
+            SyncLock Arquivo
 
             Dim doc As New XmlDocument
             doc.Load(PATH)
@@ -227,6 +234,7 @@ Public Class ProvedorConfiguracao
             Next
 
             doc.Save(PATH)
+            End SyncLock
 
         Catch ex As Exception
 

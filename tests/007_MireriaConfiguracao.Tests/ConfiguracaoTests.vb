@@ -43,6 +43,32 @@ Public Class ConfiguracaoTests
         Assert.Equal(5, nova("VENDAS_TamanhoCodigoBalanca"))
     End Sub
 
+    ''' <summary>
+    ''' A worker saving its setting (the back office's timestamps) while the screen saves another:
+    ''' each save reads and writes the whole file, and neither finds it half written.
+    ''' </summary>
+    <Fact>
+    Public Sub ConfiguracoesGravadasPorDuasThreadsAoMesmoTempo()
+        Dim erro As Exception = Nothing
+        Dim worker As New Threading.Thread(Sub()
+                                               Try
+                                                   For i = 1 To 200
+                                                       MireriaConfig.BRIVEVO_ClientesTimeStamp = "T" & i
+                                                   Next
+                                               Catch ex As Exception
+                                                   erro = ex
+                                               End Try
+                                           End Sub)
+        worker.Start()
+        For i = 1 To 200
+            MireriaConfig.Email_Assunto = "A" & i
+        Next
+        worker.Join()
+        Assert.Null(erro)
+        Assert.Equal("T200", Valor("BRIVEVO", "BRIVEVO_ClientesTimeStamp"))
+        Assert.Equal("A200", Valor("Email", "Email_Assunto"))
+    End Sub
+
     <Fact>
     Public Sub ConfiguracaoAusenteRecebeOPadraoGravado()
         ' First run with no shared copy: the file starts as an empty <mireria/>.

@@ -80,7 +80,7 @@ Partial Public Class InicioTests
                                     End Sub)
             ' The stand-in's record of 501, as the sale posted under its guid left it.
             paga = VendasDoStandIn(servidor)(0)
-            Assert.True(Aguardar(Function() paga("guid") IsNot Nothing, 30))
+            Assert.True(Aguardar(Function() paga("guid") IsNot Nothing AndAlso Not DB.Util.IntegracaoBriveVoWorker.GetInstancia().EnviarPedidosIsBusy(), 30))
             Dim naLista = Function() BriveVo.Requests.ApiPedidos.GetPreVendas(Date.Today.AddDays(-30), Date.Today, pre_venda_pdv:=True).Select(Function(p) p.ID).ToList()
             Aguardar(Function() Not naLista().Contains(501), 15)
             listadas = naLista()

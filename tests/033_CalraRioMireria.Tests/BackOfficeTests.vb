@@ -122,7 +122,8 @@ Partial Public Class InicioTests
             Dim pedido = PedidoDeDoisItens()
             FecharEmDinheiro(pedido)
             Dim vendas = VendasDoStandIn(servidor)
-            Assert.True(Aguardar(Function() vendas.Any(), 30))
+            ' The sender done too: its clean-up of the cache runs under this test's mode, not the next one's.
+            Assert.True(Aguardar(Function() vendas.Any() AndAlso Not DB.Util.IntegracaoBriveVoWorker.GetInstancia().EnviarPedidosIsBusy(), 30))
             Assert.False(String.IsNullOrEmpty(CStr(Assert.Single(vendas)("guid"))))
         End Using
         MireriaConfig.BRIVEVO_ApiVendas_V2 = False

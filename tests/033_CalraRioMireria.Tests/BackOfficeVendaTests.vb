@@ -35,6 +35,8 @@ Partial Public Class InicioTests
         Dim mensagens As List(Of String) = Nothing
         VenderPeloPrincipal(Nothing, mensagens,
                             vender:=Sub(caixa)
+                                        ' The main window's periodic send runs its first round as the window opens: a sale closed during a round waits for the next.
+                                        Aguardar(Function() Not DB.Util.IntegracaoBriveVoWorker.GetInstancia().EnviarPedidosIsBusy(), 30)
                                         For Each codigo In {"987654", "2*1", "2"}
                                             DigitarCodigo(caixa, codigo)
                                         Next

@@ -137,9 +137,7 @@ Partial Public Class InicioTests
                                               Sub(janela)
                                                   If TypeOf janela IsNot frmNFCeApi Then Return
                                                   DirectCast(janela, frmNFCeApi).btnAtualizarCadastros.PerformClick()
-                                                  Do While frmPrincipal.atualizarCadastrosThread.IsAlive
-                                                      Application.DoEvents()
-                                                  Loop
+                                                  Assert.True(Aguardar(Function() Not frmPrincipal.atualizarCadastrosThread.IsAlive, 120))
                                               End Sub)
 
             Assert.Contains(mensagens, Function(m) m.Contains("Atualização dos cadastros concluída."))

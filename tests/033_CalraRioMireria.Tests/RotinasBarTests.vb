@@ -213,11 +213,7 @@ Partial Public Class InicioTests
         MireriaConfig.BAR_TaNoMenuAceiteAutomatico = False
         MireriaConfig.Modulos_AlertarMesas = False
         MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 1
-        Dim avisos As New HashSet(Of Form)
-        Dim contar = Function()
-                         avisos.UnionWith(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Tá no menu"))
-                         Return avisos.Count
-                     End Function
+        Dim avisos As Integer
         Try
             Using principal As New frmPrincipal
                 principal.Show()
@@ -229,26 +225,23 @@ Partial Public Class InicioTests
                 Next
                 ' Some seconds elsewhere, in which a closed panel's refresh would run.
                 Aguardar(Function() False, 3)
-                ComDialogos(Sub() Tecla(principal, Keys.F10),
-                            Sub(janela)
-                                If TypeOf janela IsNot frmBar Then Return
-                                ' After the first notice, a few more panel updates: the second order gives no other.
-                                Aguardar(Function() contar() > 0, 20)
-                                Aguardar(Function() contar() > 1, 4)
-                                janela.Close()
-                            End Sub)
+                ' The notice is a plain window of the toolkit's: ComDialogos closes it as it shows and keeps its title.
+                avisos = ComDialogos(Sub() Tecla(principal, Keys.F10),
+                                     Sub(janela)
+                                         If TypeOf janela IsNot frmBar Then Return
+                                         ' Some panel updates, one a second: a notice for the orders, and no other.
+                                         Aguardar(Function() False, 5)
+                                         janela.Close()
+                                     End Sub).Where(Function(m) m.EndsWith("Tá no menu")).Count()
             End Using
         Finally
             MireriaConfig.Modulos_HabilitarBar = False
             MireriaConfig.BAR_HabilitarTaNoMenu = False
             MireriaConfig.BAR_IntervaloAtualizacaoPainelMesas = 40
             SQLCreator.VersaoBancoRestaurante = versao
-            For Each aviso In avisos
-                aviso.Close()
-            Next
             LimparMesaComProdutoNoSetor(mercadoria, setor, mesa, PdfsNaFila())
         End Try
-        Assert.Equal(1, avisos.Count)
+        Assert.Equal(1, avisos)
     End Sub
 
     ''' <summary>The electronic comanda's QR code names the MySQL host alone and its port apart.</summary>

@@ -430,8 +430,10 @@ Partial Public Class frmPrincipal
         btnExibirErro.Visible = Not online
         pbAlertBDOffline.Visible = Not online
         ExibirContingencia()
-        If online Then tbLayDicaOffline.Visible = False
-        If online Then ExibirNFCePendentes()
+        If online Then
+            tbLayDicaOffline.Visible = False
+            ExibirNFCePendentes()
+        End If
     End Sub
 
     Private Sub btnTrocarUsuario_Click(sender As Object, e As EventArgs) Handles btnTrocarUsuario.Click

@@ -91,6 +91,29 @@ void ecf_agora(char *buffer, const char *formato)
     ecf_copiar(buffer, t);
 }
 
+/* adds (sinal 1) or takes back (-1) the last coupon's items in the day's totals by their rate */
+static void somar_itens(int sinal)
+{
+    for (int i = 1; i <= ecf.itens; i++) {
+        if (ecf.item_cancelado[i]) continue;
+        long long v = sinal * ecf.item_valor[i];
+        const char *a = ecf.item_aliquota[i];
+        switch (toupper((unsigned char)a[0])) {
+        case 'F': ecf.dia.substituicao += v; continue;
+        case 'I': ecf.dia.isento += v; continue;
+        case 'N': ecf.dia.nao_tributado += v; continue;
+        }
+        int k = 0;
+        while (k < ecf.dia.aliquotas && strcmp(ecf.dia.aliquota[k], a)) k++;
+        if (k == ecf.dia.aliquotas) {
+            if (k == 16) continue;
+            snprintf(ecf.dia.aliquota[k], sizeof ecf.dia.aliquota[k], "%s", a);
+            ecf.dia.aliquotas++;
+        }
+        ecf.dia.tributado[k] += v;
+    }
+}
+
 static int documento_aberto(void)
 {
     return ecf.cupom_aberto || ecf.relatorio_aberto || ecf.vinculado_aberto || ecf.nao_fiscal_aberto;
@@ -119,6 +142,7 @@ int ecf_vender(const char *codigo, const char *descricao, const char *aliquota, 
     long long valor = (quantidade * preco + 500) / 1000;
     valor = (valor + 5) / 10 * 10;
     ecf.item_valor[++ecf.itens] = valor;
+    snprintf(ecf.item_aliquota[ecf.itens], sizeof ecf.item_aliquota[0], "%s", aliquota ? aliquota : "");
     ecf.total += valor;
     ecf_registrar("ITEM %03d %s %s %s QTD=%lld.%03lld PRECO=%s TOTAL=%s", ecf.itens, codigo ? codigo : "",
                   descricao ? descricao : "", aliquota ? aliquota : "", quantidade / 1000, quantidade % 1000, real(preco), real(valor));
@@ -169,6 +193,9 @@ int ecf_fechar(const char *mensagem)
     if (mensagem && *mensagem) ecf_registrar("MENSAGEM %s", mensagem);
     ecf.grande_total += ecf_subtotal();
     ecf.venda_bruta_dia += ecf_subtotal();
+    somar_itens(1);
+    ecf.dia.desconto += ecf.desconto;
+    ecf.dia.acrescimo += ecf.acrescimo;
     ecf_registrar("CUPOM FECHADO COO=%06d CCF=%06d TOTAL=%s PAGO=%s TROCO=%s", ecf.coo, ecf.ccf,
                   real(ecf_subtotal()), real(ecf.pago), real(ecf.pago - ecf_subtotal()));
     ecf.cupom_aberto = ecf.totalizado = 0;
@@ -181,6 +208,7 @@ int ecf_cancelar(void)
     if (!ecf_ligada()) return ECF_DESLIGADA;
     if (ecf.cupom_aberto) {
         ecf_registrar("CUPOM CANCELADO COO=%06d CCF=%06d TOTAL=%s", ecf.coo, ecf.ccf, real(ecf_subtotal()));
+        ecf.dia.cancelado += ecf_subtotal();
         ecf.cupom_aberto = ecf.totalizado = 0;
         ecf.ultimo_cancelado = 1;
         return ECF_OK;
@@ -190,6 +218,10 @@ int ecf_cancelar(void)
     ecf.coo++;
     ecf.grande_total -= ecf_subtotal();
     ecf.venda_bruta_dia -= ecf_subtotal();
+    somar_itens(-1);
+    ecf.dia.desconto -= ecf.desconto;
+    ecf.dia.acrescimo -= ecf.acrescimo;
+    ecf.dia.cancelado += ecf_subtotal();
     ecf_registrar("CUPOM CANCELADO COO=%06d CCF=%06d TOTAL=%s", ecf.coo, ecf.ccf, real(ecf_subtotal()));
     ecf.ultimo_cancelado = 1;
     return ECF_OK;
@@ -246,6 +278,7 @@ int ecf_movimento(const char *tipo, const char *forma, long long valor)
     if (!ecf_ligada()) return ECF_DESLIGADA;
     if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
     ecf.coo++; ecf.gnf++;
+    ecf.dia.nao_fiscal += valor;
     ecf_registrar("%s %s %s COO=%06d GNF=%06d", tipo, forma ? forma : "", real(valor), ecf.coo, ecf.gnf);
     return ECF_OK;
 }
@@ -274,6 +307,12 @@ int ecf_reducao_z(void)
     if (ecf.cupom_aberto) return ECF_CUPOM_ABERTO;
     ecf.coo++; ecf.crz++;
     ecf_registrar("REDUCAO Z COO=%06d CRZ=%06d VENDA BRUTA=%s GT=%s", ecf.coo, ecf.crz, real(ecf.venda_bruta_dia), real(ecf.grande_total));
+    ecf.ultima_z = ecf.dia;
+    ecf.ultima_z.venda_bruta = ecf.venda_bruta_dia;
+    ecf.ultima_z.grande_total = ecf.grande_total;
+    ecf.ultima_z.coo = ecf.coo; ecf.ultima_z.crz = ecf.crz; ecf.ultima_z.cro = ecf.cro;
+    ecf_agora(memset(ecf.ultima_z.data, ' ', 8), "%Y%m%d");
+    memset(&ecf.dia, 0, sizeof ecf.dia);
     ecf.venda_bruta_dia = 0;
     return ECF_OK;
 }

@@ -19,15 +19,29 @@ enum {
     ECF_NADA_A_CANCELAR
 };
 
+/* What a reduction Z totals: the day's running totals (ecf.dia) and, once a Z is made, the last
+ * reduction's (ecf.ultima_z), which each driver's "last reduction" call answers in its own layout. */
+typedef struct {
+    char aliquota[16][8];       /* the taxed rates sold, as the driver named them ("1800", "01", "T1800") */
+    long long tributado[16];    /* each rate's net sales */
+    int aliquotas;
+    long long substituicao, isento, nao_tributado; /* items sold under "F…", "I…", "N…" */
+    long long desconto, acrescimo, cancelado, nao_fiscal, venda_bruta, grande_total;
+    int coo, crz, cro;
+    char data[9];               /* the day of the movement, yyyymmdd */
+} EcfTotais;
+
 typedef struct {
     int cupom_aberto, totalizado, relatorio_aberto, vinculado_aberto, nao_fiscal_aberto;
     int itens, itens_cancelados;
     long long total, desconto, acrescimo, pago; /* thousandths */
     long long item_valor[1000];
     int item_cancelado[1000];
+    char item_aliquota[1000][8];
     int coo, ccf, gnf, grg, cdc, crz, cro;
     long long grande_total, venda_bruta_dia;
     int ultimo_cancelado;
+    EcfTotais dia, ultima_z;
 } EcfEstado;
 
 extern EcfEstado ecf;

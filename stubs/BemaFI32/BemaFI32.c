@@ -7,6 +7,7 @@
  * [Sistema] section of BemaFI32.ini beside this library. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
+#include <ctype.h>
 #include <libgen.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -15,6 +16,9 @@
 #include "../EcfEstado/ecf_estado.h"
 
 static int st1, st2, st3;
+static time_t momento_z;  /* when the last reduction Z was made (0: none yet) */
+/* the rate table the printer is programmed with, 4-digit percentages in positions 01, 02, ... */
+static const char aliquotas_programadas[] = "1800,1200,0700";
 
 static int retorno(int r)
 {
@@ -53,14 +57,15 @@ static void caminho_ini(char *destino, size_t tamanho, const char *arquivo)
     fclose(f);
 }
 
-static void data_hora(char *data, char *hora, const char *fdata, const char *fhora)
+static void data_hora_em(time_t t, char *data, char *hora, const char *fdata, const char *fhora)
 {
     char b[16];
-    time_t t = time(NULL);
     struct tm *tm = localtime(&t);
     if (data) { strftime(b, sizeof b, fdata, tm); ecf_copiar(data, b); }
     if (hora) { strftime(b, sizeof b, fhora, tm); ecf_copiar(hora, b); }
 }
+
+static void data_hora(char *data, char *hora, const char *fdata, const char *fhora) { data_hora_em(time(NULL), data, hora, fdata, fhora); }
 
 /* a value of implied decimals, whatever separators the caller put in (the item price comes
  * as ten times the price with two decimals, "105,00" for 10.50) */
@@ -151,7 +156,12 @@ int Bematech_FI_LeituraXSerial(void)
     caminho_ini(arquivo, sizeof arquivo, "retorno.txt");
     return retorno(ecf_leitura_x(arquivo));
 }
-int Bematech_FI_ReducaoZ(const char *data, const char *hora) { return retorno(ecf_reducao_z()); }
+int Bematech_FI_ReducaoZ(const char *data, const char *hora)
+{
+    int r = ecf_reducao_z();
+    if (r == ECF_OK) momento_z = time(NULL);
+    return retorno(r);
+}
 int Bematech_FI_AcionaGaveta(void) { return retorno(ecf_gaveta()); }
 int Bematech_FI_AcionaGuilhotinaMFD(int modo) { if (ecf_ligada()) ecf_registrar("CORTE"); return ligada(); }
 int Bematech_FI_ProgramaAliquota(const char *aliquota, int iss)
@@ -183,14 +193,14 @@ int Bematech_FI_VerificaRelatorioGerencialMFD(char *b) { ecf_copiar(b, ""); retu
 int Bematech_FI_VerificaZPendente(char *b) { ecf_copiar(b, "0"); return ligada(); }
 int Bematech_FI_ReducoesRestantesMFD(char *b) { ecf_copiar(b, "9999"); return ligada(); }
 /* comma-separated fields as the driver splits them: thirteen it skips, then field 13 of thirty 14-digit
- * totals in cents, the day's sales first; the non-fiscal ones (blocks 28 and 29) stay 0, as the
- * coupon state keeps none */
+ * totals in cents, the day's sales first and the day's non-fiscal operations in block 28 (block 29,
+ * the ISS non-fiscal ones, stays 0: the coupon state keeps no ISS apart) */
 int Bematech_FI_VerificaTotalizadoresParciaisMFD(char *b)
 {
     char t[700], *p = t;
     for (int i = 0; i < 13; i++) p += sprintf(p, "%014d,", 0);
     p += sprintf(p, "%014lld", ecf.venda_bruta_dia / 10);
-    for (int i = 1; i < 30; i++) p += sprintf(p, "%014d", 0);
+    for (int i = 1; i < 30; i++) p += sprintf(p, "%014lld", i == 28 ? ecf.dia.nao_fiscal / 10 : 0);
     ecf_copiar(b, t);
     return ligada();
 }
@@ -208,11 +218,26 @@ int Bematech_FI_NumeroSerieMFD(char *b) { ecf_copiar(b, "BE000000000000000001");
 int Bematech_FI_SubTotal(char *b) { ecf_numero(b, ecf_subtotal() / 10, 14); return ligada(); }
 int Bematech_FI_GrandeTotal(char *b) { ecf_numero(b, ecf.grande_total / 10, 18); return ligada(); }
 int Bematech_FI_VendaBruta(char *b) { ecf_numero(b, ecf.venda_bruta_dia / 10, 18); return ligada(); }
-int Bematech_FI_InicioFimGTsMFD(char *i, char *f) { ecf_numero(i, 0, 18); ecf_numero(f, ecf.grande_total / 10, 18); return ligada(); }
+/* the grand total at the start and at the end of the last reduction's day */
+int Bematech_FI_InicioFimGTsMFD(char *i, char *f)
+{
+    ecf_numero(i, (ecf.ultima_z.grande_total - ecf.ultima_z.venda_bruta) / 10, 18);
+    ecf_numero(f, ecf.ultima_z.grande_total / 10, 18);
+    return ligada();
+}
 int Bematech_FI_DataHoraImpressora(char *d, char *h) { data_hora(d, h, "%d%m%y", "%H%M%S"); return ligada(); }
-int Bematech_FI_DataHoraReducao(char *d, char *h) { data_hora(d, h, "%d%m%y", "%H%M%S"); return ligada(); }
+/* the last Z's date and time; before any Z, the printer's clock */
+int Bematech_FI_DataHoraReducao(char *d, char *h) { data_hora_em(momento_z ? momento_z : time(NULL), d, h, "%d%m%y", "%H%M%S"); return ligada(); }
 int Bematech_FI_DataMovimento(char *d) { data_hora(d, NULL, "%d%m%y", ""); return ligada(); }
-int Bematech_FI_DataMovimentoUltimaReducaoMFD(char *d) { data_hora(d, NULL, "%d%m%y", ""); return ligada(); }
+/* ddmmyy of the last Z's movement, "000000" before any Z */
+int Bematech_FI_DataMovimentoUltimaReducaoMFD(char *d)
+{
+    char b[8];
+    const char *z = ecf.ultima_z.data;
+    if (*z) snprintf(b, sizeof b, "%.2s%.2s%.2s", z + 6, z + 4, z + 2); else strcpy(b, "000000");
+    ecf_copiar(d, b);
+    return ligada();
+}
 int Bematech_FI_DataHoraUltimoDocumentoMFD(char *d) { data_hora(d, NULL, "%d%m%y%H%M%S", ""); return ligada(); }
 int Bematech_FI_DataHoraGravacaoUsuarioSWBasicoMFAdicional(char *u, char *s, char *m)
 {
@@ -227,9 +252,71 @@ int Bematech_FI_MarcaModeloTipoImpressoraMFD(char *marca, char *modelo, char *ti
     return ligada();
 }
 int Bematech_FI_VersaoFirmwareMFD(char *b) { ecf_copiar(b, "010000"); return ligada(); }
-int Bematech_FI_RetornoAliquotas(char *b) { ecf_copiar(b, "1800,1200,0700"); return ligada(); }
-int Bematech_FI_DadosUltimaReducao(char *b) { return ligada(); }
-int Bematech_FI_DadosUltimaReducaoMFD(char *b) { return ligada(); }
+int Bematech_FI_RetornoAliquotas(char *b) { ecf_copiar(b, aliquotas_programadas); return ligada(); }
+
+/* the last Z's taxed sales by 4-digit rate: the programmed table's positions first, then any other
+ * rate sold; an item sold under a position ("01", "T01") counts under that position's rate */
+static int vendas_por_aliquota(char aliquota[][5], long long total[])
+{
+    int n = 0, programadas;
+    for (const char *p = aliquotas_programadas; *p; p += p[4] ? 5 : 4) { snprintf(aliquota[n], 5, "%.4s", p); total[n++] = 0; }
+    programadas = n;
+    for (int k = 0; k < ecf.ultima_z.aliquotas; k++) {
+        char d[5];
+        int m = 0, j = 0;
+        for (const char *a = ecf.ultima_z.aliquota[k]; *a && m < 4; a++) if (isdigit((unsigned char)*a)) d[m++] = *a;
+        d[m] = 0;
+        if (!m) continue;
+        if (m <= 2 && atoi(d) >= 1 && atoi(d) <= programadas) strcpy(d, aliquota[atoi(d) - 1]);
+        else snprintf(d, sizeof d, "%04d", atoi(d));
+        while (j < n && strcmp(aliquota[j], d)) j++;
+        if (j == n) { if (n == 16) continue; strcpy(aliquota[n], d); total[n++] = 0; }
+        total[j] += ecf.ultima_z.tributado[k];
+    }
+    return n;
+}
+
+/* the last reduction Z (ecf.ultima_z; zeros before any Z), comma-separated: 0 CRO, 1 CRZ, 2 COO,
+ * 3 movement ddmmyy, 4 the rates in 4-digit blocks, "0000" on the free positions (at least one), 5
+ * their sales in 14-digit cent blocks in the same order, 6 F, 7 I, 8 N, 9 discounts, 10 surcharges,
+ * 11 cancellations, 12 gross sales (14-digit cents), 13 grand total (18-digit cents) */
+int Bematech_FI_DadosUltimaReducao(char *b)
+{
+    char aliquota[16][5], t[640], *p = t;
+    long long total[16];
+    int n = vendas_por_aliquota(aliquota, total), blocos = n < 16 ? 16 : 17;
+    EcfTotais *z = &ecf.ultima_z;
+    p += sprintf(p, "%04d,%04d,%06d,", z->cro, z->crz, z->coo);
+    p += *z->data ? sprintf(p, "%.2s%.2s%.2s,", z->data + 6, z->data + 4, z->data + 2) : sprintf(p, "000000,");
+    for (int k = 0; k < blocos; k++) p += sprintf(p, "%s", k < n ? aliquota[k] : "0000");
+    *p++ = ',';
+    for (int k = 0; k < blocos; k++) p += sprintf(p, "%014lld", k < n ? total[k] / 10 : 0);
+    sprintf(p, ",%014lld,%014lld,%014lld,%014lld,%014lld,%014lld,%014lld,%018lld", z->substituicao / 10, z->isento / 10,
+            z->nao_tributado / 10, z->desconto / 10, z->acrescimo / 10, z->cancelado / 10, z->venda_bruta / 10, z->grande_total / 10);
+    ecf_copiar(b, t);
+    return ligada();
+}
+
+/* the last reduction Z (ecf.ultima_z), comma-separated: 0 CRZ, 1 CRO, 2 movement ddmmyy, 3 COO, 4-14
+ * the other counters (0: the coupon state keeps none for the Z), 15 grand total (18-digit cents), 16
+ * gross sales, 17 I, 18 N, 19 F, 20 IS, 21 NS, 22 FS, 23 discounts ICMS, 24 ISSQN, 25 surcharges
+ * ICMS, 26 ISSQN, 27 cancellations ICMS, 28 ISSQN (14-digit cents; the state keeps no ISS apart, so
+ * the ISS ones are 0), 29 twenty 14-digit non-fiscal totalizers, the Z's non-fiscal operations first */
+int Bematech_FI_DadosUltimaReducaoMFD(char *b)
+{
+    char t[1280], *p = t;
+    EcfTotais *z = &ecf.ultima_z;
+    p += sprintf(p, "%04d,%04d,", z->crz, z->cro);
+    p += *z->data ? sprintf(p, "%.2s%.2s%.2s,", z->data + 6, z->data + 4, z->data + 2) : sprintf(p, "000000,");
+    p += sprintf(p, "%06d,", z->coo);
+    for (int i = 4; i < 15; i++) p += sprintf(p, "%06d,", 0);
+    p += sprintf(p, "%018lld,%014lld,", z->grande_total / 10, z->venda_bruta / 10);
+    long long valores[] = { z->isento, z->nao_tributado, z->substituicao, 0, 0, 0, z->desconto, 0, z->acrescimo, 0, z->cancelado, 0 };
+    for (int i = 0; i < 12; i++) p += sprintf(p, "%014lld,", valores[i] / 10);
+    for (int i = 0; i < 20; i++) p += sprintf(p, "%014lld", i ? 0 : z->nao_fiscal / 10);
+    ecf_copiar(b, t);
+    return ligada();
+}
 
 /* fiscal memory and MFD files: written to the file named, holding what the stand-in printed */
 static int arquivo(const char *nome, const char *tipo)

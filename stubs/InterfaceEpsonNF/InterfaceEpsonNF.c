@@ -13,6 +13,7 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <time.h>
+#include <ctype.h>
 #include "../EcfEstado/ecf_estado.h"
 
 static int porta = -1;
@@ -141,7 +142,13 @@ int EPSON_RelatorioFiscal_Salvar_LeituraX(const char *arquivo)
     for (char *p = n; *p; p++) if (*p == '\\') *p = '/';
     return epson(ecf_leitura_x(n));
 }
-int EPSON_RelatorioFiscal_RZ(const char *data, const char *hora, int verao, char *mapa) { return epson(ecf_reducao_z()); }
+static char emissao_rz[15]; /* DDMMYYYYhhmmss of the last Z */
+int EPSON_RelatorioFiscal_RZ(const char *data, const char *hora, int verao, char *mapa)
+{
+    int r = ecf_reducao_z();
+    if (r == ECF_OK) ecf_agora(memset(emissao_rz, ' ', 14), "%d%m%Y%H%M%S");
+    return epson(r);
+}
 int EPSON_RelatorioFiscal_Abrir_Jornada(void) { return ok(); }
 int EPSON_RelatorioFiscal_Leitura_MF(const char *i, const char *f, const char *t, char *d, const char *a, const char *r, int n) { if (ecf_ligada()) ecf_registrar("MEMORIA FISCAL %s %s", i, f); return ok(); }
 int EPSON_Obter_Dados_MF_MFD(const char *i, const char *f, int tf, int td, int ta, int fo, const char *a) { if (ecf_ligada()) ecf_registrar("MFD %s %s %s", i, f, a); return ok(); }
@@ -166,7 +173,8 @@ int EPSON_Obter_Estado_Impressora(char *b)
     return 0;
 }
 int EPSON_Obter_Tabela_Pagamentos(char *b) { ecf_copiar(b, "01Dinheiro        02Cheque          03Cartao          04Ticket          "); return ok(); }
-int EPSON_Obter_Tabela_Aliquotas(char *b) { ecf_copiar(b, "01T1800 02T1200 03T0700 "); return ok(); }
+static const char tabela_aliquotas[] = "01T1800 02T1200 03T0700 ";
+int EPSON_Obter_Tabela_Aliquotas(char *b) { ecf_copiar(b, tabela_aliquotas); return ok(); }
 int EPSON_Obter_Tabela_Relatorios_Gerenciais(char *b) { ecf_copiar(b, "01GERAL "); return ok(); }
 /* the counters, six digits each, in the 100 characters the driver cuts at fixed places: COO at 0, CRZ 6,
  * CRO 12, GNF 18, CDC 24, GRG 36, CCF 42, the last coupon's COO at 72; zeros where it reads nothing */
@@ -197,7 +205,72 @@ int EPSON_Obter_Dados_Jornada(char *b)
     memcpy(b, t, 68);
     return ok();
 }
-int EPSON_Obter_Dados_Ultima_RZ(char *b) { return ok(); }
+/* the table's totalizer ("T1800") of the rate an item was sold under: "Ta", "Tb" … (as the driver
+ * sends 01 and 02) or "03", "T03" … by index, "1800" or "T1800" by rate (the other drivers' names: the
+ * coupon state is the one printer of the process); a name the table does not hold stays as sold */
+static void tipo_aliquota(const char *nome, char *tipo)
+{
+    const char *d = nome + (toupper((unsigned char)nome[0]) == 'T');
+    size_t n = strlen(d);
+    int indice = 0;
+    if (n == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
+    else if (n && strspn(d, "0123456789") == n && n <= 2) indice = atoi(d);
+    else if (n == 4 && strspn(d, "0123456789") == n) { snprintf(tipo, 6, "T%s", d); return; }
+    for (const char *p = tabela_aliquotas; indice && *p; p += 8)
+        if (atoi((char[]){p[0], p[1], 0}) == indice) { snprintf(tipo, 6, "%.5s", p + 2); return; }
+    snprintf(tipo, 6, "%.5s", nome);
+}
+/* an amount in centavos, zero-padded to largura digits */
+static void valor(char *t, int posicao, int largura, long long milesimos)
+{
+    char n[40];
+    snprintf(n, sizeof n, "%0*lld", largura, milesimos / 10);
+    memcpy(t + posicao, n, largura);
+}
+/* the last reduction (EcfEstado's ultima_z), 1167 characters at the places the driver reads, amounts
+ * in centavos: the Z's DDMMYYYYhhmmss at 0, its COO at 20, CRZ at 26, cancellations ICMS/ISSQN at
+ * 104/121, discounts at 155/172, surcharges at 206/223 (17 digits each), the totalizers' 5-character
+ * codes from 257 (the rate table's, then any other rate sold, then F, I, N; blank after the last) with
+ * their totals in 17-digit slots from 383, the non-fiscal totals in 20 slots of 17 from 817 (the
+ * amount in the first 13) and the movement date DDMMYYYY at 1159; zeros elsewhere, and all zeros
+ * before the first Z */
+int EPSON_Obter_Dados_Ultima_RZ(char *b)
+{
+    EcfTotais *z = &ecf.ultima_z;
+    char t[1168], tipos[24][6], n[16];
+    long long totais[24] = {0};
+    int k = 0;
+    memset(t, '0', 1167); t[1167] = 0;
+    memcpy(t, *emissao_rz ? emissao_rz : "00000000000000", 14);
+    snprintf(n, sizeof n, "%06d", z->coo); memcpy(t + 20, n, 6);
+    snprintf(n, sizeof n, "%06d", z->crz); memcpy(t + 26, n, 6);
+    valor(t, 104, 17, z->cancelado); valor(t, 121, 17, 0);
+    valor(t, 155, 17, z->desconto); valor(t, 172, 17, 0);
+    valor(t, 206, 17, z->acrescimo); valor(t, 223, 17, 0);
+    for (const char *p = tabela_aliquotas; *p; p += 8) snprintf(tipos[k++], 6, "%.5s", p + 2);
+    for (int a = 0; a < z->aliquotas; a++) {
+        char tipo[6];
+        int i = 0;
+        tipo_aliquota(z->aliquota[a], tipo);
+        while (i < k && strcmp(tipos[i], tipo)) i++;
+        if (i == k) { if (k == 20) continue; strcpy(tipos[k++], tipo); }
+        totais[i] += z->tributado[a];
+    }
+    strcpy(tipos[k], "F"); totais[k++] = z->substituicao;
+    strcpy(tipos[k], "I"); totais[k++] = z->isento;
+    strcpy(tipos[k], "N"); totais[k++] = z->nao_tributado;
+    memset(t + 257, ' ', 120);
+    for (int i = 0; i < k; i++) {
+        memcpy(t + 257 + 5 * i, tipos[i], strlen(tipos[i]));
+        valor(t, 383 + 17 * i, 17, totais[i]);
+    }
+    for (int i = 0; i < 20; i++) valor(t, 817 + 17 * i, 13, i ? 0 : z->nao_fiscal);
+    if (*z->data) snprintf(n, sizeof n, "%.2s%.2s%.4s", z->data + 6, z->data + 4, z->data);
+    else strcpy(n, "00000000");
+    memcpy(t + 1159, n, 8);
+    ecf_copiar(b, t);
+    return ok();
+}
 int EPSON_Obter_Dados_Usuario(char *b) { ecf_copiar(b, "00000000000191ISENTO"); return ok(); }
 int EPSON_Obter_Informacao_Ultimo_Documento(char *b) { ecf_numero(b, ecf.coo, 6); return ok(); }
 int EPSON_Obter_Numero_ECF_Loja(char *b) { ecf_numero(b, 1, 3); return ok(); }

@@ -3,7 +3,10 @@
  * and the printed lines come from ../EcfEstado (written to $ECF_STANDIN_ARQUIVO;
  * ECF_STANDIN_DESLIGADA=1 turns the printer off). Return codes as the driver's ProcessarRetorno
  * reads them: 1 done, 0 printer off, -27 refused with the reason as ST3 of ECF_RetornoImpressoraMFD.
- * The counters and dates the closing reads (COO, CCF, clock, movement date) answer from the same state. */
+ * The counters and dates the closing reads (COO, CCF, clock, movement date) answer from the same state,
+ * and the last reduction's data (DadosReducaoZ) from its ultima_z. */
+#include <ctype.h>
+#include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
 #include "../EcfEstado/ecf_estado.h"
@@ -67,7 +70,16 @@ int ECF_FechaComprovanteNaoFiscalVinculado(void) { return retorno(ecf_fechar_vin
 int ECF_Sangria(const char *valor) { return retorno(ecf_movimento("SANGRIA", "Dinheiro", ecf_valor(valor, 2))); }
 int ECF_Suprimento(const char *valor, const char *forma) { return retorno(ecf_movimento("SUPRIMENTO", forma, ecf_valor(valor, 2))); }
 int ECF_LeituraX(void) { return retorno(ecf_leitura_x(NULL)); }
-int ECF_ReducaoZ(const char *data, const char *hora) { return retorno(ecf_reducao_z()); }
+static char data_z[7], hora_z[7]; /* ddMMyy and hhmmss of the last Z */
+static int reducao_z(void)
+{
+    int r = ecf_reducao_z();
+    if (r == ECF_OK) { ecf_agora(memset(data_z, ' ', 6), "%d%m%y"); ecf_agora(memset(hora_z, ' ', 6), "%H%M%S"); }
+    return retorno(r);
+}
+int ECF_ReducaoZ(const char *data, const char *hora) { return reducao_z(); }
+/* the day's closing, the driver's Redução Z */
+int ECF_FechamentoDoDia(void) { return reducao_z(); }
 int ECF_AcionaGaveta(void) { return retorno(ecf_gaveta()); }
 int ECF_AtivaDesativaCorteProximoMFD(void) { if (ecf_ligada()) ecf_registrar("CORTE"); return ligada(); }
 int ECF_NumeroCupom(char *b) { ecf_numero(b, ecf.coo, 6); return ligada(); }
@@ -78,4 +90,98 @@ int ECF_RetornoImpressoraMFD(int *ack, int *st1, int *st2, int *s3)
 {
     *ack = 6; *st1 = 0; *st2 = 0; *s3 = st3;
     return ecf_ligada() ? 1 : 0;
+}
+
+/* ---- the last reduction (EcfEstado's ultima_z; zeros before the first Z) ---- */
+/* the rates programmed in the printer, index 01, 02, 03 */
+static const char aliquotas[][5] = { "1800", "1200", "0700" };
+
+/* the rate ("1800") an item was sold under: "01" … by index in the table (also "T01", or the Epson
+ * driver's "Ta": the coupon state is the one printer of the process), "1800" or "T1800" by rate;
+ * anything else as sold */
+static void codigo_aliquota(const char *nome, char *codigo)
+{
+    const char *d = nome + (toupper((unsigned char)nome[0]) == 'T');
+    size_t n = strlen(d);
+    int indice = 0;
+    if (n == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
+    else if (n && n <= 2 && strspn(d, "0123456789") == n) indice = atoi(d);
+    if (indice >= 1 && indice <= (int)(sizeof aliquotas / sizeof aliquotas[0])) strcpy(codigo, aliquotas[indice - 1]);
+    else snprintf(codigo, 5, "%.4s", n == 4 ? d : nome);
+}
+
+static char *centavos(char *b, long long milesimos, int digitos)
+{
+    snprintf(b, 40, "%0*lld", digitos, milesimos / 10);
+    return b;
+}
+
+int ECF_NumeroReducoes(char *b) { ecf_numero(b, ecf.crz, 4); return ligada(); }
+int ECF_NumeroIntervencoes(char *b) { ecf_numero(b, ecf.cro, 4); return ligada(); }
+int ECF_GrandeTotal(char *b) { ecf_numero(b, ecf.grande_total / 10, 18); return ligada(); }
+int ECF_DataHoraReducao(char *data, char *hora)
+{
+    ecf_copiar(data, *data_z ? data_z : "000000");
+    ecf_copiar(hora, *hora_z ? hora_z : "000000");
+    return ligada();
+}
+int ECF_DataMovimentoUltimaReducaoMFD(char *b)
+{
+    char d[8] = "000000";
+    if (*ecf.ultima_z.data) snprintf(d, sizeof d, "%.2s%.2s%.2s", ecf.ultima_z.data + 6, ecf.ultima_z.data + 4, ecf.ultima_z.data + 2);
+    ecf_copiar(b, d);
+    return ligada();
+}
+/* comma-separated fields, amounts in centavos: 16 the totals of the rates in 16-digit blocks, in
+ * the order of their 4-digit codes in 35 (the table's, then any other rate sold, ended by 0000);
+ * 17 to 22 I, N, F, IS, NS, FS; 23 to 28 discounts ICMS/ISSQN, surcharges ICMS/ISSQN,
+ * cancellations ICMS/ISSQN; 0 where the driver reads nothing */
+int ECF_DadosUltimaReducaoMFD(char *b)
+{
+    EcfTotais *z = &ecf.ultima_z;
+    char codigos[20][5], valores[20 * 16 + 1] = "", lista[20 * 4 + 5] = "", t[1300] = "", n[40];
+    long long totais[20] = {0};
+    int k = 0;
+    for (; k < (int)(sizeof aliquotas / sizeof aliquotas[0]); k++) strcpy(codigos[k], aliquotas[k]);
+    for (int a = 0; a < z->aliquotas; a++) {
+        char codigo[5];
+        int i = 0;
+        codigo_aliquota(z->aliquota[a], codigo);
+        while (i < k && strcmp(codigos[i], codigo)) i++;
+        if (i == k) { if (k == 20) continue; strcpy(codigos[k++], codigo); }
+        totais[i] += z->tributado[a];
+    }
+    for (int i = 0; i < k; i++) {
+        strcat(valores, centavos(n, totais[i], 16));
+        snprintf(n, sizeof n, "%-4s", codigos[i]);
+        strcat(lista, n);
+    }
+    strcat(lista, "0000");
+    const long long fixos[] = { z->isento, z->nao_tributado, z->substituicao, 0, 0, 0, z->desconto, 0, z->acrescimo, 0, z->cancelado, 0 };
+    for (int campo = 0; campo <= 35; campo++) {
+        if (campo) strcat(t, ",");
+        if (campo == 16) strcat(t, valores);
+        else if (campo >= 17 && campo <= 28) strcat(t, centavos(n, fixos[campo - 17], 14));
+        else if (campo == 35) strcat(t, lista);
+        else strcat(t, "0");
+    }
+    ecf_copiar(b, t);
+    return ligada();
+}
+/* the data of reduction crz, as far as the printer keeps it (the last one): comma-separated, 39 the
+ * non-fiscal operations and 40 the day's gross sales, in centavos; 0 where the driver reads nothing
+ * (41 too, which keeps 40 apart from the rest of the caller's buffer) */
+int ECF_DadosReducaoMFD(const char *crz, char *b)
+{
+    char t[400] = "", n[40];
+    if (!ecf_ligada()) return retorno(ECF_DESLIGADA);
+    if (atoi(crz ? crz : "") != ecf.ultima_z.crz) return -2;
+    for (int campo = 0; campo <= 41; campo++) {
+        if (campo) strcat(t, ",");
+        if (campo == 39) strcat(t, centavos(n, ecf.ultima_z.nao_fiscal, 14));
+        else if (campo == 40) strcat(t, centavos(n, ecf.ultima_z.venda_bruta, 14));
+        else strcat(t, "0");
+    }
+    ecf_copiar(b, t);
+    return 1;
 }

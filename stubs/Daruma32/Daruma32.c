@@ -6,6 +6,7 @@
  * three-digit code of Daruma_FI_RetornaErroExtendido. Buffers the library fills are preset by the
  * caller to their length. Files (readings, MFD, ATO COTEPE, Sintegra) go to the folder the
  * registry key "Path" (Daruma_Registry_AlteraRegistry) or Daruma_Registry_SintegraPath names. */
+#include <ctype.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -196,7 +197,8 @@ int Daruma_FI_CGC_IE(char *cgc, char *ie) { ecf_copiar(cgc, "00.000.000/0001-91"
 int Daruma_FI_DataHoraImpressora(char *d, char *h) { data_hora(d, "%d%m%y"); data_hora(h, "%H%M%S"); return ligada(); }
 int Daruma_FI_DataHoraReducao(char *d, char *h) { data_hora(d, "%d%m%y"); data_hora(h, "%H%M%S"); return ligada(); }
 int Daruma_FI_DataMovimento(char *d) { data_hora(d, "%d%m%y"); return ligada(); }
-int Daruma_FI_RetornoAliquotas(char *b) { ecf_copiar(b, "1800,1200,0700"); return ligada(); }
+static const char tabela_aliquotas[] = "1800,1200,0700"; /* indices 01, 02, 03 */
+int Daruma_FI_RetornoAliquotas(char *b) { ecf_copiar(b, tabela_aliquotas); return ligada(); }
 int Daruma_FI_VersaoFirmware(char *b) { ecf_copiar(b, "0100"); return ligada(); }
 int Daruma_FIMFD_RetornaInformacao(const char *indice, char *b)
 {
@@ -216,16 +218,49 @@ int Daruma_FIMFD_RetornaInformacao(const char *indice, char *b)
     case 94: ecf_copiar(b, "01"); break;
     case 107: ecf_copiar(b, "001"); break;
     case 140: {
-        /* the last reduction: movement date, GT, totals in centavos, CRZ at 926 and COO at 934 */
-        char d[16];
-        time_t agora = time(NULL);
-        strftime(d, sizeof d, "%d%m%Y", localtime(&agora));
+        /* the last reduction (ultima_z; zeros before the first Z), amounts in centavos: movement date
+         * ddMMyyyy at 0, GT at 8 (18), discounts ICMS/ISSQN at 44/58, cancellations at 72/86,
+         * surcharges at 100/114, the rates' totals in 16 fields from 128 in the order of their
+         * 5-character header from 842 ("T1800": the table's, then any other rate sold; blank after the
+         * last), F, I, N at 352, 380, 408 (the ISSQN ones, FS, IS, NS at 436, 464, 492, zero), the
+         * non-fiscal totals in 20 fields from 520 (14 each), CRZ at 926 (4) and COO at 934 (6); zeros
+         * elsewhere */
+        EcfTotais *z = &ecf.ultima_z;
+        char n[32], codigos[16][5];
+        long long totais[16] = {0};
+        int k = 0;
         memset(t, '0', 1164); t[1164] = 0;
-        memcpy(t, d, 8);
-        char n[32];
-        snprintf(n, sizeof n, "%018lld", ecf.grande_total / 10); memcpy(t + 8, n, 18);
-        snprintf(n, sizeof n, "%04d", ecf.crz); memcpy(t + 926, n, 4);
-        snprintf(n, sizeof n, "%06d", ecf.coo); memcpy(t + 934, n, 6);
+        if (*z->data) { snprintf(n, sizeof n, "%.2s%.2s%.4s", z->data + 6, z->data + 4, z->data); memcpy(t, n, 8); }
+        snprintf(n, sizeof n, "%018lld", z->grande_total / 10); memcpy(t + 8, n, 18);
+        const struct { int posicao; long long valor; } campos[] = { {44, z->desconto}, {72, z->cancelado}, {100, z->acrescimo},
+            {352, z->substituicao}, {380, z->isento}, {408, z->nao_tributado}, {520, z->nao_fiscal} };
+        for (size_t c = 0; c < sizeof campos / sizeof campos[0]; c++) {
+            snprintf(n, sizeof n, "%014lld", campos[c].valor / 10); memcpy(t + campos[c].posicao, n, 14);
+        }
+        for (const char *p = tabela_aliquotas; *p; p += p[4] ? 5 : 4) snprintf(codigos[k++], 5, "%.4s", p);
+        const int programadas = k;
+        for (int a = 0; a < z->aliquotas; a++) {
+            /* "01" … by index in the table (also "T01", or the Epson driver's "Ta": the coupon state is
+             * the one printer of the process), "1800" or "T1800" by rate; anything else as sold */
+            const char *nome = z->aliquota[a], *d = nome + (toupper((unsigned char)nome[0]) == 'T');
+            size_t tamanho = strlen(d);
+            int indice = 0, i = 0;
+            char codigo[5];
+            if (tamanho == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
+            else if (tamanho && tamanho <= 2 && strspn(d, "0123456789") == tamanho) indice = atoi(d);
+            if (indice >= 1 && indice <= programadas) snprintf(codigo, 5, "%s", codigos[indice - 1]);
+            else snprintf(codigo, 5, "%.4s", tamanho == 4 ? d : nome);
+            while (i < k && strcmp(codigos[i], codigo)) i++;
+            if (i == k) { if (k == 16) continue; strcpy(codigos[k++], codigo); }
+            totais[i] += z->tributado[a];
+        }
+        memset(t + 842, ' ', 80);
+        for (int i = 0; i < k; i++) {
+            snprintf(n, sizeof n, "%014lld", totais[i] / 10); memcpy(t + 128 + 14 * i, n, 14);
+            snprintf(n, sizeof n, "T%-4.4s", codigos[i]); memcpy(t + 842 + 5 * i, n, 5);
+        }
+        snprintf(n, sizeof n, "%04d", z->crz); memcpy(t + 926, n, 4);
+        snprintf(n, sizeof n, "%06d", z->coo); memcpy(t + 934, n, 6);
         ecf_copiar(b, t);
         break;
     }

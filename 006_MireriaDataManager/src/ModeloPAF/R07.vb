@@ -6,6 +6,7 @@ Namespace ModeloPAF
     Public Class R07
         Inherits Modelo.ModeloBase
 
+        Public Property Tipo As String
         Public Property NumeroFabricacao As String
         Public Property MFAdicional As String
         Public Property ModeloECF As String

@@ -35,9 +35,6 @@ Partial Public Class PAFCore
     ''' </summary>
     Private Sub CapturarDadosR03()
         Try
-            Dim driver As New Global.Mireria.DataManager.Driver.Driver(Of R01)(Global.Mireria.DataManager.Util.StringConexaoFactory.GetDefaultStringConnectionRemoto)
-            Dim cmd = driver.CreateCommand()
-            Dim retorno As Integer
             Dim R03 As R03
             ' This single read feeds the loop and the F to NS records. The records from OFNF on
             ' use the second read further down.
@@ -49,7 +46,6 @@ Partial Public Class PAFCore
                 ' Option Compare Text makes the filter above compare without case, so a Tipo
                 ' starting with "s" or "t" also gets here. An empty or Nothing Tipo throws in
                 ' Substring before this point, and the Catch then ends the whole capture.
-                cmd = driver.CreateCommand()
                 ' CRZ below is zero-padded to six digits, so CRZ 42 gives "000042".
                 ' TotalizadorParcial is the two-digit index followed by the whole Tipo, so index 3
                 ' with Tipo "T1800" gives "03T1800".
@@ -90,8 +86,7 @@ Partial Public Class PAFCore
                 ' 12. Número da loja - Campo 32
 
                 R03.LojaOrigem = Sessao.VendedorLogado.Loja
-                Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(R03, cmd, "PAFECF_R03")
-                retorno = driver.ExecuteNoQuery(cmd)
+                InserirRegistroR(R03)
             Next
             ' The fixed totalizers follow, one record each, built from the counter and value pairs
             ' of the reduction Z data. The value is scaled to cents and formatted to 13 digits,
@@ -111,9 +106,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -127,9 +120,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -143,9 +134,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             '       Isenção de ISSN
 
@@ -161,9 +150,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
 
             r03ArmazenarCampos = New R03() With {
@@ -178,9 +165,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
 
             r03ArmazenarCampos = New R03() With {
@@ -195,9 +180,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             ' Reads DadosReducaoZ again. From here on, CRZ, OFNF, the discounts, the surcharges
             ' and the cancellations all take their values from this read.
@@ -217,9 +200,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
             ' DT, DS, AT, AS, Can-T and Can-S carry no counter and are padded with spaces to seven
             ' characters. The T labels take the ICMS discount, surcharge or cancellation value,
             ' and the S labels take the ISSQN one.
@@ -235,9 +216,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -251,9 +230,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -267,9 +244,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -283,9 +258,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -299,9 +272,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
             r03ArmazenarCampos = New R03() With {
                 .Tipo = "R03",
@@ -315,9 +286,7 @@ Partial Public Class PAFCore
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
                 .LojaOrigem = Sessao.VendedorLogado.Loja
             }
-            cmd = driver.CreateCommand()
-            Global.Mireria.DataManager.SQLCreator.ConfigurarComandoParaInserirModelo(r03ArmazenarCampos, cmd, "PAFECF_R03")
-            retorno = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(r03ArmazenarCampos)
 
         Catch ex As Exception
             ' A failure here is only logged and shown, so the caller never sees an exception.

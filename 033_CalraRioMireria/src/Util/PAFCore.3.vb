@@ -86,12 +86,7 @@ Namespace Util
 
                 Next
 
-                Dim driver As New Driver(Of R04)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-                Dim cmd_insert As IDbCommand
-
-                cmd_insert = driver.CreateCommand(TipoLocal.Local)
-                SQLCreator.ConfigurarComandoParaInserirModelo(r04, cmd_insert, "PAFECF_R04", False, TipoServidor.MySQL, TipoLocal.Local)
-                driver.ExecuteNoQuery(cmd_insert)
+                InserirRegistroR(r04)
 
             Catch ex As Exception
 
@@ -108,12 +103,7 @@ Namespace Util
             Try
 
                 'Insere na nuvem
-                Dim driver As New Driver(Of R06)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-                Dim command As IDbCommand
-
-                command = driver.CreateCommand()
-                SQLCreator.ConfigurarComandoParaInserirModelo(r04, command, "PAFECF_R04", False, TipoServidor.MySQL)
-                driver.ExecuteNoQuery(command)
+                InserirRegistroR(r04)
 
             Catch ex As Exception
 
@@ -145,6 +135,7 @@ Namespace Util
 
                 For Each pedido As Pedido In controlePedido.BuscarByWhereComDependencias(whereSql, False)
 
+                    r04.Tipo = "R04"
                     r04.NumeroFabricacao = MireriaConfig.PAF_ECF_NumeroSerie
                     r04.MFAdicional = MireriaConfig.PAF_ECF_MFAdicional
                     r04.ModeloECF = MireriaConfig.PAF_ECF_Modelo
@@ -169,12 +160,7 @@ Namespace Util
 
                 Next
 
-                Dim driver As New Driver(Of R04)(StringConexaoFactory.GetDefaultStringConnectionLocal)
-                Dim cmd_insert As IDbCommand
-
-                cmd_insert = driver.CreateCommand(TipoLocal.Remoto)
-                SQLCreator.ConfigurarComandoParaInserirModelo(r04, cmd_insert, "PAFECF_R04", False, TipoServidor.MySQL, TipoLocal.Local)
-                driver.ExecuteNoQuery(cmd_insert)
+                InserirRegistroR(r04)
 
 
             Catch ex As Exception
@@ -207,8 +193,6 @@ Namespace Util
 
                 ' Each item is inserted as soon as it is built. An exception part-way through
                 ' leaves earlier items saved and skips the rest.
-                Dim driver As New Driver(Of R05)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-
                 For Each pedido As Pedido In controlePedido.BuscarByWhereComDependencias(whereSql, False)
 
                     For Each item In pedido.Itens.Where(Function(f) f.Preco > 0 And f.Quantidade > 0)
@@ -259,11 +243,7 @@ Namespace Util
                         r05.LojaOrigem = Sessao.VendedorLogado.Loja
                         r05.DataReferencia = pedido.DataVenda
 
-                        Dim cmd_insert As IDbCommand
-
-                        cmd_insert = driver.CreateCommand(TipoLocal.Local)
-                        SQLCreator.ConfigurarComandoParaInserirModelo(r05, cmd_insert, "PAFECF_R05", False, TipoServidor.MySQL, TipoLocal.Local)
-                        driver.ExecuteNoQuery(cmd_insert)
+                        InserirRegistroR(r05)
 
                     Next
 
@@ -297,12 +277,8 @@ Namespace Util
             Try
 
                 'Insere na nuvem
-                Dim driver As New Driver(Of R06)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-                Dim command As IDbCommand
-
-                command = driver.CreateCommand()
-                SQLCreator.ConfigurarComandoParaInserirModelo(r06, command, "PAFECF_R06", False, TipoServidor.MySQL)
-                driver.ExecuteNoQuery(command)
+                r06.Tipo = "R06"
+                InserirRegistroR(r06)
 
             Catch ex As Exception
 
@@ -320,12 +296,8 @@ Namespace Util
             Try
 
                 'Insere na nuvem
-                Dim driver As New Driver(Of R07)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-                Dim command As IDbCommand
-
-                command = driver.CreateCommand()
-                SQLCreator.ConfigurarComandoParaInserirModelo(r07, command, "PAFECF_R07", False, TipoServidor.MySQL)
-                driver.ExecuteNoQuery(command)
+                r07.Tipo = "R07"
+                InserirRegistroR(r07)
 
             Catch ex As Exception
 
@@ -335,6 +307,29 @@ Namespace Util
 
             End Try
 
+        End Sub
+
+        ''' <summary>
+        ''' Saves a PAF-ECF record R02 to R07 in PAFECF_&lt;its Tipo&gt; and writes its PAFECF_MD5 row, by which
+        ''' RegistrosGetR takes it into the records file: R its Tipo, ID the new row's ID, Dados the fields
+        ''' GetExprComparacaoR compares, run together, NumeroFabricacaoOriginal the printer's number.
+        ''' </summary>
+        Private Sub InserirRegistroR(registro As ModeloBase)
+            Dim tipo As String = CallByName(registro, "Tipo", CallType.Get)
+            Dim driver = GenericDriver.Criar(StringConexaoFactory.GetDefaultStringConnectionRemoto)
+            Dim cmd = driver.CreateCommand()
+            SQLCreator.ConfigurarComandoParaInserirModelo(registro, cmd, "PAFECF_" & tipo)
+            Dim id = driver.ExecuteNoQueryID(cmd)
+            Dim campos = System.Text.RegularExpressions.Regex.Matches(GetExprComparacaoR(tipo), "\[(\w+)\]").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value).Where(Function(campo) campo <> "Dados")
+            cmd = driver.CreateCommand()
+            cmd.CommandText = "INSERT INTO PAFECF_MD5 (R, ID, Dados, NumeroFabricacaoOriginal) VALUES (@R, @ID, @Dados, @NumeroFabricacaoOriginal)"
+            For Each valor In New Dictionary(Of String, Object) From {{"@R", tipo}, {"@ID", id}, {"@Dados", String.Concat(campos.Select(Function(campo) CallByName(registro, campo, CallType.Get)))}, {"@NumeroFabricacaoOriginal", MireriaConfig.PAF_ECF_NumeroFabricacao}}
+                Dim p = cmd.CreateParameter()
+                p.ParameterName = valor.Key
+                p.Value = valor.Value
+                cmd.Parameters.Add(p)
+            Next
+            driver.ExecuteNoQuery(cmd)
         End Sub
 
         Public Function GerarArquivoRegistroPAFECF(ecf As String, dataInicial As Date, dataFinal As String) As String

@@ -158,9 +158,6 @@ Namespace Util
 
             Dim formato = New CultureInfo("pt-BR", False).DateTimeFormat
 
-            Dim driver As New Driver(Of R01)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-            Dim cmd As IDbCommand = driver.CreateCommand()
-
             Dim reg As New R02()
 
             reg.Tipo = "R02"
@@ -183,9 +180,7 @@ Namespace Util
             reg.LojaOrigem = Sessao.VendedorLogado.Loja
             reg.ParametroECFIncidenciaDescontoISSQN = "N"
 
-            SQLCreator.ConfigurarComandoParaInserirModelo(reg, cmd, "PAFECF_R02")
-
-            Dim InsertR2 = driver.ExecuteNoQuery(cmd)
+            InserirRegistroR(reg)
 
         Catch ex As Exception
             ' The error is logged and shown to the user, then swallowed.

@@ -54,10 +54,13 @@ Namespace Driver.Core
         ''' SQL written for SQL Server/Access names tables and columns in brackets ("[cadastro de
         ''' vendedores]"); MySQL quotes them with backticks. Brackets inside quoted text stay.
         ''' Access's date literals (#12/31/2026 23:59:59#, month first) become MySQL's quoted
-        ''' '2026-12-31 23:59:59' (to MySQL a # starts a comment).
+        ''' '2026-12-31 23:59:59' (to MySQL a # starts a comment). Access's join of columns as text
+        ''' ([A] &amp; [B]) becomes CONCAT_WS('', [A], [B]), which takes NULL as empty as Access does (to
+        ''' MySQL &amp; is a bitwise AND, whose text operands fail inside a function's argument).
         ''' </summary>
         Private Shared Function CitarIdentificadores(sql As String) As String
             sql = Regex.Replace(sql, "#(\d{1,2}/\d{1,2}/\d{4}(?: \d{1,2}:\d{2}(?::\d{2})?)?)#", Function(m) Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("\'yyyy-MM-dd HH:mm:ss\'"))
+            sql = Regex.Replace(sql, "\[\w+\](?:\s*&\s*\[\w+\])+", Function(m) "CONCAT_WS(''," & String.Join(",", Regex.Split(m.Value, "\s*&\s*")) & ")")
             Dim resultado As New StringBuilder(sql.Length)
             Dim emTexto As Boolean = False
             For Each c As Char In sql

@@ -320,7 +320,7 @@ Partial Public Class frmVendasCaixaFechamento
         ' built so far.
         Try
             If MireriaConfig.HabilitarPAFECF = True Then
-                For Each pagamento As Pagamento In vendaConstrutor.Pagamentos
+                For Each pagamento As Pagamento In mListaPagamento
                     '' se pagamento for Cartao e nao foi informado o numero do cartao nao gera o registro R07
                     If pagamento.Descricao = "CARTÃO" AndAlso pagamento.NomeCartao Is Nothing Then Continue For
 

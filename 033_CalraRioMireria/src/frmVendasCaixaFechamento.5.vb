@@ -209,6 +209,13 @@ Partial Public Class frmVendasCaixaFechamento
                 If vendaTemp.Mesa > 0 Then vendaTemp.IntegracaoDelivery = "Mesas (Salao)"
             End If
             SalvarVenda(vendaTemp)
+            ' In PAF-ECF mode the coupon closed and the sale saved are recorded: the coupon (R04),
+            ' its items (R05) and its payments (R07).
+            If MireriaConfig.HabilitarPAFECF Then
+                Util.PAFCore.GetInstancia.CapturarDadosR04(vendaTemp.ID, vendaTemp.NumeroCupomFiscal)
+                Util.PAFCore.GetInstancia.CapturarDadosR05(vendaTemp.ID, vendaTemp.NumeroCupomFiscal)
+                CapturarR07().ForEach(AddressOf Util.PAFCore.GetInstancia.SalvarRegistroR07)
+            End If
 
             ' Only a percentage discount is audited, and the product list sent is empty.
             If Me.mPercentualDesconto > 0 Then

@@ -1408,6 +1408,15 @@ CREATE TABLE IF NOT EXISTS `PAFECF_MD5` (
   `Dados` text DEFAULT NULL,
   `NumeroFabricacaoOriginal` varchar(255) DEFAULT NULL
 );
+-- The ECF's totalizers by tax (006 ModeloPAF.TotalizadorST), the R05 of a coupon's item takes its code from.
+CREATE TABLE IF NOT EXISTS `PAF_TotalizadorST` (
+  `CodigoMireria` varchar(255) DEFAULT NULL,
+  `CodigoCancelado` varchar(255) DEFAULT NULL,
+  `CodigoSPED` varchar(255) DEFAULT NULL,
+  `Tributacao` varchar(255) DEFAULT NULL,
+  `ID` int(11) NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+);
 CREATE FUNCTION IF NOT EXISTS `IIf`(condicao BOOLEAN, verdadeiro TEXT, falso TEXT) RETURNS TEXT DETERMINISTIC RETURN IF(condicao, verdadeiro, falso);
 CREATE TABLE IF NOT EXISTS `A_CAIXA_RESTAURANTE_GRUPO_FAMILIA` (
   `ID` int(11) NOT NULL AUTO_INCREMENT,

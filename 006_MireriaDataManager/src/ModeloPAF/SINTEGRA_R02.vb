@@ -35,7 +35,7 @@ Namespace ModeloPAF
         ''' This is the last positioned field: it starts at 111 with width 6, so the row ends at
         ''' column 116.
         ''' </summary>
-        Public Property DataReferencia As String ' 111 06 N DDMMAA
+        Public Property DataReferencia As Date ' 111 06 N DDMMAA
         ''' <summary>
         ''' LojaOrigem has no column, so it travels with the row but sits outside the fixed-width
         ''' layout.
@@ -59,7 +59,7 @@ Namespace ModeloPAF
         Public Property CRZ As String ' 044 06 N
         Public Property TotalizadorParcial As String ' 050 07 A
         Public Property ValorAcumulado As String ' 057 18 N( Informar a quinta casa decimal.
-        Public Property DataReferencia As String ' 075 06 N DDMMAA
+        Public Property DataReferencia As Date ' 075 06 N DDMMAA
         Public Property LojaOrigem As String
 
     End Class
@@ -92,7 +92,7 @@ Namespace ModeloPAF
         Public Property CPFCNPJAdquirente As String ' 163 14 N Obrigatório caso obtido
         Public Property LojaOrigem As String
         ''' <summary>
-        ''' Unlike R02 and R03, DataReferencia here is a Date and has no column in the layout.
+        ''' DataReferencia has no column in the layout.
         ''' </summary>
         Public Property DataReferencia As Date
 

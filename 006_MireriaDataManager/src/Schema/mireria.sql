@@ -1291,7 +1291,7 @@ CREATE TABLE IF NOT EXISTS `PAFECF_R02` (
   `VendaBrutaDiaria` varchar(255) DEFAULT NULL,
   `ParametroECFIncidenciaDescontoISSQN` varchar(255) DEFAULT NULL,
   `ValorGrandeTotalFinal` varchar(255) DEFAULT NULL,
-  `DataReferencia` varchar(255) DEFAULT NULL,
+  `DataReferencia` datetime DEFAULT NULL,
   `LojaOrigem` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
@@ -1305,7 +1305,7 @@ CREATE TABLE IF NOT EXISTS `PAFECF_R03` (
   `CRZ` varchar(255) DEFAULT NULL,
   `TotalizadorParcial` varchar(255) DEFAULT NULL,
   `ValorAcumulado` varchar(255) DEFAULT NULL,
-  `DataReferencia` varchar(255) DEFAULT NULL,
+  `DataReferencia` datetime DEFAULT NULL,
   `LojaOrigem` varchar(255) DEFAULT NULL,
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)

@@ -68,8 +68,7 @@ Partial Public Class PAFCore
                 '  7. Número de ordem sequencial do usuário do PAF-ECF perante o ECF;
                 R03.NumeroUsuario = MireriaConfig.PAF_ECF_NumeroUsuario
                 ' DataReferencia here and in every record below comes from ToShortDateString,
-                ' which follows the current culture. The stored date text therefore changes with
-                ' the machine's regional settings, for example dd/MM/yyyy under pt-BR.
+                ' which follows the current culture, and is read back as a date in that culture.
                 R03.ModeloECF = MireriaConfig.PAF_ECF_Modelo
 
 

@@ -139,4 +139,92 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The till in PAF-ECF mode on the Bematech with its identity as a technician writes it; answers
+    ''' the folder the PAF-ECF files go to. The totalizer of tax F is the one an item's R05 takes.
+    ''' </summary>
+    Private Function PrepararPaf() As String
+        PrepararVenda()
+        PrepararCaixa()
+        LogarOperador()
+        MireriaConfig.PAF_PastaDemaisArquivos = Path.Combine(Path.GetTempPath(), "paf-" & Guid.NewGuid().ToString("N"))
+        MireriaConfig.HabilitarPAFECF = True
+        MireriaConfig.PAF_ECF_Codigo = "BE0101"
+        MireriaConfig.PAF_ECF_NumeroFabricacao = "BE000000000000000001"
+        MireriaConfig.PAF_ECF_Tipo = "ECF-IF"
+        MireriaConfig.PAF_ECF_Marca = "BEMATECH"
+        MireriaConfig.PAF_ECF_Modelo = "MP-4000 TH FI"
+        MireriaConfig.PAF_ECF_SW_Versao = "01.00.02"
+        MireriaConfig.PAF_ECF_SW_Data = New Date(2026, 1, 2)
+        MireriaConfig.PAF_ECF_SW_Hora = New Date(2026, 1, 2, 10, 30, 0)
+        If Consultar("SELECT * FROM PAF_TotalizadorST WHERE Tributacao = @valor", "F").Rows.Count = 0 Then
+            Consultar("INSERT INTO PAF_TotalizadorST (CodigoMireria, CodigoCancelado, CodigoSPED, Tributacao) VALUES ('F', 'Can-T', 'F1', @valor)", "F")
+        End If
+        Return MireriaConfig.PAF_PastaDemaisArquivos
+    End Function
+
+    ''' <summary>
+    ''' A day in PAF-ECF mode: an F1 sale of two products in cash, F3's Leitura X and Parâmetros de
+    ''' Configuração, F11's Configurar and Redução Z. The day's records file the Z writes holds the R01,
+    ''' the Z's R02 and R03, the coupon's R04, its items' R05, the report's R06 and the cash's R07; its
+    ''' signature is refused (Bematech's signing library needs the maker's key).
+    ''' </summary>
+    <Fact>
+    Public Sub ReducaoZEmModoPafGravaOsRegistrosDoDia()
+        Dim pasta = PrepararPaf()
+        Try
+            Dim mensagens As List(Of String) = Nothing
+            VenderPeloPrincipal(SentarMercadoria(10D), mensagens, outra:=SentarMercadoria(4D))
+            mensagens.AddRange(NoGerenciadorNFCe(Sub(principal)
+                                                     Tecla(principal, Keys.F3)
+                                                     Tecla(principal, Keys.F11)
+                                                 End Sub,
+                                                 Sub(janela)
+                                                     If TypeOf janela Is frmMenuFiscal Then
+                                                         DirectCast(janela, frmMenuFiscal).btnLeituraX.PerformClick()
+                                                         DirectCast(janela, frmMenuFiscal).btnParametrosdeConfiguracao.PerformClick()
+                                                     ElseIf TypeOf janela Is frmMenuFiscal2 Then
+                                                         DirectCast(janela, frmMenuFiscal2).btnConfigurarECF.PerformClick()
+                                                         DirectCast(janela, frmMenuFiscal2).btnReducaoZ.PerformClick()
+                                                     End If
+                                                     janela.Close()
+                                                 End Sub))
+
+            Assert.Contains(mensagens, Function(m) m.Contains("Erro na assinar digitalmente o arquivo."))
+            Dim linhas = File.ReadAllLines(Path.Combine(pasta, "BE010100000000000001" & Date.Today.ToString("ddMMyyyy") & ".txt"))
+            Dim tipos = linhas.Select(Function(l) l.Substring(0, 3)).ToList()
+            Assert.Equal({"R01", "R02", "R03"}, tipos.Take(3))
+            Assert.Equal({"R04", "R05", "R05", "R06", "R07"}, tipos.SkipWhile(Function(t) t < "R04"))
+            Assert.Contains(Date.Today.ToString("yyyyMMdd") & Date.Today.ToString("yyyyMMdd"), linhas(1))
+            Assert.Contains(linhas, Function(l) l.StartsWith("R03") AndAlso l.Contains("F1     "))
+            Assert.Contains("00000000002400N", linhas(tipos.IndexOf("R04")))
+            Assert.Matches("^R06.*RG" & Date.Today.ToString("yyyyMMdd"), linhas(tipos.IndexOf("R06")))
+            Assert.EndsWith("0000000010000N0000000000000", linhas.Last())
+        Finally
+            MireriaConfig.HabilitarPAFECF = False
+            If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReducaoZEmModoPafComAImpressoraDesligadaMostraOErroDeComunicacao()
+        Dim pasta = PrepararPaf()
+        Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", "1")
+        Try
+            Dim mensagens = NoGerenciadorNFCe(Sub(principal) Tecla(principal, Keys.F11),
+                                              Sub(janela)
+                                                  If TypeOf janela Is frmMenuFiscal2 Then DirectCast(janela, frmMenuFiscal2).btnReducaoZ.PerformClick()
+                                                  janela.Close()
+                                              End Sub)
+
+            Assert.Equal(2, mensagens.Count)
+            Assert.Contains("Confirmar?", mensagens(0))
+            Assert.Contains("Erro de comunicação com o ECF.", mensagens(1))
+            Assert.False(Directory.Exists(pasta))
+        Finally
+            Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
+            MireriaConfig.HabilitarPAFECF = False
+        End Try
+    End Sub
+
 End Class

@@ -38,15 +38,7 @@ Namespace Bar.Util
             Next
             ' MesaToPedido leaves the lines' stored values and the order's totals to the sale (as the
             ' sale screen completes the tables it imports): the lines at their price, the fee folded in.
-            For Each item In pedido.Itens
-                item.MercadoriaID = item.Mercadoria.ID
-                item.DescricaoItem = item.Mercadoria.Descricao
-                item.SubTotal = Math.Round(item.Quantidade * item.PrecoBruto, 2, MidpointRounding.AwayFromZero)
-                item.DescontoItem = Math.Round(item.Quantidade * (item.PrecoBruto - item.Preco), 2, MidpointRounding.AwayFromZero)
-                item.NFCe_ValorProd = item.SubTotal
-                item.PrecoCupomFiscal = item.PrecoBruto
-                item.QuantidadeTruncada = Math.Truncate(item.Quantidade * 1000) / 1000
-            Next
+            CompletarItensPedido(pedido)
             pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Total)
             pedido.ValorSubTotal = pedido.ValorProd
             pedido.ValorTotal = pedido.ValorProd
@@ -59,6 +51,22 @@ Namespace Bar.Util
                 Return frm.ShowDialog(dono) = DialogResult.OK
             End Using
         End Function
+
+        ''' <summary>
+        ''' The lines' stored values, which MesaToPedido leaves unset and the sale and its NFC-e read, for
+        ''' the till's receipt of tables and the remote commands' closing alike.
+        ''' </summary>
+        Public Shared Sub CompletarItensPedido(pedido As Pedido)
+            For Each item In pedido.Itens
+                item.MercadoriaID = item.Mercadoria.ID
+                item.DescricaoItem = item.Mercadoria.Descricao
+                item.SubTotal = Math.Round(item.Quantidade * item.PrecoBruto, 2, MidpointRounding.AwayFromZero)
+                item.DescontoItem = Math.Round(item.Quantidade * (item.PrecoBruto - item.Preco), 2, MidpointRounding.AwayFromZero)
+                item.NFCe_ValorProd = item.SubTotal
+                item.PrecoCupomFiscal = item.PrecoBruto
+                item.QuantidadeTruncada = Math.Truncate(item.Quantidade * 1000) / 1000
+            Next
+        End Sub
 
         ''' <summary>
         ''' Does nothing for Nothing. Every side dish of the item gets the item's sold quantity.

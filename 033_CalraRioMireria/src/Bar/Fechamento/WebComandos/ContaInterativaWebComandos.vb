@@ -156,6 +156,7 @@ Namespace Bar.Fechamento.WebComandos
 
                     ' Carrega o pedido
                     Dim mPedido As Pedido = UtilConversao.MesaToPedido(mMesa, Sessao.EmpresaLogada, Nothing, True, True, 0)
+                    Bar.Util.Util_RotinasBar.CompletarItensPedido(mPedido)
                     ' The conversion leaves the sale's sums at 0: the items' (the service fee in them), the discount apart.
                     mPedido.ValorProd = mPedido.Itens.Sum(Function(i) i.Quantidade * i.Preco) : mPedido.ValorSubTotal = mPedido.ValorProd : mPedido.ValorTotal = mPedido.ValorProd
                     mPedido.Chave = System.Guid.NewGuid.ToString()
@@ -312,6 +313,7 @@ Namespace Bar.Fechamento.WebComandos
 
             ' Gerar NFC-e
             Dim mPedido As Pedido = UtilConversao.MesaToPedido(mesa, Sessao.EmpresaLogada, Nothing, True, True, 0)
+            Bar.Util.Util_RotinasBar.CompletarItensPedido(mPedido)
             mPedido.ValorProd = mPedido.Itens.Sum(Function(i) i.Quantidade * i.Preco) : mPedido.ValorSubTotal = mPedido.ValorProd : mPedido.ValorTotal = mPedido.ValorProd
             mPedido.Chave = System.Guid.NewGuid.ToString()
 

@@ -132,4 +132,118 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' With F10's tables panel open on the main window, a waiter's device (through the back-office
+    ''' stand-in) closes the table, then pays dinheiro in cash on the payment request it gets (its origin
+    ''' echoed, as a device does); answers the commands the device got once it is told how that ended.
+    ''' </summary>
+    Private Function PagarMesaNoDispositivo(numero As Integer, operador As Vendedor, dinheiro As Decimal) As List(Of IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData)
+        Dim garcom = "GARCOM-" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim solicitar = CStr(CInt(ComandoTipo.mesa_solicitar_pagamento))
+        MireriaConfig.Modulos_HabilitarBar = True
+        MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
+        ' The till's cash, which the device's "Dinheiro" is booked as.
+        Dim formas As New Global.Mireria.DataManager.Controle.ControleFormaPagamento(StringConexaoFactory.GetDefaultStringConnectionLocal)
+        If formas.BuscarByField("Descricao", "ESPÉCIE").Count = 0 Then formas.Inserir(New FormaPagamento With {.Descricao = "ESPÉCIE", .PDV_DescricaoPagamento = "DINHEIRO", .Ordem = 1, .NFCe_tPag = "01"})
+        Try
+            Using servidor As New BackOfficeApi.BackOfficeServer(StandInHttp.Portas.Livre()), principal As New frmPrincipal
+                servidor.Start()
+                Dim perfil As New ConfigBriveVo With {.URL = servidor.Url & "/api", .ClientID = "cliente-loja-1", .SecretID = "segredo-loja-1", .DeviceID = "PDV-01", .Device = "PDV-01"}
+                MireriaConfig.SELFHOST_Config = Nothing
+                ConfigSelfShostController.Add(perfil)
+                IntegracaoBriveVo.Controller.BriveVoController.InvalidarToken()
+                ComandosController.SetConfig(perfil)
+                ' The device, linked to the store as it links itself, posts its commands with its own client.
+                Dim aparelho As New IntegracaoBriveVo.Models.ConfigModel With {.StoreUrl = servidor.Url, .ClientID = "cliente-loja-1", .ClientSecret = "segredo-loja-1", .DeviceID = garcom}
+                Assert.True(New IntegracaoBriveVo.Controller.BriveVoController(aparelho).AddDevice().valido)
+                Dim dispositivo As New IntegracaoBriveVo.API.Controller.ControllerComando(aparelho)
+                Dim enviar = Sub(tipo As ComandoTipo, parametros As IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro)
+                                 parametros.mesa = CStr(numero) : parametros.codigo_atendente = CStr(operador.ID) : parametros.operador_id = CStr(operador.ID) : parametros.operador = operador.Nome
+                                 Assert.True(dispositivo.Add(New IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData With {.comando_tipo = CStr(CInt(tipo)), .descricao = "Mesa", .dispositivo_origem = garcom, .dispositivo_destino = "PDV-01", .parametros = parametros}).Valido)
+                             End Sub
+                principal.Show()
+                Application.DoEvents()
+                ' The panel's own loop: a timer drives the device once the panel is up, then closes it.
+                Using relogio As New Timer With {.Interval = 100}
+                    AddHandler relogio.Tick, Sub()
+                                                 Dim painel = Application.OpenForms.OfType(Of frmBar)().FirstOrDefault(Function(f) f.Visible)
+                                                 If painel Is Nothing Then Return
+                                                 relogio.Stop()
+                                                 enviar(ComandoTipo.mesa_fechamento, New IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro)
+                                                 Aguardar(Function() ComandosPendentes(servidor, garcom).Any(Function(c) c.comando_tipo = solicitar), 40)
+                                                 enviar(ComandoTipo.mesa_salvar_pagamento, New IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro With {
+                                                     .pagamento_descricao = "Dinheiro", .valor = dinheiro, .comando_origem = ComandosPendentes(servidor, garcom).Single().parametros.comando_origem})
+                                                 ' Told how it ended: a message past "Aguarde a emissao", or the balance asked for. An NFC-e
+                                                 ' window an error left open is closed as its Voltar does, so that the test fails instead of hanging.
+                                                 Dim terminou = Function() ComandosPendentes(servidor, garcom).Skip(1).Any(Function(c) c.comando_tipo = solicitar OrElse Not If(c.parametros.mensagem, "Aguarde").StartsWith("Aguarde"))
+                                                 If Not Aguardar(terminou, 90) Then
+                                                     For Each nota In Application.OpenForms.OfType(Of Global.ApiFiscalNFeManager.FormIteracaoServico)().ToList()
+                                                         nota.Invoke(Sub() Chamar(nota, "btnVoltar_Click", Nothing, EventArgs.Empty))
+                                                     Next
+                                                     Aguardar(terminou, 20)
+                                                 End If
+                                                 painel.Close()
+                                             End Sub
+                    relogio.Start()
+                    Tecla(principal, Keys.F10)
+                End Using
+                Return ComandosPendentes(servidor, garcom)
+            End Using
+        Finally
+            ' The commands' worker goes on: with no profile it does nothing more.
+            MireriaConfig.SELFHOST_Config = Nothing
+            MireriaConfig.Modulos_HabilitarBar = False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Issue 50: a device's close of a two-item table (17,50), then its 20,00 in cash: the device is
+    ''' told it is done; the till holds the table's sale (its items, the payment, the change) with its
+    ''' NFC-e authorized, and the table and its advances are gone.
+    ''' </summary>
+    <Fact>
+    Public Sub MesaPagaNoDispositivoSaiComNFCeELiberaAMesa()
+        Dim operador = LogarOperador()
+        Dim sefaz = PrepararNFCe()
+        Util.Sessao.VendedorLogado = operador
+        Dim numero = MesaDeDoisItens(operador)
+        Try
+            Dim recebidos = PagarMesaNoDispositivo(numero, operador, 20D)
+
+            Assert.Contains("Finalizado :)", recebidos.Select(Function(c) c.parametros.mensagem))
+            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
+            Assert.Equal((numero, 17.5D, 2.5D, "100"), (CInt(venda("Mesa")), CDec(venda("ValorTotal")), CDec(venda("Troco")), CStr(venda("NFCe_cStat"))))
+            Dim itens = Consultar("SELECT * FROM A_CAIXA_VENDA_ITEM WHERE PedidoID = @valor ORDER BY Preco", venda("ID")).Rows.Cast(Of DataRow)()
+            Assert.Equal({(2D, 5D), (1D, 7.5D)}, itens.Select(Function(i) (CDec(i("Quantidade")), CDec(i("Preco")))))
+            Assert.Equal({("ESPÉCIE", 17.5D)}, PagamentosSalvos(venda).Select(Function(p) (CStr(p("Descricao")), CDec(p("ValorPago")))))
+            Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+            Assert.Null(New Global.Mireria.DataManager.Controle.ControleMesa(conexao).BuscarById(numero))
+            Assert.Empty(New Global.Mireria.DataManager.Controle.ControleMesaAdiantamento(conexao).BuscarByWhere($"PedidoID = {numero}"))
+        Finally
+            EncerrarNFCe(sefaz)
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A device's cash short of the bill (10,00 of 17,50): the table stays open, the payment kept as
+    ''' its advance, and the rest asked of the device.
+    ''' </summary>
+    <Fact>
+    Public Sub PagamentoAbaixoDaContaNoDispositivoFicaComoAdiantamentoDaMesa()
+        PrepararCaixa()
+        Dim operador = LogarOperador()
+        Dim numero = MesaDeDoisItens(operador)
+        Try
+            Dim recebidos = PagarMesaNoDispositivo(numero, operador, 10D)
+
+            Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+            Assert.NotNull(New Global.Mireria.DataManager.Controle.ControleMesa(conexao).BuscarById(numero))
+            Assert.Equal({("ESPÉCIE", 10D)}, New Global.Mireria.DataManager.Controle.ControleMesaAdiantamento(conexao).BuscarByWhere($"PedidoID = {numero}").Select(Function(a) (a.Descricao, CDec(a.ValorPago))))
+            Assert.Equal({17.5D, 7.5D}, recebidos.Where(Function(c) c.comando_tipo = CStr(CInt(ComandoTipo.mesa_solicitar_pagamento))).Select(Function(c) c.parametros.total))
+        Finally
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
 End Class

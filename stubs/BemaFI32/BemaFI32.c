@@ -7,7 +7,6 @@
  * [Sistema] section of BemaFI32.ini beside this library. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
-#include <ctype.h>
 #include <libgen.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -17,8 +16,6 @@
 
 static int st1, st2, st3;
 static time_t momento_z;  /* when the last reduction Z was made (0: none yet) */
-/* the rate table the printer is programmed with, 4-digit percentages in positions 01, 02, ... */
-static const char aliquotas_programadas[] = "1800,1200,0700";
 
 static int retorno(int r)
 {
@@ -252,23 +249,18 @@ int Bematech_FI_MarcaModeloTipoImpressoraMFD(char *marca, char *modelo, char *ti
     return ligada();
 }
 int Bematech_FI_VersaoFirmwareMFD(char *b) { ecf_copiar(b, "010000"); return ligada(); }
-int Bematech_FI_RetornoAliquotas(char *b) { ecf_copiar(b, aliquotas_programadas); return ligada(); }
+int Bematech_FI_RetornoAliquotas(char *b) { ecf_copiar(b, ecf_aliquotas); return ligada(); }
 
-/* the last Z's taxed sales by 4-digit rate: the programmed table's positions first, then any other
- * rate sold; an item sold under a position ("01", "T01") counts under that position's rate */
+/* the last Z's taxed sales by 4-digit rate (ecf_aliquota): the programmed table's positions first,
+ * then any other rate sold */
 static int vendas_por_aliquota(char aliquota[][5], long long total[])
 {
-    int n = 0, programadas;
-    for (const char *p = aliquotas_programadas; *p; p += p[4] ? 5 : 4) { snprintf(aliquota[n], 5, "%.4s", p); total[n++] = 0; }
-    programadas = n;
+    int n = 0;
+    for (const char *p = ecf_aliquotas; *p; p += p[4] ? 5 : 4) { snprintf(aliquota[n], 5, "%.4s", p); total[n++] = 0; }
     for (int k = 0; k < ecf.ultima_z.aliquotas; k++) {
         char d[5];
-        int m = 0, j = 0;
-        for (const char *a = ecf.ultima_z.aliquota[k]; *a && m < 4; a++) if (isdigit((unsigned char)*a)) d[m++] = *a;
-        d[m] = 0;
-        if (!m) continue;
-        if (m <= 2 && atoi(d) >= 1 && atoi(d) <= programadas) strcpy(d, aliquota[atoi(d) - 1]);
-        else snprintf(d, sizeof d, "%04d", atoi(d));
+        int j = 0;
+        ecf_aliquota(ecf.ultima_z.aliquota[k], d);
         while (j < n && strcmp(aliquota[j], d)) j++;
         if (j == n) { if (n == 16) continue; strcpy(aliquota[n], d); total[n++] = 0; }
         total[j] += ecf.ultima_z.tributado[k];

@@ -5,7 +5,6 @@
  * reads them: 1 done, 0 printer off, -27 refused with the reason as ST3 of ECF_RetornoImpressoraMFD.
  * The counters and dates the closing reads (COO, CCF, clock, movement date) answer from the same state,
  * and the last reduction's data (DadosReducaoZ) from its ultima_z. */
-#include <ctype.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -93,23 +92,6 @@ int ECF_RetornoImpressoraMFD(int *ack, int *st1, int *st2, int *s3)
 }
 
 /* ---- the last reduction (EcfEstado's ultima_z; zeros before the first Z) ---- */
-/* the rates programmed in the printer, index 01, 02, 03 */
-static const char aliquotas[][5] = { "1800", "1200", "0700" };
-
-/* the rate ("1800") an item was sold under: "01" … by index in the table (also "T01", or the Epson
- * driver's "Ta": the coupon state is the one printer of the process), "1800" or "T1800" by rate;
- * anything else as sold */
-static void codigo_aliquota(const char *nome, char *codigo)
-{
-    const char *d = nome + (toupper((unsigned char)nome[0]) == 'T');
-    size_t n = strlen(d);
-    int indice = 0;
-    if (n == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
-    else if (n && n <= 2 && strspn(d, "0123456789") == n) indice = atoi(d);
-    if (indice >= 1 && indice <= (int)(sizeof aliquotas / sizeof aliquotas[0])) strcpy(codigo, aliquotas[indice - 1]);
-    else snprintf(codigo, 5, "%.4s", n == 4 ? d : nome);
-}
-
 static char *centavos(char *b, long long milesimos, int digitos)
 {
     snprintf(b, 40, "%0*lld", digitos, milesimos / 10);
@@ -142,11 +124,11 @@ int ECF_DadosUltimaReducaoMFD(char *b)
     char codigos[20][5], valores[20 * 16 + 1] = "", lista[20 * 4 + 5] = "", t[1300] = "", n[40];
     long long totais[20] = {0};
     int k = 0;
-    for (; k < (int)(sizeof aliquotas / sizeof aliquotas[0]); k++) strcpy(codigos[k], aliquotas[k]);
+    for (const char *p = ecf_aliquotas; *p; p += p[4] ? 5 : 4) snprintf(codigos[k++], 5, "%.4s", p);
     for (int a = 0; a < z->aliquotas; a++) {
         char codigo[5];
         int i = 0;
-        codigo_aliquota(z->aliquota[a], codigo);
+        ecf_aliquota(z->aliquota[a], codigo);
         while (i < k && strcmp(codigos[i], codigo)) i++;
         if (i == k) { if (k == 20) continue; strcpy(codigos[k++], codigo); }
         totais[i] += z->tributado[a];

@@ -6,7 +6,6 @@
  * three-digit code of Daruma_FI_RetornaErroExtendido. Buffers the library fills are preset by the
  * caller to their length. Files (readings, MFD, ATO COTEPE, Sintegra) go to the folder the
  * registry key "Path" (Daruma_Registry_AlteraRegistry) or Daruma_Registry_SintegraPath names. */
-#include <ctype.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -197,8 +196,7 @@ int Daruma_FI_CGC_IE(char *cgc, char *ie) { ecf_copiar(cgc, "00.000.000/0001-91"
 int Daruma_FI_DataHoraImpressora(char *d, char *h) { data_hora(d, "%d%m%y"); data_hora(h, "%H%M%S"); return ligada(); }
 int Daruma_FI_DataHoraReducao(char *d, char *h) { data_hora(d, "%d%m%y"); data_hora(h, "%H%M%S"); return ligada(); }
 int Daruma_FI_DataMovimento(char *d) { data_hora(d, "%d%m%y"); return ligada(); }
-static const char tabela_aliquotas[] = "1800,1200,0700"; /* indices 01, 02, 03 */
-int Daruma_FI_RetornoAliquotas(char *b) { ecf_copiar(b, tabela_aliquotas); return ligada(); }
+int Daruma_FI_RetornoAliquotas(char *b) { ecf_copiar(b, ecf_aliquotas); return ligada(); }
 int Daruma_FI_VersaoFirmware(char *b) { ecf_copiar(b, "0100"); return ligada(); }
 int Daruma_FIMFD_RetornaInformacao(const char *indice, char *b)
 {
@@ -237,19 +235,11 @@ int Daruma_FIMFD_RetornaInformacao(const char *indice, char *b)
         for (size_t c = 0; c < sizeof campos / sizeof campos[0]; c++) {
             snprintf(n, sizeof n, "%014lld", campos[c].valor / 10); memcpy(t + campos[c].posicao, n, 14);
         }
-        for (const char *p = tabela_aliquotas; *p; p += p[4] ? 5 : 4) snprintf(codigos[k++], 5, "%.4s", p);
-        const int programadas = k;
+        for (const char *p = ecf_aliquotas; *p; p += p[4] ? 5 : 4) snprintf(codigos[k++], 5, "%.4s", p);
         for (int a = 0; a < z->aliquotas; a++) {
-            /* "01" … by index in the table (also "T01", or the Epson driver's "Ta": the coupon state is
-             * the one printer of the process), "1800" or "T1800" by rate; anything else as sold */
-            const char *nome = z->aliquota[a], *d = nome + (toupper((unsigned char)nome[0]) == 'T');
-            size_t tamanho = strlen(d);
-            int indice = 0, i = 0;
+            int i = 0;
             char codigo[5];
-            if (tamanho == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
-            else if (tamanho && tamanho <= 2 && strspn(d, "0123456789") == tamanho) indice = atoi(d);
-            if (indice >= 1 && indice <= programadas) snprintf(codigo, 5, "%s", codigos[indice - 1]);
-            else snprintf(codigo, 5, "%.4s", tamanho == 4 ? d : nome);
+            ecf_aliquota(z->aliquota[a], codigo);
             while (i < k && strcmp(codigos[i], codigo)) i++;
             if (i == k) { if (k == 16) continue; strcpy(codigos[k++], codigo); }
             totais[i] += z->tributado[a];

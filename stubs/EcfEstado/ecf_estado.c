@@ -10,6 +10,21 @@
 #include "ecf_estado.h"
 
 EcfEstado ecf;
+const char ecf_aliquotas[] = "1800,1200,0700";
+
+/* the 4-digit rate an item was sold under: a position of ecf_aliquotas as most drivers name it ("01",
+ * "T01") or as Epson's does ("a", "Ta"), since the coupon state is the one printer of the process;
+ * a rate as such ("1800", "T1800"); any other name cut to 4 characters */
+void ecf_aliquota(const char *nome, char codigo[5])
+{
+    const char *d = nome + (toupper((unsigned char)nome[0]) == 'T');
+    size_t n = strlen(d);
+    int indice = 0;
+    if (n == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
+    else if (n && n <= 2 && strspn(d, "0123456789") == n) indice = atoi(d);
+    if (indice >= 1 && 5 * (indice - 1) < (int)strlen(ecf_aliquotas)) snprintf(codigo, 5, "%.4s", ecf_aliquotas + 5 * (indice - 1));
+    else snprintf(codigo, 5, "%.4s", n == 4 ? d : nome);
+}
 
 int ecf_ligada(void)
 {

@@ -45,11 +45,13 @@ typedef struct {
 } EcfEstado;
 
 extern EcfEstado ecf;
+extern const char ecf_aliquotas[];          /* the rates programmed in the printer, "1800,1200,0700": positions 01, 02, 03 */
 
 int ecf_ligada(void);                       /* 0 while ECF_STANDIN_DESLIGADA is set (not "0") */
 void ecf_registrar(const char *fmt, ...);   /* one line appended to $ECF_STANDIN_ARQUIVO */
 long long ecf_valor(const char *texto, int casas); /* "12,34", "12.34", or digits with casas implied decimals */
 long long ecf_subtotal(void);               /* items - discount + surcharge */
+void ecf_aliquota(const char *nome, char codigo[5]); /* the 4-digit rate ("1800") an item's rate name stands for */
 void ecf_copiar(char *buffer, const char *texto);  /* into a caller's preset buffer, never past its length */
 void ecf_numero(char *buffer, long long valor, int digitos);
 void ecf_agora(char *buffer, const char *formato);  /* the printer's clock, strftime's formato */

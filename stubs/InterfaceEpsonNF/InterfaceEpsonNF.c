@@ -13,7 +13,6 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <time.h>
-#include <ctype.h>
 #include "../EcfEstado/ecf_estado.h"
 
 static int porta = -1;
@@ -205,20 +204,12 @@ int EPSON_Obter_Dados_Jornada(char *b)
     memcpy(b, t, 68);
     return ok();
 }
-/* the table's totalizer ("T1800") of the rate an item was sold under: "Ta", "Tb" … (as the driver
- * sends 01 and 02) or "03", "T03" … by index, "1800" or "T1800" by rate (the other drivers' names: the
- * coupon state is the one printer of the process); a name the table does not hold stays as sold */
+/* the table's totalizer ("T1800") of the rate an item was sold under (ecf_aliquota) */
 static void tipo_aliquota(const char *nome, char *tipo)
 {
-    const char *d = nome + (toupper((unsigned char)nome[0]) == 'T');
-    size_t n = strlen(d);
-    int indice = 0;
-    if (n == 1 && islower((unsigned char)*d)) indice = *d - 'a' + 1;
-    else if (n && strspn(d, "0123456789") == n && n <= 2) indice = atoi(d);
-    else if (n == 4 && strspn(d, "0123456789") == n) { snprintf(tipo, 6, "T%s", d); return; }
-    for (const char *p = tabela_aliquotas; indice && *p; p += 8)
-        if (atoi((char[]){p[0], p[1], 0}) == indice) { snprintf(tipo, 6, "%.5s", p + 2); return; }
-    snprintf(tipo, 6, "%.5s", nome);
+    char codigo[5];
+    ecf_aliquota(nome, codigo);
+    snprintf(tipo, 6, "T%s", codigo);
 }
 /* an amount in centavos, zero-padded to largura digits */
 static void valor(char *t, int posicao, int largura, long long milesimos)

@@ -32,8 +32,8 @@ Namespace Util
                     $"numeroccf<>'{String.Empty}' AND numerocupomfiscal {"IS NOT NULL"} AND LojaOrigem='{Replace(CStr(Sessao.VendedorLogado.Loja), "'", "''")}' AND id={id} "
 
                 ' r04 is one instance filled inside the loop and inserted once after it. When
-                ' several orders match, the last one's values are saved. When none match, an
-                ' unfilled R04 is still inserted.
+                ' several orders match, the last one's values are saved. When none match, r04
+                ' has no Tipo, so its save below fails and is only logged.
                 For Each pedido As Pedido In controlePedido.BuscarByWhereComDependencias(whereSql, False)
 
                     Dim coa As Double
@@ -323,13 +323,18 @@ Namespace Util
             Dim campos = System.Text.RegularExpressions.Regex.Matches(GetExprComparacaoR(tipo), "\[(\w+)\]").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value).Where(Function(campo) campo <> "Dados")
             cmd = driver.CreateCommand()
             cmd.CommandText = "INSERT INTO PAFECF_MD5 (R, ID, Dados, NumeroFabricacaoOriginal) VALUES (@R, @ID, @Dados, @NumeroFabricacaoOriginal)"
-            For Each valor In New Dictionary(Of String, Object) From {{"@R", tipo}, {"@ID", id}, {"@Dados", String.Concat(campos.Select(Function(campo) CallByName(registro, campo, CallType.Get)))}, {"@NumeroFabricacaoOriginal", MireriaConfig.PAF_ECF_NumeroFabricacao}}
+            AdicionarParametros(cmd, New Dictionary(Of String, Object) From {{"@R", tipo}, {"@ID", id}, {"@Dados", String.Concat(campos.Select(Function(campo) CallByName(registro, campo, CallType.Get)))}, {"@NumeroFabricacaoOriginal", MireriaConfig.PAF_ECF_NumeroFabricacao}})
+            driver.ExecuteNoQuery(cmd)
+        End Sub
+
+        ''' <summary>Each name (e.g. "@coo") and its value as a parameter of cmd.</summary>
+        Private Shared Sub AdicionarParametros(cmd As IDbCommand, valores As Dictionary(Of String, Object))
+            For Each valor In valores
                 Dim p = cmd.CreateParameter()
                 p.ParameterName = valor.Key
                 p.Value = valor.Value
                 cmd.Parameters.Add(p)
             Next
-            driver.ExecuteNoQuery(cmd)
         End Sub
 
         Public Function GerarArquivoRegistroPAFECF(ecf As String, dataInicial As Date, dataFinal As String) As String

@@ -63,12 +63,7 @@ Namespace Util
         For Each tabela In {"PAFECF_R04", "PAFECF_R05"}
             Dim cmd = driver.CreateCommand()
             cmd.CommandText = $"UPDATE {tabela} SET IndicadorCancelamento = 'S' WHERE COO = @coo AND NumeroFabricacao = @serie"
-            For Each valor In {New KeyValuePair(Of String, Object)("@coo", coo), New KeyValuePair(Of String, Object)("@serie", serieECF)}
-                Dim p = cmd.CreateParameter()
-                p.ParameterName = valor.Key
-                p.Value = valor.Value
-                cmd.Parameters.Add(p)
-            Next
+            AdicionarParametros(cmd, New Dictionary(Of String, Object) From {{"@coo", coo}, {"@serie", serieECF}})
             driver.ExecuteNoQuery(cmd)
         Next
     End Sub

@@ -141,7 +141,7 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' The till in PAF-ECF mode on the Bematech with its identity as a technician writes it; answers
-    ''' the folder the PAF-ECF files go to. The totalizer of tax F is the one an item's R05 takes.
+    ''' the folder the PAF-ECF files go to. The schema's totalizer of tax F is the one an item's R05 takes.
     ''' </summary>
     Private Function PrepararPaf() As String
         PrepararVenda()
@@ -157,9 +157,6 @@ Partial Public Class InicioTests
         MireriaConfig.PAF_ECF_SW_Versao = "01.00.02"
         MireriaConfig.PAF_ECF_SW_Data = New Date(2026, 1, 2)
         MireriaConfig.PAF_ECF_SW_Hora = New Date(2026, 1, 2, 10, 30, 0)
-        If Consultar("SELECT * FROM PAF_TotalizadorST WHERE Tributacao = @valor", "F").Rows.Count = 0 Then
-            Consultar("INSERT INTO PAF_TotalizadorST (CodigoMireria, CodigoCancelado, CodigoSPED, Tributacao) VALUES ('F', 'Can-T', 'F1', @valor)", "F")
-        End If
         Return MireriaConfig.PAF_PastaDemaisArquivos
     End Function
 

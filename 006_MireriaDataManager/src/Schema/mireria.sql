@@ -1417,6 +1417,8 @@ CREATE TABLE IF NOT EXISTS `PAF_TotalizadorST` (
   `ID` int(11) NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 );
+-- Its one row: substitution (F) items, code F1, cancelled Can-T.
+INSERT IGNORE INTO `PAF_TotalizadorST` (`ID`, `CodigoMireria`, `CodigoCancelado`, `CodigoSPED`, `Tributacao`) VALUES (1, 'F', 'Can-T', 'F1', 'F');
 CREATE FUNCTION IF NOT EXISTS `IIf`(condicao BOOLEAN, verdadeiro TEXT, falso TEXT) RETURNS TEXT DETERMINISTIC RETURN IF(condicao, verdadeiro, falso);
 CREATE TABLE IF NOT EXISTS `A_CAIXA_RESTAURANTE_GRUPO_FAMILIA` (
   `ID` int(11) NOT NULL AUTO_INCREMENT,

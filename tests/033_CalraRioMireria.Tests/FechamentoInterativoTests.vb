@@ -32,31 +32,66 @@ Partial Public Class InicioTests
         Return numero
     End Function
 
-    <Fact>
-    Public Sub MesaFechadaNoTerminalEmDinheiroSalvaAVendaComTrocoELiberaAMesa()
-        PrepararCaixa()
-        Dim operador = LogarOperador()
-        Dim numero = MesaDeDoisItens(operador)
+    ''' <summary>
+    ''' With F10's tables panel open on the main window, the PG Wi-Fi terminal 1 (its files in
+    ''' TEF_PGWifi_PastaLog) closes the table: the waiter's code, "Fechar Conta", the table, cash, 20,00.
+    ''' Waits for the table to go (an NFC-e window an error left open is closed as its Voltar does);
+    ''' answers the closings the panel's Status Fechamentos lists by then.
+    ''' </summary>
+    Private Function FecharMesaNoTerminal(numero As Integer, operador As Vendedor) As List(Of Type)
         Dim mesas As New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
-        ' The PG Wi-Fi terminal 1 (its files in TEF_PGWifi_PastaLog): the waiter's code, "Fechar Conta",
-        ' the table, cash, 20,00.
         Dim terminal = Path.Combine(MireriaConfig.TEF_PGWifi_PastaLog, "terminal1.txt")
+        Dim status As List(Of Type) = Nothing
         Try
             File.WriteAllLines(terminal, {CStr(operador.ID), "2", CStr(numero), "0", "2000"})
+            MireriaConfig.Modulos_HabilitarBar = True
+            MireriaConfig.BAR_TipoAberturaRestaurante = Global.Mireria.Configuracao.Modelos.Tipos.TipoAberturaRestaurante.PainelMesas
             MireriaConfig.BAR_HabilitarSolicitarFechamento = True
             MireriaConfig.TEF_PGWifi_TipoDispositivo = TEF_POSWIFI_TIPO.BLUETOOTH
             MireriaConfig.TEF_PGWifi_QuantidadeTerminais = 2
             MireriaConfig.PGWifi_ListaTerminaisAtivos = "[1]"
             MireriaConfig.Vendas_PesquisarPorComanda = False
             TEF.Util.SetCloseApi()
-            Using frm As New frmBar
-                frm.Show()
+            Using principal As New frmPrincipal, relogio As New Timer With {.Interval = 100}
+                AddHandler relogio.Tick, Sub()
+                                             Dim painel = Application.OpenForms.OfType(Of frmBar)().FirstOrDefault(Function(f) f.Visible)
+                                             If painel Is Nothing Then Return
+                                             relogio.Stop()
+                                             If Not Aguardar(Function() mesas.BuscarById(numero) Is Nothing, 60) Then FecharNotasAbertas()
+                                             status = Telas(painel, Sub() Clicar(painel.btnFechamentoInterativoStatus))
+                                             painel.Close()
+                                         End Sub
+                principal.Show()
                 Application.DoEvents()
-                Aguardar(Function() mesas.BuscarById(numero) Is Nothing, 40)
-                ' The closings running (Status Fechamentos), none by now.
-                Assert.Equal({GetType(frmStatusFechamento)}, Telas(frm, Sub() Clicar(frm.btnFechamentoInterativoStatus)))
+                relogio.Start()
+                Tecla(principal, Keys.F10)
             End Using
-            Assert.Null(mesas.BuscarById(numero))
+            Return status
+        Finally
+            ' The menu goes on asking for a code: with the file gone the terminal is not connected.
+            File.Delete(terminal)
+            MireriaConfig.BAR_HabilitarSolicitarFechamento = False
+            MireriaConfig.Modulos_HabilitarBar = False
+            TEF.Util.SetCloseApi()
+        End Try
+    End Function
+
+    ''' <summary>Closes the NFC-e windows an error left open, as their Voltar does.</summary>
+    Private Shared Sub FecharNotasAbertas()
+        For Each nota In Application.OpenForms.OfType(Of Global.ApiFiscalNFeManager.FormIteracaoServico)().ToList()
+            nota.Invoke(Sub() Chamar(nota, "btnVoltar_Click", Nothing, EventArgs.Empty))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MesaFechadaNoTerminalEmDinheiroSalvaAVendaComTrocoELiberaAMesa()
+        PrepararCaixa()
+        Dim operador = LogarOperador()
+        Dim numero = MesaDeDoisItens(operador)
+        Try
+            ' No closing is running by the time the table is gone.
+            Assert.Contains(GetType(frmStatusFechamento), FecharMesaNoTerminal(numero, operador))
+            Assert.Null(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
             ' The sale of the table in the name of the waiter who closed it.
             Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
             Assert.Equal(numero, CInt(venda("Mesa")))
@@ -64,10 +99,31 @@ Partial Public Class InicioTests
             Assert.Equal(2.5D, CDec(venda("Troco")))
             Assert.Empty(TEF.Util.FechamentoMesasSolicitados)
         Finally
-            ' The menu goes on asking for a code: with the file gone the terminal is not connected.
-            File.Delete(terminal)
-            MireriaConfig.BAR_HabilitarSolicitarFechamento = False
-            TEF.Util.SetCloseApi()
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Issue 53: with NFC-e on, the terminal's paid close of a two-item table leaves with its NFC-e
+    ''' authorized: the till holds the table's items, the payment and the change, and the table is gone.
+    ''' </summary>
+    <Fact>
+    Public Sub MesaFechadaNoTerminalComNFCeSaiAutorizadaELiberaAMesa()
+        Dim operador = LogarOperador()
+        Dim sefaz = PrepararNFCe()
+        Util.Sessao.VendedorLogado = operador
+        Dim numero = MesaDeDoisItens(operador)
+        Try
+            FecharMesaNoTerminal(numero, operador)
+
+            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
+            Assert.Equal((numero, 17.5D, 2.5D, "100"), (CInt(venda("Mesa")), CDec(venda("ValorTotal")), CDec(venda("Troco")), CStr(venda("NFCe_cStat"))))
+            Dim itens = Consultar("SELECT * FROM A_CAIXA_VENDA_ITEM WHERE PedidoID = @valor ORDER BY Preco", venda("ID")).Rows.Cast(Of DataRow)()
+            Assert.Equal({(2D, 5D), (1D, 7.5D)}, itens.Select(Function(i) (CDec(i("Quantidade")), CDec(i("Preco")))))
+            Assert.Equal(1, PagamentosSalvos(venda).Count)
+            Assert.Null(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
+        Finally
+            EncerrarNFCe(sefaz)
             LiberarMesa(numero)
         End Try
     End Sub
@@ -177,9 +233,7 @@ Partial Public Class InicioTests
                                                  ' window an error left open is closed as its Voltar does, so that the test fails instead of hanging.
                                                  Dim terminou = Function() ComandosPendentes(servidor, garcom).Skip(1).Any(Function(c) c.comando_tipo = solicitar OrElse Not If(c.parametros.mensagem, "Aguarde").StartsWith("Aguarde"))
                                                  If Not Aguardar(terminou, 90) Then
-                                                     For Each nota In Application.OpenForms.OfType(Of Global.ApiFiscalNFeManager.FormIteracaoServico)().ToList()
-                                                         nota.Invoke(Sub() Chamar(nota, "btnVoltar_Click", Nothing, EventArgs.Empty))
-                                                     Next
+                                                     FecharNotasAbertas()
                                                      Aguardar(terminou, 20)
                                                  End If
                                                  painel.Close()

@@ -29,6 +29,7 @@ Namespace Bar.Fechamento
                 If mImprimirConferencia Then ImprimirConferencia(mesa)
 
                 Dim pedido = Conversao.MesaToPedido(mesa, Sessao.EmpresaLogada, Nothing, True, True, 0)
+                Bar.Util.Util_RotinasBar.CompletarItensPedido(pedido)
                 ' The conversion leaves the sale's sums at 0: the items' (the service fee in them), the discount apart.
                 pedido.ValorProd = pedido.Itens.Sum(Function(i) i.Quantidade * i.Preco) : pedido.ValorSubTotal = pedido.ValorProd : pedido.ValorTotal = pedido.ValorProd
                 pedido.Chave = Guid.NewGuid.ToString()

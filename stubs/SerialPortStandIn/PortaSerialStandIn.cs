@@ -2,8 +2,9 @@
 // symbolic link with the port's name (e.g. "COM7", in the current directory, where Mono's
 // SerialPort and the printer-library stand-ins open a bare port name) on the slave end, so the
 // program's own SerialPort code runs unchanged. Everything the program writes to the port is
-// read from the master end and kept; Recebido returns it. Dispose removes the link, so the port
-// is then gone (a printer that is switched off).
+// read from the master end and kept; Recebido returns it. A device that answers (stubs/Balanca's
+// scale) sets Resposta. Dispose removes the link, so the port is then gone (a printer that is
+// switched off).
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -20,6 +21,7 @@ namespace SerialPortStandIn
         [DllImport("libc", SetLastError = true)] static extern IntPtr ptsname(int fd);
         [DllImport("libc", SetLastError = true)] static extern int open(string path, int flags);
         [DllImport("libc", SetLastError = true)] static extern IntPtr read(int fd, byte[] buf, IntPtr count);
+        [DllImport("libc", SetLastError = true)] static extern IntPtr write(int fd, byte[] buf, IntPtr count);
         [DllImport("libc", SetLastError = true)] static extern int close(int fd);
         [DllImport("libc", SetLastError = true)] static extern int symlink(string alvo, string link);
         [DllImport("libc", SetLastError = true)] static extern int unlink(string caminho);
@@ -39,6 +41,8 @@ namespace SerialPortStandIn
         public string NomePorta { get; }
         /// <summary>The pseudo-terminal the port name points at.</summary>
         public string Dispositivo { get; }
+        /// <summary>Given each byte the program writes; the bytes it returns (if any) are sent back to the program.</summary>
+        public Func<byte, byte[]> Resposta { get; set; }
 
         public PortaSerialStandIn(string nomePorta)
         {
@@ -67,6 +71,11 @@ namespace SerialPortStandIn
                 long n = (long)read(master, buffer, (IntPtr)buffer.Length);
                 if (n <= 0) { if (fechado) break; Thread.Sleep(10); continue; }
                 lock (recebido) for (int i = 0; i < n; i++) recebido.Add(buffer[i]);
+                for (int i = 0; i < n && Resposta != null; i++)
+                {
+                    var resposta = Resposta(buffer[i]);
+                    if (resposta != null) write(master, resposta, (IntPtr)resposta.Length);
+                }
             }
         }
 

@@ -116,11 +116,11 @@ Public Class ECF
     End Property
 
     ''' <summary>
-    ''' Weight on the scale of the settings (Balanca_Porta, Balanca_BaudRate), in kg: the scale
-    ''' answers an ENQ with its reading in grams, ended by ETX.
+    ''' Weight on the scale of the settings (Balanca_Porta, at the speed of the Balanca_BaudRate
+    ''' code), in kg: the scale answers an ENQ with its reading in grams, ended by ETX.
     ''' </summary>
     Public Function GetPesoBalanca() As Decimal
-        Using porta As New IO.Ports.SerialPort(MireriaConfig.Balanca_Porta, MireriaConfig.Balanca_BaudRate)
+        Using porta As New IO.Ports.SerialPort(MireriaConfig.Balanca_Porta, Formatacao.ConverterBaudRate(MireriaConfig.Balanca_BaudRate))
             porta.ReadTimeout = 3000
             porta.Open()
             porta.Write(Chr(5))

@@ -1,8 +1,13 @@
 /*
  * Stand-in for the SAT CF-e fiscal device and its driver library (the 14 standard SAT library
- * functions), which can't be had here. Built as libSAT.so (023's SAT_DLL_Emulador32, "SAT.dll")
- * and libdllsat.so (SAT_DLL_Dimep32 / SAT_DLL_Elgin32, "dllsat.dll"); Mono maps the DllImport
- * names to these files beside the assembly. It keeps one device in memory: activation code
+ * functions), which can't be had here, and for the MF-e (Ceara) device's libraries. Built once and
+ * copied under each library name 023's adapters load (Mono maps "X.dll" to libX.so beside the
+ * assembly): libSAT.so (SAT_DLL_Emulador32), libdllsat.so (Dimep/Elgin), libBemaSAT.so,
+ * libdllsatcontrolid.so, libdllsatepson32.so, libdllsattanca32.so, libIntegrador.so (MFE_DLL_Elgin32)
+ * and libmfe.so (MFE_DLL_ConexaoDireta). The MF-e names (AtivarMFe, ConsultarMFe, BloquearMFe,
+ * DesbloquearMFe, AtualizarSoftwareMFe) are other entry points onto the same functions; the
+ * integrator's EnviarDadosVenda passes a fourth argument (the document number) that is not read.
+ * Each library file keeps one device in memory: activation code
  * (SAT_STANDIN_CODIGO_ATIVACAO, default 00000000), the last sale, a CF-e counter, the network
  * settings and a log. Replies are the pipe-separated text SATComunicacaoController reads. A sale
  * is checked (activation code, items, rounding rule, totals, payments) and answered with a CF-e
@@ -647,3 +652,11 @@ const char *TrocarCodigoDeAtivacao(int sessao, const char *cod, int opcao, const
     pthread_mutex_unlock(&trava);
     return r;
 }
+
+/* ---- the MF-e libraries' names for the same functions ---- */
+
+const char *AtivarMFe(int sessao, int sub, const char *cod, const char *cnpj, int uf) __attribute__((alias("AtivarSAT")));
+const char *ConsultarMFe(int sessao) __attribute__((alias("ConsultarSAT")));
+const char *BloquearMFe(int sessao, const char *cod) __attribute__((alias("BloquearSAT")));
+const char *DesbloquearMFe(int sessao, const char *cod) __attribute__((alias("DesbloquearSAT")));
+const char *AtualizarSoftwareMFe(int sessao, const char *cod) __attribute__((alias("AtualizarSoftwareSAT")));

@@ -3,8 +3,10 @@
  * and the printed lines come from ../EcfEstado (written to $ECF_STANDIN_ARQUIVO;
  * ECF_STANDIN_DESLIGADA=1 turns the printer off). Return codes as the driver's ProcessarRetorno
  * reads them: 1 done, 0 printer off, -27 refused with the reason as ST3 of ECF_RetornoImpressoraMFD.
- * The counters and dates the closing reads (COO, CCF, clock, movement date) answer from the same state,
- * and the last reduction's data (DadosReducaoZ) from its ultima_z. */
+ * The counters, dates, user and printer data, rates and totals answer from the same state in the
+ * layouts the driver cuts, the last reduction's data (DadosReducaoZ) from its ultima_z; reports and
+ * non-fiscal receipts open, print and close against it; readings sent to the computer go to
+ * retorno.txt in the folder ECF_Registry_Path names, downloads to the file the driver names. */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -22,7 +24,21 @@ static int retorno(int r)
     return r == ECF_OK ? 1 : -27;
 }
 static int ligada(void) { return retorno(ecf_ligada() ? ECF_OK : ECF_DESLIGADA); }
+/* answers into the driver's preset buffer: a number of so many digits, a text filling the buffer with
+ * blanks (the driver reads the whole buffer back), a flag "1" or "0" */
+static int numero(char *b, long long valor, int digitos) { ecf_numero(b, valor, digitos); return ligada(); }
+static int copia(char *b, const char *texto)
+{
+    char t[1024];
+    snprintf(t, sizeof t, "%-*s", (int)strlen(b), texto);
+    ecf_copiar(b, t);
+    return ligada();
+}
+static int sinal(char *b, int valor) { return copia(b, valor ? "1" : "0"); }
 static char descricao[256];
+/* the printer and its user */
+static const char serie[] = "SW000000000000000001", marca[] = "SWEDA", modelo[] = "IF ST200", tipo_ecf[] = "ECF-IF", versao[] = "010000";
+enum { CAIXA = 1, USUARIO = 1 };
 
 int ECF_AbreCupom(const char *cpf) { return retorno(ecf_abrir_cupom(cpf)); }
 int ECF_AbreCupomMFD(const char *cpf, const char *nome, const char *end) { return retorno(ecf_abrir_cupom(cpf)); }
@@ -81,8 +97,8 @@ int ECF_ReducaoZ(const char *data, const char *hora) { return reducao_z(); }
 int ECF_FechamentoDoDia(void) { return reducao_z(); }
 int ECF_AcionaGaveta(void) { return retorno(ecf_gaveta()); }
 int ECF_AtivaDesativaCorteProximoMFD(void) { if (ecf_ligada()) ecf_registrar("CORTE"); return ligada(); }
-int ECF_NumeroCupom(char *b) { ecf_numero(b, ecf.coo, 6); return ligada(); }
-int ECF_ContadorCupomFiscalMFD(char *b) { ecf_numero(b, ecf.ccf, 6); return ligada(); }
+int ECF_NumeroCupom(char *b) { return numero(b, ecf.coo, 6); }
+int ECF_ContadorCupomFiscalMFD(char *b) { return numero(b, ecf.ccf, 6); }
 int ECF_DataHoraImpressora(char *data, char *hora) { ecf_agora(data, "%d%m%y"); ecf_agora(hora, "%H%M%S"); return ligada(); }
 int ECF_DataMovimento(char *data) { ecf_agora(data, "%d%m%y"); return ligada(); }
 int ECF_RetornoImpressoraMFD(int *ack, int *st1, int *st2, int *s3)
@@ -98,9 +114,9 @@ static char *centavos(char *b, long long milesimos, int digitos)
     return b;
 }
 
-int ECF_NumeroReducoes(char *b) { ecf_numero(b, ecf.crz, 4); return ligada(); }
-int ECF_NumeroIntervencoes(char *b) { ecf_numero(b, ecf.cro, 4); return ligada(); }
-int ECF_GrandeTotal(char *b) { ecf_numero(b, ecf.grande_total / 10, 18); return ligada(); }
+int ECF_NumeroReducoes(char *b) { return numero(b, ecf.crz, 4); }
+int ECF_NumeroIntervencoes(char *b) { return numero(b, ecf.cro, 4); }
+int ECF_GrandeTotal(char *b) { return numero(b, ecf.grande_total / 10, 18); }
 int ECF_DataHoraReducao(char *data, char *hora)
 {
     ecf_copiar(data, *data_z ? data_z : "000000");
@@ -166,4 +182,144 @@ int ECF_DadosReducaoMFD(const char *crz, char *b)
     }
     ecf_copiar(b, t);
     return 1;
+}
+
+/* ---- the port and the library's own settings (its registry: nothing the printer does) ---- */
+int ECF_AbrePortaSerial(void) { return ligada(); }
+int ECF_FechaPortaSerial(void) { return 1; }
+static char pasta[1024] = "."; /* where readings sent to the computer go, as retorno.txt */
+int ECF_Registry_Path(const char *caminho) { snprintf(pasta, sizeof pasta, "%s", caminho); return 1; }
+static const char *retorno_txt(void)
+{
+    static char n[1100];
+    snprintf(n, sizeof n, "%s/retorno.txt", pasta);
+    return n;
+}
+int ECF_Registry_AplMensagem1(const char *mensagem) { return 1; }
+int ECF_Registry_AplMensagem2(const char *mensagem) { return 1; }
+int ECF_LigaDesligaJanelas(const char *janelas, const char *resto) { return 1; }
+/* the stand-in makes no reduction Z by itself, whatever the setting */
+int ECF_CfgRedZAutomatico(const char *automatico) { return ligada(); }
+
+/* ---- the day and the documents open ---- */
+/* the day is open from its first document on until its Z; it never runs past its date, so no Z is pending */
+int ECF_VerificaDiaAberto(char *b) { return sinal(b, ecf.coo != ecf.ultima_z.coo); }
+int ECF_VerificaZPendente(char *b) { return sinal(b, 0); }
+int ECF_ReducoesRestantesMFD(char *b) { return numero(b, 9999 - ecf.crz, 4); }
+/* the day opened by its X reading, with a supply when valor is given */
+int ECF_AberturaDoDia(const char *valor, const char *forma)
+{
+    long long v = ecf_valor(valor, 2);
+    int r = ecf_leitura_x(NULL);
+    if (r == ECF_OK && v) r = ecf_movimento("SUPRIMENTO", forma, v);
+    return retorno(r);
+}
+int ECF_StatusCupomFiscal(char *b) { return sinal(b, ecf.cupom_aberto); }
+int ECF_StatusRelatorioGerencial(char *b) { return sinal(b, ecf.relatorio_aberto); }
+int ECF_StatusComprovanteNaoFiscalVinculado(char *b) { return sinal(b, ecf.vinculado_aberto); }
+/* "0": item amounts are rounded (as ecf_vender does), not truncated */
+int ECF_VerificaTruncamento(char *b) { return sinal(b, 0); }
+
+/* ---- items, rates ---- */
+int ECF_UltimoItemVendido(char *b) { return numero(b, ecf.itens, 4); }
+/* a surcharge (A) or discount (D) in centavos on an item of the open coupon; the driver signs a discount's amount */
+int ECF_AcrescimoDescontoItemMFD(const char *item, const char *ad, const char *tipo, const char *valor)
+{
+    long long v = llabs(ecf_valor(valor, 2));
+    return retorno(ecf_ajustar_item(atoi(item), *ad == 'D' ? -v : v));
+}
+int ECF_RetornoAliquotas(char *b) { return copia(b, ecf_aliquotas); }
+int ECF_ProgramaAliquota(const char *aliquota, int vinculo) { return retorno(ecf_programar_aliquota(aliquota, vinculo)); }
+
+/* ---- management reports and non-fiscal receipts ---- */
+int ECF_AbreRelatorioGerencial(void) { return retorno(ecf_abrir_relatorio("01")); }
+int ECF_EnviarTextoCNF(const char *texto) { return retorno(ecf_linha_relatorio(texto)); }
+int ECF_NomeiaRelatorioGerencialMFD(const char *indice, const char *nome) { return retorno(ecf_nomear(ecf.relatorio, atoi(indice), nome)); }
+/* the 31 reports in records of 21 characters: how many times each was opened in 4 digits, then its name */
+int ECF_VerificaRelatorioGerencialMFD(char *b)
+{
+    char t[31 * 21 + 1], *p = t;
+    for (int i = 1; i < ECF_NOMES; i++) p += sprintf(p, "%04d%-17.17s", ecf.cer[i] % 10000, ecf.relatorio[i]);
+    return copia(b, t);
+}
+int ECF_NomeiaTotalizadorNaoSujeitoIcms(int indice, const char *nome) { return retorno(ecf_nomear(ecf.totalizador, indice, nome)); }
+int ECF_AbreRecebimentoNaoFiscalMFD(const char *cpf, const char *nome, const char *end) { return retorno(ecf_abrir_comprovante()); }
+int ECF_EfetuaRecebimentoNaoFiscalMFD(const char *indice, const char *valor) { return retorno(ecf_receber(indice, ecf_valor(valor, 2))); }
+int ECF_EfetuaFormaPagamentoNaoFiscal(const char *forma, const char *valor, const char *texto) { return retorno(ecf_pagar(forma, ecf_valor(valor, 2))); }
+int ECF_FechaRecebimentoNaoFiscalMFD(const char *mensagem) { return retorno(ecf_fechar_comprovante(0)); }
+
+/* ---- counters and data ---- */
+int ECF_ContadorComprovantesCreditoMFD(char *b) { return numero(b, ecf.cdc, 4); }
+int ECF_ContadorRelatoriosGerenciaisMFD(char *b) { return numero(b, ecf.grg, 6); }
+int ECF_NumeroOperacoesNaoFiscais(char *b) { return numero(b, ecf.gnf, 6); }
+int ECF_NumeroCaixa(char *b) { return numero(b, CAIXA, 4); }
+int ECF_NumeroSubstituicoesProprietario(char *b) { return numero(b, USUARIO, 4); }
+int ECF_VendaBruta(char *b) { return numero(b, ecf.venda_bruta_dia / 10, 18); }
+int ECF_CNPJMFD(char *b) { return copia(b, ecf_cnpj); }
+int ECF_InscricaoEstadualMFD(char *b) { return copia(b, ecf_ie); }
+int ECF_NumeroSerieMFD(char *b) { return copia(b, serie); }
+int ECF_VersaoFirmwareMFD(char *b) { return copia(b, versao); }
+int ECF_MarcaModeloTipoImpressoraMFD(char *m, char *o, char *t) { copia(m, marca); copia(o, modelo); return copia(t, tipo_ecf); }
+/* the last document was printed as of the printer's clock, ddMMyy and hhmmss */
+int ECF_DataHoraUltimoDocumentoMFD(char *b) { ecf_agora(b, "%d%m%y%H%M%S"); return ligada(); }
+/* the user and the SB recorded as of the printer's clock; no additional fiscal memory */
+int ECF_DataHoraGravacaoUsuarioSWBasicoMFAdicional(char *usuario, char *sb, char *mf)
+{
+    ecf_agora(usuario, "%d/%m/%Y %H:%M:%S");
+    ecf_agora(sb, "%d/%m/%Y %H:%M:%S");
+    return copia(mf, " ");
+}
+
+/* ---- readings and downloads ---- */
+int ECF_LeituraXSerial(void) { return retorno(ecf_leitura_x(retorno_txt())); }
+static int memoria_fiscal(const char *inicio, const char *fim)
+{
+    if (ecf_ligada()) ecf_registrar("MEMORIA FISCAL %s %s", inicio, fim);
+    return ligada();
+}
+int ECF_LeituraMemoriaFiscalDataMFD(const char *inicio, const char *fim, const char *tipo) { return memoria_fiscal(inicio, fim); }
+int ECF_LeituraMemoriaFiscalReducaoMFD(const char *inicio, const char *fim, const char *tipo) { return memoria_fiscal(inicio, fim); }
+/* a file the driver names, with what the printer holds */
+static int baixar(const char *nome, const char *conteudo)
+{
+    if (!ecf_ligada()) return retorno(ECF_DESLIGADA);
+    int r = ecf_escrever(nome, 0, "%s COO=%06d CRZ=%06d GT=%lld", conteudo, ecf.coo, ecf.crz, ecf.grande_total / 10);
+    return retorno(r ? ECF_DOCUMENTO_ABERTO : ECF_OK);
+}
+int ECF_LeituraMemoriaFiscalSerialDataMFD(const char *inicio, const char *fim, const char *tipo) { return baixar(retorno_txt(), "MEMORIA FISCAL"); }
+int ECF_LeituraMemoriaFiscalSerialReducaoMFD(const char *inicio, const char *fim, const char *tipo) { return baixar(retorno_txt(), "MEMORIA FISCAL"); }
+int ECF_DownloadMF(const char *arquivo) { return baixar(arquivo, "MF"); }
+int ECF_DownloadMFD(const char *arquivo, const char *tipo, const char *inicio, const char *fim, const char *usuario) { return baixar(arquivo, "MFD"); }
+int ECF_ArquivoSintegra2004MFD(int relatorios, const char *arquivo, const char *mes, const char *ano, const char *mesf, const char *anof,
+                               const char *razao, const char *endereco, const char *numero, const char *complemento, const char *bairro,
+                               const char *cidade, const char *uf, const char *cep, const char *fone, const char *fax, const char *contato)
+{
+    return baixar(arquivo, "SINTEGRA");
+}
+/* the Ato COTEPE records of a period (dates ddMMyyyy) or of a COO range: E01 (the printer, with the
+ * command code at 112) and E02 (its user); then, from the fiscal memory (binario given), the last Z's
+ * E12 when in the period, or, from the MFD, the E14 of each coupon in it (its date yyyymmdd at 58) */
+int ECF_ReproduzirMemoriaFiscalMFD(const char *tipo, const char *inicio, const char *fim, const char *arquivo, const char *binario)
+{
+    char agora[] = "yyyymmddhhmmss", de[9], ate[9];
+    int por_data = strlen(inicio) == 8;
+    if (!ecf_ligada()) return retorno(ECF_DESLIGADA);
+    ecf_agora(agora, "%Y%m%d%H%M%S");
+    snprintf(de, sizeof de, "%.4s%.2s%.2s", inicio + 4, inicio + 2, inicio);
+    snprintf(ate, sizeof ate, "%.4s%.2s%.2s", fim + 4, fim + 2, fim);
+    if (ecf_escrever(arquivo, 0, "E01%-20s %-7s%-20s%-20s%-10s%s%03d%-14s%-3s", serie, tipo_ecf, marca, modelo, versao, agora, CAIXA, ecf_cnpj, ""))
+        return retorno(ECF_DOCUMENTO_ABERTO);
+    ecf_escrever(arquivo, 1, "E02%-20s %-20s%-14s%-14s%06d%018lld", serie, modelo, ecf_cnpj, ecf_ie, ecf.cro, ecf.grande_total / 10);
+    EcfTotais *z = &ecf.ultima_z;
+    if (binario && *binario) {
+        if (z->crz && (!por_data || (strcmp(z->data, de) >= 0 && strcmp(z->data, ate) <= 0)))
+            ecf_escrever(arquivo, 1, "E12%-20s %-20s%02d%06d%06d%06d%s%014lld", serie, modelo, USUARIO, z->crz, z->coo, z->cro, z->data, z->venda_bruta / 10);
+        return retorno(ECF_OK);
+    }
+    for (int k = 0; k < ecf.cupons; k++) {
+        EcfCupom *c = &ecf.cupom[k];
+        if (por_data ? strcmp(c->data, de) >= 0 && strcmp(c->data, ate) <= 0 : c->coo >= atoi(inicio) && c->coo <= atoi(fim))
+            ecf_escrever(arquivo, 1, "E14%-20s %-20s%02d%06d%06d%s%014lld", serie, modelo, USUARIO, c->ccf, c->coo, c->data, c->total / 10);
+    }
+    return retorno(ECF_OK);
 }

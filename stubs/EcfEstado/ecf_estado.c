@@ -9,8 +9,9 @@
 #include <time.h>
 #include "ecf_estado.h"
 
-EcfEstado ecf;
-const char ecf_aliquotas[] = "1800,1200,0700";
+EcfEstado ecf = { .relatorio = { [1] = "GERAL" } };
+char ecf_aliquotas[16 * 5] = "1800,1200,0700";
+const char ecf_cnpj[] = "00000000000191", ecf_ie[] = "ISENTO";
 
 /* the 4-digit rate an item was sold under: a position of ecf_aliquotas as most drivers name it ("01",
  * "T01") or as Epson's does ("a", "Ta"), since the coupon state is the one printer of the process;
@@ -32,18 +33,37 @@ int ecf_ligada(void)
     return !(v && *v && strcmp(v, "0") != 0);
 }
 
+/* one line into the file nome (its backslashes as slashes), ended by fim; -1 when it can't be opened */
+static int escrever(const char *nome, const char *modo, const char *fim, const char *fmt, va_list ap)
+{
+    char n[1024];
+    snprintf(n, sizeof n, "%s", nome);
+    for (char *p = n; *p; p++) if (*p == '\\') *p = '/';
+    FILE *f = fopen(n, modo);
+    if (!f) return -1;
+    vfprintf(f, fmt, ap);
+    fputs(fim, f);
+    fclose(f);
+    return 0;
+}
+
 void ecf_registrar(const char *fmt, ...)
 {
     const char *nome = getenv("ECF_STANDIN_ARQUIVO");
     if (!nome || !*nome) return;
-    FILE *f = fopen(nome, "a");
-    if (!f) return;
     va_list ap;
     va_start(ap, fmt);
-    vfprintf(f, fmt, ap);
+    escrever(nome, "a", "\n", fmt, ap);
     va_end(ap);
-    fputc('\n', f);
-    fclose(f);
+}
+
+int ecf_escrever(const char *arquivo, int acrescentar, const char *fmt, ...)
+{
+    va_list ap;
+    va_start(ap, fmt);
+    int r = escrever(arquivo, acrescentar ? "a" : "w", "\r\n", fmt, ap);
+    va_end(ap);
+    return r;
 }
 
 static const char *real(long long milesimos)
@@ -164,17 +184,35 @@ int ecf_vender(const char *codigo, const char *descricao, const char *aliquota, 
     return ECF_OK;
 }
 
-int ecf_cancelar_item(int numero)
+/* whether item *numero (0: the last, then set to its number) of the open coupon can still be changed */
+static int item_valido(int *numero)
 {
     if (!ecf_ligada()) return ECF_DESLIGADA;
     if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
     if (ecf.totalizado) return ECF_TOTALIZADO;
-    if (numero == 0) numero = ecf.itens;
-    if (numero < 1 || numero > ecf.itens || ecf.item_cancelado[numero]) return ECF_ITEM_INVALIDO;
+    if (*numero == 0) *numero = ecf.itens;
+    if (*numero < 1 || *numero > ecf.itens || ecf.item_cancelado[*numero]) return ECF_ITEM_INVALIDO;
+    return ECF_OK;
+}
+
+int ecf_cancelar_item(int numero)
+{
+    int r = item_valido(&numero);
+    if (r != ECF_OK) return r;
     ecf.item_cancelado[numero] = 1;
     ecf.itens_cancelados++;
     ecf.total -= ecf.item_valor[numero];
     ecf_registrar("ITEM %03d CANCELADO VALOR=%s", numero, real(ecf.item_valor[numero]));
+    return ECF_OK;
+}
+
+int ecf_ajustar_item(int numero, long long valor)
+{
+    int r = item_valido(&numero);
+    if (r != ECF_OK) return r;
+    ecf.item_valor[numero] += valor;
+    ecf.total += valor;
+    ecf_registrar("ITEM %03d %s %s", numero, valor < 0 ? "DESCONTO" : "ACRESCIMO", real(llabs(valor)));
     return ECF_OK;
 }
 
@@ -192,6 +230,7 @@ int ecf_totalizar(long long desconto, long long acrescimo)
 int ecf_pagar(const char *forma, long long valor)
 {
     if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (ecf.nao_fiscal_aberto) { ecf_registrar("PAGAMENTO %s %s", forma ? forma : "", real(valor)); return ECF_OK; }
     if (!ecf.cupom_aberto) return ECF_CUPOM_FECHADO;
     if (!ecf.totalizado) return ECF_NAO_TOTALIZADO;
     ecf.pago += valor;
@@ -211,6 +250,11 @@ int ecf_fechar(const char *mensagem)
     somar_itens(1);
     ecf.dia.desconto += ecf.desconto;
     ecf.dia.acrescimo += ecf.acrescimo;
+    if (ecf.cupons < (int)(sizeof ecf.cupom / sizeof ecf.cupom[0])) {
+        EcfCupom *c = &ecf.cupom[ecf.cupons++];
+        c->coo = ecf.coo; c->ccf = ecf.ccf; c->total = ecf_subtotal();
+        ecf_agora(memset(c->data, ' ', 8), "%Y%m%d");
+    }
     ecf_registrar("CUPOM FECHADO COO=%06d CCF=%06d TOTAL=%s PAGO=%s TROCO=%s", ecf.coo, ecf.ccf,
                   real(ecf_subtotal()), real(ecf.pago), real(ecf.pago - ecf_subtotal()));
     ecf.cupom_aberto = ecf.totalizado = 0;
@@ -242,14 +286,41 @@ int ecf_cancelar(void)
     return ECF_OK;
 }
 
+/* the index a driver gives as digits ("04", "4"), 0 for any other text */
+static int indice(const char *texto)
+{
+    size_t n = texto ? strlen(texto) : 0;
+    int i = n && strspn(texto, "0123456789") == n ? atoi(texto) : 0;
+    return i < ECF_NOMES ? i : 0;
+}
+
+/* the index as given, followed by the name it has in tabela */
+static const char *com_nome(char (*tabela)[18], const char *texto)
+{
+    static char b[64];
+    const char *nome = tabela[indice(texto)];
+    snprintf(b, sizeof b, "%s%s%s", texto ? texto : "", *nome ? " " : "", nome);
+    return b;
+}
+
+int ecf_nomear(char (*tabela)[18], int indice, const char *nome)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    for (int i = 1; !indice && i < ECF_NOMES; i++) if (!strcmp(tabela[i], nome)) indice = i;
+    for (int i = 1; !indice && i < ECF_NOMES; i++) if (!*tabela[i]) indice = i;
+    if (indice < 1 || indice >= ECF_NOMES) return ECF_ITEM_INVALIDO;
+    snprintf(tabela[indice], sizeof tabela[indice], "%s", nome);
+    return ECF_OK;
+}
+
 int ecf_abrir_relatorio(const char *nome)
 {
     if (!ecf_ligada()) return ECF_DESLIGADA;
     if (ecf.cupom_aberto) return ECF_CUPOM_ABERTO;
     if (ecf.relatorio_aberto) return ECF_OK;
     if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
-    ecf.relatorio_aberto = 1; ecf.coo++; ecf.gnf++; ecf.grg++;
-    ecf_registrar("RELATORIO GERENCIAL %s COO=%06d GNF=%06d GRG=%06d", nome ? nome : "", ecf.coo, ecf.gnf, ecf.grg);
+    ecf.relatorio_aberto = 1; ecf.coo++; ecf.gnf++; ecf.grg++; ecf.cer[indice(nome)]++;
+    ecf_registrar("RELATORIO GERENCIAL %s COO=%06d GNF=%06d GRG=%06d", com_nome(ecf.relatorio, nome), ecf.coo, ecf.gnf, ecf.grg);
     return ECF_OK;
 }
 
@@ -288,6 +359,44 @@ int ecf_fechar_vinculado(void)
     return ECF_OK;
 }
 
+int ecf_abrir_comprovante(void)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (documento_aberto()) return ECF_DOCUMENTO_ABERTO;
+    ecf.nao_fiscal_aberto = 1; ecf.recebido = 0; ecf.coo++; ecf.gnf++;
+    ecf_registrar("COMPROVANTE NAO FISCAL COO=%06d GNF=%06d", ecf.coo, ecf.gnf);
+    return ECF_OK;
+}
+
+int ecf_receber(const char *totalizador, long long valor)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.nao_fiscal_aberto) return ECF_RELATORIO_FECHADO;
+    ecf.recebido += valor;
+    ecf_registrar("RECEBIMENTO %s %s", com_nome(ecf.totalizador, totalizador), real(valor));
+    return ECF_OK;
+}
+
+int ecf_fechar_comprovante(int cancelado)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    if (!ecf.nao_fiscal_aberto) return ECF_RELATORIO_FECHADO;
+    ecf.nao_fiscal_aberto = 0;
+    if (!cancelado) ecf.dia.nao_fiscal += ecf.recebido;
+    ecf_registrar(cancelado ? "COMPROVANTE CANCELADO" : "COMPROVANTE FECHADO");
+    return ECF_OK;
+}
+
+int ecf_programar_aliquota(const char *aliquota, int iss)
+{
+    if (!ecf_ligada()) return ECF_DESLIGADA;
+    size_t n = strlen(ecf_aliquotas);
+    if (strlen(aliquota) != 4 || strstr(ecf_aliquotas, aliquota) || n + 6 > sizeof ecf_aliquotas) return ECF_ITEM_INVALIDO;
+    sprintf(ecf_aliquotas + n, n ? ",%s" : "%s", aliquota);
+    ecf_registrar("ALIQUOTA %s %s", aliquota, iss ? "ISS" : "ICMS");
+    return ECF_OK;
+}
+
 int ecf_movimento(const char *tipo, const char *forma, long long valor)
 {
     if (!ecf_ligada()) return ECF_DESLIGADA;
@@ -307,12 +416,7 @@ int ecf_leitura_x(const char *arquivo)
     snprintf(texto, sizeof texto, "LEITURA X COO=%06d GNF=%06d CRZ=%06d VENDA BRUTA=%s GT=%s",
              ecf.coo, ecf.gnf, ecf.crz, real(ecf.venda_bruta_dia), real(ecf.grande_total));
     ecf_registrar("%s", texto);
-    if (arquivo && *arquivo) {
-        FILE *f = fopen(arquivo, "w");
-        if (!f) return ECF_DOCUMENTO_ABERTO;
-        fprintf(f, "%s\r\n", texto);
-        fclose(f);
-    }
+    if (arquivo && *arquivo && ecf_escrever(arquivo, 0, "%s", texto)) return ECF_DOCUMENTO_ABERTO;
     return ECF_OK;
 }
 

@@ -6,7 +6,8 @@
  * The EPSON_* functions stand in for the fiscal printer (033 Fiscal/Epson): the coupon state and the
  * printed lines come from ../EcfEstado (written to $ECF_STANDIN_ARQUIVO; ECF_STANDIN_DESLIGADA=1
  * turns the printer off). They answer 0 when done and an error code otherwise, as the Epson
- * driver reads them; EPSON_Obter_Estado_Impressora then gives the status of the last command. */
+ * driver reads them; EPSON_Obter_Estado_Impressora then gives the status of the last command. The
+ * management reports Configurar names are kept in the coupon state, which counts each one opened. */
 #include <fcntl.h>
 #include <string.h>
 #include <unistd.h>
@@ -116,17 +117,11 @@ int EPSON_NaoFiscal_Imprimir_Linha(const char *linha) { return epson(ecf_linha_r
 int EPSON_NaoFiscal_Fechar_Relatorio_Gerencial(int cortar) { return epson(ecf_fechar_relatorio()); }
 int EPSON_NaoFiscal_Abrir_CCD(const char *forma, const char *valor, int n, const char *parcelas) { return epson(ecf_abrir_vinculado(forma, casas(valor, n))); }
 int EPSON_NaoFiscal_Fechar_CCD(int cortar) { return epson(ecf_fechar_vinculado()); }
-int EPSON_NaoFiscal_Abrir_Comprovante(const char *c, const char *n, const char *e1, const char *e2, int p)
-{
-    if (!ecf_ligada()) return epson(ECF_DESLIGADA);
-    ecf.nao_fiscal_aberto = 1; ecf.coo++; ecf.gnf++;
-    ecf_registrar("COMPROVANTE NAO FISCAL COO=%06d GNF=%06d", ecf.coo, ecf.gnf);
-    return 0;
-}
-int EPSON_NaoFiscal_Vender_Item(const char *totalizador, const char *valor, int n) { if (ecf_ligada()) ecf_registrar("RECEBIMENTO %s %s", totalizador, valor); return ok(); }
-int EPSON_NaoFiscal_Pagamento(const char *forma, const char *valor, int n, const char *l1, const char *l2) { if (ecf_ligada()) ecf_registrar("PAGAMENTO %s %s", forma, valor); return ok(); }
-int EPSON_NaoFiscal_Fechar_Comprovante(int cortar) { if (!ecf_ligada()) return epson(ECF_DESLIGADA); ecf.nao_fiscal_aberto = 0; ecf_registrar("COMPROVANTE FECHADO"); return 0; }
-int EPSON_NaoFiscal_Cancelar_Comprovante(void) { if (!ecf_ligada()) return epson(ECF_DESLIGADA); ecf.nao_fiscal_aberto = 0; ecf_registrar("COMPROVANTE CANCELADO"); return 0; }
+int EPSON_NaoFiscal_Abrir_Comprovante(const char *c, const char *n, const char *e1, const char *e2, int p) { return epson(ecf_abrir_comprovante()); }
+int EPSON_NaoFiscal_Vender_Item(const char *totalizador, const char *valor, int n) { return epson(ecf_receber(totalizador, casas(valor, n))); }
+int EPSON_NaoFiscal_Pagamento(const char *forma, const char *valor, int n, const char *l1, const char *l2) { return epson(ecf_pagar(forma, casas(valor, n))); }
+int EPSON_NaoFiscal_Fechar_Comprovante(int cortar) { return epson(ecf_fechar_comprovante(0)); }
+int EPSON_NaoFiscal_Cancelar_Comprovante(void) { return epson(ecf_fechar_comprovante(1)); }
 int EPSON_NaoFiscal_Sangria(const char *valor, int n) { return epson(ecf_movimento("SANGRIA", "Dinheiro", casas(valor, n))); }
 int EPSON_NaoFiscal_Fundo_Troco(const char *valor, int n) { return epson(ecf_movimento("SUPRIMENTO", "Dinheiro", casas(valor, n))); }
 
@@ -134,13 +129,7 @@ int EPSON_Impressora_Abrir_Gaveta(void) { return epson(ecf_gaveta()); }
 int EPSON_Impressora_Avancar_Papel(int linhas) { return ok(); }
 int EPSON_Impressora_Cortar_Papel(void) { if (ecf_ligada()) ecf_registrar("CORTE"); return ok(); }
 int EPSON_RelatorioFiscal_LeituraX(void) { return epson(ecf_leitura_x(NULL)); }
-int EPSON_RelatorioFiscal_Salvar_LeituraX(const char *arquivo)
-{
-    char n[1024];
-    strncpy(n, arquivo, sizeof n - 1); n[sizeof n - 1] = 0;
-    for (char *p = n; *p; p++) if (*p == '\\') *p = '/';
-    return epson(ecf_leitura_x(n));
-}
+int EPSON_RelatorioFiscal_Salvar_LeituraX(const char *arquivo) { return epson(ecf_leitura_x(arquivo)); }
 static char emissao_rz[15]; /* DDMMYYYYhhmmss of the last Z */
 int EPSON_RelatorioFiscal_RZ(const char *data, const char *hora, int verao, char *mapa)
 {
@@ -154,7 +143,7 @@ int EPSON_Obter_Dados_MF_MFD(const char *i, const char *f, int tf, int td, int t
 int EPSON_Config_Aliquota(const char *aliquota, int iss) { if (ecf_ligada()) ecf_registrar("ALIQUOTA %s %s", aliquota, iss ? "ISS" : "ICMS"); return ok(); }
 int EPSON_Config_Dados_Sintegra(const char *a, const char *b, const char *c, const char *d, const char *e, const char *f,
                                 const char *g, const char *h, const char *i, const char *j, const char *k) { return ok(); }
-int EPSON_Config_Relatorio_Gerencial(const char *nome) { return ok(); }
+int EPSON_Config_Relatorio_Gerencial(const char *nome) { return epson(ecf_nomear(ecf.relatorio, 0, nome)); }
 int EPSON_Config_Totalizador_NaoFiscal(const char *nome, int indice) { return ok(); }
 
 /* status and data; the fiscal-state map opens with the document open: 00 none, 01 coupon, 02 voucher, 04 report, 05 non-fiscal */
@@ -174,7 +163,15 @@ int EPSON_Obter_Estado_Impressora(char *b)
 int EPSON_Obter_Tabela_Pagamentos(char *b) { ecf_copiar(b, "01Dinheiro        02Cheque          03Cartao          04Ticket          "); return ok(); }
 static const char tabela_aliquotas[] = "01T1800 02T1200 03T0700 ";
 int EPSON_Obter_Tabela_Aliquotas(char *b) { ecf_copiar(b, tabela_aliquotas); return ok(); }
-int EPSON_Obter_Tabela_Relatorios_Gerenciais(char *b) { ecf_copiar(b, "01GERAL "); return ok(); }
+/* the first 20 management reports in records of 21 characters: the index in 2 digits, the name in 15
+ * and how many times the report was opened in 4 (the driver's 421-character buffer) */
+int EPSON_Obter_Tabela_Relatorios_Gerenciais(char *b)
+{
+    char t[20 * 21 + 1], *p = t;
+    for (int i = 1; i <= 20; i++) p += sprintf(p, "%02d%-15.15s%04d", i, ecf.relatorio[i], ecf.cer[i] % 10000);
+    ecf_copiar(b, t);
+    return ok();
+}
 /* the counters, six digits each, in the 100 characters the driver cuts at fixed places: COO at 0, CRZ 6,
  * CRO 12, GNF 18, CDC 24, GRG 36, CCF 42, the last coupon's COO at 72; zeros where it reads nothing */
 int EPSON_Obter_Contadores(char *b)
@@ -194,14 +191,15 @@ int EPSON_Obter_GT(char *b) { ecf_numero(b, ecf.grande_total / 10, 18); return o
 int EPSON_Obter_Venda_Bruta(char *v, char *g) { ecf_numero(v, ecf.venda_bruta_dia / 10, 14); ecf_numero(g, ecf.grande_total / 10, 18); return ok(); }
 int EPSON_Obter_Hora_Relogio(char *b) { ecf_agora(b, "%d%m%Y%H%M%S"); return ok(); }
 int EPSON_Obter_Data_Hora_Jornada(char *b) { ecf_agora(b, "%d%m%Y%H%M%S"); return ok(); }
-/* these two fill a StringBuilder of 109 and 68 characters */
-int EPSON_Obter_Dados_Impressora(char *b) { snprintf(b, 109, "%-20s%-20s%-20s", "EP000000000000000001", "EPSON", "TM-T81 FBIII"); return ok(); }
+/* these two fill a StringBuilder of 109 and 68 characters; the printer's data: the serial number at 0,
+ * the brand at 20, the model at 61, the type at 81 and the SB version at 101 */
+int EPSON_Obter_Dados_Impressora(char *b) { snprintf(b, 109, "%-20s%-41s%-20s%-20s%-7s", "EP000000000000000001", "EPSON", "TM-T81 FBIII", "ECF-IF", "1.00.00"); return ok(); }
 int EPSON_Obter_Dados_Jornada(char *b)
 {
     char t[70];
     memset(t, '0', 68); t[68] = 0;
     t[64] = ecf.cupom_aberto || ecf.ccf ? '1' : '0';
-    memcpy(b, t, 68);
+    memcpy(b, t, 69); /* with its terminator: Mono reads the buffer back up to it */
     return ok();
 }
 /* the table's totalizer ("T1800") of the rate an item was sold under (ecf_aliquota) */
@@ -262,8 +260,23 @@ int EPSON_Obter_Dados_Ultima_RZ(char *b)
     ecf_copiar(b, t);
     return ok();
 }
-int EPSON_Obter_Dados_Usuario(char *b) { ecf_copiar(b, "00000000000191ISENTO"); return ok(); }
-int EPSON_Obter_Informacao_Ultimo_Documento(char *b) { ecf_numero(b, ecf.coo, 6); return ok(); }
+int EPSON_Obter_Dados_Usuario(char *b)
+{
+    char t[40];
+    snprintf(t, sizeof t, "%s%s", ecf_cnpj, ecf_ie);
+    ecf_copiar(b, t);
+    return ok();
+}
+/* the last document: two characters the driver doesn't read, its date DDMMYYYY and time hhmmss at 2
+ * (the printer's clock) and its COO at 16 */
+int EPSON_Obter_Informacao_Ultimo_Documento(char *b)
+{
+    char quando[] = "DDMMYYYYhhmmss", t[32];
+    ecf_agora(quando, "%d%m%Y%H%M%S");
+    snprintf(t, sizeof t, "00%s%06d", quando, ecf.coo);
+    ecf_copiar(b, t);
+    return ok();
+}
 int EPSON_Obter_Numero_ECF_Loja(char *b) { ecf_numero(b, 1, 3); return ok(); }
 int EPSON_Obter_Numero_Usuario(char *b) { ecf_numero(b, 1, 2); return ok(); }
 int EPSON_Obter_Versao_SWBasicoEX(char *v, char *d, char *data) { ecf_copiar(v, "01.00.00"); ecf_agora(data, "%d%m%y"); return ok(); }

@@ -88,7 +88,7 @@ Public Class Util
         ' Any failure is logged and shown, and Nothing is returned. IniciarTefAdm then does
         ' nothing because of its null-conditional call.
         Try
-            Dim iniPath As String = Path.Combine(Application.StartupPath, "scope.ini")
+            Dim iniPath As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "scope.ini")
             ' Checked first so a missing file produces a message naming scope.ini.
             ValidateFileExists(iniPath)
 

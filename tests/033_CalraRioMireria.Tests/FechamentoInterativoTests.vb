@@ -103,6 +103,15 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>The operator's one sale: the table's two items (17,50), the change of 20,00 and its NFC-e authorized.</summary>
+    Private Shared Function VendaDaMesaComNFCe(numero As Integer, operador As Vendedor) As DataRow
+        Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
+        Assert.Equal((numero, 17.5D, 2.5D, "100"), (CInt(venda("Mesa")), CDec(venda("ValorTotal")), CDec(venda("Troco")), CStr(venda("NFCe_cStat"))))
+        Dim itens = Consultar("SELECT * FROM A_CAIXA_VENDA_ITEM WHERE PedidoID = @valor ORDER BY Preco", venda("ID")).Rows.Cast(Of DataRow)()
+        Assert.Equal({(2D, 5D), (1D, 7.5D)}, itens.Select(Function(i) (CDec(i("Quantidade")), CDec(i("Preco")))))
+        Return venda
+    End Function
+
     ''' <summary>
     ''' Issue 53: with NFC-e on, the terminal's paid close of a two-item table leaves with its NFC-e
     ''' authorized: the till holds the table's items, the payment and the change, and the table is gone.
@@ -116,10 +125,7 @@ Partial Public Class InicioTests
         Try
             FecharMesaNoTerminal(numero, operador)
 
-            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
-            Assert.Equal((numero, 17.5D, 2.5D, "100"), (CInt(venda("Mesa")), CDec(venda("ValorTotal")), CDec(venda("Troco")), CStr(venda("NFCe_cStat"))))
-            Dim itens = Consultar("SELECT * FROM A_CAIXA_VENDA_ITEM WHERE PedidoID = @valor ORDER BY Preco", venda("ID")).Rows.Cast(Of DataRow)()
-            Assert.Equal({(2D, 5D), (1D, 7.5D)}, itens.Select(Function(i) (CDec(i("Quantidade")), CDec(i("Preco")))))
+            Dim venda = VendaDaMesaComNFCe(numero, operador)
             Assert.Equal(1, PagamentosSalvos(venda).Count)
             Assert.Null(New Global.Mireria.DataManager.Controle.ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)).BuscarById(numero))
         Finally
@@ -265,10 +271,7 @@ Partial Public Class InicioTests
             Dim recebidos = PagarMesaNoDispositivo(numero, operador, 20D)
 
             Assert.Contains("Finalizado :)", recebidos.Select(Function(c) c.parametros.mensagem))
-            Dim venda = Consultar("SELECT * FROM A_CAIXA_VENDA WHERE UsuarioCaixa = @valor", operador.Nome).Rows.Cast(Of DataRow)().Single()
-            Assert.Equal((numero, 17.5D, 2.5D, "100"), (CInt(venda("Mesa")), CDec(venda("ValorTotal")), CDec(venda("Troco")), CStr(venda("NFCe_cStat"))))
-            Dim itens = Consultar("SELECT * FROM A_CAIXA_VENDA_ITEM WHERE PedidoID = @valor ORDER BY Preco", venda("ID")).Rows.Cast(Of DataRow)()
-            Assert.Equal({(2D, 5D), (1D, 7.5D)}, itens.Select(Function(i) (CDec(i("Quantidade")), CDec(i("Preco")))))
+            Dim venda = VendaDaMesaComNFCe(numero, operador)
             Assert.Equal({("ESPÉCIE", 17.5D)}, PagamentosSalvos(venda).Select(Function(p) (CStr(p("Descricao")), CDec(p("ValorPago")))))
             Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
             Assert.Null(New Global.Mireria.DataManager.Controle.ControleMesa(conexao).BuscarById(numero))

@@ -45,6 +45,25 @@ Partial Public Class InicioTests
         End Using
     End Sub
 
+    ''' <summary>Alt+T on the panel: F12 in the tare dialog reads the plate on the scale (in grams), and F3 keeps it as the panel's tare.</summary>
+    <Fact>
+    Public Sub TaraDoPainelLidaNaBalancaComF12()
+        LogarOperador()
+        Using balancaComPrato = Balanca(250), frm As New frmBar
+            frm.Show()
+            Application.DoEvents()
+            Dim avisos = Janelas(Sub() Tecla(frm, Keys.Alt Or Keys.T),
+                                 Function(janela)
+                                     If TypeOf janela IsNot frmBarDescontoTara Then Return False
+                                     Tecla(janela, Keys.F12, True)
+                                     Tecla(janela, Keys.F3, True)
+                                     Return True
+                                 End Function)
+            Assert.Empty(avisos)
+            Assert.Equal("250,00", frm.txtTara.Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub VendaDoPrincipalComOPesoDoF12SalvaOItemPesado()
         PrepararVenda()

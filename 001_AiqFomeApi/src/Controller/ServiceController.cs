@@ -422,9 +422,12 @@ namespace AiqFome.Api.Controller
             if (result.Success)
             {
                 request = AtualizandoTokenNaRequest(request);
-                // Resends the same request object with the new token. Another auth failure repeats
-                // this refresh and resend cycle.
-                return ExecuteRequest(url, request);
+                // Resends the same request object with the new token once. Another auth failure is
+                // returned as is.
+                response = client.Execute(request);
+                result = new ResultModel();
+                SetReturnRequest(result, response, HttpStatusCode.OK);
+                return result;
             }
 
             return result;

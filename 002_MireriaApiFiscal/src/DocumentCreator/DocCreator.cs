@@ -220,6 +220,7 @@ namespace Mireria.ApiFiscal.DocumentCreator
             {
                 bloco1.AppendLine("IM: " + empresa.IM);
             }
+            documentCabecalho.Add(new LinhaCabecalho() { Texto = bloco1.ToString(), Formatacao = fmtBold });
             StringBuilder bloco1_1 = new StringBuilder();
             // Inserting at Length appends the separator, which gives "Street 12 District-City-UF".
             bloco1_1.Append(empresa.Endereco.Insert(empresa.Endereco.Length, " "));
@@ -242,9 +243,9 @@ namespace Mireria.ApiFiscal.DocumentCreator
             StringBuilder bloco2 = new StringBuilder();
             // Substring(34, 6) needs a key of at least 40 characters and throws otherwise.
             string _accessKey = pedido.NFCe_Chave.Substring(34, 6);
-            // The cancellation title depends on both SAT being off and offline emission. Every
-            // other combination prints the NFC-e title.
-            if (Mireria.Configuracao.MireriaConfig.SAT_Ativado == false && Mireria.Configuracao.MireriaConfig.NFCe_TipoEmissao == Configuracao.Enuns.TipoEmissao.tecOffLine)
+            // The cancellation title depends on whether SAT is enabled. Without SAT the NFC-e
+            // title is printed.
+            if (Mireria.Configuracao.MireriaConfig.SAT_Ativado)
             {
                 string titulo = "DADOS DO CUPOM FISCAL ELETRÔNICO DE CANCELAMENTO";
                 document.Add(new LinhaImpressao() { Texto = titulo, Formatacao = fmtBold, Alinhamento = TipoAlinhamento.Centro });
@@ -284,10 +285,9 @@ namespace Mireria.ApiFiscal.DocumentCreator
             var TpAmb = Mireria.Configuracao.MireriaConfig.NFCe_TipoAmbiente;
             string CNPJCPFConsumidor = pedido.Cliente == null ? string.Empty : pedido.Cliente.CNPJ;
             string dhEmi = pedido.NFCe_Data == null ? pedido.HoraVenda.ToString() : pedido.NFCe_Data;
-            // Multiplying a decimal by 100 keeps its scale, so 12.50 becomes "1250.00". Create
-            // formats these amounts with ToFormatoDecimal2NFe instead.
-            string vNF = (pedido.ValorTotal * 100).ToString();
-            string vICMS = (pedido.ValorICMS * 100).ToString();
+            // The amounts use the same ToFormatoDecimal2NFe format as Create.
+            string vNF = pedido.ValorTotal.ToFormatoDecimal2NFe();
+            string vICMS = pedido.ValorICMS.ToFormatoDecimal2NFe();
             string DigestValue = pedido.NFCe_DigestValue;
             string idCSC = Mireria.Configuracao.MireriaConfig.NFCe_OrdemCSC;
             string csc = Mireria.Configuracao.MireriaConfig.NFCe_CSC;

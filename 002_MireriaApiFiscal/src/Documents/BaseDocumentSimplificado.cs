@@ -118,9 +118,8 @@ namespace Mireria.ApiFiscal.Documents
 
                 if (MireriaConfig.Vendas_ImprimirCodigoBarra && !string.IsNullOrEmpty(item.CodigoBarras))
                 {
-                    // A barcode longer than tColunaBarra (14) makes the pad count negative and the
-                    // string constructor throws.
-                    nfce.Append(item.CodigoBarras + new string(' ', tColunaBarra - item.CodigoBarras.Length));
+                    // A barcode longer than tColunaBarra (14) is printed whole, without padding.
+                    nfce.Append(item.CodigoBarras + new string(' ', Math.Max(0, tColunaBarra - item.CodigoBarras.Length)));
                 }
                 else if (MireriaConfig.Vendas_ImprimirReferencia && !string.IsNullOrEmpty(item.Mercadoria.Referencia))
                 {
@@ -188,7 +187,7 @@ namespace Mireria.ApiFiscal.Documents
 
             if (MireriaConfig.Vendas_ImprimirCodigoBarra && !string.IsNullOrEmpty(item.CodigoBarras))
             {
-                nfce.Append(item.CodigoBarras + new string(' ', tColunaBarra - item.CodigoBarras.Length));
+                nfce.Append(item.CodigoBarras + new string(' ', Math.Max(0, tColunaBarra - item.CodigoBarras.Length)));
             }
             else if (MireriaConfig.Vendas_ImprimirReferencia && !string.IsNullOrEmpty(item.Mercadoria.Referencia))
             {

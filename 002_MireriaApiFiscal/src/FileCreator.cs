@@ -175,11 +175,11 @@ namespace Mireria.ApiFiscal
                 {
                     xNomeCliente = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
                 }
-                if (xNomeCliente.Length >= 60)
+                if (xNomeCliente != null && xNomeCliente.Length >= 60)
                 {
                     xNomeCliente = xNomeCliente.Substring(0, 59).Trim();
                 }
-                xNomeCliente = xNomeCliente.Trim();
+                if (xNomeCliente != null) xNomeCliente = xNomeCliente.Trim();
                 if (doc.Length == 11)
                 {
                     var valido = Util.ValidaFormato.CPF(doc);
@@ -955,8 +955,11 @@ namespace Mireria.ApiFiscal
                         if (!string.IsNullOrEmpty(pedido.Pagamentos[indiceFormaPagamento].NumeroDocumento))
                         {
                             pg.card.CNPJ = cnpjRede;
-                            pg.card.tBand = (TNFeInfNFePagCardTBand)XmlController.getEnum(typeof(TNFeInfNFePagCardTBand), GetTBand(pedido.Pagamentos[indiceFormaPagamento].NomeCartao).ToString("00"));
-                            pg.card.tBandSpecified = true;
+                            if (pedido.Pagamentos[indiceFormaPagamento].NomeCartao != null)
+                            {
+                                pg.card.tBand = (TNFeInfNFePagCardTBand)XmlController.getEnum(typeof(TNFeInfNFePagCardTBand), GetTBand(pedido.Pagamentos[indiceFormaPagamento].NomeCartao).ToString("00"));
+                                pg.card.tBandSpecified = true;
+                            }
                             pg.card.cAut = pedido.Pagamentos[indiceFormaPagamento].NumeroDocumento == null ? string.Empty : pedido.Pagamentos[indiceFormaPagamento].NumeroDocumento.Trim();
                         }
                     }

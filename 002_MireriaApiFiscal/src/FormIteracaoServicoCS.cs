@@ -72,8 +72,8 @@ namespace Mireria.ApiFiscal {
             this.empresa.IM = TratarValores(this.empresa.IM);
             this.empresa.IE = TratarValores(this.empresa.IE);
             this.mensagemAjuda = mensagemAjuda;
-            // The send runs on a pool thread and writes to labels, timers and the form directly.
-            // This setting stops WinForms from throwing on those cross-thread calls.
+            // The send runs on a pool thread; its writes to labels, timers and the form are passed to the UI thread.
+            // This setting stops WinForms from throwing on its other cross-thread calls.
             CheckForIllegalCrossThreadCalls = false;
             // The order is changed in place; the returned reference is the same object already
             // stored in Pedido.
@@ -165,9 +165,13 @@ namespace Mireria.ApiFiscal {
                     // user, and the default button is No, which closes the form without emitting.
                     if (empresa.UF.ToLower() != "mt" && empresa.UF.ToLower() != "am" && !Webservice.PingNetwork(Webservice.GetUrlSefazTeste()))
                     {
-                        timerEnvio.Enabled = false;
-                        lbDecorrido.Text = string.Empty;
-                        var resultHml = MessageBox.Show(this, $"Sem conexão com o servidor da SEFAZ. Emitir em contingência?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
+                        var resultHml = DialogResult.No;
+                        NaThreadUI(() =>
+                        {
+                            timerEnvio.Enabled = false;
+                            lbDecorrido.Text = string.Empty;
+                            resultHml = MessageBox.Show(this, $"Sem conexão com o servidor da SEFAZ. Emitir em contingência?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
+                        });
                         if (resultHml == DialogResult.Yes)
                         {
                             MudarParaContingencia();
@@ -176,7 +180,7 @@ namespace Mireria.ApiFiscal {
                         {
                             fecharFormAposErro = true;
                             buttonClose = true;
-                            Close();
+                            NaThreadUI(Close);
                             return true;
                         }
                     }
@@ -191,7 +195,7 @@ namespace Mireria.ApiFiscal {
 
                     fecharFormAposErro = true;
                     buttonClose = true;
-                    Close();
+                    NaThreadUI(Close);
                     return true;
                 }
 
@@ -209,7 +213,7 @@ namespace Mireria.ApiFiscal {
 
                         fecharFormAposErro = true;
                         buttonClose = true;
-                        Close();
+                        NaThreadUI(Close);
                         return true;
                     }
                 }
@@ -353,7 +357,7 @@ namespace Mireria.ApiFiscal {
 
                         mProc.NFe = EnvNFe.NFe[0];
                         mProc.versao = EnvNFe.NFe[0].infNFe.versao;
-                        timerEnvio.Enabled = false;
+                        NaThreadUI(() => timerEnvio.Enabled = false);
                         this.swTempoDecorrido.Stop();
                         InsightsEnviarTempoDecorridoEmissao(this.swTempoDecorrido.ElapsedMilliseconds);
                         FluxoNormalImpressaoAsync(mProc.protNFe.infProt.cStat, mProc, mProc.protNFe);
@@ -461,13 +465,14 @@ namespace Mireria.ApiFiscal {
                 }
                 if (MireriaConfig.NFCe_TipoEmissaoDANFE == Mireria.Configuracao.Enuns.NFCe_TipoEmissaoDANFE.QUESTIONA)
                 {
-                    DialogResult dlgR = MessageBox.Show(this, @"Confirma a impressão do Danfe?", @"Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question);
+                    DialogResult dlgR = DialogResult.Yes;
+                    NaThreadUI(() => dlgR = MessageBox.Show(this, @"Confirma a impressão do Danfe?", @"Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question));
                     if (dlgR == DialogResult.No)
                     {
                         naoImprimirDanfe = true;
                     }
                 }
-                timerEnvio.Enabled = false;
+                NaThreadUI(() => timerEnvio.Enabled = false);
                 // BeginInvoke runs the print on a pool thread, but WaitOne blocks until it ends,
                 // so printing finishes before the form closes. EndInvoke rethrows any print
                 // exception into the catch below.
@@ -504,7 +509,7 @@ namespace Mireria.ApiFiscal {
                 SalvarArquivoXmlProc(nfeProc);
                 try
                 {
-                    this.timerEnvio.Enabled = false;
+                    NaThreadUI(() => this.timerEnvio.Enabled = false);
                     bool naoImprimir= false;
                     if (MireriaConfig.NFCe_TipoEmissaoDANFE == Mireria.Configuracao.Enuns.NFCe_TipoEmissaoDANFE.SEM_IMPRESSAO || NaoImprimir)
                     {
@@ -513,7 +518,8 @@ namespace Mireria.ApiFiscal {
                     }
                     if (MireriaConfig.NFCe_TipoEmissaoDANFE == Mireria.Configuracao.Enuns.NFCe_TipoEmissaoDANFE.QUESTIONA)
                     {
-                        DialogResult dlgR = MessageBox.Show(this, @"Confirma a impressão do Danfe?", @"Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question);
+                        DialogResult dlgR = DialogResult.Yes;
+                        NaThreadUI(() => dlgR = MessageBox.Show(this, @"Confirma a impressão do Danfe?", @"Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question));
                         if (dlgR == DialogResult.No)
                         {
                             naoImprimir = true;
@@ -592,7 +598,7 @@ namespace Mireria.ApiFiscal {
             }
             catch (Exception ex)
             {
-                MessageBox.Show(this, string.Format("Não foi possível fazer a impressão da DANFE. Erro: {0}", ex.Message), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                NaThreadUI(() => MessageBox.Show(this, string.Format("Não foi possível fazer a impressão da DANFE. Erro: {0}", ex.Message), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information));
 
             }
             // Card slips are printed even when the DANFE is suppressed, unless the TEF module is
@@ -624,7 +630,7 @@ namespace Mireria.ApiFiscal {
 
         private void GetFormFocus()
         {
-            this.Focus();
+            NaThreadUI(() => this.Focus());
         }
 
         private void SalvarArquivoXmlProc(NFeManager.API.v1.Models.XSD.TNfeProc proc)
@@ -825,6 +831,11 @@ namespace Mireria.ApiFiscal {
         /// </summary>
         private void NotificarErroUsuario(string mensagem)
         {
+            if (InvokeRequired)
+            {
+                Invoke(new MethodInvoker(() => NotificarErroUsuario(mensagem)));
+                return;
+            }
             lbDecorrido.Text = string.Empty;//falhou 
             AjustarTamanhoForm();
             btnEnviar.Enabled = true;
@@ -1127,10 +1138,23 @@ namespace Mireria.ApiFiscal {
         /// </summary>
         private void FecharFormulario()
         {
+            if (InvokeRequired)
+            {
+                Invoke(new MethodInvoker(FecharFormulario));
+                return;
+            }
             GetFormFocus();
             buttonClose = true;
             DialogResult = DialogResult.OK;
             Close();
+        }
+
+        private void NaThreadUI(MethodInvoker acao)
+        {
+            if (InvokeRequired)
+                Invoke(acao);
+            else
+                acao();
         }
 
         public delegate void AsyncMethodCaller(bool naoImprimirDanfe);
@@ -1141,7 +1165,7 @@ namespace Mireria.ApiFiscal {
         /// </summary>
         private void ImprimirAsyncTask(bool naoImprimirDanfe)
         {
-            lbDecorrido.Text = "NFC-e foi emitida, imprimindo...";
+            NaThreadUI(() => lbDecorrido.Text = "NFC-e foi emitida, imprimindo...");
             if (MireriaConfig.PMTipoImpressao == Mireria.Configuracao.Enuns.TipoImpressao.APIDLLv2)
             {
                 if (Pedido.Cliente == null)

@@ -137,13 +137,13 @@ namespace Mireria.ApiFiscal
                     {
                         if (EventoImpresso != null)
                             EventoImpresso();
-                        return;
+                        throw;
                     }
                     catch (System.ComponentModel.Win32Exception)
                     {
                         if (EventoImpresso != null)
                             EventoImpresso();
-                        return;
+                        throw;
                     }
 
                     pd.PrintPage -= new PrintPageEventHandler(PrintPageHandler);
@@ -387,12 +387,12 @@ namespace Mireria.ApiFiscal
 
             if (!processoAntigo)
             {
-                foreach (PedidoItem item in pedido.Itens.Where(x => !x.Cancelado))
+                foreach (PedidoItem item in pedido.Itens.Where(x => !x.Cancelado).Skip((int)itensImpressos))
                 {
                     // This handler runs once per page, and IDs start at 1 and go up with no gaps.
-                    // An item ID above the count already printed means that item has not been
-                    // printed yet. Cancelled items still take up an ID, while itensImpressos
-                    // counts only printed items, so an ID can be tested against a smaller count.
+                    // Items already printed are skipped by their position among the non-cancelled
+                    // items, because cancelled items still take up an ID while itensImpressos
+                    // counts only printed items.
                     if (item.ID > itensImpressos)
                     {
                         lstItensAImprimir.Add(item);
@@ -515,8 +515,8 @@ namespace Mireria.ApiFiscal
                 int valLen = descValorLen.Length;
 
                 // The description is padded so the amount ends at column 38. If description plus
-                // currency text is longer than 38, the negative count makes new string throw.
-                string linha4 = pagamentoDesc + new string(' ', 38 - pagamentoDesc.Length - descValorLen.Length) + descValorLen;
+                // currency text is longer than 38, no padding is added.
+                string linha4 = pagamentoDesc + new string(' ', Math.Max(0, 38 - pagamentoDesc.Length - descValorLen.Length)) + descValorLen;
 
                 bloco4.AppendLine(linha4);
             }

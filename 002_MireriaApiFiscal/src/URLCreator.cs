@@ -142,7 +142,7 @@ namespace Mireria.ApiFiscal
 			switch (cUf)
 			{
 				case 11:
-					return "http://www.nfce.sefin.ro.gov.br/consultanfce/consulta.jsp";
+					return "http://www.nfce.sefin.ro.gov.br/consultanfce/consulta.jsp?";
 				case 12:
 					return "http://www.sefaznet.ac.gov.br/nfe?";
 				case 13:
@@ -168,7 +168,14 @@ namespace Mireria.ApiFiscal
 					}
 					else
 					{
-						return "http://www.receita.pb.gov.br/nfcehom?";
+						if (tpAmb.ToString() == "2")
+						{
+							return "http://www.receita.pb.gov.br/nfcehom?";
+						}
+						else
+						{
+							return "http://www.receita.pb.gov.br/nfce?";
+						}
 					}
 				case 26:
 					if (tpAmb.ToString() == "2")

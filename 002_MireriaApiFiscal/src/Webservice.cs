@@ -238,7 +238,7 @@ namespace Mireria.ApiFiscal
         public static bool WebServiceIsAvailable()
         {
             //TESTAR CONEXÃO COM A SEFAZ.
-            string url = MireriaConfig.NFCe_TipoEmissao == 1 ? "https://nfce.svrs.rs.gov.br/" : "https://nfce-homologacao.svrs.rs.gov.br/";
+            string url = MireriaConfig.NFCe_TipoAmbiente == 1 ? "https://nfce.svrs.rs.gov.br/" : "https://nfce-homologacao.svrs.rs.gov.br/";
             // Only reachability of the host is tested. Any failure, including timeouts and TLS
             // errors, returns false.
             try

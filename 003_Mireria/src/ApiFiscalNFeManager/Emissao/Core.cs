@@ -202,15 +202,15 @@ namespace ApiFiscalNFeManager.Emissao
         pedido.NFCe_Documento = string.IsNullOrEmpty(pedido.NFCe_Documento) ? cliente.CNPJ : pedido.NFCe_Documento;
         string doc = pedido.Cliente.CNPJ.GetApenasNumeros();
         bool flag = false;
-        // A null RazaoSocial stays null. The homologation text below replaces it only when the
-        // environment is "2", so a null name outside homologation throws on Length.
+        // A null RazaoSocial stays null, so the recipient carries no name. The homologation text
+        // below replaces it when the environment is "2".
         string str4 = cliente.RazaoSocial == null ? cliente.RazaoSocial : Caracteres.ReplaceCaracteres(cliente.RazaoSocial);
         if (MireriaConfig.NFCe_TipoAmbiente.ToString() == "2")
           str4 = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
         // Names of 60 or more characters are cut to 59 and then trimmed.
-        if (str4.Length >= 60)
+        if (str4 != null && str4.Length >= 60)
           str4 = str4.Substring(0, 59).Trim();
-        string str5 = str4.Trim();
+        string str5 = str4?.Trim();
         if (doc.Length == 11)
         {
           flag = ValidaFormato.CPF(doc);
@@ -310,9 +310,8 @@ namespace ApiFiscalNFeManager.Emissao
               {
                 reqNotaFiscal.destinatario = new Destinatario();
                 reqNotaFiscal.destinatario.Nome_RazaoSocial = str4;
-                // The CNPJ branch sends the client's registered CNPJ, not the validated order
-                // document.
-                reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = cliente.CNPJ ?? string.Empty;
+                // The CNPJ branch sends the validated order document.
+                reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
                 reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
               }
             }
@@ -1532,7 +1531,9 @@ namespace ApiFiscalNFeManager.Emissao
         ReqNotaFiscal reqNotaFiscal = Core.GerarDocumentoFiscal(ref pedido);
         RetEventos retEventos = new RetEventos();
         retEventos.ChaveAcesso = pedido.NFCe_Chave;
-        retEventos.DigestValueRetorno = pedido.NFCe_DigestValue;
+        DigestValueModel digests = Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue);
+        // A contingency invoice prints the digest of its contingency send.
+        retEventos.DigestValueRetorno = pedido.NFCe_TipoEmissao == 9 && !string.IsNullOrEmpty(digests.Contingencia) ? digests.Contingencia : digests.Normal;
         retEventos.Contingencia = (pedido.NFCe_Status == StatusNFCe.Pendente_de_envio);
         string s = null;
         

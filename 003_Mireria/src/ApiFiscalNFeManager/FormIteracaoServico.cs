@@ -307,8 +307,8 @@ namespace ApiFiscalNFeManager
             // running. For example, a setting of 20 gives 20000 ms. In that case retornoEnvioTemp
             // is still null, and EnviarNormal treats the null as a failed send and goes into
             // contingency.
-            task.Wait(MireriaConfig.NFCe_TimeoutProcessamento * 1000);
-            task.Dispose();
+            if (task.Wait(MireriaConfig.NFCe_TimeoutProcessamento * 1000))
+                task.Dispose();
             return retornoEnvioTemp;
         }
         private void EnviarContingencia(ref ReqNotaFiscal nota, ref Pedido pedido, ref RetEventos retornoEnvio)

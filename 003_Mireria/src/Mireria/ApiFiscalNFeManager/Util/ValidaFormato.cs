@@ -168,10 +168,10 @@ namespace Mireria.ApiFiscalNFeManager.Util
             }
 
             // Verifica se há algum valor diferente de números
-            if (CPFs.Length == 14)
-                return true;
+            if (CPFs == null || CPFs.Length == 14)
+                return false;
             else if (!Microsoft.VisualBasic.Information.IsNumeric(CPFs))
-                return true;
+                return false;
 
             Int64 iSoma = 0;
             int iResto = 0;
@@ -356,7 +356,7 @@ namespace Mireria.ApiFiscalNFeManager.Util
             // result set to default(T).
             try
             {
-                result = JsonConvert.DeserializeObject<T>(content);
+                result = JsonConvert.DeserializeObject<T>(content, settings);
             }
             catch
             {

@@ -33,10 +33,10 @@ namespace CalraRio.ApiManager.Conversion
             // Local seller ids map to the service's user id; an unknown seller becomes 0.
             financeiroGerenciamentoCaixaData.operador_id = GetUsuarioById(modeloMireria.Operador);
 
-            // Both opening and closing user ids are looked up from Operador, not from the name
-            // fields; the names only decide between that id and 0 when empty.
-            financeiroGerenciamentoCaixaData.usuario_abertura_id = string.IsNullOrEmpty(modeloMireria.UsuarioAbertura) ? 0 : GetUsuarioById(modeloMireria.Operador);
-            financeiroGerenciamentoCaixaData.usuario_fechamento_id = string.IsNullOrEmpty(modeloMireria.UsuarioFechamento) ? 0 : GetUsuarioById(modeloMireria.Operador);
+            // Opening and closing user ids are looked up from the name fields; an empty name
+            // becomes 0.
+            financeiroGerenciamentoCaixaData.usuario_abertura_id = string.IsNullOrEmpty(modeloMireria.UsuarioAbertura) ? 0 : GetUsuarioByName(modeloMireria.UsuarioAbertura);
+            financeiroGerenciamentoCaixaData.usuario_fechamento_id = string.IsNullOrEmpty(modeloMireria.UsuarioFechamento) ? 0 : GetUsuarioByName(modeloMireria.UsuarioFechamento);
 
             // digitacao stays null when there are no counted amounts, so an empty list is never
             // sent.

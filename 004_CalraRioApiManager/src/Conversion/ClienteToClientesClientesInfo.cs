@@ -26,8 +26,8 @@ namespace CalraRio.ApiManager.Conversion
 
             // Padding to 11 lets both Substring calls run on short numbers: "1198765" gives DDD
             // "11" and phone "98765" plus spaces. Digits past the eleventh are dropped, and a null
-            // Fone throws.
-            string fone = modeloMireRia.Fone.PadRight(11);
+            // Fone counts as empty.
+            string fone = (modeloMireRia.Fone ?? string.Empty).PadRight(11);
             modeloBriveVo.contato_ddd = fone.Substring(0, 2);
             modeloBriveVo.contato_telefone = fone.Substring(2, 9);
 

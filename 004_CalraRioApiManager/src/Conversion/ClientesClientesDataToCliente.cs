@@ -55,8 +55,8 @@ namespace CalraRio.ApiManager.Conversion
             modeloDataManager.RG = modeloBriveVo.rg;
             modeloDataManager.TipoCliente = modeloBriveVo.tipo_cliente_nome;
             // Keeps only the first letter of pessoa, e.g. "FISICA" to "F"; an empty or null value
-            // throws here.
-            modeloDataManager.TipoPessoa = modeloBriveVo.pessoa.Substring(0, 1);
+            // becomes an empty string.
+            modeloDataManager.TipoPessoa = string.IsNullOrEmpty(modeloBriveVo.pessoa) ? string.Empty : modeloBriveVo.pessoa.Substring(0, 1);
 
             // Individuals have no separate company name, so the trade name fills it.
             if (modeloDataManager.TipoPessoa.ToLower() == "f")

@@ -208,15 +208,15 @@ namespace CalraRio.ApiManager.Conversion
         }
 
         /// <summary>
-        /// Takes the first card whose Bandeira equals NomeCartao, ignoring installments; a card
-        /// with null Bandeira or a null NomeCartao throws here and is caught by the caller.
+        /// Takes the first card whose Bandeira equals NomeCartao, ignoring installments; cards
+        /// with no Bandeira are skipped, and a null NomeCartao throws here and is caught by the caller.
         /// </summary>
         private static void PolularInformacoesTEFOFF(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
             modeloPagamento.pos_habilitar = true;
-            if (listaCartoes.Where(e => e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).Count() > 0)
-                modeloCartao = listaCartoes.Where(e => e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).First();
+            if (listaCartoes.Where(e => !string.IsNullOrEmpty(e.Bandeira) && e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).Count() > 0)
+                modeloCartao = listaCartoes.Where(e => !string.IsNullOrEmpty(e.Bandeira) && e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).First();
 
             if (modeloCartao != null)
             {

@@ -54,8 +54,8 @@ namespace CalraRio.ApiManager.Conversion
             modeloMireria.BrivevoNfceNumeroCaixa = modeloBriveVo.empresa_nfce_numero_caixa;
             modeloMireria.MFEChaveValidador = modeloBriveVo.empresa_mfe_chave_validador;
 
-            // decimal.Parse uses the current culture and throws on a null or non-numeric rate.
-            double taxaServico = (double)decimal.Parse(modeloBriveVo.taxa_servico);
+            // The rate is read with the invariant culture; a null or non-numeric rate counts as zero.
+            double taxaServico = (double)StringUtils.ToDecimalSafe(modeloBriveVo.taxa_servico);
             // The service rate is only set when the 10 percent module is on and the rate is
             // positive; otherwise TaxaServico keeps its default.
             if (Mireria.Configuracao.MireriaConfig.Modulos_HabilitarBar10PorCento && taxaServico > 0)

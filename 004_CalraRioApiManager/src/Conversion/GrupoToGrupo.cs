@@ -36,9 +36,9 @@ namespace CalraRio.ApiManager.Conversion
             var listaAdicionais = grupo.Adicionais;
             foreach (var adicional in modeloBriveVo.adicionais)
             {
-                // int.Parse throws on a non-numeric grupo_adicional_id, while the ID on the next
-                // lines uses ToIntSafe and falls back to 0.
-                var aux = grupos.FirstOrDefault(g => g.id.Equals(int.Parse(adicional.grupo_adicional_id)));
+                // A non-numeric grupo_adicional_id falls back to 0 here, as it does for the ID on
+                // the next lines.
+                var aux = grupos.FirstOrDefault(g => g.id.Equals(adicional.grupo_adicional_id.ToIntSafe(0)));
            
                 string nomeAdicional = "";
                 if (aux != null)

@@ -290,14 +290,14 @@ namespace CalraRio.ApiManager.Conversion
         {
             List<Pagamento> pagamentos = new List<Pagamento>();
             int indice = 0;
-            // Payments are grouped by method name but then collected by method id. If two names
-            // share an id, the same payments are emitted twice. NumeroParcelas numbers the
-            // installments within each method starting at 1, while ID runs across all payments.
-            foreach (var pag in modeloBriveVo.pagamentos.GroupBy(pag => pag.forma_pagamento_nome).Select(grp => grp.First()))
+            // Payments are grouped by method id before any rewrite, so each payment is emitted
+            // once. NumeroParcelas numbers the installments within each group starting at 1,
+            // while ID runs across all payments.
+            foreach (var grp in modeloBriveVo.pagamentos.GroupBy(pag => pag.forma_pagamento_id))
             {
 
                 // Cancelled payments are excluded.
-                List<PedidoPreVendaCompletaDataPagamento> pagsEquals = modeloBriveVo.pagamentos.Where(e => e.forma_pagamento_id == pag.forma_pagamento_id && !e.cancelado).ToList();
+                List<PedidoPreVendaCompletaDataPagamento> pagsEquals = grp.Where(e => !e.cancelado).ToList();
                 int qtdParcela = 0;
                 foreach (var p in TratarFormasPagamento(pagsEquals))
                 {

@@ -1,6 +1,7 @@
 using IntegracaoBriveVo.Models.BriveVo.API;
 using Mireria.DataManager.Modelo;
 using CalraRio.ApiManager.Conversion.Util;
+using System.Globalization;
 
 namespace CalraRio.ApiManager.Conversion
 {
@@ -12,9 +13,9 @@ namespace CalraRio.ApiManager.Conversion
             modeloMireria.ID = StringUtils.ToIntSafe(modeloBriveVo.id);
             modeloMireria.MercadoriaComposicaoID = StringUtils.ToIntSafe(modeloBriveVo.materia_prima_id);
             modeloMireria.MercadoriaID = StringUtils.ToIntSafe(modeloBriveVo.produto_id);
-            // The dot is replaced by a comma so the quantity parses under a culture that uses a
-            // comma decimal separator; under a dot culture "1.5" would not read as one and a half.
-            modeloMireria.Quantidade = decimal.Parse(modeloBriveVo.quantidade.Replace(".", ","));
+            // The dot is replaced by a comma and the quantity is read with a comma decimal
+            // separator whatever the machine's culture, so "1.5" gives one and a half.
+            modeloMireria.Quantidade = decimal.Parse(modeloBriveVo.quantidade.Replace(".", ","), new NumberFormatInfo { NumberDecimalSeparator = ",", NumberGroupSeparator = "." });
 
             return modeloMireria;
         }

@@ -40,7 +40,7 @@ namespace CalraRio.ApiManager.Conversion.Util
                 if (valor.Contains(","))
                 {
                     valor  = valor.Replace(".", "");
-                    valor2 = valor.Replace(",", ".");
+                    valor2 = valor;
                 }
                 else 
                 {

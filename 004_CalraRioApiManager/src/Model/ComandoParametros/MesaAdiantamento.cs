@@ -47,6 +47,7 @@ namespace CalraRio.ApiManager.Model.ComandoParametros
             parametro.operador_id = operador_id;
             parametro.operador = operador;
             parametro.mesa = mesa;
+            parametro.valor = valor;
             parametro.codigo_atendente = codigo_atendente;
             parametro.comando_origem = tipo_origem;
             return parametro;

@@ -105,6 +105,7 @@ namespace CalraRio.ApiManager.Model.ComandoParametros
             parametro.pagamento_codigo = pagamento_codigo;
             parametro.pagamento_descricao = pagamento_descricao;
             parametro.valor = valor;
+            parametro.codigo_atendente = codigo_atendente;
             parametro.comando_origem = tipo_origem;
 
             if (cartao != null)

@@ -50,10 +50,10 @@ namespace CalraRio.ApiManager.Util
 
                     // If the body is "null", the result is null and setting IsWorking throws. The
                     // catch then returns the original default instance.
-                    healthCheckResponse = Newtonsoft.Json.JsonConvert.DeserializeObject<HealthCheckResponse>(response.Content, settings);
-                    healthCheckResponse.IsWorking = true;
+                    HealthCheckResponse deserialized = Newtonsoft.Json.JsonConvert.DeserializeObject<HealthCheckResponse>(response.Content, settings);
+                    deserialized.IsWorking = true;
 
-                    return healthCheckResponse;
+                    return deserialized;
                 }
 
                 // On any non-200 answer the default Offline status is kept; only the log message

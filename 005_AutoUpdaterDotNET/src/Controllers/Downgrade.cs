@@ -100,6 +100,7 @@ namespace AutoUpdaterDotNET.Controllers
         {
             LogException.Main(new Exception("+++++++++++++++++++++++++++++++++++++++++++++++++++++++++"), string.Empty);
             LogException.Main(new Exception("Iniciando Downgrade da Rotina de Update."), string.Empty);
+            bool copiaConcluida = false;
             try
             {
                 string Origem, Destino, NameFile, PastaArquivoDeOrigem;
@@ -141,18 +142,20 @@ namespace AutoUpdaterDotNET.Controllers
                     else
                         LogException.Main(new Exception(">> Não localizamos o arquivo: " + NameFile + "."), string.Empty);
                 }
+                copiaConcluida = true;
             }
             catch (Exception ex)
             {
-                // Copy errors are swallowed, but the cleanup in the finally block still runs.
+                // Copy errors are logged and rethrown; the cleanup in the finally block is skipped.
                 LogException.Main(new Exception("Erro no Downgrade.Backup: " + ex.Message + "."), string.Empty);
+                throw;
             }
             finally
             {
               try{
-                  // With the default empty folder, paths resolve relative to the current
-                  // directory.
-                  DeleteFiles(caminhoArquivoModels, folderNameUpdateTemp);
+                  // The cleanup runs only after all copies succeed and when a temp folder is given.
+                  if (copiaConcluida && !string.IsNullOrEmpty(folderNameUpdateTemp))
+                      DeleteFiles(caminhoArquivoModels, folderNameUpdateTemp);
               }  
               catch (Exception){
                   throw;

@@ -88,8 +88,8 @@ namespace AutoUpdaterDotNET.Controllers.Util
                         return true;
                     }
 
-                    Version _versaoAtual = new Version(atual.FileVersion);
-                    Version _versaaocompatau = new Version(compatau.FileVersion);
+                    Version _versaoAtual = new Version(atual.FileMajorPart, atual.FileMinorPart, atual.FileBuildPart, atual.FilePrivatePart);
+                    Version _versaaocompatau = new Version(compatau.FileMajorPart, compatau.FileMinorPart, compatau.FileBuildPart, compatau.FilePrivatePart);
 
                     return (_versaoAtual < _versaaocompatau);
                 }

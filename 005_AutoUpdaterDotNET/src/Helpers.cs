@@ -611,6 +611,7 @@ namespace AutoUpdaterDotNET
             catch (Exception ex)
             {
                 LogException.Main(new Exception(ex.Message));
+                this.Close();
             }
 
 
@@ -633,7 +634,7 @@ namespace AutoUpdaterDotNET
             if (!e.Cancelled)
             {
                 #region run downloaded file
-                if (CheckMD5())
+                if (e.Error == null && CheckMD5())
                 {
                     try
                     {
@@ -706,6 +707,14 @@ namespace AutoUpdaterDotNET
             catch (Exception ex)
             {
                 LogException.Main(new Exception("Falha ao copiar arquivos para a pasta do sistema.\n" + ex.Message, null));
+                foreach (var file2 in Directory.GetFiles(strUpdateFolder))
+                {
+                    string destino = Path.Combine(Directory.GetParent(strUpdateFolder).FullName, Path.GetFileName(file2));
+                    string backup = Path.Combine(Directory.GetParent(strUpdateFolder).FullName, BackupFolderName, this._versaoAtual, Path.GetFileName(file2));
+                    if (!File.Exists(destino) && File.Exists(backup))
+                        File.Copy(backup, destino);
+                }
+                throw;
             }
         }
 
@@ -950,7 +959,7 @@ namespace AutoUpdaterDotNET
 
         private void DownloadUpdateDialog_FormClosing(object sender, FormClosingEventArgs e)
         {
-            _webClient.CancelAsync();
+            _webClient?.CancelAsync();
         }
 
         protected override void Dispose(bool disposing)

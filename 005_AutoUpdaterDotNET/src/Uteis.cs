@@ -121,7 +121,7 @@ namespace AutoUpdaterDotNET
                 {
                     if (httpWebResponse.Headers["Location"] != null)
                     {
-                        string newUrl = httpWebResponse.Headers["Location"];
+                        string newUrl = new Uri(uri, httpWebResponse.Headers["Location"]).AbsoluteUri;
                         // Each redirect hop makes one more request; a redirect loop recurses
                         // without limit.
                         result = GetFileName(newUrl);

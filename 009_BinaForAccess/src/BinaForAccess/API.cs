@@ -230,9 +230,9 @@ namespace BinaForAccess
 
                             if (Strings.Trim(Strings.Replace(eventBuffer, "\r\n", string.Empty, 1, -1, CompareMethod.Binary)) != "0")
                             {
-                                eventBuffer = Strings.Replace(eventBuffer, "\r\n", string.Empty, 1, -1, CompareMethod.Binary);
-                                eventBuffer = Strings.Replace(eventBuffer, "\r", string.Empty, 1, -1, CompareMethod.Binary);
-                                eventBuffer = Strings.Replace(eventBuffer, "\n", string.Empty, 1, -1, CompareMethod.Binary);
+                                eventBuffer = Strings.Replace(eventBuffer, "\r\n", "\n", 1, -1, CompareMethod.Binary);
+                                eventBuffer = Strings.Replace(eventBuffer, "\r", "\n", 1, -1, CompareMethod.Binary);
+                                eventBuffer = Strings.Replace(eventBuffer, "\n", "\r", 1, -1, CompareMethod.Binary);
                                 eventBuffer = Strings.Replace(eventBuffer, " ", string.Empty, 1, -1, CompareMethod.Binary);
 
                                 foreach (string eventStr in eventBuffer.Split('\r'))

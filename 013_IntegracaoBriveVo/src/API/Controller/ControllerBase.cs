@@ -107,11 +107,15 @@ namespace IntegracaoBriveVo.API.Controller
 
         public virtual RespostaGeneric Add(MODEL_SET modelo)
         {
-            // The method name is taken from the caller's frame, so it only resolves when Add is
-            // reached through an override named Add. If a subclass calls it under another name,
+            // The method name is taken from the caller's frame when the type has a public method
+            // of that name; otherwise Add itself is used. If a subclass calls it under another name,
             // the attributes are read from that method instead. Inlining of the override could
             // also change which frame is found.
             var methodName = new StackTrace().GetFrame(1).GetMethod().Name;
+            if (GetType().GetMethod(methodName) == null)
+            {
+                methodName = MethodInfo.GetCurrentMethod().Name;
+            }
 
             return AddWebService(modelo, GetEndPoint(GetType().GetMethod(methodName), GetVersion(GetType().GetMethod(methodName))), GetParameterName(GetType().GetMethod(methodName)), GetUrlBaseByVersion(GetVersion(GetType().GetMethod(methodName)), config.StoreUrl), GetConfigPostForm(GetType().GetMethod(methodName)),GetConfigPostRaw(GetType().GetMethod(methodName)));
         }
@@ -434,9 +438,11 @@ namespace IntegracaoBriveVo.API.Controller
                 PropertyInfo[] props = listType.GetProperties();
                 foreach (PropertyInfo prop in props)
                 {
-                    // Unlike Add, null properties are not skipped here, so any null value throws
-                    // on ToString.
-                    reqWS.FORMRequisicao.Add(prop.Name, prop.GetValue(model, null).ToString());
+                    // As in Add, null properties are skipped, so they are left out of the form.
+                    if (prop.GetValue(model, null) != null)
+                    {
+                        reqWS.FORMRequisicao.Add(prop.Name, prop.GetValue(model, null).ToString());
+                    }
                 }
             }
             else

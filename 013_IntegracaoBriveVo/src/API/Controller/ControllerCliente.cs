@@ -61,7 +61,7 @@ namespace IntegracaoBriveVo.API.Controller
                 output.valido = false;
                 output.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
                 output.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                output.JSONResposta = resposta.RespJSON.ToString();
+                output.JSONResposta = resposta.RespJSON?.ToString();
                 return output;
             }
 
@@ -109,6 +109,10 @@ namespace IntegracaoBriveVo.API.Controller
             while (current <= max)
             {
                 ClientesClientes clientesBase = GetByTimeStamp(current, timestamp);
+                if (!clientesBase.valido)
+                {
+                    return clientesBase;
+                }
                 // Each page overwrites date_sync, so the result keeps the value from the last page
                 // read.
                 clienteClientes.date_sync = clientesBase.date_sync;

@@ -182,7 +182,7 @@ namespace IntegracaoBriveVo.API.Controller
             request.FORMRequisicao.Add(parameterName, jsonModel);
             RespostaModel resposta = WebController.REQUISICAO(mConfig, request);
             Console.WriteLine("EDIT RESPOSTA");
-            Console.WriteLine(resposta.RespJSON.ToString());
+            Console.WriteLine(resposta.RespJSON?.ToString());
             RespostaGeneric httpResult = new RespostaGeneric();
 
             if (resposta.CodigoHTTP != 200)

@@ -35,7 +35,7 @@ namespace IntegracaoBriveVo.API.Controller
                 respFinal.valido = false;
                 respFinal.human = "Erro " + resp.CodigoHTTP + " - " + resp.Mensagem;
                 respFinal.message = "Erro " + resp.CodigoHTTP + " - " + resp.Mensagem + " - " + resp.RespJSON?.ToString();
-                respFinal.JSONResposta = resp.RespJSON.ToString();
+                respFinal.JSONResposta = resp.RespJSON?.ToString();
 
                 return respFinal;
             }
@@ -78,11 +78,19 @@ namespace IntegracaoBriveVo.API.Controller
             while (page <= totalReg)
             {
                 ClientesDeletados respAtual = GetByTimeStamp(page, timestamp);
+                if (!respAtual.valido)
+                {
+                    final.valido = false;
+                    final.message = respAtual.message;
+                    final.human = respAtual.human;
+                    final.JSONResposta += respAtual.JSONResposta;
+                    break;
+                }
                 final.date_sync = respAtual.date_sync;
                 final.data.AddRange(respAtual.data);
                 final.valido = true;
                 final.JSONResposta += respAtual.JSONResposta.ToString();
-                // A failed page has no data or meta, so this throws instead of ending the loop.
+                // A failed page has no data or meta, so the loop ends before reaching here.
                 totalReg = respAtual.meta.page.count;
                 page++;
             }

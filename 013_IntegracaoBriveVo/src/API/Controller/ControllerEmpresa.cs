@@ -66,7 +66,7 @@ namespace IntegracaoBriveVo.API.Controller
                 objeto.valido = false;
                 objeto.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
                 objeto.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                objeto.JSONResposta = resposta.RespJSON.ToString();
+                objeto.JSONResposta = resposta.RespJSON?.ToString();
                 return objeto;
             }
 

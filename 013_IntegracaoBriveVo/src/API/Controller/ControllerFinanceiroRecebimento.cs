@@ -90,7 +90,7 @@ namespace IntegracaoBriveVo.API.Controller
                     Retorno.data.AddRange(result.data);
                 Retorno.valido = result.valido;
                 // Raw replies of every page are concatenated, with no separator, for diagnostics.
-                Retorno.JSONResposta = Retorno.JSONResposta + result.JSONResposta.ToString();
+                Retorno.JSONResposta = Retorno.JSONResposta + result.JSONResposta?.ToString();
 
                 // Without meta in a reply the loop stops after that page; this also ends paging
                 // when a request fails.
@@ -296,7 +296,7 @@ namespace IntegracaoBriveVo.API.Controller
                 mod.valido = false;
                 mod.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
                 mod.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                mod.JSONResposta = resposta.RespJSON.ToString();
+                mod.JSONResposta = resposta.RespJSON?.ToString();
                 return mod;
             }
 
@@ -339,7 +339,7 @@ namespace IntegracaoBriveVo.API.Controller
                 mod.valido = false;
                 mod.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
                 mod.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                mod.JSONResposta = resposta.RespJSON.ToString();
+                mod.JSONResposta = resposta.RespJSON?.ToString();
                 return mod;
             }
 

@@ -52,10 +52,9 @@ namespace IntegracaoBriveVo.API.Controller
             {
                 login.valido = false;
                 login.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
-                // RespJSON is null-checked here but dereferenced unconditionally on the next line,
-                // so a non-200 reply without a body throws instead of returning.
+                // RespJSON may be null when a non-200 reply carries no body.
                 login.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                login.JSONResposta = resposta.RespJSON.ToString();
+                login.JSONResposta = resposta.RespJSON?.ToString();
                 return login;
             }
             else

@@ -40,7 +40,7 @@ namespace IntegracaoBriveVo.API.Controller
             requisicao.FORMRequisicao.Add(parameterName, model);
 
             RespostaModel resposta = WebController.REQUISICAO(this.mConfig, requisicao, false, true);
-            System.Console.WriteLine(resposta.RespJSON.ToString());
+            System.Console.WriteLine(resposta.RespJSON?.ToString());
             RespostaGeneric retorno = new RespostaGeneric();
 
             if (resposta.CodigoHTTP != 200)

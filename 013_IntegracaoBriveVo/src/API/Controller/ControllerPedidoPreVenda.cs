@@ -58,15 +58,16 @@ namespace IntegracaoBriveVo.API.Controller
             while (pagina <= totalPaginas)
             {
                 PedidoPreVenda retorn = Get(pagina, endpoint, numero_nfce, serie, data_inicial, data_final, faturada, cancelada, numero_documento, caixa_funcoes_id, numero_pre_venda, pendente, pre_venda_pdv, inutilizada);
-                // date_sync keeps the last page's value, and valido is set true whatever the pages
-                // reported.
+                if (!retorn.valido)
+                    return retorn;
+                // date_sync keeps the last page's value, and valido is set true once a page
+                // succeeds.
                 pedidoPre.date_sync = retorn.date_sync;
                 pedidoPre.data.AddRange(retorn.data);
                 pedidoPre.valido = true;
 
                 pedidoPre.JSONResposta += retorn.JSONResposta.ToString();
-                // A failed page returns no meta, so this line throws rather than ending the loop;
-                // it also relies on data being non-null on line 396.
+                // A failed page is returned above, before its meta is read.
                 totalPaginas = retorn.meta.page.count;
                 pagina++;
             }
@@ -116,7 +117,7 @@ namespace IntegracaoBriveVo.API.Controller
                 preVenda.valido = false;
                 preVenda.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
                 preVenda.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                preVenda.JSONResposta = resposta.RespJSON.ToString();
+                preVenda.JSONResposta = resposta.RespJSON?.ToString();
                 return preVenda;
             }
             else

@@ -106,7 +106,7 @@ namespace IntegracaoBriveVo.API.Controller
                 preVenda.valido = false;
                 preVenda.human = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem;
                 preVenda.message = "Erro " + resposta.CodigoHTTP.ToString() + " - " + resposta.Mensagem + " - " + resposta.RespJSON?.ToString();
-                preVenda.JSONResposta = resposta.RespJSON.ToString();
+                preVenda.JSONResposta = resposta.RespJSON?.ToString();
                 return preVenda;
             }
             else

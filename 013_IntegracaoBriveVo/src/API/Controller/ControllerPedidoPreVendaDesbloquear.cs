@@ -41,7 +41,7 @@ namespace IntegracaoBriveVo.API.Controller
             RespostaModel resp = WebController.REQUISICAO(mConfig, oRequest, false, true);
 
             Console.WriteLine("ADD RESPOSTA:");
-            Console.WriteLine(resp.RespJSON.ToString());
+            Console.WriteLine(resp.RespJSON?.ToString());
 
             RespostaGeneric respFinal = new RespostaGeneric(); ;
 

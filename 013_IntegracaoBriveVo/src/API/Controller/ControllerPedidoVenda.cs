@@ -65,7 +65,7 @@ namespace IntegracaoBriveVo.API.Controller
             RespostaGeneric respFinal = new RespostaGeneric();
             // Raw response and a summary of the request are kept on every result, including
             // failures, for logging.
-            respFinal.RespJSON = resp.RespJSON.ToString();
+            respFinal.RespJSON = resp.RespJSON?.ToString();
             respFinal.ReqJSON = "url: " + endpoint + ", parameterName:" + parameterName + ", body: " + modeloJSON;
 
             if (resp.CodigoHTTP != 200)

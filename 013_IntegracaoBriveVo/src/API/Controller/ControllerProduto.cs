@@ -60,7 +60,7 @@ namespace IntegracaoBriveVo.API.Controller
                 respFinal.valido = false;
                 respFinal.human = "Erro " + resp.CodigoHTTP + " - " + resp.Mensagem;
                 respFinal.message = "Erro " + resp.CodigoHTTP + " - " + resp.Mensagem + " - " + resp.RespJSON?.ToString();
-                respFinal.JSONResposta = resp.RespJSON.ToString();
+                respFinal.JSONResposta = resp.RespJSON?.ToString();
 
                 return respFinal;
             }
@@ -104,12 +104,15 @@ namespace IntegracaoBriveVo.API.Controller
             while (page <= totalReg)
             {
                 ProdutosProdutosGet respAtual = GetByTimeStamp(page, timestamp);
+                if (!respAtual.valido)
+                {
+                    return respAtual;
+                }
                 final.date_sync = respAtual.date_sync;
                 final.data.AddRange(respAtual.data);
                 final.valido = true;
                 final.JSONResposta += respAtual.JSONResposta.ToString();
-                // A failed page has no data or meta, so the AddRange and this line throw rather
-                // than stopping cleanly.
+                // A failed page is returned above, before its meta is read.
                 totalReg = respAtual.meta.page.count;
 
                 // A count of 0 is reported as 1 so progress never divides by zero.

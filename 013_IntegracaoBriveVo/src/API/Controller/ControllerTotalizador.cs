@@ -55,6 +55,10 @@ namespace IntegracaoBriveVo.API.Controller
                 // The page number is passed along but not put into the query, so every loop pass
                 // requests the same URL.
                 var response = Get(page, endpoint, caixa_id, usuario, turno, data_inicial, data_final);
+                if (!response.valido)
+                {
+                    return response;
+                }
                 data.date_sync = response.date_sync;
                 data.data = response.data;
                 data.valido = true;

@@ -280,9 +280,8 @@ namespace IntegracaoBriveVo.Controller
                 Resp.valido = false;
                 Resp.human = $"Erro {Resposta.CodigoHTTP.ToString()} - {Resposta.Mensagem}";
                 Resp.message = $"Erro {Resposta.CodigoHTTP.ToString()} - {Resposta.Mensagem} - {Resposta.RespJSON?.ToString()}";
-                // On this path the raw body is stored even for non-200 responses, so RespJSON must
-                // be non-null there.
-                Resp.JSONResposta = Resposta.RespJSON.ToString();
+                // On this path the raw body, if there is one, is stored even for non-200 responses.
+                Resp.JSONResposta = Resposta.RespJSON?.ToString();
                 return Resp;
             }
 
@@ -462,7 +461,7 @@ namespace IntegracaoBriveVo.Controller
                 Resp.valido = false;
                 Resp.human = "Erro " + Resposta.CodigoHTTP.ToString() + " - " + Resposta.Mensagem;
                 Resp.message = "Erro " + Resposta.CodigoHTTP.ToString() + " - " + Resposta.Mensagem + " - " + Resposta.RespJSON?.ToString();
-                Resp.JSONResposta = Resposta.RespJSON.ToString();
+                Resp.JSONResposta = Resposta.RespJSON?.ToString();
                 return Resp;
             }
             RespGeral = (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), RespGeral);
@@ -497,7 +496,7 @@ namespace IntegracaoBriveVo.Controller
                 Resp.valido = false;
                 Resp.human = "Erro " + Resposta.CodigoHTTP.ToString() + " - " + Resposta.Mensagem;
                 Resp.message = "Erro " + Resposta.CodigoHTTP.ToString() + " - " + Resposta.Mensagem + " - " + Resposta.RespJSON?.ToString();
-                Resp.JSONResposta = Resposta.RespJSON.ToString();
+                Resp.JSONResposta = Resposta.RespJSON?.ToString();
                 return Resp;
             }
             RespGeral = (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), RespGeral);
@@ -536,7 +535,7 @@ namespace IntegracaoBriveVo.Controller
                 Resp.valido = false;
                 Resp.human = "Erro " + Resposta.CodigoHTTP.ToString() + " - " + Resposta.Mensagem;
                 Resp.message = "Erro " + Resposta.CodigoHTTP.ToString() + " - " + Resposta.Mensagem + " - " + Resposta.RespJSON?.ToString();
-                Resp.JSONResposta = Resposta.RespJSON.ToString();
+                Resp.JSONResposta = Resposta.RespJSON?.ToString();
                 return Resp;
             }
             RespGeral = (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), RespGeral);
@@ -563,9 +562,9 @@ namespace IntegracaoBriveVo.Controller
             // Unlike AddGeneric, the object is sent as a JSON body rather than as a form field.
             Req.JSONRequisicao = IntegracaoBriveVo.Controller.JSONController.ConverterParaJSON(cnpjsAutorizado, false);
             RespostaModel Resposta = WebController.REQUISICAO(Configuracoes, Req, false, true);
-            // The envelope is parsed before the status check, so a non-JSON body fails here even
-            // on a non-200 status.
-            RespostaGeneric RespGeral = (RespostaGeneric)IntegracaoBriveVo.Controller.JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric());
+            // The envelope is parsed only for a 200 status, so the body of an error status is not
+            // read here.
+            RespostaGeneric RespGeral = Resposta.CodigoHTTP != 200 ? new RespostaGeneric() : (RespostaGeneric)IntegracaoBriveVo.Controller.JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric());
             RespostaGeneric Resp = new RespostaGeneric();
 
             if (Resposta.CodigoHTTP != 200)
@@ -774,11 +773,15 @@ namespace IntegracaoBriveVo.Controller
                 Vendas.AddRange(ObjVendas.data);
 
 
-                // A null "next" marks the last page. A page that fails returns null data, and
-                // AddRange would throw on it.
+                // A null "next" marks the last page. A page that fails ends the listing with its
+                // own invalid result.
                 if (RecordsPages != null)
-                    Vendas.AddRange(
-                        GetVendas(DataInicial, TodasAsVendas, Convert.ToInt32(RecordsPages)).data);
+                {
+                    PedidoVendas Proxima = GetVendas(DataInicial, TodasAsVendas, Convert.ToInt32(RecordsPages));
+                    if (!Proxima.valido)
+                        return Proxima;
+                    Vendas.AddRange(Proxima.data);
+                }
 
                 Resp.valido = true;
                 Resp.data = Vendas;
@@ -944,9 +947,9 @@ namespace IntegracaoBriveVo.Controller
             Req.FORMRequisicao = new System.Collections.Specialized.NameValueCollection();
             Req.FORMRequisicao.Add(parametro_objeto, FORMRequisicao);
             RespostaModel Resposta = WebController.REQUISICAO(Configuracoes, Req, false, true);
-            // The envelope is parsed before the status check, so the body must be JSON even for
-            // error statuses.
-            RespostaGeneric RespGeral = (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric()); 
+            // The envelope is parsed only for a 200 status, so the body of an error status is not
+            // read here.
+            RespostaGeneric RespGeral = Resposta.CodigoHTTP != 200 ? new RespostaGeneric() : (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric()); 
             RespostaGeneric Resp = new RespostaGeneric();
 
             if (Resposta.CodigoHTTP != 200)
@@ -1019,7 +1022,7 @@ namespace IntegracaoBriveVo.Controller
             Req.FORMRequisicao = new System.Collections.Specialized.NameValueCollection();
             Req.FORMRequisicao.Add(parametro_objeto, FORMRequisicao);
             RespostaModel Resposta = WebController.REQUISICAO(Configuracoes, Req, false, true);
-            RespostaGeneric RespGeral = (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric()); 
+            RespostaGeneric RespGeral = Resposta.CodigoHTTP != 200 ? new RespostaGeneric() : (RespostaGeneric)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric()); 
             RespostaAdicaoEdicaoLote Resp = new RespostaAdicaoEdicaoLote();
 
             if (Resposta.CodigoHTTP != 200)

@@ -299,13 +299,13 @@ namespace IntegracaoBriveVo.Controller
 
         /// <summary>
         /// Treats the token as expired 10 seconds early; for example, a 12:00:00 expiry counts as
-        /// invalid from 12:00:10 local time.
+        /// invalid from 11:59:50 local time.
         /// </summary>
         private static bool TokenValido()
         {
             // Uses local time, while LimparToken uses UtcNow; either way a value a day back is
             // already expired.
-            if (DateTime.Now.AddSeconds(-10) >= _TokenValidade)
+            if (DateTime.Now.AddSeconds(10) >= _TokenValidade)
                 return false;
             else
                 return true;

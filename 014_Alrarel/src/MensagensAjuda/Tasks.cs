@@ -234,6 +234,8 @@ namespace MensagensAjuda
 
             if (mMenssagemPesquisada == null) return null;
 
+            ItemMensagem mensagemExibida = (ItemMensagem)mMenssagemPesquisada.Clone();
+
             if (informacoesNota != null)
             {
                 string erroDetalhado = string.Empty;
@@ -242,13 +244,13 @@ namespace MensagensAjuda
 
                 foreach (var item in informacoesNota)
                 {
-                    mMenssagemPesquisada.Mensagem = mMenssagemPesquisada.Mensagem.Replace(item.Key, item.Value);
+                    mensagemExibida.Mensagem = mensagemExibida.Mensagem.Replace(item.Key, item.Value);
                 }
             }
 
             frmHelp form;
 
-            form = new frmHelp(mMenssagemPesquisada, mNomeUsuarioChat, mCNPJEmpresaChat + (String.IsNullOrEmpty(mEmpresaNome) ? "" : " - " + mEmpresaNome), mMensagemDetalhe);
+            form = new frmHelp(mensagemExibida, mNomeUsuarioChat, mCNPJEmpresaChat + (String.IsNullOrEmpty(mEmpresaNome) ? "" : " - " + mEmpresaNome), mMensagemDetalhe);
 
             return form;
         }
@@ -375,7 +377,7 @@ namespace MensagensAjuda
         {
             try
             {
-                System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3;
+                System.Net.ServicePointManager.SecurityProtocol |= System.Net.SecurityProtocolType.Tls12;
                 System.Net.ServicePointManager.Expect100Continue = false;
 
                 BasicHttpBinding binding = new BasicHttpBinding();

@@ -57,7 +57,7 @@ namespace NorteNex.Integracao.API.Services
             // With None, the process-wide protocol setting is left as it is. Otherwise the enum
             // value is cast straight to SecurityProtocolType, so its numeric values must match
             // that type. The change applies to the whole AppDomain, not just this client.
-            if (_apiConfig.TlsProtocol != TlsProtocol.None)
+            if (_apiConfig != null && _apiConfig.TlsProtocol != TlsProtocol.None)
             {
                 ServicePointManager.SecurityProtocol = (SecurityProtocolType)_apiConfig.TlsProtocol;
             }

@@ -46,8 +46,10 @@ namespace NFeManager.Integracao.Commom
         }
         public static bool ValidarFaixaGTIN(string CodigoBarras)
         {
-            // A null code gives an empty prefix, and Int32.Parse then throws.
-            int GTIN = Int32.Parse(GetPrefixoGtin(CodigoBarras));
+            // A null code gives an empty prefix, which does not parse, so the range is not valid.
+            int GTIN;
+            if (!Int32.TryParse(GetPrefixoGtin(CodigoBarras), out GTIN))
+                return false;
 
             using (Stream bufferedFile = new MemoryStream(Resources.FAIXA_GTIN))
             using (StreamReader sr = new StreamReader(bufferedFile))

@@ -758,9 +758,9 @@ namespace NFeManager.Integracao.Controllers
 			FileInfo[] ArrayDeArquivos = Pasta.GetFiles("*.xml", SearchOption.TopDirectoryOnly);
 			foreach (FileInfo arq in ArrayDeArquivos)
 			{
-				// Spins without pausing until the integrator releases the file, so a partly
-				// written response is never parsed.
-				while (IsFileLocked(arq)) { }
+				// A file still held by the integrator, or already gone, is skipped after a short
+				// pause and looked at again on the next scan, so a partly written response is never parsed.
+				if (IsFileLocked(arq)) { Thread.Sleep(200); continue; }
 
 				XmlDocument xmlRetorno = new XmlDocument();
 				xmlRetorno.Load(arq.FullName);//Caminho Completo

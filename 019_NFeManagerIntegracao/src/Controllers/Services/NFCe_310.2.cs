@@ -75,15 +75,23 @@ namespace NFeManager.Integracao.Controllers.Services
                 {
                     // 105 means the batch is still being processed. A second wait of twice tMed (3
                     // s gives 6000 ms) is followed by one more query. That result goes to
-                    // TratarRetorno104 without its own status being checked.
+                    // TratarRetorno104 only when its status is 104; otherwise its status and errors are returned.
                     System.Threading.Thread.Sleep(tempoConsulta * 2000);
                     var retRecibo2 = base.ConsultarRecibo(numeroRecibo, false);
+                    if (retRecibo2.CodigoSucesso != "104")
+                    {
+                        retRequest.Autorizado = false;
+                        retRequest.CodigoSucesso = retRecibo2.CodigoSucesso;
+                        retRequest.MensagemSucesso = retRecibo2.MensagemSucesso;
+                        retRequest.ListaErros.AddRange(retRecibo2.ListaErros);
+                        return retRequest;
+                    }
                     return TratarRetorno104(xml, retRecibo2.XMLRetornoSucesso);
                 }
                 else
                 {
                     retRequest.Autorizado = false;
-                    retRequest.ListaErros.Add(new Models.Erro { Codigo = response.cStat, Descricao = response.xMotivo });
+                    retRequest.ListaErros.AddRange(retRecibo.ListaErros);
                     return retRequest;
                 }
             }

@@ -249,7 +249,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         fone = nf.destinatario.Telefone.SomenteNumeros().TratarStringVazia()
                     };
                 }
-                // For idDest Item2, IE is left unset and indIEDest is forced to Item2, whatever
+                // For idDest Item2, IE is left unset and indIEDest is forced to Item9, whatever
                 // the buyer's own indicator says.
                 if (xmlNF.infNFe.ide.idDest != TNFeInfNFeIdeIdDest.Item2)
                 {
@@ -257,7 +257,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     dest.indIEDest = (TNFeInfNFeDestIndIEDest)API.Controllers.XmlController.getEnum(typeof(TNFeInfNFeDestIndIEDest), ((int)nf.destinatario.IndicadorInscricaoEstadual).ToString());
                 }
                 else
-                    dest.indIEDest = TNFeInfNFeDestIndIEDest.Item2;
+                    dest.indIEDest = TNFeInfNFeDestIndIEDest.Item9;
                 dest.ISUF = nf.destinatario.InscricaoSuframa.TratarStringVazia();
                 dest.IM = nf.destinatario.InscricaoMunicipal.TratarStringVazia();
                 dest.email = nf.destinatario.Email.TratarStringVazia();
@@ -286,7 +286,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     retirada.xBairro = nf.localRetirada.Bairro;
                     retirada.cMun = nf.localRetirada.CodCidadeIBGE;
                     retirada.xMun = nf.localRetirada.Cidade;
-                    retirada.UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), ((int)nf.localRetirada.UF).ToString());
+                    retirada.UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), nf.localRetirada.UF.ToString());
                     xmlNF.infNFe.retirada = retirada;
                 }
             }
@@ -1547,7 +1547,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     issTotal.vPIS = nf.Total.ISSTotal.ValorPISSobreServicos.DecimalToStringNFeSafe(2, true);
                     issTotal.vCOFINS = nf.Total.ISSTotal.ValorCOFINSSobreServicos.DecimalToStringNFeSafe(2, true);
                     issTotal.dCompet = nf.Total.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                    issTotal.vOutro = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe(2, true);
+                    issTotal.vDeducao = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe(2, true);
                     issTotal.vDescIncond = nf.Total.ISSTotal.ValorDescontoIncondicionado.DecimalToStringNFeSafe(2, true);
                     issTotal.vDescCond = nf.Total.ISSTotal.ValorDescontoCondicionado.DecimalToStringNFeSafe(2, true);
                     issTotal.vISSRet = nf.Total.ISSTotal.ValorRetencaoISS.DecimalToStringNFeSafe(2, true);
@@ -1601,7 +1601,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         issTotal.vPIS = nf.Total.ISSTotal.ValorPISSobreServicos.DecimalToStringNFeSafe(2, true);
                         issTotal.vCOFINS = nf.Total.ISSTotal.ValorCOFINSSobreServicos.DecimalToStringNFeSafe(2, true);
                         issTotal.dCompet = nf.Total.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                        issTotal.vOutro = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe(2, true);
+                        issTotal.vDeducao = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe(2, true);
                         issTotal.vDescIncond = nf.Total.ISSTotal.ValorDescontoIncondicionado.DecimalToStringNFeSafe(2, true);
                         issTotal.vDescCond = nf.Total.ISSTotal.ValorDescontoCondicionado.DecimalToStringNFeSafe(2, true);
                         issTotal.vISSRet = nf.Total.ISSTotal.ValorRetencaoISS.DecimalToStringNFeSafe(2, true);

@@ -6,6 +6,7 @@ using NFeManager.Integracao.Models;
 using NFeManager.Integracao.Models.Enums;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 using System.Security.Cryptography.X509Certificates;
 using System.Text;
@@ -355,7 +356,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     // xMun: Nome do município                        
                     infNFeLocal.xMun = Util.RemoverAcentos(nf.localRetirada.Cidade);
                     // UF
-                    infNFeLocal.UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), ((int)nf.localRetirada.UF).ToString());
+                    infNFeLocal.UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), nf.localRetirada.UF.ToString());
 
                     NFe.infNFe.retirada = infNFeLocal;
                 }
@@ -1870,10 +1871,10 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     infNFePag.detPag = infNFePagDetPagArray.ToArray();
 
-                    // vPag is parsed by swapping "." for ",", so this sum assumes a culture with a
-                    // comma decimal separator. Example: payments "30.00" and "25.50" sum to 55.50;
+                    // vPag is parsed with the invariant culture, so this sum does not depend on the
+                    // server culture. Example: payments "30.00" and "25.50" sum to 55.50;
                     // against a total of 50.00, that leaves 5.50 of change.
-                    decimal somaPagamento = Math.Round(infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace(".", ","))), 2, MidpointRounding.AwayFromZero);
+                    decimal somaPagamento = Math.Round(infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag, CultureInfo.InvariantCulture)), 2, MidpointRounding.AwayFromZero);
                     decimal NFCeTotalSaida = 0;
                     if (nf.TotaisCalcularAutomaticamente == true)
                     {
@@ -1940,8 +1941,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     }
                     infNFePag.detPag = infNFePagDetPagArray.ToArray();
 
-                    // This parse uses the same comma-separator assumption as the explicit-list
-                    // sum.
+                    // This parse assumes a culture with a comma decimal separator.
                     var sum = infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace(".", ",")));
                     decimal NFCeTotalSaida = 0;
                     if (nf.TotaisCalcularAutomaticamente == true)

@@ -104,6 +104,7 @@ namespace NFeManager.Integracao.Controllers.Services
             protNFe.versao = vXML;
 
             RetConsSituacao.protNFe = protNFe;
+            RetConsSituacao.cStat = RetConsSituacao_AutorizacaoDaNF.CodigoSucesso;
 
             XmlDocument doc = XmlController.CreateXmlDoc(RetConsSituacao, true, false);
             XmlNode node = doc;

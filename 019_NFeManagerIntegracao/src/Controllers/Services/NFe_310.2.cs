@@ -216,30 +216,36 @@ namespace NFeManager.Integracao.Controllers.Services
                 else if (respRecibo.CodigoSucesso == "105")
                 {
                     // 105 means processing is still in progress, so the receipt is polled once
-                    // more after twice tMed (6000 ms for tMed = 3), and that second answer is
-                    // interpreted whatever it says.
+                    // more after twice tMed (6000 ms for tMed = 3); only a 104 answer is
+                    // interpreted, anything else is reported as an error.
                     Thread.Sleep(tMed * 2000);
 
                     var respRecibo2 = ConsultarRecibo(recibo, isContingencia);
-                    return TratarRetorno104(xmlEnviarNFe, respRecibo2.XMLRetornoSucesso);
+                    if (respRecibo2.CodigoSucesso == "104")
+                        return TratarRetorno104(xmlEnviarNFe, respRecibo2.XMLRetornoSucesso);
+                    respRecibo = respRecibo2;
                 }
-                else
-                {
-                    var xmlStr = respRecibo.XMLRetornoSucesso.OuterXml;
-                    // The returned XML is cut to its first 8100 characters before it is stored
-                    // with the error.
-                    if (xmlStr != null && xmlStr.Length > 8100)
-                        xmlStr = xmlStr.Substring(0, 8100);
 
-                    retBase.Autorizado = false;
-                    retBase.ListaErros.Add(new Erro
-                    {
-                        Codigo = result.cStat,
-                        Descricao = result.xMotivo,
-                        XMLRetorno = xmlStr
-                    });
+                retBase.Autorizado = false;
+                // A rejected receipt query already holds its status, reason and XML as errors.
+                if (respRecibo.ListaErros.Count > 0)
+                {
+                    retBase.ListaErros.AddRange(respRecibo.ListaErros);
                     return retBase;
                 }
+                var xmlStr = respRecibo.XMLRetornoSucesso?.OuterXml;
+                // The returned XML is cut to its first 8100 characters before it is stored
+                // with the error.
+                if (xmlStr != null && xmlStr.Length > 8100)
+                    xmlStr = xmlStr.Substring(0, 8100);
+
+                retBase.ListaErros.Add(new Erro
+                {
+                    Codigo = respRecibo.CodigoSucesso,
+                    Descricao = respRecibo.MensagemSucesso,
+                    XMLRetorno = xmlStr
+                });
+                return retBase;
             }
             else if (result.cStat == "104")
             {
@@ -279,9 +285,12 @@ namespace NFeManager.Integracao.Controllers.Services
 
             NFeRetornoModel result;
 
-            // Unlike the synchronous path, this always uses the normal endpoint, whatever
-            // nf.TipoEmissao is.
-            result = nfeController.NFe_Enviar(xmlEnviarNFe);
+            // As in the synchronous path, only Emissao1 uses the normal endpoint; every other
+            // emission type goes to the contingency endpoint.
+            if (nf.TipoEmissao == enumTipoEmissao.Emissao1)
+                result = nfeController.NFe_Enviar(xmlEnviarNFe);
+            else
+                result = nfeController.NFe_EnviarContingencia(xmlEnviarNFe);
             if (result.cStat == "103")
             {
                 TRetEnviNFe retorno = new TRetEnviNFe();

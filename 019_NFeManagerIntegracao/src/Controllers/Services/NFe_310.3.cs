@@ -311,10 +311,9 @@ namespace NFeManager.Integracao.Controllers.Services
                     local.xBairro = nf.localRetirada.Bairro;
                     local.cMun = nf.localRetirada.CodCidadeIBGE;
                     local.xMun = nf.localRetirada.Cidade;
-                    // The pickup UF is looked up by its numeric value, while the delivery UF at
-                    // line 291 uses the enum's ToString. The two properties are therefore mapped
-                    // through different text forms.
-                    local.UF = (TUf)XmlController.getEnum(typeof(TUf), ((int)nf.localRetirada.UF).ToString());
+                    // The pickup UF is looked up by the enum's ToString, like the delivery UF at
+                    // line 291. The two properties are therefore mapped through the same text form.
+                    local.UF = (TUf)XmlController.getEnum(typeof(TUf), nf.localRetirada.UF.ToString());
                     tNFe.infNFe.retirada = local;
                 }
             }
@@ -418,7 +417,7 @@ namespace NFeManager.Integracao.Controllers.Services
                             dDesemb = o.DataDesembaracoAduaneiro.ToString("yyyy-MM-dd"),
                             tpViaTransp = (TNFeInfNFeDetProdDITpViaTransp)XmlController.getEnum(typeof(TNFeInfNFeDetProdDITpViaTransp), ((int)o.TipoViaTransporte).ToString()),
                             vAFRMM = o.ValorAFRMM.DecimalToStringNFeSafe(2, true, false),
-                            tpIntermedio = (TNFeInfNFeDetProdDITpIntermedio)XmlController.getEnum(typeof(TNFeInfNFeDetProdDITpViaTransp), ((int)o.FormaImportacao).ToString()),
+                            tpIntermedio = (TNFeInfNFeDetProdDITpIntermedio)XmlController.getEnum(typeof(TNFeInfNFeDetProdDITpIntermedio), ((int)o.FormaImportacao).ToString()),
                             CNPJ = o.CPF_CNPJAdquirenteEncomendante,
                             cExportador = o.CodigoExportador,
                         };

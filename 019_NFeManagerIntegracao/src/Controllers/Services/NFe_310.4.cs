@@ -48,10 +48,10 @@ namespace NFeManager.Integracao.Controllers.Services {
             // key such as "NFe3519..." becomes the bare 44-digit key stored in ChaveAcesso.
             Ret.ChaveAcesso = protNFe.infProt.chNFe.Replace("NFe", "");
             Ret.ProtocoloRetorno = protNFe.infProt.nProt;
-            // Status 110 from the situation query marks a denied invoice; it still gets a
+            // Status 110, 301 or 302 from the situation query marks a denied invoice; it still gets a
             // distribution XML, but Autorizado is reset to false and Denegada set, so callers must
             // check both flags.
-            if (RetConsSitNFe.cStat == "110") {
+            if (RetConsSitNFe.cStat == "110" || RetConsSitNFe.cStat == "301" || RetConsSitNFe.cStat == "302") {
                 Ret.Denegada = true;
                 Ret.Autorizado = false;
             }

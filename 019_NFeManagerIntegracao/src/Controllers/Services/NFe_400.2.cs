@@ -333,8 +333,14 @@ namespace NFeManager.Integracao.Controllers.Services
                         retorno.ListaErros.Add(new Erro { Codigo = segundoRetorno.CodigoSucesso, Descricao = "Sem resposta válida do Servidor da SEFAZ", XMLRetorno = segundoRetorno.XMLRetornoSucesso.OuterXml });
                         return retorno;
                     }
-                    else
+                    else if (segundoRetorno.CodigoSucesso == "104")
                         return TratarRetorno104(reqXML, segundoRetorno.XMLRetornoSucesso);
+                    else
+                    {
+                        retorno.Autorizado = false;
+                        retorno.ListaErros.AddRange(segundoRetorno.ListaErros);
+                        return retorno;
+                    }
                 }
                 else
                 {
@@ -400,7 +406,11 @@ namespace NFeManager.Integracao.Controllers.Services
                 return retorno;
             }
 
-            var retFe = _NFe.NFe4_Enviar(reqXML);
+            NFeRetornoModel retFe;
+            if (nf.TipoEmissao == enumTipoEmissao.Emissao1)
+                retFe = _NFe.NFe4_Enviar(reqXML);
+            else
+                retFe = _NFe.NFe4_EnviarContingencia(reqXML);
 
             if (retFe.cStat == "103") // 103-Lote recebido com sucesso
             {

@@ -985,7 +985,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 // reason and percentage are written together. Both must be
                                 // positive, otherwise neither is written.
                                 TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem MotRed = (TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS15MotRedAdRem), ((int)item.ICMS.MonoCombMotivoReducaoAdRem).ToString());
-                                if ((item.ICMS.MonoCombPercReducaoAdRem > 0) && (MotRed > 0))
+                                if ((item.ICMS.MonoCombPercReducaoAdRem > 0) && ((int)item.ICMS.MonoCombMotivoReducaoAdRem > 0))
                                 {
                                     Icms15.motRedAdRemSpecified = true;
                                     Icms15.pRedAdRem = item.ICMS.MonoCombPercReducaoAdRem.DecimalToStringNFeSafe( 2, false, false);
@@ -1012,9 +1012,9 @@ namespace NFeManager.Integracao.Controllers.Services
                                 {
                                     Icms20.motDesICMSSpecified = true;
                                     // The reason is cast from a nullable value. A positive
-                                    // relieved amount with no reason given fails here, because
-                                    // only the deduction indicator below checks for null.
-                                    Icms20.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
+                                    // relieved amount with no reason given falls back to code 9,
+                                    // as in CST 40.
+                                    Icms20.motDesICMS = item.ICMS.MotivoDesoneracaoICMS != null ? (TNFeInfNFeDetImpostoICMSICMS20MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS20MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString()) : TNFeInfNFeDetImpostoICMSICMS20MotDesICMS.Item9;
                                     Icms20.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
                                     if (item.ICMS.MotivoDesoneracaoICMS != null && item.ICMS.IndicadorDeduzDeson != null)
@@ -1050,7 +1050,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
                                     Icms30.motDesICMSSpecified = true;
-                                    Icms30.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
+                                    Icms30.motDesICMS = item.ICMS.MotivoDesoneracaoICMS != null ? (TNFeInfNFeDetImpostoICMSICMS30MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS30MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString()) : TNFeInfNFeDetImpostoICMSICMS30MotDesICMS.Item9;
                                     Icms30.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
                                     if (item.ICMS.MotivoDesoneracaoICMS != null && item.ICMS.IndicadorDeduzDeson != null)
@@ -1207,7 +1207,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
                                     Icms70.motDesICMSSpecified = true;
-                                    Icms70.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
+                                    Icms70.motDesICMS = item.ICMS.MotivoDesoneracaoICMS != null ? (TNFeInfNFeDetImpostoICMSICMS70MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS70MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString()) : TNFeInfNFeDetImpostoICMSICMS70MotDesICMS.Item9;
                                     Icms70.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
                                     if (item.ICMS.MotivoDesoneracaoICMS != null && item.ICMS.IndicadorDeduzDeson != null)
@@ -1251,7 +1251,7 @@ namespace NFeManager.Integracao.Controllers.Services
                                 if (item.ICMS.ValorICMSDesonerado > 0)
                                 {
                                     Icms90.motDesICMSSpecified = true;
-                                    Icms90.motDesICMS = (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString());
+                                    Icms90.motDesICMS = item.ICMS.MotivoDesoneracaoICMS != null ? (TNFeInfNFeDetImpostoICMSICMS90MotDesICMS)XmlController.getEnum(typeof(TNFeInfNFeDetImpostoICMSICMS90MotDesICMS), ((int)item.ICMS.MotivoDesoneracaoICMS).ToString()) : TNFeInfNFeDetImpostoICMSICMS90MotDesICMS.Item9;
                                     Icms90.vICMSDeson = item.ICMS.ValorICMSDesonerado.DecimalToStringNFeSafe( 2, false, false);
 
                                     if (item.ICMS.MotivoDesoneracaoICMS != null && item.ICMS.IndicadorDeduzDeson != null)
@@ -1367,9 +1367,9 @@ namespace NFeManager.Integracao.Controllers.Services
                                     Icmssn500.pST = item.ICMS.ST_AliquotaICMSSuportadaConsumidorFinal.DecimalToStringNFeSafe( 2, false, false);
                                     Icmssn500.vICMSSubstituto = item.ICMS.ST_SubstitutoCobradoOperacaoAnterior.DecimalToStringNFeSafe( 2, false, false);
                                 }
-                                // For CSOSN 500, the retained FCP group is keyed on the FCP-ST
-                                // rate but filled from the retained-FCP fields.
-                                if (item.ICMS.FCPST_Aliquota > 0)
+                                // For CSOSN 500, retained FCP-ST needs both a positive base and
+                                // a positive rate, as in CST 60.
+                                if (item.ICMS.FCPRetidoST_BaseCalculo > 0 && item.ICMS.FCPRetidoST_Aliquota > 0)
                                 {
                                     Icmssn500.vBCFCPSTRet = item.ICMS.FCPRetidoST_BaseCalculo.DecimalToStringNFeSafe( 2);
                                     Icmssn500.pFCPSTRet = item.ICMS.FCPRetidoST_Aliquota.DecimalToStringNFeSafe( 4);
@@ -2444,10 +2444,9 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     pag.detPag = detPag.ToArray();
 
-                    // vPag is parsed back by swapping "." for ",". That only gives the right
-                    // number under a culture that uses a comma as decimal separator. For example,
-                    // "10.50" becomes "10,50", which is 10.5 under pt-BR.
-                    var somaDetPag = pag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace('.', ',')));
+                    // vPag is parsed back with the invariant culture, which reads the point as
+                    // the decimal separator. For example, "10.50" is 10.5.
+                    var somaDetPag = pag.detPag.Sum(s => Convert.ToDecimal(s.vPag, System.Globalization.CultureInfo.InvariantCulture));
                     decimal SomaTotal = 0, SomaISSQN = 0;
                     if (nf.TotaisCalcularAutomaticamente)
                     {
@@ -2461,7 +2460,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     else
                     {
                         SomaTotal = nf.Total.ICMSTotal.ValorTotalNFe;
-                        if (nf.TotalCalculado.ISSTotal != null)
+                        if (nf.Total.ISSTotal != null)
                         {
                             if (nf.Total.ISSTotal.ValorServicos > 0)
                                 SomaISSQN = Convert.ToDecimal(nf.Total.ISSTotal.ValorServicos);
@@ -2510,8 +2509,8 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     pag.detPag = detPag.ToArray();
 
-                    var somaDetPag = pag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace('.', ',')));
-                    var somaTotal = nf.Total.ICMSTotal.ValorTotalNFe;
+                    var somaDetPag = pag.detPag.Sum(s => Convert.ToDecimal(s.vPag, System.Globalization.CultureInfo.InvariantCulture));
+                    var somaTotal = nf.TotaisCalcularAutomaticamente ? nf.TotalCalculado.ICMSTotal.ValorTotalNFe : nf.Total.ICMSTotal.ValorTotalNFe;
                     // If the installments exceed the total, the excess is reported as change. If
                     // they fall short, a type 01 entry for the gap is added, so the payments
                     // always add up to the total. For example, installments of 60 on a total of

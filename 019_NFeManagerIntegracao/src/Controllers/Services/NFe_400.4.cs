@@ -47,11 +47,15 @@ namespace NFeManager.Integracao.Controllers.Services
             // the bare access key.
             Itens_Processados.ChaveAcesso = TProt.infProt.chNFe.Replace("NFe", "");
             Itens_Processados.ProtocoloRetorno = TProt.infProt.nProt;
-            // Status 110 is treated as denied, so the result is flagged denied and not authorized;
-            // every other status counts as authorized.
-            if (retSituacao.cStat == "110") // 110 = Denegada
+            // Denial statuses flag the result denied and not authorized; cancellation statuses flag it
+            // not authorized; every other status counts as authorized.
+            if (new[] { "110", "205", "301", "302", "303" }.Contains(retSituacao.cStat)) // Denegada
             {
                 Itens_Processados.Denegada = true;
+                Itens_Processados.Autorizado = false;
+            }
+            else if (new[] { "101", "151", "155" }.Contains(retSituacao.cStat)) // Cancelada
+            {
                 Itens_Processados.Autorizado = false;
             }
             // Convert.ToDateTime uses the current culture and turns the offset in the timestamp

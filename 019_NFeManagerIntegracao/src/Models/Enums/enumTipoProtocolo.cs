@@ -17,18 +17,18 @@ namespace NFeManager.Integracao.Models.Enums
         /// <summary>
         /// Especifica que o protocolo SSL 3.0 deve ser usado.
         /// </summary>
-        SSL3 = SecurityProtocolType.Ssl3,
+        SSL3 = (int)SecurityProtocolType.Ssl3,
 
         /// <summary>
         /// Especifica que segurança da camada de transporte (TLS) 1.0 deve ser usado.
         /// </summary>
-        TLS = SecurityProtocolType.Tls,
+        TLS = (int)SecurityProtocolType.Tls,
 
         /// <summary>
         /// Especifica que os protocolos Secure Sockets Layer (SSL) 3.0 ou TLS 1.0 podem ser usados.
         /// </summary>
-        SSL3OrTLS = SecurityProtocolType.Ssl3 |
-                    SecurityProtocolType.Tls,
+        SSL3OrTLS = (int)(SecurityProtocolType.Ssl3 |
+                    SecurityProtocolType.Tls),
 
         /// <summary>
         /// Especifica que o protocolo TLS 1.1 deve ser usado.

@@ -5,6 +5,7 @@ namespace NFeManager.Integracao.Models
     using NFeManager.Integracao.Models.Enums;
     using System;
     using System.Collections.Generic;
+    using System.Globalization;
     using System.Linq;
 
     /// <summary>
@@ -222,10 +223,10 @@ namespace NFeManager.Integracao.Models
                         {
                             // The retained fuel quantity and value are formatted with
                             // DecimalToStringNFeSafe to 4 and 2 decimals, the dot is replaced with
-                            // a comma, and the text is parsed back. This parse depends on the
-                            // current culture using a comma as its decimal separator.
-                            total.ICMSTotal.MonoCombQuantidadeTributadaRetido += item.ICMS.MonoCombQuantidadeTributadaRetido == null ? decimal.Zero : Convert.ToDecimal(item.ICMS.MonoCombQuantidadeTributadaRetido.DecimalToStringNFeSafe(4, true, false).Replace(".", ","));
-                            total.ICMSTotal.MonoCombValorICMSRetido += item.ICMS.MonoCombValorICMSRetido == null ? decimal.Zero : Convert.ToDecimal(item.ICMS.MonoCombValorICMSRetido.DecimalToStringNFeSafe(2, true, false).Replace(".", ","));
+                            // a comma, and the text is parsed back with a culture that uses a
+                            // comma as its decimal separator.
+                            total.ICMSTotal.MonoCombQuantidadeTributadaRetido += item.ICMS.MonoCombQuantidadeTributadaRetido == null ? decimal.Zero : Convert.ToDecimal(item.ICMS.MonoCombQuantidadeTributadaRetido.DecimalToStringNFeSafe(4, true, false).Replace(".", ","), new CultureInfo("pt-BR"));
+                            total.ICMSTotal.MonoCombValorICMSRetido += item.ICMS.MonoCombValorICMSRetido == null ? decimal.Zero : Convert.ToDecimal(item.ICMS.MonoCombValorICMSRetido.DecimalToStringNFeSafe(2, true, false).Replace(".", ","), new CultureInfo("pt-BR"));
                         }
                         total.ICMSTotal.ValorProdutos += Math.Round(item.ValorTotalBruto, 2);
                         total.ICMSTotal.ValorFrete += (item.ValorFrete == null) ? decimal.Zero : Math.Round(Convert.ToDecimal(item.ValorFrete), 2);
@@ -325,9 +326,10 @@ namespace NFeManager.Integracao.Models
                         {
                             total.ICMSTotal.FCPST_Valor += item.ICMS.FCPST_Valor;
                             // For Trib10, 30, 70, 90 and 201 to 203, the retained FCP is added
-                            // here and nowhere else. Trib60 reaches both blocks, so its
-                            // FCPRetidoST_Valor is added twice.
-                            total.ICMSTotal.FCPRetidoST_Valor += item.ICMS.FCPRetidoST_Valor;
+                            // here and nowhere else. Trib60 reaches both blocks, but its
+                            // FCPRetidoST_Valor is added only in the next one.
+                            if (item.ICMS.CST_CSOSN != enumImpostosICMSCST_CSOSN.Trib60)
+                                total.ICMSTotal.FCPRetidoST_Valor += item.ICMS.FCPRetidoST_Valor;
                         }
                         // Trib500 counts only when the retained FCP is positive, while Trib60
                         // always counts.
@@ -413,11 +415,11 @@ namespace NFeManager.Integracao.Models
                 }
                 #endregion
 
-                // ValorTotalNFe = products - discount - exempted ICMS + ST + freight + insurance +
+                // ValorTotalNFe = products - discount - exempted ICMS + ST + FCP-ST + freight + insurance +
                 // other expenses + import tax + IPI + returned IPI + services. Example: products
                 // 100.00, discount 10.00, freight 5.00, IPI 2.00 and services 50.00 give 147.00.
                 total.ICMSTotal.ValorTotalNFe = total.ICMSTotal.ValorProdutos - total.ICMSTotal.ValorDesconto -
-                    total.ICMSTotal.ValorICMSDesonerado + total.ICMSTotal.ValorICMSST + total.ICMSTotal.ValorFrete +
+                    total.ICMSTotal.ValorICMSDesonerado + total.ICMSTotal.ValorICMSST + total.ICMSTotal.FCPST_Valor + total.ICMSTotal.ValorFrete +
                     total.ICMSTotal.ValorSeguro + total.ICMSTotal.ValorOutrasDespesas + total.ICMSTotal.ValorII +
                     total.ICMSTotal.ValorIPI + total.ICMSTotal.ValorIPIDevolvido + ValorTotalServicos;
 

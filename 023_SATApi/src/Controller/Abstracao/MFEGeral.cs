@@ -177,8 +177,14 @@ namespace SAT.Api.Controller.Abstracao
             // already holds a file with the same name.
             foreach (FileInfo file in dirInfo.GetFiles("*.xml", SearchOption.TopDirectoryOnly))
             {
-                while (IsFileLocked(file)) ;
-                file.MoveTo(Path.Combine(PastaOrigem, NomePasta, file.Name));
+                while (IsFileLocked(file))
+                {
+                    file.Refresh();
+                    if (!file.Exists) break;
+                    Thread.Sleep(100);
+                }
+                if (file.Exists)
+                    file.MoveTo(Path.Combine(PastaOrigem, NomePasta, file.Name));
             }
         }
 

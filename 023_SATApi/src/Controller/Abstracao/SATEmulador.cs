@@ -48,9 +48,9 @@ namespace SAT.Api.Controller.Abstracao
 
         internal override string CancelarUltimaVenda(int NumeroSessao, string ChaveDeAcesso, string DadosCancelamento)
         {
-            // This overload uses the caller's session number, and unlike the other emulator
-            // methods passes true to GetStringFromPointer.
-            return SATUtils.GetStringFromPointer((SAT_DLL_Emulador32.CancelarUltimaVenda(NumeroSessao, CodigoAtivacao, ChaveDeAcesso, DadosCancelamento)), true);
+            // This overload uses the caller's session number, and like the other emulator
+            // methods passes false to GetStringFromPointer.
+            return SATUtils.GetStringFromPointer((SAT_DLL_Emulador32.CancelarUltimaVenda(NumeroSessao, CodigoAtivacao, ChaveDeAcesso, DadosCancelamento)), false);
         }
 
         internal override string ConfigurarInterfaceDeRede(string DadosConfiguracao)
@@ -86,9 +86,9 @@ namespace SAT.Api.Controller.Abstracao
 
         internal override string EnviarDadosVenda(int NumeroSessao, string DadosVenda)
         {
-            // Same as the sale overload above: caller-chosen session number and true for
-            // GetStringFromPointer, while the generated-session version passes false.
-            return SATUtils.GetStringFromPointer((SAT_DLL_Emulador32.EnviarDadosVenda(NumeroSessao, CodigoAtivacao, DadosVenda)), true);
+            // Same as the sale overload above: caller-chosen session number and false for
+            // GetStringFromPointer, as in the generated-session version.
+            return SATUtils.GetStringFromPointer((SAT_DLL_Emulador32.EnviarDadosVenda(NumeroSessao, CodigoAtivacao, DadosVenda)), false);
         }
 
         internal override string ExtrairLogs()

@@ -688,23 +688,23 @@ namespace SAT.Api.Controller.MFE
 
             foreach (var fi in di.GetFiles("*.xml", SearchOption.TopDirectoryOnly))
             {
-                // Spins without pause until no other process holds the file open, so a response
-                // that is still being written is not parsed half-done.
-                while (IsFileLocked(fi))
+                // Skips the file on this pass while another process holds it open, or if it is
+                // gone, so a response that is still being written is not parsed half-done.
+                if (IsFileLocked(fi))
                 {
-
+                    continue;
                 }
 
                 string FilePath = fi.FullName;
 
                 XmlDocument Arquivo = new XmlDocument();
-                // Load sits outside the try, so a file that is not well-formed XML ends the call
-                // with an exception. Only failures in CreateObject and in the moves are ignored,
-                // and those leave the file in place.
-                Arquivo.Load(FilePath);
-
+                // Load sits inside the try, so a file that is not well-formed XML is skipped.
+                // Failures in Load, CreateObject and the moves are ignored, and those leave the
+                // file in place.
                 try
                 {
+                    Arquivo.Load(FilePath);
+
                     Integrador XMLModelo = (Integrador)XMLController.CreateObject(Arquivo.OuterXml, new Integrador());
 
                     if (XMLModelo.Identificador != null && XMLModelo.Identificador.Valor == Identificador)

@@ -7,6 +7,7 @@ using SAT.Api.Models.XSD;
 using SAT.Api.Controller.MFE;
 using XmlAzureBackup;
 using System.Threading;
+using System.Globalization;
 
 namespace SAT.Api.Controller
 {
@@ -667,10 +668,9 @@ namespace SAT.Api.Controller
                     ISSQN.vDeducISSQN = Venda.Itens[i].Servico_ValorDeducao.FormatarDecimal(2, 0);
                     ISSQN.vAliq = Venda.Itens[i].Servico_Aliquota.FormatarDecimal(2, 5);
                     ISSQN.cMunFG = Venda.Itens[i].Servico_CodigoMunicipioFatoGerador;
-                    // The dot is turned into a comma before Convert.ToDecimal, which parses with
-                    // the current culture. So "14.01" parses as 14.01 only when the comma is the
-                    // decimal separator.
-                    ISSQN.cListServ = Convert.ToDecimal(Venda.Itens[i].Servico_CodigoListaServico.Replace(".", ",")).FormatarDecimal(2, 4);
+                    // A comma is turned into a dot before Convert.ToDecimal, which parses with
+                    // the invariant culture. So "14.01" and "14,01" both parse as 14.01.
+                    ISSQN.cListServ = Convert.ToDecimal(Venda.Itens[i].Servico_CodigoListaServico.Replace(",", "."), CultureInfo.InvariantCulture).FormatarDecimal(2, 4);
                     ISSQN.cServTribMun = Venda.Itens[i].Servico_CodigoListaServicoMunicipio;
                     // The operation nature is written as two digits, so 1 becomes "01".
                     ISSQN.cNatOp = ((Int32)Venda.Itens[i].Servico_NaturezaOperacao).ToString("00");

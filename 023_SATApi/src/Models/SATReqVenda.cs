@@ -152,11 +152,11 @@ namespace SAT.Api.Models
         {
             get
             {
-                // Reading throws NullReferenceException until a description is set. Text longer
+                // Reading returns null until a description is set. Text longer
                 // than 60 characters is cut to 60 and trailing spaces are trimmed. For example, a
                 // 65-character text whose 60th character is a space comes back with 59 characters
                 // or fewer.
-                if (_ProdutoServico_Descricao.Length > 60)
+                if (_ProdutoServico_Descricao?.Length > 60)
                     return _ProdutoServico_Descricao.Substring(0, 60).TrimEnd();
                 else
                     return _ProdutoServico_Descricao;

@@ -153,9 +153,9 @@ namespace SAT.Api.Models
                     string Minutos = HoraEmissao.Substring(2, 2);
                     string Segundos = HoraEmissao.Substring(4, 2);
 
-                    // The parts are joined day first and parsed by Convert.ToDateTime with the
-                    // current culture.
-                    return Convert.ToDateTime(Dia + "/" + Mes + "/" + Ano + " " + Horas + ":" + Minutos + ":" + Segundos);
+                    // The parts are converted to numbers and built into a DateTime, independent of
+                    // the current culture.
+                    return new DateTime(Convert.ToInt32(Ano), Convert.ToInt32(Mes), Convert.ToInt32(Dia), Convert.ToInt32(Horas), Convert.ToInt32(Minutos), Convert.ToInt32(Segundos));
                 }
                 else
                     return null;
@@ -209,7 +209,7 @@ namespace SAT.Api.Models
         {
             get
             {
-                // Same positional layout and culture-dependent parsing as the sale's
+                // Same positional layout and culture-independent parsing as the sale's
                 // DataHoraEmissao, taken from the cancellation's ide.
                 if (RespostaCFe != null)
                 {
@@ -224,7 +224,7 @@ namespace SAT.Api.Models
                     string Minutos = HoraEmissao.Substring(2, 2);
                     string Segundos = HoraEmissao.Substring(4, 2);
 
-                    return Convert.ToDateTime(Dia + "/" + Mes + "/" + Ano + " " + Horas + ":" + Minutos + ":" + Segundos);
+                    return new DateTime(Convert.ToInt32(Ano), Convert.ToInt32(Mes), Convert.ToInt32(Dia), Convert.ToInt32(Horas), Convert.ToInt32(Minutos), Convert.ToInt32(Segundos));
                 }
                 else
                     return null;

@@ -10,6 +10,7 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Printing;
+using System.Globalization;
 using System.Linq;
 
 namespace SAT.Impressao
@@ -28,6 +29,8 @@ namespace SAT.Impressao
     private FormatacaoLinhaImpressao formatacaoGrandeNegrito { get; set; }
 
     public int QtdCaractereLinhaSeparadora { get; set; }
+
+    private static readonly NumberFormatInfo formatoDecimalVirgula = new NumberFormatInfo() { NumberDecimalSeparator = ",", NumberGroupSeparator = "." };
 
     /// <summary>
     /// Configuração da impressora que irá imprimir.
@@ -209,15 +212,15 @@ namespace SAT.Impressao
         }
 
         LinhaImpressao detItem = new LinhaImpressao();
-        // Each value is turned from "." to "," before Convert.ToDecimal, so parsing relies on the
-        // current culture using a comma as the decimal separator. For example, "2.500" becomes
-        // "2,500" and is read as 2.5 under such a culture.
+        // Each value is turned from "." to "," before Convert.ToDecimal, and is parsed with a
+        // format that uses a comma as the decimal separator. For example, "2.500" becomes
+        // "2,500" and is read as 2.5.
         detItem.Texto = Definir2ColunasEsquerdaDireita("",
-          Convert.ToDecimal(item.prod.qCom.Replace(".", ",")).ToString() + " " +
+          Convert.ToDecimal(item.prod.qCom.Replace(".", ","), formatoDecimalVirgula).ToString(formatoDecimalVirgula) + " " +
           item.prod.uCom + " X " +
-          Convert.ToDecimal(item.prod.vUnCom.Replace(".", ",")).ToString() + " ("
-          + Convert.ToDecimal(item.imposto.vItem12741.Replace(".", ",")).ToString() + ")     "
-          + Convert.ToDecimal(item.prod.vProd.Replace(".", ",")).ToString(), QtdCaractereLinhaSeparadora);
+          Convert.ToDecimal(item.prod.vUnCom.Replace(".", ","), formatoDecimalVirgula).ToString(formatoDecimalVirgula) + " ("
+          + Convert.ToDecimal(item.imposto.vItem12741.Replace(".", ","), formatoDecimalVirgula).ToString(formatoDecimalVirgula) + ")     "
+          + Convert.ToDecimal(item.prod.vProd.Replace(".", ","), formatoDecimalVirgula).ToString(formatoDecimalVirgula), QtdCaractereLinhaSeparadora);
         detItem.Formatacao = formatacaoItens;
         document.Add(detItem);
 
@@ -331,7 +334,7 @@ namespace SAT.Impressao
       InserirLinhaEmBranco();
 
       //Pagamentos
-      decimal vCFe = Convert.ToDecimal(pedido.infCFe.total.vCFe.Replace(".", ","));
+      decimal vCFe = Convert.ToDecimal(pedido.infCFe.total.vCFe.Replace(".", ","), formatoDecimalVirgula);
       decimal totalRecebido = 0;
 
       // When request payments are given, only cash entries (cMP "01") come from the CFe. All other
@@ -344,7 +347,7 @@ namespace SAT.Impressao
         foreach (CFeInfCFeMP pagto in pagamentos)
         {
           document.Add(new LinhaImpressao() { Texto = Definir2ColunasEsquerdaDireita(SATCodigoPagamento.getDescricaoPagamento(pagto.cMP) + ":", pagto.vMP.Replace(".", ","), QtdCaractereLinhaSeparadora), Formatacao = formatacaoRegular });
-          totalRecebido = totalRecebido + Convert.ToDecimal(pagto.vMP.Replace(".", ","));
+          totalRecebido = totalRecebido + Convert.ToDecimal(pagto.vMP.Replace(".", ","), formatoDecimalVirgula);
         }
         // An empty array adds nothing. In that case only the cash lines count toward the amount
         // received.
@@ -363,13 +366,13 @@ namespace SAT.Impressao
         foreach (CFeInfCFeMP pagto in pedido.infCFe.pgto)
         {
           document.Add(new LinhaImpressao() { Texto = Definir2ColunasEsquerdaDireita(SATCodigoPagamento.getDescricaoPagamento(pagto.cMP) + ":", pagto.vMP.Replace(".", ","), QtdCaractereLinhaSeparadora), Formatacao = formatacaoRegular });
-          totalRecebido = totalRecebido + Convert.ToDecimal(pagto.vMP.Replace(".", ","));
+          totalRecebido = totalRecebido + Convert.ToDecimal(pagto.vMP.Replace(".", ","), formatoDecimalVirgula);
         }
       }
 
       // Change is the total received minus the coupon total. For example, 50,00 received on a
       // 37,40 total gives 12,60. A negative value prints as is.
-      document.Add(new LinhaImpressao() { Texto = Definir2ColunasEsquerdaDireita("Troco R$ :", (totalRecebido - vCFe).ToString(), QtdCaractereLinhaSeparadora), Formatacao = formatacaoRegular });
+      document.Add(new LinhaImpressao() { Texto = Definir2ColunasEsquerdaDireita("Troco R$ :", (totalRecebido - vCFe).ToString(formatoDecimalVirgula), QtdCaractereLinhaSeparadora), Formatacao = formatacaoRegular });
 
       //OBS FISCO
       if (pedido.infCFe.infAdic != null && pedido.infCFe.infAdic.obsFisco != null)
@@ -429,7 +432,7 @@ namespace SAT.Impressao
       if (pedido.infCFe.total.vCFeLei12741 != null)
       {
         AdicionarLinha(Definir2ColunasEsquerdaDireita("Valor aproximado dos tributos deste cupom R$ : ",
-          Convert.ToDecimal(pedido.infCFe.total.vCFeLei12741.Replace(".", ",")).ToString(), QtdCaractereLinhaSeparadora), formatacaoRegular, TipoAlinhamento.Esquerda);
+          Convert.ToDecimal(pedido.infCFe.total.vCFeLei12741.Replace(".", ","), formatoDecimalVirgula).ToString(formatoDecimalVirgula), QtdCaractereLinhaSeparadora), formatacaoRegular, TipoAlinhamento.Esquerda);
         AdicionarLinha("(conforme Lei Federal 12.741/2012)", formatacaoRegular, TipoAlinhamento.Esquerda);
       }
 

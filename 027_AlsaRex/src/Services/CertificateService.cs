@@ -45,6 +45,10 @@ namespace AlsaRex.Services
         public string DownloadGetFileSaveLocation()
         {
             var certificateInfo = Download();
+            if (certificateInfo == null)
+            {
+                return null;
+            }
             var fileSaveLocation = _certificatesConfigurations.CertificateSaveLocation;
 
             var pass = certificateInfo.certificate_secret;

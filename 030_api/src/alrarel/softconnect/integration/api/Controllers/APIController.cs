@@ -100,10 +100,9 @@ namespace alrarel.softconnect.integration.api.Controllers
             respostaQrCode = (RespostaQrCode)JSONController.ConverterParaObjeto(resposta.RespJSON.ToString(), respostaQrCode);
 
 
-            // A missing payload triggers another request with no limit, so a gateway that never
-            // returns data recurses until the stack overflows.
+            // A missing payload is reported as an error carrying the gateway's answer.
             if (respostaQrCode.dadosQrCode == null)
-                return GetQRCode(deviceId);
+                throw new Exception(resposta.Mensagem + " " + resposta.RespJSON);
 
             // An authenticated device is returned even without a QR code, since pairing is already
             // done.

@@ -120,8 +120,7 @@ namespace DorvoTia.Lib.Core
         {
             try
             {
-                // EnsureInitialized logs rather than throws, so this call never stops the client
-                // from being built when uninitialised.
+                // EnsureInitialized logs and rethrows, so no client is built when uninitialised.
                 EnsureInitialized();
                 var api = RefitHelper.CreateClient<ICustomerApi>(_config.Url, _authService, _timeout);
                 return new CustomerService(api);
@@ -327,7 +326,7 @@ namespace DorvoTia.Lib.Core
 #endif
 
         /// <summary>
-        /// Both checks only log the problem, since the catch swallows the exception it throws.
+        /// Both checks log the problem and rethrow, so the caller stops before using the client.
         /// </summary>
         private void EnsureInitialized()
         {
@@ -339,6 +338,7 @@ namespace DorvoTia.Lib.Core
             catch (Exception exception)
             {
                 Logger.GravarLog(exception);
+                throw;
             }
         }
 

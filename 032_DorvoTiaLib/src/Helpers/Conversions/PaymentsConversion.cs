@@ -217,15 +217,15 @@ namespace DorvoTia.Lib.Helpers.Conversions
         }
 
         /// <summary>
-        /// Takes the first card whose Bandeira matches, ignoring installment limits. A null
-        /// Bandeira or NomeCartao throws, and the caller swallows it.
+        /// Takes the first card whose Bandeira matches, ignoring installment limits. Cards with no
+        /// Bandeira are skipped; a null NomeCartao throws, and the caller swallows it.
         /// </summary>
         private static void PolularInformacoesTEFOFF(ref PagamentoPedidoInsertDto modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao cartao = null;
-            if (listaCartoes.Where(e => e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).Count() > 0)
+            if (listaCartoes.Where(e => !string.IsNullOrEmpty(e.Bandeira) && e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).Count() > 0)
             {
-                cartao = listaCartoes.Where(e => e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).First();
+                cartao = listaCartoes.Where(e => !string.IsNullOrEmpty(e.Bandeira) && e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).First();
             }
 
             // Set even when no card matches.

@@ -31,8 +31,8 @@ namespace DorvoTia.Lib.Log
             }
             catch (Exception e)
             {
-                // Failures while logging are routed back into this same method.
-                GravarLog(e);
+                // Failures while logging are sent to the debug output, not back into this method.
+                Debug.WriteLine(e);
             }
         }
         private static void CriarArquivoLog(string nomearquivo, string path)

@@ -30,7 +30,7 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
         /// Static and set in BeforeMap, so it holds the salesperson of the order currently being
         /// mapped and is shared by every instance of this profile. The commission, attendant and
         /// user members read it after BeforeMap has run. It is null when VendedorID is 0, and those
-        /// members then read from a null reference.
+        /// members then map to null (AutoMapper's MapFrom expressions check the chain for null).
         /// </summary>
         private static Vendedor _vendedor;
 
@@ -461,7 +461,7 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
         /// <summary>
         /// The payment type is matched by name first, except for "CARTÃO", and then by NFCe tPag
         /// code among entries with Pdv_Pos false. When neither matches, the NFCe code and name
-        /// already set are kept. The fallback lookup runs even when the list is null.
+        /// already set are kept. The fallback lookup runs only when the list is not null.
         /// </summary>
         private static void PopularTipoFormaPagamento(ref PagamentoPedidoInsertDto pagamento, Pagamento pagamentoMireria, List<BriveVoFormaPagamento> briveVoFormaPagamentos)
         {
@@ -478,7 +478,7 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
             if (pagamentoMireria.Descricao != "CARTÃO" && briveVoFormaPagamentos != null)
                 formaPagamento = GetPagamentoByNome(pagamentoMireria.Descricao, briveVoFormaPagamentos);
 
-            if (formaPagamento == null)
+            if (formaPagamento == null && briveVoFormaPagamentos != null)
                 formaPagamento = GetPagamentoByNFCETPag(pagamento.ApiCodigoPagamento, briveVoFormaPagamentos);
 
             if (formaPagamento == null)

@@ -257,9 +257,9 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
                 }))
                 .ForMember(dest => dest.Pagamentos, opt => opt.MapFrom<List<Pagamento>>((src, dest, destMember, context) => {
                     // Prazo on each payment is counted in days from this value, so it must be set
-                    // before the payments are mapped. It uses ApiDataHoraVenda only, even when
-                    // DataVenda fell back to CreatedAt.
-                    context.Options.Items["DataVenda"] = src.ApiDataHoraVenda.ToDateTimeSafe();
+                    // before the payments are mapped. Like DataVenda, it falls back to CreatedAt
+                    // when ApiDataHoraVenda is empty.
+                    context.Options.Items["DataVenda"] = (string.IsNullOrEmpty(src.ApiDataHoraVenda) ? src.CreatedAt : src.ApiDataHoraVenda).ToDateTimeSafe();
                     context.Options.Items["PedidoID"] = src.ID; 
                     return context.Mapper.Map<List<Pagamento>>(src.Pagamentos);
                 }))

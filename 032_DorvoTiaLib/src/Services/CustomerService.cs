@@ -37,9 +37,14 @@ namespace DorvoTia.Lib.Services
         /// </summary>
         public async Task<List<Cliente>> GetCustomersAsync(int? page = null, int? per_page = null, long? timestamp = null, string nome = null, string id = null, string cpf_cnpj = null, string funcionario_id = null, string ultima_sincronizacao = null)
         {
+            if (attemptCount == 0)
+            {
+                allCustomers.Clear();
+                pageIsInformed = false;
+            }
             if (page != null || page > 0)
             {
-                if (currentPage == 0)
+                if (attemptCount == 0)
                     pageIsInformed = true;
             }
 
@@ -76,6 +81,7 @@ namespace DorvoTia.Lib.Services
                     else
                     {
                         Logger.GravarLog(null, $"Erro na resposta: {response.Error}", true);
+                        attemptCount = 0;
                         // A bad status or missing Data returns an empty list and discards pages
                         // already read.
                         return new List<Cliente>();
@@ -115,6 +121,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, ex.Message ?? "", true);
+                    attemptCount = 0;
                     return new List<Cliente>();
                 }
                 else
@@ -131,6 +138,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, ex.Message ?? "", true);
+                    attemptCount = 0;
                     return new List<Cliente>();
                 }
                 else

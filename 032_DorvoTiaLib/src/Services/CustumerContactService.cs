@@ -41,10 +41,10 @@ namespace DorvoTia.Lib.Services
                 currentPage = page.GetValueOrDefault(1);
                 currentPerPage = per_page.GetValueOrDefault(500);
 
-                if (page != null || page > 0)
+                if (attemptCount == 0)
                 {
-                    if (currentPage == 0)
-                        pageIsInformed = true;
+                    pageIsInformed = page != null && page > 0;
+                    allCustomersContacts.Clear();
                 }
 
                 ApiResponse<ResponseModel<ClienteFone>> response;
@@ -66,6 +66,7 @@ namespace DorvoTia.Lib.Services
                     else
                     {
                         Console.WriteLine($"Erro na resposta: {response.Error}");
+                        attemptCount = 0;
                         // This error goes to the console, not to the log file. The run ends with
                         // an empty list and no retry.
                         return new List<ClienteFone>();
@@ -107,6 +108,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, ex.Message ?? "", true);
+                    attemptCount = 0;
                     return new List<ClienteFone>();
                 }
                 else

@@ -60,12 +60,11 @@ namespace DorvoTia.Lib.Services
                             {
                                 return GroupConversion.ConvertModel(grp, allGroups);
                             }).ToList();
+                            // attemptCount is an instance field; it is reset whenever a read ends.
+                            attemptCount = 0;
                             break;
                         }
                         currentPage++;
-                        // attemptCount is an instance field, so the retry budget is shared by all
-                        // calls on this service. Only a successful page resets it.
-                        attemptCount = 0;
                     }
                     else
                     {
@@ -75,6 +74,7 @@ namespace DorvoTia.Lib.Services
                         }
                         // A failed status or missing data throws away any pages already read, so
                         // the caller gets an empty list rather than partial results.
+                        attemptCount = 0;
                         return new List<Grupo>();
                     }
 
@@ -84,18 +84,20 @@ namespace DorvoTia.Lib.Services
             }
             catch (ApiException ex)
             {
-                // Each retry calls this method again with the current page and page size. After
+                // Each retry calls this method again with the page size; a single-page read retries
+                // its page and a full read starts again from the first page. After
                 // maxAttempts failures the exception is logged and rethrown.
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, $"Erro ao obter grupos após {maxAttempts} tentativas.", true);
+                    attemptCount = 0;
                     throw;
                 }
                 else
                 {
                     attemptCount++;
                     Logger.GravarLog(null, $"{endpoint}\nSem resposta, tentativa {attemptCount} de {maxAttempts}... Página atual {currentPage}.", true);
-                    return await GetGroupsAsync(currentPage, currentPerPage, nome);
+                    return await GetGroupsAsync(pageIsInformed ? currentPage : page, currentPerPage, nome);
                 }
             }
             catch (Exception ex)
@@ -103,13 +105,14 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, $"Erro ao obter grupos após {maxAttempts} tentativas.", true);
+                    attemptCount = 0;
                     throw;
                 }
                 else
                 {
                     attemptCount++;
                     Logger.GravarLog(null, $"{endpoint}\nSem resposta, tentativa {attemptCount} de {maxAttempts}... Página atual {currentPage}.", true);
-                    return await GetGroupsAsync(currentPage, currentPerPage, nome);
+                    return await GetGroupsAsync(pageIsInformed ? currentPage : page, currentPerPage, nome);
                 }
             }
         }

@@ -49,7 +49,7 @@ public class OrderService : IOrderService
             // pageIsInformed is only set while currentPage is still 0, which is true only on the
             // first call of this instance. Retries pass currentPage back as page, so they never
             // change the flag.
-            if (page.HasValue && currentPage == 0)
+            if (page.HasValue && page != 1 && currentPage == 0)
                 pageIsInformed = true;
             
             currentPage = page ?? 1;
@@ -89,8 +89,8 @@ public class OrderService : IOrderService
                
                 if (response.IsSuccessStatusCode && response.Content?.Data != null)
                 {
-                    // _allOrders belongs to the instance and is never cleared. A second call on
-                    // the same instance returns the earlier orders together with the new ones.
+                    // _allOrders belongs to the instance and is cleared when a call finishes, so a
+                    // second call on the same instance returns only its own orders.
                     _allOrders.AddRange(response.Content.Data);
                     // The retry counter is reset only after a good page. With 3 retries, a run can
                     // survive any number of single timeouts as long as each one is followed by a
@@ -101,13 +101,13 @@ public class OrderService : IOrderService
                 {
                     Logger.GravarLog(null, $"Erro na resposta: {response.Error}");
                     // A non-success response is not retried and returns an empty list. Any pages
-                    // collected before it stay in _allOrders for later calls.
+                    // collected before it are discarded.
                     return new List<PedidoPreVendaBriveVoDto>();
                 }
           
-                // Stops after one page when the first call of this instance passed a page (page
-                // defaults to 1), when there is only one page, or when the server sends no
-                // next-page URL. So with the default arguments only the first page is fetched.
+                // Stops after one page when the first call of this instance passed a page other
+                // than 1 (page defaults to 1), when there is only one page, or when the server
+                // sends no next-page URL. So with the default arguments all pages are fetched.
                 if (response.Content.LastPage == 1 || response.Content.NextPageUrl is null || pageIsInformed)
                     break;
 
@@ -118,7 +118,7 @@ public class OrderService : IOrderService
             // DateSync is read only from the last page that was fetched.
             _latestTimestamp = response.Content.DateSync;
         
-            return _allOrders;
+            return _allOrders.ToList();
         }
         catch (TaskCanceledException ex)
         {
@@ -150,6 +150,10 @@ public class OrderService : IOrderService
             Logger.GravarLog(null, $"{endpoint}\nSem resposta, tentativa {attemptCount} de {maxAttempts}... Página atual {currentPage}.");
             return await GetOrdersAsync(currentPage, currentPerPage, data_inicial, data_final, faturada, cancelada, inutilizada, pendente, pre_venda_pdv, serie, numero_nfce, venda_id,
                 caixa_funcoes_id, integracao_delivery, entregador_id, numero_pre_venda, numero_documento);
+        }
+        finally
+        {
+            _allOrders.Clear();
         }
     }
 
@@ -246,7 +250,7 @@ public class OrderService : IOrderService
             {
                 // If the response data is missing, or has no numeric "id", TryParse sets idPedido
                 // to 0 and the method still returns true.
-                int.TryParse(JObject.Parse(JsonConvert.SerializeObject(response.Content?.Data.FirstOrDefault()))["id"]?.ToString(), out var idPedido);
+                int.TryParse((JToken.Parse(JsonConvert.SerializeObject(response.Content?.Data?.FirstOrDefault())) as JObject)?["id"]?.ToString(), out var idPedido);
                 pedido.ID = idPedido;
                 
                 return true;
@@ -264,7 +268,7 @@ public class OrderService : IOrderService
         catch (TaskCanceledException ex)
         {
             // Log de tempo de requisição esgotado
-            if (attemptCount == maxAttemptsPost)
+            if (attemptCount >= maxAttemptsPost)
             {
                 Logger.GravarLog(ex, ex.Message ?? "");
                 return false;
@@ -277,7 +281,7 @@ public class OrderService : IOrderService
         catch (Exception ex)
         {
             // Log genérico para outras exceções
-            if (attemptCount == maxAttemptsPost)
+            if (attemptCount >= maxAttemptsPost)
             {
                 Logger.GravarLog(ex, ex.Message ?? "");
                 return false;

@@ -20,8 +20,8 @@ namespace DorvoTia.Lib.Services
 {
     /// <summary>
     /// Pulls product pages from the shop API and converts them to the local model. The page state,
-    /// the attempt counter and the accumulated list are instance fields, so retries and later calls
-    /// on the same instance share them.
+    /// the attempt counter and the accumulated list are instance fields, so retries on the same
+    /// instance share them.
     /// </summary>
     public class ProductService : IProductService
     {
@@ -36,6 +36,13 @@ namespace DorvoTia.Lib.Services
         public ProductService(IProductApi productApi)
         {
             _productApi = productApi;
+        }
+
+        private void ResetState()
+        {
+            _allProducts.Clear();
+            currentPage = 0;
+            pageIsInformed = false;
         }
 
         public async Task<List<Mercadoria>> GetProductsAsync(int regimeTributario, long? timestamp = null, int? page = null, int? per_page = null, bool gzip = false, List<VinculoFiscalApiModel> vinculosFiscais = null, List<Grupo> listaGrupos = null)
@@ -91,6 +98,7 @@ namespace DorvoTia.Lib.Services
                         Logger.GravarLog(null, $"Erro na resposta: {response.Error}", true);
                         // A failed status or missing Data ends the run with an empty list, even if
                         // earlier pages succeeded. This path does not retry.
+                        ResetState();
                         return new List<Mercadoria>();
                     }
 
@@ -137,6 +145,7 @@ namespace DorvoTia.Lib.Services
 
                 tempoRotina.Stop();
                 Logger.GravarLog(null, $"#Fim do serviço de buscar produtos (requisições + conversão em lista)\n{tempoRotina.GetFormattedDuration()}", true);
+                ResetState();
                 return produtosAtualizadosEConvertidos;
             }
             catch (TaskCanceledException ex)
@@ -146,6 +155,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, ex.Message ?? "", true);
+                    ResetState();
                     return new List<Mercadoria>();
                 }
                 else
@@ -163,6 +173,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, ex.Message ?? "", true);
+                    ResetState();
                     return new List<Mercadoria>();
                 }
                 else

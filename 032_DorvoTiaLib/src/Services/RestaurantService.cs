@@ -56,8 +56,6 @@ namespace DorvoTia.Lib.Services
                         // AsParallel without AsOrdered does not promise the API order inside a
                         // page, so combos may come out in a different order.
                         combos.AddRange(funcionariosConvertidos);
-                        // Reset on success, so only consecutive failures count.
-                        attemptCount = 0; // Reinicia tentativas em caso de sucesso
                     }
                     else
                     {
@@ -85,6 +83,8 @@ namespace DorvoTia.Lib.Services
                     }
                 } while (currentPage <= response.Content.LastPage);
 
+                // Reset once the read is complete, so the retries of one read are counted together.
+                attemptCount = 0; // Reinicia tentativas em caso de sucesso
                 return combos;
             }
             catch (ApiException apiEx)
@@ -100,10 +100,9 @@ namespace DorvoTia.Lib.Services
 
                 attemptCount++;
                 Logger.GravarLog(null, $"{endpoint}\nSem resposta, tentativa {attemptCount} de {maxAttempts}... Página atual {currentPage}.", true);
-                // A retry starts a fresh call at the failing page, so combos from earlier pages
-                // are lost. Because an explicit page is now passed, the retry also sets
-                // pageIsInformed, and only that single page is read.
-                return await GetCombosAsync(currentPage, currentPerPage, produto_id); // Tenta novamente
+                // A retry starts a fresh call with the original arguments, so every page the
+                // caller asked for is read again and the result stays complete.
+                return await GetCombosAsync(page, per_page, produto_id); // Tenta novamente
             }
             catch (Exception ex)
             {
@@ -116,7 +115,7 @@ namespace DorvoTia.Lib.Services
 
                 attemptCount++;
                 Logger.GravarLog(null, $"{endpoint}\nSem resposta, tentativa {attemptCount} de {maxAttempts}... Página atual {currentPage}.", true);
-                return await GetCombosAsync(currentPage, currentPerPage, produto_id); // Tenta novamente
+                return await GetCombosAsync(page, per_page, produto_id); // Tenta novamente
             }
         }
 

@@ -176,7 +176,7 @@ namespace Mireria.PrintManager.Impressoras.Modelos
             }
 
             // Impersonating IntPtr.Zero reverts to the process identity for the print call. The
-            // returned context is never undone.
+            // returned context is undone once printing ends.
             WindowsImpersonationContext w = WindowsIdentity.Impersonate(IntPtr.Zero);
             PrintDocument prn = new PrintDocument();
             StandardPrintController standardPrintController = new StandardPrintController();
@@ -190,7 +190,14 @@ namespace Mireria.PrintManager.Impressoras.Modelos
             if (SalvarArquivo) ConfigurarCriarArquivo(prn);
 
             // Print runs the PrintPage and EndPrint handlers synchronously before it returns.
-            prn.Print();
+            try
+            {
+                prn.Print();
+            }
+            finally
+            {
+                w.Undo();
+            }
         }
 
         /// <summary>
@@ -378,6 +385,7 @@ namespace Mireria.PrintManager.Impressoras.Modelos
                     novoConteudo.Texto = linha.Substring(linha.IndexOf(">") + 1);
                     novoConteudo.Tipo = ConteudoImpressaoTipo.Texto;
                     listaConteudo.Add(novoConteudo);
+                    novoConteudo = new ConteudoImpressao();
                 }
                 else
                 {

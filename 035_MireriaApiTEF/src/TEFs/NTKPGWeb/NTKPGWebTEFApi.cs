@@ -5,6 +5,7 @@ using Mireria.Api.TEF.Util;
 using Mireria.TEF.Util;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 using System.Text;
 using System.Threading;
@@ -188,10 +189,9 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
                                         ref Retorno);
             TratarRetorno(Retorno);
 
-            // The amount is formatted with the current culture and then commas are removed. Under
-            // a culture whose decimal separator is a comma, 12.5 becomes "12,50" and then "1250".
-            // Under a culture that uses a dot, the dot stays.
-            Declaracoes.PTI_EFT_AddParam(mDispositivoSelecionado.terminalId, 37, ValorOperacao.ToString("0.00").Replace(",", ""), ref Retorno);
+            // The amount is formatted with the invariant culture and then the dot is removed, so
+            // 12.5 becomes "12.50" and then "1250", whatever the machine culture.
+            Declaracoes.PTI_EFT_AddParam(mDispositivoSelecionado.terminalId, 37, ValorOperacao.ToString("0.00", CultureInfo.InvariantCulture).Replace(".", ""), ref Retorno);
             TratarRetorno(Retorno);
 
             Declaracoes.PTI_EFT_AddParam(mDispositivoSelecionado.terminalId, 38, "986", ref Retorno);
@@ -225,8 +225,8 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
         }
 
         /// <summary>
-        /// Confirms on the terminal chosen last, not on the terminal stored in the given
-        /// transaction. Only the first backup entry with the same Identificacao gets the new
+        /// Confirms on the terminal stored in the given transaction, or on the terminal chosen
+        /// last when it has none. Only the first backup entry with the same Identificacao gets the new
         /// Impressa and Confirmada flags. Entries with a null Identificacao never match. The method
         /// always returns true, whatever code the terminal returned.
         /// </summary>
@@ -234,7 +234,7 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
         {
             short Retorno = 0;
 
-            Declaracoes.PTI_EFT_Confirm(mDispositivoSelecionado.terminalId, 1, ref Retorno);
+            Declaracoes.PTI_EFT_Confirm((mTransacaoConfirmar.Dispositivo ?? mDispositivoSelecionado).terminalId, 1, ref Retorno);
 
             List<Transacao> transacoesRegistradas = new List<Transacao>();
             foreach (Transacao transacao in BackupWrapper.GetOperacoes())
@@ -290,6 +290,8 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
             Declaracoes.PTI_EFT_Exec(mDispositivoSelecionado.terminalId, ref Retorno);
             TratarRetorno(Retorno);
             PopularTransacao(mDispositivoSelecionado, ref transacao);
+            if (Retorno != 0)
+                throw new Exception(string.Format("Erro na execução do metodo {0}. Erro {1}", "PTI_EFT_Exec", transacao.TextoOperador));
         }
 
         public bool ExistemTransacoesPendentes()
@@ -299,14 +301,16 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
 
 
         /// <summary>
-        /// Confirms on the last chosen terminal and then clears the whole backup list, whatever the
-        /// terminal returned.
+        /// Confirms on the last chosen terminal and then clears the whole backup list. When the
+        /// terminal returns an error, the list is kept and false is returned.
         /// </summary>
         public bool Finalizar()
         {
             short Retorno = 0;
 
             Declaracoes.PTI_EFT_Confirm(mDispositivoSelecionado.terminalId, 1, ref Retorno);
+            if (Retorno != 0)
+                return false;
             BackupWrapper.LimparListaOperacoes();
             return true;
         }
@@ -525,7 +529,7 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
             mTransacao.CodigoAutorizacao = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_AUTHCODE);
             mTransacao.Rede = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_CARDNAME);
             mTransacao.TextoOperador = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_RESULTMSG);
-            mTransacao.Identificacao = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_AUTMERCHID);
+            mTransacao.Identificacao = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_AUTLOCREF);
             mTransacao.Data = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_TRNORIGDATE);
             mTransacao.TipoParcelamento = TipoParcelamento(getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_FINTYPE));
             mTransacao.QuantidadeParcelas = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_INSTALLMENTS);

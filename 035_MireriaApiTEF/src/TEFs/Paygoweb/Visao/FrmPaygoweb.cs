@@ -97,8 +97,7 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb.Visao
             else
                 msgResult = GetTransactionResult().Find(item => item.parameterCode == (ushort)E_PWINFO.PWINFO_RESULTMSG);
 
-            // The OK button only appears when a result message was found. Both paths confirm with
-            // PWCNF_CNF_AUTO.
+            // Both paths show the OK button and confirm with PWCNF_CNF_AUTO.
             if (msgResult != null)
             {
                 response = msgResult.parameterValue;
@@ -115,6 +114,8 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb.Visao
                 
                 //Perform a simple confirmation to finaly the process
                 this.ConfirmarTransacao(E_PWCNF.PWCNF_CNF_AUTO);
+
+                ShowHideButton(true);
             }
         }
 
@@ -192,6 +193,8 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb.Visao
                             {
                                 this.PendencyWrite(E_PWCNF.PWCNF_REV_ABORT);
                             }
+                            //Stop QR code thread
+                            frmQrCode.Stop();
                             return retorno;
                         }
                         break;

@@ -209,6 +209,8 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Visao
                 System.Text.Encoding.ASCII.GetBytes(mConfiguracao.SenhaOperador),
                 System.Text.Encoding.ASCII.GetBytes(mConfiguracao.Restricoes));
 
+            mRetornoOperacao = mRetorno;
+
             SetValorInicialBuffer();
 
             // 10000 is the library's "continue" code; any other value ends the session and is
@@ -1010,7 +1012,15 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Visao
 
         private void bw_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
-            FinalizarTransacao();
+            if (e.Error != null)
+            {
+                this.DesbloquearFuncao();
+                this.mTransacao.Status = "CANCELAMENTO_SELF";
+                if (this.OnOperacaoFinalizada != null)
+                    this.OnOperacaoFinalizada(false);
+            }
+            else
+                FinalizarTransacao();
             this.mProcessamentoIniciado = false;
         }
 

@@ -133,7 +133,7 @@ namespace QuadeRix.Api.Models.QuadeRixModels.OrderManagement
             {
                 // A boolean false means the customer chose pickup; it is stored as null so callers
                 // can test for a missing address without type checks.
-                if (value is bool && (bool)value == false)
+                if (value == null || (value is bool && (bool)value == false))
                 {
                     // Any other bool, such as true, falls through to the else branch and is parsed
                     // as text.
@@ -142,8 +142,8 @@ namespace QuadeRix.Api.Models.QuadeRixModels.OrderManagement
                 else
                 {
                     // Any non-false value, such as a JObject from Newtonsoft, is turned back into
-                    // JSON text and parsed again into an AddressModel. A null value throws here,
-                    // because ToString is called on it.
+                    // JSON text and parsed again into an AddressModel. A null value is stored as
+                    // null by the branch above.
                     _endereco = JsonConvert.DeserializeObject<AddressModel>(value.ToString());
                 }
             }

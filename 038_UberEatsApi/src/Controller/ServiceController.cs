@@ -54,6 +54,7 @@ namespace UberEats.Api.Controller
         public delegate void AutoGetCanceledOrdersEventHandler(ResultModel resultModel);
 
         public bool BusyAutoGetNewOrders { get; private set; }
+        private int _newOrdersGeneration;
         public bool BusyAutoGetCanceledOrders { get; private set; }
 
         #endregion
@@ -202,8 +203,9 @@ namespace UberEats.Api.Controller
             try
             {
                 // Loops only to retry after a token renewal; it ends on any non-401 answer or when
-                // renewal fails. A server that keeps answering 401 while login still succeeds
-                // keeps this loop spinning.
+                // renewal fails. A 401 after one successful renewal is returned to the caller as a
+                // failure.
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -219,7 +221,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -231,6 +233,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -714,8 +717,9 @@ namespace UberEats.Api.Controller
             try
             {
                 var response = GetMenus();
-                // If GetMenus failed, Data holds the error body or null, and deserialization
-                // either throws or yields an object that SetMenus then tries to push.
+                // If GetMenus failed, its result is returned as is and nothing is pushed.
+                if (!response.Success)
+                    return response;
                 var m = JsonConvert.DeserializeObject<MenusRootModel>(response.Data);
                 resultModel = SetMenus(m);
             }
@@ -883,14 +887,15 @@ namespace UberEats.Api.Controller
             // launch a loop.
             if (BusyAutoGetNewOrders) return;
             BusyAutoGetNewOrders = true;
+            int generation = System.Threading.Interlocked.Increment(ref _newOrdersGeneration);
 
             Task.Run(() =>
             {
                 Console.WriteLine("StartAutoGetNewOrders");
                 // Stop only clears the flag; the loop exits after the current request and up to a
-                // 45 second sleep, and a Start in that window returns early while the old loop
-                // keeps running.
-                while (BusyAutoGetNewOrders)
+                // 45 second sleep, and a Start in that window makes the old loop exit when it next
+                // checks its generation.
+                while (BusyAutoGetNewOrders && generation == System.Threading.Volatile.Read(ref _newOrdersGeneration))
                 {
                     ResultModel resultModel = GetNewOrders();
                     OnAutoGetNewOrders(resultModel);

@@ -66,6 +66,7 @@ namespace DorvoTia.Lib.Services
                         }
                         // Error content is logged only when present. The run returns an empty list
                         // and drops pages already read.
+                        attemptCount = 0;
                         return combos = new List<MercadoriaCombo>();
                     }
 
@@ -95,6 +96,7 @@ namespace DorvoTia.Lib.Services
                     Logger.GravarLog(apiEx, $"Erro ao obter funcionários após {maxAttempts} tentativas.", true);
                     // Unlike the other services, this one rethrows to the caller once the attempts
                     // run out.
+                    attemptCount = 0;
                     throw;
                 }
 
@@ -110,6 +112,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, $"Erro ao obter funcionários após {maxAttempts} tentativas.", true);
+                    attemptCount = 0;
                     throw;
                 }
 

@@ -43,6 +43,7 @@ namespace DorvoTia.Lib.Services
             _allProducts.Clear();
             currentPage = 0;
             pageIsInformed = false;
+            attemptCount = 0;
         }
 
         public async Task<List<Mercadoria>> GetProductsAsync(int regimeTributario, long? timestamp = null, int? page = null, int? per_page = null, bool gzip = false, List<VinculoFiscalApiModel> vinculosFiscais = null, List<Grupo> listaGrupos = null)

@@ -47,12 +47,12 @@ namespace DorvoTia.Lib.Services
                     if (response.IsSuccessStatusCode && response.Content?.Data != null)
                     {
                         funcionarios.AddRange(response.Content.Data.Select(EmployeeConversion.ConvertModel));
-                        attemptCount = 0;
                     }
                     else
                     {
                         if (response.Error?.Content != null)
                             Logger.GravarLog(null, $"Erro na resposta da API: {response.Error?.Content}", true);
+                        attemptCount = 0;
                         return new List<Vendedor>();
                     }
 
@@ -63,6 +63,7 @@ namespace DorvoTia.Lib.Services
                 } while (currentPage <= response.Content.LastPage);
 
                 _latestTimestamp = response.Content.DateSync;
+                attemptCount = 0;
                 return funcionarios;
             }
             catch (Exception ex)
@@ -70,6 +71,7 @@ namespace DorvoTia.Lib.Services
                 if (attemptCount == maxAttempts)
                 {
                     Logger.GravarLog(ex, $"Erro ao obter funcionários após {maxAttempts} tentativas.", true);
+                    attemptCount = 0;
                     return new List<Vendedor>();
                 }
 

@@ -93,6 +93,25 @@ namespace SAT.Api.Tests
         }
 
         [Fact]
+        public void DataHoraEmissao_LidaDoCFeTambemComCulturaDeMesPrimeiro()
+        {
+            var cultura = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("en-US");
+            try
+            {
+                var venda = new SATResposta_Vendas { RespostaXML = "<CFe><infCFe><ide><dEmi>20240131</dEmi><hEmi>235958</hEmi></ide></infCFe></CFe>" };
+                var canc = new SATResposta_Cancelamento { RespostaXML = "<CFeCanc><infCFe><ide><dEmi>20240215</dEmi><hEmi>080910</hEmi></ide></infCFe></CFeCanc>" };
+
+                Assert.Equal(new DateTime(2024, 1, 31, 23, 59, 58), venda.DataHoraEmissao);
+                Assert.Equal(new DateTime(2024, 2, 15, 8, 9, 10), canc.DataHoraEmissao);
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = cultura;
+            }
+        }
+
+        [Fact]
         public void Cancelamento_DaUltimaVenda_UmaVezSo()
         {
             SATController sat = Controller();

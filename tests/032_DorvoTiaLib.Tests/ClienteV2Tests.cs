@@ -1,10 +1,18 @@
 using System;
+using System.Collections.Generic;
 using System.Linq;
+using System.Net;
+using System.Net.Http;
+using System.Threading.Tasks;
 using BackOfficeApi;
+using DorvoTia.Lib.ApiClients;
 using DorvoTia.Lib.Configurations;
 using DorvoTia.Lib.Core;
 using DorvoTia.Lib.Core.ApiProviders;
+using DorvoTia.Lib.Models;
 using DorvoTia.Lib.Services;
+using Mireria.DataManager.Modelo;
+using Refit;
 using StandInHttp;
 using Xunit;
 
@@ -102,6 +110,59 @@ namespace DorvoTia.Lib.Tests
             var naoVinculado = new AuthService(ApiConfiguration.LoadFromJson(backOffice.Config(device: "PDV-99")));
             Assert.Null(naoVinculado.AuthenticateAsync().GetAwaiter().GetResult());
             Assert.True(naoVinculado.TokenExpirado);
+        }
+    }
+    /// <summary>Paged reads over an API of three pages, one record a page, whose page 2 fails
+    /// (no answer) as often as Falhas says.</summary>
+    public class LeituraPaginadaTests
+    {
+        private sealed class TresPaginas : IGroupApi, IRestaurantApi
+        {
+            public int Falhas;
+            public int ChamadasPagina2;
+
+            private Task<ApiResponse<ResponseModel<T>>> Pagina<T>(int? page, T registro) where T : class
+            {
+                int pagina = page ?? 1;
+                if (pagina == 2 && ++ChamadasPagina2 > 20)
+                    return Task.FromResult(new ApiResponse<ResponseModel<T>>(new HttpResponseMessage(HttpStatusCode.InternalServerError) { RequestMessage = new HttpRequestMessage() }, null, new RefitSettings()));
+                if (pagina == 2 && Falhas-- > 0)
+                    throw new HttpRequestException("sem resposta");
+                var conteudo = new ResponseModel<T>
+                {
+                    CurrentPage = pagina,
+                    LastPage = 3,
+                    NextPageUrl = pagina < 3 ? "/pagina/" + (pagina + 1) : null,
+                    Data = new List<T> { registro },
+                };
+                return Task.FromResult(new ApiResponse<ResponseModel<T>>(new HttpResponseMessage(HttpStatusCode.OK) { RequestMessage = new HttpRequestMessage() }, conteudo, new RefitSettings()));
+            }
+
+            public Task<ApiResponse<ResponseModel<Grupo>>> getGroups(int? page = null, int? per_page = null, string nome = null) =>
+                Pagina(page, new Grupo { ID = page ?? 1, Grupo = "G" + (page ?? 1) });
+
+            public Task<ApiResponse<ResponseModel<MercadoriaCombo>>> getCombos(int? page = null, int? per_page = null, string produto_id = null) =>
+                Pagina(page, new MercadoriaCombo { mercadoria_id = page ?? 1 });
+        }
+
+        [Fact]
+        public void Grupos_falha_passageira_numa_pagina_le_todas()
+        {
+            var grupos = new GroupService(new TresPaginas { Falhas = 1 }).GetGroups();
+
+            Assert.Equal(new[] { "G1", "G2", "G3" }, grupos.Select(g => g.Grupo).OrderBy(g => g));
+        }
+
+        [Fact]
+        public void Combos_falha_passageira_le_todas_e_falha_que_persiste_desiste()
+        {
+            var combos = new RestaurantService(new TresPaginas { Falhas = 1 }).GetCombos();
+            Assert.Equal(new[] { 1, 2, 3 }, combos.Select(c => c.mercadoria_id).OrderBy(i => i));
+
+            // Page 2 never answers: the first try and three retries, then the error reaches the caller.
+            var api = new TresPaginas { Falhas = int.MaxValue };
+            Assert.ThrowsAny<Exception>(() => new RestaurantService(api).GetCombos());
+            Assert.Equal(4, api.ChamadasPagina2);
         }
     }
 }

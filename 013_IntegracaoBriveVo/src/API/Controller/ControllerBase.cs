@@ -135,6 +135,8 @@ namespace IntegracaoBriveVo.API.Controller
                 for (; i <= final; i++)
                 {
                     var resp = GetByPage(i);
+                    if (!resp.valido)
+                        return resp;
                     retorno.date_sync = resp.date_sync;
                     retorno.data.AddRange(resp.data);
                     retorno.valido = true;
@@ -214,14 +216,15 @@ namespace IntegracaoBriveVo.API.Controller
             LogException.Main(null, "Requisição:\n" + reqWS.Metodo.ToString() + " - " + reqWS.UrlBase + reqWS.EndPoint+"\n"+JSON);
 
             var respWS = WebController.REQUISICAO(this.config, reqWS, false, true);
-            var respostaJSONSerializada = (RespostaGeneric)JSONController.ConverterParaObjeto(respWS.RespJSON.ToString(), new RespostaGeneric());
+            bool sucessoHTTP = respWS.CodigoHTTP >= 200 && respWS.CodigoHTTP < 300;
+            var respostaJSONSerializada = sucessoHTTP ? (RespostaGeneric)JSONController.ConverterParaObjeto(respWS.RespJSON.ToString(), new RespostaGeneric()) : new RespostaGeneric();
 
-            LogException.Main(null, string.Format("Resposta:\n{0}", JsonConvert.DeserializeObject(respWS.RespJSON.ToString())));
+            LogException.Main(null, string.Format("Resposta:\n{0}", sucessoHTTP ? JsonConvert.DeserializeObject(respWS.RespJSON.ToString()) : respWS.RespJSON));
 
             var resposta = new RespostaGeneric();
 
-            // Any non-2xx status returns before the body's code is examined. Note that the body
-            // was already deserialized above, on every path.
+            // Any non-2xx status returns before the body's code is examined; its body is not
+            // deserialized.
             if (respWS.CodigoHTTP < 200 || respWS.CodigoHTTP >= 300)
             {
                 resposta.Valido = false;
@@ -331,7 +334,7 @@ namespace IntegracaoBriveVo.API.Controller
 
                 var respWS = WebController.REQUISICAO(this.config, reqWS, false, true);
 
-                LogException.Main(null, string.Format("Resposta:\n{0}", JsonConvert.DeserializeObject(respWS.RespJSON.ToString())));
+                LogException.Main(null, string.Format("Resposta:\n{0}", respWS.CodigoHTTP == 200 ? JsonConvert.DeserializeObject(respWS.RespJSON.ToString()) : respWS.RespJSON));
 
 
                 // V1 resources use the legacy envelope, which is trusted only on HTTP 200 with
@@ -359,7 +362,7 @@ namespace IntegracaoBriveVo.API.Controller
                 retorno.valido = false;
                 retorno.human = "Erro " + respWS.CodigoHTTP + " - " + respWS.Mensagem;
                 retorno.message = "Erro " + respWS.CodigoHTTP + " - " + respWS.Mensagem + " - " + respWS.RespJSON?.ToString();
-                retorno.JSONResposta = respWS.RespJSON.ToString();
+                retorno.JSONResposta = respWS.RespJSON?.ToString();
                 return retorno;
             }
 
@@ -393,7 +396,7 @@ namespace IntegracaoBriveVo.API.Controller
                 retorno.valido = false;
                 retorno.human = "Erro " + respWS.CodigoHTTP + " - " + respWS.Mensagem;
                 retorno.message = "Erro " + respWS.CodigoHTTP + " - " + respWS.Mensagem + " - " + respWS.RespJSON?.ToString();
-                retorno.JSONResposta = respWS.RespJSON.ToString();
+                retorno.JSONResposta = respWS.RespJSON?.ToString();
                 return retorno;
             }
             var jsonObj = (JObject)JsonConvert.DeserializeObject(respWS.RespJSON.ToString());
@@ -451,7 +454,7 @@ namespace IntegracaoBriveVo.API.Controller
             }
             var respWS = WebController.REQUISICAO(this.config, reqWS, false, true);
             Console.WriteLine("EDIT RESPOSTA");
-            Console.WriteLine(respWS.RespJSON.ToString());
+            Console.WriteLine(respWS.RespJSON?.ToString());
 
             var resposta = new RespostaGeneric();
 

@@ -131,7 +131,7 @@ namespace IntegracaoBriveVo.API.Controller
             var resposta = WebController.REQUISICAO(mConfig, reqModel);
 
             Console.WriteLine("EDIT RESPOSTA");
-            Console.WriteLine(resposta.RespJSON.ToString());
+            Console.WriteLine(resposta.RespJSON?.ToString());
 
             RespostaGeneric retorno = new RespostaGeneric();
 

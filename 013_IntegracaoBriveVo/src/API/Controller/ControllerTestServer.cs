@@ -38,7 +38,7 @@ namespace IntegracaoBriveVo.API.Controller
                 obj2.valido = false;
                 obj2.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
                 obj2.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
-                obj2.JSONResposta = response.RespJSON.ToString();
+                obj2.JSONResposta = response.RespJSON?.ToString();
                 return obj2;
             }
 

@@ -117,7 +117,7 @@ namespace IntegracaoBriveVo.API.Controller
             // Request and reply are written to the log on every call.
             LogException.Main(null, $"Requisição:\n{requisicao.Metodo.ToString()} - {requisicao.UrlBase}{requisicao.EndPoint}");
             var response = WebController.REQUISICAO(this.mConfig, requisicao, false, true);
-            LogException.Main(null, $"Resposta:\n{response.RespJSON.ToString()}");
+            LogException.Main(null, $"Resposta:\n{response.RespJSON?.ToString()}");
 
             var obj = new RespostaGeneric();
             var obj2 = new Totalizador();
@@ -127,7 +127,7 @@ namespace IntegracaoBriveVo.API.Controller
                 obj2.valido = false;
                 obj2.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
                 obj2.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
-                obj2.JSONResposta = response.RespJSON.ToString();
+                obj2.JSONResposta = response.RespJSON?.ToString();
                 return obj2;
             }
 

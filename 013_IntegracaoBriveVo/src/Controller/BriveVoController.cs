@@ -616,7 +616,7 @@ namespace IntegracaoBriveVo.Controller
             Req.EndPoint = "/api/empresa/cnpj-autorizado/" + cnpjsAutorizado.id.ToString();
             Req.JSONRequisicao = IntegracaoBriveVo.Controller.JSONController.ConverterParaJSON(cnpjsAutorizado, false);
             RespostaModel Resposta = WebController.REQUISICAO(Configuracoes, Req, false, true);
-            RespostaGeneric RespGeral = (RespostaGeneric)IntegracaoBriveVo.Controller.JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric()); 
+            RespostaGeneric RespGeral = Resposta.CodigoHTTP != 200 ? new RespostaGeneric() : (RespostaGeneric)IntegracaoBriveVo.Controller.JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), new RespostaGeneric()); 
             RespostaGeneric Resp = new RespostaGeneric();
 
             if (Resposta.CodigoHTTP != 200)

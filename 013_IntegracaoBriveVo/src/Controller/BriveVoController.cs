@@ -843,8 +843,12 @@ namespace IntegracaoBriveVo.Controller
                 ObjVendas = (NF)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), ObjVendas);
                 Vendas.AddRange(ObjVendas.data);
                 if (RecordsPages != null)
-                    Vendas.AddRange(
-                        GetNFe(Convert.ToInt32(RecordsPages)).data);
+                {
+                    NF Proxima = GetNFe(Convert.ToInt32(RecordsPages));
+                    if (!Proxima.valido)
+                        return Proxima;
+                    Vendas.AddRange(Proxima.data);
+                }
 
                 Resp.valido = true;
                 Resp.data = Vendas;
@@ -917,8 +921,12 @@ namespace IntegracaoBriveVo.Controller
                 ObjVendas = (NF)JSONController.ConverterParaObjeto(Resposta.RespJSON.ToString(), ObjVendas);
                 Vendas.AddRange(ObjVendas.data);
                 if (RecordsPages != null)
-                    Vendas.AddRange(
-                        GetNFCe(DataInicial, TodasAsVendas, Convert.ToInt32(RecordsPages)).data);
+                {
+                    NF Proxima = GetNFCe(DataInicial, TodasAsVendas, Convert.ToInt32(RecordsPages));
+                    if (!Proxima.valido)
+                        return Proxima;
+                    Vendas.AddRange(Proxima.data);
+                }
 
                 Resp.valido = true;
                 Resp.data = Vendas;

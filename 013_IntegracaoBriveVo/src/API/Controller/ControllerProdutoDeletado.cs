@@ -82,6 +82,10 @@ namespace IntegracaoBriveVo.API.Controller
             while (page <= pageCount)
             {
                 var response = GetByTimeStamp(page, timestamp);
+                if (!response.valido)
+                {
+                    return response;
+                }
                 data.date_sync = response.date_sync;
                 // Pages are appended in order, so the list holds every page's items; date_sync
                 // ends up as the last page's value.

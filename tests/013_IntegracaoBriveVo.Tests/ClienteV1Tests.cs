@@ -106,6 +106,43 @@ namespace IntegracaoBriveVo.Tests
         }
 
         [Fact]
+        public void TokenEhRenovadoAntesDeVencer()
+        {
+            // A token that lives one second: the client takes it as expired ten seconds before
+            // its end, so each call asks for a fresh one.
+            var dados = Newtonsoft.Json.Linq.JObject.Parse(System.IO.File.ReadAllText(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "backoffice.json")));
+            dados["autenticacao"]["duracaoToken"] = 1;
+            string arquivo = System.IO.Path.GetTempFileName();
+            System.IO.File.WriteAllText(arquivo, dados.ToString());
+            using (var curto = new BackOfficeServer(Portas.Livre(), arquivo))
+            {
+                curto.Start();
+                config.StoreUrl = curto.Url;
+                var controller = new ControllerGrupo(config);
+                Assert.True(controller.Get().valido);
+
+                System.Threading.Thread.Sleep(1500);
+
+                Assert.True(controller.Get().valido);
+            }
+            System.IO.File.Delete(arquivo);
+        }
+
+        [Fact]
+        public void SetorDeImpressaoSemImpressoraEhEditado()
+        {
+            var controller = new ControllerSetoresImpressao(config);
+
+            // The edit goes as form fields; the null impressora is left out and keeps its value.
+            var edicao = controller.Edit(new SetorImpressaoData { id = 1, empresa_id = 1, nome = "Cozinha quente", painel_cozinha = 1, kds_painel = "" }, 1);
+            Assert.True(edicao.Valido, edicao.message);
+
+            var setor = controller.GetAll().data.Single(s => s.id == 1);
+            Assert.Equal("Cozinha quente", setor.nome);
+            Assert.Equal("COZINHA", setor.impressora);
+        }
+
+        [Fact]
         public void TokenExpiradoEhRenovado()
         {
             int renovacoes = 0;

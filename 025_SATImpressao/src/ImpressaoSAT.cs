@@ -607,7 +607,7 @@ namespace SAT.Impressao
       if (pedido.infCFe.total.vCFeLei12741 != null)
       {
         document.Add(new LinhaImpressao() { Texto = Definir2ColunasEsquerdaDireita("Valor aproximado dos tributos deste cupom R$ : ",
-            Convert.ToDecimal(pedido.infCFe.total.vCFeLei12741.Replace(".", ",")).ToString(),
+            Convert.ToDecimal(pedido.infCFe.total.vCFeLei12741.Replace(".", ","), formatoDecimalVirgula).ToString(formatoDecimalVirgula),
             QtdCaractereLinhaSeparadora), Formatacao = formatacaoRegular });
 
         document.Add(new LinhaImpressao() { Texto = "(conforme Lei Federal 12.741/2012)", Formatacao = formatacaoRegular });

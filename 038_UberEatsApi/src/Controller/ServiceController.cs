@@ -255,6 +255,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -267,7 +268,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -277,6 +278,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -301,6 +303,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     // Resolves the Description text, for example CANCEL becomes "cancel", which
@@ -336,7 +339,7 @@ namespace UberEats.Api.Controller
                     }
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         // Both 204 and 200 are accepted as success for status changes.
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent, HttpStatusCode.OK);
@@ -347,6 +350,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -367,6 +371,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -379,7 +384,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -389,6 +394,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -414,6 +420,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -432,7 +439,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(status_post);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -442,6 +449,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -462,6 +470,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -474,7 +483,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -484,6 +493,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -506,6 +516,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -534,7 +545,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(post);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent);
                         break;
@@ -544,6 +555,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -566,6 +578,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -589,7 +602,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(post);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent);
                         break;
@@ -599,6 +612,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -623,6 +637,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -635,7 +650,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -645,6 +660,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -666,6 +682,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     // Ensures modifier_groups serializes as an empty array rather than null; this
@@ -684,7 +701,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(menuObject);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent);
                         break;
@@ -694,6 +711,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }

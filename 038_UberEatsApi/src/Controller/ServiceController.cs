@@ -56,6 +56,7 @@ namespace UberEats.Api.Controller
         public bool BusyAutoGetNewOrders { get; private set; }
         private int _newOrdersGeneration;
         public bool BusyAutoGetCanceledOrders { get; private set; }
+        private int _canceledOrdersGeneration;
 
         #endregion
 
@@ -930,11 +931,12 @@ namespace UberEats.Api.Controller
         {
             if (BusyAutoGetCanceledOrders) return;
             BusyAutoGetCanceledOrders = true;
+            int generation = System.Threading.Interlocked.Increment(ref _canceledOrdersGeneration);
 
             Task.Run(() =>
             {
                 Console.WriteLine("StartAutoGetCanceledOrders");
-                while (BusyAutoGetCanceledOrders)
+                while (BusyAutoGetCanceledOrders && generation == System.Threading.Volatile.Read(ref _canceledOrdersGeneration))
                 {
                     ResultModel resultModel = GetCanceledOrders();
                     OnAutoGetCanceledOrders(resultModel);

@@ -81,6 +81,7 @@ namespace AiqFome.Api.Controller
         /// Para parar a task é necessario chamar o metodo StopAutoGetNewOrders
         /// </summary>
         public bool BusyAutoGetNewOrders { get; private set; }
+        private int _newOrdersGeneration;
 
         /// <summary>
         /// Status interno para busca automatica de pedidos cancelados,
@@ -89,6 +90,7 @@ namespace AiqFome.Api.Controller
         /// Para parar a task é necessario chamar o metodo StopAutoGetCancelledOrders
         /// </summary>
         public bool BusyAutoGetCancelledOrders { get; private set; }
+        private int _cancelledOrdersGeneration;
 
         /// <summary>
         /// Chooses the base URL and overwrites ClientId and ClientSecret on the passed-in config
@@ -761,12 +763,13 @@ namespace AiqFome.Api.Controller
             }
 
             BusyAutoGetNewOrders = true;
+            int generation = Interlocked.Increment(ref _newOrdersGeneration);
             new Task(() =>
             {
                 Console.WriteLine("StartAutoGetNewOrders");
                 // The first fetch runs immediately, then every 20 seconds. After a stop, the loop
                 // ends only when the current sleep finishes, so up to 20 seconds later.
-                while (BusyAutoGetNewOrders)
+                while (BusyAutoGetNewOrders && generation == Volatile.Read(ref _newOrdersGeneration))
                 {
                     // Failures are delivered through the event as a ResultModel, never thrown, so
                     // the loop keeps running through errors.
@@ -791,10 +794,11 @@ namespace AiqFome.Api.Controller
             }
 
             BusyAutoGetCancelledOrders = true;
+            int generation = Interlocked.Increment(ref _cancelledOrdersGeneration);
             new Task(() =>
             {
                 Console.WriteLine("StartAutoGetCancelledOrders");
-                while (BusyAutoGetCancelledOrders)
+                while (BusyAutoGetCancelledOrders && generation == Volatile.Read(ref _cancelledOrdersGeneration))
                 {
                     ResultModel resultModel = GetOrdersCancelled();
                     OnAutoGetCancelledOrders(resultModel);

@@ -695,6 +695,8 @@ namespace QuadeRix.Api.Service
         /// </summary>
         public bool BusyAutoGetNewOrders { private set; get; }
         public bool BusyAutoGetCancelledOrders { private set; get; }
+        private int _newOrdersGeneration;
+        private int _cancelledOrdersGeneration;
 
 
         // Wrap event invocations inside a protected virtual method
@@ -719,13 +721,14 @@ namespace QuadeRix.Api.Service
                 return;
 
             BusyAutoGetNewOrders = true;
+            int generation = Interlocked.Increment(ref _newOrdersGeneration);
 
             Task.Run(() =>
             {
                 Console.WriteLine("StartAutoGetNewOrders");
                 // The flag is re-read only once per cycle, so after Stop the loop can still run
                 // one more request and raise the event once more, up to 40 seconds later.
-                while (BusyAutoGetNewOrders)
+                while (BusyAutoGetNewOrders && generation == Volatile.Read(ref _newOrdersGeneration))
                 {
                     // 0 is the status value this loop polls as new orders.
                     var resultModel = GetNewOrders(0);
@@ -742,11 +745,12 @@ namespace QuadeRix.Api.Service
                 return;
 
             BusyAutoGetCancelledOrders = true;
+            int generation = Interlocked.Increment(ref _cancelledOrdersGeneration);
 
             Task.Run(() =>
             {
                 Console.WriteLine("StartAutoGetCancelledOrders");
-                while (BusyAutoGetCancelledOrders)
+                while (BusyAutoGetCancelledOrders && generation == Volatile.Read(ref _cancelledOrdersGeneration))
                 {
                     var resultModel = GetOrdersCancelled();
                     OnAutoGetCancelledOrders(resultModel);
@@ -760,8 +764,8 @@ namespace QuadeRix.Api.Service
         /// </summary>
         public void StopAutoGetNewOrders()
         {
-            // Only clears the flag. The running loop exits on its next check, so a quick Stop and
-            // Start can leave the old and new loops both running.
+            // Only clears the flag. The running loop exits on its next check; after a quick Stop
+            // and Start the old loop also exits there, as a newer loop has started.
             BusyAutoGetNewOrders = false;
             Console.WriteLine("StopAutoGetNewOrders");
         }

@@ -175,6 +175,34 @@ namespace AiqFome.Api.Tests
             Assert.Equal(esperado, servidor.Requisicoes);
         }
 
+        /// <summary>The stand-in, but every token it gave is expired again when the next request comes in.</summary>
+        private class ServidorTokenSempreVencido : ServidorAiqFome
+        {
+            public ServidorTokenSempreVencido(int porta) : base(porta) { }
+
+            protected override void Responder(HttpListenerContext ctx)
+            {
+                ExpirarTokens();
+                base.Responder(ctx);
+            }
+        }
+
+        [Fact]
+        public void TokenStillInactiveAfterTheRenewal_IsReturnedAsTheFailure()
+        {
+            using var vencido = new ServidorTokenSempreVencido(Portas.Livre());
+            vencido.Start();
+            ServiceController.UrlHomologacao = vencido.Url;
+            var controller = NovoController();
+
+            var chamada = System.Threading.Tasks.Task.Run(() => controller.GetStores());
+
+            Assert.True(chamada.Wait(TimeSpan.FromSeconds(20)), "GetStores não terminou");
+            Assert.False(chamada.Result.Success);
+            Assert.Equal(HttpStatusCode.Unauthorized, chamada.Result.CodeHttp);
+            Assert.Equal(new[] { "GET /alfredo/store", "POST /alfredo/auth/token", "GET /alfredo/store" }, vencido.Requisicoes);
+        }
+
         [Fact]
         public void WrongPassword_ReturnsTheLoginErrorInsteadOfTheCall()
         {

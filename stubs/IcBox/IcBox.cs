@@ -178,6 +178,16 @@ namespace IcBoxClassLibrary
             }
         }
 
+        /// <summary>Incoming calls from each number, reported together by the box's next event.</summary>
+        public void TocarJuntas(params string[] numeros)
+        {
+            lock (Trava)
+            {
+                eventos.Enqueue(string.Concat(numeros.Select(n => n + "EI\r\n")));
+                Monitor.PulseAll(Trava);
+            }
+        }
+
         public void Desinstalar()
         {
             Instalado = false;

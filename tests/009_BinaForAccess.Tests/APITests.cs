@@ -89,6 +89,17 @@ namespace BinaForAccess.Tests
         }
 
         [Fact]
+        public void Monitoramento_DuasLigacoesNoMesmoEvento_AvisaAsDuas()
+        {
+            Aparelho aparelho = Instalar("COM10");
+            api.IniciarMonitoramento();
+            aparelho.TocarJuntas("11987654321", "4133334444");
+
+            Assert.Equal("987654321", ProximaLigacao()["telefone"]);
+            Assert.Equal("33334444", ProximaLigacao()["telefone"]);
+        }
+
+        [Fact]
         public void Discar_DiscaDigitoDaLinhaExternaMaisNumero()
         {
             Aparelho aparelho = Instalar("COM7");

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -127,6 +128,27 @@ namespace SAT.Impressao.Tests
             using (var pagina = new Bitmap(arquivo))
                 Assert.Equal(QrCodeEsperado(r), new BarcodeReader { Options = { TryHarder = true, PossibleFormats = new[] { BarcodeFormat.QR_CODE } } }.Decode(pagina)?.Text);
             File.Delete(arquivo);
+        }
+
+        [Fact]
+        public void SalvarImpressaoVenda_CulturaComPontoDecimal_ValoresSaemComVirgula()
+        {
+            SATResposta r = VendaDoisItens();
+            var impressao = new ImpressaoSAT(new Impressora(Fila, null, null));
+            CultureInfo cultura = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("en-US");
+            try
+            {
+                File.Delete(impressao.SalvarImpressaoVenda(r));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = cultura;
+            }
+
+            List<string> linhas = Textos(impressao);
+            Assert.Contains("2,0000 UN X 10,000 (0,00)     20,00", linhas);
+            Assert.Contains(linhas, l => l.StartsWith("Troco R$ :") && l.EndsWith(" 5,00"));
         }
 
         [Fact]

@@ -76,6 +76,15 @@ namespace alrarel.softconnect.integration.api.Tests
         }
 
         [Fact]
+        public void QrCode_DispositivoDesconhecidoLancaOErroDoGateway()
+        {
+            var api = new APIController(config);
+
+            var erro = Assert.Throws<Exception>(() => api.GetQRCode("desconhecido"));
+            Assert.Contains("Dispositivo não encontrado", erro.Message);
+        }
+
+        [Fact]
         public void SendMessage_EnviaEGetMessageDevolveAMensagem()
         {
             var api = new APIController(config);

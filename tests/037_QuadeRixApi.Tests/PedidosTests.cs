@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Net;
 using System.Threading;
+using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using QuadeRix.Api.Enums;
 using QuadeRix.Api.Models;
@@ -34,6 +35,17 @@ namespace QuadeRix.Api.Tests
             Assert.Equal(OrderDeliveryType.PICKUP, retirada.GetDeliveryType());
             Assert.Null(retirada.endereco);
             Assert.Equal("BEMVINDO", retirada.cupom.codigo);
+        }
+
+        [Fact]
+        public void PickupOrderSurvivesAJsonRoundTrip()
+        {
+            var retirada = Dados<OrderModel>(Controller.GetOrderDetails("QX-5002"));
+
+            var copia = JsonConvert.DeserializeObject<OrderModel>(JsonConvert.SerializeObject(retirada));
+
+            Assert.Null(copia.endereco);
+            Assert.Equal(OrderDeliveryType.PICKUP, copia.GetDeliveryType());
         }
 
         [Fact]

@@ -225,6 +225,65 @@ namespace UberEats.Api.Tests
             Assert.Equal(3, Ler<MenusRootModel>(controller.GetMenus()).items.Count);
         }
 
+        /// <summary>The stand-in, but every request to a path ending in caminho gets status and an error body.</summary>
+        private class ServidorComErro : ServidorUberEats
+        {
+            private readonly string caminho, codigo;
+            private readonly int status;
+
+            public ServidorComErro(string caminho, int status, string codigo) : base(Portas.Livre())
+            {
+                this.caminho = caminho;
+                this.status = status;
+                this.codigo = codigo;
+            }
+
+            protected override void Responder(HttpListenerContext ctx)
+            {
+                if (!ctx.Request.Url.AbsolutePath.EndsWith(caminho))
+                {
+                    base.Responder(ctx);
+                    return;
+                }
+                lock (trava) Requisicoes.Add(ctx.Request.HttpMethod + " " + ctx.Request.RawUrl);
+                Escrever(ctx, status, new JObject { ["code"] = codigo, ["message"] = "Falha no servidor." });
+            }
+        }
+
+        private static ServidorComErro ComErro(string caminho, int status, string codigo)
+        {
+            var comErro = new ServidorComErro(caminho, status, codigo);
+            comErro.Start();
+            ServiceController.UBER_URL = comErro.Url;
+            ServiceController.LOGIN_URL = comErro.Url + "/oauth/v2/token";
+            return comErro;
+        }
+
+        [Fact]
+        public void SetMenusBasedOnGet_LeituraComErroNaoGravaOMenu()
+        {
+            using var comErro = ComErro("/menus", 500, "internal_error");
+
+            var r = controller.SetMenusBasedOnGet();
+
+            Assert.False(r.Success);
+            Assert.Equal(HttpStatusCode.InternalServerError, r.CodeHttp);
+            Assert.DoesNotContain(comErro.Requisicoes, q => q.StartsWith("PUT"));
+        }
+
+        [Fact]
+        public void NaoAutorizadoDepoisDoNovoLogin_DevolveOErro()
+        {
+            using var comErro = ComErro("/created-orders", 401, "unauthorized");
+
+            var chamada = System.Threading.Tasks.Task.Run(() => controller.GetNewOrders());
+
+            Assert.True(chamada.Wait(TimeSpan.FromSeconds(20)), "GetNewOrders não terminou");
+            Assert.False(chamada.Result.Success);
+            Assert.Equal(HttpStatusCode.Unauthorized, chamada.Result.CodeHttp);
+            Assert.Equal(1, comErro.Requisicoes.Count(q => q.StartsWith("POST /oauth/v2/token")));
+        }
+
         [Fact]
         public void Polling_DisparaOsEventosDeNovosECancelados()
         {

@@ -468,8 +468,8 @@ namespace Mireria.ApiFiscal.Documents
                 var valorFormatado = valorDigitado.ToString("C");
                 // Pads between description and value so every payment line is 38 characters wide.
                 // For example, "Dinheiro" (8) and "R$ 50,00" (8) get 22 spaces. A combined length
-                // above 38 makes the space count negative and throws.
-                var colunaPagamentos = descPagamento + new string(' ', 38 - descPagamento.Length - valorFormatado.Length) + valorFormatado;
+                // above 38 gets no padding.
+                var colunaPagamentos = descPagamento + new string(' ', Math.Max(0, 38 - descPagamento.Length - valorFormatado.Length)) + valorFormatado;
 
                 // Lines are joined with CRLF, with no separator before the first index and no
                 // trailing newline.

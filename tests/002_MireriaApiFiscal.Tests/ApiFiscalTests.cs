@@ -72,6 +72,7 @@ namespace Mireria.ApiFiscal.Tests
             MireriaConfig.NFCe_DanfeReduzido = false;
             MireriaConfig.NFCe_TipoEmissaoDANFE = NFCe_TipoEmissaoDANFE.SEM_IMPRESSAO;
             MireriaConfig.SAT_Ativado = false;
+            MireriaConfig.Vendas_ImprimirCodigoBarra = false;
             MireriaConfig.NFCe_MotivoContigencia = "SEFAZ FORA DO AR NO MOMENTO DA VENDA";
             MireriaConfig.NFCe_DataHoraContigencia = string.Empty;
         }
@@ -348,7 +349,60 @@ namespace Mireria.ApiFiscal.Tests
             MireriaConfig.NFCe_TipoEmissao = 9;
             var contingencia = new DocumentCreator.DocCreator(pedido, Empresa(), 48);
             contingencia.CreateDocumentCancelamento();
-            Assert.Contains(contingencia.document, l => l.Texto == "DADOS DO CUPOM FISCAL ELETRÔNICO DE CANCELAMENTO");
+            Assert.Contains(contingencia.document, l => l.Texto == "DADOS DA NFC-e DE CANCELAMENTO");
+        }
+
+        [Fact]
+        public void DocCreator_ComprovanteDeCancelamentoComEmpresaTituloDoSATEValoresDoQRCode()
+        {
+            var pedido = Pedido();
+            Emitir(pedido);
+            MireriaConfig.SAT_Ativado = true;
+
+            var canc = new DocumentCreator.DocCreator(pedido, Empresa(), 48);
+            canc.CreateDocumentCancelamento();
+
+            Assert.Contains(canc.documentCabecalho, l => l.Texto.Contains("EMPRESA DE TESTE LTDA") && l.Texto.Contains("CNPJ:" + CNPJ) && l.Texto.Contains("IE: 130000019"));
+            Assert.Contains(canc.document, l => l.Texto == "DADOS DO CUPOM FISCAL ELETRÔNICO DE CANCELAMENTO");
+            Assert.Contains(canc.document, l => l.QRCode != null && l.QRCode.Contains("&vNF=17.50&vICMS=0.00&"));
+        }
+
+        [Fact]
+        public void ImpressaoComCodigoDeBarrasEPagamentoLongos()
+        {
+            var pedido = Pedido();
+            Emitir(pedido);
+            MireriaConfig.Vendas_ImprimirCodigoBarra = true;
+            pedido.Itens[0].CodigoBarras = "789123456789012345";
+            pedido.Pagamentos[0].Descricao = "VALE ALIMENTACAO CONVENIO EMPRESA PARCEIRA";
+
+            var doc = new DocumentCreator.DocCreator(pedido, Empresa(), 48);
+            doc.CreateDocument();
+            Assert.Contains(doc.document, l => l.Texto != null && l.Texto.Contains("VALE ALIMENTACAO CONVENIO EMPRESA PARCEIRA"));
+
+            MireriaConfig.NFCe_DanfeReduzido = true;
+            var printer = new Printer(pedido, Empresa(), true) { NaoImprimir = true };
+            printer.Imprimir();
+            File.Delete(printer.CaminhoArquivo);
+        }
+
+        [Fact]
+        public void FileCreator_ProducaoComClienteSemNomeECartaoSemBandeira()
+        {
+            MireriaConfig.NFCe_TipoAmbiente = 1;
+            var pedido = Pedido();
+            pedido.Cliente = new Cliente { ID = 2, CNPJ = "529.982.247-25" };
+            pedido.Pagamentos[0] = new Pagamento
+            {
+                Descricao = "CARTAO DE CREDITO", ValorPago = 17.50m, TpIntegra = 1, CNPJRedeAutorizadoraCartao = "01425787000104", NumeroDocumento = "123456",
+                Tag = new FormaPagamento { Descricao = "CARTAO DE CREDITO", NFCe_tPag = "03" }
+            };
+
+            XmlNode envio = new FileCreator().CriarArquivoEnvio(pedido, Empresa());
+
+            Assert.Empty(Validar(envio));
+            Assert.Contains("<CPF>52998224725</CPF>", envio.OuterXml);
+            Assert.Contains("<cAut>123456</cAut>", envio.OuterXml);
         }
 
         [Fact]

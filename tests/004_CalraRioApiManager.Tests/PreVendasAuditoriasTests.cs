@@ -75,6 +75,36 @@ namespace CalraRio.ApiManager.Tests
         }
 
         [Fact]
+        public void PreVendaPagaEmDuasFormasTrazCadaPagamentoUmaVez()
+        {
+            int numero = Sorteio.Next(100000, 999999);
+            var pedido = new Pedido
+            {
+                Chave = Guid.NewGuid().ToString(),
+                NFCe_NRO = numero,
+                NFCe_Serie = "7",
+                DataVenda = DateTime.Today,
+                HoraVenda = DateTime.Now,
+                Itens = new List<PedidoItem>
+                {
+                    new PedidoItem { Mercadoria = new Mercadoria { ID = 2 }, MercadoriaID = 2, PrecoBruto = 18.90m, Preco = 18.90m, Quantidade = 2, SubTotal = 37.80m },
+                },
+                Pagamentos = new List<Pagamento>
+                {
+                    new Pagamento { Descricao = "DINHEIRO", ValorPago = 20.00m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "01" } },
+                    new Pagamento { Descricao = "PIX", ValorPago = 17.80m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "17" } },
+                },
+            };
+            Assert.True(ApiManagerController.EnviarPedido(pedido, new List<ContasReceber>(), new List<Cartao>(), new Empresa { ID = 1 }, new List<BriveVoFormaPagamento>()), pedido.CacheErro);
+
+            string mensagem = "";
+            int id = ApiManagerController.GetListaPedidos(numero, 7, default(DateTime), default(DateTime), null, false, 0).Single().ID;
+            Pedido preVenda = ApiManagerController.GetPreVenda(id, ref mensagem);
+            Assert.Equal(new[] { 17.80m, 20.00m }, preVenda.Pagamentos.Select(p => p.ValorPago).OrderBy(v => v));
+            Assert.True(ApiManagerController.DesbloquearPrevenda(pedido.Chave));
+        }
+
+        [Fact]
         public void PedidoEChaveDeAcessoDaNota()
         {
             int numero = Sorteio.Next(100000, 999999);

@@ -118,6 +118,19 @@ namespace AutoUpdaterDotNET.Tests
             }
         }
 
+        [Fact]
+        public void Download_ClosesTheDialogWhenThePackageIsMissing()
+        {
+            using (var server = new UpdateServer())
+            {
+                server.Put("atualizacoes.xml", VersionXml("99.0.0.0", "pacote_ausente.exe", "abc123"));
+                Assert.Equal(true, Check(server.BaseUrl + "atualizacoes.xml"));
+
+                AutoUpdater.IsWinFormsApplication = true;
+                Assert.Empty(RunDownloadUpdate());
+            }
+        }
+
         // Mono's WinForms hands every WebClient completion to the first thread that made a control,
         // so all dialogs of this process are shown on this one thread.
         private static readonly BlockingCollection<Action> UiWork = new BlockingCollection<Action>();

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using IntegracaoBriveVo.API.Models.BriveVo.API;
 using Mireria.DataManager.Modelo;
 using CalraRio.ApiManager.Conversion.Util;
@@ -59,14 +60,14 @@ namespace CalraRio.ApiManager.Conversion
                 mercadoriapromocao.DescontoTipo = itens.percentual_promocao.ToIntSafe(0) > 0 ? "1" : "0";
                 mercadoriapromocao.PromocaoQuantidadeTipo = GetPromocaoQuantidadeTipo(itens.tipo_promocao);
                 mercadoriapromocao.MercadoriaID = itens.produto_id.ToIntSafe(0);
-                // decimal.Parse uses the current culture and throws on empty text. The cast
+                // decimal.Parse reads the invariant culture and throws on empty text. The cast
                 // truncates, so "3.9" becomes 3.
-                mercadoriapromocao.QuantidadeCriterio = (int)(decimal.Parse(itens.quantidade));
-                mercadoriapromocao.Preco = decimal.Parse(itens.valor_promocional_unidade);
+                mercadoriapromocao.QuantidadeCriterio = (int)(decimal.Parse(itens.quantidade, CultureInfo.InvariantCulture));
+                mercadoriapromocao.Preco = decimal.Parse(itens.valor_promocional_unidade, CultureInfo.InvariantCulture);
                 // Any non-empty quantity description sets the flag to 1.
                 mercadoriapromocao.PromocaoQuantidade = string.IsNullOrEmpty(itens.descricao_promocional_quantidade) ? 0 : 1;
-                mercadoriapromocao.PromocaoMultiplos = (int)decimal.Parse(itens.quantidade);
-                mercadoriapromocao.PromocaoQuantidadeBonificada = (int)decimal.Parse(itens.quantidade_bonificada);
+                mercadoriapromocao.PromocaoMultiplos = (int)decimal.Parse(itens.quantidade, CultureInfo.InvariantCulture);
+                mercadoriapromocao.PromocaoQuantidadeBonificada = (int)decimal.Parse(itens.quantidade_bonificada, CultureInfo.InvariantCulture);
 
                 listMercadoriaPromocao.Add(mercadoriapromocao);
 

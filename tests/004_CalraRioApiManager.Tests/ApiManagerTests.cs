@@ -91,6 +91,39 @@ namespace CalraRio.ApiManager.Tests
         }
 
         [Fact]
+        public void PromocaoDoBackOfficeMantemPrecoEQuantidadesNaCulturaDoCaixa()
+        {
+            var cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("pt-BR");
+            try
+            {
+                var promocao = new IntegracaoBriveVo.API.Models.BriveVo.API.ProdutoPromocaoData
+                {
+                    id = 1,
+                    descricao = "LEVE 3 PAGUE 2",
+                    data_hora_inicio = "2024-03-01 00:00:00",
+                    data_hora_fim = "2024-03-31 23:59:59",
+                    hora_inicio = "00:00:00",
+                    hora_fim = "23:59:59",
+                    ativa = "1",
+                    itens = new List<IntegracaoBriveVo.API.Models.BriveVo.API.ProdutoPromocaoItens>
+                    {
+                        new IntegracaoBriveVo.API.Models.BriveVo.API.ProdutoPromocaoItens { produto_id = "1", quantidade = "3.000", quantidade_bonificada = "1.000", valor_promocional_unidade = "5.90" },
+                    },
+                };
+
+                MercadoriaPromocao item = CalraRio.ApiManager.Conversion.ProdutoPromocaoDataTMercadoriaPromocao.DoConversion(promocao).Single();
+                Assert.Equal(5.90m, item.Preco);
+                Assert.Equal(3, item.QuantidadeCriterio);
+                Assert.Equal(1, item.PromocaoQuantidadeBonificada);
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = cultura;
+            }
+        }
+
+        [Fact]
         public void VendaEnviadaEhLidaDeVolta()
         {
             var chave = Guid.NewGuid().ToString();

@@ -579,10 +579,10 @@ namespace CalraRio.ApiManager.Conversion
         {
             Cartao modeloCartao = null;
 
-            // Unlike the other lookups, this does not guard against a null Bandeira or NomeCartao.
-            // An exception here is absorbed by the caller's catch.
-            if (listaCartoes.Where(e => e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).Count() > 0)
-                modeloCartao = listaCartoes.Where(e => e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).First();
+            // Cards with no Bandeira are skipped; a null NomeCartao throws, and the exception is
+            // absorbed by the caller's catch.
+            if (listaCartoes.Where(e => !string.IsNullOrEmpty(e.Bandeira) && e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).Count() > 0)
+                modeloCartao = listaCartoes.Where(e => !string.IsNullOrEmpty(e.Bandeira) && e.Bandeira.ToLower() == modeloBloquete.NomeCartao.ToLower()).First();
 
             modeloPagamento.pos_habilitar = true;
             if (modeloCartao != null)

@@ -266,7 +266,12 @@ namespace NFeManager.Integracao.Controllers.Services
         public override RetEventos ConsultarRecibo(ReqNotaFiscal nf, string NumeroRecibo)
         {
             var _service = new NFeController(_config);
-            var result = _service.NFe4_ConsultarRecibo(NumeroRecibo);
+            NFeRetornoModel result;
+            // A note sent in contingency is looked up at the contingency service it was sent to.
+            if (nf.TipoEmissao == Models.Enums.enumTipoEmissao.Emissao1)
+                result = _service.NFe4_ConsultarRecibo(NumeroRecibo);
+            else
+                result = _service.NFe4_ConsultarReciboContingencia(NumeroRecibo);
 
             RetEventos ret = new RetEventos();
             if (result.cStat == "104")

@@ -1597,7 +1597,7 @@ namespace NFeManager.Integracao.Controllers.Services
                             vPIS = nf.Total.ISSTotal.ValorPISSobreServicos.DecimalToStringNFeSafe(2, true, false),
                             vCOFINS = nf.Total.ISSTotal.ValorCOFINSSobreServicos.DecimalToStringNFeSafe(2, true, false),
                             dCompet = nf.Total.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd"),
-                            vOutro = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe(2, true, false),
+                            vDeducao = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe(2, true, false),
                             vDescIncond = nf.Total.ISSTotal.ValorDescontoIncondicionado.DecimalToStringNFeSafe(2, true, false),
                             vDescCond = nf.Total.ISSTotal.ValorDescontoCondicionado.DecimalToStringNFeSafe(2, true, false),
                             vISSRet = nf.Total.ISSTotal.ValorRetencaoISS.DecimalToStringNFeSafe(2, true, false),

@@ -2223,7 +2223,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         ISSQNTot.vPIS = nf.Total.ISSTotal.ValorPISSobreServicos.DecimalToStringNFeSafe( 2, true, false);
                         ISSQNTot.vCOFINS = nf.Total.ISSTotal.ValorCOFINSSobreServicos.DecimalToStringNFeSafe( 2, true, false);
                         ISSQNTot.dCompet = nf.Total.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                        ISSQNTot.vOutro = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe( 2, true, false);
+                        ISSQNTot.vDeducao = nf.Total.ISSTotal.ValorDeducao.DecimalToStringNFeSafe( 2, true, false);
                         ISSQNTot.vDescIncond = nf.Total.ISSTotal.ValorDescontoIncondicionado.DecimalToStringNFeSafe( 2, true, false);
                         ISSQNTot.vDescCond = nf.Total.ISSTotal.ValorDescontoCondicionado.DecimalToStringNFeSafe( 2, true, false);
                         ISSQNTot.vISSRet = nf.Total.ISSTotal.ValorRetencaoISS.DecimalToStringNFeSafe( 2, true, false);

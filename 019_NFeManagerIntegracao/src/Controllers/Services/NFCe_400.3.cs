@@ -1570,7 +1570,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     infNFeISSQN.vPIS = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorPISSobreServicos, 2, true, false);
                     infNFeISSQN.vCOFINS = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorCOFINSSobreServicos, 2, true, false);
                     infNFeISSQN.dCompet = nf.TotalCalculado.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                    infNFeISSQN.vOutro = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDeducao, 2, true, false);
+                    infNFeISSQN.vDeducao = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDeducao, 2, true, false);
                     infNFeISSQN.vDescIncond = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDescontoIncondicionado, 2, true, false);
                     infNFeISSQN.vDescCond = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDescontoCondicionado, 2, true, false);
                     infNFeISSQN.vISSRet = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorRetencaoISS, 2, true, false);
@@ -1651,7 +1651,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         infNFeISSQN.vPIS = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorPISSobreServicos, 2, true, false);
                         infNFeISSQN.vCOFINS = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorCOFINSSobreServicos, 2, true, false);
                         infNFeISSQN.dCompet = nf.Total.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                        infNFeISSQN.vOutro = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDeducao, 2, true, false);
+                        infNFeISSQN.vDeducao = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDeducao, 2, true, false);
                         infNFeISSQN.vDescIncond = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDescontoIncondicionado, 2, true, false);
                         infNFeISSQN.vDescCond = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDescontoCondicionado, 2, true, false);
                         infNFeISSQN.vISSRet = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorRetencaoISS, 2, true, false);

@@ -1941,8 +1941,8 @@ namespace NFeManager.Integracao.Controllers.Services
                     }
                     infNFePag.detPag = infNFePagDetPagArray.ToArray();
 
-                    // This parse assumes a culture with a comma decimal separator.
-                    var sum = infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace(".", ",")));
+                    // vPag is parsed with the invariant culture, as in the explicit-list sum.
+                    var sum = infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag, CultureInfo.InvariantCulture));
                     decimal NFCeTotalSaida = 0;
                     if (nf.TotaisCalcularAutomaticamente == true)
                     {

@@ -147,17 +147,24 @@ namespace NFeManager.Integracao.Controllers.Services
                 {
                     //aguardar e refazer a consulta..
                     Thread.Sleep(nTmed * 2000);
-                    // The second query's result is passed on unchecked. Its XML goes straight to
-                    // TratarRetorno104.
+                    // Only a 104 answer to the second query goes to TratarRetorno104; otherwise
+                    // its status and errors are returned.
                     var retConsSit2 = ConsultarRecibo(nRecibo, false);
+                    if (retConsSit2.CodigoSucesso != "104")
+                    {
+                        ret.Autorizado = false;
+                        ret.CodigoSucesso = retConsSit2.CodigoSucesso;
+                        ret.MensagemSucesso = retConsSit2.MensagemSucesso;
+                        ret.ListaErros.AddRange(retConsSit2.ListaErros);
+                        return ret;
+                    }
                     return TratarRetorno104(xmlRequisicao, retConsSit2.XMLRetornoSucesso);
                 }
                 else
                 {
-                    // Any other receipt status is reported with the send response's cStat and
-                    // xMotivo, not the query's.
+                    // Any other receipt status is reported with the query's own cStat and xMotivo.
                     ret.Autorizado = false;
-                    ret.ListaErros.Add(new Erro() { Codigo = retorno.cStat, Descricao = retorno.xMotivo });
+                    ret.ListaErros.AddRange(retConsSit.ListaErros);
                     return ret;
                 }
             }

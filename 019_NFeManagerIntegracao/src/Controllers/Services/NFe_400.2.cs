@@ -344,17 +344,9 @@ namespace NFeManager.Integracao.Controllers.Services
                 }
                 else
                 {
-                    // The response XML can be absent here, so the null-conditional keeps the error
-                    // path from throwing. It is cut to 8100 characters before being stored on the
-                    // error.
-                    string xmlRetornoRecibo = retornoRecibo.XMLRetornoSucesso?.OuterXml;
-                    if (xmlRetornoRecibo != null && xmlRetornoRecibo.Length > 8100)
-                        xmlRetornoRecibo = xmlRetornoRecibo.Substring(0, 8100);
-
+                    // The receipt query's own errors carry its status, reason and XML.
                     retorno.Autorizado = false;
-                    // The error carries the send status code and message, while the attached XML
-                    // is from the receipt query.
-                    retorno.ListaErros.Add(new Erro { Codigo = retFe.cStat, Descricao = retFe.xMotivo, XMLRetorno = xmlRetornoRecibo });
+                    retorno.ListaErros.AddRange(retornoRecibo.ListaErros);
                     return retorno;
 
                 }

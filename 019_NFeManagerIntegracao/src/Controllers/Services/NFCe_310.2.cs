@@ -67,7 +67,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 // time.
                 System.Threading.Thread.Sleep(tempoConsulta * 1000 + 100);
 
-                var retRecibo = base.ConsultarRecibo(numeroRecibo, false);
+                var retRecibo = ConsultarRecibo(numeroRecibo, false);
 
                 if (retRecibo.CodigoSucesso == "104")
                     return TratarRetorno104(xml, retRecibo.XMLRetornoSucesso);
@@ -77,7 +77,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     // s gives 6000 ms) is followed by one more query. That result goes to
                     // TratarRetorno104 only when its status is 104; otherwise its status and errors are returned.
                     System.Threading.Thread.Sleep(tempoConsulta * 2000);
-                    var retRecibo2 = base.ConsultarRecibo(numeroRecibo, false);
+                    var retRecibo2 = ConsultarRecibo(numeroRecibo, false);
                     if (retRecibo2.CodigoSucesso != "104")
                     {
                         retRequest.Autorizado = false;

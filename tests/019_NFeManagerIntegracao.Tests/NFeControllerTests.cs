@@ -117,6 +117,23 @@ namespace NFeManager.Integracao.Tests
         }
 
         [Fact]
+        public void NFCe_SobCulturaDePontoDecimal_PagaNoValorExato_SemTroco()
+        {
+            var cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture;
+            try
+            {
+                var ret = Controlador().EnviarNF(Nota(), true);
+                Assert.True(ret.Autorizado, Erros(ret));
+                Assert.DoesNotContain("vTroco", ret.XMLRetornoSucesso.OuterXml);
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = cultura;
+            }
+        }
+
+        [Fact]
         public void XMLDeDistribuicao_RemontadoDaNotaEDoProtocoloGuardados()
         {
             var nf = Nota();

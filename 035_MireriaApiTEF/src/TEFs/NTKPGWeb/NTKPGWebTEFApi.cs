@@ -274,7 +274,7 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
                                           ref Retorno);
             TratarRetorno(Retorno);
 
-            string ValorFormatado = ValorAEstornar.ToString("0.00").Replace(",", "");
+            string ValorFormatado = ValorAEstornar.ToString("0.00", CultureInfo.InvariantCulture).Replace(".", "");
             Declaracoes.PTI_EFT_AddParam(mDispositivoSelecionado.terminalId, 37, ValorFormatado, ref Retorno);
             TratarRetorno(Retorno);
 

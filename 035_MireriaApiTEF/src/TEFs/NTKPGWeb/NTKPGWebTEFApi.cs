@@ -317,13 +317,17 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
 
         /// <summary>
         /// Each operation is confirmed on its own stored terminal. Any null Dispositivo throws
-        /// before the backup list is cleared.
+        /// before the backup list is cleared; a terminal error keeps the list and returns false.
         /// </summary>
         public bool Finalizar(List<Transacao> mOperacoes)
         {
             short Retorno = 0;
             foreach (Transacao Operacao in mOperacoes)
+            {
                 Declaracoes.PTI_EFT_Confirm(Operacao.Dispositivo.terminalId, 1, ref Retorno);
+                if (Retorno != 0)
+                    return false;
+            }
             BackupWrapper.LimparListaOperacoes();
             return true;
         }

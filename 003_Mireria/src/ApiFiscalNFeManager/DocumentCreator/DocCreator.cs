@@ -308,10 +308,12 @@ namespace ApiFiscalNFeManager.DocumentCreator
             {
                 ApiFiscalNFeManager.Emissao.Core.Empresa = empresa;
                 var req = ApiFiscalNFeManager.Emissao.Core.GerarDocumentoFiscal(ref pedido);
+                var digests = ApiFiscalNFeManager.Emissao.Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue);
                 var ret = new NFeManager.Integracao.Models.RetEventos()
                 {
                     ChaveAcesso = pedido.NFCe_Chave,
-                    DigestValueRetorno = pedido.NFCe_DigestValue,
+                    // A contingency invoice prints the digest of its contingency send.
+                    DigestValueRetorno = pedido.NFCe_TipoEmissao == 9 && !string.IsNullOrEmpty(digests.Contingencia) ? digests.Contingencia : digests.Normal,
                     Contingencia = pedido.NFCe_Status != StatusNFCe.Autorizado_posterior,
                     DataHoraRetornoSucesso = null,
                     ProtocoloRetorno = pedido.NFCe_Protocolo

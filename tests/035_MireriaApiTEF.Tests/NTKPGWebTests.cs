@@ -55,6 +55,20 @@ namespace Mireria.Api.TEF.Tests
         }
 
         [Fact]
+        public void ValorVaiEmCentavosTambemNumaCulturaComPontoDecimal()
+        {
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("en-US");
+            NTKPGWebTEFApi api = Api();
+            TerminalInfo terminal = Assert.Single(api.GetListaTerminais());
+
+            Transacao venda = api.AutorizarTransacao(terminal, "000124", 25.90M);
+            Assert.Equal(25.90M, venda.Valor);
+
+            // The refund throws when the terminal refuses the amount.
+            api.Estorno(terminal, 25.90M, venda.NSU, DateTime.Today);
+        }
+
+        [Fact]
         public void ErrosDoTerminalSaoLancadosComAMensagemDoCodigo()
         {
             Exception semPasta = Assert.Throws<Exception>(() => Api(Path.Combine(pasta, "nao", "existe")));

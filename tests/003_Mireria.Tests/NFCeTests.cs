@@ -366,6 +366,27 @@ namespace Mireria.ApiFiscalNFeManager.Tests
         }
 
         [Fact]
+        public void Destinatario_ClienteSemRazaoSocialOuSemCnpj_NotaGeradaComODocumentoDoPedido()
+        {
+            Core.Empresa = Empresa();
+            MireriaConfig.NFCe_TipoAmbiente = 1;
+
+            // A registered client with a CNPJ but no company name: the recipient goes without a name.
+            var pedido = Pedido();
+            pedido.Cliente = new Cliente { ID = 5, CNPJ = "11222333000181" };
+            ReqNotaFiscal nota = Core.GerarDocumentoFiscal(ref pedido);
+            Assert.Equal("11222333000181", nota.destinatario.CPF_CNPJ_IDEstrangeiro);
+            Assert.Null(nota.destinatario.Nome_RazaoSocial);
+
+            // The consumer client with a CNPJ typed on the order: the recipient gets that CNPJ.
+            pedido = Pedido();
+            pedido.Cliente = new Cliente { ID = 1, NomeFantasia = "CONSUMIDOR FINAL" };
+            pedido.NFCe_Documento = "11222333000181";
+            nota = Core.GerarDocumentoFiscal(ref pedido);
+            Assert.Equal("11222333000181", nota.destinatario.CPF_CNPJ_IDEstrangeiro);
+        }
+
+        [Fact]
         public void NumeracaoNFCe_AvancaComONumeroEmitido_NaoRecuaNemSegueOutraSerie()
         {
             var controle = new ControleNFCeParametros(StringConexaoFactory.GetDefaultStringConnectionLocal());

@@ -101,6 +101,18 @@ namespace Mireria.Api.TEF.Tests
         }
 
         [Fact]
+        public void ModalidadeRecusadaNoInicioTerminaASessaoSemSucesso()
+        {
+            Operador operador = new Operador(p => "");
+            operador.Api.RecargaCelularGerenciavel();
+            Transacao transacao = operador.Aguardar();
+
+            Assert.False(operador.Sucesso);
+            Assert.Equal("CANCELAMENTO_SELF", transacao.Status);
+            Assert.Contains("fornecida uma modalidade inválida", operador.Menus);
+        }
+
+        [Fact]
         public void ConfiguracaoRecusadaImpedeAApi()
         {
             Exception erro = Assert.Throws<Exception>(() => new TEFApi(new SITEFConfig("127.0.0.1", "LOJA", "SW000001", false, "", "", "")));

@@ -54,7 +54,9 @@ namespace UberEats.Api.Controller
         public delegate void AutoGetCanceledOrdersEventHandler(ResultModel resultModel);
 
         public bool BusyAutoGetNewOrders { get; private set; }
+        private int _newOrdersGeneration;
         public bool BusyAutoGetCanceledOrders { get; private set; }
+        private int _canceledOrdersGeneration;
 
         #endregion
 
@@ -202,8 +204,9 @@ namespace UberEats.Api.Controller
             try
             {
                 // Loops only to retry after a token renewal; it ends on any non-401 answer or when
-                // renewal fails. A server that keeps answering 401 while login still succeeds
-                // keeps this loop spinning.
+                // renewal fails. A 401 after one successful renewal is returned to the caller as a
+                // failure.
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -219,7 +222,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -231,6 +234,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -252,6 +256,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -264,7 +269,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -274,6 +279,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -298,6 +304,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     // Resolves the Description text, for example CANCEL becomes "cancel", which
@@ -333,7 +340,7 @@ namespace UberEats.Api.Controller
                     }
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         // Both 204 and 200 are accepted as success for status changes.
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent, HttpStatusCode.OK);
@@ -344,6 +351,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -364,6 +372,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -376,7 +385,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -386,6 +395,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -411,6 +421,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -429,7 +440,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(status_post);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -439,6 +450,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -459,6 +471,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -471,7 +484,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -481,6 +494,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -503,6 +517,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -531,7 +546,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(post);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent);
                         break;
@@ -541,6 +556,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -563,6 +579,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -586,7 +603,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(post);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent);
                         break;
@@ -596,6 +613,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -620,6 +638,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     var client = new RestClient(UBER_URL);
@@ -632,7 +651,7 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.OK);
                         break;
@@ -642,6 +661,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -663,6 +683,7 @@ namespace UberEats.Api.Controller
             ResultModel resultModel = new ResultModel();
             try
             {
+                bool tokenRenewed = false;
                 while (true)
                 {
                     // Ensures modifier_groups serializes as an empty array rather than null; this
@@ -681,7 +702,7 @@ namespace UberEats.Api.Controller
                     request.AddJsonBody(menuObject);
 
                     IRestResponse response = client.Execute(request);
-                    if (TokenIsValid(response))
+                    if (TokenIsValid(response) || tokenRenewed)
                     {
                         SetReturnRequest(resultModel, response, HttpStatusCode.NoContent);
                         break;
@@ -691,6 +712,7 @@ namespace UberEats.Api.Controller
                         resultModel = GetToken();
                         if (!resultModel.Success)
                             break;
+                        tokenRenewed = true;
                     }
                 }
             }
@@ -714,8 +736,9 @@ namespace UberEats.Api.Controller
             try
             {
                 var response = GetMenus();
-                // If GetMenus failed, Data holds the error body or null, and deserialization
-                // either throws or yields an object that SetMenus then tries to push.
+                // If GetMenus failed, its result is returned as is and nothing is pushed.
+                if (!response.Success)
+                    return response;
                 var m = JsonConvert.DeserializeObject<MenusRootModel>(response.Data);
                 resultModel = SetMenus(m);
             }
@@ -883,14 +906,15 @@ namespace UberEats.Api.Controller
             // launch a loop.
             if (BusyAutoGetNewOrders) return;
             BusyAutoGetNewOrders = true;
+            int generation = System.Threading.Interlocked.Increment(ref _newOrdersGeneration);
 
             Task.Run(() =>
             {
                 Console.WriteLine("StartAutoGetNewOrders");
                 // Stop only clears the flag; the loop exits after the current request and up to a
-                // 45 second sleep, and a Start in that window returns early while the old loop
-                // keeps running.
-                while (BusyAutoGetNewOrders)
+                // 45 second sleep, and a Start in that window makes the old loop exit when it next
+                // checks its generation.
+                while (BusyAutoGetNewOrders && generation == System.Threading.Volatile.Read(ref _newOrdersGeneration))
                 {
                     ResultModel resultModel = GetNewOrders();
                     OnAutoGetNewOrders(resultModel);
@@ -907,11 +931,12 @@ namespace UberEats.Api.Controller
         {
             if (BusyAutoGetCanceledOrders) return;
             BusyAutoGetCanceledOrders = true;
+            int generation = System.Threading.Interlocked.Increment(ref _canceledOrdersGeneration);
 
             Task.Run(() =>
             {
                 Console.WriteLine("StartAutoGetCanceledOrders");
-                while (BusyAutoGetCanceledOrders)
+                while (BusyAutoGetCanceledOrders && generation == System.Threading.Volatile.Read(ref _canceledOrdersGeneration))
                 {
                     ResultModel resultModel = GetCanceledOrders();
                     OnAutoGetCanceledOrders(resultModel);

@@ -6,6 +6,7 @@ using NFeManager.Integracao.Models;
 using NFeManager.Integracao.Models.Enums;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 using System.Security.Cryptography.X509Certificates;
 using System.Text;
@@ -355,7 +356,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     // xMun: Nome do município                        
                     infNFeLocal.xMun = Util.RemoverAcentos(nf.localRetirada.Cidade);
                     // UF
-                    infNFeLocal.UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), ((int)nf.localRetirada.UF).ToString());
+                    infNFeLocal.UF = (TUf)API.Controllers.XmlController.getEnum(typeof(TUf), nf.localRetirada.UF.ToString());
 
                     NFe.infNFe.retirada = infNFeLocal;
                 }
@@ -1569,7 +1570,7 @@ namespace NFeManager.Integracao.Controllers.Services
                     infNFeISSQN.vPIS = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorPISSobreServicos, 2, true, false);
                     infNFeISSQN.vCOFINS = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorCOFINSSobreServicos, 2, true, false);
                     infNFeISSQN.dCompet = nf.TotalCalculado.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                    infNFeISSQN.vOutro = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDeducao, 2, true, false);
+                    infNFeISSQN.vDeducao = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDeducao, 2, true, false);
                     infNFeISSQN.vDescIncond = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDescontoIncondicionado, 2, true, false);
                     infNFeISSQN.vDescCond = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorDescontoCondicionado, 2, true, false);
                     infNFeISSQN.vISSRet = Extensions.DecimalToStringNFeSafe(nf.TotalCalculado.ISSTotal.ValorRetencaoISS, 2, true, false);
@@ -1650,7 +1651,7 @@ namespace NFeManager.Integracao.Controllers.Services
                         infNFeISSQN.vPIS = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorPISSobreServicos, 2, true, false);
                         infNFeISSQN.vCOFINS = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorCOFINSSobreServicos, 2, true, false);
                         infNFeISSQN.dCompet = nf.Total.ISSTotal.DataPrestacaoServico.ToString("yyyy-MM-dd");
-                        infNFeISSQN.vOutro = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDeducao, 2, true, false);
+                        infNFeISSQN.vDeducao = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDeducao, 2, true, false);
                         infNFeISSQN.vDescIncond = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDescontoIncondicionado, 2, true, false);
                         infNFeISSQN.vDescCond = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorDescontoCondicionado, 2, true, false);
                         infNFeISSQN.vISSRet = Extensions.DecimalToStringNFeSafe(nf.Total.ISSTotal.ValorRetencaoISS, 2, true, false);
@@ -1870,10 +1871,10 @@ namespace NFeManager.Integracao.Controllers.Services
 
                     infNFePag.detPag = infNFePagDetPagArray.ToArray();
 
-                    // vPag is parsed by swapping "." for ",", so this sum assumes a culture with a
-                    // comma decimal separator. Example: payments "30.00" and "25.50" sum to 55.50;
+                    // vPag is parsed with the invariant culture, so this sum does not depend on the
+                    // server culture. Example: payments "30.00" and "25.50" sum to 55.50;
                     // against a total of 50.00, that leaves 5.50 of change.
-                    decimal somaPagamento = Math.Round(infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace(".", ","))), 2, MidpointRounding.AwayFromZero);
+                    decimal somaPagamento = Math.Round(infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag, CultureInfo.InvariantCulture)), 2, MidpointRounding.AwayFromZero);
                     decimal NFCeTotalSaida = 0;
                     if (nf.TotaisCalcularAutomaticamente == true)
                     {
@@ -1940,9 +1941,8 @@ namespace NFeManager.Integracao.Controllers.Services
                     }
                     infNFePag.detPag = infNFePagDetPagArray.ToArray();
 
-                    // This parse uses the same comma-separator assumption as the explicit-list
-                    // sum.
-                    var sum = infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag.Replace(".", ",")));
+                    // vPag is parsed with the invariant culture, as in the explicit-list sum.
+                    var sum = infNFePag.detPag.Sum(s => Convert.ToDecimal(s.vPag, CultureInfo.InvariantCulture));
                     decimal NFCeTotalSaida = 0;
                     if (nf.TotaisCalcularAutomaticamente == true)
                     {

@@ -333,22 +333,20 @@ namespace NFeManager.Integracao.Controllers.Services
                         retorno.ListaErros.Add(new Erro { Codigo = segundoRetorno.CodigoSucesso, Descricao = "Sem resposta válida do Servidor da SEFAZ", XMLRetorno = segundoRetorno.XMLRetornoSucesso.OuterXml });
                         return retorno;
                     }
-                    else
+                    else if (segundoRetorno.CodigoSucesso == "104")
                         return TratarRetorno104(reqXML, segundoRetorno.XMLRetornoSucesso);
+                    else
+                    {
+                        retorno.Autorizado = false;
+                        retorno.ListaErros.AddRange(segundoRetorno.ListaErros);
+                        return retorno;
+                    }
                 }
                 else
                 {
-                    // The response XML can be absent here, so the null-conditional keeps the error
-                    // path from throwing. It is cut to 8100 characters before being stored on the
-                    // error.
-                    string xmlRetornoRecibo = retornoRecibo.XMLRetornoSucesso?.OuterXml;
-                    if (xmlRetornoRecibo != null && xmlRetornoRecibo.Length > 8100)
-                        xmlRetornoRecibo = xmlRetornoRecibo.Substring(0, 8100);
-
+                    // The receipt query's own errors carry its status, reason and XML.
                     retorno.Autorizado = false;
-                    // The error carries the send status code and message, while the attached XML
-                    // is from the receipt query.
-                    retorno.ListaErros.Add(new Erro { Codigo = retFe.cStat, Descricao = retFe.xMotivo, XMLRetorno = xmlRetornoRecibo });
+                    retorno.ListaErros.AddRange(retornoRecibo.ListaErros);
                     return retorno;
 
                 }
@@ -400,7 +398,11 @@ namespace NFeManager.Integracao.Controllers.Services
                 return retorno;
             }
 
-            var retFe = _NFe.NFe4_Enviar(reqXML);
+            NFeRetornoModel retFe;
+            if (nf.TipoEmissao == enumTipoEmissao.Emissao1)
+                retFe = _NFe.NFe4_Enviar(reqXML);
+            else
+                retFe = _NFe.NFe4_EnviarContingencia(reqXML);
 
             if (retFe.cStat == "103") // 103-Lote recebido com sucesso
             {

@@ -1,7 +1,7 @@
 namespace SAT.Api.Controller
 {
-    // The rest of SATConstantes.cs: the enums the models name and the file lacks. SATController
-    // sends their names as they are (ToString) in the sale and network XML.
+    // The rounding and network enums the models name. SATController sends their names as they
+    // are (ToString) in the sale and network XML.
 
     /// <summary>
     /// Rounding rule of an item (indRegra).

@@ -1,7 +1,7 @@
 namespace SAT.Api.Models.XSD {
     using System.Xml.Serialization;
 
-    // The rest of consAtiva.cs: its environment type (1 = production, 2 = homologation).
+    // The environment type of consAtiva (1 = production, 2 = homologation).
     [XmlType(AnonymousType = true)]
     public enum consAtivaTpAmb {
         [XmlEnum("1")]

@@ -1,7 +1,7 @@
 namespace SAT.Api.Models.XSD {
     using System.Xml.Serialization;
 
-    // The rest of cancCFe.cs (cancellation batch layout): the types its classes name and the file lacks.
+    // Types the classes of cancCFe.cs (cancellation batch layout) name: issuer address, recipient, total and tax notes.
 
     [XmlType(AnonymousType = true)]
     public partial class cancCFeCFeCancInfCFeEmitEnderEmit {

@@ -106,15 +106,15 @@ namespace DorvoTia.Lib.Services
                 // timestamp.
                 _latestTimestamp = response.Content.DateSync;
 
-                List<Cliente> produtosAtualizadosEConvertidos = new List<Cliente>();
+                List<Cliente> clientesConvertidos = new List<Cliente>();
                 if (allCustomers.Count() > 0)
                 {
-                    foreach (var product in allCustomers)
+                    foreach (var customer in allCustomers)
                     {
-                        produtosAtualizadosEConvertidos.Add(CustomerConversion.ConvertModel(product));
+                        clientesConvertidos.Add(CustomerConversion.ConvertModel(customer));
                     }
                 }
-                return produtosAtualizadosEConvertidos;
+                return clientesConvertidos;
             }
             catch (TaskCanceledException ex)
             {
@@ -165,11 +165,11 @@ namespace DorvoTia.Lib.Services
                     _latestTimestamp = 0;
 
                 // Chama o método assíncrono e bloqueia até que ele termine e obtém o resultado
-                List<Cliente> responseMercadoriaList = GetCustomersAsync(page, per_page, _latestTimestamp, nome, id, cpf_cnpj, funcionario_id, ultima_sincronizacao).GetAwaiter().GetResult();
+                List<Cliente> clientes = GetCustomersAsync(page, per_page, _latestTimestamp, nome, id, cpf_cnpj, funcionario_id, ultima_sincronizacao).GetAwaiter().GetResult();
                 // Skipped if an exception is caught below, which leaves the caller's value as it
                 // was.
                 timestamp = _latestTimestamp.ToString();
-                return responseMercadoriaList;
+                return clientes;
             }
             catch (Exception ex)
             {

@@ -90,16 +90,16 @@ namespace DorvoTia.Lib.Services
                 // Stored on the instance but not returned to the caller by either method here.
                 _latestTimestamp = response.Content.DateSync;
 
-                List<ClienteFone> produtosAtualizadosEConvertidos = new List<ClienteFone>();
+                List<ClienteFone> contatosConvertidos = new List<ClienteFone>();
                 if (allCustomersContacts.Count() > 0)
                 {
-                    foreach (var product in allCustomersContacts)
+                    foreach (var contact in allCustomersContacts)
                     {
-                        produtosAtualizadosEConvertidos.Add(CustomerContactsConversion.ConvertModel(product));
+                        contatosConvertidos.Add(CustomerContactsConversion.ConvertModel(contact));
                     }
                 }
 
-                return produtosAtualizadosEConvertidos;
+                return contatosConvertidos;
             }
             catch (Exception ex)
             {
@@ -128,8 +128,8 @@ namespace DorvoTia.Lib.Services
         public List<ClienteFone> GetCustomersContacts(int? page = null, int? per_page = null)
         {
             // Chama o método assíncrono e bloqueia até que ele termine e obtém o resultado
-            List<ClienteFone> responseMercadoriaList = GetCustomersContactsAsync(page, per_page).GetAwaiter().GetResult();
-            return responseMercadoriaList;
+            List<ClienteFone> contatos = GetCustomersContactsAsync(page, per_page).GetAwaiter().GetResult();
+            return contatos;
         }
     }
 }

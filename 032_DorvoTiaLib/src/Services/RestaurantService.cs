@@ -48,14 +48,14 @@ namespace DorvoTia.Lib.Services
                     if (response.IsSuccessStatusCode && response.Content?.Data != null)
                     {
                         // Usa processamento paralelo para converter os combos
-                        var funcionariosConvertidos = response.Content.Data
+                        var combosDaPagina = response.Content.Data
                             .AsParallel()
                             .WithDegreeOfParallelism(Environment.ProcessorCount)
                             .ToList();
 
                         // AsParallel without AsOrdered does not promise the API order inside a
                         // page, so combos may come out in a different order.
-                        combos.AddRange(funcionariosConvertidos);
+                        combos.AddRange(combosDaPagina);
                     }
                     else
                     {

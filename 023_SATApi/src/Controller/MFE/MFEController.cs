@@ -727,9 +727,9 @@ namespace SAT.Api.Controller.MFE
                 }
             }
 
-            // The assignment expression yields the new empty Resposta. Its empty fields tell
-            // CapturarRespostaXML that nothing has matched yet.
-            return new Integrador().Resposta = new Resposta();
+            // An empty Resposta: its empty fields tell CapturarRespostaXML that nothing has
+            // matched yet.
+            return new Resposta();
         }
 
         /// <summary>

@@ -67,7 +67,7 @@ namespace DorvoTia.Lib.Services
                         // Error content is logged only when present. The run returns an empty list
                         // and drops pages already read.
                         attemptCount = 0;
-                        return combos = new List<MercadoriaCombo>();
+                        return new List<MercadoriaCombo>();
                     }
 
                     // Verifica se ainda há mais páginas

@@ -142,7 +142,7 @@ namespace IntegracaoBriveVo.API.Controller
                     retorno.valido = true;
                     // The raw JSON of every page is concatenated into one string, so this text is
                     // not a single valid JSON document once there are two or more pages.
-                    retorno.JSONResposta += resp.JSONResposta.ToString();
+                    retorno.JSONResposta += resp.JSONResposta;
 
                     final = GetTotalPage(resp);
                     // If the server reports zero total pages, the current page is passed as the

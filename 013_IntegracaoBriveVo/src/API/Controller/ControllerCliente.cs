@@ -119,7 +119,7 @@ namespace IntegracaoBriveVo.API.Controller
                 clienteClientes.data.AddRange(clientesBase.data);
                 clienteClientes.valido = true;
                 // Raw JSON of all pages is concatenated in page order.
-                clienteClientes.JSONResposta += clientesBase.JSONResposta.ToString();
+                clienteClientes.JSONResposta += clientesBase.JSONResposta;
                 max = clientesBase.meta.page.count;
                 // A reported count of 0 is shown as 1 so the progress total is never zero.
                 AtualizacaoStatusEvent?.Invoke(current, max == 0 ? 1 : max);

@@ -89,7 +89,7 @@ namespace IntegracaoBriveVo.API.Controller
                 final.date_sync = respAtual.date_sync;
                 final.data.AddRange(respAtual.data);
                 final.valido = true;
-                final.JSONResposta += respAtual.JSONResposta.ToString();
+                final.JSONResposta += respAtual.JSONResposta;
                 // A failed page has no data or meta, so the loop ends before reaching here.
                 totalReg = respAtual.meta.page.count;
                 page++;

@@ -90,7 +90,7 @@ namespace IntegracaoBriveVo.API.Controller
                     Retorno.data.AddRange(result.data);
                 Retorno.valido = result.valido;
                 // Raw replies of every page are concatenated, with no separator, for diagnostics.
-                Retorno.JSONResposta = Retorno.JSONResposta + result.JSONResposta?.ToString();
+                Retorno.JSONResposta = Retorno.JSONResposta + result.JSONResposta;
 
                 // Without meta in a reply the loop stops after that page; this also ends paging
                 // when a request fails.

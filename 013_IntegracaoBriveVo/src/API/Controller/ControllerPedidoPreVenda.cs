@@ -66,7 +66,7 @@ namespace IntegracaoBriveVo.API.Controller
                 pedidoPre.data.AddRange(retorn.data);
                 pedidoPre.valido = true;
 
-                pedidoPre.JSONResposta += retorn.JSONResposta.ToString();
+                pedidoPre.JSONResposta += retorn.JSONResposta;
                 // A failed page is returned above, before its meta is read.
                 totalPaginas = retorn.meta.page.count;
                 pagina++;

@@ -111,7 +111,7 @@ namespace IntegracaoBriveVo.API.Controller
                 final.date_sync = respAtual.date_sync;
                 final.data.AddRange(respAtual.data);
                 final.valido = true;
-                final.JSONResposta += respAtual.JSONResposta.ToString();
+                final.JSONResposta += respAtual.JSONResposta;
                 // A failed page is returned above, before its meta is read.
                 totalReg = respAtual.meta.page.count;
 

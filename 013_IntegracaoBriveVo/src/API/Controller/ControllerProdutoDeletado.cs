@@ -91,7 +91,7 @@ namespace IntegracaoBriveVo.API.Controller
                 // ends up as the last page's value.
                 data.data.AddRange(response.data);
                 data.valido = true;
-                data.JSONResposta += response.JSONResposta.ToString();
+                data.JSONResposta += response.JSONResposta;
                 pageCount = response.meta.page.count;
                 page++;
             }

@@ -62,7 +62,7 @@ namespace IntegracaoBriveVo.API.Controller
                 data.date_sync = response.date_sync;
                 data.data = response.data;
                 data.valido = true;
-                data.JSONResposta += response.JSONResposta.ToString();
+                data.JSONResposta += response.JSONResposta;
                 // meta is a collection here; when it is empty, pageCount stays as it was and the
                 // loop stops after this page.
                 if (response.meta.Count() > 0)

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 
-// Category as read back from the menu (GetCategories, GetCategoryById). CategoryModel.cs holds
+// Category as read back from the menu (GetCategories, GetCategoryById). ../CategoryModel.cs holds
 // another class of the same name, the body of the create and update calls, so this one lives in
 // its own namespace.
 namespace QuadeRix.Api.Models.QuadeRixModels.CategoryManagement.Menu

@@ -583,11 +583,11 @@ namespace Mireria.ApiFiscal {
             List<PrintManager.LinhaCabecalho> documentCabecalho;
 
             // Criar o documento
-            var tesq = new DocCreator(Pedido, empresa);
-            tesq.CreateDocument();
+            var docCreator = new DocCreator(Pedido, empresa);
+            docCreator.CreateDocument();
 
-            document = tesq.document;
-            documentCabecalho = tesq.documentCabecalho;
+            document = docCreator.document;
+            documentCabecalho = docCreator.documentCabecalho;
 
             PrintManager.PrintManager.Impressao _Printer = new PrintManager.PrintManager.Impressao(TipoImpressao.DLL);
             _Printer.ImpressaoFinalizada += new IImpressora.ImpressaoFinalizadaEventHandler(GetFormFocus);
@@ -603,7 +603,7 @@ namespace Mireria.ApiFiscal {
             }
             // Card slips are printed even when the DANFE is suppressed, unless the TEF module is
             // enabled.
-            document = tesq.documentCartao;
+            document = docCreator.documentCartao;
             if (!MireriaConfig.Modulos_TEFApi)
             {
                 try
@@ -675,10 +675,10 @@ namespace Mireria.ApiFiscal {
                 XmlReader xmlReader = new XmlNodeReader(xmlContingencia);
                 //utilizando LINQ
                 XElement root = XElement.Load(xmlReader);
-                var children = (from coisa in root.Elements() select coisa);
+                var children = (from elemento in root.Elements() select elemento);
                 //pega o infNFe
-                XElement outraCoisa = root.Descendants().Where(x => x.Name.LocalName == "infNFe").First();
-                string chaveNFE = outraCoisa.Attributes()
+                XElement infNFe = root.Descendants().Where(x => x.Name.LocalName == "infNFe").First();
+                string chaveNFE = infNFe.Attributes()
                                     .Where(x => x.Name.LocalName == "Id").First().Value;
                 XElement xmlFilePosDigitado = new XElement("nfeProc", children);
                 // The placeholder protocol carries only the key and code 999, with the other

@@ -273,7 +273,6 @@ namespace Mireria.ApiFiscal.DocumentCreator
             document.Add(new LinhaImpressao() { Texto = bloco2.ToString(), Formatacao = fmtNormal, Alinhamento = TipoAlinhamento.Centro });
 
             #region QrCode
-            string imgQrCode = null;
             QRCodeEncoder qrCodeEncoder = new QRCodeEncoder();
             qrCodeEncoder.QRCodeEncodeMode = QRCodeEncoder.ENCODE_MODE.BYTE;
             int QRCodeScale = 2;
@@ -298,9 +297,7 @@ namespace Mireria.ApiFiscal.DocumentCreator
             string url = creator.getURL();
             // The consultation address is chosen by cUF and environment, and is then put in front
             // of the query string built by URLCreator.
-            imgQrCode = URLCreator.GetUrlByUF(cUF, false, TpAmb);
-            string AddressWS = imgQrCode;
-            url = AddressWS + url;
+            url = URLCreator.GetUrlByUF(cUF, false, TpAmb) + url;
             Image img = qrCodeEncoder.Encode(url);
             RectangleF rectangle = new RectangleF(width / 2 - img.Width / 2, 10 + height, img.Width, img.Height);
 
@@ -624,8 +621,7 @@ namespace Mireria.ApiFiscal.DocumentCreator
             
 			string strQrCode = creator.getURL();
 
-			string AddressWS = url;
-			strQrCode = AddressWS + strQrCode;
+			strQrCode = url + strQrCode;
 			// Whitespace is trimmed so the encoded text and the printed QR text match exactly.
 			strQrCode = strQrCode.Trim();
 

@@ -166,7 +166,7 @@ namespace Mireria.ApiFiscal.Documents
 
                     // A reference longer than 14 is cut to 13. Up to 14 characters it is
                     // space-padded to 14.
-                    if (referencia.Length > 14)
+                    if (referencia.Length > tColunaReferencia)
                     {
                         referencia = referencia.Substring(0, 13);
                     }
@@ -264,7 +264,7 @@ namespace Mireria.ApiFiscal.Documents
                 // Verificação para imprimir a referencia
                 var referencia = string.IsNullOrEmpty(item.Mercadoria.Referencia) ? string.Empty : item.Mercadoria.Referencia;
 
-                if (referencia.Length > 14)
+                if (referencia.Length > tColunaReferencia)
                 {
                     referencia = referencia.Substring(0, 13);
                 }

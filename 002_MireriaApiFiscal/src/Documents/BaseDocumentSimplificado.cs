@@ -127,7 +127,7 @@ namespace Mireria.ApiFiscal.Documents
 
                     // References of exactly 14 characters are padded by zero; longer ones are cut
                     // to 13, one short of the column.
-                    if (referencia.Length > 14)
+                    if (referencia.Length > tColunaReferencia)
                     {
                         referencia = referencia.Substring(0, 13);
                     }
@@ -193,7 +193,7 @@ namespace Mireria.ApiFiscal.Documents
             {
                 string referencia = string.IsNullOrEmpty(item.Mercadoria.Referencia) ? string.Empty : item.Mercadoria.Referencia;
 
-                if (referencia.Length > 14)
+                if (referencia.Length > tColunaReferencia)
                 {
                     referencia = referencia.Substring(0, 13);
                 }

@@ -93,7 +93,7 @@ namespace CalraRio.ApiManager.Conversion
             modeloPagamento.calcular_vencimento = false;
 
             // Runs last because it may replace api_codigo_pagamento and the card brand set above.
-            PolularInformacoesCartao(ref modeloPagamento, modeloBloquete, listaCartoes);
+            PopularInformacoesCartao(ref modeloPagamento, modeloBloquete, listaCartoes);
 
             return modeloPagamento;
         }
@@ -103,7 +103,7 @@ namespace CalraRio.ApiManager.Conversion
         /// brand comes from SiTef, PayGo (TpIntegra 1) or TEF offline (TpIntegra 2), in that
         /// priority. Any exception is swallowed, leaving the fields set so far.
         /// </summary>
-        private static void PolularInformacoesCartao(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesCartao(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             try
             {
@@ -120,7 +120,7 @@ namespace CalraRio.ApiManager.Conversion
                 }
                 if (!string.IsNullOrEmpty(modeloBloquete.SitefNomeBandeira))
                 {
-                    PolularInformacoesCartaoSitef(ref modeloPagamento, modeloBloquete, listaCartoes); return;
+                    PopularInformacoesCartaoSitef(ref modeloPagamento, modeloBloquete, listaCartoes); return;
                 }
                 else
                 {
@@ -128,12 +128,12 @@ namespace CalraRio.ApiManager.Conversion
                     {
                         if (!string.IsNullOrEmpty(modeloBloquete.NomeCartao))
                         {
-                            PolularInformacoesCartaoPayGo(ref modeloPagamento, modeloBloquete, listaCartoes); return;
+                            PopularInformacoesCartaoPayGo(ref modeloPagamento, modeloBloquete, listaCartoes); return;
                         }
                     }
                     if (modeloBloquete.TpIntegra == 2)
                     {
-                        PolularInformacoesTEFOFF(ref modeloPagamento, modeloBloquete, listaCartoes); return;
+                        PopularInformacoesTEFOFF(ref modeloPagamento, modeloBloquete, listaCartoes); return;
                     }
                 }
             }
@@ -148,7 +148,7 @@ namespace CalraRio.ApiManager.Conversion
         /// covers NumeroParcelas when more than one installment is paid. E.g. cards with 1, 6 and
         /// 12 installments and 4 paid gives the 6-installment card.
         /// </summary>
-        private static void PolularInformacoesCartaoSitef(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesCartaoSitef(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
 
@@ -179,7 +179,7 @@ namespace CalraRio.ApiManager.Conversion
         /// <summary>
         /// Same selection as the SiTef path but matched on Bandeira against NomeCartao.
         /// </summary>
-        private static void PolularInformacoesCartaoPayGo(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesCartaoPayGo(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
             if (!string.IsNullOrEmpty(modeloBloquete.NomeCartao))
@@ -211,7 +211,7 @@ namespace CalraRio.ApiManager.Conversion
         /// Takes the first card whose Bandeira equals NomeCartao, ignoring installments; cards
         /// with no Bandeira are skipped, and a null NomeCartao throws here and is caught by the caller.
         /// </summary>
-        private static void PolularInformacoesTEFOFF(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesTEFOFF(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
             modeloPagamento.pos_habilitar = true;

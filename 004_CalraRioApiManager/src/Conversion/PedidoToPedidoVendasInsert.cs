@@ -195,7 +195,7 @@ namespace CalraRio.ApiManager.Conversion
                     // This may overwrite api_codigo_pagamento (credit/debit from tpCred) and the
                     // card brand. It must run before PopularTipoFormaPagamento, which maps using
                     // that code.
-                    PolularInformacoesCartao(ref modelo, pagamentoDataManager, listaCartoes);
+                    PopularInformacoesCartao(ref modelo, pagamentoDataManager, listaCartoes);
 
                     modelo.parcelas = pagamentoDataManager.NumeroParcelas;
                     // Cancelled sales are sent as a single installment with no due-date
@@ -462,7 +462,7 @@ namespace CalraRio.ApiManager.Conversion
             return valor?.Replace("'", "''");
         }
 
-        private static void PolularInformacoesCartao(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesCartao(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             // Any exception during card lookup is swallowed. The payment then keeps whatever code
             // and brand it already had.
@@ -484,7 +484,7 @@ namespace CalraRio.ApiManager.Conversion
                 // wins over TEF offline (TpIntegra 2).
                 if (!string.IsNullOrEmpty(modeloBloquete.SitefNomeBandeira))
                 {
-                    PolularInformacoesCartaoSitef(ref modeloPagamento, modeloBloquete, listaCartoes);
+                    PopularInformacoesCartaoSitef(ref modeloPagamento, modeloBloquete, listaCartoes);
                     return;
                 }
 
@@ -492,14 +492,14 @@ namespace CalraRio.ApiManager.Conversion
                 {
                     if (!string.IsNullOrEmpty(modeloBloquete.NomeCartao))
                     {
-                        PolularInformacoesCartaoPayGo(ref modeloPagamento, modeloBloquete, listaCartoes);
+                        PopularInformacoesCartaoPayGo(ref modeloPagamento, modeloBloquete, listaCartoes);
                         return;
                     }
                 }
 
                 if (modeloBloquete.TpIntegra == 2)
                 {
-                    PolularInformacoesTEFOFF(ref modeloPagamento, modeloBloquete, listaCartoes);
+                    PopularInformacoesTEFOFF(ref modeloPagamento, modeloBloquete, listaCartoes);
                     return;
                 }
 
@@ -512,7 +512,7 @@ namespace CalraRio.ApiManager.Conversion
            
         }
 
-        private static void PolularInformacoesCartaoSitef(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesCartaoSitef(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
 
@@ -544,7 +544,7 @@ namespace CalraRio.ApiManager.Conversion
             }
         }
 
-        private static void PolularInformacoesCartaoPayGo(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesCartaoPayGo(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
 
@@ -575,7 +575,7 @@ namespace CalraRio.ApiManager.Conversion
         }
 
 
-        private static void PolularInformacoesTEFOFF(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
+        private static void PopularInformacoesTEFOFF(ref PedidoVendasPagamentoInsert modeloPagamento, Pagamento modeloBloquete, List<Cartao> listaCartoes)
         {
             Cartao modeloCartao = null;
 

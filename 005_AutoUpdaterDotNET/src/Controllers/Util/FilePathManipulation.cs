@@ -74,7 +74,7 @@ namespace AutoUpdaterDotNET.Controllers.Util
             {
                 if (File.Exists(fileNameNovo))
                 {
-                    //S0x08113 Caso não tenha nenhum aruqivo na Aplicação de Origem, deverá atualizar o item.
+                    // Caso não tenha nenhum aruqivo na Aplicação de Origem, deverá atualizar o item.
                     if(!File.Exists(fileNameAtual))
                         return true;
 
@@ -84,7 +84,7 @@ namespace AutoUpdaterDotNET.Controllers.Util
                     // When either file has no version resource the file is always updated.
                     if (atual.FileVersion == null || compatau.FileVersion == null)
                     {
-                        //S0052715-preferi atualizar o arquivo por causa versionamento engenharia
+                        // preferi atualizar o arquivo por causa versionamento engenharia
                         return true;
                     }
 

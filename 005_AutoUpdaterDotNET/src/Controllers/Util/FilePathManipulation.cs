@@ -79,19 +79,19 @@ namespace AutoUpdaterDotNET.Controllers.Util
                         return true;
 
                     FileVersionInfo atual = FileVersionInfo.GetVersionInfo(fileNameAtual);
-                    FileVersionInfo compatau = FileVersionInfo.GetVersionInfo(fileNameNovo);
+                    FileVersionInfo novo = FileVersionInfo.GetVersionInfo(fileNameNovo);
 
                     // When either file has no version resource the file is always updated.
-                    if (atual.FileVersion == null || compatau.FileVersion == null)
+                    if (atual.FileVersion == null || novo.FileVersion == null)
                     {
                         // preferi atualizar o arquivo por causa versionamento engenharia
                         return true;
                     }
 
                     Version _versaoAtual = new Version(atual.FileMajorPart, atual.FileMinorPart, atual.FileBuildPart, atual.FilePrivatePart);
-                    Version _versaaocompatau = new Version(compatau.FileMajorPart, compatau.FileMinorPart, compatau.FileBuildPart, compatau.FilePrivatePart);
+                    Version _versaoNova = new Version(novo.FileMajorPart, novo.FileMinorPart, novo.FileBuildPart, novo.FilePrivatePart);
 
-                    return (_versaoAtual < _versaaocompatau);
+                    return (_versaoAtual < _versaoNova);
                 }
                 else
                 {

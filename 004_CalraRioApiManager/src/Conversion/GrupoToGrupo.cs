@@ -38,11 +38,11 @@ namespace CalraRio.ApiManager.Conversion
             {
                 // A non-numeric grupo_adicional_id falls back to 0 here, as it does for the ID on
                 // the next lines.
-                var aux = grupos.FirstOrDefault(g => g.id.Equals(adicional.grupo_adicional_id.ToIntSafe(0)));
+                var grupoAdicional = grupos.FirstOrDefault(g => g.id.Equals(adicional.grupo_adicional_id.ToIntSafe(0)));
            
                 string nomeAdicional = "";
-                if (aux != null)
-                    nomeAdicional = aux.nome;
+                if (grupoAdicional != null)
+                    nomeAdicional = grupoAdicional.nome;
                 var add = new GrupoAdicional();
                 add.ID = adicional.grupo_adicional_id.ToIntSafe(0);
                 // grupo_id and grupo_adicional_id hold group names, not ids. An unknown add-on

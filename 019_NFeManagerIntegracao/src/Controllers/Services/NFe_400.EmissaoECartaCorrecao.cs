@@ -198,14 +198,14 @@ namespace NFeManager.Integracao.Controllers.Services
 
             // Records whether the contingency endpoint was used, so receipt queries target the
             // same path.
-            var reqFé = false;
+            var emContingencia = false;
             NFeRetornoModel retFe;
             if (nf.TipoEmissao == enumTipoEmissao.Emissao1)
                 retFe = _NFe.NFe4_Enviar(reqXML);
             else
             {
                 retFe = _NFe.NFe4_EnviarContingencia(reqXML);
-                reqFé = true;
+                emContingencia = true;
             }
 
             if (retFe.cStat == "103") // 103-Lote recebido com sucesso
@@ -223,7 +223,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 // query. For example, tMed = 3 waits 3.1 s. If tMed is 0, only the 100 ms remains
                 // and the later waits are zero.
                 System.Threading.Thread.Sleep(tempoConsultaAssincrono * 1000 + 100);
-                var retornoRecibo = ConsultarRecibo(numeroRecibo, reqFé);
+                var retornoRecibo = ConsultarRecibo(numeroRecibo, emContingencia);
 
                 if (retornoRecibo.CodigoSucesso == "104")
                 {
@@ -233,95 +233,95 @@ namespace NFeManager.Integracao.Controllers.Services
                 else if (retornoRecibo.CodigoSucesso == "105" || retornoRecibo.CodigoSucesso == "103")
                 {
                     System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2000);
-                    var segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                    var segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     if (segundoRetorno.CodigoSucesso == "103" || segundoRetorno.CodigoSucesso == "105")
                     {
                         System.Threading.Thread.Sleep(tempoConsultaAssincrono * 2500);
-                        segundoRetorno = ConsultarRecibo(numeroRecibo, reqFé);
+                        segundoRetorno = ConsultarRecibo(numeroRecibo, emContingencia);
                     }
 
                     // After all retries the receipt is still pending. This is reported as a

@@ -25,7 +25,7 @@ namespace NFeManager.Integracao.Controllers.Services
         public override RetEventos EmissaoNF(ReqNotaFiscal nf, bool EnvioSincrono = true)
         {
 
-            var prodSQLServer = new API.Controllers.NFeController(_config);
+            var sefaz = new API.Controllers.NFeController(_config);
             var retRequest = new RetEventos();
 
             var xml = getXmlEnviarNFe(nf, EnvioSincrono);
@@ -46,7 +46,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
             // Any status other than 103 or 104 is returned at once as an error, with the status
             // code and reason from the response.
-            var response = prodSQLServer.NFCe_Enviar(xml);
+            var response = sefaz.NFCe_Enviar(xml);
 
             if (response.cStat == "103")
             {
@@ -110,7 +110,7 @@ namespace NFeManager.Integracao.Controllers.Services
         /// </summary>
         public override RetEventos EmissaoNFAssincrono(ReqNotaFiscal nf)
         {
-            var prodSQLServer = new API.Controllers.NFeController(_config);
+            var sefaz = new API.Controllers.NFeController(_config);
             var retRequest = new RetEventos();
 
             // The XML is always built for asynchronous sending here, whatever the caller would
@@ -129,7 +129,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 return retRequest;
             }
 
-            var response = prodSQLServer.NFCe_Enviar(xml);
+            var response = sefaz.NFCe_Enviar(xml);
 
             if (response.cStat == "103")
             {

@@ -529,7 +529,7 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
             // The total comes in cents, so "1250" becomes 12.50. An empty total leaves Valor as it
             // was. Non-numeric text would throw a format exception.
             if (!string.IsNullOrEmpty(valorTransacao))
-                mTransacao.Valor = Convert.ToDecimal(getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_TOTAMNT)) / 100;
+                mTransacao.Valor = Convert.ToDecimal(valorTransacao) / 100;
             mTransacao.CodigoAutorizacao = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_AUTHCODE);
             mTransacao.Rede = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_CARDNAME);
             mTransacao.TextoOperador = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_RESULTMSG);
@@ -557,7 +557,6 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
             mTransacao.ViaEstabelecimento = new List<string>();
             mTransacao.ViaEstabelecimento.Add(getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_RCPTMERCH));
 
-            mTransacao.Dispositivo = new TerminalInfo();
             mTransacao.Dispositivo = mDispositivoSelecionado;
 
             string Operation = getInformacaoTransacao(mDispositivoSelecionado, PRI_OperacoesParametros.PWINFO_OPERATION);

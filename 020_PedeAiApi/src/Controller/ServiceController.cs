@@ -420,15 +420,15 @@ namespace PedeAi.Api.Controller
                     request.AddUrlSegment("merchant_id", _configModel.MerchantId.Trim());
                     request.AddUrlSegment("item_id", externalCodeId);
                     request.AddHeader("x-access-token", _accessToken);
-                    Dictionary<string, object> myObjTop = new Dictionary<string, object>();
-                    Dictionary<string, object> myObj = new Dictionary<string, object>();
-                    List<Dictionary<string, object>> myArr = new List<Dictionary<string, object>>();
+                    Dictionary<string, object> body = new Dictionary<string, object>();
+                    Dictionary<string, object> size = new Dictionary<string, object>();
+                    List<Dictionary<string, object>> sizes = new List<Dictionary<string, object>>();
 
-                    myObj.Add("price", price);
-                    myArr.Add(myObj);
-                    myObjTop.Add("sizes", myArr);
+                    size.Add("price", price);
+                    sizes.Add(size);
+                    body.Add("sizes", sizes);
 
-                    request.AddJsonBody(myObjTop);
+                    request.AddJsonBody(body);
 
                     IRestResponse response = client.Execute(request);
                     if (this.TokenIsValid(response))
@@ -607,8 +607,8 @@ namespace PedeAi.Api.Controller
 
             var success = false;
             // Statuses accepted as success for this call.
-            foreach (var itemErro in listSucess)
-                if (response.StatusCode == itemErro)
+            foreach (var item in listSucess)
+                if (response.StatusCode == item)
                     success = true;
 
             objRet.Success = success;

@@ -67,7 +67,7 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
               if ((DateTime)rowConfig["DataAbertura"] > UltimaConfigPendenteCarregada)
                 UltimaConfigPendenteCarregada = (DateTime)rowConfig["DataAbertura"];
               _ListaConfigsPendentes.Add(conf);
-              string DadosErro = "Erro: " + (string)RetornoEvento.Mensagem;
+              string DadosErro = "Erro: " + RetornoEvento.Mensagem;
               Controllers.RemoteConfigToDB Banco = new Controllers.RemoteConfigToDB();
               Banco.GravarRetorno((Guid)conf.IDRCCOnfig, DadosErro);
             }

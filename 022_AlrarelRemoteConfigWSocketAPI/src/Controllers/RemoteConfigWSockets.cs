@@ -18,7 +18,7 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
           using (WebSocket ws = new WebSocket(WebSocketURL))
         {
           // Signalled by the first message so the wait ends early; not disposed here.
-          ManualResetEvent Rest = new ManualResetEvent(false);
+          ManualResetEvent RespostaRecebida = new ManualResetEvent(false);
 
           string Retorno = string.Empty;
           string _Mensagem = Terminal.ToJson();
@@ -31,7 +31,7 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
           {
              Retorno = e.Data;
              ws.Close();
-             Rest.Set();
+             RespostaRecebida.Set();
           };
           ws.OnOpen += (sender, e) =>
           {
@@ -40,7 +40,7 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
              ws.Send(OperacaoRequisicao + _Mensagem);
           };
           ws.Connect();
-          Rest.WaitOne(TimeSpan.FromSeconds(nTimeout));
+          RespostaRecebida.WaitOne(TimeSpan.FromSeconds(nTimeout));
           return Retorno;
         }
       }

@@ -33,16 +33,15 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
       try
       {
         // Strips braces, pipes and quotes, so values containing commas or colons split wrongly.
-        var temp = Regex.Replace(ReturnJson, "[{|}|\"]", "");
-        var temp2 = temp.Split(',');
-        retForm = temp2[0].Split(':')[1];
+        var texto = Regex.Replace(ReturnJson, "[{|}|\"]", "");
+        var pares = texto.Split(',');
+        retForm = pares[0].Split(':')[1];
         HttpStatusCode code;
-        if (int.TryParse(retForm, out int y))
-          code = (HttpStatusCode)y;
+        if (int.TryParse(retForm, out int numero))
+          code = (HttpStatusCode)numero;
         else
-          return temp2[0].Split(':')[1];
-        string mensagem = TraduzirHttpStatusCode(code);
-        return mensagem;
+          return pares[0].Split(':')[1];
+        return TraduzirHttpStatusCode(code);
       }
       catch (System.Exception)
       {

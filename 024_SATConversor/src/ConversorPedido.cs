@@ -52,65 +52,65 @@ namespace SAT.Conversor
             // on the receipt follows the order's sequence.
             foreach (PedidoItem item in ped.Itens.Where(w => w.Cancelado == false).OrderBy(o=>o.Indice))
             {
-                SATReqVenda_Itens SETIten = new SATReqVenda_Itens();
-                SETIten.ProdutoServico_Codigo = item.MercadoriaID.ToString();
-                SETIten.ProdutoServico_Descricao = item.DescricaoItem;
-                SETIten.Produto_EAN = item.CodigoBarras;
-                SETIten.Produto_CEST = item.Mercadoria.CCEST;
-                SETIten.ProdutoServico_CFOP = Convert.ToInt32(item.NFCe_CFOPItem);
-                SETIten.ProdutoServico_NCM = item.Mercadoria.NCM;
-                SETIten.ProdutoServico_QuantidadeComercial = item.Quantidade;
-                SETIten.ProdutoServico_UnidadeMedidaComercial = item.Mercadoria.Unidade;
-                SETIten.ProdutoServico_ValorDeOlhoNoImposto = item.ValorTributos;
-                SETIten.ProdutoServico_ValorUnidadeComercial = item.Preco;
+                SATReqVenda_Itens itemSAT = new SATReqVenda_Itens();
+                itemSAT.ProdutoServico_Codigo = item.MercadoriaID.ToString();
+                itemSAT.ProdutoServico_Descricao = item.DescricaoItem;
+                itemSAT.Produto_EAN = item.CodigoBarras;
+                itemSAT.Produto_CEST = item.Mercadoria.CCEST;
+                itemSAT.ProdutoServico_CFOP = Convert.ToInt32(item.NFCe_CFOPItem);
+                itemSAT.ProdutoServico_NCM = item.Mercadoria.NCM;
+                itemSAT.ProdutoServico_QuantidadeComercial = item.Quantidade;
+                itemSAT.ProdutoServico_UnidadeMedidaComercial = item.Mercadoria.Unidade;
+                itemSAT.ProdutoServico_ValorDeOlhoNoImposto = item.ValorTributos;
+                itemSAT.ProdutoServico_ValorUnidadeComercial = item.Preco;
                 // A positive DescontoItem is a discount on the gross unit price; a zero or
                 // negative value is sent as a surcharge of its absolute size, e.g. -2.50 becomes a
                 // 2.50 surcharge.
                 if(item.DescontoItem > 0)
                 {
-                    SETIten.ProdutoServico_ValorUnidadeComercial = item.PrecoBruto;
-                    SETIten.ProdutoServico_Desconto = item.DescontoItem;
+                    itemSAT.ProdutoServico_ValorUnidadeComercial = item.PrecoBruto;
+                    itemSAT.ProdutoServico_Desconto = item.DescontoItem;
                 }
                 else {
-                    SETIten.ProdutoServico_Acrescimo = Math.Abs(item.DescontoItem);
+                    itemSAT.ProdutoServico_Acrescimo = Math.Abs(item.DescontoItem);
                     // Outside a table or pre-sale order the gross price is sent as the unit price;
                     // with either set, the net Preco stays the unit price.
                     if (item.IDMesa == 0 && ped.PreVendaNumero == 0)
                     {
-                        SETIten.ProdutoServico_ValorUnidadeComercial = item.PrecoBruto;
+                        itemSAT.ProdutoServico_ValorUnidadeComercial = item.PrecoBruto;
                     }
                 }
                 // Goods carry ICMS origin, CST and rate; services carry the service list code and
                 // rate instead.
                 if (item.Mercadoria.IsServico == false)
                 {
-                    SETIten.Produto_ICMS_Origem = (Enum_SAT_Origem_ICMS)(int)item.Mercadoria.Origem;
-                    SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)Convert.ToInt32(CST_ICMS.getCST(Convert.ToInt64(item.NFCe_CST)));
-                    SETIten.Produto_ICMS_Aliquota = item.NFCe_AliquotaItem;
+                    itemSAT.Produto_ICMS_Origem = (Enum_SAT_Origem_ICMS)(int)item.Mercadoria.Origem;
+                    itemSAT.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)Convert.ToInt32(CST_ICMS.getCST(Convert.ToInt64(item.NFCe_CST)));
+                    itemSAT.Produto_ICMS_Aliquota = item.NFCe_AliquotaItem;
                 }
                 else
                 {
                     // -1 is written into the ICMS CST field for services, in place of a real CST
                     // value.
-                    SETIten.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)(-1);
-                    SETIten.Servico_CodigoListaServico = item.Mercadoria.ItemListaServico;
-                    SETIten.Servico_Aliquota = item.Mercadoria.NFCe_Aliquota;
-                    SETIten.Servico_NaturezaOperacao = Enum_SAT_ServicoNaturezaOperacao.TRIBUTACAO_MUNICPIO;
+                    itemSAT.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)(-1);
+                    itemSAT.Servico_CodigoListaServico = item.Mercadoria.ItemListaServico;
+                    itemSAT.Servico_Aliquota = item.Mercadoria.NFCe_Aliquota;
+                    itemSAT.Servico_NaturezaOperacao = Enum_SAT_ServicoNaturezaOperacao.TRIBUTACAO_MUNICPIO;
                 }
                 // PIS and COFINS share the same base value and differ only in CST and rate.
-                SETIten.ProdutoServico_PIS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoPIS));
-                SETIten.ProdutoServico_PIS_Base = item.NFCe_ValorBasePisCofins;
-                SETIten.ProdutoServico_PIS_Aliquota = item.Mercadoria.PISAliq;
+                itemSAT.ProdutoServico_PIS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoPIS));
+                itemSAT.ProdutoServico_PIS_Base = item.NFCe_ValorBasePisCofins;
+                itemSAT.ProdutoServico_PIS_Aliquota = item.Mercadoria.PISAliq;
 
-                SETIten.ProdutoServico_COFINS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoCOFINS));
-                SETIten.ProdutoServico_COFINS_Base = item.NFCe_ValorBasePisCofins;
-                SETIten.ProdutoServico_COFINS_Aliquota = item.Mercadoria.COFINSAliq;
+                itemSAT.ProdutoServico_COFINS_CST = (Enum_SAT_CST_PIS_COFINS)Convert.ToInt32(CST_PIS_COFINS.getCST(item.Mercadoria.TipoCOFINS));
+                itemSAT.ProdutoServico_COFINS_Base = item.NFCe_ValorBasePisCofins;
+                itemSAT.ProdutoServico_COFINS_Aliquota = item.Mercadoria.COFINSAliq;
 
-                SETIten.ProdutoServico_ValorDeOlhoNoImposto = (item.ValorTributos);
+                itemSAT.ProdutoServico_ValorDeOlhoNoImposto = (item.ValorTributos);
 
-                SETIten.Produto_InformacoesAdicionais = item.NFCe_infAdprod;
-                Venda.Itens.Add(SETIten);
-                SETIten = new SATReqVenda_Itens();
+                itemSAT.Produto_InformacoesAdicionais = item.NFCe_infAdprod;
+                Venda.Itens.Add(itemSAT);
+                itemSAT = new SATReqVenda_Itens();
             }
             Venda.Pagamentos = new List<SATReqVenda_Pagamentos>();
             if (ped.Pagamentos != null)

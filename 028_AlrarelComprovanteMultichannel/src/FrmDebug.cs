@@ -49,13 +49,12 @@ namespace Alrarel.ComprovanteMultichannel
             // authorized NFCe; the object initializer above does not set them.
             parametros.DocumentoAutorizado = true;
             parametros.TipoDocumento = Tipo_Documento.NFCe;
-            Comprovante_AcaoRealizadaOuARealizar retorno = service.OpenMultichannel(parametros);
+            service.OpenMultichannel(parametros);
 
         }
 
         private void btnGerarPDF_Click(object sender, EventArgs e)
         {
-            string Path = AppDomain.CurrentDomain.BaseDirectory;
 
         }
     }

@@ -30,7 +30,7 @@ namespace Alrarel.ComprovanteMultichannel
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls;
             mSmtpClient = new SmtpClient();
             mail = null;
-            mSmtpClient.Credentials = (new NetworkCredential(dadosEnvioModel.dadosEmailEmpresa.EmailUsuario, dadosEnvioModel.dadosEmailEmpresa.EmailSenha) as ICredentialsByHost);
+            mSmtpClient.Credentials = new NetworkCredential(dadosEnvioModel.dadosEmailEmpresa.EmailUsuario, dadosEnvioModel.dadosEmailEmpresa.EmailSenha);
             mSmtpClient.Port = dadosEnvioModel.dadosEmailEmpresa.EmailServidorPorta;
             mSmtpClient.Host = dadosEnvioModel.dadosEmailEmpresa.EmailSMTP;
             mSmtpClient.EnableSsl = dadosEnvioModel.dadosEmailEmpresa.EmailSSL;

@@ -389,9 +389,8 @@ namespace NFeManager.Impressao
         {
             int tTexto = ColunaDireita.Length;
             int qtdEspacamento = QtdEspacamentoLimite - tTexto;
-            string A = qtdEspacamento <= 0 ? ColunaEsquerda : ColunaEsquerda.PadRight(qtdEspacamento);
-            string B = ColunaDireita;
-            return (A + B);
+            string esquerda = qtdEspacamento <= 0 ? ColunaEsquerda : ColunaEsquerda.PadRight(qtdEspacamento);
+            return (esquerda + ColunaDireita);
         }
 
         /// <summary>
@@ -1161,8 +1160,8 @@ namespace NFeManager.Impressao
             {
                 foreach (var item in objDocment.InformacaoAdicionalInteresseContribuinteLista)
                 {
-                    var outClientes = Tools.DividirString(item, QtdCaractereLinhaSeparadora);
-                    foreach (var linha in outClientes)
+                    var linhas = Tools.DividirString(item, QtdCaractereLinhaSeparadora);
+                    foreach (var linha in linhas)
                     {
                         // Lines that contain "CHAMADA" after wrapping use the large bold font.
                         if (linha.Contains("CHAMADA"))
@@ -1187,8 +1186,8 @@ namespace NFeManager.Impressao
             }
             else if (!string.IsNullOrEmpty(objDocment.InformacaoAdicionalInteresseContribuinte))
             {
-                var outClientes = Tools.DividirString(objDocment.InformacaoAdicionalInteresseContribuinte, QtdCaractereLinhaSeparadora);
-                foreach (var linha in outClientes)
+                var linhas = Tools.DividirString(objDocment.InformacaoAdicionalInteresseContribuinte, QtdCaractereLinhaSeparadora);
+                foreach (var linha in linhas)
                 {
                     if (linha.Contains("CHAMADA"))
                     {
@@ -2005,8 +2004,8 @@ namespace NFeManager.Impressao
             {
                 foreach (var item in objDocment.InformacaoAdicionalInteresseContribuinteLista)
                 {
-                    var outClientes = Tools.DividirString(item, QtdCaractereLinhaSeparadora);
-                    foreach (var linha in outClientes)
+                    var linhas = Tools.DividirString(item, QtdCaractereLinhaSeparadora);
+                    foreach (var linha in linhas)
                     {
                         // Any wrapped line containing "CHAMADA" is printed in the 16-point bold
                         // font. Because the check runs after wrapping, only the line holding the
@@ -2033,8 +2032,8 @@ namespace NFeManager.Impressao
             }
             else if (!string.IsNullOrEmpty(objDocment.InformacaoAdicionalInteresseContribuinte))
             {
-                var outClientes = Tools.DividirString(objDocment.InformacaoAdicionalInteresseContribuinte, QtdCaractereLinhaSeparadora);
-                foreach (var linha in outClientes)
+                var linhas = Tools.DividirString(objDocment.InformacaoAdicionalInteresseContribuinte, QtdCaractereLinhaSeparadora);
+                foreach (var linha in linhas)
                 {
                     if (linha.Contains("CHAMADA"))
                     {

@@ -83,12 +83,12 @@ Namespace PGWifi
             Declaracoes.PGW_ClearKey(mDispositivoSelecionado, mRetorno)
             TratarRetorno(mRetorno)
             Dim mTransacao = New TransacaoTD()
-            Declaracoes.PGW_EFT_Start(mDispositivoSelecionado, 2, mRetorno)
+            Declaracoes.PGW_EFT_Start(mDispositivoSelecionado, PGW_Operacoes.PGWOPER_ADMIN, mRetorno)
             TratarRetorno(mRetorno)
             Declaracoes.PGW_EFT_Exec(mDispositivoSelecionado, mRetorno)
 
             ' The transaction is filled in and returned whether or not the operation succeeded.
-            If (mRetorno = 0) Then
+            If (mRetorno = PGW_Retorno.PGWRET_OK) Then
                 Declaracoes.PGW_EFT_PrintReceipt(mDispositivoSelecionado, mRetorno)
             Else
                 DefinirMensagemEmpresaDisplay(mDispositivoSelecionado)
@@ -143,28 +143,28 @@ Namespace PGWifi
             Declaracoes.PGW_ClearKey(mDispositivoSelecionado, mRetorno)
             TratarRetorno(mRetorno)
             Dim mTransacao As New TransacaoTD
-            Declaracoes.PGW_EFT_Start(mDispositivoSelecionado, 1, mRetorno)
+            Declaracoes.PGW_EFT_Start(mDispositivoSelecionado, PGW_Operacoes.PGWOPER_SALE, mRetorno)
             TratarRetorno(mRetorno)
-            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, 1, DocumentoFiscalVinculado, mRetorno)
+            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, PGW_OperacaoParametros.PGWPAR_FISCAL_REF, DocumentoFiscalVinculado, mRetorno)
             TratarRetorno(mRetorno)
-            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, 5, 1, mRetorno)
+            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, PGW_OperacaoParametros.PGWPAR_SMALLRCPT, 1, mRetorno)
             TratarRetorno(mRetorno)
             ' With a comma decimal separator, 12.5 formats as "12,50" and becomes "1250", the
             ' amount in cents. Under a culture that uses a dot, the dot stays in the string.
-            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, 6, ValorOperacao.ToString("0.00").Replace(",", ""), mRetorno)
+            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, PGW_OperacaoParametros.PGWPAR_AMOUNT, ValorOperacao.ToString("0.00").Replace(",", ""), mRetorno)
             TratarRetorno(mRetorno)
-            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, 7, 986, mRetorno)
+            Declaracoes.PGW_EFT_AddParam(mDispositivoSelecionado, PGW_OperacaoParametros.PGWPAR_CURRENCY, 986, mRetorno)
             TratarRetorno(mRetorno)
             Declaracoes.PGW_EFT_Exec(mDispositivoSelecionado, mRetorno)
             ' Fields are read before the result is checked, so a declined or failed transaction
             ' still returns whatever data the terminal holds.
             PopularTransacao(mDispositivoSelecionado, mTransacao)
-            If mRetorno = 0 Then
+            If mRetorno = PGW_Retorno.PGWRET_OK Then
                 Declaracoes.PGW_EFT_PrintReceipt(mDispositivoSelecionado, mRetorno)
                 ' If the receipt cannot be printed, the authorization code is cleared.
                 ' SolicitarFinalizacao then treats the sale as not approved and takes the
                 ' NaoConfirmar path instead of confirming.
-                If mRetorno <> 0 Then
+                If mRetorno <> PGW_Retorno.PGWRET_OK Then
                     ' An empty authorization code is how callers tell an unusable transaction from
                     ' an approved one.
                     mTransacao.CodigoAutorizacao = ""
@@ -222,7 +222,6 @@ Namespace PGWifi
             Dim Buffer(20000) As Byte
             Declaracoes.PGW_EFT_GetInfo(mDispositivoSelecionado, mParametro, Buffer.Length, Buffer, mRetorno)
             Dim texto As String = Encoding.UTF8.GetString(Buffer)
-            texto = texto.Replace(vbNullChar, String.Empty).Trim
 
             Return texto.Replace(vbNullChar, String.Empty).Trim
         End Function
@@ -235,7 +234,7 @@ Namespace PGWifi
             Dim mRetorno As PGW_Retorno
             Dim mSucesso As Boolean = False
 
-            Declaracoes.PGW_EFT_Confirm(mDispositivoSelecionado, 1, mRetorno)
+            Declaracoes.PGW_EFT_Confirm(mDispositivoSelecionado, PGW_ResultadoFinalOperacao.PGWCNF_SUCCESS, mRetorno)
             If mRetorno = PGW_Retorno.PGWRET_OK Then
                 transacaoConfirmar.Confirmada = True
                 Return True
@@ -280,7 +279,7 @@ Namespace PGWifi
 
         Private Function NaoConfirmar(mDispositivoSelecionado As Integer, transacaoNaoConfirmar As TransacaoTD) As Boolean
             Dim mRetorno As PGW_Retorno
-            Declaracoes.PGW_EFT_Confirm(mDispositivoSelecionado, 2, mRetorno)
+            Declaracoes.PGW_EFT_Confirm(mDispositivoSelecionado, PGW_ResultadoFinalOperacao.PGWCNF_PRINTERR, mRetorno)
             TratarRetorno(mRetorno)
             Return True
         End Function
@@ -615,7 +614,7 @@ TentarNovamente:
 TentarNovamente:
             Try
                 Dim mRetorno As PGW_Retorno
-                Declaracoes.PGW_PrnSymbolCode(mDispositivo, mDados, 58, mRetorno)
+                Declaracoes.PGW_PrnSymbolCode(mDispositivo, mDados, Constantes.CODESYMB_QRCODE, mRetorno)
 
                 TratarRetorno(mRetorno, mDispositivo)
             Catch ex As Exception

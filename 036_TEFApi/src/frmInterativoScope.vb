@@ -243,7 +243,7 @@ Public Class frmInterativoScope
         Dim pParam As New Text.StringBuilder(320)
         Dim _stPARAM_COLETA As New Scope.ScopeDef.stPARAM_COLETA
         ' Inicializacao de variaveis locais
-        eAcao = 0
+        eAcao = Scope.ScopeDef.eACAO_APL.ACAO_PROXIMO
         Do
             ' Polls every 200 ms while this status lasts, showing the last collected Op2 text.
             While Scope.ScopeDef.ScopeStatus() = 65024
@@ -256,7 +256,7 @@ Public Class frmInterativoScope
 
             iRet = Scope.ScopeDef.ScopeStatus()
             If iRet = 64764 Then
-                eAcao = 0
+                eAcao = Scope.ScopeDef.eACAO_APL.ACAO_PROXIMO
 
                 ' This status is resumed at once with an empty parameter and action 0, then polled
                 ' again.
@@ -284,7 +284,7 @@ Public Class frmInterativoScope
                 Exit Do
             End If
 
-            eAcao = 0
+            eAcao = Scope.ScopeDef.eACAO_APL.ACAO_PROXIMO
             iTipoCampo = 4     'Campo pParam eh string
             'recebe a coleta do PD corrente
             Scope.ScopeDef.ScopeGetParam(iRet, _stPARAM_COLETA)
@@ -296,7 +296,7 @@ Public Class frmInterativoScope
                 Case 64514, 64539, 64582
                     ExibeCupom()
                 Case 64645
-                    eAcao = 2
+                    eAcao = Scope.ScopeDef.eACAO_APL.ACAO_CANCELAR
                 Case 64765, 64766
                     'nop na funcao de alto nivel
                 Case 64767
@@ -399,7 +399,7 @@ Public Class frmInterativoScope
             ' An empty entry still returns 0. A cancel is caught by GetContinua in the caller
             ' before resuming.
             If mEntradaValor <> String.Empty Then
-                Return 0
+                Return Scope.ScopeDef.eACAO_APL.ACAO_PROXIMO
             Else
                 SetMenu(String.Empty)
                 SetMensagemOperador(String.Empty)
@@ -409,12 +409,12 @@ Public Class frmInterativoScope
                 Or pColeta.ParamColeta.Op1.Equals("cancelamento", StringComparison.OrdinalIgnoreCase) _
                 Then
 
-                Return 0
+                Return Scope.ScopeDef.eACAO_APL.ACAO_PROXIMO
             End If
-            Return 2
+            Return Scope.ScopeDef.eACAO_APL.ACAO_CANCELAR
         End If
 
-        Return 0
+        Return Scope.ScopeDef.eACAO_APL.ACAO_PROXIMO
     End Function
 
     Private Sub ExibeMsgErro()

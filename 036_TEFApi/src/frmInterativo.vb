@@ -107,8 +107,8 @@ Public Class frmInterativo
         mTransacao.Identificacao = Long.Parse(DateTime.Now.ToString("MMddHHmmss"))
         mTipoOperacao = tipoOperacaoSelecionada
         If tipoOperacaoSelecionada = TipoOperacao.Pix Then
-            ' 122 is the function code sent for PIX, matching TipoOperacao.Pix.
-            mOpcaoSelecionada = 122
+            ' TipoOperacao.Pix (122) is the function code sent for PIX.
+            mOpcaoSelecionada = TipoOperacao.Pix
         End If
     End Sub
 
@@ -705,9 +705,8 @@ Public Class frmInterativo
 
                 ' Non-sale modes grow the form to 530 px high and move it up 100 px to make room
                 ' for menus.
-                Dim labelTam As New Size(Me.Size.Width, 530)
                 Me.Top = Me.Top - 100
-                Me.Size = labelTam
+                Me.Size = New Size(Me.Size.Width, 530)
 
 
             Case TipoOperacao.Recarga
@@ -716,9 +715,8 @@ Public Class frmInterativo
                 lbValor.Dock = DockStyle.Left
                 lbTotalPagar.Visible = False
 
-                Dim labelTam As New Size(Me.Size.Width, 530)
                 Me.Top = Me.Top - 100
-                Me.Size = labelTam
+                Me.Size = New Size(Me.Size.Width, 530)
 
             Case TipoOperacao.CorrespondenteBancario
                 btnFecharCancelar = True
@@ -726,9 +724,8 @@ Public Class frmInterativo
                 lbValor.Dock = DockStyle.Left
                 lbTotalPagar.Visible = False
 
-                Dim labelTam As New Size(Me.Size.Width, 530)
                 Me.Top = Me.Top - 100
-                Me.Size = labelTam
+                Me.Size = New Size(Me.Size.Width, 530)
 
             Case TipoOperacao.Transacao
                 btnFecharCancelar = True

@@ -750,25 +750,22 @@ Public Class frmInterativoScope
                 lbValor.Text = "ADM"
                 lbValor.Dock = DockStyle.Left
                 lbTotalPagar.Visible = False
-                Dim mNovoTamnho As Size = New Size(Me.Size.Width, 530)
                 Me.Top = Me.Top - 100
-                Me.Size = mNovoTamnho
+                Me.Size = New Size(Me.Size.Width, 530)
             Case TipoOperacao.Recarga
                 btnFecharCancelar = True
                 lbValor.Text = "RECARGA"
                 lbValor.Dock = DockStyle.Left
                 lbTotalPagar.Visible = False
-                Dim mNovoTamnho As Size = New Size(Me.Size.Width, 530)
                 Me.Top = Me.Top - 100
-                Me.Size = mNovoTamnho
+                Me.Size = New Size(Me.Size.Width, 530)
             Case TipoOperacao.CorrespondenteBancario
                 btnFecharCancelar = True
                 lbValor.Text = "CORRESPONDENTE"
                 lbValor.Dock = DockStyle.Left
                 lbTotalPagar.Visible = False
-                Dim mNovoTamnho As Size = New Size(Me.Size.Width, 530)
                 Me.Top = Me.Top - 100
-                Me.Size = mNovoTamnho
+                Me.Size = New Size(Me.Size.Width, 530)
             Case TipoOperacao.Transacao, TipoOperacao.Pix
 
                 btnFecharCancelar = True

@@ -153,7 +153,7 @@ Public Class Epson
                 Dim indexImpressao As Int64 = 0
                 For Each linhaImpressao In Documento
                     If Not String.IsNullOrEmpty(linhaImpressao.Texto) Then
-                        Dim texto = DirectCast(linhaImpressao.Texto, String)
+                        Dim texto = linhaImpressao.Texto
 
                         Dim Linhas = texto.Split(vbCr)
                         For Each linha In Linhas

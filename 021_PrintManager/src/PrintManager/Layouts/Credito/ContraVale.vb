@@ -210,7 +210,7 @@ Namespace PrintManager.Layouts.Credito
 
             Dim FormatacaoLinhaImpressao As New FormatacaoLinhaImpressao
             FormatacaoLinhaImpressao.Estilo = Estilo
-            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(CType(TamanhoFonte, Double)))
+            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(TamanhoFonte))
             LinhaImpressao.Formatacao = FormatacaoLinhaImpressao
             LinhaImpressao.Alinhamento = Alinhamento
             listaLinhasCabecalho.Add(LinhaImpressao)
@@ -222,7 +222,7 @@ Namespace PrintManager.Layouts.Credito
 
             Dim FormatacaoLinhaImpressao As New FormatacaoLinhaImpressao
             FormatacaoLinhaImpressao.Estilo = Estilo
-            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(CType(TamanhoFonte, Double)))
+            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(TamanhoFonte))
             LinhaImpressao.Formatacao = FormatacaoLinhaImpressao
             LinhaImpressao.Alinhamento = Alinhamento
             listaLinhas.Add(LinhaImpressao)

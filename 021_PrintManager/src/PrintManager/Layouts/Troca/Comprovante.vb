@@ -233,7 +233,7 @@ Namespace PrintManager.Layouts.Troca
 
             Dim FormatacaoLinhaImpressao As New FormatacaoLinhaImpressao
             FormatacaoLinhaImpressao.Estilo = Estilo
-            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(CType(TamanhoFonte, Double)))
+            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(TamanhoFonte))
             LinhaImpressao.Formatacao = FormatacaoLinhaImpressao
             LinhaImpressao.Alinhamento = Alinhamento
             listaLinhasCabecalho.Add(LinhaImpressao)
@@ -245,7 +245,7 @@ Namespace PrintManager.Layouts.Troca
 
             Dim FormatacaoLinhaImpressao As New FormatacaoLinhaImpressao
             FormatacaoLinhaImpressao.Estilo = Estilo
-            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(CType(TamanhoFonte, Double)))
+            FormatacaoLinhaImpressao.Fonte = New Font("Tahoma", CSng(TamanhoFonte))
             LinhaImpressao.Formatacao = FormatacaoLinhaImpressao
             LinhaImpressao.Alinhamento = Alinhamento
             listaLinhas.Add(LinhaImpressao)

@@ -151,7 +151,7 @@ Public Class ControleMesa
         End Set
     End Property
 
-    Private flag As Boolean = False
+    Private mExibirAlerta As Boolean = False
     Private mEmAtendimento As Boolean
 
     Private mNotificacao As Boolean
@@ -180,12 +180,12 @@ Public Class ControleMesa
         If mAlertar Then
             ' Each tick swaps the image. With the 2000 ms interval, each picture shows for 2 s, so
             ' a full blink cycle takes 4 s.
-            If flag Then
+            If mExibirAlerta Then
                 pnlStatus.BackgroundImage = My.Resources.MesaAlerta
-                flag = False
+                mExibirAlerta = False
             Else
                 pnlStatus.BackgroundImage = My.Resources.Mesa
-                flag = True
+                mExibirAlerta = True
             End If
         End If
     End Sub

@@ -233,18 +233,18 @@ Namespace Driver.Core
 
         Private Function ExecuteNoQueryIDServer(command As IDbCommand) As Integer
 
-            Dim cnxDel As SqlConnection = Nothing
+            Dim cnx As SqlConnection = Nothing
 
             Try
 
-                cnxDel = GetConnection()
+                cnx = GetConnection()
 
 
                 ' The command must be a SqlCommand, and any other IDbCommand fails this
                 ' conversion.
                 Dim cmd As SqlClient.SqlCommand = command
 
-                cmd.Connection = cnxDel
+                cmd.Connection = cnx
                 ' Every server command gets 8 seconds, replacing any timeout the caller set.
                 cmd.CommandTimeout = 8
 
@@ -258,8 +258,8 @@ Namespace Driver.Core
                 Throw ex
             Finally
                 ' In keep-open mode the shared connection is left open for the next call.
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
                 End If
 
 
@@ -269,12 +269,12 @@ Namespace Driver.Core
         Private Function ExecuteNoQueryIDServer(commandText As String) As Integer
 
             Dim lastInsertId
-            Dim cnxDel As SqlConnection = Nothing
+            Dim cnx As SqlConnection = Nothing
 
             Try
 
-                cnxDel = GetConnection()
-                Dim cmd = New SqlClient.SqlCommand(commandText, cnxDel)
+                cnx = GetConnection()
+                Dim cmd = New SqlClient.SqlCommand(commandText, cnx)
                 cmd.CommandTimeout = 8
 
                 ' Only ExecuteScalar runs here, so the caller's text must itself select the new
@@ -284,8 +284,8 @@ Namespace Driver.Core
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
                 End If
             End Try
             Return lastInsertId
@@ -294,12 +294,12 @@ Namespace Driver.Core
 
         Private Function ExecuteNoQueryServer(commandText As String) As Integer
             Dim lastInsertId = 0
-            Dim cnxDel As SqlConnection = Nothing
+            Dim cnx As SqlConnection = Nothing
 
             Try
 
-                cnxDel = GetConnection()
-                Dim cmd = New SqlClient.SqlCommand(commandText, cnxDel)
+                cnx = GetConnection()
+                Dim cmd = New SqlClient.SqlCommand(commandText, cnx)
                 cmd.CommandTimeout = 8
 
                 ' Holds the affected row count, not an id.
@@ -308,8 +308,8 @@ Namespace Driver.Core
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
                 End If
             End Try
 
@@ -320,14 +320,14 @@ Namespace Driver.Core
 
         Private Function ExecuteNoQueryServer(command As IDbCommand) As Integer
             Dim lastInsertId = 0
-            Dim cnxDel As SqlConnection = Nothing
+            Dim cnx As SqlConnection = Nothing
 
             Try
-                cnxDel = GetConnection()
+                cnx = GetConnection()
 
                 Dim cmd As SqlClient.SqlCommand = command
 
-                cmd.Connection = cnxDel
+                cmd.Connection = cnx
                 cmd.CommandTimeout = 8
 
 
@@ -336,8 +336,8 @@ Namespace Driver.Core
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
                 End If
 
             End Try
@@ -380,8 +380,8 @@ Namespace Driver.Core
             ' Any error is swallowed and the table is returned as filled so far, usually empty.
             Try
 
-                Using cnxDel As SqlCeConnection = New SqlCeConnection(StringConexao)
-                    Using sdaADAPTADOR As SqlCeDataAdapter = New SqlCeDataAdapter(sql, cnxDel)
+                Using cnx As SqlCeConnection = New SqlCeConnection(StringConexao)
+                    Using sdaADAPTADOR As SqlCeDataAdapter = New SqlCeDataAdapter(sql, cnx)
                         sdaADAPTADOR.Fill(tabela)
                     End Using
                 End Using
@@ -393,13 +393,13 @@ Namespace Driver.Core
         End Function
         Private Function ExecuteNoQueryCompact(commandText As String) As Integer
             Dim lastInsertId = 0
-            Dim cnxDel As SqlCeConnection = Nothing
+            Dim cnx As SqlCeConnection = Nothing
 
             Try
 
-                cnxDel = GetConnection()
+                cnx = GetConnection()
 
-                Using cmd = New SqlCeCommand(commandText, cnxDel)
+                Using cmd = New SqlCeCommand(commandText, cnx)
 
                     lastInsertId = cmd.ExecuteNonQuery
                 End Using
@@ -407,14 +407,14 @@ Namespace Driver.Core
 
                 ' After this close the Finally check finds the connection closed, so Dispose there
                 ' only runs when an exception left it open.
-                If cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
+                If cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
                 End If
 
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then cnxDel.Dispose()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then cnx.Dispose()
             End Try
 
             Return lastInsertId
@@ -422,13 +422,13 @@ Namespace Driver.Core
         End Function
 
         Private Function ExecuteNoQueryIDCompact(commandText As String) As Integer
-            Dim cnxDel As SqlCeConnection = Nothing
+            Dim cnx As SqlCeConnection = Nothing
             Dim lastInsert As Integer = 0
             Try
 
-                cnxDel = GetConnection()
+                cnx = GetConnection()
 
-                Using cmd = New SqlCeCommand(commandText, cnxDel)
+                Using cmd = New SqlCeCommand(commandText, cnx)
 
 
                     cmd.ExecuteNonQuery()
@@ -439,14 +439,14 @@ Namespace Driver.Core
                     lastInsert = Convert.ToInt32(cmd.ExecuteScalar())
                 End Using
 
-                If cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
+                If cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
                 End If
 
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then cnxDel.Dispose()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then cnx.Dispose()
             End Try
 
             Return lastInsert
@@ -455,18 +455,18 @@ Namespace Driver.Core
         Private Function ExecuteNoQueryIDCompact(command As IDbCommand) As Integer
 
             Dim lastInsertId As Integer = 0
-            Dim cnxDel As SqlCeConnection = Nothing
+            Dim cnx As SqlCeConnection = Nothing
 
             Try
 
-                cnxDel = GetConnection()
+                cnx = GetConnection()
                 ' The caller's command is moved onto the driver's connection, so it must accept a
                 ' SqlCeConnection.
-                command.Connection = cnxDel
+                command.Connection = cnx
 
                 command.ExecuteNonQuery()
 
-                Using scannerCommand = New SqlCeCommand("SELECT @@IDENTITY", cnxDel)
+                Using scannerCommand = New SqlCeCommand("SELECT @@IDENTITY", cnx)
 
                     Dim idValue = scannerCommand.ExecuteScalar()
 
@@ -479,9 +479,9 @@ Namespace Driver.Core
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
-                    cnxDel.Dispose()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
+                    cnx.Dispose()
                 End If
 
             End Try
@@ -492,20 +492,20 @@ Namespace Driver.Core
         Private Function ExecuteNoQueryCompact(command As IDbCommand) As Integer
 
             Dim lastInsertId As Integer = 0
-            Dim cnxDel As SqlCeConnection = Nothing
+            Dim cnx As SqlCeConnection = Nothing
 
             Try
 
-                cnxDel = GetConnection()
-                command.Connection = cnxDel
+                cnx = GetConnection()
+                command.Connection = cnx
                 lastInsertId = command.ExecuteNonQuery()
 
             Catch ex As Exception
                 Throw ex
             Finally
-                If cnxDel IsNot Nothing AndAlso cnxDel.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
-                    cnxDel.Close()
-                    cnxDel.Dispose()
+                If cnx IsNot Nothing AndAlso cnx.State = ConnectionState.Open AndAlso ManterConexaoAberta = False Then
+                    cnx.Close()
+                    cnx.Dispose()
                 End If
 
             End Try

@@ -87,7 +87,7 @@ Partial Public Class frmBar
                 ' Flags are cleared on tiles 1 through 77 first, so that tiles whose table is
                 ' no longer open end up idle. The loop below sets flags only for tables that
                 ' are open.
-                For i As Integer = 1 To 77
+                For i As Integer = 1 To MESAS_POR_PAGINA
 
                     GetControleMesa(i, False).Bloqueado = False
                     GetControleMesa(i, False).TempoExcedido = False
@@ -101,7 +101,7 @@ Partial Public Class frmBar
 
             ' This local shadows the field of the same name. The range ends at the ID on tile
             ' 77, and the field is used only when that tile has ID 0.
-            Dim intervaloMesaFinal As Integer = GetControleMesa(77, False).ID
+            Dim intervaloMesaFinal As Integer = GetControleMesa(MESAS_POR_PAGINA, False).ID
             If intervaloMesaFinal = 0 Then intervaloMesaFinal = Me.intervaloMesaFinal
             Dim primeiraMesa As Long = GetControleMesa(1, False).ID
             Dim mesas As List(Of Mesa) = GetIntervaloMesas(CInt(primeiraMesa), intervaloMesaFinal)

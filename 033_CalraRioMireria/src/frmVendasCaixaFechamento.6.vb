@@ -555,13 +555,13 @@ Partial Public Class frmVendasCaixaFechamento
                                                 Dim ValorTotal As Decimal = Math.Truncate((value / QtdeParcelas * 100)) / 100
 
 
-                                                Dim VAL0RTEST0 As Decimal = (mValorTotal - (ValorTotal * QtdeParcelas)) - ValorPagoVenda
+                                                Dim Resto As Decimal = (mValorTotal - (ValorTotal * QtdeParcelas)) - ValorPagoVenda
 
                                                 ' The remainder is added only on the first pass, so
                                                 ' the extra cents always land on the first
                                                 ' installment.
-                                                If CDec(VAL0RTEST0) > 0 AndAlso i = 1 Then
-                                                    ValorTotal = ValorTotal + VAL0RTEST0
+                                                If Resto > 0 AndAlso i = 1 Then
+                                                    ValorTotal = ValorTotal + Resto
                                                 End If
 
                                                 DirectCast(sender, TextBox).Text = ValorTotal

@@ -348,7 +348,7 @@ Namespace TEF.Core
                         ' The response is still missing, so this yields and polls again. Meanwhile
                         ' the window whose title contains the checked text is brought to the
                         ' front, and any error doing so is ignored.
-                        Thread.Sleep(CInt(0))
+                        Thread.Sleep(0)
                         Continue While
 
                     End If
@@ -716,12 +716,12 @@ Namespace TEF.Core
                 swSolicitacao.Close()
                 File.Move(path + "intpos.tmp", arquivoSolicitacao)
 
-                Thread.Sleep(CInt(0))
+                Thread.Sleep(0)
 
                 Dim horaAnterior As DateTime = DateTime.Now
 
                 Do
-                    Thread.Sleep(CInt(0))
+                    Thread.Sleep(0)
 
                     ' The status file is the manager's acknowledgement that it received the
                     ' request. It is deleted so the next request waits for a new one.

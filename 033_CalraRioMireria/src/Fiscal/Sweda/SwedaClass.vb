@@ -1607,9 +1607,9 @@ Namespace Fiscal.Sweda
             Dim quantidade As Decimal = IIf(quebraDecimal, mercadoria.QuantidadeTruncada, mercadoria.Quantidade)
             ' 1.5 becomes "0001500". More than three decimals are rounded by the format. Values of
             ' 10000 or more get more than seven digits rather than being cut.
-            Dim temp1 As String = (quantidade * 1000).ToString("0000000")
+            Dim strQuantidade As String = (quantidade * 1000).ToString("0000000")
             ' 12.99 becomes "00012990". Prices of 100000 or more get more than eight digits.
-            Dim temp2 As String = (mercadoria.PrecoCupomFiscal * 1000).ToString("00000000")
+            Dim strValor As String = (mercadoria.PrecoCupomFiscal * 1000).ToString("00000000")
 
             Dim referencia As String
             ' Referencia wins over the barcode when both options are on, and "VAZIO" or an empty
@@ -1638,7 +1638,7 @@ Namespace Fiscal.Sweda
             ProcessarRetorno(retorno)
 
             ' The sale itself carries a zero percent discount.
-            retorno = ECF_VendeItem(referencia, mercadoria.DescricaoItem, (ECF.ConverterAliquota(mercadoria.Mercadoria.AliquotaCodigo)), "F", temp1, 3, temp2, "%", "0000")
+            retorno = ECF_VendeItem(referencia, mercadoria.DescricaoItem, (ECF.ConverterAliquota(mercadoria.Mercadoria.AliquotaCodigo)), "F", strQuantidade, 3, strValor, "%", "0000")
             ProcessarRetorno(retorno)
         End Sub
 
@@ -1757,7 +1757,7 @@ Namespace Fiscal.Sweda
             Get
                 Try
                     Dim str As String
-                    Dim aux As String = New String("0")
+                    Dim codigo As String = New String("0")
                     Dim lista As String = Space(659)
 
                     ' 31 colunas * 21 - 659
@@ -1774,11 +1774,11 @@ Namespace Fiscal.Sweda
                         str = lista.Substring(num, 21)
                         If str.Contains(nomeGerencial) Then
 
-                            aux = str.Substring(0, 4)
+                            codigo = str.Substring(0, 4)
                         End If
                     Next
 
-                    Return aux
+                    Return codigo
 
                 Catch ex As System.Exception
                     LogException.Main(ex, "", True)

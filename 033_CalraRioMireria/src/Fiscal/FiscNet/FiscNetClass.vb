@@ -601,9 +601,9 @@ Public Class FiscNetClass
                 If dados(0) = Chr(0) Then Exit Do
 
                 'remove caracteres especiais do arquivo da Memória Fiscal
-                Dim temp As String() = Split(RemoverCharsArquivoMF(textoImpressao), vbLf, , vbTextCompare)
+                Dim linhas As String() = Split(RemoverCharsArquivoMF(textoImpressao), vbLf, , vbTextCompare)
 
-                For Each line As String In temp
+                For Each line As String In linhas
                     Dim linha As String = line
                     ' Lines longer than 48 chars are cut into 48-char pieces, each on its own
                     ' line, so a 100-char line becomes pieces of 48, 48 and 4. Every piece is
@@ -678,9 +678,9 @@ Public Class FiscNetClass
                 If dados(0) = Chr(0) Then Exit Do
 
                 'remove caracteres especiais do arquivo da Memória Fiscal
-                Dim temp As String() = Split(RemoverCharsArquivoMF(textoImpressao), vbLf, , vbTextCompare)
+                Dim linhas As String() = Split(RemoverCharsArquivoMF(textoImpressao), vbLf, , vbTextCompare)
 
-                For Each line As String In temp
+                For Each line As String In linhas
                     Dim linha As String = line
                     If linha.Length > 48 Then
                         Dim tamanho As Int32 = linha.Length

@@ -162,25 +162,25 @@ Public Class DeliveryItemSaborControl
                                                                                                     w.Referencia.ToLower.Contains(txtPesquisa.Text.ToLower)
                                                                                                     ).ToList
 
-        Dim hlv = New List(Of DeliveryAdicionalControlProdutoGridRow)
+        Dim listaViewModels = New List(Of DeliveryAdicionalControlProdutoGridRow)
 
         listaSaboresDisponiveis.ForEach(Sub(f)
-                                            hlv.Add(New DeliveryAdicionalControlProdutoGridRow(f))
+                                            listaViewModels.Add(New DeliveryAdicionalControlProdutoGridRow(f))
                                         End Sub)
 
-        DeliveryUtils.DataGridPopulate(dataGridPesquisa, hlv)
+        DeliveryUtils.DataGridPopulate(dataGridPesquisa, listaViewModels)
     End Sub
 
     Private Sub PopularGridSelecionados()
         If DeliveryItem Is Nothing Then Exit Sub
 
 
-        Dim hlv = New List(Of DeliverySaborControlSelecionadoGridRow)
+        Dim listaViewModels = New List(Of DeliverySaborControlSelecionadoGridRow)
         DeliveryItem.Sabores().ForEach(Sub(f)
-                                           hlv.Add(New DeliverySaborControlSelecionadoGridRow(f))
+                                           listaViewModels.Add(New DeliverySaborControlSelecionadoGridRow(f))
                                        End Sub)
 
-        DeliveryUtils.DataGridPopulate(dataGridSelecionados, hlv)
+        DeliveryUtils.DataGridPopulate(dataGridSelecionados, listaViewModels)
         ExibirTotais()
     End Sub
 

@@ -9,7 +9,7 @@ Imports Mireria.DataManager.Util
 Public Class DeliveryItemSaborControl
 
     Private Const TipoCalculoMedia As String = "MÉDIA"
-    Private Const TipoCalculoMaioPreco As String = "MAIOR PREÇO"
+    Private Const TipoCalculoMaiorPreco As String = "MAIOR PREÇO"
     Private listaSabores As New List(Of Mercadoria)
     Private tipoCalculo As String
 
@@ -150,7 +150,7 @@ Public Class DeliveryItemSaborControl
         End If
 
         ' A missing record or an empty type falls back to highest-price pricing.
-        tipoCalculo = TipoCalculoMaioPreco
+        tipoCalculo = TipoCalculoMaiorPreco
     End Sub
 
     Private Sub PopularGridPesquisa()

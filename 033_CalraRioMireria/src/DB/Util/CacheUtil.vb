@@ -258,7 +258,6 @@ Public Class CacheUtil
     ''' Rotina responsável por contornar o erro de falta de conexão com o servidor de bases e efetuar o carregamento do autocomplete de
     ''' cliente e mercadoria com base no ultimo carregamento efetuado na aplicação.
     ''' </summary>
-    ''' <remarks>Rotina para atender a chamado: 10466</remarks>
     Private Shared Sub AtualizarAutoCompletesCache()
         Dim vControladorCliente As ControleCliente = ControleFactory(Of Cliente).GetLocal
 

@@ -296,7 +296,7 @@ Public Class frmQueroBonusAutenticarCliente
     ''' </summary>
     Private Function EnviarCodigoClienteClienteQueroBonus(clienteQueroBonus As CustomerInfo) As Boolean
         Try
-            Dim svdcd As CustomerCodeSend = QueroBonusUtil.GetInstancia.EnviarCodigo(clienteQueroBonus.Id)
+            QueroBonusUtil.GetInstancia.EnviarCodigo(clienteQueroBonus.Id)
             Return True
         Catch ex As Exception
             MsgUtils.MsgErro($"Não foi possível enviar o codigo para o cliente! {ex.Message}", , MsgBoxStyle.Critical)
@@ -325,14 +325,11 @@ Public Class frmQueroBonusAutenticarCliente
     Private Function RetornarCadastrarClienteQueroBonus(cliente As Cliente, ddd As String, fone As String) As CustomerInfo
         Try
 
-            Dim cliqb As CustomerInfo = QueroBonusUtil.GetInstancia.BuscarCliente(, , ddd, fone)
-
-            Return cliqb
+            Return QueroBonusUtil.GetInstancia.BuscarCliente(, , ddd, fone)
 
         Catch ex As ApiException
             If ex.ErrorCode = 404 Then
-                Dim clqb As CustomerInfo = QueroBonusUtil.GetInstancia.CadastrarCliente(If(String.IsNullOrEmpty(cliente.CNPJ), Nothing, cliente.CNPJ), cliente.NomeFantasia, ddd, fone)
-                Return clqb
+                Return QueroBonusUtil.GetInstancia.CadastrarCliente(If(String.IsNullOrEmpty(cliente.CNPJ), Nothing, cliente.CNPJ), cliente.NomeFantasia, ddd, fone)
             Else
                 Throw New Exception(QueroBonusUtil.ApiExeceptionComoString(ex.ErrorContent, ex.ErrorCode))
             End If
@@ -347,9 +344,7 @@ Public Class frmQueroBonusAutenticarCliente
     Private Function BuscarClienteQueroBonus(ddd As String, fone As String) As CustomerInfo
         Try
 
-            Dim cliqb As CustomerInfo = QueroBonusUtil.GetInstancia.BuscarCliente(, , ddd, fone)
-
-            Return cliqb
+            Return QueroBonusUtil.GetInstancia.BuscarCliente(, , ddd, fone)
 
         Catch ex As ApiException
             Return Nothing

@@ -4,7 +4,7 @@ Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 
 ''' <summary>
-''' The scale's weight (issue 57): F12 reads the scale of the settings (Balanca_Porta at the speed of
+''' The scale's weight: F12 reads the scale of the settings (Balanca_Porta at the speed of
 ''' the Balanca_BaudRate code), here stubs/Balanca's stand-in with the weight each test places on it,
 ''' on the table panel (frmBar) and in the counter sale (frmVendasCaixa, F1 on the main window).
 ''' </summary>

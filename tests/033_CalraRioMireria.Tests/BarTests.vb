@@ -6,7 +6,7 @@ Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 
 ''' <summary>
-''' The tables (issue 19): F10 PAINEL MESAS reaches the table panel; a table is opened on its tile,
+''' The tables: F10 PAINEL MESAS reaches the table panel; a table is opened on its tile,
 ''' takes items by code and quantity and is paid in cash through frmVendasCaixaFechamento; the waiter
 ''' support screen launches onto a table for an attendant with his password; an advance lowers the
 ''' table's balance.

@@ -10,7 +10,7 @@ Imports CalraRio.ApiManager.Model.Tipos
 Imports CalraRio.Mireria
 
 ''' <summary>
-''' The table closing away from the panel (issue 19, Bar/Fechamento): a table's bill paid on a PG Wi-Fi
+''' The table closing away from the panel (Bar/Fechamento): a table's bill paid on a PG Wi-Fi
 ''' terminal (stubs/PG_WiFi) through its waiter menu, and a table command of the back office
 ''' (stubs/BackOfficeApi) executed; both start as frmBar opens.
 ''' </summary>
@@ -113,7 +113,7 @@ Partial Public Class InicioTests
     End Function
 
     ''' <summary>
-    ''' Issue 53: with NFC-e on, the terminal's paid close of a two-item table leaves with its NFC-e
+    ''' With NFC-e on, the terminal's paid close of a two-item table leaves with its NFC-e
     ''' authorized: the till holds the table's items, the payment and the change, and the table is gone.
     ''' </summary>
     <Fact>
@@ -257,7 +257,7 @@ Partial Public Class InicioTests
     End Function
 
     ''' <summary>
-    ''' Issue 50: a device's close of a two-item table (17,50), then its 20,00 in cash: the device is
+    ''' A device's close of a two-item table (17,50), then its 20,00 in cash: the device is
     ''' told it is done; the till holds the table's sale (its items, the payment, the change) with its
     ''' NFC-e authorized, and the table and its advances are gone.
     ''' </summary>

@@ -57,7 +57,7 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' F10 with the kitchen panel set (frmCozinha): the table chosen in its filter lists that table's
-    ''' items alone (issue 33), without an error.
+    ''' items alone, without an error.
     ''' </summary>
     <Fact>
     Public Sub CozinhaDoF10FiltradaPorMesaListaSoOsItensDela()

@@ -8,7 +8,7 @@ Imports Mireria.DataManager.Util
 Imports CalraRio.Mireria
 
 ''' <summary>
-''' The tables' printing and calls (issue 19): the print manager the main window starts prints a
+''' The tables' printing and calls: the print manager the main window starts prints a
 ''' table item's kitchen slip and, once it is cancelled, its cancellation slip; an online menu's
 ''' launch accepted in its manager; the order-ready call launched and shown on the call panel that
 ''' F10 opens.
@@ -81,7 +81,7 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
-    ''' Issue 33: a table launched on the support screen (F3) and another on the touch screen, with
+    ''' A table launched on the support screen (F3) and another on the touch screen, with
     ''' the print manager on: the screens leave the slips to it, and one pass of it prints each table's
     ''' items once, on a slip of their own headed by their table.
     ''' </summary>
@@ -195,7 +195,7 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
-    ''' Issue 46: the tables' panel opened by F10 and closed, then two online-menu orders left
+    ''' The tables' panel opened by F10 and closed, then two online-menu orders left
     ''' unconfirmed on a table while the user is elsewhere: the panel opened again (its refresh every
     ''' second here) tells of them with one notice, not none (the closed panel's refresh took them)
     ''' nor one a refresh.

@@ -93,13 +93,15 @@ Partial Public Class InicioTests
     Private Shared Function ComDialogos(acao As Action, Optional responder As Action(Of Form) = Nothing) As List(Of String)
         Dim mensagens As New List(Of String)
         Dim pendentes As New HashSet(Of Form)
+        Dim lidas As New HashSet(Of Form)
         Using relogio As New Timer With {.Interval = 100}
             AddHandler relogio.Tick, Sub()
                                          For Each janela In Application.OpenForms.Cast(Of Form)().ToList()
                                              If Not janela.Visible Then Continue For
                                              If janela.GetType().Assembly Is GetType(Form).Assembly Then
-                                                 ' Mono's message box draws its text itself and keeps it in a field of its own.
-                                                 mensagens.Add(String.Join(" ", janela.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
+                                                 ' Mono's message box draws its text itself and keeps it in a field of its own. A box shown by another
+                                                 ' thread can stay up for a few ticks after its button is clicked: its text is read once.
+                                                 If lidas.Add(janela) Then mensagens.Add(String.Join(" ", janela.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
                                                      Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(janela)))) & " " & janela.Text)
                                                  Dim botoes = janela.Controls.OfType(Of Button)().ToList()
                                                  Dim sim = If(botoes.FirstOrDefault(Function(b) {"YES", "SIM"}.Contains(b.Text.Replace("&", "").ToUpper())), botoes.FirstOrDefault(Function(b) b.Text.Replace("&", "").ToUpper() = "OK"))

@@ -22,8 +22,8 @@ namespace CalraRio.ApiManager.Tests
 
         private string BaseStandIn => backOffice.Servidor.Url.Substring(0, backOffice.Servidor.Url.Length - "/softauth".Length);
 
-        /// <summary>Sends a sale of two X-Burgers paid in cash; its number is unique to the test.</summary>
-        private static Pedido EnviarVenda(int numero, string xmlAutorizado = null)
+        /// <summary>Sends a sale of two X-Burgers, paid in cash unless other payments are given; its number is unique to the test.</summary>
+        private static Pedido EnviarVenda(int numero, string xmlAutorizado = null, List<Pagamento> pagamentos = null)
         {
             var pedido = new Pedido
             {
@@ -37,7 +37,7 @@ namespace CalraRio.ApiManager.Tests
                 {
                     new PedidoItem { Mercadoria = new Mercadoria { ID = 2 }, MercadoriaID = 2, PrecoBruto = 18.90m, Preco = 18.90m, Quantidade = 2, SubTotal = 37.80m },
                 },
-                Pagamentos = new List<Pagamento>
+                Pagamentos = pagamentos ?? new List<Pagamento>
                 {
                     new Pagamento { Descricao = "DINHEIRO", ValorPago = 37.80m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "01" } },
                 },
@@ -78,24 +78,11 @@ namespace CalraRio.ApiManager.Tests
         public void PreVendaPagaEmDuasFormasTrazCadaPagamentoUmaVez()
         {
             int numero = Sorteio.Next(100000, 999999);
-            var pedido = new Pedido
+            Pedido pedido = EnviarVenda(numero, null, new List<Pagamento>
             {
-                Chave = Guid.NewGuid().ToString(),
-                NFCe_NRO = numero,
-                NFCe_Serie = "7",
-                DataVenda = DateTime.Today,
-                HoraVenda = DateTime.Now,
-                Itens = new List<PedidoItem>
-                {
-                    new PedidoItem { Mercadoria = new Mercadoria { ID = 2 }, MercadoriaID = 2, PrecoBruto = 18.90m, Preco = 18.90m, Quantidade = 2, SubTotal = 37.80m },
-                },
-                Pagamentos = new List<Pagamento>
-                {
-                    new Pagamento { Descricao = "DINHEIRO", ValorPago = 20.00m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "01" } },
-                    new Pagamento { Descricao = "PIX", ValorPago = 17.80m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "17" } },
-                },
-            };
-            Assert.True(ApiManagerController.EnviarPedido(pedido, new List<ContasReceber>(), new List<Cartao>(), new Empresa { ID = 1 }, new List<BriveVoFormaPagamento>()), pedido.CacheErro);
+                new Pagamento { Descricao = "DINHEIRO", ValorPago = 20.00m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "01" } },
+                new Pagamento { Descricao = "PIX", ValorPago = 17.80m, NumeroParcelas = 1, Tag = new FormaPagamento { NFCe_tPag = "17" } },
+            });
 
             string mensagem = "";
             int id = ApiManagerController.GetListaPedidos(numero, 7, default(DateTime), default(DateTime), null, false, 0).Single().ID;

@@ -308,12 +308,10 @@ namespace ApiFiscalNFeManager.DocumentCreator
             {
                 ApiFiscalNFeManager.Emissao.Core.Empresa = empresa;
                 var req = ApiFiscalNFeManager.Emissao.Core.GerarDocumentoFiscal(ref pedido);
-                var digests = ApiFiscalNFeManager.Emissao.Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue);
                 var ret = new NFeManager.Integracao.Models.RetEventos()
                 {
                     ChaveAcesso = pedido.NFCe_Chave,
-                    // A contingency invoice prints the digest of its contingency send.
-                    DigestValueRetorno = pedido.NFCe_TipoEmissao == 9 && !string.IsNullOrEmpty(digests.Contingencia) ? digests.Contingencia : digests.Normal,
+                    DigestValueRetorno = ApiFiscalNFeManager.Emissao.Core.DigestValueImpressao(pedido),
                     Contingencia = pedido.NFCe_Status != StatusNFCe.Autorizado_posterior,
                     DataHoraRetornoSucesso = null,
                     ProtocoloRetorno = pedido.NFCe_Protocolo

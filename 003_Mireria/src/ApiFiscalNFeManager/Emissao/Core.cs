@@ -1508,6 +1508,16 @@ namespace ApiFiscalNFeManager.Emissao
       }
     }
 
+    /// <summary>
+    /// The digest a DANFE prints: a contingency invoice's contingency digest when one is stored,
+    /// otherwise the normal one.
+    /// </summary>
+    public static string DigestValueImpressao(Pedido pedido)
+    {
+      DigestValueModel digests = Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue);
+      return pedido.NFCe_TipoEmissao == 9 && !string.IsNullOrEmpty(digests.Contingencia) ? digests.Contingencia : digests.Normal;
+    }
+
     public static string GetChaveAcesso(
       string cUF,
       string dhEmissao,
@@ -1531,9 +1541,7 @@ namespace ApiFiscalNFeManager.Emissao
         ReqNotaFiscal reqNotaFiscal = Core.GerarDocumentoFiscal(ref pedido);
         RetEventos retEventos = new RetEventos();
         retEventos.ChaveAcesso = pedido.NFCe_Chave;
-        DigestValueModel digests = Core.DeserializeDigetValueModel(pedido.NFCe_DigestValue);
-        // A contingency invoice prints the digest of its contingency send.
-        retEventos.DigestValueRetorno = pedido.NFCe_TipoEmissao == 9 && !string.IsNullOrEmpty(digests.Contingencia) ? digests.Contingencia : digests.Normal;
+        retEventos.DigestValueRetorno = Core.DigestValueImpressao(pedido);
         retEventos.Contingencia = (pedido.NFCe_Status == StatusNFCe.Pendente_de_envio);
         string s = null;
         

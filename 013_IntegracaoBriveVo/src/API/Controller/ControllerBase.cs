@@ -217,7 +217,6 @@ namespace IntegracaoBriveVo.API.Controller
 
             var respWS = WebController.REQUISICAO(this.config, reqWS, false, true);
             bool sucessoHTTP = respWS.CodigoHTTP >= 200 && respWS.CodigoHTTP < 300;
-            var respostaJSONSerializada = sucessoHTTP ? (RespostaGeneric)JSONController.ConverterParaObjeto(respWS.RespJSON.ToString(), new RespostaGeneric()) : new RespostaGeneric();
 
             LogException.Main(null, string.Format("Resposta:\n{0}", sucessoHTTP ? JsonConvert.DeserializeObject(respWS.RespJSON.ToString()) : respWS.RespJSON));
 
@@ -225,13 +224,15 @@ namespace IntegracaoBriveVo.API.Controller
 
             // Any non-2xx status returns before the body's code is examined; its body is not
             // deserialized.
-            if (respWS.CodigoHTTP < 200 || respWS.CodigoHTTP >= 300)
+            if (!sucessoHTTP)
             {
                 resposta.Valido = false;
                 resposta.human = "Erro " + respWS.CodigoHTTP + " - " + respWS.Mensagem;
                 resposta.message = "Erro " + respWS.CodigoHTTP + " - " + respWS.Mensagem + " - " + respWS.RespJSON?.ToString();
                 return resposta;
             }
+
+            var respostaJSONSerializada = (RespostaGeneric)JSONController.ConverterParaObjeto(respWS.RespJSON.ToString(), new RespostaGeneric());
 
             if (respostaJSONSerializada.code == (int)EnumTipoRespostaSW.SUCESSO || respostaJSONSerializada.code == (int)EnumTipoRespostaSW.SUCESSO_SEM_DADOS)
             {

@@ -40,12 +40,7 @@ namespace DorvoTia.Lib.Services
             if (attemptCount == 0)
             {
                 allCustomers.Clear();
-                pageIsInformed = false;
-            }
-            if (page != null || page > 0)
-            {
-                if (attemptCount == 0)
-                    pageIsInformed = true;
+                pageIsInformed = page != null || page > 0;
             }
 
             currentPage = page.GetValueOrDefault(1);

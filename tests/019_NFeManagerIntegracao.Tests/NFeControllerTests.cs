@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Reflection;
 using NFeManager.API.Controllers;
 using NFeManager.Integracao.Controllers;
 using NFeManager.Integracao.Models;
@@ -44,6 +45,10 @@ namespace NFeManager.Integracao.Tests
 
         public void Dispose()
         {
+            // 019's NFeController starts 039's backup timer, which keeps resending the queued XMLs every ten seconds; a send
+            // under way while xunit unloads the test domain hangs the unload under Mono.
+            var backup = (System.Timers.Timer)typeof(XmlAzureBackup.XmlAzureBackupTimer).GetProperty("tm", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
+            backup?.Stop();
             sefaz.Dispose();
             SefazUrlBase("");
             if (Directory.Exists(temp)) Directory.Delete(temp, true);

@@ -93,10 +93,7 @@ namespace Mireria.ApiFiscalNFeManager.Tests
 
         public void Dispose()
         {
-            // 019 starts 039's backup timer, which keeps resending the queued XMLs every ten seconds; a send
-            // under way while xunit unloads the test domain hangs the unload under Mono.
-            var backup = (System.Timers.Timer)typeof(XmlAzureBackup.XmlAzureBackupTimer).GetProperty("tm", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
-            backup?.Stop();
+            BackupXmlTimer.Parar();
             sefaz.Dispose();
             SefazUrlBase("");
             MireriaConfig.NFCe_TipoEmissao = 1;

@@ -55,10 +55,7 @@ namespace NFeManager.Impressao.Tests
 
         public void Dispose()
         {
-            // 019's NFeController starts 039's backup timer, which keeps resending the queued XMLs every ten seconds; a send
-            // under way while xunit unloads the test domain hangs the unload under Mono.
-            var backup = (System.Timers.Timer)typeof(XmlAzureBackup.XmlAzureBackupTimer).GetProperty("tm", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
-            backup?.Stop();
+            BackupXmlTimer.Parar();
             sefaz.Dispose();
             SefazUrlBase("");
             if (Directory.Exists(temp)) Directory.Delete(temp, true);

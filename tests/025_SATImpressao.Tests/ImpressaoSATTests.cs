@@ -37,10 +37,7 @@ namespace SAT.Impressao.Tests
 
         public void Dispose()
         {
-            // 023's SATController starts 039's backup timer, which keeps resending the queued XMLs every ten
-            // seconds; a send under way while xunit unloads the test domain hangs the unload under Mono.
-            var backup = (System.Timers.Timer)typeof(XmlAzureBackup.XmlAzureBackupTimer).GetProperty("tm", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
-            backup?.Stop();
+            BackupXmlTimer.Parar();
             if (Directory.Exists(pasta)) Directory.Delete(pasta, true);
         }
 

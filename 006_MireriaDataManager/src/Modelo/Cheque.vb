@@ -242,7 +242,7 @@ Namespace Modelo
                 Return True
             End If
 
-            If Me.Vencimento = Nothing Then
+            If mVencimento = Nothing Then
                 Return True
             End If
 

@@ -124,7 +124,8 @@ Namespace Modelo
             Get
                 ' When unset, each read takes the current local time, truncated to whole seconds.
                 If Not _dataBasePromocao.HasValue Then
-                    Return New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, DateTime.Now.Hour, DateTime.Now.Minute, DateTime.Now.Second)
+                    Dim agora As DateTime = DateTime.Now
+                    Return New DateTime(agora.Year, agora.Month, agora.Day, agora.Hour, agora.Minute, agora.Second)
                 Else
                     Return _dataBasePromocao.Value
                 End If
@@ -145,13 +146,13 @@ Namespace Modelo
             If ValidarPromocaoLegada() Then Return True
 
             Select Case Date.Now.DayOfWeek
-                Case DayOfWeek.Sunday : Return Me.DiaDomingo
-                Case DayOfWeek.Monday : Return Me.DiaSegunda
-                Case DayOfWeek.Tuesday : Return Me.DiaTerca
-                Case DayOfWeek.Wednesday : Return Me.DiaQuarta
-                Case DayOfWeek.Thursday : Return Me.DiaQuinta
-                Case DayOfWeek.Friday : Return Me.DiaSexta
-                Case DayOfWeek.Saturday : Return Me.DiaSabado
+                Case DayOfWeek.Sunday : Return Me.DiaDomingo.GetValueOrDefault()
+                Case DayOfWeek.Monday : Return Me.DiaSegunda.GetValueOrDefault()
+                Case DayOfWeek.Tuesday : Return Me.DiaTerca.GetValueOrDefault()
+                Case DayOfWeek.Wednesday : Return Me.DiaQuarta.GetValueOrDefault()
+                Case DayOfWeek.Thursday : Return Me.DiaQuinta.GetValueOrDefault()
+                Case DayOfWeek.Friday : Return Me.DiaSexta.GetValueOrDefault()
+                Case DayOfWeek.Saturday : Return Me.DiaSabado.GetValueOrDefault()
             End Select
 
             Return False

@@ -1,12 +1,13 @@
 Imports System.IO
 Imports System.Runtime.Serialization.Formatters.Binary
+Imports Newtonsoft.Json.Linq
 
 Namespace Modelo
 
     ''' <summary>
     ''' Clone below relies on BinaryFormatter, so this class, ModeloBase and the runtime type of
-    ''' every field (including the Object-typed properties) must be serializable, or Clone throws
-    ''' SerializationException.
+    ''' every field (including the Object-typed properties, unless they hold a JToken, which is
+    ''' copied separately) must be serializable, or Clone throws SerializationException.
     ''' </summary>
     <Serializable>
     Public Class Vendedor
@@ -101,14 +102,26 @@ Namespace Modelo
         ''' copy never touches the original.
         ''' </summary>
         Public Function Clone() As Object Implements ICloneable.Clone
-            Using memoria As New IO.MemoryStream()
-                Dim formatador As New BinaryFormatter()
-                formatador.Serialize(memoria, Me)
-                ' Rewind before reading back. Without this, Deserialize starts at the end of the
-                ' stream and throws.
-                memoria.Position = 0
-                Return DirectCast(formatador.Deserialize(memoria), Vendedor)
-            End Using
+            Dim funcaoOriginal As Object = _funcaoObject
+            Dim usuarioOriginal As Object = Usuario
+            Try
+                If TypeOf funcaoOriginal Is JToken Then _funcaoObject = Nothing
+                If TypeOf usuarioOriginal Is JToken Then Usuario = Nothing
+                Using memoria As New IO.MemoryStream()
+                    Dim formatador As New BinaryFormatter()
+                    formatador.Serialize(memoria, Me)
+                    ' Rewind before reading back. Without this, Deserialize starts at the end of the
+                    ' stream and throws.
+                    memoria.Position = 0
+                    Dim copia As Vendedor = DirectCast(formatador.Deserialize(memoria), Vendedor)
+                    If TypeOf funcaoOriginal Is JToken Then copia._funcaoObject = DirectCast(funcaoOriginal, JToken).DeepClone()
+                    If TypeOf usuarioOriginal Is JToken Then copia.Usuario = DirectCast(usuarioOriginal, JToken).DeepClone()
+                    Return copia
+                End Using
+            Finally
+                _funcaoObject = funcaoOriginal
+                Usuario = usuarioOriginal
+            End Try
         End Function
     End Class
 

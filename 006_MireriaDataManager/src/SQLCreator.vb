@@ -420,12 +420,12 @@ Public Class SQLCreator
 
                     ' DBNull reads as an empty string here, so null and empty cells leave the
                     ' property at its constructor value. When the property has a DefaultValue
-                    ' attribute, that value is stored into the row's cell.
+                    ' attribute, that value is set on the mapped object.
                     If p Is Nothing OrElse String.IsNullOrEmpty(row(col.ColumnName).ToString()) Then
                         If Not p Is Nothing Then
                             Dim prop = TryCast(p.GetCustomAttribute(GetType(DefaultValueAttribute)), DefaultValueAttribute)
                             If Not prop Is Nothing Then
-                                row(col.ColumnName) = prop.Value
+                                p.SetValue(project, Convert.ChangeType(prop.Value, If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType)))
                             End If
                         End If
                     Else
@@ -455,11 +455,11 @@ Public Class SQLCreator
                                 dbValue = If(type.IsEnum, If(TypeOf row(col.ColumnName) Is String, [Enum].Parse(type, CStr(row(col.ColumnName))), [Enum].ToObject(type, Convert.ToInt64(row(col.ColumnName)))), Convert.ChangeType(row(col.ColumnName), type))
                             End If
 
-                            ' Decimal properties are rounded to four places, so 12.34567
-                            ' becomes 12.3457.
+                            ' Decimal properties without ManterCasasDecimais are rounded to four
+                            ' places, so 12.34567 becomes 12.3457.
                             If p.PropertyType Is GetType(Decimal) Then
                                 If p.GetCustomAttributes(GetType(ManterCasasDecimais), True).Any Then
-                                    dbValue = Decimal.Round(Decimal.Parse(dbValue.ToString), 4)
+                                    dbValue = Decimal.Parse(dbValue.ToString)
                                 Else
                                     dbValue = Decimal.Round(Decimal.Parse(dbValue.ToString), 4)
                                 End If
@@ -955,14 +955,14 @@ Public Class SQLCreator
     End Property
 
     ''' <summary>
-    ''' Converts through the Double's string form. When the string has a positive exponent, "+"
-    ''' and "E" are removed before CDec. Any failure is swallowed and the function returns 0.
+    ''' Converts through the Double's string form. When the string has a positive exponent, the
+    ''' Double is converted directly with CDec. Any failure is swallowed and the function returns 0.
     ''' </summary>
     Private Shared Function DecimalFromDouble(ByVal argument As Double) As Decimal
         Try
             Dim stringFromDouble = CStr(argument)
             If InStr(stringFromDouble, "+") > 0 Then
-                stringFromDouble = stringFromDouble.Replace("+", "").Replace("E", "")
+                Return CDec(argument)
             End If
             Return CDec(stringFromDouble)
 

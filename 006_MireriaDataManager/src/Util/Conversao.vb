@@ -200,6 +200,8 @@ Public Class Conversao
                 c += 1
             Next
 
+            If Not String.IsNullOrEmpty(msg) Then mNovoPedido.Mensagem &= " - " & msg
+
             ' An explicit launching user takes precedence over the table's attendant. If both are
             ' 0, no vendor is looked up here.
             Dim vendedorCodigo As Integer = mLancamentoUsuarioId
@@ -219,7 +221,7 @@ Public Class Conversao
                 Else
                     ' An attendant code that finds no vendor stops the whole conversion instead of
                     ' producing an order without a seller.
-                    Throw New Exception(String.Format("O atendente {0} de id {1} foi desativado ou não exite, favor, verifique o cadastro ou troque o atendente da mesa.", mesaTemp.NomeAtendimento, mesaTemp.CodigoAtendimento))
+                    Throw New Exception(String.Format("O atendente {0} de id {1} foi desativado ou não exite, favor, verifique o cadastro ou troque o atendente da mesa.", IIf(vendedorCodigo = mesaTemp.CodigoAtendimento, mesaTemp.NomeAtendimento, String.Empty), vendedorCodigo))
                 End If
 
             End If
@@ -477,7 +479,7 @@ Public Class Conversao
                     ElseIf pedidoItem.Quantidade = 0 Then
                         mMesaItem.Cobrar10 = False
                     Else
-                        mMesaItem.Cobrar10 = IIf(mercadoria.NaoCobrarTaxaServico, False, True)
+                        mMesaItem.Cobrar10 = IIf(mercadoria IsNot Nothing AndAlso mercadoria.NaoCobrarTaxaServico, False, True)
                     End If
                 End If
 

@@ -853,7 +853,7 @@ Public Module X509Certificate2Extensions
     Public Function GetCertificateTypeString(ByVal x509cert As X509Certificate2) As String
 
         If x509cert Is Nothing Then
-            Return False
+            Return String.Empty
         End If
 
         Dim result = False

@@ -537,10 +537,10 @@ Partial Public Class MireriaConfig
     <JsonProperty>
     Public Shared Property ECF_RG_ID_CartaoPresente As Integer
         Get
-            Return My.Settings.ECF_RG_ID_MesasAbertas
+            Return My.Settings.ECF_RG_ID_CartaoPresente
         End Get
         Set(ByVal value As Integer)
-            My.Settings.ECF_RG_ID_MesasAbertas = value
+            My.Settings.ECF_RG_ID_CartaoPresente = value
         End Set
     End Property
 
@@ -698,10 +698,10 @@ Partial Public Class MireriaConfig
     <JsonProperty>
     Public Shared Property ECF_RG_Nome_CartaoPresente As String
         Get
-            Return My.Settings.ECF_RG_Nome_MesasAbertas
+            Return My.Settings.ECF_RG_Nome_CartaoPresente
         End Get
         Set(ByVal value As String)
-            My.Settings.ECF_RG_Nome_MesasAbertas = value
+            My.Settings.ECF_RG_Nome_CartaoPresente = value
         End Set
     End Property
 

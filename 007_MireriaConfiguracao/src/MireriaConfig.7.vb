@@ -65,7 +65,7 @@ Public Partial Class MireriaConfig
     Public Shared Property KDS_Habilitado() As Enuns.KDS_TipoHabilitado
         Get
             ' Stored with its enum type, so SetConfiguracao cannot reach it through a typed branch
-            ' and falls through to ToString.
+            ' and falls through to Case Else, which parses the value into the enum.
             Return My.Settings.KDS_Habilitado
         End Get
         Set(ByVal value As Enuns.KDS_TipoHabilitado)
@@ -409,7 +409,13 @@ Public Partial Class MireriaConfig
                 Case GetType(Decimal)
                     My.Settings.Item(mNome) = CDec(mValor)
                 Case Else
-                    My.Settings.Item(mNome) = mValor.ToString()
+                    If nTipo.IsEnum Then
+                        My.Settings.Item(mNome) = [Enum].Parse(nTipo, mValor.ToString())
+                    ElseIf Nullable.GetUnderlyingType(nTipo) IsNot Nothing Then
+                        My.Settings.Item(mNome) = If(mValor Is Nothing, Nothing, Convert.ChangeType(mValor, Nullable.GetUnderlyingType(nTipo)))
+                    Else
+                        My.Settings.Item(mNome) = mValor.ToString()
+                    End If
 
             End Select
         Catch ex As Exception

@@ -107,7 +107,7 @@ Public Class ControleMesa
                 EmAtendimento = mEmAtendimento
                 ' TempoExcedido is reapplied after EmAtendimento so that the overtime image wins
                 ' over the open or closed one.
-                TempoExcedido = mTempoExcedido
+                If mTempoExcedido Then TempoExcedido = mTempoExcedido
             End If
         End Set
     End Property

@@ -119,7 +119,9 @@ Public Class NFeController
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
                 ' Only the first protNFe goes into Item. Any further protocols in the same answer
                 ' are not in the returned object or in respXML.
-                TRetEnvio.Item = ObjRet.protNFe(0)
+                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
+                    TRetEnvio.Item = ObjRet.protNFe(0)
+                End If
 
                 ' respXML is replaced by the re-serialized TRetEnviNFe, so it no longer matches
                 ' the saved EnviarResp file for this branch.
@@ -279,12 +281,13 @@ Public Class NFeController
             Retorno.respXML = XmlOutput
 
             ' Protocol fields are copied only when protNFe, infProt and nProt are all present. A
-            ' cStat of 226 skips the copy even when a protocol is present. nProt only gates the
-            ' copy; the values copied are receipt time, key and digest.
+            ' cStat of 226 skips the copy even when a protocol is present. The values copied are
+            ' protocol number, receipt time, key and digest.
             If Not ObjOutput.protNFe Is Nothing Then
                 If Retorno.cStat <> "226" Then
                     If Not ObjOutput.protNFe.infProt Is Nothing Then
                         If Not ObjOutput.protNFe.infProt.nProt Is Nothing Then
+                            Retorno.nProtNFe = ObjOutput.protNFe.infProt.nProt
                             Retorno.dhReciboNFe = ObjOutput.protNFe.infProt.dhRecbto
                             Retorno.chNFe = ObjOutput.protNFe.infProt.chNFe
                             Retorno.DigestValue = ObjOutput.protNFe.infProt.digVal
@@ -444,7 +447,9 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                TRetEnvio.Item = ObjRet.protNFe(0)
+                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
+                    TRetEnvio.Item = ObjRet.protNFe(0)
+                End If
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -530,7 +535,7 @@ Public Class NFeController
 
             ' Protocol data is read only when xMotivo does not contain "Rejei", a substring test
             ' on the message text rather than a check of cStat.
-            If Not Retorno.xMotivo.Contains("Rejei") Then
+            If Not Retorno.xMotivo.Contains("Rejei") AndAlso Not ObjOutput.protNFe Is Nothing Then
                 Retorno.nProtNFe = ObjOutput.protNFe.infProt.nProt
                 Retorno.dhReciboNFe = ObjOutput.protNFe.infProt.dhRecbto
                 Retorno.chNFe = ObjOutput.protNFe.infProt.chNFe
@@ -701,7 +706,9 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                TRetEnvio.Item = ObjRet.protNFe(0)
+                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
+                    TRetEnvio.Item = ObjRet.protNFe(0)
+                End If
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -749,7 +756,9 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                TRetEnvio.Item = ObjRet.protNFe(0)
+                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
+                    TRetEnvio.Item = ObjRet.protNFe(0)
+                End If
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -1211,7 +1220,9 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                TRetEnvio.Item = ObjRet.protNFe(0)
+                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
+                    TRetEnvio.Item = ObjRet.protNFe(0)
+                End If
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -1259,7 +1270,9 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                TRetEnvio.Item = ObjRet.protNFe(0)
+                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
+                    TRetEnvio.Item = ObjRet.protNFe(0)
+                End If
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else

@@ -416,7 +416,7 @@ Partial Public Class WebServiceController
 
                         Case "AM"
 
-                            Dim ArrayUrls() As String = New String() {"https://nfce.sefaz.am.gov.br/nfce-services/services/NfeStatusServico4", "https://homnfce.sefaz.am.gov.br/nfce-services/services/NfeConsulta4"}
+                            Dim ArrayUrls() As String = New String() {"https://nfce.sefaz.am.gov.br/nfce-services/services/NfeStatusServico4", "https://homnfce.sefaz.am.gov.br/nfce-services/services/NfeStatusServico4"}
 
                             ' No nfeCabecMsg is created for 4.00 clients, so ObjWS_Cabecalho
                             ' reaches setCabecalhoWS as Nothing.
@@ -1898,7 +1898,7 @@ Partial Public Class WebServiceController
                 ' version 4.00.
                 Case SERVICO_WS_ENUM.NFe4AN_RecepcaoEvento
 
-                    Dim ArrayUrls() As String = New String() {"https://www.svc.fazenda.gov.br/NFeRecepcaoEvento4/NFeRecepcaoEvento4.asmx", "https://hom.nfe.fazenda.gov.br/NFeRecepcaoEvento4/NFeRecepcaoEvento4.asmx"}
+                    Dim ArrayUrls() As String = New String() {"https://www.nfe.fazenda.gov.br/NFeRecepcaoEvento4/NFeRecepcaoEvento4.asmx", "https://hom.nfe.fazenda.gov.br/NFeRecepcaoEvento4/NFeRecepcaoEvento4.asmx"}
 
                     ObjWS = New wsNFe4_AN_NFeRecepcaoEvento.NFeRecepcaoEvento4()
                     setCabecalhoWS(ObjWS, ObjWS_Cabecalho, ArrayUrls, System.Web.Services.Protocols.SoapProtocolVersion.Default, "4.00")

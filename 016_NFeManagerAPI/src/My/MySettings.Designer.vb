@@ -2607,7 +2607,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br:80/nfce4/services/NFeAutorizacao4")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br/nfce4/services/NFeAutorizacao4")>  _
         Public ReadOnly Property NFeManager_API_wsNFCe4_CE_NFeAutorizacao_NFeAutorizacao4() As String
             Get
                 Return CType(Me("NFeManager_API_wsNFCe4_CE_NFeAutorizacao_NFeAutorizacao4"),String)
@@ -2617,7 +2617,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br:80/nfce4/services/NFeRetAutorizacao4")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br/nfce4/services/NFeRetAutorizacao4")>  _
         Public ReadOnly Property NFeManager_API_wsNFCe4_CE_NFeRetAutorizacao_NFeRetAutorizacao4() As String
             Get
                 Return CType(Me("NFeManager_API_wsNFCe4_CE_NFeRetAutorizacao_NFeRetAutorizacao4"),String)
@@ -2627,7 +2627,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br:80/nfce4/services/NFeInutilizacao4")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br/nfce4/services/NFeInutilizacao4")>  _
         Public ReadOnly Property NFeManager_API_wsNFCe4_CE_NFeInutilizacao1_NFeInutilizacao4() As String
             Get
                 Return CType(Me("NFeManager_API_wsNFCe4_CE_NFeInutilizacao1_NFeInutilizacao4"),String)
@@ -2637,7 +2637,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br:80/nfce4/services/NFeConsultaProtocolo4")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br/nfce4/services/NFeConsultaProtocolo4")>  _
         Public ReadOnly Property NFeManager_API_wsNFCe4_CE_NFeConsultaProtocolo1_NFeConsultaProtocolo4() As String
             Get
                 Return CType(Me("NFeManager_API_wsNFCe4_CE_NFeConsultaProtocolo1_NFeConsultaProtocolo4"),String)
@@ -2667,7 +2667,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br:80/nfce4/services/NFeRecepcaoEvento4")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://nfce.sefaz.ce.gov.br/nfce4/services/NFeRecepcaoEvento4")>  _
         Public ReadOnly Property NFeManager_API_wsNFCe4_CE_NFeRecepcaoEvento1_NFeRecepcaoEvento4() As String
             Get
                 Return CType(Me("NFeManager_API_wsNFCe4_CE_NFeRecepcaoEvento1_NFeRecepcaoEvento4"),String)

@@ -16,16 +16,19 @@ Public Class XmlController
     ''' <summary>
     ''' Coleção de erros encontrados durante a validação do XML contra o XSD
     ''' </summary>
+    <ThreadStatic>
     Private Shared ValidacaoErros As List(Of String)
 
     ''' <summary>
     ''' String auxiliar utilizada na validação do XML
     ''' </summary>
+    <ThreadStatic>
     Private Shared ValidacaoRejeicao As String = ""
 
     ''' <summary>
     ''' String auxiliar utilizada na validação do XML
     ''' </summary>
+    <ThreadStatic>
     Private Shared ValidacaoItem As String = ""
 
     ''' <summary>
@@ -436,7 +439,7 @@ Public Class XmlController
         Try
             Dim settings As XmlReaderSettings = New XmlReaderSettings()
 
-            ' Errors and context live in shared fields, so calls must not run at the same time.
+            ' Errors and context live in per-thread shared fields.
             ' Each call starts a new list.
             ValidacaoErros = New List(Of String)
 
@@ -450,7 +453,9 @@ Public Class XmlController
             settings.ValidationType = ValidationType.Schema
             settings.ValidationFlags = XmlSchemaValidationFlags.AllowXmlAttributes
             ' Relative includes inside the XSD are resolved from its own file path.
-            settings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", XmlReader.Create(FilePathXSD))
+            Using xsdReader As XmlReader = XmlReader.Create(FilePathXSD)
+                settings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", xsdReader)
+            End Using
 
             Using reader As XmlReader = XmlReader.Create(New StringReader(documentXml.OuterXml), settings)
                 While reader.Read()

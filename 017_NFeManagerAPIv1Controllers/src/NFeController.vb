@@ -118,9 +118,10 @@ Public Class NFeController
                 TRetEnviNFe.xMotivo = TRetConsReciNFe.xMotivo
                 TRetEnviNFe.cUF = TRetConsReciNFe.cUF
                 TRetEnviNFe.dhRecbto = TRetConsReciNFe.dhRecbto
-                ' Only the first protocol is kept. An empty protNFe array makes this line
-                ' throw.
-                TRetEnviNFe.Item = TRetConsReciNFe.protNFe(0)
+                ' Only the first protocol is kept, when the reply carries one.
+                If TRetConsReciNFe.protNFe IsNot Nothing AndAlso TRetConsReciNFe.protNFe.Length > 0 Then
+                    TRetEnviNFe.Item = TRetConsReciNFe.protNFe(0)
+                End If
 
 
                 ' In this branch respXML holds the rebuilt document, not the server's reply.

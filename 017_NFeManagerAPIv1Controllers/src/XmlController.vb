@@ -413,9 +413,9 @@ Public Class XmlController
     End Function
 
     'variaveis de controle da validação
-    Private Shared ValidacaoErros As List(Of String)
-    Private Shared ValidacaoRejeicao As String = ""
-    Private Shared ValidacaoItem As String = ""
+    <System.ThreadStatic> Private Shared ValidacaoErros As List(Of String)
+    <System.ThreadStatic> Private Shared ValidacaoRejeicao As String = ""
+    <System.ThreadStatic> Private Shared ValidacaoItem As String = ""
 
     ''' <summary>
     ''' Valida um XML utilizando o arquivo XSD
@@ -445,7 +445,9 @@ Public Class XmlController
             xmlSettings.ValidationFlags = System.Xml.Schema.XmlSchemaValidationFlags.AllowXmlAttributes
 
             'define qual o arquivo de schema usar para a validação
-            xmlSettings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", XmlReader.Create(FilePathXSD))
+            Using xsdReader As XmlReader = XmlReader.Create(FilePathXSD)
+                xmlSettings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", xsdReader)
+            End Using
 
             'lê o XML e valida de acordo com o arquivo de schema
             Using reader As XmlReader = XmlReader.Create(New StringReader(documentXml.OuterXml), xmlSettings)

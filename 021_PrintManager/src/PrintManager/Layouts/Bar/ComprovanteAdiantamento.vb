@@ -50,6 +50,7 @@ Public Class ComprovanteAdiantamento
             ' Doubling single quotes keeps a store name such as O'Bar valid inside the SQL
             ' literal. A seller with no Loja searches for an empty name.
             Dim mEmpresa As Empresa = GetControleEmpresa.BuscarByWhere($"Nome='{If(mVendedor.Loja, "").Replace("'", "''")}'").FirstOrDefault()
+            If mEmpresa IsNot Nothing Then
             AdicionarCabecalho(mEmpresa.RazaoSocial, mTamanhoFonte, FontStyle.Bold, TipoAlinhamento.PADRAO)
             AdicionarCabecalho($"{mEmpresa.Endereco} {mEmpresa.Bairro}-{mEmpresa.UF}", mTamanhoFonte, FontStyle.Bold, TipoAlinhamento.PADRAO)
             Dim mDocumento = "CNPJ:"
@@ -57,6 +58,7 @@ Public Class ComprovanteAdiantamento
                 mDocumento = "CPF\CNPJ:"
             End If
             AdicionarCabecalho($"{mDocumento}{mEmpresa.CNPJ}        IE:{mEmpresa.IE}", mTamanhoFonte, FontStyle.Bold, TipoAlinhamento.PADRAO)
+            End If
             ' This prints when the receipt is generated, not when the payment was made.
             AdicionarCabecalho($"Data/Hora {DateTime.Now}   ", mTamanhoFonte, FontStyle.Bold, TipoAlinhamento.PADRAO)
         End If
@@ -78,8 +80,8 @@ Public Class ComprovanteAdiantamento
         AdicionarLinha(mLinhaSeparadora, mTamanhoFonte, FontStyle.Regular, TipoAlinhamento.PADRAO)
         AdicionarLinha("", mTamanhoFonte, FontStyle.Regular, TipoAlinhamento.PADRAO)
         Dim strMensagem = $"Por meio deste comprovamos o adiantamento de pagamento do cliente {mAdiantamento.ClienteNome} no valor de {mAdiantamento.ValorPago.ToString("0.00")} na {mDescricaoAtendimento} de número {mAdiantamento.PedidoID}."
-        ' The message wraps at a fixed 40 characters, whatever width the constructor chose.
-        AdicionarDividirLinhas(strMensagem.ToUpper, 40, mTamanhoFonte, FontStyle.Regular, TipoAlinhamento.PADRAO)
+        ' The message wraps at 40 characters, or at the narrower width the constructor chose.
+        AdicionarDividirLinhas(strMensagem.ToUpper, Math.Min(40, mQuantidadeCaracteresImprimiveis), mTamanhoFonte, FontStyle.Regular, TipoAlinhamento.PADRAO)
 
         AdicionarLinha("", mTamanhoFonte, FontStyle.Regular, TipoAlinhamento.PADRAO)
         AdicionarLinha("FORMA                              VALOR", mTamanhoFonte, FontStyle.Regular, TipoAlinhamento.PADRAO)
@@ -136,10 +138,10 @@ Public Class ComprovanteAdiantamento
 
     Private Function GetControleMesa() As ControleMesa
         If mControleMesa Is Nothing Then
-            ' The connection string comes from BAR_TipoBanco and the bar location, while Servidor
-            ' is still set from ServidorTipo.
+            ' The connection string comes from BAR_TipoBanco and the bar location, and Servidor
+            ' is set from BAR_TipoBanco as well.
             mControleMesa = New ControleMesa(StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar))
-            mControleMesa.Servidor = MireriaConfig.ServidorTipo
+            mControleMesa.Servidor = MireriaConfig.BAR_TipoBanco
             mControleMesa.Local = TipoLocal.Bar
         End If
         Return mControleMesa

@@ -121,6 +121,7 @@ Namespace PrintManager.Layouts.Troca
                 Dim Vendedor As Vendedor = GetControleVendedor().BuscarById(mPedido.VendedorID)
                 Dim _Empresa = GetControleEmpresa().BuscarByField("Nome", Vendedor.Loja).FirstOrDefault
 
+                If _Empresa IsNot Nothing Then
                 With _Empresa
                     AdicionarCabecalho(CStr(Dep.Uteis.nz(.NomeFantasia, .RazaoSocial)), 7, FontStyle.Bold, PrintManager.Enums.TipoAlinhamento.PADRAO)
                     AdicionarCabecalho(String.Format("{0} {1}-{2}", .Endereco, .Bairro, .UF), 7, FontStyle.Bold, PrintManager.Enums.TipoAlinhamento.PADRAO)
@@ -132,6 +133,7 @@ Namespace PrintManager.Layouts.Troca
                     ' The timestamp is the moment the header is built, not the sale date.
                     AdicionarCabecalho(String.Format("Data/Hora {0}   ", DateTime.Now, .IE), 7, FontStyle.Bold, PrintManager.Enums.TipoAlinhamento.PADRAO)
                 End With
+                End If
             End If
 
             Return listaLinhasCabecalho

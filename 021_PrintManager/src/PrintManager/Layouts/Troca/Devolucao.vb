@@ -140,7 +140,7 @@ Public Class Devolucao
         ' When grid search is on and the item has a barcode, the barcode is printed regardless of
         ' Vendas_TipoPesquisa.
         If (MireriaConfig.Modulos_PesquisaNaGrade And Not String.IsNullOrEmpty(item.CodigoBarras)) Then
-            cod = "Cod. Barras: " & item.Mercadoria.CodigoBarra
+            cod = "Cod. Barras: " & item.CodigoBarras
         Else
             Dim tipoCodigo = MireriaConfig.Vendas_TipoPesquisa
             Select Case tipoCodigo

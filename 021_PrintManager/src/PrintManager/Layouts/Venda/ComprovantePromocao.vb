@@ -75,6 +75,7 @@ Namespace PrintManager.Layouts.Venda
                 ' Single quotes are doubled so the store name can sit inside the SQL string
                 ' literal. If Loja is Nothing, the filter becomes Nome=''.
                 Dim empresa = GetControleEmpresa.BuscarByWhere($"Nome='{vendedor.Loja?.Replace("'", "''")}'").FirstOrDefault
+                If empresa IsNot Nothing Then
                 AdicionarCabecalho(empresa.RazaoSocial, 10, FontStyle.Bold, TipoAlinhamento.PADRAO)
                 AdicionarCabecalho($"{empresa.Endereco} {empresa.Bairro}-{empresa.UF}", 10, FontStyle.Bold, TipoAlinhamento.PADRAO)
                 Dim CNPJCaption As String = "CNPJ:"
@@ -82,6 +83,7 @@ Namespace PrintManager.Layouts.Venda
                     CNPJCaption = "CPF\CNPJ:"
                 End If
                 AdicionarCabecalho($"{CNPJCaption}{empresa.CNPJ}        IE:{empresa.IE}", 10, FontStyle.Bold, TipoAlinhamento.PADRAO)
+                End If
                 ' DateTime.Now is formatted with the current culture's date and time pattern.
                 AdicionarCabecalho($"Data/Hora {DateTime.Now}   ", 10, FontStyle.Bold, TipoAlinhamento.PADRAO)
             End If
@@ -185,18 +187,18 @@ Namespace PrintManager.Layouts.Venda
 
 
         ''' <summary>
-        ''' Converte o texto pela codificação Windows-1251
+        ''' Converte o texto pela codificação Windows-1252
         ''' </summary>
         ''' <param name="str">texto para encoding</param>
-        ''' <returns>texto convertido pela codificação Windows-1251</returns>
+        ''' <returns>texto convertido pela codificação Windows-1252</returns>
         ''' <remarks></remarks>
         Private Function encode(str As String) As String
             If Not String.IsNullOrEmpty(str) Then
                 Dim Texto = str
-                Dim c1252 As Encoding = Encoding.GetEncoding("Windows-1251")
+                Dim c1252 As Encoding = Encoding.GetEncoding("Windows-1252")
                 Dim uni As Encoding = Encoding.Unicode
                 Dim bytes = uni.GetBytes(Texto)
-                ' A character that Windows-1251 cannot hold is replaced by the encoding's fallback
+                ' A character that Windows-1252 cannot hold is replaced by the encoding's fallback
                 ' character, so the printed text may differ from the input.
                 Dim c437bytes As Byte() = Encoding.Convert(uni, c1252, bytes)
                 Dim c437chars(c1252.GetCharCount(c437bytes, 0, c437bytes.Length) - 1) As Char

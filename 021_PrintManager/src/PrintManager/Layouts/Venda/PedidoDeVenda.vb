@@ -42,9 +42,10 @@ Namespace PrintManager.Layouts.Venda
             If MireriaConfig.PMImprimirCabecalho Then
                 Dim mVendedor = GetControleVendedor.BuscarById(mPedido.VendedorID)
                 ' The company is found by the vendor's store name, with single quotes doubled to
-                ' fit the SQL literal. A missing vendor or store gives Nome=''. mEmpresa is used
-                ' without a Nothing check, so a matching company must exist.
+                ' fit the SQL literal. A missing vendor or store gives Nome=''. Without a
+                ' matching company no header lines are added.
                 Dim mEmpresa = GetControleEmpresa.BuscarByWhere("Nome='" & mVendedor?.Loja?.Replace("'", "''") & "'").FirstOrDefault
+                If mEmpresa Is Nothing Then Return listaLinhasCabecalho
 
                 AdicionarCabecalho(mEmpresa.RazaoSocial, 10, FontStyle.Bold, TipoAlinhamento.PADRAO)
                 AdicionarCabecalho(mEmpresa.Endereco & " " & mEmpresa.Bairro & "-" & mEmpresa.UF, 10, FontStyle.Bold, TipoAlinhamento.PADRAO)
@@ -189,7 +190,7 @@ Namespace PrintManager.Layouts.Venda
                 mPedido.Vendedor = GetControleVendedor.BuscarById(mPedido.VendedorID)
             End If
 
-            ListaAtendentes.Add(mPedido.Vendedor?.Nome)
+            If mPedido.Vendedor IsNot Nothing Then ListaAtendentes.Add(mPedido.Vendedor.Nome)
 
             Dim atendentes As String
             Dim i = 1
@@ -227,6 +228,7 @@ Namespace PrintManager.Layouts.Venda
             Dim defFont As New Font("Courier New", TamanhoFonte)
             ' The font is always regular; the requested style travels separately in fmt.Estilo.
             Dim bold As New Font(defFont, FontStyle.Regular)
+            defFont.Dispose()
 
             l.Texto = encode(texto.ToString)
 
@@ -248,6 +250,7 @@ Namespace PrintManager.Layouts.Venda
 
             Dim defFont As New Font("Courier New", TamanhoFonte)
             Dim bold As New Font(defFont, FontStyle.Regular)
+            defFont.Dispose()
 
             fmt.Fonte = bold
             l.Formatacao = fmt
@@ -296,22 +299,22 @@ Namespace PrintManager.Layouts.Venda
 
                 Dim x = str
 
-                ' Round-trips the text through Windows-1251, so the returned string only holds
+                ' Round-trips the text through Windows-1252, so the returned string only holds
                 ' characters that code page can represent; anything it cannot map comes back
                 ' substituted. Nothing or empty text is returned as is.
-                Dim cp1251 As Encoding = Encoding.GetEncoding("Windows-1251")
+                Dim cp1252 As Encoding = Encoding.GetEncoding("Windows-1252")
                 Dim utf16 As Encoding = Encoding.Unicode
 
                 Dim utf16Bytes As Byte() = utf16.GetBytes(x)
-                Dim win1251Bytes As Byte() = Encoding.Convert(utf16, cp1251, utf16Bytes)
+                Dim win1252Bytes As Byte() = Encoding.Convert(utf16, cp1252, utf16Bytes)
 
-                Dim win1251Chars(cp1251.GetCharCount(win1251Bytes, 0, win1251Bytes.Length) - 1) As Char
+                Dim win1252Chars(cp1252.GetCharCount(win1252Bytes, 0, win1252Bytes.Length) - 1) As Char
 
-                cp1251.GetChars(win1251Bytes, 0, win1251Bytes.Length, win1251Chars, 0)
+                cp1252.GetChars(win1252Bytes, 0, win1252Bytes.Length, win1252Chars, 0)
 
-                Dim win1251String As String = New String(win1251Chars)
+                Dim win1252String As String = New String(win1252Chars)
 
-                Return win1251String
+                Return win1252String
 
             Else
                 Return str

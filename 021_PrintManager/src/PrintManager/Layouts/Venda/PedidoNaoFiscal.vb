@@ -55,11 +55,13 @@ Namespace PrintManager.Layouts.Venda
                 ' Single quotes in the store name are doubled so the name stays inside the SQL
                 ' string literal.
                 Dim empresa = controlEmp.BuscarByWhere($"Nome='{vendedor?.Loja?.Replace("'", "''")}'").FirstOrDefault()
+                If empresa IsNot Nothing Then
                 AdicionarCabecalho(empresa.RazaoSocial, TamanhoFonte:=7, Estilo:=FontStyle.Bold, Alinhamento:=TipoAlinhamento.CENTRALIZADO)
                 AdicionarCabecalho($"{empresa.Endereco},{empresa.Numero} - {empresa.Bairro}", TamanhoFonte:=7, Estilo:=FontStyle.Bold, Alinhamento:=TipoAlinhamento.CENTRALIZADO)
                 AdicionarCabecalho($"{empresa.CEP} - {empresa.Cidade} - {empresa.UF}", TamanhoFonte:=7, Estilo:=FontStyle.Bold, Alinhamento:=TipoAlinhamento.CENTRALIZADO)
                 AdicionarCabecalho($"CPF\CNPJ: {empresa.CNPJ}", TamanhoFonte:=7, Estilo:=FontStyle.Bold, Alinhamento:=TipoAlinhamento.CENTRALIZADO)
                 AdicionarCabecalho($"Telefone: {empresa.Fone}", TamanhoFonte:=7, Estilo:=FontStyle.Bold, Alinhamento:=TipoAlinhamento.CENTRALIZADO)
+                End If
             End If
 
             Return listaLinhasCabecalho
@@ -402,6 +404,7 @@ Namespace PrintManager.Layouts.Venda
                 ' Formatacao.Estilo.
                 Dim fonte As Font = New Font("Courier New", TamanhoFonte)
                 Dim fonteFormatada As Font = New Font(fonte, FontStyle.Regular)
+                fonte.Dispose()
                 linha.Texto = encode(texto.ToString)
                 Dim formatacao As New FormatacaoLinhaImpressao
                 formatacao.Estilo = Estilo
@@ -410,7 +413,7 @@ Namespace PrintManager.Layouts.Venda
 
                 linha.Alinhamento = Alinhamento
 
-                linha.Texto = x
+                linha.Texto = encode(x)
 
                 listaLinhas.Add(linha)
             Next
@@ -441,6 +444,7 @@ Namespace PrintManager.Layouts.Venda
                 formatacao.Estilo = Estilo
                 Dim fonte As Font = New Font("Courier New", TamanhoFonte)
                 Dim fonteFormatada As Font = New Font(fonte, FontStyle.Regular)
+                fonte.Dispose()
                 formatacao.Fonte = fonteFormatada
                 linha.Formatacao = formatacao
                 linha.Alinhamento = Alinhamento
@@ -586,13 +590,13 @@ Namespace PrintManager.Layouts.Venda
             End Try
         End Function
         ''' <summary>
-        ''' Round-trips the text through the Windows-1251 code page. Characters it cannot represent
+        ''' Round-trips the text through the Windows-1252 code page. Characters it cannot represent
         ''' are replaced by the encoder's fallback. Nothing and empty strings are returned
         ''' unchanged.
         ''' </summary>
         Private Function encode(ByVal str As String) As String
             If Not String.IsNullOrEmpty(str) Then
-                Dim enco = System.Text.Encoding.GetEncoding("Windows-1251")
+                Dim enco = System.Text.Encoding.GetEncoding("Windows-1252")
                 Dim unicode As Text.Encoding = Text.Encoding.Unicode
                 Dim unicodeBytes = unicode.GetBytes(str)
 

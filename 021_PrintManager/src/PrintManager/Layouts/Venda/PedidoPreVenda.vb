@@ -54,10 +54,11 @@ Namespace PrintManager.Layouts.Venda
             End If
 
             ' The store is matched by name against the seller's Loja, with apostrophes doubled for
-            ' the SQL literal. The lines below read Empresa directly, so a matching store row is
-            ' expected.
+            ' the SQL literal. When no store row matches, the header list comes back without these
+            ' lines.
             Dim Work = GetControleEmpresa().BuscarByWhere($"Nome='{vendedorLogado?.Loja?.Replace("'", "''")}'").FirstOrDefault
             Dim Empresa As Empresa = Work
+            If IsNothing(Empresa) Then Return listaLinhasCabecalho
 
             AdicionarCabecalho(Empresa.RazaoSocial, TamanhoFonteDefault, FontStyle.Bold, TipoAlinhamento.CENTRALIZADO)
             AdicionarCabecalho($"{Empresa.Endereco},{Empresa.Numero} - {Empresa.Bairro}", TamanhoFonteDefault, FontStyle.Bold, TipoAlinhamento.CENTRALIZADO)
@@ -448,6 +449,7 @@ Namespace PrintManager.Layouts.Venda
                 Dim novaLinha As New LinhaImpressao
                 Dim mFontDefault = New Font("Courier New", TamanhoFonte)
                 Dim mFontEstilo = New Font(mFontDefault, FontStyle.Regular)
+                mFontDefault.Dispose()
 
                 novaLinha.Texto = encode(texto.ToString)
 
@@ -481,6 +483,7 @@ Namespace PrintManager.Layouts.Venda
                 FormFonte.Estilo = Estilo
                 Dim mFontDefault = New Font("Courier New", TamanhoFonte)
                 Dim mFontEstilo = New Font(mFontDefault, FontStyle.Regular)
+                mFontDefault.Dispose()
                 FormFonte.Fonte = mFontEstilo
                 novaLinha.Formatacao = FormFonte
                 novaLinha.Alinhamento = Alinhamento
@@ -648,14 +651,14 @@ Namespace PrintManager.Layouts.Venda
         End Function
 
         ''' <summary>
-        ''' Round-trips the text through Windows-1251. Characters it cannot represent come back as
+        ''' Round-trips the text through Windows-1252. Characters it cannot represent come back as
         ''' '?' under the default replacement fallback. Null or empty input is returned unchanged.
         ''' </summary>
         Private Function encode(str As String) As String
 
             If Not String.IsNullOrEmpty(str) Then
                 Dim strIn As String = str
-                Dim enDe As Encoding = Encoding.GetEncoding("Windows-1251")
+                Dim enDe As Encoding = Encoding.GetEncoding("Windows-1252")
                 Dim enUn As Encoding = Encoding.Unicode
                 Dim B As Byte() = enUn.GetBytes(strIn)
                 Dim C As Byte() = Encoding.Convert(enUn, enDe, B)

@@ -109,7 +109,13 @@ Public Class Daruma
             linhas.Add(linha)
         Next
 
-        Imprimir(linhas, ImprimirLogo)
+        Try
+            Imprimir(linhas, ImprimirLogo)
+        Finally
+            For Each l As LinhaImpressao In linhas
+                l.Formatacao.Fonte.Dispose()
+            Next
+        End Try
 
     End Sub
 
@@ -151,13 +157,16 @@ Public Class Daruma
 
             If iLinha.Imagem IsNot Nothing Then
                 Dim caminho As String = $"{System.IO.Directory.GetCurrentDirectory()}\tmp.bmp"
-                Dim tmp As Bitmap = New Bitmap(iLinha.Imagem)
-                Dim rect As Rectangle = New Rectangle(0, 0, tmp.Width, tmp.Height)
-                ' The image is cloned to 1 bit per pixel so the saved BMP is monochrome. Every
-                ' image reuses the same tmp.bmp in the current directory and overwrites it.
-                tmp = tmp.Clone(rect, PixelFormat.Format1bppIndexed)
-                tmp.Save(caminho, ImageFormat.Bmp)
+                Using tmp As Bitmap = New Bitmap(iLinha.Imagem)
+                    Dim rect As Rectangle = New Rectangle(0, 0, tmp.Width, tmp.Height)
+                    ' The image is cloned to 1 bit per pixel so the saved BMP is monochrome. Every
+                    ' image reuses the same tmp.bmp in the current directory and overwrites it.
+                    Using mono As Bitmap = tmp.Clone(rect, PixelFormat.Format1bppIndexed)
+                        mono.Save(caminho, ImageFormat.Bmp)
+                    End Using
+                End Using
                 retorno = iImprimirBMP_DUAL_DarumaFramework(caminho)
+                Me.TratarRetorno(retorno)
             End If
 
             ' A Nothing QRCode compares equal to String.Empty here, so it is skipped. The QR tag

@@ -121,6 +121,7 @@ Public Class Epson
                 Dim mTextoImpressao As New System.Text.StringBuilder
 
 
+                ret = ConfiguraTaxaSerial(If(String.IsNullOrEmpty(Me.PortaVelocidade), "115200", Me.PortaVelocidade))
                 ' A value longer than two characters is used as the port name as it is. Anything
                 ' shorter is taken as a COM number, so "3" opens "COM3".
                 If Me.PortaIP.Length > 2 Then
@@ -128,7 +129,6 @@ Public Class Epson
                 Else
                     ret = IniciaPorta($"COM{Me.PortaIP}")
                 End If
-                ret = ConfiguraTaxaSerial(115200)
                 ret = ComandoTX(Chr(27) & Chr(45) & Chr(49), Len(Chr(27) & Chr(45) & Chr(49)))
 
                 ' The logo tag is added only when a logo is configured and the caller asks for it.
@@ -232,6 +232,7 @@ Public Class Epson
                 FechaPorta()
 
             Catch ex As Exception
+                FechaPorta()
                 Throw ex
             End Try
         End SyncLock
@@ -308,10 +309,11 @@ Public Class Epson
         ' The image is written to a fixed tmp.bmp in the current directory, overwriting any
         ' earlier one. Its width and height are passed as dwX and dwY.
         Dim mDiretorio = $"{IO.Directory.GetCurrentDirectory()}\tmp.bmp"
-        Dim mBitMap = New Bitmap(mImagem)
-        mBitMap.Save(mDiretorio, System.Drawing.Imaging.ImageFormat.Bmp)
+        Using mBitMap = New Bitmap(mImagem)
+            mBitMap.Save(mDiretorio, System.Drawing.Imaging.ImageFormat.Bmp)
 
-        ret = ImprimeBmpEspecial(mDiretorio, mBitMap.Size.Width, mBitMap.Size.Height, 0)
+            ret = ImprimeBmpEspecial(mDiretorio, mBitMap.Size.Width, mBitMap.Size.Height, 0)
+        End Using
     End Sub
     ''' <summary>
     ''' Names that match no entry fall back to 0, the same value as the first entry.

@@ -176,11 +176,11 @@ Public Class ImpressaoTests
         Dim linhas As New List(Of LinhaImpressao) From {
             New LinhaImpressao With {.Texto = "TESTE", .Formatacao = New FormatacaoLinhaImpressao With {.Fonte = New Drawing.Font("Tahoma", 10)}}}
 
-        ' Generic serial printer: the port can't be opened, the job is dropped without an error.
+        ' Generic serial printer: the port can't be opened, the job ends with an error.
         Impressora(PMDLLFabricante.GENERICA, "COM45")
         Dim generica As New Impressao(TipoImpressao.Ticket)
         Assert.False(generica.TestarConexao())
-        generica.Imprimir(linhas)
+        Assert.Contains("COM45", Assert.Throws(Of ErroNaImpressaoException)(Sub() generica.Imprimir(linhas)).Message)
 
         ' Epson library: the text can't be sent, the library answers 0.
         Impressora(PMDLLFabricante.EPSON, "COM45")

@@ -19,6 +19,7 @@ Namespace PrintManager.Modelos
 #Region "Atributos"
         Private ret As Integer
         Dim portaSerial As IO.Ports.SerialPort
+        Private ReadOnly bloqueioImpressao As New Object
 #End Region
 
         Public Event ImpressaoFinalizada As IImpressora.ImpressaoFinalizadaEventHandler Implements IImpressora.ImpressaoFinalizada
@@ -106,6 +107,7 @@ Namespace PrintManager.Modelos
             Try
                 Dim ptr = Marshal.AllocCoTaskMem(arrayBuffer.Length)
                 Marshal.Copy(arrayBuffer, 0, ptr, arrayBuffer.Length)
+                Marshal.FreeCoTaskMem(ptr)
                 portaSerial.Write(arrayBuffer, 0, arrayBuffer.Length)
                 Return 1
             Catch ex As Exception
@@ -129,9 +131,9 @@ Namespace PrintManager.Modelos
 
 
         Public Sub AcionarGaveta() Implements IImpressora.AcionarGaveta
-            ' Always prefixes COM, unlike Imprimir, which uses names longer than two characters as
-            ' given.
-            ret = IniciaPorta(String.Format("COM{0}", PortaIP))
+            ' Like Imprimir, uses names longer than two characters as given and prefixes COM
+            ' otherwise.
+            ret = IniciaPorta(If(PortaIP.Length > 2, PortaIP, String.Format("COM{0}", PortaIP)))
 
             ' ESC p on pin 0, with pulse on and off times of 10 units each.
             Dim pAbreGaveta = New Integer() {27, 112, &H0, 10, 10}
@@ -296,7 +298,8 @@ Namespace PrintManager.Modelos
         Public Sub Imprimir(Documento As List(Of LinhaImpressao), Cabecalho As List(Of LinhaCabecalho), Optional ImprimirLogo As Boolean = False, Optional QuantidadeCaracteresImprimiveis As Integer = 54) Implements IImpressora.Imprimir
 
             Try
-                SyncLock New Object
+                SyncLock bloqueioImpressao
+                    If ImprimirLogo AndAlso MireriaConfig.PMLogo <> String.Empty Then ImprimirLogoMarca()
                     Dim sb As New StringBuilder()
 
                     ' Values longer than two characters are used as a full port name; "3" becomes
@@ -307,10 +310,9 @@ Namespace PrintManager.Modelos
                         ret = IniciaPorta(String.Format("COM{0}", PortaIP))
                     End If
 
-                    ' A port that cannot be opened ends the call without an exception or a
-                    ' message.
+                    ' A port that cannot be opened ends the call with an ErroNaImpressaoException.
                     If ret = 0 Then
-                        Exit Sub
+                        Throw New Global.PrintManager.Excecao.ErroNaImpressaoException($"Não foi possível abrir a porta {PortaIP} da impressora.")
                     End If
 
 
@@ -376,7 +378,7 @@ Namespace PrintManager.Modelos
                     Next
 
 
-                    ComandoTX(sb.ToString(), 1)
+                    ComandoTX(sb.ToString())
 
                     ' GS V 65 feeds the paper by 11 units and then cuts.
                     Dim CMD_Corta As String = Chr(29) & "VA" & Chr(11)
@@ -410,7 +412,7 @@ Namespace PrintManager.Modelos
 
             ' This goes to the overload without a header, so every line is left-aligned and uses
             ' only the font size.
-            Imprimir(linhas, False)
+            Imprimir(linhas, ImprimirLogo)
         End Sub
 
         Private Sub ImprimirImagem(mImagem As Image)
@@ -418,8 +420,9 @@ Namespace PrintManager.Modelos
             ' Saves the image as tmp.bmp in the current directory, replacing any earlier file.
             ' Nothing is sent to the printer here.
             caminhoImagem = String.Format("{0}\tmp.bmp", IO.Directory.GetCurrentDirectory)
-            Dim imagem = New Bitmap(mImagem)
-            imagem.Save(caminhoImagem, ImageFormat.Bmp)
+            Using imagem = New Bitmap(mImagem)
+                imagem.Save(caminhoImagem, ImageFormat.Bmp)
+            End Using
         End Sub
 
 
@@ -490,7 +493,7 @@ Namespace PrintManager.Modelos
         Public Sub ImprimirLogoMarca() Implements IImpressora.ImprimirLogoMarca
             ' The result is not checked, so the command is still attempted when the port failed to
             ' open. ComandoTX then returns 0.
-            ret = IniciaPorta(String.Format("COM{0}", PortaIP))
+            ret = IniciaPorta(If(PortaIP.Length > 2, PortaIP, String.Format("COM{0}", PortaIP)))
 
             Dim pImprimiLogomarca = New Integer() {28, 112, &H0, 0}
             ComandoTX(intTobyte(pImprimiLogomarca))

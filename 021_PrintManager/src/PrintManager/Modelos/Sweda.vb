@@ -16,6 +16,7 @@ Namespace PrintManager.Modelos
 
         Dim ret As Integer
         Private portaSerial As SerialPort
+        Private ReadOnly bloqueioImpressao As New Object
 
         Public Sub TratarRetorno(iRetorno As Integer)
 
@@ -132,9 +133,13 @@ Namespace PrintManager.Modelos
 
         Public Sub AcionarGaveta() Implements IImpressora.AcionarGaveta
 
-            ' This always prefixes COM, so PortaIP must hold only the port number here. A failed
+            ' PortaIP is read as in Imprimir, either a full port name or a port number. A failed
             ' open is not checked, and the write that follows returns 0.
-            ret = IniciaPorta(String.Format("COM{0}", PortaIP))
+            If Len(PortaIP) > 2 Then
+                ret = IniciaPorta($"{PortaIP}")
+            Else
+                ret = IniciaPorta(String.Format("COM{0}", PortaIP))
+            End If
 
             Dim pulse() As Integer = {&H1B, &H70, &H0, &HA, &HA}
 
@@ -149,8 +154,9 @@ Namespace PrintManager.Modelos
         End Sub
 
         Public Sub Imprimir(Documento As List(Of LinhaImpressao), Cabecalho As List(Of LinhaCabecalho), Optional ImprimirLogo As Boolean = False, Optional QuantidadeCaracteresImprimiveis As Integer = 54) Implements IImpressora.Imprimir
-            SyncLock New Object
+            SyncLock bloqueioImpressao
                 Try
+                    If ImprimirLogo AndAlso MireriaConfig.PMLogo <> String.Empty Then ImprimirLogoMarca()
 
                     Dim bufferCompartilhado As New StringBuilder
 
@@ -163,9 +169,8 @@ Namespace PrintManager.Modelos
                         ret = IniciaPorta(String.Format("COM{0}", PortaIP))
                     End If
 
-                    ' If the port cannot be opened, the job is dropped without an exception and
-                    ' nothing is sent.
-                    If ret = 0 Then Exit Sub
+                    ' If the port cannot be opened, nothing is sent and an exception is raised.
+                    If ret = 0 Then Throw New Global.PrintManager.Excecao.ErroNaImpressaoException(String.Format("Não foi possível abrir a porta {0}", PortaIP))
 
                     Dim iInicia() As Integer = {&H1B, &H33, &H1}
                     ComandoTX(intTobyte(iInicia))
@@ -189,6 +194,7 @@ Namespace PrintManager.Modelos
                         bufferCompartilhado.AppendLine(TextoLinha)
 
                         If Linha.Imagem IsNot Nothing Then
+                            ComandoTX(bufferCompartilhado.ToString())
                             bufferCompartilhado = New StringBuilder
                             ImprimirImagem(Linha.Imagem)
                         End If
@@ -208,9 +214,9 @@ Namespace PrintManager.Modelos
                     Next
 
 
-                    ' The tam argument is ignored. This overload writes through the port's own
-                    ' Encoding, not code page 860 as the single-argument overload does.
-                    ComandoTX(bufferCompartilhado.ToString(), 1)
+                    ' The remaining text goes out as code page 860, like the text sent before a
+                    ' QR code.
+                    ComandoTX(bufferCompartilhado.ToString())
 
                     Dim buffer As String
 
@@ -345,7 +351,7 @@ Namespace PrintManager.Modelos
                 LinhasImpressao.Add(InfoLinha)
 
             Next
-            Imprimir(LinhasImpressao, False)
+            Imprimir(LinhasImpressao, ImprimirLogo)
 
         End Sub
 
@@ -355,8 +361,9 @@ Namespace PrintManager.Modelos
             ' Every call overwrites tmp.bmp in the current working directory.
             Dim mArquivo As String = String.Format("{0}\tmp.bmp", Directory.GetCurrentDirectory)
 
-            Dim novaImagem As New Bitmap(mImagem)
-            novaImagem.Save(mArquivo, ImageFormat.Bmp)
+            Using novaImagem As New Bitmap(mImagem)
+                novaImagem.Save(mArquivo, ImageFormat.Bmp)
+            End Using
 
         End Sub
 
@@ -421,8 +428,12 @@ Namespace PrintManager.Modelos
 
         Public Sub ImprimirLogoMarca() Implements IImpressora.ImprimirLogoMarca
 
-            ' Like AcionarGaveta, this expects PortaIP to be a bare port number.
-            ret = IniciaPorta(String.Format("COM{0}", PortaIP))
+            ' Like AcionarGaveta, this accepts PortaIP as a full port name or a port number.
+            If Len(PortaIP) > 2 Then
+                ret = IniciaPorta($"{PortaIP}")
+            Else
+                ret = IniciaPorta(String.Format("COM{0}", PortaIP))
+            End If
 
             Dim iLogo3() As Integer = {&H1C, &H70, &H0, &H0}
             ComandoTX(intTobyte(iLogo3))

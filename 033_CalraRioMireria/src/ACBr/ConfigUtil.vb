@@ -80,7 +80,7 @@ Public Class ConfigUtil
         ' added, but the file is still rewritten.
         If secaoEncontrada AndAlso Not linhaAtualizada Then
             ' Adiciona o parâmetro na seção encontrada
-            linhas.Insert(linhas.IndexOf("[" & section & "]") + 1, "PortaPinpad=" & porta)
+            linhas.Insert(linhas.FindIndex(Function(l) l.Trim().Equals("[" & section & "]")) + 1, "PortaPinpad=" & porta)
         End If
 
         'salvar as alterações no arquivo INI

@@ -39,8 +39,12 @@ Public Class AtualizacaoPromocoesWorker
             ' The cycle is skipped while frmPrincipal's registration update thread is alive, so
             ' the two updates never overlap.
             If VerificarAtualizacaoEmExecucao() = False Then
-                DB.Util.CacheUtil.CadastrarNovasMercadorias()
-                DB.Util.CacheUtil.AtualizarConverterPromocoes()
+                Try
+                    DB.Util.CacheUtil.CadastrarNovasMercadorias()
+                    DB.Util.CacheUtil.AtualizarConverterPromocoes()
+                Catch ex As Exception
+                    LogException.Main(ex)
+                End Try
             End If
         End While
     End Sub

@@ -116,13 +116,15 @@ Namespace Bar.Fechamento.Web
                                     If Not String.IsNullOrEmpty(aux.CodigoAutorizacao) Then
                                         ' The balance is reduced and the payment recorded only
                                         ' after confirmation succeeds. A failed confirmation
-                                        ' records nothing.
+                                        ' records nothing and is undone.
                                         If Confirmar(aux) Then
                                             ' Each conversion builds a new TransacaoTD, so the
                                             ' list and the payment hold separate copies.
                                             mListaTransacoes.Add(TransacaoToTransacaoTD(aux))
                                             mValoraPagar -= valor
                                             mPedidoFinalizar.Pagamentos.Add(GerarPagamentoCartao(TransacaoToTransacaoTD(aux)))
+                                        ElseIf Not NaoConfirmar(aux) Then
+                                            Throw New Exception("Não foi possível des-confirmar a transação, favor fazer isso no gerenciador")
                                         End If
                                     Else
                                         If Not NaoConfirmar(aux) Then
@@ -269,12 +271,13 @@ Namespace Bar.Fechamento.Web
         Public Function SolicitarTeclaDisplay(mDispositivo As Integer, mMensagem As String, mTecla As Integer, mTimeoutSegundos As Integer) As Boolean
             Dim Ret As Integer
             If mDispositivo < 0 Then
-                Dim frmSelecionarDispositivo As New frmSelecionarDispositivo(Me, GetListaTerminais())
+                Using frmSelecionarDispositivo As New frmSelecionarDispositivo(Me, GetListaTerminais())
                 If frmSelecionarDispositivo.ShowDialog = DialogResult.OK Then
                     mDispositivo = frmSelecionarDispositivo.IDTerminalSelecionado.terminalId
                 Else
                     Throw New Exception("CANCELADO")
                 End If
+                End Using
             End If
 
             MostrarMensagemDisplay(mDispositivo, mMensagem)

@@ -67,16 +67,16 @@ Namespace Bar.Fechamento.WebComandos
                                         Task.Factory.StartNew(Sub() Me.RotinaImpressao(comando))
 
                                     Case ComandoTipo.mesa_conta
-                                        Task.Factory.StartNew(Sub() Me.RotinaMesaFechamento(comando))
+                                        Task.Factory.StartNew(Sub() Me.ExecutarRotina(comando, AddressOf Me.RotinaMesaFechamento))
 
                                     Case ComandoTipo.mesa_conta_parcial
-                                        Task.Factory.StartNew(Sub() Me.RotinaMesaContaParcial(comando))
+                                        Task.Factory.StartNew(Sub() Me.ExecutarRotina(comando, AddressOf Me.RotinaMesaContaParcial))
 
                                     Case ComandoTipo.mesa_fechamento
-                                        Task.Factory.StartNew(Sub() Me.RotinaMesaFechamento(comando))
+                                        Task.Factory.StartNew(Sub() Me.ExecutarRotina(comando, AddressOf Me.RotinaMesaFechamento))
 
                                     Case ComandoTipo.mesa_salvar_pagamento
-                                        Task.Factory.StartNew(Sub() Me.RotinaMesaSalvarPagamento(comando))
+                                        Task.Factory.StartNew(Sub() Me.ExecutarRotina(comando, AddressOf Me.RotinaMesaSalvarPagamento))
 
                                     Case ComandoTipo.mesa_solicitar_pagamento
                                         Task.Factory.StartNew(Sub() Me.RotinaMesaSolicitarPagamento(comando))
@@ -97,6 +97,17 @@ Namespace Bar.Fechamento.WebComandos
                     Thread.Sleep(1000)
                 End While
             End If
+        End Sub
+
+        Private Sub ExecutarRotina(comando As Comando, rotina As Action(Of Comando))
+            Try
+                rotina(comando)
+            Catch ex As Exception
+                ' Alerta cliente da falha na comuniacao
+                EnviarMensagem(comando.dispositivo_origem, ex.Message, "Aviso", TempoMensagem, ComandoMensagemTipo.erro)
+                SetComandoConcluido(comando)
+                LogException.Main(ex, , True)
+            End Try
         End Sub
 
         Private Sub RotinaMesaSolicitarPagamento(comando As Comando)
@@ -391,7 +402,11 @@ Namespace Bar.Fechamento.WebComandos
 
         Private Function EmitirNFCe(ByRef pedido As Pedido, ByRef mesa As Modelo.Mesa, comando As Comando) As Boolean
             'Efetua algumas validações e ajustes
-            ValidarTotaisEmissaoNFCe(pedido, comando)
+            Try
+                ValidarTotaisEmissaoNFCe(pedido, comando)
+            Catch ex As InvalidOperationException
+                Return False
+            End Try
 
             AtualizarPagamentos(pedido)
 
@@ -576,6 +591,7 @@ Namespace Bar.Fechamento.WebComandos
             If valorTroco > valorDinheiro Then
                 'Exibe a msg do erro
                 EnviarMensagem(comando.dispositivo_origem, $"Não e permitido {ControlChars.Cr}troco para pagamentos{ControlChars.Cr}em cartao de credito.{ControlChars.Cr}Corrija as formas de{ControlChars.Cr}pagamento no caixa.{ControlChars.Cr}Aperte qualquer{ControlChars.Cr}tecla para continuar.", "Aviso", TempoMensagem, ComandoMensagemTipo.erro)
+                Throw New InvalidOperationException("Troco maior que o valor pago em dinheiro.")
             Else
                 If valorTroco > 0 Then
                     mPedido.Troco += valorTroco

@@ -160,9 +160,9 @@ Namespace Bar.Util
                     If mItemExistente.pedido_sequencia > 0 Then numeroPedido = mItemExistente.pedido_sequencia
                 End If
                 item.pedido_sequencia = numeroPedido
-                ' The stored last number is always set to the item's number, including a reused
-                ' one.
-                config.pedido_sequencia_ultimo_numero = item.pedido_sequencia
+                ' The stored last number is raised to the item's number and never lowered by a
+                ' reused one.
+                If item.pedido_sequencia > config.pedido_sequencia_ultimo_numero Then config.pedido_sequencia_ultimo_numero = item.pedido_sequencia
                 controleConfig.Atualizar(config)
             End If
 
@@ -214,16 +214,6 @@ Namespace Bar.Util
 
                     If Configuracao.MireriaConfig.BAR_TaNoMenuAceiteAutomatico Then
 
-                        'Marca todos itens como visualizados
-                        For Each item In mNotificacoes
-
-                            ' Items are confirmed before printing. The next check filters on
-                            ' unconfirmed items, so a failed print is not retried there.
-                            item.lancamento_confirmado = True
-                            GetControleMesaItem().Atualizar(item)
-
-                        Next
-
                         'imprime os itens
                         If Not Configuracao.MireriaConfig.BAR_GerenciadorImpressao Then
                             ' Items already printed are skipped by the DataHoraImpressao filter
@@ -234,6 +224,19 @@ Namespace Bar.Util
 
                             Next
                         End If
+
+                        'Marca todos itens como visualizados
+                        For Each item In mNotificacoes
+
+                            ' Items are confirmed after printing, each read again so that what the
+                            ' print saved (Impresso) stays. The next check filters on unconfirmed
+                            ' items, so a failed print is retried there.
+                            Dim mItem = GetControleMesaItem().BuscarById(item.ID)
+                            If mItem Is Nothing Then Continue For
+                            mItem.lancamento_confirmado = True
+                            GetControleMesaItem().Atualizar(mItem)
+
+                        Next
 
                     Else
                         ' One notice for a set of new orders: items already told of are not told again.

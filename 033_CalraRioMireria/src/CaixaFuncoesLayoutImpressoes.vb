@@ -154,8 +154,9 @@ Public Class CaixaFuncoesLayoutImpressoes
             AdicionarLinha("VENDAS - CANCELADAS", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado, True)
             AdicionarLinhaSeparador(" ")
             For Each itemAudit As Audit In auditoriaCancelamento
-                Dim produtos As List(Of AuditAdditionalProduto) = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).produtos
-                Dim nfceSerie As String = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).nfce_serie
+                Dim adicionalAudit As AuditAdditionalWrapper = If(itemAudit.additional Is Nothing, Nothing, JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()))
+                Dim produtos As List(Of AuditAdditionalProduto) = If(adicionalAudit?.produtos, New List(Of AuditAdditionalProduto))
+                Dim nfceSerie As String = adicionalAudit?.nfce_serie
 
                 ' The total is recomputed from the listed products as price times quantity: 2 ×
                 ' 12,50 gives 25,00.
@@ -203,19 +204,18 @@ Public Class CaixaFuncoesLayoutImpressoes
                 ' Entries without additional data are skipped, but the heading is already printed
                 ' and True is still returned.
                 If itemAudit.additional IsNot Nothing Then
-                    Dim produtos As List(Of AuditAdditionalProduto) = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).produtos
+                    Dim produtos As List(Of AuditAdditionalProduto) = If(JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).produtos, New List(Of AuditAdditionalProduto))
                     Dim mesaId As String = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).mesa_id
                     Dim comanda_id As String = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).comanda_id
                     For Each prod As AuditAdditionalProduto In produtos
                         AdicionarLinha($"PROD:    {prod.nome}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
                         AdicionarLinha($"QTDE:    {prod.quantidade}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
-                        ' The label for both ids follows the search setting.
-                        Dim strPesquisa As String = CType(IIf(MireriaConfig.Vendas_PesquisarPorComanda, "COMANDA", "MESA"), String)
+                        ' Each id is printed under its own label.
                         If Not String.IsNullOrEmpty(comanda_id) Then
-                            AdicionarLinha($"{strPesquisa}: {comanda_id}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
+                            AdicionarLinha($"COMANDA: {comanda_id}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
                         End If
                         If Not String.IsNullOrEmpty(mesaId) Then
-                            AdicionarLinha($"{strPesquisa}: {mesaId}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
+                            AdicionarLinha($"MESA: {mesaId}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
                         End If
 
                         AdicionarLinha($"JUST:    {itemAudit.justification}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
@@ -507,6 +507,7 @@ Public Class CaixaFuncoesLayoutImpressoes
         Dim linhass As New LinhaCabecalho
         Dim fonte As New Font("Courier New", tamanhoFonte)
         Dim fonteComEstilo As New Font(fonte, FontStyle.Regular)
+        fonte.Dispose()
 
         linhass.Texto = Encode(AlinhaTexto(texto, alinhamento))
         Dim formato As New FormatacaoLinhaImpressao()
@@ -527,6 +528,7 @@ Public Class CaixaFuncoesLayoutImpressoes
         Dim linhass As New LinhaImpressao
         Dim fonte As New Font("Courier New", tamanhoFonte)
         Dim fonteComEstilo As New Font(fonte, FontStyle.Regular)
+        fonte.Dispose()
 
         linhass.Texto = Encode(AlinhaTexto(texto, alinhamento))
         Dim formato As New FormatacaoLinhaImpressao()
@@ -540,7 +542,7 @@ Public Class CaixaFuncoesLayoutImpressoes
 
     End Sub
     ''' <summary>
-    ''' Round-trips the text through the Windows-1251 code page. Characters that page cannot hold
+    ''' Round-trips the text through the Windows-1252 code page. Characters that page cannot hold
     ''' are replaced by its fallback, so the result may differ from the input. Empty or Nothing is
     ''' returned unchanged.
     ''' </summary>
@@ -548,11 +550,11 @@ Public Class CaixaFuncoesLayoutImpressoes
         If Not String.IsNullOrEmpty(str) Then
 
             Dim input As String = str
-            Dim w1251 As Encoding = Encoding.GetEncoding("Windows-1251")
+            Dim w1252 As Encoding = Encoding.GetEncoding("Windows-1252")
             Dim codificacaoUnicode As Encoding = Encoding.Unicode
-            Dim bytesConvertidos As Byte() = Encoding.Convert(codificacaoUnicode, w1251, codificacaoUnicode.GetBytes(input))
-            Dim chars As Char() = New Char(w1251.GetCharCount(bytesConvertidos, 0, bytesConvertidos.Length) - 1) {}
-            w1251.GetChars(bytesConvertidos, 0, bytesConvertidos.Length, chars, 0)
+            Dim bytesConvertidos As Byte() = Encoding.Convert(codificacaoUnicode, w1252, codificacaoUnicode.GetBytes(input))
+            Dim chars As Char() = New Char(w1252.GetCharCount(bytesConvertidos, 0, bytesConvertidos.Length) - 1) {}
+            w1252.GetChars(bytesConvertidos, 0, bytesConvertidos.Length, chars, 0)
             Dim output As String = New String(chars)
             Return output
 
@@ -696,7 +698,7 @@ Public Class CaixaFuncoesLayoutImpressoes
         ' takes 5 and leaves 43 for the value.
         Dim quantColunasPorDivisao As Integer = CInt(QtdCol / 2)
         textoEsquerdo = Left(textoEsquerdo, quantColunasPorDivisao)
-        textoDireito = Left(textoDireito, quantColunasPorDivisao + (quantColunasPorDivisao - textoEsquerdo.Length))
+        textoDireito = Left(textoDireito, QtdCol - textoEsquerdo.Length)
 
         Dim espacosATerminar As Integer = QtdCol - (textoEsquerdo.Length + textoDireito.Length)
         Dim linha As String = $"{textoEsquerdo}{textoDireito}"

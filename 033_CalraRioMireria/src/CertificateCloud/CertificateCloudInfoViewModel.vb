@@ -16,9 +16,9 @@ Public Class CertificateCloudInfoController
             certConfig.EmpresaConfigurations.CNPJ = mEmpresa.CNPJ
             certConfig.EmpresaConfigurations.NomeEmpresa = mEmpresa.NomeFantasia
 
-            ' A configured value that doesn't parse as a date throws here, which sends the call
-            ' straight to the stored-file fallback.
-            Dim CertificateCloudValidaty As DateTime = DateTime.Parse(CStr(Global.Mireria.Configuracao.MireriaConfig.NFCe_X509CertificadoValidade))
+            ' A configured value that doesn't parse as a date leaves the default value.
+            Dim CertificateCloudValidaty As DateTime
+            DateTime.TryParse(CStr(Global.Mireria.Configuracao.MireriaConfig.NFCe_X509CertificadoValidade), CertificateCloudValidaty)
 
             ' GetCertInfo may itself use the stored file when the download throws, so this result
             ' isn't always from the cloud.
@@ -37,10 +37,11 @@ Public Class CertificateCloudInfoController
 
             Dim cert As Security.Cryptography.X509Certificates.X509Certificate2
             cert = GetCertificateCurrent(mInfo.CertificadoArquivoBase64, mInfo.CertificadoSenha)
-            ' A file that won't load (bad Base64 or wrong password) clears the Base64, but mInfo
-            ' is still returned, so the stored-file fallback is not tried.
+            ' A file that won't load (bad Base64 or wrong password) clears the Base64 and throws,
+            ' so the stored-file fallback is tried.
             If IsNothing(cert) Then
                 mInfo.CertificadoArquivoBase64 = Nothing
+                Throw New Exception("Não foi possível carregar o certificado da nuvem.")
             End If
             mInfo.CertificadoX509 = cert
             If Not IsNothing(cert) Then
@@ -112,6 +113,7 @@ Public Class CertificateCloudInfoController
                 If Not IsNothing(cert) Then
                     cloudCert.CreatedDate = CDate(cert.GetEffectiveDateString)
                     cloudCert.ValidityDate = CDate(cert.GetExpirationDateString)
+                    cert.Reset()
                 End If
             End If
             ' Identity fields and password come from mEmpresa, not from the file.
@@ -140,6 +142,7 @@ Public Class CertificateCloudInfoController
                     If Not IsNothing(cert) Then
                         cloudCert.CreatedDate = CDate(cert.GetEffectiveDateString)
                         cloudCert.ValidityDate = CDate(cert.GetExpirationDateString)
+                        cert.Reset()
                     End If
                 End If
                 cloudCert.CNPJ = mEmpresa.CNPJ

@@ -388,6 +388,9 @@ Public Class CacheUtil
             If found Then
                 Dim vMercadoria As Mercadoria = ControleFactory(Of Mercadoria).GetLocal.BuscarById(promocao.MercadoriaID)
                 If vMercadoria IsNot Nothing Then
+                    ' Loading shifted the modality down by one (ModalidadeBaseICMS' setter): it is
+                    ' put back, so the update saves it as it was stored.
+                    vMercadoria.mModalidadeBaseICMS += 1
                     vMercadoria.InibirPromocao = True
                     DefinirPomocao(vMercadoria, promocao)
                     ' The update runs with SQLCreator.VersaoBanco temporarily set to the cache
@@ -482,6 +485,8 @@ Public Class CacheUtil
         For Each mercadoriaID In listaMercadoriaPromocao
             Dim vMercadoria As Mercadoria = ControleFactory(Of Mercadoria).GetLocal.BuscarById(mercadoriaID)
             If vMercadoria IsNot Nothing Then
+                ' As in ConverterPromocao: the modality is saved as it was stored.
+                vMercadoria.mModalidadeBaseICMS += 1
                 vMercadoria.PromocaoValidade = New DateTime(2000, 1, 1, 1, 1, 1)
                 vMercadoria.PromocaoValidadeHoraFim = New DateTime(2000, 1, 1, 1, 1, 1)
                 ControleFactory(Of Mercadoria).GetLocal.Atualizar(vMercadoria)
@@ -503,9 +508,6 @@ Public Class CacheUtil
         vMercadoria.DiaSexta = promocao.DiaSexta
         vMercadoria.DiaSabado = promocao.DiaSabado
 
-        ' This is incremented on every call, so applying two promotions to the same product adds
-        ' 2.
-        vMercadoria.mModalidadeBaseICMS += 1
         ' Quantity fields are set only when PromocaoQuantidade is above zero. The else branch does
         ' not clear PromocaoQuantidadePreco, so it keeps its previous value.
         If promocao.PromocaoQuantidade > 0 Then
@@ -788,10 +790,10 @@ Public Class CacheUtil
             mControlador.Servidor = MireriaConfig.ServidorTipo
 
             ' Sales before today with no coupon number but with both client and vendor set get
-            ' coupon 0 and are sealed. The date uses the #month/day/year# form for every server
-            ' type.
-            Dim mWhere As String = $"setor='VENDAS' AND numerocupomfiscal IS NULL AND datavenda<#{Date.Now.Date.ToString("MM/dd/yyyy")}# AND clienteid IS NOT NULL AND vendedorid IS NOT NULL"
-            Dim mLista As List(Of Pedido) = mControlador.BuscarByWhereComDependencias(mWhere, True)
+            ' coupon 0 and are sealed. Today's date travels as a parameter, which every server
+            ' type reads.
+            Dim mWhere As String = "setor='VENDAS' AND numerocupomfiscal IS NULL AND datavenda<@hoje AND clienteid IS NOT NULL AND vendedorid IS NOT NULL"
+            Dim mLista As List(Of Pedido) = mControlador.BuscarAlternativo(mWhere, New Dictionary(Of String, Object) From {{"@hoje", Date.Now.Date}})
             For Each vPedido In mLista
                 vPedido.NumeroCupomFiscal = 0
                 vPedido.Lacrar = True
@@ -916,7 +918,7 @@ Public Class CacheUtil
     ''' </summary>
     Public Function AtualizarCaixaRegistro() As Boolean
         Try
-            For Each caixa In GetControleCaixaRegistroRemoto.BuscarByWhere($"CacheEnviado={False}")
+            For Each caixa In ControleFactory(Of CaixaRegistro).GetLocal.BuscarByWhere($"CacheEnviado={False}")
                 EnviarCaixa(caixa)
             Next
             Return True

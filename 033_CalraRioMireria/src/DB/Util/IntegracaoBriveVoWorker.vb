@@ -263,6 +263,7 @@ Namespace DB.Util
             Try
                 If Not Informacoes.BriveVoOnLine Then Return False
 
+                RemoveHandler ApiManagerController.AtualizacaoStatusEvent, AddressOf LancarEvento
                 AddHandler ApiManagerController.AtualizacaoStatusEvent, AddressOf LancarEvento
                 RaiseEvent StatusAtualizacaoCache("Buscando Mercadorias e Vínculos", 0, 0, ProgressBarStyle.Continuous)
 
@@ -447,14 +448,15 @@ Namespace DB.Util
 #Region "Promoção"
 
         ''' <summary>
-        ''' Has no Try. An exception here goes to AtualizarTodos' Catch and skips every later step,
-        ''' for example when listaMercadoriaPromocao is Nothing because AtualizarEstoque failed
+        ''' Has no Try. An exception here goes to AtualizarTodos' Catch and skips every later step.
+        ''' It returns False when listaMercadoriaPromocao is Nothing because AtualizarEstoque failed
         ''' before filling it.
         ''' </summary>
         Private Function AtualizarPromocoes() As Boolean Implements IAtualizacao.AtualizarPromocoes
             SetIntervalStatusGeral(60, 70)
             RaiseEvent StatusAtualizacaoCache("Buscando promoções", 0, 0, ProgressBarStyle.Continuous)
             If Not Informacoes.BriveVoOnLine Then Return False
+            If listaMercadoriaPromocao Is Nothing Then Return False
             Dim listaMercadoriaPromocaoLoja As New List(Of MercadoriaPromocaoLoja)
             ' Each promotion gets one store row for the logged-in seller's store.
             listaMercadoriaPromocao.ForEach(Sub(e)
@@ -1474,6 +1476,7 @@ Namespace DB.Util
                     End If
                 Next
             Catch ex As Exception
+                LogException.Main(ex, "", True)
             End Try
         End Sub
 

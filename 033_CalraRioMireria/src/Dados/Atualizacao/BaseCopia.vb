@@ -626,8 +626,8 @@ Namespace Dados.Atualizacao
         Private Function GetMesaMercadoriaDataTableFromMercadorias(mListaMercadorias As DataTable) As DataTable
             Dim tabela = New DataTable
 
-            ' Any exception while building rows is swallowed, so the returned table may hold only
-            ' the rows added before the error.
+            ' Any exception while building rows is logged and rethrown, so no partial table is
+            ' returned.
             Try
                 tabela.Columns.Add("id", GetType(Integer))
                 tabela.Columns.Add("descricao", GetType(String))
@@ -666,15 +666,16 @@ Namespace Dados.Atualizacao
                                    IIf(TratarDBNull(mercadoria("ViaCozinha"), False), 1, 0),
                                    IIf(TratarDBNull(mercadoria("NaoCobrarTaxaServico"), False), 1, 0),
                                    IIf(TratarDBNull(mercadoria("NaoVender"), False), 1, 0),
-                                   IIf(TratarDBNull(mercadoria("IDRestauranteSetor"), False), 1, 0),
+                                   TratarDBNull(mercadoria("QuantidadeAcompanhamentos"), 0),
+                                   TratarDBNull(mercadoria("IDRestauranteSetor"), 0),
                                    IIf(TratarDBNull(mercadoria("Restaurante_Pizza"), False), 1, 0),
-                                   IIf(TratarDBNull(mercadoria("Restaurante_TipoCalculo"), False), 1, 0),
-                                   TratarDBNull(mercadoria("QuantidadeAcompanhamentos"), 0)
+                                   IIf(TratarDBNull(mercadoria("Restaurante_TipoCalculo"), False), 1, 0)
                                    )
                     End If
                 Next
             Catch exp As Exception
-
+                LogException.Main(exp, "", True)
+                Throw
             End Try
 
             Return tabela

@@ -64,7 +64,10 @@ Partial Public Class DarumaFS600Class
             Throw New Exception("Aliquota já cadastrada")
         End If
 
-        Daruma_FI_ProgramaAliquota(aliquota, IndiceTributo)
+        Int_Retorno = Daruma_FI_ProgramaAliquota(aliquota, IndiceTributo)
+        If Int_Retorno = 0 Then Throw New Exception(MSG_ERRO_COM)
+        If Int_Retorno = -27 Then ProcessarRetorno()
+        If Int_Retorno <> 1 Then Throw New Exception("Erro ao cadastrar alíquota no ECF.")
     End Sub
 
     Public Sub AcionarGilhotina() Implements IECF.AcionarGilhotina
@@ -79,8 +82,7 @@ Partial Public Class DarumaFS600Class
 
     Public Sub AvancarPapel(linhas As Integer, Optional tipoDoc As TipoRelatorio = TipoRelatorio.Gerencial) Implements IECF.AvancarPapel
         Try
-            ' 0 To linhas is inclusive, so linhas = 3 prints four blank lines.
-            For n = 0 To linhas
+            For n = 0 To linhas - 1
                 ImprimirLinhaRelatorio("  ")
             Next
         Catch ex As Exception
@@ -95,11 +97,12 @@ Partial Public Class DarumaFS600Class
         Int_Retorno = Daruma_FI_RetornaErroExtendido(bufRetorno)
 
 
-        ' The reply goes through CInt and back to a string, which drops leading zeros: "013"
-        ' becomes "13" and "000" becomes "0". A reply that is not numeric, such as the
-        ' untouched spaces, makes CInt throw InvalidCastException before any case is matched.
+        ' The reply goes through CInt and back to a string of at least two digits, except
+        ' zero: "013" becomes "13", "001" becomes "01" and "000" becomes "0". A reply that is
+        ' not numeric, such as the untouched spaces, makes CInt throw InvalidCastException
+        ' before any case is matched.
         Dim bufInt As Integer = CInt(New String(CType(bufRetorno.ToString(), Char())))
-        Dim Resposta As String = bufInt.ToString()
+        Dim Resposta As String = If(bufInt = 0, "0", bufInt.ToString("00"))
 
         ' Only "0" returns normally. Every other code throws, including unknown ones through
         ' Case Else, so callers can treat a return from this method as success.
@@ -336,13 +339,12 @@ Partial Public Class DarumaFS600Class
             End If
             Int_Retorno = Daruma_FI_AbreRelatorioGerencial()
             ' On failure, if a report is now found open, it is closed and the open is tried
-            ' again. This repeats for as long as the open fails and a status still shows a
-            ' document open. Otherwise the failure throws.
+            ' once more. If that also fails, or no report was open, the failure throws.
             If Int_Retorno <> 1 Then
                 If StatusGerencial() = 1 Or StatusNaoVinculado() = 1 Then
                     FecharRelatorio(TipoRelatorio.Gerencial)
-                    AbrirGerencial()
-                    Exit Sub
+                    Int_Retorno = Daruma_FI_AbreRelatorioGerencial()
+                    If Int_Retorno = 1 Then Exit Sub
                 End If
                 Throw New Exception("Erro na abertura do Gerencial.")
             End If
@@ -576,10 +578,10 @@ Partial Public Class DarumaFS600Class
         Try
             Dim dataultimazfeita As Date = DadosReducaoZ.DataMovimento
             Dim dataultimarz As Date = Me.DataHoraAtual
-            ' Only the month number is compared, not the year. When it differs, the whole
+            ' The month and the year are compared. When either differs, the whole
             ' month of the last Z is printed, from day 1 to DaysInMonth: February 2016 ends on
             ' the 29th.
-            If dataultimazfeita.Month <> Me.DataHoraAtual.Month Then
+            If dataultimazfeita.Month <> dataultimarz.Month Or dataultimazfeita.Year <> dataultimarz.Year Then
                 Dim di As New Date(dataultimazfeita.Year, dataultimazfeita.Month, 1)
                 Dim df As New Date(dataultimazfeita.Year, dataultimazfeita.Month,
                                    Date.DaysInMonth(dataultimazfeita.Year, dataultimazfeita.Month))
@@ -608,6 +610,8 @@ Partial Public Class DarumaFS600Class
 
         ' Only when the DLL left a retorno.txt is it renamed to ESPELHO.txt and signed.
         If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\retorno.txt") Then
+            If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt") Then _
+                IO.File.Delete(MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt")
             IO.File.Move(MireriaConfig.PAF_PastaEspelhoMFD & "\retorno.txt",
                          MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt")
             AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt", False)
@@ -629,6 +633,8 @@ Partial Public Class DarumaFS600Class
         End If
 
         If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\retorno.txt") Then
+            If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt") Then _
+                IO.File.Delete(MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt")
             IO.File.Move(MireriaConfig.PAF_PastaEspelhoMFD & "\retorno.txt",
                          MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt")
             AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaEspelhoMFD & "\ESPELHO.txt", False)
@@ -657,8 +663,8 @@ Partial Public Class DarumaFS600Class
             End If
         End If
 
-        If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
-            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt", False)
+        If IO.File.Exists(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
+            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt", False)
     End Sub
 
     Public Sub EmitirArquivoMFD(cooInicial As Integer, cooFinal As Integer) Implements IECF.EmitirArquivoMFD
@@ -678,8 +684,8 @@ Partial Public Class DarumaFS600Class
             End If
         End If
 
-        If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
-            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt", False)
+        If IO.File.Exists(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
+            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt", False)
     End Sub
 
     Public Sub EmitirArquivoMFD(dataInicial As Date, dataFinal As Date, tipoDownload As Integer) _
@@ -701,8 +707,8 @@ Partial Public Class DarumaFS600Class
             End If
         End If
 
-        If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
-            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt", False)
+        If IO.File.Exists(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
+            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt", False)
     End Sub
 
     Public Sub EmitirArquivoMFD(cooInicial As Integer, cooFinal As Integer, tipoDownload As Integer) _
@@ -722,8 +728,8 @@ Partial Public Class DarumaFS600Class
             End If
         End If
 
-        If IO.File.Exists(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
-            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaEspelhoMFD & "\ATOCOTEPE_DARUMA.txt", False)
+        If IO.File.Exists(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt") Then _
+            AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaArquivoMFD & "\ATOCOTEPE_DARUMA.txt", False)
     End Sub
 
     Public Sub EmitirMeiosPagto(dataInicial As Date, dataFinal As Date) Implements IECF.EmitirMeiosPagto
@@ -1070,6 +1076,8 @@ Partial Public Class DarumaFS600Class
         End If
 
         Int_Sts_Func = Daruma_FI_TerminaFechamentoCupom(msgText)
+        If Int_Sts_Func = 0 Then Throw New DarumaException(MSG_ERRO_COM, DarumaCodigoDeErro.Codigo.ErroDeComunicacao)
+        If Int_Sts_Func <> 1 Then ProcessarRetorno()
 
         Int_Sts_Func = Daruma_FI_VerificaImpressoraLigada()
 
@@ -1168,7 +1176,7 @@ Partial Public Class DarumaFS600Class
             ' A movement date of 1/1/1900 is the value DataMovimento returns for "000000" or
             ' "010100". With no Z pending, that date always yields ReducaoZEmitida whether or
             ' not the day is open.
-            If DataMovimento <> Me.DataHoraAtual And diaAberto And Z_Pendente Then
+            If DataMovimento <> Me.DataHoraAtual.Date And diaAberto And Z_Pendente Then
                 Return SituacaoFiscal.ReducaoZPendenteLimiteFiscal
             ElseIf Not Z_Pendente And Not diaAberto And DataMovimento = #1/1/1900# Then
                 Return SituacaoFiscal.ReducaoZEmitida
@@ -1514,7 +1522,7 @@ Partial Public Class DarumaFS600Class
                 Datacompleta = Now.Date.ToString("ddMMyy")
             End If
             If Not IsNumeric(Tempo) Then
-                Tempo = Now.ToString("hhmmss")
+                Tempo = Now.ToString("HHmmss")
             End If
 
             Dim dia As Short = CShort(Left(Datacompleta, 2))

@@ -5,7 +5,7 @@ Friend Class DataGridViewTabWithEnterKey
     Inherits System.Windows.Forms.DataGridView
 
     Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
-        If keyData = Keys.Enter Then
+        If keyData = Keys.Enter AndAlso CurrentCell IsNot Nothing Then
             ' obtendo a linha e coluna atual
             Dim iCol As Integer = CurrentCell.ColumnIndex
             Dim iRow As Integer = CurrentCell.RowIndex
@@ -34,7 +34,7 @@ Friend Class DataGridViewTabWithEnterKey
     End Function
 
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-        If e.KeyData = Keys.Enter Then
+        If e.KeyData = Keys.Enter AndAlso CurrentCell IsNot Nothing Then
             ' obtendo a linha e coluna atual
             Dim iCol As Integer = CurrentCell.ColumnIndex
             Dim iRow As Integer = CurrentCell.RowIndex

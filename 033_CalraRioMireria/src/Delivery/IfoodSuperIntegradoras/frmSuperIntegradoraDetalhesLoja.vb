@@ -31,14 +31,14 @@ Public Class frmSuperIntegradoraDetalhesLoja
 
         Dim merchantList As List(Of MerchantModel) = JsonConvert.DeserializeObject(Of List(Of MerchantModel))(result.Data)
 
-        lblLojaValue.Text = merchantList.FirstOrDefault().name
-        lblRazaoSocialValue.Text = merchantList.FirstOrDefault().corporateName
+        lblLojaValue.Text = merchantList.FirstOrDefault()?.name
+        lblRazaoSocialValue.Text = merchantList.FirstOrDefault()?.corporateName
 
         Dim resultStatus = controller.GetMerchantStatus()
 
         Dim merchantStatusList As List(Of MerchantStatusModel) = JsonConvert.DeserializeObject(Of List(Of MerchantStatusModel))(resultStatus.Data)
 
-        Dim merchantStatusValidationModel As List(Of MerchantStatusValidationModel) = merchantStatusList.FirstOrDefault().validations
+        Dim merchantStatusValidationModel As List(Of MerchantStatusValidationModel) = If(merchantStatusList.FirstOrDefault()?.validations, New List(Of MerchantStatusValidationModel))
 
         ' Each validation in state ERROR shows its own warning and turns the LED red. Later steps
         ' may still set it grey, so the last matching step decides its colour. The designer starts

@@ -20,7 +20,13 @@ Public Class frmSuperIntegradoraMenu
         Me.imgOpcaoUm.Size = New Size(Me.imgOpcaoDois.Width, Me.imgOpcaoDois.Height)
         Me.imgOpcaoUm.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoUm.Margin = New Padding(0, 0, 0, 0)
-        Me.imgOpcaoUm.Image = My.Resources.ifood_btnUm
+        TrocarImagem(Me.imgOpcaoUm, My.Resources.ifood_btnUm)
+    End Sub
+
+    Private Sub TrocarImagem(ByVal pic As PictureBox, ByVal nova As Image)
+        Dim antiga As Image = pic.Image
+        pic.Image = nova
+        If antiga IsNot Nothing Then antiga.Dispose()
     End Sub
 
     ''' <summary>
@@ -31,7 +37,7 @@ Public Class frmSuperIntegradoraMenu
         Me.imgOpcaoUm.Size = New Size(Me.imgOpcaoUm.Width + 5, Me.imgOpcaoUm.Height + 5)
         Me.imgOpcaoUm.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoUm.Margin = New Padding(0)
-        Me.imgOpcaoUm.Image = My.Resources.ifood_btnUm_maior
+        TrocarImagem(Me.imgOpcaoUm, My.Resources.ifood_btnUm_maior)
     End Sub
 
     ''' <summary>
@@ -42,57 +48,59 @@ Public Class frmSuperIntegradoraMenu
         Me.imgOpcaoDois.Size = New Size(Me.imgOpcaoUm.Width, Me.imgOpcaoUm.Height)
         Me.imgOpcaoDois.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoDois.Margin = New Padding(0, 0, 0, 0)
-        Me.imgOpcaoDois.Image = My.Resources.ifood_btnDois
+        TrocarImagem(Me.imgOpcaoDois, My.Resources.ifood_btnDois)
     End Sub
 
     Private Sub imgOpcaoTres_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgOpcaoTres.MouseLeave
         Me.imgOpcaoTres.Size = New Size(Me.imgOpcaoUm.Width, Me.imgOpcaoUm.Height)
         Me.imgOpcaoTres.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoTres.Margin = New Padding(0, 0, 0, 0)
-        Me.imgOpcaoTres.Image = My.Resources.ifood_btnTres
+        TrocarImagem(Me.imgOpcaoTres, My.Resources.ifood_btnTres)
     End Sub
 
     Private Sub imgOpcaoQuatro_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgOpcaoQuatro.MouseLeave
         Me.imgOpcaoQuatro.Size = New Size(Me.imgOpcaoUm.Width, Me.imgOpcaoUm.Height)
         Me.imgOpcaoQuatro.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoQuatro.Margin = New Padding(0, 0, 0, 0)
-        Me.imgOpcaoQuatro.Image = My.Resources.ifood_btnQuatro
+        TrocarImagem(Me.imgOpcaoQuatro, My.Resources.ifood_btnQuatro)
     End Sub
 
     Private Sub imgOpcaoDois_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgOpcaoDois.MouseEnter
         Me.imgOpcaoDois.Size = New Size(Me.imgOpcaoDois.Width + 5, Me.imgOpcaoDois.Height + 5)
         Me.imgOpcaoDois.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoDois.Margin = New Padding(0)
-        Me.imgOpcaoDois.Image = My.Resources.ifood_btnDois_maior
+        TrocarImagem(Me.imgOpcaoDois, My.Resources.ifood_btnDois_maior)
     End Sub
 
     Private Sub imgOpcaoTres_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgOpcaoTres.MouseEnter
         Me.imgOpcaoTres.Size = New Size(Me.imgOpcaoTres.Width + 5, Me.imgOpcaoTres.Height + 5)
         Me.imgOpcaoTres.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoTres.Margin = New Padding(0)
-        Me.imgOpcaoTres.Image = My.Resources.ifood_btnTres_maior
+        TrocarImagem(Me.imgOpcaoTres, My.Resources.ifood_btnTres_maior)
     End Sub
 
     Private Sub imgOpcaoQuatro_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgOpcaoQuatro.MouseEnter
         Me.imgOpcaoQuatro.Size = New Size(Me.imgOpcaoQuatro.Width + 5, Me.imgOpcaoQuatro.Height + 5)
         Me.imgOpcaoQuatro.SizeMode = PictureBoxSizeMode.Normal
         Me.imgOpcaoQuatro.Margin = New Padding(0)
-        Me.imgOpcaoQuatro.Image = My.Resources.ifood_btnQuatro_maior
+        TrocarImagem(Me.imgOpcaoQuatro, My.Resources.ifood_btnQuatro_maior)
     End Sub
 #End Region
 
     Private Sub imgOpcaoUm_Click(sender As Object, e As EventArgs) Handles imgOpcaoUm.Click
-        Dim tela As New frmSuperIntegradoraDetalhesLoja
+        Using tela As New frmSuperIntegradoraDetalhesLoja
 
 
-        ' Modal: this menu stays blocked until the store details dialog closes.
-        tela.ShowDialog()
+            ' Modal: this menu stays blocked until the store details dialog closes.
+            tela.ShowDialog()
+        End Using
     End Sub
 
     Private Sub imgOpcaoDois_Click(sender As Object, e As EventArgs) Handles imgOpcaoDois.Click
-        Dim tela As New frmSuperIntegradoraHorarios
+        Using tela As New frmSuperIntegradoraHorarios
 
-        tela.ShowDialog()
+            tela.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>The store's opening status at iFood: opened (Yes) or closed with a reason (No).</summary>
@@ -115,8 +123,9 @@ Public Class frmSuperIntegradoraMenu
     End Sub
 
     Private Sub imgOpcaoQuatro_Click(sender As Object, e As EventArgs) Handles imgOpcaoQuatro.Click
-        Dim tela As New frmSuperIntegradoraInterrupcoes
-        tela.ShowDialog()
+        Using tela As New frmSuperIntegradoraInterrupcoes
+            tela.ShowDialog()
+        End Using
     End Sub
 End Class
 End Namespace

@@ -143,8 +143,11 @@ Public Class DeliveryContextDB
         _deliverySubItem = Nothing
         _deliveryPagamentos = Nothing
         _clientes = Nothing
+        _clienteFones = Nothing
         _vendedores = Nothing
         _produtos = Nothing
+        _produtosLoja = Nothing
+        _grupos = Nothing
         _bairros = Nothing
         _observacoes = Nothing
         _gerenciadorImpressao = Nothing

@@ -101,7 +101,7 @@ Public Class DeliveryItemAcompanhamentoControl
         Set(value As Integer)
             _quantidadeMaxima = value
             ' Keeps the remaining count label in step whenever the limit changes.
-            ExibirAcompanhamentosRestantes
+            If DeliveryItem IsNot Nothing Then ExibirAcompanhamentosRestantes
         End Set
     End Property
     Private _quantidadeMaxima As Integer
@@ -117,6 +117,8 @@ Public Class DeliveryItemAcompanhamentoControl
             Dim grupoEncontrado = context.Grupos.BuscarByWhere($"{NameOf(Grupo.Grupo)} = '{Replace(CStr(DeliveryItem.Categoria), "'", "''")}'").FirstOrDefault
             If grupoEncontrado IsNot Nothing Then
                 listaAcompanhamentos = context.Produtos.BuscarByWhere($"{NameOf(Mercadoria.Grupo)} = '{Replace(CStr(grupoEncontrado.GrupoAcompanhamento), "'", "''")}'")
+            Else
+                listaAcompanhamentos = New List(Of Mercadoria)
             End If
             PopularGridPesquisa()
             PopularGridSelecionados()

@@ -83,7 +83,7 @@ Public Class DeliveryItemObservacaoControl
 
     Private Sub PopularGrid()
 
-        Dim lista = listaObservacoes.Where(Function(w) w.Observacao.ToLower.Contains(txtPesquisa.Text.ToLower)).ToList
+        Dim lista = listaObservacoes.Where(Function(w) If(w.Observacao, "").ToLower.Contains(txtPesquisa.Text.ToLower)).ToList
         Dim listaVm As New List(Of DeliveryObservacaoControlGridRow)
         lista.ForEach(Sub(f) listaVm.Add(New DeliveryObservacaoControlGridRow(f)))
         DeliveryUtils.DataGridPopulate(Of DeliveryObservacaoControlGridRow)(dataGridPesquisa, listaVm)

@@ -98,7 +98,7 @@ Public Class DeliveryItemSaborControl
         End Set
     End Property
 
-    Private _calculoPrecoId As Integer
+    Private _calculoPrecoId As Integer = 2
 
     <System.ComponentModel.Description("Id do tipo de calculo de preço da Pizza")>
     <System.ComponentModel.Category("Data")>
@@ -130,6 +130,8 @@ Public Class DeliveryItemSaborControl
             ' offered.
             listaSabores = db.Produtos.BuscarByWhere($"{NameOf(Mercadoria.Grupo)} = '{If(grupoSabor.GrupoAcompanhamento, "").Replace("'", "''")}' AND 
                                                                 {NameOf(Mercadoria.PrecoVenda)} > 0")
+        Else
+            listaSabores = New List(Of Mercadoria)
         End If
 
         PopularGridPesquisa()
@@ -185,6 +187,7 @@ Public Class DeliveryItemSaborControl
     End Sub
 
     Private Sub ExibirTotais()
+        If DeliveryItem Is Nothing Then Exit Sub
         ' The remaining count is the maximum minus the summed flavour quantities. For example, a
         ' maximum of 3 with two flavours shows 1.
         Dim disponiveis = QuantidadeMaxima - DeliveryItem.Sabores.Sum(Function(s) s.Quantidade)
@@ -196,6 +199,8 @@ Public Class DeliveryItemSaborControl
     Private Sub DefinirValor()
         Dim valorItem As Double = 0
 
+
+        If tipoCalculo Is Nothing Then SetTipoCalculo()
 
         'Media
         If tipoCalculo.Equals(TipoCalculoMedia) Then

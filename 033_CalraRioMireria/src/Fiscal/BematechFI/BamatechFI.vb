@@ -117,7 +117,7 @@ Public Class BamatechFI
                             Optional ByVal tipoDoc As TipoRelatorio = TipoRelatorio.Gerencial) _
         Implements IECF.AvancarPapel
 
-        For i As Integer = 0 To linhas
+        For i As Integer = 0 To linhas - 1
             ImprimirLinhaRelatorio(vbLf)
         Next
 
@@ -171,7 +171,7 @@ Public Class BamatechFI
         Dim ret As Integer
         ' "D" marks the range as dates, sent as dd/MM/yyyy strings.
         ret = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_ArquivoMFD("", dataI, dataF, "D", "01", 2, Informacoes.ChavePublica, Informacoes.ChavePrivada, 1)
-        TratarRetorno(iRetorno)
+        TratarRetorno(ret)
         Profile.Escrever("Sistema", "Path", MireriaConfig.PAF_PastaMemoriaFiscal, Informacoes.BematechArquivoConfigIni)
 
     End Sub
@@ -211,6 +211,7 @@ Public Class BamatechFI
          String.Empty, cooInicial.ToString, cooFinal.ToString, "C", "01", 2, Informacoes.ChavePublica, Informacoes.ChavePrivada, 1)
 
         Profile.Escrever("Sistema", "Path", MireriaConfig.PAF_PastaMemoriaFiscal, Informacoes.BematechArquivoConfigIni)
+        TratarRetorno(iRetorno)
 
     End Sub
 
@@ -222,7 +223,7 @@ Public Class BamatechFI
         Dim arquivoEAD As String = MireriaConfig.PAF_PastaArquivoMFD & "\ARQMFD.txt"
 
         ' "2" selects a COO range, where the date overload passes "1".
-        iRetorno = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_DownloadMFD(MireriaConfig.PAF_PastaArquivoMFD & "\DOWNLOAD.MFD",
+        iRetorno = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_DownloadMFD(arquivo,
                                                      "2", cooInicial.ToString, cooFinal.ToString, "1")
         TratarRetorno(iRetorno)
 
@@ -249,7 +250,6 @@ Public Class BamatechFI
                 _linha.Length = 0
             End If
 
-            ImprimirLinhaRelatorio(linha & vbNewLine, False, TipoRelatorio.Gerencial)
         Next
 
         If _linha.Length > 0 Then
@@ -566,7 +566,7 @@ Public Class BamatechFI
         ' The buffer receives ddMMyy, the movement date of the last Z reduction.
         iRetorno = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_DataMovimentoUltimaReducaoMFD(dataUltimaReducao)
         TratarRetorno(iRetorno)
-        Dim DataUR As New Date(CInt(dataUltimaReducao.Substring(4, 2)), CInt(dataUltimaReducao.Substring(2, 2)), CInt(dataUltimaReducao.Substring(0, 2)))
+        Dim DataUR As New Date(2000 + CInt(dataUltimaReducao.Substring(4, 2)), CInt(dataUltimaReducao.Substring(2, 2)), CInt(dataUltimaReducao.Substring(0, 2)))
 
         Dim agora As Date = DataHoraAtual
         ' When the last Z falls in a month other than the printer's current month, that whole
@@ -927,7 +927,7 @@ Public Class BamatechFI
 
         ' A pending Z together with a movement date different from the printer clock is reported
         ' as the fiscal limit case.
-        If DataMovimento <> DataHoraAtual _
+        If DataMovimento <> DataHoraAtual.Date _
             And statusRZPendente = True Then _
             Return SituacaoFiscal.ReducaoZPendenteLimiteFiscal
 
@@ -1004,7 +1004,8 @@ Public Class BamatechFI
             If ret = 1 Then
                 ' The count sits in the four characters just before the report name in the status
                 ' text. CompareMethod.Text makes the name match case-insensitive.
-                comprovantesCreditoOuDebito = Int(Mid(status, InStr(status, nomeGerencial, CompareMethod.Text) - 4, 4))
+                Dim posicaoNome As Integer = InStr(status, nomeGerencial, CompareMethod.Text)
+                If posicaoNome > 4 Then comprovantesCreditoOuDebito = Int(Mid(status, posicaoNome - 4, 4))
                 Return comprovantesCreditoOuDebito
             Else
                 Return "0"
@@ -1078,7 +1079,7 @@ Public Class BamatechFI
             ' Field 4 lists rates in 4-character blocks, and field 5 lists their totals in
             ' 14-digit cent blocks in the same order. Reading stops at the first blank or "0000"
             ' rate.
-            For reducaoI As Integer = 0 To reducaoDescricaoTributos.Length Step 4
+            For reducaoI As Integer = 0 To reducaoDescricaoTributos.Length - 4 Step 4
                 reducaoZTributos = New ReducaoZTributos
                 reducaoZTributos.Tipo = reducaoDescricaoTributos.Substring(reducaoI, 4).Trim
                 reducaoZTributos.Indice = reducaoIndex
@@ -1564,7 +1565,8 @@ Public Class BamatechFI
         ' The Is >= ladder reports only the highest set bit of ST1. ST1 = 130 (128 + 2) throws
         ' "Fim de papel" and the open-receipt bit is never seen. ST1 = 3 throws
         ' FiscalCupomAbertoException.
-        Select Case st1
+        ' Bit 64 (paper running low) is only a warning and is left out of the ladder.
+        Select Case st1 And Not 64
             Case Is >= 128 : Throw New Exception("Fim de papel")
             Case Is >= 64 : Throw New Exception("Comando inexistente")
             Case Is >= 32 : Throw New Exception("Erro no relógio")

@@ -155,11 +155,13 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             If mRetorno <> 0 Then
                 Dim ex As EpsonFiscalException = ProcessarRetorno(mRetorno, "EPSON_NaoFiscal_Abrir_Relatorio_Gerencial")
                 Select Case ex.Message
-                    ' Unlike the receipt overloads, this path closes any open report and returns
-                    ' without error. The requested report is not opened and no retry happens.
+                    ' Open reports are closed and the open is tried once more; a second failure
+                    ' reaches the caller.
                     Case "Comando inválido para o documento atual"
                         Me.FecharRelatorio(TipoRelatorio.Gerencial)
                         Me.FecharRelatorio(TipoRelatorio.Vinculado)
+                        mRetorno = InterfaceEpson.EPSON_NaoFiscal_Abrir_Relatorio_Gerencial(strIndice)
+                        If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_NaoFiscal_Abrir_Relatorio_Gerencial")
                     Case Else
                         Throw ex
                 End Select
@@ -177,11 +179,13 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             If mRetorno <> 0 Then
                 Dim ex As EpsonFiscalException = ProcessarRetorno(mRetorno, "EPSON_NaoFiscal_Abrir_Relatorio_Gerencial")
                 Select Case ex.Message
-                    ' Same handling as the parameterless overload: the report stays unopened and
-                    ' no error reaches the caller.
+                    ' Open reports are closed and the open is tried once more; a second failure
+                    ' reaches the caller.
                     Case "Comando inválido para o documento atual"
                         Me.FecharRelatorio(TipoRelatorio.Gerencial)
                         Me.FecharRelatorio(TipoRelatorio.Vinculado)
+                        mRetorno = InterfaceEpson.EPSON_NaoFiscal_Abrir_Relatorio_Gerencial(strIndice)
+                        If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_NaoFiscal_Abrir_Relatorio_Gerencial")
                     Case Else
                         Throw ex
                 End Select
@@ -278,10 +282,10 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             ' surcharge.
             If valor > 0 Then vComplemento = False
 
-            ' Absolute value times 10, padded to at least four digits. 1.5 gives "0015", and 2.35
-            ' gives "0024" because the custom format rounds the half away from zero. Larger values
-            ' are not cut: 1234.5 gives "12345".
-            Dim strValor As String = (Math.Abs(valor) * 10).ToString("0000")
+            ' Absolute value in thousandths, padded to at least four digits. 1.5 gives "1500", and
+            ' 0.0025 gives "0003" because the custom format rounds the half away from zero. Larger
+            ' values are not cut: 1234.5 gives "1234500".
+            Dim strValor As String = (Math.Abs(valor) * 1000).ToString("0000")
 
             mRetorno = InterfaceEpson.EPSON_Fiscal_Desconto_Acrescimo_Item(strValor, 3, vComplemento, False)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Fiscal_Desconto_Acrescimo_Item")
@@ -428,8 +432,8 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             ' VerificarStatusFiscal reads. The return code is not checked before the flag is read.
             mRetorno = InterfaceEpson.EPSON_Obter_Dados_Jornada(vBuffer)
             Dim vJornadaAberta As String = vBuffer.ToString.Substring(64, 1)
-            ' This exception is built from the printer state before the journey is opened, and it
-            ' is the one thrown if the open below fails.
+            ' This exception is built from the printer state before the journey is opened; a failed
+            ' open below throws one built after the attempt instead.
             Dim vEX As EpsonFiscalException = ProcessarRetorno(mRetorno, "EPSON_RelatorioFiscal_Abrir_Jornada")
             '1 - Em vendas
             '2 - Pendente Z -se memória operacional esgotada
@@ -446,7 +450,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 ' 0. A closed journey ("0") opens a new one and prints no X reading; any other
                 ' digit prints the X reading. A non-numeric flag throws InvalidCastException.
                 mRetorno = InterfaceEpson.EPSON_RelatorioFiscal_Abrir_Jornada()
-                If mRetorno <> 0 Then Throw vEX
+                If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_RelatorioFiscal_Abrir_Jornada")
             Else
                 'Ao executar um leitura X em sua impressora, a Epson ECF ag cria um rompimento da jornada
                 '2013-10-01 , para que ele  saiba quando algum movimento ocorreu entre a ultima operaç ao efetuada
@@ -1027,6 +1031,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 End If
 
                 mRetorno = InterfaceEpson.EPSON_NaoFiscal_Imprimir_Linha(texto.Substring(i, tamanho))
+                If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_NaoFiscal_Imprimir_Linha")
             Next
 
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_NaoFiscal_Imprimir_Linha")
@@ -1593,9 +1598,9 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 Case "0307" : vMsg = "Característica não suportada pela impressora"
                 Case "0308" : vMsg = "Erro de display"
                 Case "0309" : vMsg = "Seqüência de scan inválida"
-                Case "300A" : vMsg = "Número de área de recorte inválido"
-                Case "300B" : vMsg = "Scanner não preparado"
-                Case "300C" : vMsg = "Qualidade de Logotipo não suportada pela impressora"
+                Case "030A" : vMsg = "Número de área de recorte inválido"
+                Case "030B" : vMsg = "Scanner não preparado"
+                Case "030C" : vMsg = "Qualidade de Logotipo não suportada pela impressora"
                 Case "030E" : vMsg = "Erro de leitura do microcódigo"
                 Case "0401" : vMsg = "Número de série inválido"
                 Case "0402" : vMsg = "Requer dados de fiscalização já configurados"
@@ -1606,7 +1611,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 Case "0505" : vMsg = "Número de caixa inválido"
                 Case "0508" : vMsg = "Dados de Cabeçalho ou rodapé inválidos"
                 Case "0509" : vMsg = "Excesso de fiscalização"
-                Case "500C" : vMsg = "Número máximo de meios de pagamento já definidos"
+                Case "050C" : vMsg = "Número máximo de meios de pagamento já definidos"
                 Case "050D" : vMsg = "Meio de pagamento já definido"
                 Case "050E" : vMsg = "Meio de pagamento inválido"
                 Case "050F" : vMsg = "Descrição do meio de pagamento inválido"
@@ -1618,9 +1623,9 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 Case "0517" : vMsg = "Campo de endereço inválido"
                 Case "0518" : vMsg = "Nome da loja não definido"
                 Case "0519" : vMsg = "Dados fiscais não definidos"
-                Case "510A" : vMsg = "Número seqüencial do ECF inválido"
-                Case "510B" : vMsg = "Simbologia do GT inválida, devem ser todos diferentes"
-                Case "510C" : vMsg = "Número de CNPJ inválido"
+                Case "051A" : vMsg = "Número seqüencial do ECF inválido"
+                Case "051B" : vMsg = "Simbologia do GT inválida, devem ser todos diferentes"
+                Case "051C" : vMsg = "Número de CNPJ inválido"
                 Case "051D" : vMsg = "Senha de fiscalização inválida"
                 Case "051E" : vMsg = "Último documento deve ser uma redução Z"
                 Case "051F" : vMsg = "Símbolo da moeda igual ao atualmente cadastrado"
@@ -1645,9 +1650,9 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 Case "0807" : vMsg = "Jornada fiscal sem movimento de vendas"
                 Case "0808" : vMsg = "Intervalo de jornada fiscal inválido"
                 Case "0809" : vMsg = "Existem mais dados para serem lidos"
-                Case "800A" : vMsg = "Não existem mais dados para serem lidos"
-                Case "800B" : vMsg = "Não pode abrir jornada fiscal"
-                Case "800C" : vMsg = "Não pode fechar jornada fiscal"
+                Case "080A" : vMsg = "Não existem mais dados para serem lidos"
+                Case "080B" : vMsg = "Não pode abrir jornada fiscal"
+                Case "080C" : vMsg = "Não pode fechar jornada fiscal"
                 Case "080D" : vMsg = "Limite máximo do período fiscal atingido(Redução Z Pendente)"
                 Case "080E" : vMsg = "Limite máximo do período fiscal não atingido"
                 Case "080F" : vMsg = "Abertura da jornada fiscal não permitida"
@@ -1660,7 +1665,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 Case "0907" : vMsg = "Item não encontrado"
                 Case "0908" : vMsg = "Meio de pagamento não encontrado"
                 Case "0909" : vMsg = "Total nulo"
-                Case "900C" : vMsg = "Tipo de pagamento não definido"
+                Case "090C" : vMsg = "Tipo de pagamento não definido"
                 Case "090F" : vMsg = "Alíquota não encontrada"
                 Case "0910" : vMsg = "Alíquota inválida"
                 Case "0911" : vMsg = "Excesso de meios de pagamento com CDC"
@@ -1903,7 +1908,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
                 idx += 17
                 vReducaoZ.Tributos.Add(reducaoTributos)
                 gtr += 5
-            Loop Until gtr > 120
+            Loop Until gtr >= 120
 
             'Ok
             Dim setValorDescricao As String = vBuffer.Substring(155, 17)

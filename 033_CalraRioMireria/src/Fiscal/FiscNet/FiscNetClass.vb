@@ -190,11 +190,11 @@ Public Class FiscNetClass
         Try
 
             Dim ValidarSerieECF As String = MireriaConfig.PAF_ECF_NumeroSerie.ToString
-            Dim DadosPorta As String = String.Empty
+            Dim DadosPorta As String = "COM" & MireriaConfig.TEF_PortaImpressora
 
             ' Chamada da função DLL que lê o ECF
             DLLReadDefineBaudRate(9600)
-            Dim retorno As Integer = DLLReadLeMemorias("COM5", "D:\ALRAREL\memoria.tdm", "DT031000000000108951", "0"c)
+            Dim retorno As Integer = DLLReadLeMemorias(DadosPorta, "D:\ALRAREL\memoria.tdm", ValidarSerieECF, "0"c)
 
         Catch ex As Exception
             Throw ex
@@ -878,10 +878,7 @@ Public Class FiscNetClass
             'Inicio do bloco de leitura do buffer de resposta
             Do
                 'Faz a leitura do buffer
-                DLLG2_ExecutaComando(DLLG2Handle, "LeImpressao")
-
-                'Faz a captura do texto
-                DLLG2_Retorno(DLLG2Handle, 0, "TextoImpressao", 0, textoImpressao, 4000)
+                LeImpressao(textoImpressao)
 
                 'Verifica se retornou algum dado
                 Dim dados = textoImpressao.ToCharArray
@@ -929,10 +926,7 @@ Public Class FiscNetClass
             'Inicio do bloco de leitura do buffer de resposta
             Do
                 'Faz a leitura do buffer
-                DLLG2_ExecutaComando(DLLG2Handle, "LeImpressao")
-
-                'Faz a captura do texto
-                DLLG2_Retorno(DLLG2Handle, 0, "TextoImpressao", 0, textoImpressao, 4000)
+                LeImpressao(textoImpressao)
 
                 'Verifica se retornou algum dado
                 Dim dados = textoImpressao.ToCharArray
@@ -1068,10 +1062,10 @@ Public Class FiscNetClass
     End Sub
 
     Public Sub ImprimirRecebimentoNaoFiscal(totalizador As String, valor As Decimal, forma As String, textoLivre As String) Implements IECF.ImprimirRecebimentoNaoFiscal
+        Throw New Exception("Função não suportada pelo ECF.")
+
         EfetuarPagamento("", valor)
         EncerraDocumento()
-
-        Throw New Exception("Função não suportada pelo ECF.")
     End Sub
 
     ''' <summary>
@@ -1210,12 +1204,15 @@ Public Class FiscNetClass
 #Region "Funções Informações"
 
     ''' <summary>
-    ''' This starts a new driver channel on every call and stores it in DLLG2Handle, replacing the
-    ''' handle obtained by AbrirPorta. FecharPorta then closes only the newest one.
+    ''' This closes the channel already held in DLLG2Handle, if any, then starts a new driver
+    ''' channel and stores it in DLLG2Handle.
     ''' </summary>
     Public Sub VerificarEstado() Implements IECF.VerificarEstado
         'Zera retorno, código e limpa recursos da função anterior
         ZerarEstado()
+
+        'Encerra o canal anterior antes de abrir um novo
+        If DLLG2Handle > 0 Then DLLG2_EncerraDriver(DLLG2Handle)
 
 
         'Abre o driver na Porta OK Canal serial = 1
@@ -1272,7 +1269,7 @@ Public Class FiscNetClass
             For Each c As Char In ValorRetorno.Trim.ToCharArray
                 If Not c = Chr(0) Then stsRetorno += CStr(c)
             Next
-            If CInt(ValorRetorno.Trim) = 15424 Or CInt(ValorRetorno.Trim) = 15552 Then
+            If CInt(stsRetorno) = 15424 Or CInt(stsRetorno) = 15552 Then
                 Return True
             Else
                 Return False
@@ -2239,7 +2236,7 @@ Public Class FiscNetClass
             DLLG2_Retorno(DLLG2Handle, 0, "ValorInteiro", 0, ValorRetorno, 50)
 
             'Retorna valor
-            Dim NrCupomFiscal As Integer = ValorRetorno.Trim()
+            Dim NrCupomFiscal As Integer = ValorRetorno.Split(Chr(0))(0).Trim()
             Return NrCupomFiscal
         End Get
     End Property
@@ -2319,6 +2316,7 @@ Public Class FiscNetClass
             End If
             Dim readMF As IO.StreamReader = New IO.StreamReader(Path)
             Dim TextoMF As String = readMF.ReadToEnd
+            readMF.Close()
             ' Takes the 3 chars after "ECF:"; if the marker is missing, IndexOf gives -1 and the
             ' read starts at offset 3. The string is converted to Integer on return, so non-digits
             ' throw InvalidCastException.
@@ -2336,6 +2334,7 @@ Public Class FiscNetClass
             End If
             Dim readMF As IO.StreamReader = New IO.StreamReader(Path)
             Dim TextoMF As String = readMF.ReadToEnd
+            readMF.Close()
             ' Takes the 4 chars after "LJ:", converted to Integer on return like NumeroSequencial.
             Dim Loja As String = TextoMF.Substring(TextoMF.IndexOf("LJ:") + 3, 4) 'Pega a String da sua próxima até seu final
             Return Loja

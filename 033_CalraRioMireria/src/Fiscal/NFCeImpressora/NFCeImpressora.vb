@@ -182,9 +182,10 @@ Namespace Fiscal.NFCeImpressora
                         ' already saved as cancelled and its stock reversed.
                         Return
                     End Try
+                    MessageBox.Show("Concluído.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Else
+                    MessageBox.Show("Não foi possível realizar o cancelamento.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
-                ' This message is also shown when the response did not report success.
-                MessageBox.Show("Concluído.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
@@ -1026,12 +1027,13 @@ aguardar:
         ''' </summary>
         Public ReadOnly Property DataHoraAtual As Date Implements [Interface].IECF_INFORMACOES.DataHoraAtual
             Get
-                Dim ano As Integer = Date.Now.Year
-                Dim mes As Integer = Date.Now.Month
-                Dim dia As Integer = Date.Now.Day
-                Dim hora As Integer = Date.Now.Hour
-                Dim minuto As Integer = Date.Now.Minute
-                Dim segundo As Integer = Date.Now.Second
+                Dim agora As Date = Date.Now
+                Dim ano As Integer = agora.Year
+                Dim mes As Integer = agora.Month
+                Dim dia As Integer = agora.Day
+                Dim hora As Integer = agora.Hour
+                Dim minuto As Integer = agora.Minute
+                Dim segundo As Integer = agora.Second
                 Dim DatHoraAtual As Date = New Date(ano, mes, dia, hora, minuto, segundo)
                 Return DatHoraAtual
             End Get
@@ -1045,12 +1047,13 @@ aguardar:
 
         Public ReadOnly Property DataMovimento As Date Implements [Interface].IECF_INFORMACOES.DataMovimento
             Get
-                Dim ano As Integer = Date.Now.Year
-                Dim mes As Integer = Date.Now.Month
-                Dim dia As Integer = Date.Now.Day
-                Dim hora As Integer = Date.Now.Hour
-                Dim minuto As Integer = Date.Now.Minute
-                Dim segundo As Integer = Date.Now.Second
+                Dim agora As Date = Date.Now
+                Dim ano As Integer = agora.Year
+                Dim mes As Integer = agora.Month
+                Dim dia As Integer = agora.Day
+                Dim hora As Integer = agora.Hour
+                Dim minuto As Integer = agora.Minute
+                Dim segundo As Integer = agora.Second
                 Dim DatMovimento As Date = New Date(ano, mes, dia, hora, minuto, segundo)
                 Return DatMovimento
             End Get

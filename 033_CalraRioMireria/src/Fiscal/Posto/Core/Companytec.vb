@@ -93,7 +93,7 @@ Public Class Companytec
 
     ''' <summary>
     ''' Reads the controller's pending sales into a list. Status 1 carries a sale, and "(0)" inside
-    ''' it ends the loop. Status 2 also ends it, and 0 throws. Any other code only calls VB_NextSale
+    ''' it ends the loop. Status 2 also ends it, and 0 or a negative code throws. Any other code only calls VB_NextSale
     ''' and reads again.
     ''' </summary>
     Public Function GetAbastecimentos() As List(Of PostoAbastecimento)
@@ -134,7 +134,7 @@ Public Class Companytec
                 Case = 2
                     Exit Do
 
-                Case = 0
+                Case Is <= 0
                     Throw New Exception("Erro")
             End Select
 

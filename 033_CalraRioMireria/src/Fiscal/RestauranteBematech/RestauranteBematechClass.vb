@@ -46,21 +46,17 @@ Namespace Fiscal.RestauranteBematech
         ''' report type or index has no effect on this printer.
         ''' </summary>
         Public Sub AbrirGerencial() Implements IECF.AbrirGerencial
+            ' AbrirPorta configures the model and calls IniciaPorta. retorno ends up holding
+            ' the code from that call.
             AbrirPorta()
-            ' AbrirPorta has already configured the model and called IniciaPorta, so this line
-            ' calls IniciaPorta a second time with the same "COM" name. retorno ends up holding
-            ' the code from this second call.
-            retorno = IniciaPorta("COM" & Global.Mireria.Configuracao.MireriaConfig.TEF_PortaImpressora)
         End Sub
 
         Public Sub AbrirGerencial(indice As Short) Implements IECF.AbrirGerencial
             AbrirPorta()
-            retorno = IniciaPorta("COM" & Global.Mireria.Configuracao.MireriaConfig.TEF_PortaImpressora)
         End Sub
 
         Public Sub AbrirGerencial(tipoGerencial As Tipos.Gerenciais) Implements IECF.AbrirGerencial
             AbrirPorta()
-            retorno = IniciaPorta("COM" & Global.Mireria.Configuracao.MireriaConfig.TEF_PortaImpressora)
 
         End Sub
 
@@ -199,10 +195,10 @@ Namespace Fiscal.RestauranteBematech
         End Sub
 
         ''' <summary>
-        ''' Does no device work and leaves the port in whatever state AbrirPorta left it.
+        ''' Closes the port opened by AbrirPorta through FechaPorta.
         ''' </summary>
         Public Sub FecharPorta() Implements IECF.FecharPorta
-            ''Nenhum impacto Verificar
+            retorno = FechaPorta()
         End Sub
 
         Public Sub FecharRelatorio(tipo As Tipos.TipoRelatorio) Implements IECF.FecharRelatorio
@@ -324,7 +320,8 @@ Namespace Fiscal.RestauranteBematech
             Get
                 ' Rebuilt from its date and time parts so milliseconds are dropped. For example,
                 ' 14:05:09.734 becomes 14:05:09.000.
-                Dim data = New DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, Date.Now.Hour, Date.Now.Minute, Date.Now.Second)
+                Dim agora As Date = Date.Now
+                Dim data = New DateTime(agora.Year, agora.Month, agora.Day, agora.Hour, agora.Minute, agora.Second)
                 Return data
             End Get
         End Property
@@ -458,17 +455,18 @@ Namespace Fiscal.RestauranteBematech
         Public ReadOnly Property NumeroFabricacao As String Implements IECF_INFORMACOES.NumeroFabricacao
             'nenhum impacto - utilizado para PAF
             Get
-                ' Reports the MAC of the first interface found in the Up state, as uppercase hex
+                ' Reports the MAC of the first interface found in the Up state, loopback and tunnel
+                ' left out, as uppercase hex
                 ' digits without separators, for example twelve characters for an Ethernet
                 ' adapter. The result follows enumeration order, so it can change when adapters
                 ' are added, removed or brought up or down.
                 Dim nics = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
                 For Each nic In nics
-                    If nic.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
+                    If nic.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up AndAlso nic.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback AndAlso nic.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Tunnel Then
                         Return nic.GetPhysicalAddress.ToString()
                     End If
                 Next
-                ' Reached only when no interface is Up. Reading this property on an offline
+                ' Reached only when no such interface is Up. Reading this property on an offline
                 ' machine throws instead of returning a value.
                 Throw New Exception("Não existe uma conexao de rede válida para essa máquina, favor verificar placa de rede e conectividade com a internet")
             End Get

@@ -170,9 +170,10 @@ Public Class RestauranteElginNixClass
         Try
             CriarArquivo(Listatexto)
             Dim S = New Printing(arquivo, GetImpressora(), "Lucida Bright", 7, FontStyle.Regular)
-            Listatexto.Clear()
         Catch ex As Exception
             Throw ex
+        Finally
+            Listatexto.Clear()
         End Try
     End Sub
 
@@ -279,13 +280,14 @@ Public Class RestauranteElginNixClass
 
     Public ReadOnly Property DataHoraAtual As Date Implements IECF_INFORMACOES.DataHoraAtual
         Get
-            Dim ano As Integer = Date.Now.Year
-            Dim mes As Integer = Date.Now.Month
-            Dim dia As Integer = Date.Now.Day
+            Dim agora As Date = Date.Now
+            Dim ano As Integer = agora.Year
+            Dim mes As Integer = agora.Month
+            Dim dia As Integer = agora.Day
 
-            Dim hora As Integer = Date.Now.Hour
-            Dim minuto As Integer = Date.Now.Minute
-            Dim segundo As Integer = Date.Now.Second
+            Dim hora As Integer = agora.Hour
+            Dim minuto As Integer = agora.Minute
+            Dim segundo As Integer = agora.Second
 
             DataHoraAtual = New DateTime(ano, mes, dia, hora, minuto, segundo)
 
@@ -399,7 +401,7 @@ Public Class RestauranteElginNixClass
     Public ReadOnly Property NumeroFabricacao As String Implements IECF_INFORMACOES.NumeroFabricacao
         Get
             For Each nic As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
-                If nic.OperationalStatus = System.Net.NetworkInformation.OperationalStatus.Up Then
+                If nic.OperationalStatus = System.Net.NetworkInformation.OperationalStatus.Up AndAlso nic.NetworkInterfaceType <> System.Net.NetworkInformation.NetworkInterfaceType.Loopback AndAlso nic.NetworkInterfaceType <> System.Net.NetworkInformation.NetworkInterfaceType.Tunnel Then
                     Return nic.GetPhysicalAddress().ToString() 'retorna o mac da primeira interface ativa
                 End If
             Next

@@ -16,7 +16,7 @@ Public Class RestauranteGenericaClass
         IO.File.Delete(arquivo)
 
 
-        Using objReader As New System.IO.StreamWriter(arquivo, False, Text.Encoding.ASCII)
+        Using objReader As New System.IO.StreamWriter(arquivo, False, Text.Encoding.UTF8)
 
 
             For Each texto As Object In Listatexto
@@ -168,9 +168,10 @@ Public Class RestauranteGenericaClass
         Try
             CriarArquivo(Listatexto)
             Dim S = New Printing(arquivo, mImpressora, "Tahoma", 8, FontStyle.Regular)
-            Listatexto.Clear()
         Catch ex As Exception
             Throw ex
+        Finally
+            Listatexto.Clear()
         End Try
     End Sub
 
@@ -278,13 +279,14 @@ Public Class RestauranteGenericaClass
 
     Public ReadOnly Property DataHoraAtual As Date Implements IECF_INFORMACOES.DataHoraAtual
         Get
-            Dim ano As Integer = Date.Now.Year
-            Dim mes As Integer = Date.Now.Month
-            Dim dia As Integer = Date.Now.Day
+            Dim agora As Date = Date.Now
+            Dim ano As Integer = agora.Year
+            Dim mes As Integer = agora.Month
+            Dim dia As Integer = agora.Day
 
-            Dim hora As Integer = Date.Now.Hour
-            Dim minuto As Integer = Date.Now.Minute
-            Dim segundo As Integer = Date.Now.Second
+            Dim hora As Integer = agora.Hour
+            Dim minuto As Integer = agora.Minute
+            Dim segundo As Integer = agora.Second
 
             DataHoraAtual = New DateTime(ano, mes, dia, hora, minuto, segundo)
 
@@ -398,7 +400,7 @@ Public Class RestauranteGenericaClass
     Public ReadOnly Property NumeroFabricacao As String Implements IECF_INFORMACOES.NumeroFabricacao
         Get
             For Each nic As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
-                If nic.OperationalStatus = System.Net.NetworkInformation.OperationalStatus.Up Then
+                If nic.OperationalStatus = System.Net.NetworkInformation.OperationalStatus.Up AndAlso nic.NetworkInterfaceType <> System.Net.NetworkInformation.NetworkInterfaceType.Loopback AndAlso nic.NetworkInterfaceType <> System.Net.NetworkInformation.NetworkInterfaceType.Tunnel Then
                     Return nic.GetPhysicalAddress().ToString() 'retorna o mac da primeira interface ativa
                 End If
             Next

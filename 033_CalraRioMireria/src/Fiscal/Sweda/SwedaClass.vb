@@ -759,18 +759,18 @@ Namespace Fiscal.Sweda
             ProcessarRetorno(retorno)
 
             ' valor > 0 selects "A" and anything else selects "D", so zero goes as a zero
-            ' discount. The amount is valor in hundredths, 14 digits: 1.5 becomes
-            ' "00000000000150".
-            retorno = ECF_AcrescimoDescontoItemMFD(Convert.ToInt32(item).ToString("000"), IIf(valor > 0, "A", "D").ToString, "$", ((valor * 100).ToString("00000000000000")))
+            ' discount. The amount is the absolute value of valor in hundredths, 14 digits: 1.5
+            ' becomes "00000000000150".
+            retorno = ECF_AcrescimoDescontoItemMFD(Convert.ToInt32(item).ToString("000"), IIf(valor > 0, "A", "D").ToString, "$", ((Math.Abs(valor) * 100).ToString("00000000000000")))
             ProcessarRetorno(retorno)
         End Sub
 
         ''' <summary>
-        ''' The loop is inclusive, so linhas = 3 prints four blank lines. Each line goes through
+        ''' One blank line per requested line, so linhas = 3 prints three. Each line goes through
         ''' ImprimirLinhaRelatorio and lands in whichever report is open; tipoDoc has no effect.
         ''' </summary>
         Public Sub AvancarPapel(ByVal linhas As Integer, Optional ByVal tipoDoc As Tipos.TipoRelatorio = Tipos.TipoRelatorio.Gerencial) Implements [Interface].IECF.AvancarPapel
-            For cont As Integer = 0 To linhas
+            For cont As Integer = 0 To linhas - 1
                 ImprimirLinhaRelatorio("  ")
             Next
         End Sub
@@ -1283,8 +1283,9 @@ Namespace Fiscal.Sweda
             ProcessarRetorno(retorno)
 
             ' Decoded as ASCII, so any byte above 127 comes back as '?'.
-            Dim leitor As StreamReader = New StreamReader(Path.Combine(MireriaConfig.PAF_PastaDemaisArquivos, "retorno.txt"), Encoding.ASCII)
-            Return leitor.ReadToEnd()
+            Using leitor As StreamReader = New StreamReader(Path.Combine(MireriaConfig.PAF_PastaDemaisArquivos, "retorno.txt"), Encoding.ASCII)
+                Return leitor.ReadToEnd()
+            End Using
         End Function
 
         Public Sub EmitirMeiosPagto(ByVal dataInicial As Date, ByVal dataFinal As Date) Implements [Interface].IECF.EmitirMeiosPagto
@@ -1565,11 +1566,12 @@ Namespace Fiscal.Sweda
 
             Catch ex As Exception
                 ' On any failure the document is cancelled through ECF_CancelaCupom. retorno then
-                ' holds the cancel's result, so if the cancel succeeds the original error is not
-                ' rethrown and the method returns normally. If the cancel fails, its exception
+                ' holds the cancel's result, so if the cancel succeeds the original error is
+                ' rethrown. If the cancel fails, its exception
                 ' propagates.
                 CancelarCupom()
                 ProcessarRetorno(retorno)
+                Throw
             End Try
         End Sub
 
@@ -1855,6 +1857,7 @@ Namespace Fiscal.Sweda
 
                 ' The movement date uses the same ddMMyy layout.
                 retorno = ECF_DataMovimentoUltimaReducaoMFD(sDataMovimento)
+                ProcessarRetorno(retorno)
 
                 dDia = Left(sDataMovimento, 2)
                 dMes = sDataMovimento.Substring(2, 2)

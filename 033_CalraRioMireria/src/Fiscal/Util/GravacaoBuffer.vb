@@ -27,12 +27,12 @@ Namespace Fiscal.Util
             Dim newLine As Short = 57
 
 
-            For current As Integer = 0 To texto.Length Step newLine
+            For current As Integer = 0 To texto.Length - 1 Step newLine
                 ' Shortens the last piece so Substring stays within the text.
                 If texto.Substring(current).Length < newLine Then
                     Comando = CShort(texto.Substring(current).Length)
                 End If
-                Buffer += texto.Substring(current, Comando) & vbCrLf
+                Buffer += texto.Substring(current, Comando) & If(current + Comando < texto.Length, vbCrLf, String.Empty)
             Next
 
             Return Buffer

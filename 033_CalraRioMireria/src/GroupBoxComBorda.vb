@@ -51,8 +51,11 @@ Public Class GroupBoxComBorda
 			' The border starts at y=7 so it passes behind the caption. Width-1 keeps the right
 			' edge inside the control.
 			e.Graphics.DrawRectangle(pincel, 0, 7, .Width - 1, .Height - 9)
+			pincel.Dispose()
 			' Filling the caption area with BackColor hides the border line under the text.
-			e.Graphics.FillRectangle(New SolidBrush(BackColor), retanguloDoTitulo)
+			Using pintura As New SolidBrush(BackColor)
+				e.Graphics.FillRectangle(pintura, retanguloDoTitulo)
+			End Using
 			TextRenderer.DrawText(e.Graphics, MyBase.Text, MyBase.Font, retanguloDoTitulo, MyBase.ForeColor, CorDeFundoDoTitulo)
 		End With
 	End Sub

@@ -206,7 +206,7 @@ Namespace Impressao
             ' this. The right text gets its own half plus whatever the left text did not use.
             Dim TamanhoColunas As Integer = quantidadeCaracteres / 2
             textoEsquerdo = Left(textoEsquerdo, TamanhoColunas)
-            textoDireito = Left(textoDireito, TamanhoColunas + (TamanhoColunas - textoEsquerdo.Length))
+            textoDireito = Left(textoDireito, quantidadeCaracteres - textoEsquerdo.Length)
             ' At 48 columns, "Subtotal" (8) and "R$ 10,00" (8) leave 32 spaces, which pushes the
             ' right text to the last column.
             Dim totalEspaco As Integer = quantidadeCaracteres - (textoEsquerdo.Length + textoDireito.Length)

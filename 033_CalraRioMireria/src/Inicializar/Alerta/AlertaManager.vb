@@ -258,7 +258,7 @@ Public Class AlertaManager
         End If
 
         ' "ECF" is added only when MEI, NFC-e and SAT are all off.
-        If Not MireriaConfig.MEI_Ativado And Not MireriaConfig.NFCe_Ativado And Not MireriaConfig.SAT_Ativado Then
+        If Not MireriaConfig.MEI_Ativado And Not MireriaConfig.NFCe_Ativado And Not MireriaConfig.SAT_Ativado And Not MireriaConfig.SAT_MFE Then
             vLista.Add("ECF")
         End If
 

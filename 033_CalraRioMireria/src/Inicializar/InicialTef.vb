@@ -20,9 +20,13 @@ Public Class InicialTef
                     TEFApiOperacoesPendentesSemConfirmacao(mTransacoesPendentes)
                 End If
             Else
-                ' A single pending transaction is always finalized, whatever its Confirmada flag
-                ' says.
-                TEFApiOperacoesPendentesComConfirmacao(mTransacoesPendentes)
+                ' A single pending transaction is finalized only when its Confirmada flag is set,
+                ' and rejected otherwise.
+                If mTransacoesPendentes.Where(Function(f) f.Confirmada).Count > 0 Then
+                    TEFApiOperacoesPendentesComConfirmacao(mTransacoesPendentes)
+                Else
+                    TEFApiOperacoesPendentesSemConfirmacao(mTransacoesPendentes)
+                End If
             End If
         End If
     End Sub

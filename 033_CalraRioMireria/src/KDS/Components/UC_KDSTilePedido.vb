@@ -7,6 +7,13 @@ Public Class UC_KDSTilePedido
     Private _pedido As KDSPedidoViewModel
     Private _ordemIdUltimo As Integer = 0
     Private _frmParent As frmKDSPainel
+    Private ReadOnly _ttObservacao As New ToolTip() With {
+                .IsBalloon = True,
+                .InitialDelay = 500,
+                .ReshowDelay = 100,
+                .AutoPopDelay = 5000
+            }
+    Private _cliquesRegistrados As Boolean = False
     Public ReadOnly Property Pedido As KDSPedidoViewModel
         Get
             Return _pedido
@@ -58,8 +65,15 @@ Public Class UC_KDSTilePedido
         AtualizarDados(_pedido)
     End Sub
 
+    Private Sub UC_KDSTilePedido_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _ttObservacao.Dispose()
+    End Sub
+
     Public Sub AtualizarDados(Optional pedidoAtualizado As KDSPedidoViewModel = Nothing)
         If Not IsNothing(pedidoAtualizado) Then
+            If Not IsNothing(_pedido) AndAlso Not _pedido.Id.Equals(pedidoAtualizado.Id) Then
+                Return
+            End If
             _pedido = pedidoAtualizado
         End If
 
@@ -73,12 +87,6 @@ Public Class UC_KDSTilePedido
             Return
         End If
 
-        ' Because _pedido was just set to pedidoAtualizado above, this comparison is made between
-        ' the same order.
-        If Not _pedido.Id.Equals(pedidoAtualizado.Id) Then
-            Return
-        End If
-
         SetListaDeItens()
         SetPropriedadeDosControles()
         ' This must run after SetPropriedadeDosControles. The status icon is recreated there, and
@@ -87,6 +95,9 @@ Public Class UC_KDSTilePedido
     End Sub
 
     Private Sub SetListaDeItens()
+        For Each ctrlItem As Control In pnlItens.Controls.Cast(Of Control)().ToList()
+            ctrlItem.Dispose()
+        Next
         pnlItens.Controls.Clear()
 
         ' Item width depends on the configured tiles per page: 10 gives 235, 8 gives 300, and any
@@ -192,6 +203,7 @@ Public Class UC_KDSTilePedido
             btnEntregue.Font = New Font("Tahoma", 8, FontStyle.Bold)
         End If
 
+        _ttObservacao.RemoveAll()
         SetPropriedadesDoControleObservacao()
 
         lblOrigem.Text = _pedido.Origem
@@ -250,14 +262,8 @@ Public Class UC_KDSTilePedido
                 Controls.
                 Add(pnlObservacoes)
 
-            ' A new ToolTip is created on each refresh that has notes, holding the full text in
-            ' case the label cuts it off.
-            Dim ttObservacao As New ToolTip() With {
-                        .IsBalloon = True,
-                        .InitialDelay = 500,
-                        .ReshowDelay = 100,
-                        .AutoPopDelay = 5000
-                    }
+            ' The shared ToolTip holds the full text in case the label cuts it off.
+            Dim ttObservacao As ToolTip = _ttObservacao
             ttObservacao.SetToolTip(lblObservacoes, _pedido.Observacao)
             ttObservacao.SetToolTip(pnlObservacoes, _pedido.Observacao)
         End If
@@ -294,6 +300,7 @@ Public Class UC_KDSTilePedido
 
         For Each CtrlRemover In removerControles
             tblLayoutFooter.Controls.Remove(CtrlRemover)
+            If TypeOf CtrlRemover Is Label Then DirectCast(CtrlRemover, Control).Dispose()
         Next
 
         Dim removerControles2 As New List(Of Object)
@@ -309,6 +316,7 @@ Public Class UC_KDSTilePedido
             If TypeOf CtrlRemover Is PictureBox _
  Or TypeOf CtrlRemover Is Label Then
                 pnlFooter.Controls.Remove(CtrlRemover)
+                DirectCast(CtrlRemover, Control).Dispose()
             End If
         Next
 
@@ -356,12 +364,7 @@ Public Class UC_KDSTilePedido
             lbDatahoraAbertura.Font = New Font("Tahoma", 9)
             lbDatahoraAbertura.Text = "..."
 
-            Dim ttObservacao As New ToolTip() With {
-                        .IsBalloon = True,
-                        .InitialDelay = 500,
-                        .ReshowDelay = 100,
-                        .AutoPopDelay = 5000
-                    }
+            Dim ttObservacao As ToolTip = _ttObservacao
             ttObservacao.SetToolTip(lbDatahoraAbertura, dataHoraTexto)
         End If
 
@@ -467,12 +470,7 @@ Public Class UC_KDSTilePedido
                 .Dock = DockStyle.Right
             }
 
-        Dim ttObservacao As New ToolTip() With {
-                .IsBalloon = True,
-                .InitialDelay = 500,
-                .ReshowDelay = 100,
-                .AutoPopDelay = 5000
-            }
+        Dim ttObservacao As ToolTip = _ttObservacao
         ttObservacao.SetToolTip(_imgStatusPedido, textotoolTip)
 
         AddHandler _imgStatusPedido.Click, AddressOf SelecionarPedidoAtual
@@ -531,6 +529,8 @@ Public Class UC_KDSTilePedido
     End Function
 
     Private Sub SetEventoDeCliqueNosControlesPrincipais()
+        If Not _cliquesRegistrados Then
+        _cliquesRegistrados = True
         AddHandler lblComanda.Click, AddressOf SelecionarPedidoAtual
         AddHandler lblComandaLabel.Click, AddressOf SelecionarPedidoAtual
         AddHandler lblClienteNome.Click, AddressOf SelecionarPedidoAtual
@@ -550,17 +550,14 @@ Public Class UC_KDSTilePedido
         AddHandler pnlSeparadorHeadDois.Click, AddressOf SelecionarPedidoAtual
         AddHandler pnlSeparadorCabecalhoTres.Click, AddressOf SelecionarPedidoAtual
         AddHandler pnlTempoOrigem.Click, AddressOf SelecionarPedidoAtual
+        End If
+        RemoveHandler _imgStatusPedido.Click, AddressOf ShowToolTipsStatusPedido
         AddHandler _imgStatusPedido.Click, AddressOf ShowToolTipsStatusPedido
     End Sub
 
     Private Sub ShowToolTipsStatusPedido(sender As Object, e As EventArgs)
         If _pedido.GetStatusPedido() = Enums.Status.Prioridade Then
-            Dim ttObservacao As New ToolTip() With {
-                    .IsBalloon = True,
-                    .InitialDelay = 500,
-                    .ReshowDelay = 100,
-                    .AutoPopDelay = 5000
-                }
+            Dim ttObservacao As ToolTip = _ttObservacao
             ttObservacao.SetToolTip(_imgStatusPedido, $"Nível de prioridade {_pedido.Prioridade}!")
         End If
     End Sub

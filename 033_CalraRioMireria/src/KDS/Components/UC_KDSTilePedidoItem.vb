@@ -16,6 +16,7 @@ Public Class UC_KDSTilePedidoItem
     Private _item As KDSPedidoItemViewModel
     Private _selecionado As Boolean
     Private _frmParent As frmKDSPainel
+    Private _corFundoPadrao As Color
     ''' <summary>
     ''' Last row used by the extra lists; read by PopularItensAdicionais.
     ''' </summary>
@@ -136,6 +137,8 @@ Public Class UC_KDSTilePedidoItem
                 ' Restores the text and color that the Entregue branch replaces.
                 btnPronto.Text = "F6 Pronto"
                 btnPronto.ForeColor = Color.White
+                btnPronto.Tag = ""
+                pnlBackGround.BackColor = _corFundoPadrao
                 btnEntregue.Visible = True
             Case Status.Entregue
                 If _item.Cancelado Then
@@ -279,7 +282,7 @@ Public Class UC_KDSTilePedidoItem
 
             SelecionarPedidoItemAtual(sender, e)
         Else
-            If btnPronto.Tag = Constants.ACAO_CONFIRMAR And _item.Status = Status.Cancelado Then
+            If btnPronto.Tag = Constants.ACAO_CONFIRMAR And (_item.Status = Status.Cancelado Or _item.Cancelado) Then
 
                 If TypeOf e Is KeyEventArgs Then
                     Select Case CType(e, KeyEventArgs).KeyValue
@@ -348,6 +351,7 @@ Public Class UC_KDSTilePedidoItem
     ''' inserted between the sections. Rendering runs last, after the list is complete.
     ''' </summary>
     Private Sub UC_KDSTilePedidoItem_Load(sender As Object, e As EventArgs) Handles Me.Load
+        _corFundoPadrao = pnlBackGround.BackColor
         SetPropriedadeDosControles()
         SetEventoDeCliqueNosControlesPrincipais()
         PopularItensAcomnpanhamentoNaLista()

@@ -14,6 +14,8 @@ Public Class UC_KDSTilePedidoItemComboItem
     ''' </summary>
     Private _item As KDSPedidoItemViewModel
     Private _frmParent As frmKDSPainel
+    Private _corFundoOriginal As Color
+    Private _corNomeOriginal As Color
 
     Public ReadOnly Property Item As KDSPedidoItemViewModel
         Get
@@ -63,7 +65,11 @@ Public Class UC_KDSTilePedidoItemComboItem
                 btnPronto.BackColor = Utils.Util.GetStatusColor(_item.Status)
                 imgPronto.Visible = True
                 btnPronto.Text = "F6 Pronto"
+                btnPronto.Tag = Nothing
                 btnPronto.ForeColor = Color.White
+                pnlBackGround.BackColor = _corFundoOriginal
+                lblNome.ForeColor = _corNomeOriginal
+                btnEmPreparo.Visible = True
                 ' The deliver button is only made visible once the item is ready.
                 btnEntregue.Visible = True
             Case Status.Entregue
@@ -132,6 +138,8 @@ Public Class UC_KDSTilePedidoItemComboItem
     End Sub
 
     Private Sub UC_KDSTilePedidoItemComboItem_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        _corFundoOriginal = pnlBackGround.BackColor
+        _corNomeOriginal = lblNome.ForeColor
         SetPropriedadeDosControles()
         SetEventoDeCliqueNosControlesPrincipais()
     End Sub

@@ -247,10 +247,10 @@ Partial Class frmKDSPainel
         Me.tblLayoutOpcoes.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.34!))
         Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesConfigurar, 2, 0)
         Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesImprimir, 0, 1)
-        Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesLimparTela, 1, 1)
+        Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesLimparTela, 2, 1)
         Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesEntregues, 1, 0)
         Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesPriorizar, 0, 0)
-        Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesCancelados, 0, 1)
+        Me.tblLayoutOpcoes.Controls.Add(Me.btnOpcoesCancelados, 1, 1)
         Me.tblLayoutOpcoes.Dock = System.Windows.Forms.DockStyle.Fill
         Me.tblLayoutOpcoes.Location = New System.Drawing.Point(3, 17)
         Me.tblLayoutOpcoes.Name = "tblLayoutOpcoes"

@@ -62,9 +62,13 @@ Public Class LogException
             Dim fi As FileInfo = New FileInfo(filePath)
             Dim fileSize As Long = fi.Length
             ' Above 2.5 MB (2,621,440 bytes) the log moves to errorlog_yyyy-MM-dd.txt. If that
-            ' name already exists, Move throws and Main drops this entry.
+            ' name already exists, the time of day is added to the name.
             If fileSize > (1024 * 1024) * 2.5 Then
-                System.IO.File.Move(filePath, filePath.Replace("errorlog.txt", $"errorlog_{DateTime.Today.ToString("yyyy-MM-dd")}.txt"))
+                Dim destino As String = filePath.Replace("errorlog.txt", $"errorlog_{DateTime.Today.ToString("yyyy-MM-dd")}.txt")
+                If File.Exists(destino) Then
+                    destino = filePath.Replace("errorlog.txt", $"errorlog_{DateTime.Now.ToString("yyyy-MM-dd_HHmmss")}.txt")
+                End If
+                System.IO.File.Move(filePath, destino)
             End If
 
         End If

@@ -21,9 +21,14 @@ Public Class LogVendaException
                 'Aqui vamos ter 2.5 MB = 1048576 * 2.5
                 If meuLog.Length > 1048576 * 2.5 Then
                     ' Above 2,621,440 bytes the log is renamed to vendalog_yyyy-MM-dd.txt. A
-                    ' second rotation on the same day finds that name taken, Move throws and the
-                    ' entry is dropped.
-                    IO.File.Move(path, path.Replace("vendalog.txt", "vendalog_" + DateTime.Today.ToString("yyyy-MM-dd") + ".txt"))
+                    ' later rotation on the same day gets a numbered name, vendalog_yyyy-MM-dd_N.txt.
+                    Dim destino As String = path.Replace("vendalog.txt", "vendalog_" + DateTime.Today.ToString("yyyy-MM-dd") + ".txt")
+                    Dim n As Integer = 1
+                    While IO.File.Exists(destino)
+                        destino = path.Replace("vendalog.txt", "vendalog_" + DateTime.Today.ToString("yyyy-MM-dd") + "_" + n.ToString() + ".txt")
+                        n += 1
+                    End While
+                    IO.File.Move(path, destino)
                 End If
             End If
             If Not IO.File.Exists(path) Then

@@ -60,11 +60,10 @@ Public Class Uteis
         Dim cont As Integer = 0
         For Each mPagamento In mPedido.Pagamentos
 
-            ' Every payment description must match a registered payment form, or the next line has
-            ' no form to read.
+            ' A payment description that matches no registered payment form leaves the code empty.
             Dim mFormaPagamento = GetControleFormaPagamento.BuscarByField("Descricao", mPagamento.Descricao).FirstOrDefault
 
-            Dim meiodepagamento = mFormaPagamento.NFCe_tPag
+            Dim meiodepagamento = mFormaPagamento?.NFCe_tPag
             ' An empty or "0" code becomes "02" only for "CHEQUE À VISTA". Option Compare Text
             ' makes that match case-insensitive.
             If String.IsNullOrEmpty(meiodepagamento) Or meiodepagamento = "0" Then

@@ -73,7 +73,7 @@ Public Class TotaisPorFormaAgrupado
     Private valores As New ArrayList
 
     Sub Add(ByVal forma As String, ByVal valor As Decimal)
-        Dim pos As Integer = formas.BinarySearch(forma)
+        Dim pos As Integer = formas.IndexOf(forma)
         ' A negative search result treats the name as new and appends it, with its amount, at the
         ' end of both lists.
         If pos < 0 Then
@@ -166,9 +166,9 @@ Public Class PagamentoVenda
 
     Public ReadOnly Property Vencimento As Date
         Get
-            ' The date is formatted as text and converted back to Date, so the time of day is
+            ' Only the date part is returned, so the time of day is
             ' dropped.
-            Return mVencimento.ToString("dd/MM/yyyy")
+            Return mVencimento.Date
         End Get
     End Property
 

@@ -155,6 +155,9 @@ Public Class NumberTextBox
         txt = If(String.IsNullOrEmpty(Text), If(String.IsNullOrEmpty(DefaultValue), "0", DefaultValue), txt)
         ' Only digits are kept. "1234" with 2 digits gives 1234 / 100 = 12.34.
         txt = Regex.Replace(txt, "[^0-9]", "")
+        If String.IsNullOrEmpty(txt) Then
+            txt = "0"
+        End If
 
         Dim valor = Double.Parse(txt) / Integer.Parse(String.Format("1{0}", New String("0", Me.CurrencyDigits)))
 

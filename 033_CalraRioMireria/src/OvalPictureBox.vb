@@ -35,7 +35,7 @@ Public Class OvalPictureBox
         e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
 
         ' Angle 90 runs the gradient top to bottom, Aqua to Blue.
-        Dim br As LinearGradientBrush = New LinearGradientBrush(ClientRectangle, _
+        Using br As LinearGradientBrush = New LinearGradientBrush(ClientRectangle, _
            Color.Aqua, Color.Blue, 90)
 
         Using path As GraphicsPath = New GraphicsPath()
@@ -47,6 +47,7 @@ Public Class OvalPictureBox
             path.CloseFigure()
             e.Graphics.FillPath(br, path)
 
+        End Using
         End Using
 
         MyBase.OnPaint(e)

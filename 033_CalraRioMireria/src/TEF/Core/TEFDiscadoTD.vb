@@ -354,14 +354,14 @@ Namespace TEF.Core
                     End If
 
                     ' A short pause before opening lets the manager finish writing the file.
-                    ' Opening is retried every second while it fails with FileLoadException.
+                    ' Opening is retried every second while it fails with an I/O error.
                     Thread.Sleep(100)
                     Dim sr As StreamReader = Nothing
 
                     While sr Is Nothing
                         Try
                             sr = New StreamReader(arquivoResposta)
-                        Catch ex As FileLoadException
+                        Catch ex As IOException
                             Thread.Sleep(1000)
                         End Try
                     End While
@@ -521,9 +521,9 @@ Namespace TEF.Core
 
                 If transacoesAprovadas(transacoesAprovadas.Count - 1).Header = "CNC" Then
 
-                    ' Unlike ConfirmarTransacao, this looks up the cancellation entry's own NSU
-                    ' and throws when no match exists instead of returning.
-                    Dim indice As Integer = Me.IndiceTransacao(transacoesAprovadas.Item(transacoesAprovadas.Count - 1).Rede, transacoesAprovadas.Item(transacoesAprovadas.Count - 1).NSU)
+                    ' Unlike ConfirmarTransacao, this throws when no match exists instead of
+                    ' returning.
+                    Dim indice As Integer = Me.IndiceTransacao(transacoesAprovadas.Item(transacoesAprovadas.Count - 1).Rede, transacoesAprovadas.Item(transacoesAprovadas.Count - 1).NSUTransacaoCancelada)
 
                     If indice < 0 Then
                         Throw New TEFExceptionTD("Transação não encontrada na coleção de transações aprovadas." & vbLf & _
@@ -978,7 +978,7 @@ Namespace TEF.Core
                 If MireriaConfig.TEF_TipoVia = Global.Mireria.Configuracao.Fiscal.Tipos.TEF.TipoViaTEF.Diferenciada Then
 
                     'Via Cliente
-                    For i As Integer = 1 To (MireriaConfig.TEF_QTD_VIAS - 1)
+                    For i As Integer = 1 To (MireriaConfig.TEF_QTD_VIAS)
                         If transacao.LinhasComprovante.Count > 0 Then
                             ImprimirBuffer(transacao.LinhasComprovante, gerencial, transacao.Header)
                             If i < MireriaConfig.TEF_QTD_VIAS Then
@@ -1036,7 +1036,7 @@ Namespace TEF.Core
                         Dim valor = 0D
                         transacoes.ForEach(Sub(data)
                                                Dim desconto = CDec(IIf(String.IsNullOrEmpty(data.DescontoImediato), 0, data.DescontoImediato))
-                                               valor += data.Valor - IIf(desconto > 0, data.ValorFormaPagamento - (desconto / 100), 0)
+                                               valor += data.Valor - IIf(desconto > 0, desconto / 100, 0)
                                            End Sub)
                         ' Uses the payment form of the last card or cheque request created here,
                         ' not the transactions' own.
@@ -1179,7 +1179,7 @@ Namespace TEF.Core
                 ' Matches by network and NSU prefix: the stored NSU's first nsu.Length characters
                 ' must equal nsu, so "1234" matches a stored "123456". The first match wins. -1
                 ' means not found.
-                If transacoesAprovadas(i).Rede = rede AndAlso transacoesAprovadas(i).NSU.Substring(0, nsu.Length) = nsu Then
+                If transacoesAprovadas(i).Rede = rede AndAlso transacoesAprovadas(i).NSU.StartsWith(nsu) Then
                     Return i
                 End If
             Next

@@ -36,6 +36,7 @@ Namespace TEF.Core
         End Sub
         Friend Sub Clear()
             transacoes.Clear()
+            Me.transacoesArray = Nothing
         End Sub
         Public Function Clone() As Object Implements System.ICloneable.Clone
             Dim resultado As New TransacoesTD()

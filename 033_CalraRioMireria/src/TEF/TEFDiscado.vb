@@ -286,7 +286,7 @@ Public Class TEFDiscado
 
     Public Sub ImprimirTransacoesAdm(ByVal transacoes As List(Of TransacaoTD), ByVal gerencial As Boolean)
         Try
-            Invocar(MethodBase.GetCurrentMethod().Name, New Object() {transacoes, True})
+            Invocar(MethodBase.GetCurrentMethod().Name, New Object() {transacoes, gerencial})
         Catch ex As System.Reflection.TargetInvocationException
             Dim chave As String = String.Format("{0}.{1}", Me.ToString(), MethodBase.GetCurrentMethod().Name)
             ex.InnerException.Data.Add(chave, chave)

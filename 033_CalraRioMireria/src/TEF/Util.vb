@@ -32,13 +32,15 @@ Public Class Util
                 Else
                     mTEFApi = GetPGWifiApi()
                 End If
-                ' AddHandler runs again every time the cache is rebuilt after SetCloseApi.
+                ' Removed first, so a rebuild of the cache after SetCloseApi joins the handler only once.
+                RemoveHandler frmStatusFechamento.CancelarOperacao, AddressOf CancelarOperacao
                 AddHandler frmStatusFechamento.CancelarOperacao, AddressOf CancelarOperacao
             Else
                 If (Configuracao.MireriaConfig.TEF_Interativo_Ativado) Then
                     Select Case Configuracao.MireriaConfig.TEF_InterativoTipo
                         Case "PGWifi"
                             mTEFApi = GetPGWifiBluetoothApi()
+                            RemoveHandler frmStatusFechamento.CancelarOperacao, AddressOf CancelarOperacao
                             AddHandler frmStatusFechamento.CancelarOperacao, AddressOf CancelarOperacao
                         Case "SITEF"
                             mTEFApi = GetSITEFApi()
@@ -458,6 +460,7 @@ Public Class Util
             LogException.Main(ex, "", True)
             mR = False
         Finally
+            mFrmProcessamento.Dispose()
             mFrmProcessamento = Nothing
         End Try
         Return mR

@@ -130,7 +130,7 @@ Public Class Auditoria
                         AnalisarSeIntervaloDeVerificacaoEstaCorreto()
                         Dim tempoEmSegundosParaAguardar As TimeSpan =
                             TimeSpan.FromSeconds(MireriaConfig.Auditoria_IntervaloVerificarNovamenteEmSegundos)
-                        Task.Delay(tempoEmSegundosParaAguardar, _cancellationTokenSource.Token).Wait()
+                        Task.Delay(tempoEmSegundosParaAguardar, _cancellationTokenSource.Token).GetAwaiter().GetResult()
                     Catch ex As OperationCanceledException
                         Exit Sub
                     Catch ex As Exception

@@ -31,6 +31,7 @@ Public Class EnvioSMS
                 End If
             End Using
         Catch ex As Exception
+            MessageBox.Show("Não foi possível enviar o sms: " & ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
         End Try
     End Function

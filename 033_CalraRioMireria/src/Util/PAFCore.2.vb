@@ -30,8 +30,8 @@ Partial Public Class PAFCore
     ''' <summary>
     ''' Writes the day's partial totals as R03 records in PAFECF_R03. There is one record per S or T
     ''' tax totalizer from the reduction Z data. Then there is one record each for F, FS, I, IS, N,
-    ''' NS, OFNF, DT, DS, AT, AS, Can-T and Can-S. Every record reads Sessao.VendedorLogado.Loja, so
-    ''' a seller must be logged in.
+    ''' NS, OFNF, DT, DS, AT, AS, Can-T and Can-S. Every record takes the logged-in seller's store,
+    ''' none when no seller is logged in.
     ''' </summary>
     Private Sub CapturarDadosR03()
         Try
@@ -51,9 +51,7 @@ Partial Public Class PAFCore
                 ' with Tipo "T1800" gives "03T1800".
                 R03 = New R03
                 ' ValorAcumulado below is the value in cents, padded to 13 digits: 123.45 gives
-                ' 12345 and "0000000012345". Int32.Parse only accepts a whole number that fits in
-                ' Int32, so the value may not exceed 21,474,836.47. A product that CStr shows with
-                ' a fraction, or one above that limit, throws and skips every record after it.
+                ' 12345 and "0000000012345". The format rounds any fraction left in the product.
                 R03.Tipo = "R03"
                 '  2. Número de Fabricação ECF (ver abaixo);
                 R03.NumeroFabricacao = MireriaConfig.PAF_ECF_NumeroFabricacao
@@ -79,12 +77,12 @@ Partial Public Class PAFCore
                 R03.TotalizadorParcial = item.Indice.ToString("00") & item.Tipo.Substring(0, 1) & item.Tipo.Substring(1)
 
                 ' 10. Valor acumulado no totalizador parcial, com duas casas decimais;
-                R03.ValorAcumulado = Int32.Parse(CStr(CDbl(item.Valor) * 100)).ToString("0000000000000")
+                R03.ValorAcumulado = (CDbl(item.Valor) * 100).ToString("0000000000000")
                 ' 11. Data a que se refere o movimento de totalizadores parciais;
                 R03.DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString
                 ' 12. Número da loja - Campo 32
 
-                R03.LojaOrigem = Sessao.VendedorLogado.Loja
+                R03.LojaOrigem = Sessao.VendedorLogado?.Loja
                 InserirRegistroR(R03)
             Next
             ' The fixed totalizers follow, one record each, built from the counter and value pairs
@@ -103,7 +101,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "F" & dadosReducao.F_Contador & Space(5),
                 .ValorAcumulado = (dadosReducao.F_Valor * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -114,10 +112,10 @@ Partial Public Class PAFCore
                 .ModeloECF = MireriaConfig.PAF_ECF_Modelo,
                 .NumeroUsuario = MireriaConfig.PAF_ECF_NumeroUsuario,
                 .CRZ = CInt(dadosReducao.CRZ).ToString("000000"),
-                .TotalizadorParcial = "FS" & dadosReducao.FS_Contador & Space(5),
+                .TotalizadorParcial = "FS" & dadosReducao.FS_Contador & Space(4),
                 .ValorAcumulado = (dadosReducao.FS_Valor * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -131,7 +129,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "I" & dadosReducao.I_Contador & Space(5),
                 .ValorAcumulado = (dadosReducao.I_Valor * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -144,10 +142,10 @@ Partial Public Class PAFCore
                 .ModeloECF = MireriaConfig.PAF_ECF_Modelo,
                 .NumeroUsuario = MireriaConfig.PAF_ECF_NumeroUsuario,
                 .CRZ = CInt(dadosReducao.CRZ).ToString("000000"),
-                .TotalizadorParcial = "IS" & dadosReducao.IS_Contador & Space(5),
+                .TotalizadorParcial = "IS" & dadosReducao.IS_Contador & Space(4),
                 .ValorAcumulado = (dadosReducao.IS_Valor * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -162,7 +160,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "N" & dadosReducao.N_Contador & Space(5),
                 .ValorAcumulado = (dadosReducao.N_Valor * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -174,10 +172,10 @@ Partial Public Class PAFCore
                 .ModeloECF = MireriaConfig.PAF_ECF_Modelo,
                 .NumeroUsuario = MireriaConfig.PAF_ECF_NumeroUsuario,
                 .CRZ = CInt(dadosReducao.CRZ).ToString("000000"),
-                .TotalizadorParcial = "NS" & dadosReducao.NS_Contador & Space(5),
+                .TotalizadorParcial = "NS" & dadosReducao.NS_Contador & Space(4),
                 .ValorAcumulado = (dadosReducao.NS_Valor * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -197,7 +195,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "OFNF" & Space(3),
                 .ValorAcumulado = Convert.ToInt32((dadosReducao.OperacoesNaoFiscais * 100)).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
             ' DT, DS, AT, AS, Can-T and Can-S carry no counter and are padded with spaces to seven
@@ -213,7 +211,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "DT" & Space(5),
                 .ValorAcumulado = (dadosReducao.DescontoICMS * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -227,7 +225,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "DS" & Space(5),
                 .ValorAcumulado = (dadosReducao.DescontoISSQN * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -241,7 +239,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "AT" & Space(5),
                 .ValorAcumulado = (dadosReducao.AcrescimoICMS * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -255,7 +253,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "AS" & Space(5),
                 .ValorAcumulado = (dadosReducao.AcrescimoISSQN * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -269,7 +267,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "Can-T" & Space(2),
                 .ValorAcumulado = (dadosReducao.CancelamentoICMS * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 
@@ -283,7 +281,7 @@ Partial Public Class PAFCore
                 .TotalizadorParcial = "Can-S" & Space(2),
                 .ValorAcumulado = (dadosReducao.CancelamentoISSQN * 100).ToString("0000000000000"),
                 .DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString,
-                .LojaOrigem = Sessao.VendedorLogado.Loja
+                .LojaOrigem = Sessao.VendedorLogado?.Loja
             }
             InserirRegistroR(r03ArmazenarCampos)
 

@@ -77,7 +77,7 @@ Partial Public Class PAFCore
                 For e As Integer = 0 To tamanhoRegistro(i) - 1
                     Dim tamanho As Short = row.ItemArray.Length
 
-                    Dim alterado As String = "N"
+                    Dim alterado As String = row("Alterado").ToString
 
                     Select Case listaRegistrosR(i)
                         Case "R02"
@@ -240,7 +240,7 @@ Partial Public Class PAFCore
             ' The version field is always 10 characters, cut or space-padded.
             result += Left(MireriaConfig.PAF_ECF_SW_Versao, 10) + Space(10 - Left(MireriaConfig.PAF_ECF_SW_Versao, 10).Length)
             result += MireriaConfig.PAF_ECF_SW_Data.ToString("yyyyMMdd")
-            result += MireriaConfig.PAF_ECF_SW_Hora.ToString("hhmmss")
+            result += MireriaConfig.PAF_ECF_SW_Hora.ToString("HHmmss")
             result &= MireriaConfig.PAF_ECF_NumeroSequencial
             result += cnpjEmpresa
             result &= IIf(Len(Sessao.EmpresaLogada.IE) < 14,
@@ -324,16 +324,21 @@ Partial Public Class PAFCore
             Dim _NomeArquivo As String = MireriaConfig.PAF_NumeroLaudo + Date.Now.ToString("ddMMyyyy") & Date.Now.Hour & Date.Now.Minute & Date.Now.Second
 
             _wApp = CreateObject("Access.Application")
-            _wApp.Visible = False
-            _wApp.OpenCurrentDatabase(Informacoes.PastaExecutavel + "\cache\cache.mdb", False, "<ACCESS_DB_PASSWORD>")
-            ' The Access procedure writes the file into PAF_PastaDemaisArquivos under
-            ' _NomeArquivo. The signing call below builds the same path with ".txt", so the two
-            ' must agree.
-            _wApp.Run("PDV_GerarSPED", dataInicial, dataFinal, MireriaConfig.PAF_PastaDemaisArquivos, _NomeArquivo)
+            Try
+                _wApp.Visible = False
+                _wApp.OpenCurrentDatabase(Informacoes.PastaExecutavel + "\cache\cache.mdb", False, "<ACCESS_DB_PASSWORD>")
+                ' The Access procedure writes the file into PAF_PastaDemaisArquivos under
+                ' _NomeArquivo. The signing call below builds the same path with ".txt", so the two
+                ' must agree.
+                _wApp.Run("PDV_GerarSPED", dataInicial, dataFinal, MireriaConfig.PAF_PastaDemaisArquivos, _NomeArquivo)
 
-            CalraRio.Mireria.Util.EAD.AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaDemaisArquivos & "\" & _NomeArquivo & ".txt", False)
-            ' The caller gets an empty string, not the file path.
-            Return ""
+                CalraRio.Mireria.Util.EAD.AssinaturaEAD.AssinarArquivo(MireriaConfig.PAF_PastaDemaisArquivos & "\" & _NomeArquivo & ".txt", False)
+                ' The caller gets an empty string, not the file path.
+                Return ""
+            Finally
+                _wApp.Quit(2) ' acQuitSaveNone
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(_wApp)
+            End Try
         Catch ex As Exception
             Throw ex
         End Try

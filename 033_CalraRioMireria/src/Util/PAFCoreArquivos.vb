@@ -56,7 +56,8 @@ Namespace Util
     End Function
 
     ''' <summary>
-    ''' Marks the R04 and R05 records of a cancelled coupon as cancelled.
+    ''' Marks the R04 and R05 records of a cancelled coupon as cancelled, and their PAFECF_MD5 Dados
+    ''' too (it ends with IndicadorCancelamento), so the records file doesn't take them as altered.
     ''' </summary>
     Public Sub RegistroCancelarRegistros(coo As String, serieECF As String)
         Dim driver As New Driver(Of R01)(StringConexaoFactory.GetDefaultStringConnectionRemoto)
@@ -64,6 +65,10 @@ Namespace Util
             Dim cmd = driver.CreateCommand()
             cmd.CommandText = $"UPDATE {tabela} SET IndicadorCancelamento = 'S' WHERE COO = @coo AND NumeroFabricacao = @serie"
             AdicionarParametros(cmd, New Dictionary(Of String, Object) From {{"@coo", coo}, {"@serie", serieECF}})
+            driver.ExecuteNoQuery(cmd)
+            cmd = driver.CreateCommand()
+            cmd.CommandText = $"UPDATE PAFECF_MD5 SET Dados = CONCAT(LEFT(Dados, CHAR_LENGTH(Dados) - 1), 'S') WHERE R = @r AND ID IN (SELECT ID FROM {tabela} WHERE COO = @coo AND NumeroFabricacao = @serie)"
+            AdicionarParametros(cmd, New Dictionary(Of String, Object) From {{"@r", tabela.Substring(7)}, {"@coo", coo}, {"@serie", serieECF}})
             driver.ExecuteNoQuery(cmd)
         Next
     End Sub

@@ -66,11 +66,13 @@ Namespace Util
                 sw.Dispose()
             Catch ex As XmlException
                 ' Reached when the file is not Base64 (FormatException) or decrypts to text that
-                ' is not XML (XmlException). The restored file holds blank defaults, so the serial
-                ' number passed in is not stored by this call.
+                ' is not XML (XmlException). The restored file holds blank defaults, and the serial
+                ' number passed in is then stored in it.
                 RestaurarArquivoConfig()
+                SalvarNumeroSerie(numeroSerie)
             Catch ex As FormatException
                 RestaurarArquivoConfig()
+                SalvarNumeroSerie(numeroSerie)
             Catch ex As Exception
                 Throw ex
             End Try
@@ -139,8 +141,10 @@ Namespace Util
                 sw.Dispose()
             Catch ex As XmlException
                 RestaurarArquivoConfig()
+                SalvarGTAtual(gt)
             Catch ex As FormatException
                 RestaurarArquivoConfig()
+                SalvarGTAtual(gt)
             Catch ex As Exception
                 Throw ex
             End Try
@@ -171,8 +175,10 @@ Namespace Util
                 sw.Dispose()
             Catch ex As XmlException
                 RestaurarArquivoConfig()
+                SalvarSerie(serie)
             Catch ex As FormatException
                 RestaurarArquivoConfig()
+                SalvarSerie(serie)
             Catch ex As Exception
                 Throw ex
             End Try
@@ -412,7 +418,7 @@ Namespace Util
             For Each mesa As Mesa In mesas.Where(Function(m) m.ValorTotal > 0D)
                 ' The ID column is padded to 11 characters so dates line up under the header; ID 7
                 ' is followed by 10 spaces.
-                Dim item = CStr(mesa.ID) & Space(11 - mesa.ID.ToString.Length) & mesa.DataHoraAbertura.ToShortDateString & Space(1) & mesa.DataHoraAbertura.ToString("hh:mm") & Space(6) & mesa.ValorTotal.ToString("0.00") & vbCrLf
+                Dim item = CStr(mesa.ID) & Space(11 - mesa.ID.ToString.Length) & mesa.DataHoraAbertura.ToShortDateString & Space(1) & mesa.DataHoraAbertura.ToString("HH:mm") & Space(6) & mesa.ValorTotal.ToString("0.00") & vbCrLf
                 ECF.GetInstancia().ImprimirLinhaRelatorio(item, False, Tipos.TipoRelatorio.Gerencial, Tipos.FonteECF.TipoFonte.Padrao)
             Next
 

@@ -48,7 +48,7 @@ Namespace Util
             dt = driver.GetDataTable("SELECT Sum(IIf([PAF_DataEstoque]<>[DataEstoque],1,0)) AS Diferenca FROM [Cadastro de mercadorias]")
             rows = dt.Rows
             If rows.Count > 0 Then
-                If Int(rows(0).Item("Diferenca")) > 0 Then
+                If Not IsDBNull(rows(0).Item("Diferenca")) AndAlso Int(rows(0).Item("Diferenca")) > 0 Then
                     Return False
                 End If
             End If
@@ -106,7 +106,7 @@ Namespace Util
             reg.ModeloECF = MireriaConfig.PAF_ECF_Modelo
             reg.VersaoSB = MireriaConfig.PAF_ECF_SW_Versao
             reg.DataInstalacaoSB = MireriaConfig.PAF_ECF_SW_Data.ToString("yyyyMMdd", formato)
-            reg.HoraInstalacaoSB = MireriaConfig.PAF_ECF_SW_Hora.ToString("hhmmss", formato)
+            reg.HoraInstalacaoSB = MireriaConfig.PAF_ECF_SW_Hora.ToString("HHmmss", formato)
             reg.NumeroSequencialECF = MireriaConfig.PAF_ECF_NumeroSequencial
             reg.CNPJDesenvolvedora = Informacoes.CNPJ()
             reg.IEDesenvolvedora = Informacoes.InscricaoEstadual
@@ -177,7 +177,7 @@ Namespace Util
             reg.VendaBrutaDiaria = (ECF.GetInstancia.VendaBrutaDiariaAnterior * 100).ToString("00000000000000")
             reg.ValorGrandeTotalFinal = ECF.GetInstancia.GrandeTotal
             reg.DataReferencia = ECF.GetInstancia.DataMovimentoRZ.ToShortDateString
-            reg.LojaOrigem = Sessao.VendedorLogado.Loja
+            If Sessao.VendedorLogado IsNot Nothing Then reg.LojaOrigem = Sessao.VendedorLogado.Loja
             reg.ParametroECFIncidenciaDescontoISSQN = "N"
 
             InserirRegistroR(reg)

@@ -32,7 +32,7 @@ Public NotInheritable Class ValidadorCnpjCpf
         CGC = CGC.Replace("/", String.Empty)
         CGC = CGC.Replace("-", String.Empty)
 
-        If Not IsNumeric(CGC) Then
+        If Not IsNumeric(CGC) OrElse CGC.Length <> 14 Then
             Return False
         End If
 

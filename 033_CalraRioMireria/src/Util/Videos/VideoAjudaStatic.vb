@@ -64,7 +64,7 @@ Namespace Util.Videos
             Dim caminhoVideosAjuda = Global.Mireria.Configuracao.Informacoes.PastaExecutavel() & "\" & VIDEOSAJUDA_JSON
             ' An empty list serializes as "[]", so an empty reply falls back to the saved copy
             ' instead of overwriting it.
-            If (Not String.IsNullOrEmpty(DadosNoJson)) AndAlso (DadosNoJson <> "[]") Then 'Se os dados foram encontrados no WS, ele será salvo no arquivo VideoAjuda.json
+            If (Not String.IsNullOrEmpty(DadosNoJson)) AndAlso (DadosNoJson <> "[]") AndAlso (DadosNoJson <> "null") Then 'Se os dados foram encontrados no WS, ele será salvo no arquivo VideoAjuda.json
                 ' False overwrites the last saved copy.
                 Using sw As New IO.StreamWriter(caminhoVideosAjuda, False)
                     sw.WriteLine(DadosNoJson)

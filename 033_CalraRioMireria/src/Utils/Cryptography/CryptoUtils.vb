@@ -6,7 +6,7 @@ Namespace Utils.Cryptography
         Public Shared Function Crypt(ByVal original As String) As Byte()
             ' Empty or Nothing input returns here, because the helper's guard would throw
             ' ArgumentNullException for it.
-            If String.IsNullOrEmpty(original) Then Return New Byte(0) {}
+            If String.IsNullOrEmpty(original) Then Return New Byte() {}
             Using aes As Aes = System.Security.Cryptography.Aes.Create()
                 Dim encrypted As Byte() = EncryptStringToBytes_Aes(original, aes.Key, aes.IV)
                 Return encrypted
@@ -14,9 +14,9 @@ Namespace Utils.Cryptography
         End Function
 
         Public Shared Function Decrypt(ByVal encrypted As Byte()) As String
-            ' Only Nothing is caught here. An empty array still reaches the helper and throws
-            ' ArgumentNullException.
-            If encrypted Is Nothing Then Return String.Empty
+            ' Nothing or an empty array returns here, because the helper's guard would throw
+            ' ArgumentNullException for it.
+            If encrypted Is Nothing OrElse encrypted.Length = 0 Then Return String.Empty
             Using aes As Aes = System.Security.Cryptography.Aes.Create()
                 Dim roundtrip As String = DecryptStringFromBytes_Aes(encrypted, aes.Key, aes.IV)
                 Return roundtrip

@@ -26,14 +26,15 @@ Namespace Utils.Inicializar.AtualizacaoPastas
         End Function
 
         Private Shared Sub AtualizarPastas()
-            Process.Start(UPDATE_FOLDER_PACKAGE)
+            Dim pathFileSilent As String = Path.Combine(Informacoes.PastaExecutavel, UPDATE_FOLDER_PACKAGE)
+            Process.Start(pathFileSilent)
             ' Polls once a second until no process named updatefolders remains. ProcessName has no
             ' ".exe", and Option Compare Text makes this match case-insensitive.
             While Process.GetProcesses.ToList.Where(Function(f) f.ProcessName = UPDATE_FOLDER_PROCESS).Count > 0
                 Thread.Sleep(1000)
             End While
             ' The package is deleted only after its process has exited.
-            File.Delete(UPDATE_FOLDER_PACKAGE)
+            File.Delete(pathFileSilent)
         End Sub
     End Class
 End Namespace

@@ -25,7 +25,13 @@ Public Class VendaRecuperarService
         Try
             ' True only means the thread started. The cancellation's own result and exceptions
             ' never reach the caller.
-            Dim threadCancelamento As Thread = New Thread(Sub() CancelarPreVendaSuspensa(PreVendaOrigemID)) With {
+            Dim threadCancelamento As Thread = New Thread(Sub()
+                                                              Try
+                                                                  CancelarPreVendaSuspensa(PreVendaOrigemID)
+                                                              Catch exCancelamento As Exception
+                                                                  ' Already logged by CancelarPreVendaSuspensa.
+                                                              End Try
+                                                          End Sub) With {
                 .IsBackground = True
             }
             threadCancelamento.Start()

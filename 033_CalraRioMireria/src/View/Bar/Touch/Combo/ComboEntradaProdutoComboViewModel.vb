@@ -45,7 +45,7 @@ Namespace View.Bar.Touch.Combo
         <JsonPropertyName("ordem")>
         Public Property Ordem As Integer
 
-        <JsonPropertyName("pizza_tipo_calculo")>
+        <JsonPropertyName("pizza")>
         Public Property RestaurantePizza As Boolean
 
         <JsonPropertyName("pizza_tipo_calculo")>

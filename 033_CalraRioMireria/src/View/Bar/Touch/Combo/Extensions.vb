@@ -74,14 +74,21 @@ Module Extensions
     End Function
 
     ''' <summary>
-    ''' Each add-on item becomes its own sale item with a fresh GUID, linked to the main item
-    ''' through ParentGuid. Adicionais must not be Nothing here, because iterating it would throw.
+    ''' Each selected add-on item becomes its own sale item with a fresh GUID, linked to the main item
+    ''' through ParentGuid. A missing Adicionais list yields no add-on items.
     ''' </summary>
     Private Function GetAdicionaisSaida(lancamentoCombo As LancamentoComboViewModel, guidItem As String) As IEnumerable(Of ComboSaidaVendaItemViewModel)
         Dim vendaItens = New List(Of ComboSaidaVendaItemViewModel)
 
+        If IsNothing(lancamentoCombo.Adicionais) Then
+            Return vendaItens
+        End If
+
         For Each opcao As LancamentoComboOpcaoViewModel In lancamentoCombo.Adicionais
             For Each item In opcao.Itens
+                If item.Quantidade <= 0 Then
+                    Continue For
+                End If
                 Dim novoGuid As String = Guid.NewGuid.ToString()
 
                 Dim comboSaidaVendaItem As New ComboSaidaVendaItemViewModel With {

@@ -25,10 +25,10 @@ Namespace View.Bar.Touch.Combo
         <JsonPropertyName("produto_combo_item")>
         Public Property Itens As List(Of LancamentoComboOpcaoItemViewModel)
             Get
-                ' Reading Itens throws if it was never set. Each read fills empty full names, e.g.
+                ' Reading Itens returns Nothing if it was never set. Each read fills empty full names, e.g.
                 ' option "Drink" and item "Cola" give "Drink Cola"; an existing name is kept even
                 ' if Descricao changes.
-                For Each item As LancamentoComboOpcaoItemViewModel In _itens
+                For Each item As LancamentoComboOpcaoItemViewModel In If(_itens, New List(Of LancamentoComboOpcaoItemViewModel)())
                     If String.IsNullOrEmpty(item.MercadoriaNomeCompleto) Then
                         item.MercadoriaNomeCompleto = $"{Descricao} {item.Descricao}"
                     End If
@@ -52,7 +52,7 @@ Namespace View.Bar.Touch.Combo
                 ' ".
                 _campoPesquisa = Descricao
 
-                For Each itemCombo As LancamentoComboOpcaoItemViewModel In _itens
+                For Each itemCombo As LancamentoComboOpcaoItemViewModel In If(_itens, New List(Of LancamentoComboOpcaoItemViewModel)())
                     _campoPesquisa &= $"{itemCombo.Descricao} "
                 Next
 

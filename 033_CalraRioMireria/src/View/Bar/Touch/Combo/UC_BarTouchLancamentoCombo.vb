@@ -19,6 +19,8 @@ Public Class UC_BarTouchLancamentoCombo
     Private _precoFixo As Double
     Private _opcoesVisiveis As List(Of UC_BotaoTextoComDetalhes) = New List(Of UC_BotaoTextoComDetalhes)
     Private _isAdicionais As Boolean
+    Private Shared ReadOnly _fonteTituloSelecionado As New Font("Courier New", 9, FontStyle.Bold)
+    Private Shared ReadOnly _fonteItemSelecionado As New Font("Courier New", 8)
 
     Public ReadOnly Property PrecoFinal As Double
         Get
@@ -89,10 +91,10 @@ Public Class UC_BarTouchLancamentoCombo
             Exit Sub
         End If
 
-        ' Forward paging stops once the current page reaches the unfiltered count divided by 8.
+        ' Forward paging stops once the current page reaches the filtered count divided by 8.
         ' For example, 17 options give 2.125, so page 3 is the last; with 16 options page 2 is the
         ' last.
-        If (Convert.ToDecimal(_lancamentoComboOpcoes.Count / OPCOES_POR_PAGINA) <= Convert.ToDecimal(_paginacaoGrupo.ToString("0.00"))) And (paginacao > 0) Then
+        If (Convert.ToDecimal(_lancamentoComboOpcoes.Where(Function(o) _filtroDescricao.Count() < 3 OrElse o.CampoPesquisa.ToLower().Contains(_filtroDescricao.ToLower())).Count() / OPCOES_POR_PAGINA) <= Convert.ToDecimal(_paginacaoGrupo.ToString("0.00"))) And (paginacao > 0) Then
             Exit Sub
         End If
 
@@ -105,6 +107,10 @@ Public Class UC_BarTouchLancamentoCombo
         Dim contador = 1
         Dim ctlComboOpcao As UC_BotaoTextoComDetalhes
 
+        For Each ctlOpcaoAntiga In _opcoesVisiveis
+            ctlOpcaoAntiga.Dispose()
+        Next
+        _opcoesVisiveis.Clear()
         pnlOpcoes.Controls.Clear()
 
         Dim opcoesFiltradas = _lancamentoComboOpcoes
@@ -282,6 +288,9 @@ Public Class UC_BarTouchLancamentoCombo
     End Sub
 
     Private Sub ZerarItens()
+        For Each ctlItemAntigo In pnlItens.Controls.OfType(Of UC_BarTouchLancamentoComboItem)().ToList()
+            ctlItemAntigo.Dispose()
+        Next
         pnlItens.Controls.Clear()
         ' The header row is re-added first so it stays at the top of the top-down flow. The width
         ' 543 matches the width given to each item row.
@@ -294,9 +303,9 @@ Public Class UC_BarTouchLancamentoCombo
         ' Keeps item paging from moving back before page 1.
         If _paginacaoItem + paginacao <= 0 Then Exit Sub
 
-        ' Forward paging stops when the current page reaches Itens.Count / 5, counted before
+        ' Forward paging stops when the current page reaches Itens.Count / 5, counted after
         ' filtering. For example, 12 items give 2.4, so page 3 is the last.
-        If ((_comboOpcaoSelecionada.Itens.Count / ITENS_POR_PAGINA) <= _paginacaoItem) And (paginacao > 0) Then
+        If ((_comboOpcaoSelecionada.Itens.Where(Function(o) _filtroDescricao.Count() < 3 OrElse o.MercadoriaNomeCompleto.ToLower().Contains(_filtroDescricao.ToLower())).Count() / ITENS_POR_PAGINA) <= _paginacaoItem) And (paginacao > 0) Then
             Exit Sub
         End If
 
@@ -491,7 +500,7 @@ Public Class UC_BarTouchLancamentoCombo
                         formPrincipal.btnContinuar.Visible = False
                     Else
                         For Each opcao In combo.Adicionais
-                            If (opcao.QuantidadeSelecionada < opcao.QuantidadeMaximaItens) And (opcao.QuantidadeMinimaItens > 0) Then
+                            If (opcao.QuantidadeSelecionada < opcao.QuantidadeMinimaItens) And (opcao.QuantidadeMinimaItens > 0) Then
                                 formPrincipal.btnContinuar.Visible = False
                             End If
                         Next
@@ -550,7 +559,7 @@ Public Class UC_BarTouchLancamentoCombo
                     Dim ctlItem As ListViewItem
                     ctlItem =
                     ctl.Items.Add(New ListViewItem({$"{opcao.Descricao}......................................."}))
-                    ctlItem.Font = New Font("Courier New", 9, FontStyle.Bold)
+                    ctlItem.Font = _fonteTituloSelecionado
 
                     Dim ctlSubItem As ListViewItem
 
@@ -561,7 +570,7 @@ Public Class UC_BarTouchLancamentoCombo
                         If (item.Quantidade > 1) Then descricao = $"{item.Descricao} {item.Quantidade}x"
 
                         ctlSubItem = ctl.Items.Add(New ListViewItem({descricao}))
-                        ctlSubItem.Font = New Font("Courier New", 8)
+                        ctlSubItem.Font = _fonteItemSelecionado
 
 
                     Next
@@ -583,7 +592,7 @@ Public Class UC_BarTouchLancamentoCombo
                     Dim ctlItem As ListViewItem
                     ctlItem =
                     ctl.Items.Add(New ListViewItem({$"{opcao.Descricao}......................................."}))
-                    ctlItem.Font = New Font("Courier New", 9, FontStyle.Bold)
+                    ctlItem.Font = _fonteTituloSelecionado
 
                     Dim ctlSubItem As ListViewItem
 
@@ -600,7 +609,7 @@ Public Class UC_BarTouchLancamentoCombo
                             spaceSize = (New String(" ", (15 - descricao.Length)))
 
                             ctlSubItem = ctl.Items.Add(New ListViewItem($"{descricao}{spaceSize}{preco}"))
-                            ctlSubItem.Font = New Font("Courier New", 8)
+                            ctlSubItem.Font = _fonteItemSelecionado
                         Next
 
                     Next

@@ -45,6 +45,7 @@ Public Class UC_BarTouchLancamentoComboObservacoes
 
     Private Sub txtObservacoesDoPrato_TextChanged(sender As Object, e As EventArgs) Handles txtObservacoesDoPrato.TextChanged
         Observacoes = txtObservacoesDoPrato.Text
+        RemoveHandler txtObservacoesDoPrato.KeyUp, AddressOf SetarFocoNoConfirmar
         AddHandler txtObservacoesDoPrato.KeyUp, AddressOf SetarFocoNoConfirmar
     End Sub
 
@@ -80,10 +81,9 @@ Public Class UC_BarTouchLancamentoComboObservacoes
             Exit Sub
         End If
 
-        ' Uses the unfiltered count, with Convert.ToInt32 rounding half to even. With 13 notes, 13
-        ' / 6 = 2.17 rounds to 2, so paging down from page 2 still reaches page 3, which holds
-        ' index 12.
-        If Convert.ToInt32(_observacoes.Count / ITENS_POR_PAGINA) < _paginacaoItem And paginacao > 0 Then 'obtém divisão da paginação
+        ' Counts only the notes that pass the filter and rounds the page count up, so paging down
+        ' stops at the last filled page.
+        If Math.Ceiling(_observacoes.Where(Function(o) _filtroDescricao.Count < 3 OrElse o.ToLower.Contains(_filtroDescricao.ToLower)).Count / ITENS_POR_PAGINA) <= _paginacaoItem And paginacao > 0 Then 'obtém divisão da paginação
             Exit Sub
         End If
 
@@ -120,6 +120,7 @@ Public Class UC_BarTouchLancamentoComboObservacoes
                 item = GetControle(listaObservacoes(i))
 
                 pnlObservacoes.Controls.Add(item)
+                aux += 1
 
             Else
                 Exit For
@@ -133,7 +134,11 @@ Public Class UC_BarTouchLancamentoComboObservacoes
 
     Private Sub ZerarItens()
 
+        Dim itensAntigos = pnlObservacoes.Controls.OfType(Of UC_BarTouchLancamentoComboObservacoesItem)().ToList()
         pnlObservacoes.Controls.Clear() 'limpa o flow
+        For Each itemAntigo In itensAntigos
+            itemAntigo.Dispose()
+        Next
 
         ' Clear also removed the title row, so it is resized to the panel width and added back
         ' first.

@@ -20,18 +20,19 @@ Public Class Util
 
         Dim lancamentoCombo As LancamentoComboViewModel = comboEntrada.ToLancamentoComboViewModel
 
-        Dim formMontarCombo = New frmBarTouchLancamentoCombo(lancamentoCombo)
+        Using formMontarCombo = New frmBarTouchLancamentoCombo(lancamentoCombo)
 
-        formMontarCombo.ShowDialog()
-        ' Read before the result check, so the flag is carried over on Cancel as well.
-        SupressKeyPress = formMontarCombo.SupressKeyPress
+            formMontarCombo.ShowDialog()
+            ' Read before the result check, so the flag is carried over on Cancel as well.
+            SupressKeyPress = formMontarCombo.SupressKeyPress
 
-        If formMontarCombo.DialogResult = DialogResult.Cancel Then
-            Return comboEntrada.ToComboSaidaViewModel
-        End If
+            If formMontarCombo.DialogResult = DialogResult.Cancel Then
+                Return comboEntrada.ToComboSaidaViewModel
+            End If
 
-        ' The result holds the main item first, then one entry per add-on item.
-        Return formMontarCombo.ComboSelecionado.ToComboSaidaViewModel
+            ' The result holds the main item first, then one entry per add-on item.
+            Return formMontarCombo.ComboSelecionado.ToComboSaidaViewModel
+        End Using
     End Function
 
     ''' <summary>

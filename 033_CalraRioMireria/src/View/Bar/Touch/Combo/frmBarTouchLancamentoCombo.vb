@@ -48,9 +48,9 @@ Public Class frmBarTouchLancamentoCombo
 
         Me._lancamentoCombo = lancamentoCombo
         If Not verificarDados() Then
-            ' Execution continues after Close; setandoControles returns early when
-            ' _lancamentoCombo is Nothing.
+            ' Close does not stop the constructor, so it returns here.
             Me.Close()
+            Exit Sub
         End If
 
         setandoControles(True)
@@ -111,6 +111,7 @@ Public Class frmBarTouchLancamentoCombo
                     If _lancamentoCombo.Adicionais.Count = 0 Then
                         proximoPasso = TipoPassoAPasso.Observacoes
                         If Not _lancamentoCombo.HabilitarObservacoes Then
+                            ConfirmarObservacoes()
                             DialogResult = Windows.Forms.DialogResult.OK
                             Close()
                         End If
@@ -431,6 +432,9 @@ Public Class frmBarTouchLancamentoCombo
                 End If
 
                 Dim observacao As String = _comboSelecionado.ObservacoesSelecionadas
+                If Not IsNothing(_ucPassoTres) Then
+                    observacao = _ucPassoTres.Observacoes
+                End If
 
                 'UC - Passo Três
                 _ucPassoTres = New UC_BarTouchLancamentoComboObservacoes(_lancamentoCombo.Observacoes, observacao, pesquisa)
@@ -472,7 +476,9 @@ Public Class frmBarTouchLancamentoCombo
 
         If getComboEstaSemOpcao() Then
             _quantidadeDePassos = 2
-            _passoSelecionado = TipoPassoAPasso.Adicionais
+            If _passoSelecionado <> TipoPassoAPasso.Observacoes Then
+                _passoSelecionado = TipoPassoAPasso.Adicionais
+            End If
         End If
 
         If _lancamentoCombo.TipoCombo = TipoCombo.Fixo Then
@@ -720,20 +726,20 @@ Public Class frmBarTouchLancamentoCombo
                     Dim precoSomaDeUmaOpcaoDeItens As Double = 0
                     For Each item In opcao.Itens.Where(Function(i) i.Quantidade > 0).OrderBy(Function(i) i.Ordem)
                         novaOpcao.Itens.Add(item)
-                        precoSomaDeUmaOpcaoDeItens += item.Preco
+                        precoSomaDeUmaOpcaoDeItens += item.Preco * item.Quantidade
                     Next
 
                     If novaOpcao.RestauranteTipoCalculo = TipoCalculoPizza.MaiorPreco Then
-                        ' With MaiorPreco the option is charged the highest price among all of its
-                        ' items, selected or not. An option with no items makes FirstOrDefault
+                        ' With MaiorPreco the option is charged the highest price among its
+                        ' selected items. An option with no selected items makes FirstOrDefault
                         ' return Nothing; the Catch then returns False.
-                        precoSomaDeUmaOpcaoDeItens = opcao.Itens.OrderByDescending(Function(i) i.Preco).FirstOrDefault.Preco
+                        precoSomaDeUmaOpcaoDeItens = novaOpcao.Itens.OrderByDescending(Function(i) i.Preco).FirstOrDefault.Preco
                         precoDasOpcoes += precoSomaDeUmaOpcaoDeItens
                     Else
                         ' Averages the selected item prices over the total selected quantity of
                         ' the option. Example: items at 30.00 and 40.00, each with quantity 1,
-                        ' give (30 + 40) / 2 = 35.00. Each item's price is added once, whatever
-                        ' its quantity.
+                        ' give (30 + 40) / 2 = 35.00. Each item's price is weighted by its
+                        ' quantity.
                         precoDasOpcoes += (precoSomaDeUmaOpcaoDeItens / (opcao.Itens.Sum(Function(i) i.Quantidade)))
                     End If
 
@@ -757,9 +763,9 @@ Public Class frmBarTouchLancamentoCombo
                     novoAdicional.Itens = New List(Of LancamentoComboOpcaoItemViewModel)
                     For Each item In adicional.Itens.Where(Function(i) i.Quantidade > 0).OrderBy(Function(i) i.Ordem)
                         novoAdicional.Itens.Add(item)
-                        ' Add-ons are not averaged: each selected item's price is added once,
-                        ' regardless of its Quantidade.
-                        precoDasOpcoes += item.Preco
+                        ' Add-ons are not averaged: each selected item's price is added once
+                        ' per unit of its Quantidade.
+                        precoDasOpcoes += item.Preco * item.Quantidade
                     Next
 
                     novoComboSelecionado.Adicionais.Add(novoAdicional)

@@ -56,7 +56,7 @@ Public Class TableLayoutUtil
         ' Shares the removal counter with RemoveRowFromTableByindex, so a call to either one
         ' shifts the indexes for both.
         cell_index_to_remove -= contReference
-        If (cell_index_to_remove < panel.ColumnCount) Then
+        If (cell_index_to_remove < panel.RowCount) Then
 
             row_heigth = row_heigth + panel.GetControlFromPosition(0, cell_index_to_remove).Height
 

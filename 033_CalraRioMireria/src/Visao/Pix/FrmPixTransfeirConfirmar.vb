@@ -49,8 +49,12 @@ Public Class FrmPixTransfeirConfirmar
     Private Sub Transferir()
         Dim transaction = PixUtils.GetInstancia.TransferirValor(_bank.Id.Value, _valor, _mensagem)
         If MireriaConfig.Pix_ImprimirTransferencia Then
-            Dim impressao As New ImpressoesPix
-            impressao.Imprimir(transaction)
+            Try
+                Dim impressao As New ImpressoesPix
+                impressao.Imprimir(transaction)
+            Catch ex As Exception
+                MsgUtils.MsgErro(ex)
+            End Try
         End If
     End Sub
 

@@ -20,7 +20,7 @@ Public Class frmAliquota
     Private Sub txtValor_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtValor.KeyPress
         e.Handled = DigitacaoNumerica.NumerosComPontuacao(e, txtValor.Text)
         If e.KeyChar = Chr(13) Then
-            txtValor.Focus()
+            btnConfirmar.Focus()
         End If
     End Sub
     Private Sub txtValor_Leave(sender As Object, e As EventArgs) Handles txtValor.Leave

@@ -121,6 +121,8 @@ Public Class frmApiNFCeInutilizar
 
                 MessageBox.Show(errInutilizacao, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+        Catch ex As ArgumentException
+            MessageBox.Show(Me, ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             DialogResult = System.Windows.Forms.DialogResult.Cancel

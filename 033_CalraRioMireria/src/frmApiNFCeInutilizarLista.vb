@@ -206,6 +206,13 @@ Public Class frmApiNFCeInutilizarLista
 
     Private Sub AdicionarFlagDatagrid()
 
+        Dim ckAnterior As Control = dgNotasInutilizar.Controls(CK_SELECIONADO)
+        If ckAnterior IsNot Nothing Then
+            RemoveHandler ckAnterior.Click, AddressOf HeaderCheckBox_Clicked
+            dgNotasInutilizar.Controls.Remove(ckAnterior)
+            ckAnterior.Dispose()
+        End If
+
         Dim ckSelecionado As New CheckBox
         ckSelecionado.Name = CK_SELECIONADO
 
@@ -279,9 +286,9 @@ Public Class frmApiNFCeInutilizarLista
 
                             MessageBox.Show(String.Format("No pedido {0}, {1}.", Pedido.ID, msgErroInutilizacao), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             ' The first failure stops the loop. Orders voided earlier in this pass
-                            ' are already saved, but their success lines are not shown and the
-                            ' list is not reloaded. Finally still restores the cursor.
-                            Exit Sub
+                            ' are already saved; their success lines are shown and the list is
+                            ' reloaded below. Finally still restores the cursor.
+                            Exit For
 
                         End If
 

@@ -58,10 +58,17 @@ Public Class frmAtendente
         Try
             ' Empty text keeps any name and code already chosen.
             If Me.txtAtendentes.Text = String.Empty Then Exit Sub
-            Me.NomeAtendente = Me.txtAtendentes.Text.ToUpper()
+            Dim nome As String = Me.txtAtendentes.Text.ToUpper()
             ' Option Compare Text makes this match ignore case, so the uppercased text still finds
             ' the stored name; with duplicate names the first one's ID wins.
-            Me.CodigoAtendente = listaUsuarios.Where(Function(p) p.Nome = Me.NomeAtendente).FirstOrDefault().ID
+            Dim vendedor As Vendedor = listaUsuarios.Where(Function(p) p.Nome = nome).FirstOrDefault()
+            If vendedor Is Nothing Then
+                Me.NomeAtendente = Nothing
+                Me.CodigoAtendente = 0
+                Exit Sub
+            End If
+            Me.NomeAtendente = nome
+            Me.CodigoAtendente = vendedor.ID
         Catch exOoR As ArgumentOutOfRangeException
             Me.DialogResult = Windows.Forms.DialogResult.Abort
         Catch exCast As InvalidCastException

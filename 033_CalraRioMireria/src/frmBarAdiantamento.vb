@@ -140,7 +140,7 @@ Public Class frmBarAdiantamento
 
         dgAdiantamentos.Rows.Remove(linhaSelecionada)
         mListaAdiantamentos.Remove(mAdiantamento)
-        GetControleMesaAdiantamentos.Deletar($"id={mAdiantamento.ID}")
+        If Not mAdiantamento.Cancelado Then GetControleMesaAdiantamentos.Deletar($"id={mAdiantamento.ID}")
 
         ' Audited after removal, using the captured entry, and signed with the supervisor's name
         ' rather than the logged-in operator's.
@@ -290,9 +290,9 @@ Public Class frmBarAdiantamento
 
             mAdiantamento.PedidoID = mID
 
-            ' The entry joins mListaAdiantamentos before Inserir returns the ID assigned to it.
-            mListaAdiantamentos.Add(mAdiantamento)
+            ' The entry joins mListaAdiantamentos after Inserir returns the ID assigned to it.
             mAdiantamento.ID = GetControleMesaAdiantamentos.Inserir(mAdiantamento, False)
+            mListaAdiantamentos.Add(mAdiantamento)
 
             ' New rows are uppercased here, while rows loaded by CarregarAdiantamentos keep their
             ' stored case.
@@ -560,9 +560,10 @@ Public Class frmBarAdiantamento
     End Sub
 
     Private Sub cbCartao_Leave(sender As Object, e As EventArgs) Handles cbCartao.Leave
-        If cbForma.Text = "CARTÃO" Then
+        If cbForma.Text = TEF Or cbForma.Text = POS Then
             If cbCartao.Text <> String.Empty Then
                 If Not cbCartao.Items.Contains(cbCartao.Text) Then
+                    cbCartao.Text = String.Empty
                     cbCartao.Focus()
                 End If
             End If

@@ -72,12 +72,12 @@ Public Class frmBarBairroTaxaEntrega
     End Sub
 
     Private Sub btnSelecionar_Click(sender As Object, e As EventArgs) Handles btnSelecionar.Click
-        If dgBairros.Rows.Count > 0 Then
+        If dgBairros.SelectedRows.Count > 0 Then
             ' Cells(1) is the TaxaEntrega column because of the grid's column order. Reordering
             ' the columns changes what is returned.
             TaxaSelecionada = CDec(dgBairros.SelectedRows(0).Cells(1).Value)
             Me.DialogResult = Windows.Forms.DialogResult.OK
-        Else
+        ElseIf dgBairros.Rows.Count = 0 Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
     End Sub

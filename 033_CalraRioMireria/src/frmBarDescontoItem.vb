@@ -98,6 +98,7 @@ Public Class frmBarDescontoItem
         MessageBox.Show("Limite de desconto excedido!" & vbCrLf & "Limite disponível: " & mDescontoPermitido.ToString("0.00") & "%" & vbCr & "Use o F1 para liberar um desconto de maior valor", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Me.txtValor.Text = "0,00"
         Me.SalvarDesconto()
+        Me.mPercentualDesconto = 0
       End If
     End If
   End Sub

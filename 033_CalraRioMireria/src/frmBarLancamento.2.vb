@@ -144,7 +144,7 @@ Partial Public Class frmBarLancamento
 
                 ' This starting value survives only on the non-Kg path with a tare, where the
                 ' tare is subtracted from it. Every other path below overwrites it.
-                mMesaItem.QuantidadeVendida = CDbl(Balanca.FormatarQuantidade(CDec(mMesaItem.PrecoVendido)))
+                mMesaItem.QuantidadeVendida = If(MireriaConfig.Vendas_UsarBalanca, CDbl(Balanca.FormatarQuantidade(CDec(mMesaItem.PrecoVendido))), Qtd)
                 Dim Tara As Decimal
                 ' An empty or unparsable tare becomes 0 and is treated as no tare.
                 Decimal.TryParse(txtTara.Text, Tara)
@@ -229,7 +229,8 @@ Partial Public Class frmBarLancamento
                     Dim mVenda As String = mMesaItem.QuantidadeVendida.ToString
                     If InStr(mVenda, ",", CompareMethod.Text) > 0 Then
                         If Len(mVenda) - InStr(mVenda, ",", CompareMethod.Text) > 2 Then
-                            Dim mTotal As Double = CDbl(Mid(CStr(mMesaItem.QuantidadeVendida * mMesaItem.PrecoVendido), 1, InStr(CStr(mMesaItem.QuantidadeVendida * mMesaItem.PrecoVendido), ",", CompareMethod.Text) + 2))
+                            Dim mTotalTexto As String = CStr(mMesaItem.QuantidadeVendida * mMesaItem.PrecoVendido)
+                            Dim mTotal As Double = CDbl(If(InStr(mTotalTexto, ",", CompareMethod.Text) > 0, Mid(mTotalTexto, 1, InStr(mTotalTexto, ",", CompareMethod.Text) + 2), mTotalTexto))
                             Dim mQtd As Double = Math.Round(mTotal / mMesaItem.PrecoVendido, 3)
 
                             mMesaItem.QuantidadeVendida = mQtd

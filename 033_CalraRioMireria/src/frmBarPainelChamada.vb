@@ -94,7 +94,7 @@ Public Class frmBarPainelChamada
 
     Private mControleClienteFone As ControleClienteFone
     Private Function GetControleClienteFone() As ControleClienteFone
-        If mControleCliente Is Nothing Then _
+        If mControleClienteFone Is Nothing Then _
             mControleClienteFone = New ControleClienteFone(StringConexaoFactory.GetStringConexao(Configuracao.MireriaConfig.ServidorTipo, Configuracao.Enuns.TipoLocal.Empresa))
         Return mControleClienteFone
     End Function

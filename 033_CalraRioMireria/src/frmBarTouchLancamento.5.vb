@@ -224,6 +224,7 @@ Partial Public Class frmBarTouchLancamento
     Private Sub btnFuncoes_Click(sender As Object, e As EventArgs) Handles btnFuncoes.Click
         Dim mMenuFiscal2 As New frmMenuFiscal2
         mMenuFiscal2.ShowDialog()
+        mMenuFiscal2.Dispose()
     End Sub
 
     Private Sub btnQuantidadePessoas_Click(sender As Object, e As EventArgs) Handles btnQuantidadePessoas.Click
@@ -233,6 +234,7 @@ Partial Public Class frmBarTouchLancamento
             mNumeroPessoas = frmTecladoNumerico.TextoEditado
             DefinirNumeroPessoas()
         End If
+        frmTecladoNumerico.Dispose()
     End Sub
 
 

@@ -81,7 +81,7 @@ Partial Class frmCertificadoValidacao
         Me.label1.Name = "label1"
         Me.label1.Size = New System.Drawing.Size(606, 30)
         Me.label1.TabIndex = 5
-        Me.label1.Text = "Seu Certificado Digital para a emissão de NFC-e vai expirar em vai expirar em"
+        Me.label1.Text = "Seu Certificado Digital para a emissão de NFC-e vai expirar em"
         Me.label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'frmCertificadoValidacao

@@ -167,17 +167,19 @@ Public Class frmCliente
             If Me.txtClientes.Text = String.Empty Then Exit Sub
 
             ' The code is whatever follows the last "|". Every autocomplete entry ends in "|ID",
-            ' so for "MARIA |42" this is 42. If that tail is not numeric, CodigoCliente keeps its
-            ' earlier value.
+            ' so for "MARIA |42" this is 42. If that tail is not numeric, CodigoCliente is reset
+            ' to zero.
             If IsNumeric(Me.txtClientes.Text.Substring(Me.txtClientes.Text.LastIndexOf("|") + 1)) Then
                 CodigoCliente = CInt(Me.txtClientes.Text.Substring(Me.txtClientes.Text.LastIndexOf("|") + 1))
+            Else
+                CodigoCliente = 0
             End If
 
             If InStr(Me.txtClientes.Text, "|") > 0 Then
-                ' The name is the text before the first "|", in upper case, including the space
-                ' before it. "MARIA |42" gives "MARIA ", and the code-first entry "42|MARIA |42"
-                ' gives "42".
-                NomeCliente = Me.txtClientes.Text.Substring(0, Me.txtClientes.Text.IndexOf("|") - 0).ToUpper
+                ' The name is the field just before the last "|", in upper case, including the space
+                ' before it. "MARIA |42" and the code-first entry "42|MARIA |42" both give "MARIA ".
+                Dim antesDoCodigo = Me.txtClientes.Text.Substring(0, Me.txtClientes.Text.LastIndexOf("|"))
+                NomeCliente = antesDoCodigo.Substring(antesDoCodigo.LastIndexOf("|") + 1).ToUpper
             Else
                 NomeCliente = Me.txtClientes.Text
             End If

@@ -49,6 +49,7 @@ Public Class frmConferenciaMesa
     End Function
 
     Public Sub ImprimirConferencia()
+        Dim relatorioAberto As Boolean = False
         Try
             Dim mesa = GetMesa()
             If mesa Is Nothing Then
@@ -63,6 +64,7 @@ Public Class frmConferenciaMesa
             ' The management report must be open before any line prints; every line below goes
             ' into it until it is closed.
             ECF.GetInstancia.AbrirGerencial(Tipos.Gerenciais.ConferenciaMesa)
+            relatorioAberto = True
 
             ' Printer models whose name contains "RESTAURANTE" (any case) print the non-fiscal
             ' notice; all others print the wait message.
@@ -130,6 +132,7 @@ Public Class frmConferenciaMesa
             ' The PAF record fields and the table's report number are read only after the report
             ' is closed.
             ECF.GetInstancia.FecharRelatorio(Tipos.TipoRelatorio.Gerencial)
+            relatorioAberto = False
             If MireriaConfig.HabilitarPAFECF Then
                 Dim R06 As New ModeloPAF.R06
                 R06.COO = ECF.GetInstancia.NumeroCupom
@@ -154,7 +157,7 @@ Public Class frmConferenciaMesa
             GetControladorMesas.Atualizar(mesa)
 
         Catch ex As Exception
-
+            If relatorioAberto Then ECF.GetInstancia.FecharRelatorio(Tipos.TipoRelatorio.Gerencial)
             Throw ex
         End Try
     End Sub
@@ -169,7 +172,11 @@ Public Class frmConferenciaMesa
 
     Private Sub btnConfimar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfimar.Click
         ' The form stays open after printing; only Cancelar closes it.
-        ImprimirConferencia()
+        Try
+            ImprimirConferencia()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 #End Region
 

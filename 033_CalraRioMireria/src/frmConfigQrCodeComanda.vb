@@ -34,7 +34,9 @@ Public Class frmConfigQrCodeComanda
             barcodeWriter.Options = encodingOptions
             barcodeWriter.Format = BarcodeFormat.QR_CODE
 
-            Return New Bitmap(barcodeWriter.Write(configuracao))
+            Using imagemQrCode = barcodeWriter.Write(configuracao)
+                Return New Bitmap(imagemQrCode)
+            End Using
         Catch ex As Exception
             ' The failure is logged before the user sees the warning.
             LogException.Main(ex, "", True)

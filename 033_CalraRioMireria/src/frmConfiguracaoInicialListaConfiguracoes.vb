@@ -21,7 +21,8 @@ Public Class frmConfiguracaoInicialListaConfiguracoes
     End Sub
 
     Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
-        ' Needs a selected row; an empty list makes SelectedRows(0) throw.
+        ' Needs a selected row; without one the dialog stays open.
+        If dgConfiguracoes.SelectedRows.Count = 0 Then Return
         Dim linha = DirectCast(dgConfiguracoes.SelectedRows(0).DataBoundItem, LinhaListaConfiguracaoInicial)
         Configuracao = linha.Configuracao
 

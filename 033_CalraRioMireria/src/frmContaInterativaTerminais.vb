@@ -18,7 +18,12 @@ Public Class frmContaInterativaTerminais
 
         For Each Dispositivo As DataGridViewRow In dgDispositivos.Rows
             If Not Dispositivo.IsNewRow Then
-                mLista.Add(CInt(Dispositivo.Cells(0).Value))
+                Try
+                    mLista.Add(CInt(Dispositivo.Cells(0).Value))
+                Catch ex As InvalidCastException
+                    MessageBox.Show(Me, "Informe apenas números nos dispositivos", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Exit Sub
+                End Try
             End If
         Next
 

@@ -42,7 +42,7 @@ Public Class frmControleCreditoGerar
 
         ' Strict comparison: when the marked payments exactly match the net total, no voucher is
         ' generated.
-        If mPedido.Pagamentos.Where(Function(p) p.Tag.PDV_ValeGerar = True).Sum(Function(p) p.ValorDigitado) > mPedido.ValorTotal - mPedido.DescontoValor - mPedido.ValorTroca Then
+        If mPedido.Pagamentos.Where(Function(p) p.Tag.PDV_ValeGerar = True).Sum(Function(p) p.ValorDigitado) > mPedido.ValorSubTotal - mPedido.DescontoValor - mPedido.ValorTroca Then
             Return True
         End If
 
@@ -68,8 +68,6 @@ Public Class frmControleCreditoGerar
                 Dim credito As New CreditoCliente()
                 credito.CodigoCliente = 1
 
-                '// salvar primeiro para gerar o ID
-                credito.ID = GetControleCreditoCliente.Inserir(credito, False)
                 credito.Datas = CalraRio.Mireria.Fiscal.ECF.GetInstancia.DataHoraAtual.ToShortDateString
                 credito.Lancamento_DataHora = CalraRio.Mireria.Fiscal.ECF.GetInstancia.DataHoraAtual
                 credito.Lancamento_Usuario = Sessao.VendedorLogado.Nome
@@ -98,6 +96,9 @@ Public Class frmControleCreditoGerar
                 Else
                     credito.ResgistroFiscal = CalraRio.Mireria.Fiscal.ECF.GetInstancia.NumeroCupom
                 End If
+
+                '// salvar para gerar o ID
+                credito.ID = GetControleCreditoCliente.Inserir(credito, False)
 
                 If (mListaCreditoCliente Is Nothing) Then mListaCreditoCliente = New List(Of CreditoCliente)
                 mListaCreditoCliente.Add(credito)

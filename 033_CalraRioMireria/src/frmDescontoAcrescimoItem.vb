@@ -89,6 +89,8 @@ Public Class frmDescontoAcrescimoItem
             If mDescontoPermitido = 0 And mPercentualDesconto > 0 Then
                 MessageBox.Show("Use o F1 para aplicar o desconto", "Aviso", MessageBoxButtons.OK,
                            MessageBoxIcon.Information)
+                txtValor.Text = "0,00"
+                SalvarDesconto()
                 Exit Sub
             End If
         End If
@@ -200,6 +202,7 @@ Public Class frmDescontoAcrescimoItem
         If rdEmValor.Checked Then
             lbOperacao.Text = "Valor"
             ChecarLimiteDesconto()
+            Reset(Nothing)
         End If
     End Sub
 

@@ -207,6 +207,9 @@ Public Class frmDescontoTaxaServico
     Private Sub frmDescontoTaxaServico_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' This runs once so the percentage and totals match the fee passed in.
         CalcularDescontoGetCancel()
+        If (_baseCalculoItensComTaxaInicial = 0) Then
+            AtualizarValores()
+        End If
     End Sub
 
 End Class

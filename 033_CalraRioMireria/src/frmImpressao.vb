@@ -32,6 +32,7 @@ Public Class frmImpressao
     Private mObservacao As String
     Private mIDAuxiliar As Integer
     Private mVendaPelaMesa As Boolean
+    Private mMesaBuscada As Boolean
 #End Region
 
 #Region "Events"
@@ -80,10 +81,7 @@ Public Class frmImpressao
 
         If mesa Is Nothing Then
             mesa = GetControleMesa().BuscarById(Item.IDMesa)
-
-            If mOrigemImpressao = "BALCÃO" Then
-                mVendaPelaMesa = True
-            End If
+            mMesaBuscada = True
 
         End If
         Me.mMesa = mesa
@@ -91,12 +89,15 @@ Public Class frmImpressao
         Me.mReImpressao = reimpressao
 
         ' In background printing mode the item is only flagged as unprinted and saved through
-        ' ControleMesaItem. The print fields below stay unset.
+        ' ControleMesaItem. Only the item list and attendant are kept, for a forced print.
         If MireriaConfig.BAR_ImpressaoASync Then
             Item.Impresso = False
             GetControleMesaItem.Atualizar(Item)
+            Me.mAtendente = Atendente
+            Me.mListaMesaItem = New List(Of MesaItem)
+            Me.mListaMesaItem.Add(Item)
         Else
-            Me.mIDAuxiliar = mesa.IDAuxiliar
+            If mesa IsNot Nothing Then Me.mIDAuxiliar = mesa.IDAuxiliar
             Me.mMesaItem = Item
             Me.mMesaItem.IDMesa = Item.IDMesa
             Me.mMesaItem.IDAuxiliar = Item.IDAuxiliar
@@ -268,6 +269,9 @@ Public Class frmImpressao
             Exit Sub
         End If
 
+        If mMesaBuscada AndAlso mOrigemImpressao = "BALCÃO" Then
+            mVendaPelaMesa = True
+        End If
         Bar.Impressoes.GerenciadorSetoresImpressao.ImprimirSetores(Me.mListaMesaItem, mVendaPelaMesa, mOrigemImpressao)
 
     End Sub

@@ -59,7 +59,7 @@ Public Class frmMenuFiscal
 
     Private Sub btnSuprimento_Click(sender As System.Object, e As System.EventArgs)
         Dim oFrm As New frmAliquota
-        frmAliquota.Tag = "SUPRIMENTO"
+        oFrm.Tag = "SUPRIMENTO"
         oFrm.ShowDialog()
     End Sub
 

@@ -260,7 +260,7 @@ Public Class frmMenuFiscal2
 
         If MireriaConfig.ServidorTipo = Global.Mireria.Configuracao.Enuns.TipoServidor.Alrarel_ONLINE Then
             serie = Sessao.EmpresaLogada.BriveVo_nfce_serie
-            nota = Sessao.EmpresaLogada.BriveVo_nfce_proximo_numero 'Reimprimir a última nota.
+            nota = Sessao.EmpresaLogada.BriveVo_nfce_proximo_numero - 1 'Reimprimir a última nota.
 
         Else
             ' The local counter holds the number after the last one issued, so one is subtracted.
@@ -417,9 +417,9 @@ Public Class frmMenuFiscal2
                     ' An exchange also cancels the order whose chavetroca holds this order's
                     ' Chave. That lookup takes the first match and throws when there is none.
                     If troca Then
-                        pedido = mControlePedido.BuscarByField("chavetroca", pedido.Chave)(0)
-                        pedido.cancelado = True
-                        mControlePedido.Atualizar(pedido)
+                        Dim pedidoTroca As Pedido = mControlePedido.BuscarByField("chavetroca", pedido.Chave)(0)
+                        pedidoTroca.cancelado = True
+                        mControlePedido.Atualizar(pedidoTroca)
                     End If
 
                     If MireriaConfig.HabilitarPAFECF Then
@@ -460,7 +460,13 @@ Public Class frmMenuFiscal2
                 CalraRio.Mireria.Fiscal.ECF.NomeUsuarioCancelamento = fSenha.cbLogin.Text
             End If
 
-            ECF.GetInstancia.CancelarCupom(False)
+            Try
+                ECF.GetInstancia.CancelarCupom(False)
+            Catch ex As Exception
+                LogException.Main(ex, "", True)
+                MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                Exit Sub
+            End Try
 
         End If
 
@@ -1266,7 +1272,7 @@ Public Class frmMenuFiscal2
 
                 Dim where As String = String.Format("{0}=#{1}# ", "DtUltimaAlteracao", dataEmUso.ToString("dd/MM/yyyy"))
                 Dim ProdutosEncontratos As List(Of Mercadoria) = controleMercadoria.BuscarByWhere(where).ToList
-                btnEmitirD1.Enabled = False
+                If ProdutosEncontratos.Count > 0 Then btnEmitirD1.Enabled = False
                 ProdutosEncontratos = Nothing
             Catch ex As Exception
 
@@ -1542,7 +1548,7 @@ Public Class frmMenuFiscal2
             Me.Enabled = False
 
             AddHandler bgW.DoWork, Sub()
-                                       frmLoad.lblStatus.Text = "Capturando dados..."
+                                       frmLoad.Invoke(New MethodInvoker(Sub() frmLoad.lblStatus.Text = "Capturando dados..."))
                                        Visao.Impressao.CaixaParcial.ImprimirCaixaParcial(_dataFiltro, _turnoFiltro, _frmCaixaParcialFiltro.OperadorId, _frmCaixaParcialFiltro.OperadorNome, frmLoad)
 
                                    End Sub
@@ -1563,6 +1569,10 @@ Public Class frmMenuFiscal2
     ''' </summary>
     Private Sub Bgw_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Me.Enabled = True
+        If e.Error IsNot Nothing Then
+            LogException.Main(e.Error, "", True)
+            MessageBox.Show(e.Error.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+        End If
     End Sub
 
     Private Sub btnPreVendas_Click(sender As Object, e As EventArgs) Handles btnPreVendas.Click

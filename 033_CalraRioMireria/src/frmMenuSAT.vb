@@ -224,13 +224,20 @@ Public Class frmMenuSAT
                     ' valid Base64 throws, and the Catch below shows that message.
                     If Not String.IsNullOrEmpty(MireriaConfig.PMLogo) Then
                         Dim imagemLogo As Byte() = Convert.FromBase64String(MireriaConfig.PMLogo)
-                        Dim ms As New IO.MemoryStream(imagemLogo)
-                        ' The logo is scaled to 270 by 60 pixels whatever its original
-                        ' proportions. For example, a 540 by 60 image is squeezed to half its
-                        ' width.
-                        Logo = New Bitmap(Image.FromStream(ms), New Size(270, 60))
+                        Using ms As New IO.MemoryStream(imagemLogo)
+                            Using imagemOriginal As Image = Image.FromStream(ms)
+                                ' The logo is scaled to 270 by 60 pixels whatever its original
+                                ' proportions. For example, a 540 by 60 image is squeezed to half its
+                                ' width.
+                                Logo = New Bitmap(imagemOriginal, New Size(270, 60))
+                            End Using
+                        End Using
                     End If
-                    impressao.ImprimirVenda(xml, Nothing, Logo, Nothing)
+                    Try
+                        impressao.ImprimirVenda(xml, Nothing, Logo, Nothing)
+                    Finally
+                        If Logo IsNot Nothing Then Logo.Dispose()
+                    End Try
                 End If
             End If
         Catch ex As Exception

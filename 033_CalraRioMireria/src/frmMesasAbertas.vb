@@ -166,7 +166,7 @@ Public Class frmMesasAbertas
 
         End If
 
-        ' lbTotal below counts the whole list, while only tables with MesaFechada False get a row.
+        ' lbTotal below counts the rows added, and only tables with MesaFechada False get a row.
         For Each mesaAtual In (From f In lista Where Not f.MesaFechada)
 
             Dim mTempoMesaMinutos As Integer = 0, mTotalMesaMinutos As String
@@ -201,7 +201,7 @@ Public Class frmMesasAbertas
             LogException.Main(ex, ex.Message, True)
         End Try
 
-        lbTotal.Text = String.Format("{0} mesa(s) aberta(s)", lista.Count.ToString)
+        lbTotal.Text = String.Format("{0} mesa(s) aberta(s)", tabela.Rows.Count.ToString)
     End Sub
 
     Public Function GetMesaDetalhar() As Integer
@@ -307,6 +307,8 @@ Public Class frmMesasAbertas
             lbTotal.Text = String.Format("{0} mesa(s) aberta(s)", dvMesas.Rows.Count.ToString)
 
         Catch ex As Exception
+            Call LogException.Main(ex, ex.Message, True)
+            MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
     End Sub
 
@@ -358,7 +360,7 @@ Public Class frmMesasAbertas
         If mMesaSelecionada IsNot Nothing Then
             mMesaSelecionada = Me.GetControleMesa.BuscarById(mMesaSelecionada.ID)
 
-            If mMesaSelecionada.Itens IsNot Nothing Then
+            If mMesaSelecionada IsNot Nothing AndAlso mMesaSelecionada.Itens IsNot Nothing Then
                 If mMesaSelecionada.Itens.Count > 0 Then
 
                     dvItensSelecionados.Rows.Clear()
@@ -380,9 +382,9 @@ Public Class frmMesasAbertas
                     Next
                     mValorMesaSelecionada -= mMesaSelecionada.DescontoValor
 
-                    ConfigurarLayout()
                 End If
             End If
+            ConfigurarLayout()
 
         Else
             dvItensSelecionados.Rows.Clear()
@@ -602,6 +604,7 @@ Public Class frmMesasAbertas
                 Else
                     btnConfirmar.Focus()
                 End If
+            Else
                 txtID.Focus()
             End If
         End If

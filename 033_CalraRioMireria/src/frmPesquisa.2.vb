@@ -169,9 +169,10 @@ Partial Public Class frmPesquisa
                 End If
         End Select
 
-        ' Selection by F1 needs exactly one row in dgvMercadorias, even in grade mode. Ctrl+F1
+        ' Selection by F1 needs exactly one row, and a current row, in the grid in use. Ctrl+F1
         ' also reaches this check after appending "A".
-        If e.KeyCode = Keys.F1 And dgvMercadorias.RowCount = 1 Then
+        Dim gridAtivo As DataGridView = If(Configuracao.MireriaConfig.Modulos_PesquisaNaGrade, dgvGrade, dgvMercadorias)
+        If e.KeyCode = Keys.F1 And gridAtivo.RowCount = 1 AndAlso gridAtivo.CurrentRow IsNot Nothing Then
             ' When the form is not launching items into the sale, F1 does nothing.
             If LancarItemNaVenda = False Then
                 Exit Sub
@@ -223,8 +224,7 @@ Partial Public Class frmPesquisa
 
                 lbDescricao.Text = gridView.CurrentRow.Cells($"DescricaoMercadoria{sufix}").Value
                 ' Column 0 must hold a numeric item ID in both grids. If conversion fails, the
-                ' catch below hides the error, leaving the price and description set and the
-                ' promotion labels unchanged.
+                ' catch below clears the price and description and hides the promotion labels.
                 AtualizarInformacoesPromocaoCombo(CInt(gridView.CurrentRow.Cells(0).Value))
             Else
                 txtPreco.Text = String.Empty
@@ -232,7 +232,15 @@ Partial Public Class frmPesquisa
             End If
 
         Catch ex As Exception
-
+            txtPreco.Text = String.Empty
+            lbDescricao.Text = String.Empty
+            lbAvisoCombo.Visible = False
+            lbPorPreco.Visible = False
+            lbPromocaoTipo.Visible = False
+            lbPromocaoPor.Visible = False
+            labelPromocaoPor.Visible = False
+            lbPromocaoEconomize.Visible = False
+            labelPromocaoEconomize.Visible = False
         End Try
     End Sub
 

@@ -7,6 +7,7 @@ Public Class ElginHPRTP
     Implements IImpressora
     Private mPrinterHPRTPrinter As HPRTP.HPRTPrinter = New HPRTP.HPRTPrinter("I9")
     Private ret As Decimal
+    Private ReadOnly bloqueioImpressao As New Object
     Public Event ImpressaoFinalizada As IImpressora.ImpressaoFinalizadaEventHandler Implements IImpressora.ImpressaoFinalizada
     ''' <summary>
     ''' Returns 1 when PortOpen returns 0 (success) and 0 on failure or exception. This matches what
@@ -70,6 +71,7 @@ Public Class ElginHPRTP
             Dim bufferp As IntPtr = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(arrayBuffer.Length)
 
             System.Runtime.InteropServices.Marshal.Copy(arrayBuffer, 0, bufferp, arrayBuffer.Length)
+            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(bufferp)
 
             mPrinterHPRTPrinter.DirectIO(arrayBuffer, System.Text.Encoding.ASCII.GetBytes(0), 0, 0)
 
@@ -83,7 +85,7 @@ Public Class ElginHPRTP
 
     End Function
     Public Sub AcionarGaveta() Implements IImpressora.AcionarGaveta
-        ret = IniciaPorta($"COM{PortaIP}")
+        ret = IniciaPorta(If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}"))
         Dim intArray = {27, 112, 0, 10, 10} 'GAVETA 1
 
         ComandoTX(intTobyte(intArray))
@@ -96,7 +98,7 @@ Public Class ElginHPRTP
 
     Public Sub Imprimir(Documento As List(Of LinhaImpressao), Cabecalho As List(Of LinhaCabecalho), Optional ImprimirLogo As Boolean = False, Optional QuantidadeCaracteresImprimiveis As Integer = 54) Implements IImpressora.Imprimir
         Try
-            SyncLock New Object
+            SyncLock bloqueioImpressao
 
                 Dim strData As New System.Text.StringBuilder
                 ' A value longer than two characters is used as the full port string. Otherwise it
@@ -144,6 +146,7 @@ Public Class ElginHPRTP
                     strData.AppendLine(textoFormatado)
 
                     If Item.Imagem IsNot Nothing Then
+                        ComandoTX(strData.ToString)
                         strData = New System.Text.StringBuilder
                         ImprimirImagem(Item.Imagem)
                     End If
@@ -167,7 +170,7 @@ Public Class ElginHPRTP
 
                 Next
 
-                ComandoTX(strData.ToString, 1)
+                ComandoTX(strData.ToString)
 
 
                 ' The cut is sent only after all buffered text and images.
@@ -305,9 +308,9 @@ Public Class ElginHPRTP
     Private Sub ImprimirImagem(mImagem As Image)
         Dim caminhoCompleto = $"{System.IO.Directory.GetCurrentDirectory}\tmp.bmp"
 
-        Dim novaImagem As Bitmap = New Bitmap(mImagem)
-
-        novaImagem.Save(caminhoCompleto, System.Drawing.Imaging.ImageFormat.Bmp)
+        Using novaImagem As Bitmap = New Bitmap(mImagem)
+            novaImagem.Save(caminhoCompleto, System.Drawing.Imaging.ImageFormat.Bmp)
+        End Using
     End Sub
 
     Public Function TestarConexao() As Boolean Implements IImpressora.TestarConexao
@@ -374,7 +377,7 @@ Public Class ElginHPRTP
 
             Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
             ' Returns True once the port opens. The result of DefineNVImage is not checked.
-            Dim port_option As String = $"COM{PortaIP},BAUDRATE_19200"
+            Dim port_option As String = $"{If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")},BAUDRATE_19200"
             Dim ret = 1
 
             'Definir comporta de conexão
@@ -408,7 +411,7 @@ Public Class ElginHPRTP
 
 
         Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
-        Dim port_option As String = $"COM{PortaIP},BAUDRATE_19200"
+        Dim port_option As String = $"{If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")},BAUDRATE_19200"
         Dim ret = 1
 
         'Definir comporta de conexão
@@ -434,9 +437,9 @@ Public Class ElginHPRTP
         ' closed first.
         mPrinterHPRTPrinter.PortClose()
         Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
-        ' The port always gets the COM prefix and a fixed 19200 baud. A network PortaIP is not
-        ' used here.
-        Dim port_option As String = $"COM{PortaIP},BAUDRATE_19200"
+        ' The port is read as in Imprimir (a full name, or a number that gets the COM prefix), at
+        ' a fixed 19200 baud.
+        Dim port_option As String = $"{If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")},BAUDRATE_19200"
         Dim ret = 1
 
         'Definir comporta de conexão

@@ -376,7 +376,8 @@ Namespace Fiscal.RestauranteDaruma
             Get
                 ' Whole seconds only, for example 09:30:15.412 becomes 09:30:15.000. DataMovimento
                 ' keeps the milliseconds.
-                Dim data = New DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, Date.Now.Hour, Date.Now.Minute, Date.Now.Second)
+                Dim agora As Date = Date.Now
+                Dim data = New DateTime(agora.Year, agora.Month, agora.Day, agora.Hour, agora.Minute, agora.Second)
                 Return data
             End Get
         End Property
@@ -506,11 +507,12 @@ Namespace Fiscal.RestauranteDaruma
         Public ReadOnly Property NumeroFabricacao As String Implements IECF_INFORMACOES.NumeroFabricacao
             'nenhum impacto - utilizado para PAF
             Get
-                ' First Up interface's MAC as uppercase hex without separators. It throws when no
-                ' interface is Up, and the result can change when adapters change state.
+                ' First Up interface's MAC (loopback and tunnel left out) as uppercase hex without
+                ' separators. It throws when no such interface is Up, and the result can change when
+                ' adapters change state.
                 Dim nics = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
                 For Each nic In nics
-                    If nic.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up Then
+                    If nic.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up AndAlso nic.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback AndAlso nic.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Tunnel Then
                         Return nic.GetPhysicalAddress.ToString()
                     End If
                 Next

@@ -40,7 +40,9 @@ public class LogException
                 FileInfo f = new FileInfo(path);
                 if (f.Length > 2621440) // Maior que 2.5 megas.
                 {
-                    File.Move(path, path.Replace("updatelog.txt", "updatelog_" + DateTime.Today.ToString("yyyy-MM-dd") + ".txt"));
+                    string destino = path.Replace("updatelog.txt", "updatelog_" + DateTime.Today.ToString("yyyy-MM-dd") + ".txt");
+                    if (File.Exists(destino)) destino = path.Replace("updatelog.txt", "updatelog_" + DateTime.Now.ToString("yyyy-MM-dd_HHmmss") + ".txt");
+                    File.Move(path, destino);
                 }
             }
             if (!File.Exists(path)) //Cria o arquivo.

@@ -34,9 +34,10 @@ namespace Mireria.ApiFiscalNFeManager.Util
                     // and a new one is started.
                     if (fi.Length > (long)(2.5 * 1024 * 1024))
                     {
-                        // When a file with today's date already exists, Move throws, the outer
-                        // catch swallows it, and nothing is logged for this call.
-                        File.Move(path, path.Replace("neverstoplog.txt", "neverstoplog_" + DateTime.Today.ToString("yyyy-MM-dd") + ".txt"));
+                        // When a file with today's date already exists, the time of day is added to the name.
+                        string destino = path.Replace("neverstoplog.txt", "neverstoplog_" + DateTime.Today.ToString("yyyy-MM-dd") + ".txt");
+                        if (File.Exists(destino)) destino = path.Replace("neverstoplog.txt", "neverstoplog_" + DateTime.Now.ToString("yyyy-MM-dd_HHmmss") + ".txt");
+                        File.Move(path, destino);
                     }
                 }
 

@@ -663,13 +663,15 @@ Namespace Dados.Atualizacao
                             IIf(TratarDBNull(row("ViaCozinha"), False), 1, 0),
                             IIf(TratarDBNull(row("NaoCobrarTaxaServico"), False), 1, 0),
                             IIf(TratarDBNull(row("NaoVender"), False), 1, 0),
-                            IIf(TratarDBNull(row("IDRestauranteSetor"), False), 1, 0),
+                            TratarDBNull(row("QuantidadeAcompanhamentos"), 0),
+                            TratarDBNull(row("IDRestauranteSetor"), 0),
                             IIf(TratarDBNull(row("Restaurante_Pizza"), False), 1, 0),
-                            IIf(TratarDBNull(row("Restaurante_TipoCalculo"), False), 1, 0),
-                            TratarDBNull(row("QuantidadeAcompanhamentos"), 0))
+                            IIf(TratarDBNull(row("Restaurante_TipoCalculo"), False), 1, 0))
                     End If
                 Next
             Catch ex As Exception
+                LogException.Main(ex, "", True)
+                Throw
             End Try
 
             Return dt

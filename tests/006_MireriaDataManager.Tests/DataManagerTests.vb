@@ -55,6 +55,27 @@ Public Class DataManagerTests
         Assert.Null(controle.BuscarById(id))
     End Sub
 
+    ''' <summary>A promotion whose flag for today was left unset doesn't hold today (the price read doesn't throw).</summary>
+    <Fact>
+    Public Sub PromocaoSemMarcaNoDiaDeHojeNaoVale()
+        Dim m As New Mercadoria With {.PromocaoAtiva = True, .DiaDomingo = True, .DiaSegunda = True, .DiaTerca = True,
+            .DiaQuarta = True, .DiaQuinta = True, .DiaSexta = True, .DiaSabado = True}
+        Dim dias = {"DiaDomingo", "DiaSegunda", "DiaTerca", "DiaQuarta", "DiaQuinta", "DiaSexta", "DiaSabado"}
+        GetType(Mercadoria).GetProperty(dias(CInt(Date.Now.DayOfWeek))).SetValue(m, Nothing)
+        Assert.False(m.EmPromocao())
+    End Sub
+
+    ''' <summary>A seller whose usuario came from the back office as a JSON object is cloned with its own copy of it.</summary>
+    <Fact>
+    Public Sub CloneDeVendedorComUsuarioDoRemoto()
+        Dim vendedor = NovoVendedor()
+        vendedor.Usuario = Newtonsoft.Json.Linq.JObject.Parse("{""id"":7,""pdv_key"":""1234""}")
+        Dim copia = DirectCast(vendedor.Clone(), Vendedor)
+        Assert.Equal(vendedor.Nome, copia.Nome)
+        Assert.Equal(7, CInt(DirectCast(copia.Usuario, Newtonsoft.Json.Linq.JObject)("id")))
+        Assert.NotSame(vendedor.Usuario, copia.Usuario)
+    End Sub
+
     <Fact>
     Public Sub CopiarToLocalLevaAsLinhasParaOutraConexao()
         Dim vendedor = NovoVendedor()

@@ -122,6 +122,7 @@ Public Class NFeControllerTests
         Dim consulta = nfe.NFCe4_ConsultarChave(chave)
         Assert.Equal("100", consulta.cStat)
         Assert.Equal(chave, consulta.chNFe)
+        Assert.Equal(nProt, consulta.nProtNFe)
         Assert.Equal(Ret(lote, "DigestValue"), Convert.ToBase64String(consulta.DigestValue))
 
         Dim dhEvento = DateTime.Now.ToString("yyyy-MM-dd'T'HH:mm:ss") & DateTime.Now.ToString("zzz")
@@ -166,6 +167,38 @@ Public Class NFeControllerTests
         Dim nfe As New NFeController(Config())
         Assert.Equal("297", nfe.NFCe4_Enviar(lote).cStat)
         Assert.Equal("217", nfe.NFCe4_ConsultarChave(chave).cStat)
+    End Sub
+
+    ''' <summary>A SEFAZ that answers every send with a processing result holding no protocol (batch-level rejection 225).</summary>
+    Private Class SefazLoteSemProtocolo
+        Inherits StandInHttp.ServidorHttp
+        Public ReadOnly Url As String
+        Public Sub New(porta As Integer)
+            MyBase.New(porta)
+            Url = "http://127.0.0.1:" & porta & "/"
+        End Sub
+        Protected Overrides Sub Responder(ctx As HttpListenerContext)
+            Dim soap = If(LerCorpo(ctx.Request).Contains("http://www.w3.org/2003/05/soap-envelope"), "http://www.w3.org/2003/05/soap-envelope", "http://schemas.xmlsoap.org/soap/envelope/")
+            Escrever(ctx, 200, "<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""" & soap & """><soap:Body>" &
+                "<nfeResultMsg xmlns=""http://www.portalfiscal.inf.br/nfe/wsdl/NFeAutorizacao4""><retConsReciNFe xmlns=""" & NsNFe & """ versao=""4.00"">" &
+                "<tpAmb>2</tpAmb><verAplic>T</verAplic><nRec>431000000000001</nRec><cStat>225</cStat><xMotivo>Rejeição: Falha no Schema XML do lote de NFe</xMotivo>" &
+                "<cUF>43</cUF><dhRecbto>2026-01-01T10:00:00-03:00</dhRecbto></retConsReciNFe></nfeResultMsg></soap:Body></soap:Envelope>",
+                If(soap.Contains("2003"), "application/soap+xml; charset=utf-8", "text/xml; charset=utf-8"))
+        End Sub
+    End Class
+
+    ''' <summary>A synchronous send that the SEFAZ rejects as a batch, with no protocol, returns the rejection.</summary>
+    <Fact>
+    Public Sub EnvioSincrono_LoteRejeitadoSemProtocolo_DevolveRejeicao()
+        Using rejeita As New SefazLoteSemProtocolo(StandInHttp.Portas.Livre())
+            rejeita.Start()
+            Global.NFeManager.API.My.MySettings.Default.SefazUrlBase = rejeita.Url
+            Dim lote As New XmlDocument()
+            lote.LoadXml("<enviNFe xmlns=""" & NsNFe & """ versao=""4.00""><idLote>1</idLote><indSinc>1</indSinc></enviNFe>")
+            Dim r = New NFeController(Config()).NFCe4_Enviar(lote)
+            Assert.Equal("225", r.cStat)
+            Assert.Equal("225", Ret(r.respXML, "cStat"))
+        End Using
     End Sub
 
     <Fact>

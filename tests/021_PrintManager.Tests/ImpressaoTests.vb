@@ -106,6 +106,17 @@ Public Class ImpressaoTests
         End Using
     End Sub
 
+    ''' <summary>A vendor whose store has no company: the slip prints without a header instead of failing.</summary>
+    <Fact>
+    Public Sub CabecalhoSemEmpresaDaLojaNaoImpedeAVenda()
+        Dim venda = NovaVenda()
+        venda.VendedorID = ControleFactory(Of Vendedor).GetLocal().Inserir(New Vendedor With {.Nome = "JOSE", .Loja = NovoNome()})
+        Dim layout As New Layouts.Venda.PedidoDeVenda(venda)
+
+        Assert.Empty(layout.GetCabecalho())
+        Assert.Contains(layout.GetImpressao(), Function(l) l.Texto IsNot Nothing AndAlso l.Texto.Contains("ATENDENTES: JOSE"))
+    End Sub
+
     <Fact>
     Public Sub VendaNaImpressoraDoWindowsSaiNaFilaDoCups()
         ' Any type but DLL draws the lines on the Windows printer named in PMPorta: here the cups-pdf

@@ -203,4 +203,47 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' With the total truncated, a quantity of three decimals whose total is a whole number of three
+    ''' digits (1,125 at 160,00 = 180) keeps its quantity on the table.
+    ''' </summary>
+    <Fact>
+    Public Sub ApoioTruncaOTotalInteiroSemMudarAQuantidade()
+        Dim atendente = LogarOperador()
+        MireriaConfig.Vendas_PesquisarPorComanda = False
+        MireriaConfig.Vendas_UsarBalanca = False
+        Dim grupo = "Q" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim porcao = SentarMercadoriaTouch(grupo, $"{grupo} PORCAO", 160D)
+        Consultar("UPDATE A_CAIXA_MERCADORIAS SET Codigo = ID WHERE ID = @valor", porcao.ID)
+        Dim numero = 800000 + New Random().Next(90000)
+        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Dim truncar = MireriaConfig.Vendas_TruncarTotal
+        MireriaConfig.Vendas_TruncarTotal = True
+        Try
+            Using frm As New frmBarLancamento()
+                frm.Show()
+                Application.DoEvents()
+                Dim avisos = Janelas(Sub()
+                                         frm.txtID.Text = CStr(numero)
+                                         Tecla(frm.txtID, Keys.Enter)
+                                         frm.txtAtendente.Text = CStr(atendente.ID)
+                                         Tecla(frm.txtAtendente, Keys.Enter)
+                                         frm.txtAtendenteSenha.Text = atendente.Senha
+                                         Tecla(frm.txtAtendenteSenha, Keys.Enter)
+                                         frm.txtPesquisarMercadoria.Text = CStr(porcao.ID)
+                                         Confirmar(frm.txtPesquisarMercadoria)
+                                         frm.txtQuantidade.Text = "1,125"
+                                         Confirmar(frm.txtQuantidade)
+                                         Tecla(frm, Keys.F3)
+                                     End Sub)
+                Assert.Empty(avisos)
+            End Using
+            Dim item = New Global.Mireria.DataManager.Controle.ControleMesa(conexao).BuscarById(numero).Itens.Single()
+            Assert.Equal((porcao.ID, 1.125), (item.CodigoMercadoria, item.QuantidadeVendida))
+        Finally
+            MireriaConfig.Vendas_TruncarTotal = truncar
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
 End Class

@@ -107,4 +107,25 @@ Partial Public Class InicioTests
         Assert.Equal({34D, 16D}, {CDec(venda("ValorTotal")), CDec(venda("Troco"))})
     End Sub
 
+    ''' <summary>A delivery item's notes list both preset notes of its category, one saved without text.</summary>
+    <Fact>
+    Public Sub ObservacoesDoItemListamANotaSemTexto()
+        Dim mesas As New ControleMesaConfig(StringConexaoFactory.GetDefaultStringConnectionMesas)
+        If mesas.BuscarTodos().Count = 0 Then mesas.Inserir(New MesaConfig With {.VersaoBanco = 32})
+        Dim grupo = "OBS " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim observacoes As New ControleRestauranteObservacao(StringConexaoFactory.GetDefaultStringConnectionLocal)
+        observacoes.Inserir(New RestauranteObservacao With {.Grupo = grupo, .Observacao = "SEM CEBOLA"})
+        observacoes.Inserir(New RestauranteObservacao With {.Grupo = grupo})
+        Try
+            Using tela As New Form, controle As New DeliveryItemObservacaoControl
+                tela.Controls.Add(controle)
+                tela.Show()
+                controle.DeliveryItem = New DeliveryItem With {.Categoria = grupo}
+                Assert.Equal(2, controle.dataGridPesquisa.Rows.Count)
+            End Using
+        Finally
+            observacoes.Deletar($"Grupo = '{grupo}'")
+        End Try
+    End Sub
+
 End Class

@@ -116,6 +116,20 @@ Partial Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub TaxaDeServicoSemItensComTaxaConfirmadaMantemOTotal()
+        Visao.Vendas.Rotinas.FechamentoTaxaServicoValorReal = 0
+        ' No fee-bearing items (base 0): subtotal 100, no fee, sale discount 5.
+        Using frm As New frmDescontoTaxaServico(100D, 0D, 0D, 5D, 0D, 95D, 0D, 10D, 0D)
+            frm.Show()
+            Application.DoEvents()
+            frm.btnConfirmar.PerformClick()
+            Assert.Equal(DialogResult.Yes, frm.DialogResult)
+            Assert.Equal(95D, frm.NovoTotal)
+            Assert.Equal(100D, frm.NovoSubTotal)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClienteEscolhidoPeloCodigoVoltaComSeuCpfECpfInvalidoERecusado()
         Dim nome = "CLI" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper
         Dim cliente As New Cliente With {.NomeFantasia = nome, .RazaoSocial = nome, .CNPJ = "52998224725", .Fone = "1133334444", .Endereco = "RUA A", .Bairro = "CENTRO"}
@@ -147,6 +161,28 @@ Partial Public Class InicioTests
             Assert.Equal(DialogResult.OK, frm.DialogResult)
             Assert.Equal(cliente.ID, frm.ClienteSelecinado.ID)
             Assert.Equal(nome, frm.ClienteSelecinado.NomeFantasia)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClienteDigitadoForaDaListaNaoFicaComOCodigoDoAnterior()
+        Dim nome = "CLI" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper
+        Dim cliente As New Cliente With {.NomeFantasia = nome, .RazaoSocial = nome}
+        cliente.ID = ControleFactory(Of Cliente).GetLocal.Inserir(cliente)
+        Sessao.VendedorLogado = New Vendedor With {.Nome = "CAIXA", .Loja = "LOJA"}
+        MireriaConfig.Modulos_SelecionarIndicador = False
+        Dim onClick = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using frm As New frmCliente("Cliente da venda")
+            frm.Show()
+            Application.DoEvents()
+            frm.txtClientes.Text = $"{nome} |{cliente.ID}"
+            onClick.Invoke(frm.txtClientes, {EventArgs.Empty})
+            Assert.Equal(cliente.ID, frm.CodigoCliente)
+            ' A name typed over it that is not in the list leaves no code from the client before.
+            frm.txtClientes.Text = "AVULSO"
+            onClick.Invoke(frm.txtClientes, {EventArgs.Empty})
+            Assert.Equal(0, frm.CodigoCliente)
+            Assert.Equal("AVULSO", frm.NomeCliente)
         End Using
     End Sub
 

@@ -94,4 +94,12 @@ Partial Public Class InicioTests
         Assert.Equal(1, NovosPdfs(antes))
     End Sub
 
+    <Fact>
+    Public Sub ValorEmMoedaSemDigitosFicaZero()
+        Using valor As New NumberTextBox With {.TypeMasked = NumberTextBox.TypeMasked_Enum.Currency}
+            valor.Text = "abc"
+            Assert.Equal(0.0.ToString("N2"), valor.Text)
+        End Using
+    End Sub
+
 End Class

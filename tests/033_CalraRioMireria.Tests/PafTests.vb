@@ -194,6 +194,7 @@ Partial Public Class InicioTests
             Assert.Equal({"R04", "R05", "R05", "R06", "R07"}, tipos.SkipWhile(Function(t) t < "R04"))
             Assert.Contains(Date.Today.ToString("yyyyMMdd") & Date.Today.ToString("yyyyMMdd"), linhas(1))
             Assert.Contains(linhas, Function(l) l.StartsWith("R03") AndAlso l.Contains("F1     "))
+            Assert.Contains(linhas, Function(l) Text.RegularExpressions.Regex.IsMatch(l, "^R03.*FS\d {4}\d{13}$"))
             Assert.Contains("00000000002400N", linhas(tipos.IndexOf("R04")))
             Assert.Matches("^R06.*RG" & Date.Today.ToString("yyyyMMdd"), linhas(tipos.IndexOf("R06")))
             Assert.EndsWith("0000000010000N0000000000000", linhas.Last())

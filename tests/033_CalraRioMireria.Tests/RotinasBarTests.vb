@@ -195,6 +195,31 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
+    ''' An item that joins an older launch takes that launch's order number; the stored last number
+    ''' stays the highest given, so the next new launch gets the one after it.
+    ''' </summary>
+    <Fact>
+    Public Sub ItemDeLancamentoAntigoNaoBaixaOUltimoNumeroDePedido()
+        Dim versao = Global.Mireria.DataManager.SQLCreator.VersaoBancoRestaurante
+        Global.Mireria.DataManager.SQLCreator.VersaoBancoRestaurante = 32
+        Dim configuracoes As New ControleMesaConfig(StringConexaoFactory.GetDefaultStringConnectionMesas)
+        Dim configuracao = configuracoes.BuscarTodos().FirstOrDefault()
+        If configuracao Is Nothing Then configuracoes.Inserir(New MesaConfig With {.VersaoBanco = 32}) : configuracao = configuracoes.BuscarTodos().First() Else configuracao.VersaoBanco = 32
+        configuracao.pedido_sequencia_ultimo_numero = 41
+        configuracoes.Atualizar(configuracao)
+        Try
+            Dim antigo As New MesaItem With {.lancamento_guid = Guid.NewGuid().ToString(), .pedido_sequencia = 5}
+            Dim junto = Bar.Util.Util_RotinasBar.SetProximaSequencia(New MesaItem With {.lancamento_guid = antigo.lancamento_guid}, New List(Of MesaItem) From {antigo})
+            Dim novo = Bar.Util.Util_RotinasBar.SetProximaSequencia(New MesaItem With {.lancamento_guid = Guid.NewGuid().ToString()}, New List(Of MesaItem))
+
+            Assert.Equal(5, junto.pedido_sequencia)
+            Assert.Equal(42, novo.pedido_sequencia)
+        Finally
+            Global.Mireria.DataManager.SQLCreator.VersaoBancoRestaurante = versao
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The tables' panel opened by F10 and closed, then two online-menu orders left
     ''' unconfirmed on a table while the user is elsewhere: the panel opened again (its refresh every
     ''' second here) tells of them with one notice, not none (the closed panel's refresh took them)

@@ -107,6 +107,21 @@ Public Class TefTests
         Assert.Contains("VENDAS: 0", impresso)
     End Sub
 
+    <Fact>
+    Public Sub AdministrativoNaViaDiferenciadaImprimeAsViasConfiguradas()
+        IniciarGerenciador()
+        Dim vias = MireriaConfig.TEF_QTD_VIAS
+        MireriaConfig.TEF_TipoVia = Global.Mireria.Configuracao.Fiscal.Tipos.TEF.TipoViaTEF.Diferenciada
+        MireriaConfig.TEF_QTD_VIAS = 1
+        Try
+            TEFDiscado.GetInstancia().IniciarAdministrativo("REDE STAND-IN")
+        Finally
+            MireriaConfig.TEF_QTD_VIAS = vias
+        End Try
+
+        Assert.Contains("RESUMO DE VENDAS", File.ReadAllText(mImpresso))
+    End Sub
+
     ''' <summary>
     ''' A card payment through the TEF the settings name (interactive, SiTef) as the table advance
     ''' makes it: TEF.Util builds the SiTef API, the sale is typed into its window, then confirmed,

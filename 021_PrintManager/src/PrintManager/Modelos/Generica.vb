@@ -130,10 +130,16 @@ Namespace PrintManager.Modelos
         End Function
 
 
+        ''' <summary>
+        ''' The port PortaIP names: a value longer than two characters is the full port name, a
+        ''' shorter one a port number ("3" becomes "COM3").
+        ''' </summary>
+        Private Function NomePorta() As String
+            Return If(PortaIP.Length > 2, PortaIP, String.Format("COM{0}", PortaIP))
+        End Function
+
         Public Sub AcionarGaveta() Implements IImpressora.AcionarGaveta
-            ' Like Imprimir, uses names longer than two characters as given and prefixes COM
-            ' otherwise.
-            ret = IniciaPorta(If(PortaIP.Length > 2, PortaIP, String.Format("COM{0}", PortaIP)))
+            ret = IniciaPorta(NomePorta())
 
             ' ESC p on pin 0, with pulse on and off times of 10 units each.
             Dim pAbreGaveta = New Integer() {27, 112, &H0, 10, 10}
@@ -302,13 +308,7 @@ Namespace PrintManager.Modelos
                     If ImprimirLogo AndAlso MireriaConfig.PMLogo <> String.Empty Then ImprimirLogoMarca()
                     Dim sb As New StringBuilder()
 
-                    ' Values longer than two characters are used as a full port name; "3" becomes
-                    ' "COM3".
-                    If PortaIP.Length > 2 Then
-                        ret = IniciaPorta(String.Format("{0}", PortaIP))
-                    Else
-                        ret = IniciaPorta(String.Format("COM{0}", PortaIP))
-                    End If
+                    ret = IniciaPorta(NomePorta())
 
                     ' A port that cannot be opened ends the call with an ErroNaImpressaoException.
                     If ret = 0 Then
@@ -432,11 +432,7 @@ Namespace PrintManager.Modelos
         Public Function TestarConexao() As Boolean Implements IImpressora.TestarConexao
 
             Dim resultado As Integer
-            If PortaIP.Length > 2 Then
-                resultado = IniciaPorta(String.Format("{0}", PortaIP))
-            Else
-                resultado = IniciaPorta(String.Format("COM{0}", PortaIP))
-            End If
+            resultado = IniciaPorta(NomePorta())
 
             FechaPorta()
 
@@ -493,7 +489,7 @@ Namespace PrintManager.Modelos
         Public Sub ImprimirLogoMarca() Implements IImpressora.ImprimirLogoMarca
             ' The result is not checked, so the command is still attempted when the port failed to
             ' open. ComandoTX then returns 0.
-            ret = IniciaPorta(If(PortaIP.Length > 2, PortaIP, String.Format("COM{0}", PortaIP)))
+            ret = IniciaPorta(NomePorta())
 
             Dim pImprimiLogomarca = New Integer() {28, 112, &H0, 0}
             ComandoTX(intTobyte(pImprimiLogomarca))

@@ -131,15 +131,18 @@ Namespace PrintManager.Modelos
 
         End Function
 
+        ''' <summary>
+        ''' The port PortaIP names, which must not be Nothing: a value longer than two characters is
+        ''' the full port name ("COM12"), a shorter one a port number ("3" becomes "COM3").
+        ''' </summary>
+        Private Function NomePorta() As String
+            Return If(PortaIP.Length > 2, PortaIP, String.Format("COM{0}", PortaIP))
+        End Function
+
         Public Sub AcionarGaveta() Implements IImpressora.AcionarGaveta
 
-            ' PortaIP is read as in Imprimir, either a full port name or a port number. A failed
-            ' open is not checked, and the write that follows returns 0.
-            If Len(PortaIP) > 2 Then
-                ret = IniciaPorta($"{PortaIP}")
-            Else
-                ret = IniciaPorta(String.Format("COM{0}", PortaIP))
-            End If
+            ' A failed open is not checked, and the write that follows returns 0.
+            ret = IniciaPorta(NomePorta())
 
             Dim pulse() As Integer = {&H1B, &H70, &H0, &HA, &HA}
 
@@ -160,14 +163,7 @@ Namespace PrintManager.Modelos
 
                     Dim bufferCompartilhado As New StringBuilder
 
-                    ' PortaIP must not be Nothing. A value longer than two characters is used as
-                    ' the full port name ("COM12"), and a shorter one is taken as a port number
-                    ' and prefixed ("3" becomes "COM3").
-                    If PortaIP.Length > 2 Then
-                        ret = IniciaPorta($"{PortaIP}")
-                    Else
-                        ret = IniciaPorta(String.Format("COM{0}", PortaIP))
-                    End If
+                    ret = IniciaPorta(NomePorta())
 
                     ' If the port cannot be opened, nothing is sent and an exception is raised.
                     If ret = 0 Then Throw New Global.PrintManager.Excecao.ErroNaImpressaoException(String.Format("Não foi possível abrir a porta {0}", PortaIP))
@@ -371,11 +367,7 @@ Namespace PrintManager.Modelos
             Dim retorno As Integer
             ' Success only means the port could be opened and closed. No data is exchanged with
             ' the printer.
-            If PortaIP.Length > 2 Then
-                retorno = IniciaPorta($"{PortaIP}")
-            Else
-                retorno = IniciaPorta(String.Format("COM{0}", PortaIP))
-            End If
+            retorno = IniciaPorta(NomePorta())
 
             FechaPorta()
 
@@ -428,12 +420,7 @@ Namespace PrintManager.Modelos
 
         Public Sub ImprimirLogoMarca() Implements IImpressora.ImprimirLogoMarca
 
-            ' Like AcionarGaveta, this accepts PortaIP as a full port name or a port number.
-            If Len(PortaIP) > 2 Then
-                ret = IniciaPorta($"{PortaIP}")
-            Else
-                ret = IniciaPorta(String.Format("COM{0}", PortaIP))
-            End If
+            ret = IniciaPorta(NomePorta())
 
             Dim iLogo3() As Integer = {&H1C, &H70, &H0, &H0}
             ComandoTX(intTobyte(iLogo3))

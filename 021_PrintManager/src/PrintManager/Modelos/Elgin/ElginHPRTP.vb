@@ -84,8 +84,16 @@ Public Class ElginHPRTP
         End Try
 
     End Function
+    ''' <summary>
+    ''' The port PortaIP names: a value longer than two characters is the full port string, a
+    ''' shorter one a COM number ("3" opens "COM3").
+    ''' </summary>
+    Private Function NomePorta() As String
+        Return If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")
+    End Function
+
     Public Sub AcionarGaveta() Implements IImpressora.AcionarGaveta
-        ret = IniciaPorta(If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}"))
+        ret = IniciaPorta(NomePorta())
         Dim intArray = {27, 112, 0, 10, 10} 'GAVETA 1
 
         ComandoTX(intTobyte(intArray))
@@ -101,13 +109,7 @@ Public Class ElginHPRTP
             SyncLock bloqueioImpressao
 
                 Dim strData As New System.Text.StringBuilder
-                ' A value longer than two characters is used as the full port string. Otherwise it
-                ' is a COM number, so "3" opens "COM3".
-                If PortaIP.Length > 2 Then
-                    ret = IniciaPorta($"{PortaIP}")
-                Else
-                    ret = IniciaPorta($"COM{PortaIP}")
-                End If
+                ret = IniciaPorta(NomePorta())
 
                 ' Throws on a failed open, so nothing is sent to a closed port.
                 TratarRetorno(ret)
@@ -316,11 +318,7 @@ Public Class ElginHPRTP
     Public Function TestarConexao() As Boolean Implements IImpressora.TestarConexao
         Dim tstConexao As Integer
         ' The port is closed right away, so True only means it could be opened.
-        If PortaIP.Length > 2 Then
-            tstConexao = IniciaPorta($"{PortaIP}")
-        Else
-            tstConexao = IniciaPorta($"COM{PortaIP}")
-        End If
+        tstConexao = IniciaPorta(NomePorta())
 
 
         mPrinterHPRTPrinter.PortClose()
@@ -377,7 +375,7 @@ Public Class ElginHPRTP
 
             Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
             ' Returns True once the port opens. The result of DefineNVImage is not checked.
-            Dim port_option As String = $"{If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")},BAUDRATE_19200"
+            Dim port_option As String = $"{NomePorta()},BAUDRATE_19200"
             Dim ret = 1
 
             'Definir comporta de conexão
@@ -411,7 +409,7 @@ Public Class ElginHPRTP
 
 
         Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
-        Dim port_option As String = $"{If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")},BAUDRATE_19200"
+        Dim port_option As String = $"{NomePorta()},BAUDRATE_19200"
         Dim ret = 1
 
         'Definir comporta de conexão
@@ -437,9 +435,8 @@ Public Class ElginHPRTP
         ' closed first.
         mPrinterHPRTPrinter.PortClose()
         Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
-        ' The port is read as in Imprimir (a full name, or a number that gets the COM prefix), at
-        ' a fixed 19200 baud.
-        Dim port_option As String = $"{If(PortaIP.Length > 2, PortaIP, $"COM{PortaIP}")},BAUDRATE_19200"
+        ' The port at a fixed 19200 baud.
+        Dim port_option As String = $"{NomePorta()},BAUDRATE_19200"
         Dim ret = 1
 
         'Definir comporta de conexão

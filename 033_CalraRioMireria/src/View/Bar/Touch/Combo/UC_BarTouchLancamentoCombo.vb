@@ -91,10 +91,16 @@ Public Class UC_BarTouchLancamentoCombo
             Exit Sub
         End If
 
+        Dim opcoesFiltradas = _lancamentoComboOpcoes
+        ' The description filter applies only with 3 or more characters and ignores case.
+        If _filtroDescricao.Count() >= 3 Then
+            opcoesFiltradas = opcoesFiltradas.Where(Function(o) o.CampoPesquisa.ToLower().Contains(_filtroDescricao.ToLower())).ToList()
+        End If
+
         ' Forward paging stops once the current page reaches the filtered count divided by 8.
         ' For example, 17 options give 2.125, so page 3 is the last; with 16 options page 2 is the
         ' last.
-        If (Convert.ToDecimal(_lancamentoComboOpcoes.Where(Function(o) _filtroDescricao.Count() < 3 OrElse o.CampoPesquisa.ToLower().Contains(_filtroDescricao.ToLower())).Count() / OPCOES_POR_PAGINA) <= Convert.ToDecimal(_paginacaoGrupo.ToString("0.00"))) And (paginacao > 0) Then
+        If (Convert.ToDecimal(opcoesFiltradas.Count / OPCOES_POR_PAGINA) <= Convert.ToDecimal(_paginacaoGrupo.ToString("0.00"))) And (paginacao > 0) Then
             Exit Sub
         End If
 
@@ -112,12 +118,6 @@ Public Class UC_BarTouchLancamentoCombo
         Next
         _opcoesVisiveis.Clear()
         pnlOpcoes.Controls.Clear()
-
-        Dim opcoesFiltradas = _lancamentoComboOpcoes
-        ' The description filter applies only with 3 or more characters and ignores case.
-        If _filtroDescricao.Count() >= 3 Then
-            opcoesFiltradas = opcoesFiltradas.Where(Function(o) o.CampoPesquisa.ToLower().Contains(_filtroDescricao.ToLower())).ToList()
-        End If
 
         For i = indexItemInicial To (indexItemInicial + OPCOES_POR_PAGINA)
 
@@ -303,21 +303,21 @@ Public Class UC_BarTouchLancamentoCombo
         ' Keeps item paging from moving back before page 1.
         If _paginacaoItem + paginacao <= 0 Then Exit Sub
 
+        Dim comboOpcao = _comboOpcaoSelecionada
+        Dim itens = comboOpcao.Itens
+        If _filtroDescricao.Count() >= 3 Then
+            itens = itens.Where(Function(o) o.MercadoriaNomeCompleto.ToLower().Contains(_filtroDescricao.ToLower())).ToList()
+        End If
+
         ' Forward paging stops when the current page reaches Itens.Count / 5, counted after
         ' filtering. For example, 12 items give 2.4, so page 3 is the last.
-        If ((_comboOpcaoSelecionada.Itens.Where(Function(o) _filtroDescricao.Count() < 3 OrElse o.MercadoriaNomeCompleto.ToLower().Contains(_filtroDescricao.ToLower())).Count() / ITENS_POR_PAGINA) <= _paginacaoItem) And (paginacao > 0) Then
+        If ((itens.Count / ITENS_POR_PAGINA) <= _paginacaoItem) And (paginacao > 0) Then
             Exit Sub
         End If
 
         _paginacaoItem += paginacao
         ' A step of 0 means a new option was chosen, so paging restarts at page 1.
         If (paginacao = 0) Then _paginacaoItem = 1
-
-        Dim comboOpcao = _comboOpcaoSelecionada
-        Dim itens = comboOpcao.Itens
-        If _filtroDescricao.Count() >= 3 Then
-            itens = itens.Where(Function(o) o.MercadoriaNomeCompleto.ToLower().Contains(_filtroDescricao.ToLower())).ToList()
-        End If
 
         Dim indexItemInicial = 0
         indexItemInicial = (ITENS_POR_PAGINA * _paginacaoItem) - ITENS_POR_PAGINA

@@ -81,9 +81,15 @@ Public Class UC_BarTouchLancamentoComboObservacoes
             Exit Sub
         End If
 
+        Dim listaObservacoes As List(Of String) = _observacoes 'indica como será a paginação exibição dos adicionais
+        'verifica texto informado no campo descrição para busca dinamica
+        If _filtroDescricao.Count >= 3 Then
+            listaObservacoes = _observacoes.Where(Function(o) o.ToLower.Contains(_filtroDescricao.ToLower)).ToList
+        End If
+
         ' Counts only the notes that pass the filter and rounds the page count up, so paging down
         ' stops at the last filled page.
-        If Math.Ceiling(_observacoes.Where(Function(o) _filtroDescricao.Count < 3 OrElse o.ToLower.Contains(_filtroDescricao.ToLower)).Count / ITENS_POR_PAGINA) <= _paginacaoItem And paginacao > 0 Then 'obtém divisão da paginação
+        If Math.Ceiling(listaObservacoes.Count / ITENS_POR_PAGINA) <= _paginacaoItem And paginacao > 0 Then 'obtém divisão da paginação
             Exit Sub
         End If
 
@@ -94,7 +100,6 @@ Public Class UC_BarTouchLancamentoComboObservacoes
             _paginacaoItem = 1
         End If
 
-        Dim listaObservacoes As List(Of String) 'indica como será a paginação exibição dos adicionais
         Dim inicio As Integer = 0
         ZerarItens()  'zera os itens antes de popular
 
@@ -103,11 +108,6 @@ Public Class UC_BarTouchLancamentoComboObservacoes
 
 
         Dim aux As Integer = 1
-        listaObservacoes = _observacoes
-        'verifica texto informado no campo descrição para busca dinamica
-        If _filtroDescricao.Count >= 3 Then
-            listaObservacoes = _observacoes.Where(Function(o) o.ToLower.Contains(_filtroDescricao.ToLower)).ToList
-        End If
 
         For i As Integer = inicio To inicio + ITENS_POR_PAGINA
 

@@ -235,12 +235,7 @@ Partial Public Class frmPesquisa
             txtPreco.Text = String.Empty
             lbDescricao.Text = String.Empty
             lbAvisoCombo.Visible = False
-            lbPorPreco.Visible = False
-            lbPromocaoTipo.Visible = False
-            lbPromocaoPor.Visible = False
-            labelPromocaoPor.Visible = False
-            lbPromocaoEconomize.Visible = False
-            labelPromocaoEconomize.Visible = False
+            OcultarPromocao()
         End Try
     End Sub
 
@@ -314,15 +309,20 @@ Partial Public Class frmPesquisa
                 End If
 
             Else
-                lbPorPreco.Visible = False
-                lbPromocaoTipo.Visible = False
-                lbPromocaoPor.Visible = False
-                labelPromocaoPor.Visible = False
-                lbPromocaoEconomize.Visible = False
-                labelPromocaoEconomize.Visible = False
+                OcultarPromocao()
             End If
         End If
 
+    End Sub
+
+    ''' <summary>Hides the promotion labels: a product out of promotion, or a row that could not be read.</summary>
+    Private Sub OcultarPromocao()
+        lbPorPreco.Visible = False
+        lbPromocaoTipo.Visible = False
+        lbPromocaoPor.Visible = False
+        labelPromocaoPor.Visible = False
+        lbPromocaoEconomize.Visible = False
+        labelPromocaoEconomize.Visible = False
     End Sub
 
 #End Region

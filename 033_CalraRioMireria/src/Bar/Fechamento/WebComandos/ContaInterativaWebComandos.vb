@@ -82,12 +82,7 @@ Namespace Bar.Fechamento.WebComandos
                                         Task.Factory.StartNew(Sub() Me.RotinaMesaSolicitarPagamento(comando))
                                 End Select
                             Catch ex As Exception
-                                ' Alerta cliente da falha na comuniacao
-                                EnviarMensagem(comando.dispositivo_origem, ex.Message, "Aviso", TempoMensagem, ComandoMensagemTipo.erro)
-
-                                SetComandoConcluido(comando)
-
-                                LogException.Main(ex, , True)
+                                AlertarFalha(comando, ex)
                             End Try
                         Next
 
@@ -103,11 +98,15 @@ Namespace Bar.Fechamento.WebComandos
             Try
                 rotina(comando)
             Catch ex As Exception
-                ' Alerta cliente da falha na comuniacao
-                EnviarMensagem(comando.dispositivo_origem, ex.Message, "Aviso", TempoMensagem, ComandoMensagemTipo.erro)
-                SetComandoConcluido(comando)
-                LogException.Main(ex, , True)
+                AlertarFalha(comando, ex)
             End Try
+        End Sub
+
+        Private Sub AlertarFalha(comando As Comando, ex As Exception)
+            ' Alerta cliente da falha na comuniacao
+            EnviarMensagem(comando.dispositivo_origem, ex.Message, "Aviso", TempoMensagem, ComandoMensagemTipo.erro)
+            SetComandoConcluido(comando)
+            LogException.Main(ex, , True)
         End Sub
 
         Private Sub RotinaMesaSolicitarPagamento(comando As Comando)

@@ -263,9 +263,8 @@ Public Class UC_KDSTilePedido
                 Add(pnlObservacoes)
 
             ' The shared ToolTip holds the full text in case the label cuts it off.
-            Dim ttObservacao As ToolTip = _ttObservacao
-            ttObservacao.SetToolTip(lblObservacoes, _pedido.Observacao)
-            ttObservacao.SetToolTip(pnlObservacoes, _pedido.Observacao)
+            _ttObservacao.SetToolTip(lblObservacoes, _pedido.Observacao)
+            _ttObservacao.SetToolTip(pnlObservacoes, _pedido.Observacao)
         End If
     End Sub
 
@@ -364,8 +363,7 @@ Public Class UC_KDSTilePedido
             lbDatahoraAbertura.Font = New Font("Tahoma", 9)
             lbDatahoraAbertura.Text = "..."
 
-            Dim ttObservacao As ToolTip = _ttObservacao
-            ttObservacao.SetToolTip(lbDatahoraAbertura, dataHoraTexto)
+            _ttObservacao.SetToolTip(lbDatahoraAbertura, dataHoraTexto)
         End If
 
         ' With no items, both counts are 0, so an empty order also gets only the Confirmar button.
@@ -470,8 +468,7 @@ Public Class UC_KDSTilePedido
                 .Dock = DockStyle.Right
             }
 
-        Dim ttObservacao As ToolTip = _ttObservacao
-        ttObservacao.SetToolTip(_imgStatusPedido, textotoolTip)
+        _ttObservacao.SetToolTip(_imgStatusPedido, textotoolTip)
 
         AddHandler _imgStatusPedido.Click, AddressOf SelecionarPedidoAtual
 
@@ -557,8 +554,7 @@ Public Class UC_KDSTilePedido
 
     Private Sub ShowToolTipsStatusPedido(sender As Object, e As EventArgs)
         If _pedido.GetStatusPedido() = Enums.Status.Prioridade Then
-            Dim ttObservacao As ToolTip = _ttObservacao
-            ttObservacao.SetToolTip(_imgStatusPedido, $"Nível de prioridade {_pedido.Prioridade}!")
+            _ttObservacao.SetToolTip(_imgStatusPedido, $"Nível de prioridade {_pedido.Prioridade}!")
         End If
     End Sub
 

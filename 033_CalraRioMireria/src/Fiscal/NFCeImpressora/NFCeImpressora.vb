@@ -1047,15 +1047,7 @@ aguardar:
 
         Public ReadOnly Property DataMovimento As Date Implements [Interface].IECF_INFORMACOES.DataMovimento
             Get
-                Dim agora As Date = Date.Now
-                Dim ano As Integer = agora.Year
-                Dim mes As Integer = agora.Month
-                Dim dia As Integer = agora.Day
-                Dim hora As Integer = agora.Hour
-                Dim minuto As Integer = agora.Minute
-                Dim segundo As Integer = agora.Second
-                Dim DatMovimento As Date = New Date(ano, mes, dia, hora, minuto, segundo)
-                Return DatMovimento
+                Return DataHoraAtual
             End Get
         End Property
 

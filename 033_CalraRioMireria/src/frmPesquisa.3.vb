@@ -80,6 +80,7 @@ Partial Public Class frmPesquisa
 
             ' Exit Sub here also skips AtualizarInformacoes.
             If Not LancarItemNaVenda Then Exit Sub
+            If dgvMercadorias.CurrentRow Is Nothing Then Exit Sub
 
             ' In list mode the caller receives the merchandise id as both code and id.
             mCodigo = dgvMercadorias.CurrentRow.Cells("IDMercadoria").Value
@@ -117,6 +118,7 @@ Partial Public Class frmPesquisa
         If e.KeyCode = Keys.F1 Or e.KeyCode = Keys.Enter Then
 
             If Not LancarItemNaVenda Then Exit Sub
+            If dgvGrade.CurrentRow Is Nothing Then Exit Sub
 
             ' A cell may hold Nothing or DBNull depending on the source, and either one blocks the
             ' sale.
@@ -447,6 +449,8 @@ Partial Public Class frmPesquisa
 #End Region
 
     Private Sub CarregandoPesquisaInicial()
+
+        If IsNothing(mPesquisaInicial) Then Exit Sub
 
         Select Case MireriaConfig.Vendas_FocoInicialPesquisa
 

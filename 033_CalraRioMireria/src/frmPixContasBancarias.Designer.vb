@@ -90,7 +90,7 @@ Partial Class frmPixContasBancarias
         'btnSalvar
         '
         Me.btnSalvar.BackColor = System.Drawing.Color.FromArgb(CType(CType(88, Byte), Integer), CType(CType(186, Byte), Integer), CType(CType(110, Byte), Integer))
-        Me.btnSalvar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnSalvar.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnSalvar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnSalvar.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnSalvar.ForeColor = System.Drawing.Color.White

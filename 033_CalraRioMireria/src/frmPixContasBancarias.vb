@@ -75,8 +75,8 @@ Public Class frmPixContasBancarias
             ' Saves whichever list is bound, so accounts reloaded from the provider persist for
             ' the next load.
             Global.Mireria.Configuracao.MireriaConfig.Pix_ContasBancarias = JsonConvert.SerializeObject(cbConta.DataSource)
-            ' Replaces the Cancel result the button's DialogResult sets, so the caller can tell
-            ' that a save happened.
+            ' Closes the dialog with Yes, so the caller can tell that a save happened. Answering No
+            ' leaves the dialog open for another choice.
             Me.DialogResult = DialogResult.Yes
         End If
     End Sub

@@ -708,14 +708,17 @@ Partial Public Class frmPrincipal
     Private Function GetPropriedadesPlacadeRede(NomePlacadeRede As String) As List(Of Management.PropertyData)
         Dim propertyDatas As New List(Of Management.PropertyData)
         Dim QueryBD As String = String.Format("select * from Win32_NetworkAdapter ", NomePlacadeRede)
-        Dim mWmi As New Management.ManagementObjectSearcher(QueryBD)
-        For Each d As Management.ManagementObject In mWmi.Get
+        Using mWmi As New Management.ManagementObjectSearcher(QueryBD)
+        Using resultados As Management.ManagementObjectCollection = mWmi.Get
+        For Each d As Management.ManagementObject In resultados
             If InStr(NomePlacadeRede, CStr(d.Item("Name")), CompareMethod.Text) > 0 Or InStr(NomePlacadeRede, CStr(d.Item("Description")), CompareMethod.Text) > 0 Then
                 For Each propertyData As Management.PropertyData In d.Properties
                     propertyDatas.Add(propertyData)
                 Next
             End If
         Next
+        End Using
+        End Using
         Return propertyDatas
     End Function
 
@@ -890,6 +893,7 @@ Partial Public Class frmPrincipal
             Dim vendas_caixa As New frmVendasCaixa(q)
             vendas_caixa.ShowDialog(Me)
         Catch ex As Exception
+            LogException.Main(ex)
         End Try
     End Sub
 
@@ -939,6 +943,7 @@ Partial Public Class frmPrincipal
             Me.Focus()
             btnMenuFiscal.Focus()
         Catch ex As Exception
+            LogException.Main(ex)
         End Try
     End Sub
 
@@ -986,6 +991,7 @@ Partial Public Class frmPrincipal
             Dim vendas_caixa As New frmVendasCaixa(q)
             vendas_caixa.ShowDialog(Me)
         Catch ex As Exception
+            LogException.Main(ex)
         End Try
     End Sub
 
@@ -1033,6 +1039,7 @@ Partial Public Class frmPrincipal
             Dim vendas_caixa As New frmVendasCaixa(q)
             vendas_caixa.ShowDialog(Me)
         Catch ex As Exception
+            LogException.Main(ex)
         End Try
     End Sub
 #End Region

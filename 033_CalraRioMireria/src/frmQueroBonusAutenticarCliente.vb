@@ -425,6 +425,7 @@ Public Class frmQueroBonusAutenticarCliente
 
             Dim lstCli As New List(Of ClienteFone)
             cli.ForEach(Sub(c)
+                            lstCli = New List(Of ClienteFone)
                             lstCli.AddRange(ControleFactory(Of ClienteFone).GetLocal().BuscarByWhere($"CodigoCliente = '{c.ID}'"))
                             lstCli.Add(New ClienteFone() With {.CodigoCliente = c.ID, .DDD = ddd, .Fone = fone, .QueroBonus = True, .Nome = "QueroBonus", .Tipo = "QueroBonus"})
                             c.TelefonesContatos = lstCli
@@ -481,6 +482,7 @@ Public Class frmQueroBonusAutenticarCliente
             Dim qbCli As IEnumerable(Of ClienteFone) = cliLst.Where(Function(p) p.QueroBonus = True)
             If qbCli.Any Then
                 cliObj = ControleFactory(Of Cliente).GetLocal().BuscarById(qbCli.FirstOrDefault().CodigoCliente)
+                If cliObj Is Nothing Then Return Nothing
                 cliObj.TelefonesContatos = New List(Of ClienteFone)
                 cliObj.TelefonesContatos.AddRange(qbCli.ToList)
                 Return cliObj
@@ -696,9 +698,10 @@ Public Class frmQueroBonusAutenticarCliente
     Private Sub DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles workerWaitSms.DoWork
         ' The resend button stays disabled for 30 one-second ticks, counting down from 29 to 0.
         For index = 1 To 30
-            btnReenviarPin.Enabled = False
+            Me.Invoke(New MethodInvoker(Sub() btnReenviarPin.Enabled = False))
             Threading.Thread.Sleep(1000)
-            btnReenviarPin.Text = $"Aguarde {30 - index} ..."
+            Dim restante As Integer = 30 - index
+            Me.Invoke(New MethodInvoker(Sub() btnReenviarPin.Text = $"Aguarde {restante} ..."))
         Next
     End Sub
     ''' <summary>

@@ -130,7 +130,7 @@ Public Class frmSelecionarComandaItem
     End Property
 
     Private Sub VerificarComandaSelecionada()
-        ' Any exception here is caught and ignored, so the dialog stays open with no message.
+        ' Any exception here is caught and shown in a message, and the dialog stays open.
         Try
 
             If MireriaConfig.BAR_UsarSomenteComanda Then
@@ -164,7 +164,7 @@ Public Class frmSelecionarComandaItem
             ' after an OK result.
             DialogResult = DialogResult.OK
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub ExibirDadosMercadoria()

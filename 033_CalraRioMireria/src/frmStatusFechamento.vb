@@ -42,7 +42,7 @@ Public Class frmStatusFechamento
 
             ' Option Compare Text makes this match ignore case, so "em execucao" also counts as
             ' running.
-            If status = "Em Execucao" Then
+            If status <> "Em Execucao" Then
                 RaiseEvent CancelarOperacao(CInt(idMesaToCancelar))
             Else
                 MessageBox.Show(Me, "So operações sem conexão podem ser canceladas", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)

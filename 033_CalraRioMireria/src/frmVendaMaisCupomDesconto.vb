@@ -137,9 +137,14 @@ Public Class frmVendaMaisCupomDesconto
                 Dim obj As JToken
                 obj = JToken.Parse(resultado.Data)
 
-                MessageBox.Show(obj("error").ToString(), "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                If obj("error") Is Nothing Then
+                    MessageBox.Show("Atenção! Não foi possível desfazer o resgate do cupom.", "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Else
+                    MessageBox.Show(obj("error").ToString(), "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                End If
             Else
                 mCupomEstornado = True
+                _cupomResgatado = False
             End If
         End If
 

@@ -271,7 +271,7 @@ Partial Class frmVendasCadastrarCheque
         '
         Me.Vencimento.DataPropertyName = "Vencimento"
         DataGridViewCellStyle5.Format = "d"
-        DataGridViewCellStyle5.NullValue = "String.Empty"
+        DataGridViewCellStyle5.NullValue = ""
         Me.Vencimento.DefaultCellStyle = DataGridViewCellStyle5
         Me.Vencimento.HeaderText = "Vencimento"
         Me.Vencimento.Name = "Vencimento"

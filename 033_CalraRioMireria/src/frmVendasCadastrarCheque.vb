@@ -128,6 +128,8 @@ Public Class frmVendasCadastrarCheque
 
     Private Sub ChequesDataGridView_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles ChequesDataGridView.EditingControlShowing
         ' Column 3 is the Banco column; only there is the '-' key blocked.
+        Dim editor As TextBox = TryCast(e.Control, TextBox)
+        If editor IsNot Nothing Then RemoveHandler editor.KeyPress, AddressOf tx_KeyPress
         If ChequesDataGridView.CurrentCell.ColumnIndex = 3 Then 'Desired Column
             Dim validar As TextBox = CType(e.Control, TextBox)
             AddHandler validar.KeyPress, AddressOf tx_KeyPress
@@ -162,7 +164,7 @@ Public Class frmVendasCadastrarCheque
 
     Private Sub ChequesDataGridView_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles ChequesDataGridView.CellClick
         Try
-            If e.ColumnIndex = 7 Then
+            If e.ColumnIndex = 7 AndAlso e.RowIndex >= 0 Then
                 If Not ChequesDataGridView.CurrentRow.IsNewRow Then
                     ChequesDataGridView.Rows.Remove(ChequesDataGridView.CurrentRow)
                     CalcularValores()

@@ -119,6 +119,7 @@ Public Class frmVendasCadastrarChequeSitef
         Dim textBox As TextBox
         ' The cast assumes every editing control is a TextBox.
         textBox = CType(e.Control, TextBox)
+        RemoveHandler textBox.KeyPress, New KeyPressEventHandler(AddressOf tx_KeyPress)
         AddHandler textBox.KeyPress, New KeyPressEventHandler(AddressOf tx_KeyPress)
     End Sub
 

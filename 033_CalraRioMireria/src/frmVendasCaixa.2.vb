@@ -210,6 +210,8 @@ Partial Public Class frmVendasCaixa
                 'nome
                 If Not String.IsNullOrEmpty(mCliente.RazaoSocial) Then
                     lbNomeConsumidor.Text = mCliente.RazaoSocial
+                Else
+                    lbNomeConsumidor.Text = String.Empty
                 End If
                 'documento
                 If Not String.IsNullOrEmpty(mCliente.CNPJ) And mCliente.CNPJ <> "00000000000" Then
@@ -379,7 +381,7 @@ Partial Public Class frmVendasCaixa
             End If
         Catch ex As Exception
             ' Errors from lookup, conversion or validation are shown to the operator and the
-            ' function returns whatever was found so far.
+            ' function returns Nothing.
             Do
                 Dim dr = MessageBox.Show(
                     ex.Message,
@@ -390,6 +392,7 @@ Partial Public Class frmVendasCaixa
 
                 If dr = DialogResult.OK Then Exit Do
             Loop
+            mercadoria = Nothing
 
         Finally
 
@@ -426,8 +429,8 @@ Partial Public Class frmVendasCaixa
         End If
 
         Dim busca As String = "[mercadoriaCodigo]"
-        ' Single quotes are doubled so the code stays inside the SQL string literal.
-        Dim criterio = $"{busca}='{Replace(FormatarCodigo(codigo), "'", "''")}' AND {"[loja]"}='{Sessao.VendedorLogado.Loja}'"
+        ' The store rows are matched by the found product's ID.
+        Dim criterio = $"{busca}='{mercadoria.ID}' AND {"[loja]"}='{Sessao.VendedorLogado.Loja}'"
         Dim rateios = ControleMercadoriaLoja.BuscarByWhere(criterio)
 
         If rateios.Count > 0 Then
@@ -477,6 +480,7 @@ Partial Public Class frmVendasCaixa
 
         If resposta = DialogResult.OK Then
             mercadoria = frm.Mercadoria
+            frm.Dispose()
 
             If IsNothing(mercadoria) Then Return Nothing
             ' The box is loaded with the chosen product's ID so the following lookup can find
@@ -490,6 +494,7 @@ Partial Public Class frmVendasCaixa
             End If
             BloqueioAlternativoDoEnter = True
         Else
+            frm.Dispose()
             txtCodigo.Text = String.Empty
         End If
 

@@ -52,7 +52,6 @@ Partial Public Class frmVendasCaixa
                                 mIndice = mIndice + 1
                                 mMercadorias.Add(temp)
                                 Me.ListarItens()
-                                mLastPedidoItem = Nothing
                             Else
                                 Continue For
                             End If
@@ -63,8 +62,8 @@ Partial Public Class frmVendasCaixa
                             If mLastPedidoItem Is Nothing Then
                                 mLastPedidoItem = temp.Clone()
                             Else
+                                mLastPedidoItem.DescontoPercentual = (mLastPedidoItem.DescontoPercentual * mLastPedidoItem.Quantidade + temp.DescontoPercentual * temp.Quantidade) / (mLastPedidoItem.Quantidade + temp.Quantidade)
                                 mLastPedidoItem.Quantidade += temp.Quantidade
-                                mLastPedidoItem.DescontoPercentual -= temp.DescontoPercentual
                             End If
                         End If
                     Next
@@ -72,11 +71,12 @@ Partial Public Class frmVendasCaixa
                     ' The merged line is billed only after the whole group is scanned, so it takes
                     ' the next index after any items billed on their own.
                     If mLastPedidoItem IsNot Nothing Then
-                        FaturarItem(mLastPedidoItem)
-                        mLastPedidoItem.Indice = mIndice
-                        mIndice = mIndice + 1
-                        Me.Mercadorias.Add(mLastPedidoItem)
-                        Me.ListarItens()
+                        If FaturarItem(mLastPedidoItem) Then
+                            mLastPedidoItem.Indice = mIndice
+                            mIndice = mIndice + 1
+                            Me.Mercadorias.Add(mLastPedidoItem)
+                            Me.ListarItens()
+                        End If
                         mLastPedidoItem = Nothing
                     End If
                 Next
@@ -97,7 +97,7 @@ Partial Public Class frmVendasCaixa
 
             If Not mLastPedidoItem Is Nothing Then
                 If FaturarItem(mLastPedidoItem) Then
-                    f.Indice = mIndice
+                    mLastPedidoItem.Indice = mIndice
                     mIndice = mIndice + 1
                     mMercadorias.Add(mLastPedidoItem)
                     Me.ListarItens()

@@ -13,8 +13,8 @@ Partial Public Class frmVendasCaixa
         For Each item In itens
             Dim lviItem As New ListViewItem
 
-            ' This is 3 × Indice − 1, so Indice 2 gives row 5.
-            Dim numeroLinha As Integer = item.Indice + ((item.Indice * 2) - 1)
+            ' This is 3 × Indice − 3, so Indice 2 gives row 3.
+            Dim numeroLinha As Integer = item.Indice + ((item.Indice * 2) - 3)
             If item.Mercadoria.EmPromocao Then
                 Me.lvwMercadorias.Items(numeroLinha).ForeColor = Color.Green
                 Me.lvwMercadorias.Items(numeroLinha + 1).ForeColor = Color.Green
@@ -164,6 +164,7 @@ Partial Public Class frmVendasCaixa
             Me.txtLateralValorDescontos.Text = String.Format("{0:N2}", linhaDesconto)
         Else
             Me.txtTotalDesconto.Text = String.Format("Acréscimo (R$): {0:N2}", (linhaDesconto * -1))
+            Me.txtLateralValorDescontos.Text = String.Format("{0:N2}", linhaDesconto)
         End If
 
         If MireriaConfig.NFCe_Ativado Then

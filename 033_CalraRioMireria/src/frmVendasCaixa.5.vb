@@ -57,7 +57,6 @@ Partial Public Class frmVendasCaixa
                                                        EscaparValorFiltro(mercadoria.Mercadoria.CodigoBarra),
                                                        EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
                 End If
-                quantidadeVendida = itens.Sum(Function(f) f.Quantidade)
             Else
                 ' In grid mode outside restaurants, the color and size must match as well as the
                 ' product.
@@ -69,15 +68,14 @@ Partial Public Class frmVendasCaixa
                                        EscaparValorFiltro(mercadoria.Cor),
                                        EscaparValorFiltro(mercadoria.Tamanho))
                 itens = itens.Where(Function(i) i.Cores = mercadoria.Cor AndAlso i.Tam = mercadoria.Tamanho).ToList
-                quantidadeVendida = itens.Sum(Function(f) f.Quantidade)
             End If
         Else
             itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID Select i).ToList
             filtro = String.Format("[mercadoriaCodigo]={0} AND [loja]='{1}'",
                                    DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
                                    EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
-            quantidadeVendida = itens.Sum(Function(f) f.Quantidade)
         End If
+        quantidadeVendida = itens.Where(Function(f) f.Cancelado = False).Sum(Function(f) f.Quantidade)
 
 
         ' Only the first stock row matching the filter is used.
@@ -85,7 +83,7 @@ Partial Public Class frmVendasCaixa
 
         ' Example: 2 units already on the sale plus 3 new makes 5, which exceeds a stock of 4 and
         ' throws. FaturarItem catches this and shows the message.
-        If Convert.ToDouble(mercadoria.Quantidade + quantidadeVendida) > mercadoriaEstoque.Estoque Then
+        If mercadoriaEstoque Is Nothing OrElse Convert.ToDouble(mercadoria.Quantidade + quantidadeVendida) > mercadoriaEstoque.Estoque Then
             Throw New Exception("Quantidade a ser vendida maior que o estoque.")
         End If
 
@@ -153,14 +151,15 @@ Partial Public Class frmVendasCaixa
         End If
 
         If Configuracao.MireriaConfig.Vendas_SolicitarSenhaCancelarVenda Then
-            Dim frm As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.VENDACANCELAR)
-            If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ' This shared name is read by GetPedidoAuditoria, so it must be set before the
-                ' audit snapshot is built.
-                ECF.NomeUsuarioCancelamento = frm.Supervisor.Nome
-            Else
-                Exit Sub
-            End If
+            Using frm As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.VENDACANCELAR)
+                If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    ' This shared name is read by GetPedidoAuditoria, so it must be set before the
+                    ' audit snapshot is built.
+                    ECF.NomeUsuarioCancelamento = frm.Supervisor.Nome
+                Else
+                    Exit Sub
+                End If
+            End Using
         End If
 
         If mPedidoDeMesa Then
@@ -207,6 +206,7 @@ Partial Public Class frmVendasCaixa
                             Optional ByVal taxaPercentual As Decimal = 0)
 
         If mParentOwner Is Nothing Then mParentOwner = Me
+        Dim msgCupomFiscalBase As String = msgCupomFiscal
 
 
         Try
@@ -322,6 +322,8 @@ Partial Public Class frmVendasCaixa
 
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                         Me.Close()
+                    Else
+                        msgCupomFiscal = msgCupomFiscalBase
                     End If
                 End Using
             Else
@@ -348,6 +350,7 @@ Partial Public Class frmVendasCaixa
                         Me.Close()
                         DialogResult = System.Windows.Forms.DialogResult.OK
                     Else
+                        msgCupomFiscal = msgCupomFiscalBase
                         ' Declining payment on an existing order cancels the fiscal receipt,
                         ' except for table orders. The audit snapshot is built first.
                         If Not mPedidoDeMesa Then
@@ -359,6 +362,7 @@ Partial Public Class frmVendasCaixa
                 End Using
             End If
         Catch ex As Exception
+            msgCupomFiscal = msgCupomFiscalBase
             MessageBox.Show(ex.Message, "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -425,16 +429,18 @@ Partial Public Class frmVendasCaixa
         Dim nomeVendedor As String = Util.Sessao.VendedorLogado.Nome
 
         If Configuracao.MireriaConfig.Vendas_SolicitarSenhaCancelarVendaItem Then
-            Dim frm As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.VENDAITEMCANCELAR)
-            If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                nomeVendedor = frm.Supervisor.Nome
-            Else
-                Exit Sub
-            End If
+            Using frm As New frmSenhaSupervisor(frmSenhaSupervisor.TipoVendedor.VENDAITEMCANCELAR)
+                If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    nomeVendedor = frm.Supervisor.Nome
+                Else
+                    Exit Sub
+                End If
+            End Using
         End If
 
-        Dim frmCancelarItem As frmVendasCaixaCancelarItem = New frmVendasCaixaCancelarItem(Me, nomeVendedor)
-        frmCancelarItem.ShowDialog(Me)
+        Using frmCancelarItem As frmVendasCaixaCancelarItem = New frmVendasCaixaCancelarItem(Me, nomeVendedor)
+            frmCancelarItem.ShowDialog(Me)
+        End Using
 
         ' Scrolls so the last remaining item is visible after the dialog closes.
         lvwMercadorias.EnsureVisible(lvwMercadorias.Items.Count - 1)

@@ -184,7 +184,7 @@ Partial Public Class frmVendasCaixaFechamento
             ' A positive fixed fee value from Rotinas replaces the computed fee.
             If Visao.Vendas.Rotinas.FechamentoTaxaServicoValorReal > 0 Then
                 mTaxaValor = Visao.Vendas.Rotinas.FechamentoTaxaServicoValorReal
-                mTaxaPercentual = valorBase / mTaxaValor
+                mTaxaPercentual = If(valorBase <> 0, mTaxaValor / valorBase * 100, 0D)
             End If
             RecalcularAcrescimoItens(mTaxaPercentual, mTaxaValor)
             ' The order's own surcharge is taken out before the recomputed fee is added, so the

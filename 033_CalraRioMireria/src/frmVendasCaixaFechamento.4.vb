@@ -30,9 +30,10 @@ Partial Public Class frmVendasCaixaFechamento
                 ' Identification is required only when the total is at or above the configured
                 ' value. With a value of 200, a sale of 199.99 is not checked.
                 If mValorTotal >= MireriaConfig.NFCe_SolicitarCpfCnpjValor Then
-                    If mCliente Is Nothing Then
-                        Return MensagemValidacaoClienteNaoIdentificado(MireriaConfig.NFCe_SolicitarCpfCnpjValor)
-                    Else
+                    If mCliente Is Nothing AndAlso Not MensagemValidacaoClienteNaoIdentificado(MireriaConfig.NFCe_SolicitarCpfCnpjValor) Then
+                        Return False
+                    End If
+                    If mCliente IsNot Nothing Then
                         ' Type "E" only needs a non-empty CNPJ. The digit check below is skipped
                         ' for it.
                         If Not String.IsNullOrEmpty(mCliente.TipoPessoa) AndAlso mCliente.TipoPessoa.ToUpper = "E" AndAlso String.IsNullOrEmpty(mCliente.CNPJ) Then
@@ -61,6 +62,7 @@ Partial Public Class frmVendasCaixaFechamento
         'valor com base no tipo do servidor
         Dim _valorDevedor As Decimal
         If MireriaConfig.Modulos_VerificarLimiteCredito _
+            AndAlso mCliente IsNot Nothing _
             Then
 
             _valorDevedor = mCliente.SaldoCompras
@@ -218,7 +220,7 @@ Partial Public Class frmVendasCaixaFechamento
                     SelecionarCliente(False)
                     Return False
                 End If
-                Return True
+                Return Not MireriaConfig.SAT_Ativado OrElse SAT_ValidarInformacoesPagamentoPOS()
             End If
         End If
 

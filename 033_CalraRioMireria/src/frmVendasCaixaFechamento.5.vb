@@ -250,7 +250,7 @@ Partial Public Class frmVendasCaixaFechamento
                 Util.PAFCore.PedidoCancelamentoAuditoria = vendaTemp
                 Fiscal.ECF.GetInstancia.CancelarCupom(False)
             Catch exc As Exception
-                LogException.Main(ex, "", True)
+                LogException.Main(exc, "", True)
             End Try
 
             FecharFormularios()

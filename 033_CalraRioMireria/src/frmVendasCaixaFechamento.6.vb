@@ -130,6 +130,7 @@ Partial Public Class frmVendasCaixaFechamento
         If e.KeyCode = Keys.F7 Then
             Dim frmDesc As New frmVendasDetalhesDescontos(mMercadorias)
             frmDesc.ShowDialog()
+            frmDesc.Dispose()
         End If
 
         If (e.Alt = True And e.KeyCode = Keys.I) AndAlso MireriaConfig.Pix_Ativado Then
@@ -138,13 +139,16 @@ Partial Public Class frmVendasCaixaFechamento
 
             If formSenha.ShowDialog() <> DialogResult.OK Then
                 PreventEscape = formSenha.PreventEscape
+                formSenha.Dispose()
                 Return
             End If
 
             Dim formPix As New frmPixContasBancarias(formSenha.Supervisor.Nome)
+            formSenha.Dispose()
             formPix.ShowDialog()
 
             PreventEscape = formPix.PreventEscape
+            formPix.Dispose()
         End If
 
         ' Finalize runs only while its button is enabled. Because of the Else, no other shortcut
@@ -421,9 +425,9 @@ Partial Public Class frmVendasCaixaFechamento
                     txtSender.Text = CDec(mValorTotal - ValorPagoVenda)
                     ProcessarForma(txtSender, e, 0)
 
-                    ' The balance is moved to the target form first, then this field is zeroed, so
-                    ' the amount is not counted twice.
-                    DirectCast(sender, TextBox).Text = "0,00"
+                    ' The balance is moved to the target form first, then this field, when it is not
+                    ' the target, is zeroed, so the amount is not counted twice.
+                    If txtSender IsNot sender Then DirectCast(sender, TextBox).Text = "0,00"
                 End If
             End If
 

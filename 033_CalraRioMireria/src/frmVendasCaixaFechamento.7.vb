@@ -166,7 +166,7 @@ Partial Public Class frmVendasCaixaFechamento
         ' one instalment.
         Dim cartao As Cartao = ControleFactory(Of Cartao).GetLocal.BuscarByField("Bandeira", cbCartaoPOS.Text).FirstOrDefault()
 
-        If cartao.MaximoParcelas = 1 Then
+        If cartao IsNot Nothing AndAlso cartao.MaximoParcelas = 1 Then
             txtParcelasCartao.Text = 1
             ProcessarForma(txtParcelasCartao, e, 1)
         End If

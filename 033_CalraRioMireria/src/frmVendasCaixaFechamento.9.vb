@@ -134,8 +134,8 @@ Partial Public Class frmVendasCaixaFechamento
 
     Private Sub EventoNumericoTeclado(key As KeyEventArgs)
         If (TypeOf lastSender Is TextBox) Then
-            ' Zero is ignored whenever the text already starts with 0.
-            If (key.KeyCode = Keys.D0 And CType(lastSender, TextBox).Text.StartsWith("0")) Then Return
+            ' Zero is ignored when the text is only a leading 0.
+            If (key.KeyCode = Keys.D0 And CType(lastSender, TextBox).Text = "0") Then Return
             ' Relies on the key name being "D" followed by the digit, so only D0 to D9 give a
             ' digit. The buffer replaces the box text rather than adding to it.
             vData &= key.KeyData.ToString.Substring(1, 1)

@@ -22,10 +22,10 @@ Public Class frmVendasDetalhesDescontos
 #Region " LoadForm "
     Private Sub frmVendasDetalhesDescontos_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
-        ' And binds tighter than Or, so Cancelado = False only guards the promotion branch: an
-        ' item with DescontoItem above zero is kept even when cancelled.
+        ' Cancelado = False guards both branches, so a cancelled item is never listed, whatever
+        ' its discount.
         Dim mercadoriasComDesconto = (From p In _listaPedidoItem
-                         Where p.DescontoItem > 0 Or (p.DescontoPromocaoValor > 0 And p.Cancelado = False)
+                         Where (p.DescontoItem > 0 Or p.DescontoPromocaoValor > 0) And p.Cancelado = False
                          Select p).ToList()
 
         ' With nothing to show, the form closes before any label or list is filled.

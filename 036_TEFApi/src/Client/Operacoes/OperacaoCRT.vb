@@ -121,9 +121,9 @@ Namespace Client.Operacoes
 
             Transacao.ViaEstabelecimento = Util.GetLista("715", mIntPos)
 
-            If mIntPos.ContainsKey("999-000") Then Transacao.Trailer = mIntPos.Item("999-000")
+            If mIntPos.ContainsKey("999-999") Then Transacao.Trailer = mIntPos.Item("999-999")
 
-            Transacao.ArquivoResposta = mIntPos.ToString
+            Transacao.ArquivoResposta = String.Join(Environment.NewLine, mIntPos.Select(Function(p) p.Key & " = " & p.Value))
 
             Return Transacao
         End Function

@@ -7,7 +7,7 @@ Namespace DLL.Tabelas
         ''' removing this one, would change what every unset Redes means.
         ''' </summary>
         <System.ComponentModel.Description("Outra, não definida ")>
-        <System.ComponentModel.DefaultValue("0000")>
+        <System.ComponentModel.DefaultValue("00000")>
         OUTRA_NAO_DEFINIDA = 0
         '1
         <System.ComponentModel.Description("Tecban")>
@@ -487,16 +487,16 @@ Namespace DLL.Tabelas
         PROTEGE = 119
         '120
         <System.ComponentModel.Description("SERASA CARDS")>
-        <System.ComponentModel.DefaultValue("00119")>
+        <System.ComponentModel.DefaultValue("00120")>
         SERASA_CARDS = 120
         '121
         <System.ComponentModel.Description("Hotcard")>
         <System.ComponentModel.DefaultValue("00121")>
         HOTCARD = 121
-        '121
+        '122
         <System.ComponentModel.Description("Banco Panamericano")>
-        <System.ComponentModel.DefaultValue("00121")>
-        BANCO_PANAMERICANO = 121
+        <System.ComponentModel.DefaultValue("00122")>
+        BANCO_PANAMERICANO = 122
         '123
         <System.ComponentModel.Description("Banco Mercantil")>
         <System.ComponentModel.DefaultValue("00123")>
@@ -743,16 +743,16 @@ Namespace DLL.Tabelas
         FUNCIONAL_CARD = 184
         '185
         <System.ComponentModel.Description("PHARMA SYSTEM")>
-        <System.ComponentModel.DefaultValue("00184")>
+        <System.ComponentModel.DefaultValue("00185")>
         PHARMA_SYSTEM = 185
         '186
         <System.ComponentModel.Description("NEUS")>
         <System.ComponentModel.DefaultValue("00186")>
         NEUS = 186
-        '186
+        '187
         <System.ComponentModel.Description("SICREDI")>
-        <System.ComponentModel.DefaultValue("00186")>
-        SICREDI = 186
+        <System.ComponentModel.DefaultValue("00187")>
+        SICREDI = 187
         '188
         <System.ComponentModel.Description("ESCALENA")>
         <System.ComponentModel.DefaultValue("00188")>
@@ -807,7 +807,7 @@ Namespace DLL.Tabelas
         PLATCO = 200
         '201
         <System.ComponentModel.Description("SMARTNET EMV")>
-        <System.ComponentModel.DefaultValue("00200")>
+        <System.ComponentModel.DefaultValue("00201")>
         SMARTNET_EMV = 201
         '202
         <System.ComponentModel.Description("PROSA MÉXICO")>
@@ -1071,7 +1071,7 @@ Namespace DLL.Tabelas
         DMCARD = 266
         '267
         <System.ComponentModel.Description("ICATU 2")>
-        <System.ComponentModel.DefaultValue("00266")>
+        <System.ComponentModel.DefaultValue("00267")>
         ICATU_2 = 267
         '268
         <System.ComponentModel.Description("FARMASEG")>

@@ -67,6 +67,7 @@ Public Class IniFileHandler
         Dim lines As String() = File.ReadAllLines(filePath)
         Dim isInTargetSection As Boolean = False
         Dim sectionDetected As Boolean = False
+        Dim insertIndex As Integer = -1
 
         For i As Integer = 0 To lines.Length - 1
             Dim trimmedLine As String = lines(i).Trim()
@@ -76,23 +77,30 @@ Public Class IniFileHandler
 
                 If isInTargetSection Then
                     sectionDetected = True
+                    insertIndex = i + 1
                 End If
-            ElseIf isInTargetSection AndAlso trimmedLine.StartsWith(key & "=", StringComparison.OrdinalIgnoreCase) Then
+            ElseIf isInTargetSection AndAlso trimmedLine.Contains("=") AndAlso trimmedLine.Split(New Char() {"="c}, 2)(0).Trim().Equals(key, StringComparison.OrdinalIgnoreCase) Then
                 ' Only the first matching line is replaced, and the rewritten line loses its
                 ' original indentation.
                 lines(i) = $"{key}={newValue}"
                 File.WriteAllLines(filePath, lines)
                 Exit Sub
+            ElseIf isInTargetSection AndAlso Not String.IsNullOrWhiteSpace(trimmedLine) Then
+                insertIndex = i + 1
             End If
         Next
 
         ' Text is appended only when no header matched the section. If the section exists without
-        ' the key, the file is left unchanged.
+        ' the key, the key is inserted after the last non-blank line of that section.
         If Not sectionDetected Then
             Using writer As IO.StreamWriter = File.AppendText(filePath)
                 writer.WriteLine($"[{section}]")
                 writer.WriteLine($"{key}={newValue}")
             End Using
+        Else
+            Dim updatedLines As New List(Of String)(lines)
+            updatedLines.Insert(insertIndex, $"{key}={newValue}")
+            File.WriteAllLines(filePath, updatedLines)
         End If
     End Sub
     ''' <summary>

@@ -32,7 +32,7 @@ Namespace PGWifi
 		''' buffer. The caller must pass strings already padded to the longest expected value,
 		''' because the buffer cannot grow. The call also returns an Integer besides piRet.
 		''' </summary>
-		<DllImport("PG_WiFi.dll", EntryPoint:="PGW_CheckStatus", CharSet:=CharSet.Auto, SetLastError:=True)>
+		<DllImport("PG_WiFi.dll", EntryPoint:="PGW_CheckStatus", CharSet:=CharSet.Ansi, SetLastError:=True)>
 		Public Shared Function PGW_CheckStatus(ByVal uiTerminalIdx As UShort,
 								ByRef piStatus As Integer,
 								<MarshalAs(UnmanagedType.VBByRefStr)>
@@ -148,7 +148,7 @@ Namespace PGWifi
 		' Contectless operation (only ME15/ME30S) ------------------
 		<DllImport("PG_WiFi.dll", EntryPoint:="PGW_CtlsCardWait", CharSet:=CharSet.Auto, SetLastError:=True)>
 		Public Shared Sub PGW_CtlsCardWait(ByVal uiTerminalIdx As UShort, ByVal uiTimeOutSec As UShort,
-							ByRef pvbSerialNo() As Byte, ByRef piKey As Integer, ByRef piRet As Integer)
+							ByVal pvbSerialNo() As Byte, ByRef piKey As Integer, ByRef piRet As Integer)
 		End Sub
 
 		<DllImport("PG_WiFi.dll", EntryPoint:="PGW_CtlsCardRead", CharSet:=CharSet.Auto, SetLastError:=True)>
@@ -161,7 +161,7 @@ Namespace PGWifi
 		<DllImport("PG_WiFi.dll", EntryPoint:="PGW_CtlsCardWrite", CharSet:=CharSet.Auto, SetLastError:=True)>
 		Public Shared Sub PGW_CtlsCardWrite(ByVal uiTerminalIdx As UShort, ByVal uiKeyType As UShort,
 							 ByVal uiSector As UShort, ByVal uiStartBlock As UShort, ByVal uiBlockNo As UShort, ByVal uiBlockLen As UShort,
-							 ByVal pvbAuthKey() As Byte, ByVal pvbData As Byte, ByRef piRet As Integer)
+							 ByVal pvbAuthKey() As Byte, ByRef pvbData As Byte, ByRef piRet As Integer)
 		End Sub
 
 		<DllImport("PG_WiFi.dll", EntryPoint:="PGW_CtlsTurnOff", CharSet:=CharSet.Auto, SetLastError:=True)>

@@ -29,8 +29,10 @@ Public Class frmCarteiraDigitalQrCode
         encodingOptions.Margin = 0
         barcodeWriter.Options = encodingOptions
         barcodeWriter.Format = BarcodeFormat.QR_CODE
-        Dim QrCodeBitmap As New Bitmap(barcodeWriter.Write(qrCode))
-        pbQrCode.Image = QrCodeBitmap
+        Using writtenBitmap = barcodeWriter.Write(qrCode)
+            Dim QrCodeBitmap As New Bitmap(writtenBitmap)
+            pbQrCode.Image = QrCodeBitmap
+        End Using
 
     End Sub
 

@@ -69,13 +69,15 @@ Partial Public Class frmBarTouchLancamento
             Catch ex As Exception
                 mMercadoriaLojaEstoque = GetControleMercadoriaLoja().BuscarByWhere($"Loja='{Sessao.VendedorLogado.Loja}' AND MercadoriaCodigo={mPedidoItem.MercadoriaID}").FirstOrDefault
             End Try
+            ' A product with no stock row in the store has no stock to sell.
+            Dim mEstoque As Double = If(mMercadoriaLojaEstoque Is Nothing, 0, mMercadoriaLojaEstoque.Estoque)
 
-            If QuantidadeVendida > mMercadoriaLojaEstoque.Estoque Then
+            If QuantidadeVendida > mEstoque Then
 
                 Dim mQuantidadeDisponivel As Decimal
                 ' Stock left before this item, floored at zero. Example: stock 10, other open
                 ' items 8, this item 3 gives 11 > 10, so available = 10 - (11 - 3) = 2.
-                mQuantidadeDisponivel = CDec(mMercadoriaLojaEstoque.Estoque - (QuantidadeVendida - mPedidoItem.Quantidade))
+                mQuantidadeDisponivel = CDec(mEstoque - (QuantidadeVendida - mPedidoItem.Quantidade))
                 If mQuantidadeDisponivel < 0 Then
                     mQuantidadeDisponivel = 0
                 End If

@@ -1217,14 +1217,17 @@ aguardar:
         ''' </summary>
         Private Function GetPropriedadesPlacadeRede(ByVal NomePlacadeRede As String) As List(Of PropertyData)
             Dim mLista = New List(Of PropertyData)
-            Dim query As New ManagementObjectSearcher(String.Format("select * from Win32_NetworkAdapter ", NomePlacadeRede))
-            For Each m As ManagementObject In query.Get
+            Using query As New ManagementObjectSearcher(String.Format("select * from Win32_NetworkAdapter ", NomePlacadeRede))
+            Using resultados As ManagementObjectCollection = query.Get
+            For Each m As ManagementObject In resultados
                 If InStr(NomePlacadeRede, m("Name"), CompareMethod.Text) > 0 Or InStr(NomePlacadeRede, m("Description"), CompareMethod.Text) > 0 Then
                     For Each p In m.Properties
                         mLista.Add(p)
                     Next
                 End If
             Next
+            End Using
+            End Using
             Return mLista
         End Function
 

@@ -85,7 +85,7 @@ Namespace ModeloTEF
             ViaEstabelecimento = lista("715")
             ' The store copy as the interactive print takes it: the dedicated one when the reply has it.
             LinhasComprovanteEstabelecimento = New ArrayList(ViaEstabelecimento)
-            Trailer = campo("999-000")
+            Trailer = campo("999-999")
         End Sub
 
         ''' <summary>A deep copy (receipt lists included).</summary>

@@ -95,7 +95,7 @@ Namespace Client.Operacoes
       mRetorno.ViaCliente = Util.GetLista("713", mIntPos)
       If mIntPos.ContainsKey("714-000") Then mRetorno.TamanhoViaEstabelecimento = mIntPos("714-000")
       mRetorno.ViaEstabelecimento = Util.GetLista("715", mIntPos)
-      If mIntPos.ContainsKey("999-000") Then mRetorno.Trailer = mIntPos("999-000")
+      If mIntPos.ContainsKey("999-999") Then mRetorno.Trailer = mIntPos("999-999")
 
       Return mRetorno
     End Function

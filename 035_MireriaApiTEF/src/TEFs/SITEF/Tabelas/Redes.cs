@@ -9,7 +9,7 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Tabelas
     internal enum Redes
     {
         [Description("Outra, não definida ")]
-        [DefaultValue("0000")]
+        [DefaultValue("00000")]
         OUTRA_NAO_DEFINIDA = 0,
         [Description("Tecban")]
         [DefaultValue("00001")]
@@ -369,14 +369,14 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Tabelas
         [DefaultValue("00119")]
         PROTEGE = 119,
         [Description("SERASA CARDS")]
-        [DefaultValue("00119")]
+        [DefaultValue("00120")]
         SERASA_CARDS = 120,
         [Description("Hotcard")]
         [DefaultValue("00121")]
         HOTCARD = 121,
         [Description("Banco Panamericano")]
-        [DefaultValue("00121")]
-        BANCO_PANAMERICANO = 121,
+        [DefaultValue("00122")]
+        BANCO_PANAMERICANO = 122,
         [Description("Banco Mercantil")]
         [DefaultValue("00123")]
         BANCO_MERCANTIL = 123,
@@ -561,14 +561,14 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Tabelas
         [DefaultValue("00184")]
         FUNCIONAL_CARD = 184,
         [Description("PHARMA SYSTEM")]
-        [DefaultValue("00184")]
+        [DefaultValue("00185")]
         PHARMA_SYSTEM = 185,
         [Description("NEUS")]
         [DefaultValue("00186")]
         NEUS = 186,
         [Description("SICREDI")]
-        [DefaultValue("00186")]
-        SICREDI = 186,
+        [DefaultValue("00187")]
+        SICREDI = 187,
         [Description("ESCALENA")]
         [DefaultValue("00188")]
         ESCALENA = 188,
@@ -609,7 +609,7 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Tabelas
         [DefaultValue("00200")]
         PLATCO = 200,
         [Description("SMARTNET EMV")]
-        [DefaultValue("00200")]
+        [DefaultValue("00201")]
         SMARTNET_EMV = 201,
         [Description("PROSA MÉXICO")]
         [DefaultValue("00202")]
@@ -807,7 +807,7 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Tabelas
         [DefaultValue("00266")]
         DMCARD = 266,
         [Description("ICATU 2")]
-        [DefaultValue("00266")]
+        [DefaultValue("00267")]
         ICATU_2 = 267,
         [Description("FARMASEG")]
         [DefaultValue("00268")]

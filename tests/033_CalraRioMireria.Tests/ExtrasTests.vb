@@ -296,6 +296,11 @@ Partial Public Class InicioTests
                                       End Sub))
                 Assert.True(frm.mCupomEstornado)
                 Assert.Equal("", frm.mCodigoCupom)
+                ' Another coupon applied after the reversal is the one confirmed.
+                Assert.Empty(AplicarCupomVendaMais(frm, "DEZ"))
+                Clicar(frm.btnAvancar)
+                Assert.Equal(DialogResult.OK, frm.DialogResult)
+                Assert.Equal("DEZ", frm.mCodigoCupom)
             End Using
             Assert.Empty(servidor.Resgates)
 
@@ -307,6 +312,17 @@ Partial Public Class InicioTests
                                                                    End Sub))
                 Assert.False(frm.mCupomEstornado)
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QueroBonusPeloCpfDaACadaClienteSoOsSeusTelefones()
+        Dim ddd = "31", fone = NovoCelular(), cpf = NovoCpf()
+        SentarCliente(ddd, NovoCelular(), cpf)
+        SentarCliente(ddd, NovoCelular(), cpf)
+        Using frm As New frmQueroBonusAutenticarCliente(New Pedido With {.ValorTotal = 10D, .ValorSubTotal = 10D})
+            Dim achado = CType(GetType(frmQueroBonusAutenticarCliente).GetMethod("BuscarClientePeloCnpj", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {cpf, ddd, fone}), Cliente)
+            Assert.All(achado.TelefonesContatos, Sub(t) Assert.Equal(achado.ID, t.CodigoCliente))
         End Using
     End Sub
 

@@ -427,4 +427,101 @@ Partial Public Class InicioTests
         TefUtil.SetCloseApi()
     End Sub
 
+    <Fact>
+    Public Sub LimiteDeCreditoLigadoFechaVendaEmDinheiroSemCliente()
+        PrepararCaixa()
+        MireriaConfig.Modulos_VerificarLimiteCredito = True
+        Dim pedido = PedidoDeDoisItens()
+        Try
+            FecharEmDinheiro(pedido)
+        Finally
+            MireriaConfig.Modulos_VerificarLimiteCredito = False
+        End Try
+        Assert.Equal(17.5D, CDec(VendaSalva(pedido)("ValorTotal")))
+    End Sub
+
+    <Fact>
+    Public Sub ClienteEscolhidoNaIdentificacaoNaoDispensaOValorPago()
+        PrepararCaixa()
+        Dim nome = "CLI" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper
+        Dim cliente As New Cliente With {.NomeFantasia = nome, .RazaoSocial = nome, .CNPJ = "52998224725", .Fone = "1133334444", .Endereco = "RUA A", .Bairro = "CENTRO"}
+        cliente.ID = ControleFactory(Of Cliente).GetLocal.Inserir(cliente)
+        Sessao.VendedorLogado.Loja = "LOJA"
+        Dim pedido = PedidoDeDoisItens()
+        Dim onClick = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim valido As Boolean = True
+        Dim abertas = Janelas(Sub()
+                                  Using frm = Abrir(pedido)
+                                      Pagar(frm, "_txtDINHEIRO", "10")
+                                      MireriaConfig.NFCe_Ativado = True
+                                      MireriaConfig.NFCe_SolicitarCpfCnpj = True
+                                      MireriaConfig.NFCe_SolicitarCpfCnpjValor = 1D
+                                      Try
+                                          valido = CBool(Chamar(frm, "ValidarFechamentoVenda"))
+                                      Finally
+                                          MireriaConfig.NFCe_Ativado = False
+                                          MireriaConfig.NFCe_SolicitarCpfCnpj = False
+                                      End Try
+                                  End Using
+                              End Sub,
+                              Function(janela)
+                                  If TypeOf janela IsNot frmCliente Then Return False
+                                  If janela.Tag IsNot Nothing Then Return True
+                                  janela.Tag = "escolhido"
+                                  Dim escolha = DirectCast(janela, frmCliente)
+                                  escolha.txtClientes.Text = $"{nome} |{cliente.ID}"
+                                  onClick.Invoke(escolha.txtClientes, {EventArgs.Empty})
+                                  escolha.btnConfimar.PerformClick()
+                                  Return True
+                              End Function)
+        ECF.GetInstancia().CancelarCupom()
+        Assert.False(valido)
+        Assert.Contains(abertas, Function(m) m.Contains("Valor pago está incorreto"))
+    End Sub
+
+    <Fact>
+    Public Sub TaxaDeServicoEmReaisDaMesaViraPercentualSobreABase()
+        PrepararCaixa()
+        Dim pedido = PedidoDeDoisItens(mesa:=5)
+        pedido.Itens(0).ValorOutros = 1D : pedido.Itens(0).SubTotal = 11D
+        pedido.Itens(1).ValorOutros = 0.75D : pedido.Itens(1).SubTotal = 8.25D
+        pedido.ValorAcrescimoItens = 1.75D
+        pedido.ValorSubTotal = 19.25D : pedido.ValorTotal = 19.25D
+        ' The fee set in reais, 3,50, is 20 % of the 17,50 base.
+        Visao.Vendas.Rotinas.FechamentoTaxaServicoValorReal = 3.5D
+        Try
+            Janelas(Sub()
+                        Using frm = Abrir(pedido, 10D)
+                            Assert.Equal("21,00", frm.lbTotal.Text)
+                            Dim itens = CType(GetType(frmVendasCaixaFechamento).GetField("mMercadorias", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), List(Of PedidoItem))
+                            Assert.Equal(20D, itens(0).AcrescimoPercentual)
+                            Assert.Equal(6D, itens(0).Preco)
+                        End Using
+                    End Sub)
+        Finally
+            Visao.Vendas.Rotinas.FechamentoTaxaServicoValorReal = 0
+            ECF.GetInstancia().CancelarCupom()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TecladoDaTelaDigitaCentavosComZeroDepoisDaVirgula()
+        PrepararCaixa()
+        Dim pedido = PedidoDeDoisItens()
+        Janelas(Sub()
+                    Using frm = Abrir(pedido)
+                        Dim box = Caixa(Of TextBox)(frm, "_txtDINHEIRO")
+                        Chamar(frm, "txtEnter", box, EventArgs.Empty)
+                        Chamar(frm, "EventoNumericoTeclado", New KeyEventArgs(Keys.D0))
+                        Chamar(frm, "EventoNumericoTeclado", New KeyEventArgs(Keys.D0))
+                        Assert.Equal("0", box.Text)
+                        Chamar(frm, "EventoDecimalTeclado")
+                        Chamar(frm, "EventoNumericoTeclado", New KeyEventArgs(Keys.D0))
+                        Chamar(frm, "EventoNumericoTeclado", New KeyEventArgs(Keys.D5))
+                        Assert.Equal("0,05", box.Text)
+                    End Using
+                End Sub)
+        ECF.GetInstancia().CancelarCupom()
+    End Sub
+
 End Class

@@ -136,4 +136,20 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PesquisaSemLinhasIgnoraEnterNaGrade()
+        SentarMercadoria({12.5D, 0D, 0D, 0D})
+        Assert.Empty(Avisos(Sub()
+                                Using frm As New frmPesquisa
+                                    frm.LancarItemNaVenda = True
+                                    frm.Show()
+                                    Application.DoEvents()
+                                    frm.txtFDescricao.Text = "NADA " & Guid.NewGuid().ToString("N")
+                                    Assert.Equal(0, frm.dgvMercadorias.RowCount)
+                                    GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgvMercadorias, {New KeyEventArgs(Keys.Enter)})
+                                    Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+                                End Using
+                            End Sub))
+    End Sub
+
 End Class

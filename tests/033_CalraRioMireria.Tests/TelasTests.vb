@@ -108,4 +108,32 @@ Partial Public Class InicioTests
         Assert.Same(outro, Sessao.VendedorLogado)
     End Sub
 
+    <Fact>
+    Public Sub StatusFechamentoSoCancelaAOperacaoSemConexao()
+        Dim canceladas As New List(Of Integer)
+        Dim ouvinte As frmStatusFechamento.CancelarOperacaoEventHandler = Sub(id) canceladas.Add(id)
+        Dim semConexao As New TEF.Util.Operacao With {.ID = 971, .Status = "Sem Conexao"}
+        Dim emExecucao As New TEF.Util.Operacao With {.ID = 972, .Status = "Em Execucao"}
+        AddHandler frmStatusFechamento.CancelarOperacao, ouvinte
+        TEF.Util.FechamentoMesasSolicitados.Add(semConexao)
+        TEF.Util.FechamentoMesasSolicitados.Add(emExecucao)
+        Try
+            Using frm As New frmStatusFechamento()
+                Dim cancelar = Function(id As Integer) Avisos(Sub()
+                                                                   frm.dgListaFechamentos.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(0).Value) = id).Selected = True
+                                                                   frm.btnCancelar.PerformClick()
+                                                               End Sub)
+                frm.Show()
+                Application.DoEvents()
+                Assert.Empty(cancelar(971))
+                Assert.Equal({"Aviso"}, cancelar(972))
+                Assert.Equal({971}, canceladas)
+            End Using
+        Finally
+            RemoveHandler frmStatusFechamento.CancelarOperacao, ouvinte
+            TEF.Util.FechamentoMesasSolicitados.Remove(semConexao)
+            TEF.Util.FechamentoMesasSolicitados.Remove(emExecucao)
+        End Try
+    End Sub
+
 End Class

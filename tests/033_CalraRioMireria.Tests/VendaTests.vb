@@ -419,4 +419,107 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>A line of the sale's queue, as the main window and the tables hand them over.</summary>
+    Private Shared Function Linha(m As Mercadoria, quantidade As Decimal, preco As Decimal) As PedidoItem
+        Return New PedidoItem With {.Mercadoria = m, .MercadoriaID = m.ID, .DescricaoItem = m.Descricao, .Quantidade = quantidade,
+            .Preco = preco, .PrecoBruto = preco}
+    End Function
+
+    <Fact>
+    Public Sub UnidadesAgrupadasGuardamODescontoENaoSePerdemComItemDeBalanca()
+        PrepararVenda()
+        LogarOperador()
+        Dim a = SentarMercadoria(10D)
+        Dim balanca = Linha(a, 0.5D, 10D)
+        balanca.IsCodigoBalanca = True
+        Dim fila As New Queue(Of Object)
+        fila.Enqueue(Enumerable.Range(0, 2).Select(Function(n)
+                                                       Dim l = Linha(a, 1D, 10D)
+                                                       l.DescontoPercentual = 0.1D
+                                                       Return l
+                                                   End Function).Concat({balanca}).ToList())
+        Try
+            Dim mensagens = ComDialogos(Sub()
+                                            Using venda As New frmVendasCaixa(fila)
+                                                venda.Show()
+                                                Application.DoEvents()
+                                                ' The scale item is billed on its own first; the two units make one line after it.
+                                                Assert.Equal({0.5D, 2D}, venda.Mercadorias.Select(Function(i) i.Quantidade).ToArray())
+                                                Assert.Equal({1, 2}, venda.Mercadorias.Select(Function(i) i.Indice).ToArray())
+                                                Assert.Equal(0.1D, venda.Mercadorias(1).DescontoPercentual)
+                                            End Using
+                                        End Sub)
+            Assert.Empty(mensagens)
+        Finally
+            FecharCupomAberto()
+        End Try
+    End Sub
+
+    ''' <summary>A product of its own (price 10) with its row in a store.</summary>
+    Private Shared Function SentarMercadoriaNaLoja(loja As MercadoriaLoja, Optional codigoBarra As String = "") As Mercadoria
+        Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal
+        Dim mercadoria As New Mercadoria With {.Descricao = "L" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper(), .PrecoVenda = 10D,
+            .Unidade = "UN", .AliquotaCodigo = "F", .Referencia = "", .CodigoBarra = codigoBarra}
+        mercadoria.ID = New ControleMercadoria(conexao).Inserir(mercadoria)
+        loja.MercadoriaCodigo = mercadoria.ID
+        Call New ControleMercadoriaLoja(conexao).Inserir(loja)
+        Return mercadoria
+    End Function
+
+    <Fact>
+    Public Sub UnidadesCanceladasVoltamAoEstoqueDaVenda()
+        PrepararVenda()
+        MireriaConfig.Vendas_BloquearEstoque = True
+        Dim a = SentarMercadoriaNaLoja(New MercadoriaLoja With {.Loja = LogarOperador().Loja, .Estoque = 2})
+        Try
+            Dim mensagens = ComDialogos(Sub()
+                                            Using venda As New frmVendasCaixa
+                                                venda.Show()
+                                                Application.DoEvents()
+                                                DigitarCodigo(venda, "2*" & a.ID)
+                                                Tecla(venda, Keys.F11)
+                                                Assert.True(venda.Mercadorias(0).Cancelado)
+                                                DigitarCodigo(venda, "2*" & a.ID)
+                                                Assert.Equal(2, venda.Mercadorias.Count)
+                                                Assert.Equal((20D).ToString("N2"), venda.txtTotal.Text)
+                                            End Using
+                                        End Sub,
+                                        Sub(janela)
+                                            If TypeOf janela Is frmVendasCaixaCancelarItem Then
+                                                Dim cancelar = DirectCast(janela, frmVendasCaixaCancelarItem)
+                                                cancelar.txtNumero.Text = "1"
+                                                cancelar.btnConfirmar.PerformClick()
+                                            End If
+                                        End Sub)
+            Assert.Empty(mensagens)
+        Finally
+            MireriaConfig.Vendas_BloquearEstoque = False
+            FecharCupomAberto()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PrecoPorGradeVendeOCodigoDeBarrasPeloPrecoDaLoja()
+        PrepararVenda()
+        MireriaConfig.Vendas_TipoPesquisa = TipoPesquisa.CodigoBarras
+        MireriaConfig.Modulos_PrecoPorGrade = True
+        Dim a = SentarMercadoriaNaLoja(New MercadoriaLoja With {.Loja = LogarOperador().Loja, .PrecoGrade = 7D},
+                                       "78" & New Random().Next(100000000, 999999999).ToString() & "12")
+        Try
+            Dim mensagens = ComDialogos(Sub()
+                                            Using venda As New frmVendasCaixa
+                                                venda.Show()
+                                                Application.DoEvents()
+                                                DigitarCodigo(venda, a.CodigoBarra)
+                                                Assert.Equal(7D, venda.Mercadorias.Single().Preco)
+                                                Assert.Equal((7D).ToString("N2"), venda.txtTotal.Text)
+                                            End Using
+                                        End Sub)
+            Assert.Empty(mensagens)
+        Finally
+            MireriaConfig.Modulos_PrecoPorGrade = False
+            FecharCupomAberto()
+        End Try
+    End Sub
+
 End Class

@@ -44,6 +44,8 @@ Public Class TefDiscadoTests
         Assert.False(String.IsNullOrEmpty(venda.CodigoAutorizacao))
         Assert.Contains("VALOR R$ 12,50", venda.ViaCliente.Cast(Of String)())
         Assert.Equal("VIA ESTABELECIMENTO", venda.ViaEstabelecimento(0))
+        Assert.Equal("0", venda.Trailer)
+        Assert.Contains("012-000 = " & venda.NSU, venda.ArquivoResposta)
         Assert.True(mApi.ExistemTransacoesPendentes())
 
         mApi.Confirmar(venda)
@@ -63,6 +65,7 @@ Public Class TefDiscadoTests
 
         Assert.Equal("0", cancelamento.Status)
         Assert.Equal(venda.NSU, cancelamento.NSUTransacaoCancelada)
+        Assert.Equal("0", cancelamento.Trailer)
         Assert.Contains("NSU ORIGINAL: " & venda.NSU, cancelamento.LinhasComprovante.Cast(Of String)())
         ' Cancelled once: the manager no longer knows the sale.
         Assert.NotEqual("0", mApi.Cancelar(venda).Status)
@@ -76,6 +79,7 @@ Public Class TefDiscadoTests
         Dim adm = mApi.Administrativo()
 
         Assert.Equal("0", adm.Status)
+        Assert.Equal("0", adm.Trailer)
         Assert.Equal({"RESUMO DE VENDAS", "VENDAS: 2", "TOTAL R$ 15,25"}, adm.LinhasComprovante.Cast(Of String)())
     End Sub
 

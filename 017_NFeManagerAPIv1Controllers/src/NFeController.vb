@@ -119,9 +119,7 @@ Public Class NFeController
                 TRetEnviNFe.cUF = TRetConsReciNFe.cUF
                 TRetEnviNFe.dhRecbto = TRetConsReciNFe.dhRecbto
                 ' Only the first protocol is kept, when the reply carries one.
-                If TRetConsReciNFe.protNFe IsNot Nothing AndAlso TRetConsReciNFe.protNFe.Length > 0 Then
-                    TRetEnviNFe.Item = TRetConsReciNFe.protNFe(0)
-                End If
+                TRetEnviNFe.Item = TRetConsReciNFe.protNFe?.FirstOrDefault()
 
 
                 ' In this branch respXML holds the rebuilt document, not the server's reply.

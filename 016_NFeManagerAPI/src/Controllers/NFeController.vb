@@ -119,9 +119,7 @@ Public Class NFeController
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
                 ' Only the first protNFe goes into Item. Any further protocols in the same answer
                 ' are not in the returned object or in respXML.
-                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
-                    TRetEnvio.Item = ObjRet.protNFe(0)
-                End If
+                TRetEnvio.Item = ObjRet.protNFe?.FirstOrDefault()
 
                 ' respXML is replaced by the re-serialized TRetEnviNFe, so it no longer matches
                 ' the saved EnviarResp file for this branch.
@@ -447,9 +445,7 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
-                    TRetEnvio.Item = ObjRet.protNFe(0)
-                End If
+                TRetEnvio.Item = ObjRet.protNFe?.FirstOrDefault()
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -706,9 +702,7 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
-                    TRetEnvio.Item = ObjRet.protNFe(0)
-                End If
+                TRetEnvio.Item = ObjRet.protNFe?.FirstOrDefault()
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -756,9 +750,7 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
-                    TRetEnvio.Item = ObjRet.protNFe(0)
-                End If
+                TRetEnvio.Item = ObjRet.protNFe?.FirstOrDefault()
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -1220,9 +1212,7 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
-                    TRetEnvio.Item = ObjRet.protNFe(0)
-                End If
+                TRetEnvio.Item = ObjRet.protNFe?.FirstOrDefault()
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else
@@ -1270,9 +1260,7 @@ Public Class NFeController
                 TRetEnvio.xMotivo = ObjRet.xMotivo
                 TRetEnvio.cUF = ObjRet.cUF
                 TRetEnvio.dhRecbto = ObjRet.dhRecbto
-                If ObjRet.protNFe IsNot Nothing AndAlso ObjRet.protNFe.Length > 0 Then
-                    TRetEnvio.Item = ObjRet.protNFe(0)
-                End If
+                TRetEnvio.Item = ObjRet.protNFe?.FirstOrDefault()
 
                 XML = XmlController.CreateXmlDoc(TRetEnvio, True, False)
             Else

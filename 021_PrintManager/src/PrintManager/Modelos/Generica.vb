@@ -105,9 +105,6 @@ Namespace PrintManager.Modelos
 
         Private Function ComandoTX(arrayBuffer As Byte()) As Integer
             Try
-                Dim ptr = Marshal.AllocCoTaskMem(arrayBuffer.Length)
-                Marshal.Copy(arrayBuffer, 0, ptr, arrayBuffer.Length)
-                Marshal.FreeCoTaskMem(ptr)
                 portaSerial.Write(arrayBuffer, 0, arrayBuffer.Length)
                 Return 1
             Catch ex As Exception

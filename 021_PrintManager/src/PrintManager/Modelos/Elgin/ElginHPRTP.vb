@@ -68,11 +68,6 @@ Public Class ElginHPRTP
 
         Try
 
-            Dim bufferp As IntPtr = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(arrayBuffer.Length)
-
-            System.Runtime.InteropServices.Marshal.Copy(arrayBuffer, 0, bufferp, arrayBuffer.Length)
-            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(bufferp)
-
             mPrinterHPRTPrinter.DirectIO(arrayBuffer, System.Text.Encoding.ASCII.GetBytes(0), 0, 0)
 
             Return 1

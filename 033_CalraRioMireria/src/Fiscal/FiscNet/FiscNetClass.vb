@@ -1063,9 +1063,6 @@ Public Class FiscNetClass
 
     Public Sub ImprimirRecebimentoNaoFiscal(totalizador As String, valor As Decimal, forma As String, textoLivre As String) Implements IECF.ImprimirRecebimentoNaoFiscal
         Throw New Exception("Função não suportada pelo ECF.")
-
-        EfetuarPagamento("", valor)
-        EncerraDocumento()
     End Sub
 
     ''' <summary>

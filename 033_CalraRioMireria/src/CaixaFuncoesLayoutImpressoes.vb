@@ -204,9 +204,10 @@ Public Class CaixaFuncoesLayoutImpressoes
                 ' Entries without additional data are skipped, but the heading is already printed
                 ' and True is still returned.
                 If itemAudit.additional IsNot Nothing Then
-                    Dim produtos As List(Of AuditAdditionalProduto) = If(JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).produtos, New List(Of AuditAdditionalProduto))
-                    Dim mesaId As String = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).mesa_id
-                    Dim comanda_id As String = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString()).comanda_id
+                    Dim adicionalAudit As AuditAdditionalWrapper = JsonConvert.DeserializeObject(Of AuditAdditionalWrapper)(itemAudit.additional.ToString())
+                    Dim produtos As List(Of AuditAdditionalProduto) = If(adicionalAudit.produtos, New List(Of AuditAdditionalProduto))
+                    Dim mesaId As String = adicionalAudit.mesa_id
+                    Dim comanda_id As String = adicionalAudit.comanda_id
                     For Each prod As AuditAdditionalProduto In produtos
                         AdicionarLinha($"PROD:    {prod.nome}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)
                         AdicionarLinha($"QTDE:    {prod.quantidade}", TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.Justificado)

@@ -423,9 +423,8 @@ Public Class frmQueroBonusAutenticarCliente
 
         If cli.Any Then
 
-            Dim lstCli As New List(Of ClienteFone)
             cli.ForEach(Sub(c)
-                            lstCli = New List(Of ClienteFone)
+                            Dim lstCli As New List(Of ClienteFone)
                             lstCli.AddRange(ControleFactory(Of ClienteFone).GetLocal().BuscarByWhere($"CodigoCliente = '{c.ID}'"))
                             lstCli.Add(New ClienteFone() With {.CodigoCliente = c.ID, .DDD = ddd, .Fone = fone, .QueroBonus = True, .Nome = "QueroBonus", .Tipo = "QueroBonus"})
                             c.TelefonesContatos = lstCli

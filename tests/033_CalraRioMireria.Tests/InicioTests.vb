@@ -173,39 +173,36 @@ Public Class InicioTests
         MireriaConfig.Email_Assunto = "IMPORTADO"
         IO.File.Copy(ProvedorConfiguracao.PATH, arquivo, True)
         MireriaConfig.Email_Assunto = "LOCAL"
-        Dim escolher As String = Nothing
         Dim setup = Sub(janela As Form)
                         Dim frm = TryCast(janela, frmConfiguracaoInicial)
                         If frm Is Nothing Then Return
                         Assert.True(frm.rbImportarConfiguracaoXML.Checked)
-                        If escolher IsNot Nothing Then EscolherArquivo(escolher)
                         frm.btnConfirmar.PerformClick()
                     End Sub
 
-        ' The file dialog closed (cancelled), as the toolkit's windows are answered.
-        ComDialogos(Sub() Program.ConfigurarPrimeiroUso(), setup)
-        Assert.Equal("LOCAL", MireriaConfig.Email_Assunto)
-        Assert.True(Program.PrimeiroUsoPendente())
+        Try
+            ' The file dialog closed (cancelled), as the toolkit's windows are answered.
+            ComDialogos(Sub() Program.ConfigurarPrimeiroUso(), setup)
+            Assert.Equal("LOCAL", MireriaConfig.Email_Assunto)
+            Assert.True(Program.PrimeiroUsoPendente())
 
-        escolher = arquivo
-        ComDialogos(Sub() Program.ConfigurarPrimeiroUso(), setup)
-        Assert.Equal("IMPORTADO", MireriaConfig.Email_Assunto)
-        Assert.False(Program.PrimeiroUsoPendente())
+            ArquivoAEscolher = arquivo
+            ComDialogos(Sub() Program.ConfigurarPrimeiroUso(), setup)
+            Assert.Equal("IMPORTADO", MireriaConfig.Email_Assunto)
+            Assert.False(Program.PrimeiroUsoPendente())
+        Finally
+            ArquivoAEscolher = Nothing
+        End Try
     End Sub
 
-    ''' <summary>Types the path into the toolkit's file dialog, when it opens, and presses its Open button.</summary>
-    Private Shared Sub EscolherArquivo(caminho As String)
+    ''' <summary>The path that ComDialogos types into the toolkit's file dialog, pressing its Open button; with none it closes the dialog.</summary>
+    Private Shared ArquivoAEscolher As String
+
+    Private Shared Sub EscolherArquivo(dialogo As Form)
         Dim campo = Function(objeto As Object, tipo As Type, nome As String) tipo.GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objeto)
-        Dim relogio As New Timer With {.Interval = 10}
-        AddHandler relogio.Tick, Sub()
-                                     Dim dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
-                                     If dialogo Is Nothing Then Return
-                                     relogio.Dispose()
-                                     Dim arquivos = DirectCast(campo(dialogo, dialogo.GetType(), "owner"), FileDialog)
-                                     DirectCast(campo(arquivos, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = caminho
-                                     DirectCast(campo(arquivos, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
-                                 End Sub
-        relogio.Start()
+        Dim arquivos = DirectCast(campo(dialogo, dialogo.GetType(), "owner"), FileDialog)
+        DirectCast(campo(arquivos, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = ArquivoAEscolher
+        DirectCast(campo(arquivos, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
     End Sub
 
     <Fact>

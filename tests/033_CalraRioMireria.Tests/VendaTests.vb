@@ -105,7 +105,13 @@ Partial Public Class InicioTests
                                                      Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(janela)))) & " " & janela.Text)
                                                  Dim botoes = janela.Controls.OfType(Of Button)().ToList()
                                                  Dim sim = If(botoes.FirstOrDefault(Function(b) {"YES", "SIM"}.Contains(b.Text.Replace("&", "").ToUpper())), botoes.FirstOrDefault(Function(b) b.Text.Replace("&", "").ToUpper() = "OK"))
-                                                 If sim IsNot Nothing Then sim.PerformClick() Else janela.Close()
+                                                 If ArquivoAEscolher IsNot Nothing AndAlso janela.GetType().Name = "DialogForm" Then
+                                                     EscolherArquivo(janela)
+                                                 ElseIf sim IsNot Nothing Then
+                                                     sim.PerformClick()
+                                                 Else
+                                                     janela.Close()
+                                                 End If
                                              ElseIf responder IsNot Nothing AndAlso Not (TypeOf janela Is frmVendasCaixa AndAlso Not janela.Modal) AndAlso pendentes.Add(janela) Then
                                                  ' Answered from the message loop, not inside the tick: a dialog the answer opens gets its own tick.
                                                  Dim atual = janela

@@ -84,6 +84,7 @@ namespace Mireria.ApiFiscal.Tests
             NFeManager.API.v1.Controllers.My.MySettings.Default.SefazUrlBase = "";
             MireriaConfig.NFCe_TipoEmissao = 1;
             MireriaConfig.NFCe_UF = "MT";
+            MireriaConfig.PMLogo = string.Empty;
             Webservice.UrlSefazTeste = string.Empty;
         }
 
@@ -296,11 +297,20 @@ namespace Mireria.ApiFiscal.Tests
         [Fact]
         public void Printer_DanfeEmImagem()
         {
-            // Under Mono's libgdiplus the regular style of the DANFE's private font (034's Fonte/) measures
-            // a line hundreds of thousands of points high, which pushes the later blocks and the QR code off
-            // the pages; the test checks the job ran to its end and drew the header.
+            // Under Mono's libgdiplus a line of the DANFE's private font (034's Fonte/) now and then measures
+            // hundreds of thousands of points high, the header's first line too, which pushes the text that
+            // follows and the QR code off the pages (README); the test checks the job ran to its end and drew
+            // the header, whose first part, the shop's logo (here a black one), has a fixed place.
             var pedido = Pedido();
             Emitir(pedido);
+            using (var logo = new System.Drawing.Bitmap(270, 60))
+            using (var png = new MemoryStream())
+            {
+                using (var desenho = System.Drawing.Graphics.FromImage(logo))
+                    desenho.Clear(System.Drawing.Color.Black);
+                logo.Save(png, System.Drawing.Imaging.ImageFormat.Png);
+                MireriaConfig.PMLogo = Convert.ToBase64String(png.ToArray());
+            }
             bool impresso = false;
             var printer = new Printer(pedido, Empresa(), true) { NaoImprimir = true };
             printer.EventoImpresso += () => impresso = true;

@@ -570,8 +570,7 @@ Namespace Modelo
                 ' Rewind the stream, since Serialize leaves the position at the end and
                 ' Deserialize would find no data.
                 ms.Position = 0
-                Dim obj = DirectCast(formatter.Deserialize(ms), DeliveryItem)
-                Return obj
+                Return DirectCast(formatter.Deserialize(ms), DeliveryItem)
             End Using
         End Function
 

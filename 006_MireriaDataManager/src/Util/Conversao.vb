@@ -306,9 +306,7 @@ Public Class Conversao
 
             ' Union only compiles because both queries select the same member names, types and
             ' order. Change the two Select lists together.
-            Dim listaAgrupada = itens.Union(itensnaoAgrupado)
-
-            Return listaAgrupada
+            Return itens.Union(itensnaoAgrupado)
 
         Catch ex As Exception
 

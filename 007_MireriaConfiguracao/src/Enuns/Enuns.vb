@@ -919,9 +919,7 @@ Public Module X509Certificate2Extensions
         Dim bytesCertificate As Byte() = Convert.FromBase64String(fileBase64)
         ' A wrong password or unreadable certificate data throws CryptographicException to the
         ' caller.
-        Dim x509Certificate = New X509Certificate2(bytesCertificate, certificatePassword)
-
-        Return x509Certificate
+        Return New X509Certificate2(bytesCertificate, certificatePassword)
 
     End Function
 

@@ -214,7 +214,7 @@ Public Class Delivery
             ' The number is added only when the street is also present, so a lone number never
             ' yields a leading ", 10". Example: "Rua A", "10", "Centro", no city, "SP" gives "Rua
             ' A, 10 - Centro - SP".
-            Dim Num As String = CType(If(String.IsNullOrEmpty(EntregaEndereco) Or String.IsNullOrEmpty(EntregaNumero), "", ", " & EntregaNumero), String)
+            Dim Num As String = If(String.IsNullOrEmpty(EntregaEndereco) Or String.IsNullOrEmpty(EntregaNumero), "", ", " & EntregaNumero)
             Dim Bai As String = If(String.IsNullOrEmpty(EntregaBairro), "", " - " & EntregaBairro)
             Dim Cid As String = If(String.IsNullOrEmpty(EntregaCidade), "", " - " & EntregaCidade)
             Dim Est As String = If(String.IsNullOrEmpty(EntregaUf), "", " - " & EntregaUf)

@@ -218,10 +218,10 @@ Public Class ProvedorConfiguracao
 
                 If PROPNODES.Count = 0 Then
 
-                    Dim XXPROP As XmlElement = doc.CreateElement(propertyValue.Name)
-                    XXPROP.InnerText = CStr(propertyValue.SerializedValue)
+                    Dim novoItemNode As XmlElement = doc.CreateElement(propertyValue.Name)
+                    novoItemNode.InnerText = CStr(propertyValue.SerializedValue)
 
-                    propNode.AppendChild(XXPROP)
+                    propNode.AppendChild(novoItemNode)
 
                 ElseIf PROPNODES.Count = 1 Then
 

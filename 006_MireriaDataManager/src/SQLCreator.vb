@@ -789,9 +789,9 @@ Public Class SQLCreator
         For Each p In properties
             Dim campo As CampoValido = New CampoValido
             campo.SQLCampo = New StringBuilder
-            Dim pGetCustomAttributes = p.Name
+            Dim nomeCampo = p.Name
             If Attribute.GetCustomAttributes(p).Where(Function(x) TypeOf (x) Is DescriptionAttribute).Count > 0 Then
-                pGetCustomAttributes = CType((Attribute.GetCustomAttributes(p).Where(Function(z) TypeOf (z) Is DescriptionAttribute).First), DescriptionAttribute).Description
+                nomeCampo = CType((Attribute.GetCustomAttributes(p).Where(Function(z) TypeOf (z) Is DescriptionAttribute).First), DescriptionAttribute).Description
             End If
             If Attribute.GetCustomAttributes(p).Where(Function(x) TypeOf (x) Is IdTabela).Count > 0 Then
                 campo.IsID = True
@@ -806,7 +806,7 @@ Public Class SQLCreator
                 End If
 
                 campo.Propriedade = p
-                campo.NomeCampo = pGetCustomAttributes
+                campo.NomeCampo = nomeCampo
                 listaRetorno.Add(campo)
             End If
         Next

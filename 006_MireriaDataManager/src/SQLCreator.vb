@@ -799,8 +799,7 @@ Public Class SQLCreator
             If Not Attribute.GetCustomAttributes(p).Where(Function(x) TypeOf (x) Is IgnorarPropriedade).Count > 0 Then
                 If Attribute.GetCustomAttributes(p).Any(Function(x) TypeOf (x) Is VersaoBancoDados) Then
                     Dim versao As VersaoBanco = CType((Attribute.GetCustomAttributes(p).Where(Function(z) TypeOf (z) Is VersaoBancoDados).First), VersaoBancoDados).Versao
-                    Dim versaoAtual = versaoBanco
-                    If versaoAtual < versao Then
+                    If versaoBanco < versao Then
                         Continue For
                     End If
                 End If

@@ -258,11 +258,11 @@ Namespace Modelo
         End Function
 
         Private Function IsOnSelection(ByVal id As String, ByVal lista As List(Of String)) As Boolean
-            Dim temp As Boolean
+            Dim encontrado As Boolean
             For Each selecionado As String In lista
-                If id = selecionado Then temp = True : Exit For
+                If id = selecionado Then encontrado = True : Exit For
             Next
-            Return temp
+            Return encontrado
         End Function
 
         Public Function Clone() As Object Implements ICloneable.Clone

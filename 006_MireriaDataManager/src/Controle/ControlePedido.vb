@@ -36,13 +36,10 @@ Public Class ControlePedido
 
     Public Function BuscarByQuery(ByVal strSQL As String) As DataTable
         Dim strSQLC As New StringBuilder
-        Dim dtTable As DataTable
 
         strSQLC.Append(strSQL)
 
-        dtTable = GetDriver.GetDataTable(strSQLC.ToString)
-
-        Return dtTable
+        Return GetDriver.GetDataTable(strSQLC.ToString)
 
 
     End Function

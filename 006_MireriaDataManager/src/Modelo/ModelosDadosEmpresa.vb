@@ -26,16 +26,13 @@ Namespace Modelo
         Public Function Clone() As Object Implements ICloneable.Clone
             Using objMemoria As New MemoryStream()
                 Dim objFormatador As BinaryFormatter
-                Dim objPagamento As PagamentoAcumulado
 
                 objFormatador = New BinaryFormatter()
                 objFormatador.Serialize(objMemoria, Me)
                 ' Rewinds to the start after writing; without it Deserialize begins at the end of
                 ' the stream and throws.
                 objMemoria.Position = 0
-                objPagamento = DirectCast(objFormatador.Deserialize(objMemoria), PagamentoAcumulado)
-
-                Return objPagamento
+                Return DirectCast(objFormatador.Deserialize(objMemoria), PagamentoAcumulado)
 
             End Using
         End Function
@@ -56,14 +53,11 @@ Namespace Modelo
         Public Function Clone() As Object Implements ICloneable.Clone
             Using objMemoria As New MemoryStream()
                 Dim objFormatador As BinaryFormatter
-                Dim objConfig As PDVConfig
 
                 objFormatador = New BinaryFormatter()
                 objFormatador.Serialize(objMemoria, Me)
                 objMemoria.Position = 0
-                objConfig = DirectCast(objFormatador.Deserialize(objMemoria), PDVConfig)
-
-                Return objConfig
+                Return DirectCast(objFormatador.Deserialize(objMemoria), PDVConfig)
 
             End Using
         End Function

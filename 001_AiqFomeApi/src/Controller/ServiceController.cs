@@ -193,8 +193,7 @@ namespace AiqFome.Api.Controller
 
             AddCredentialsToRequest(request);
 
-            IRestResponse response = client.Execute(request);
-            return response;
+            return client.Execute(request);
         }
         /// <summary>
         /// Faz a chamada para buscar o token na AiqFome utilizando o refresh token
@@ -211,9 +210,7 @@ namespace AiqFome.Api.Controller
             // The refresh call sends the refresh token as a header together with the same Basic
             // credentials and body as a full login.
             request.AddHeader("RefreshToken", _refreshToken);
-            IRestResponse response = client.Execute(request);
-
-            return response;
+            return client.Execute(request);
         }
 
         /// <summary>

@@ -1129,7 +1129,7 @@ namespace IFood.API.Controllers
                 while (true)
                 {
                     // The version is fixed at v1.0 here regardless of ApiVersionCardapio.
-                    string url = URL_BASE + "catalog/v1.0/";
+                    string url = URL_BASE + "catalog/" + URL_API_V1;
 
                     var client = new RestClient(url);
                     var request = new RestRequest(Method.GET);
@@ -1243,7 +1243,7 @@ namespace IFood.API.Controllers
                 while (true)
                 {
                     // Also fixed at v1.0 regardless of the configured catalog version.
-                    string url = URL_BASE + "catalog/v1.0/";
+                    string url = URL_BASE + "catalog/" + URL_API_V1;
 
                     var client = new RestClient(url);
                     var request = new RestRequest(Method.GET);

@@ -258,9 +258,7 @@ namespace IFood.API.Controllers
                 });
             }
 
-            var events = JsonConvert.SerializeObject(listIds);
-
-            return SetOrdersEventsReceivedJson(events);
+            return SetOrdersEventsReceivedJson(JsonConvert.SerializeObject(listIds));
         }
 
         /// <summary>
@@ -736,9 +734,7 @@ namespace IFood.API.Controllers
                         {
                             data.Add("details", details);
                         }
-                        var dataCancellation = JsonConvert.SerializeObject(data);
-
-                        request.AddParameter(OAUTH_CONTENT_TYPE, dataCancellation, ParameterType.RequestBody);
+                        request.AddParameter(OAUTH_CONTENT_TYPE, JsonConvert.SerializeObject(data), ParameterType.RequestBody);
                     }
 
                     IRestResponse response = client.Execute(request);
@@ -861,8 +857,7 @@ namespace IFood.API.Controllers
                     if (status == StatusDisponibilidade.UNAVAILABLE)
                         data.Add("reason", reason);
 
-                    var STATUS = JsonConvert.SerializeObject(data);
-                    request.AddParameter(OAUTH_CONTENT_TYPE, STATUS, ParameterType.RequestBody);
+                    request.AddParameter(OAUTH_CONTENT_TYPE, JsonConvert.SerializeObject(data), ParameterType.RequestBody);
 
                     IRestResponse response = client.Execute(request);
 
@@ -910,8 +905,7 @@ namespace IFood.API.Controllers
                     Dictionary<string, string> data = new Dictionary<string, string>();
                     data.Add("status", status.ToString());
 
-                    var STATUS = JsonConvert.SerializeObject(data);
-                    request.AddParameter(OAUTH_CONTENT_TYPE, STATUS, ParameterType.RequestBody);
+                    request.AddParameter(OAUTH_CONTENT_TYPE, JsonConvert.SerializeObject(data), ParameterType.RequestBody);
 
                     IRestResponse response = client.Execute(request);
                     if (TokenIsValid(response))
@@ -1015,8 +1009,7 @@ namespace IFood.API.Controllers
                     data.Add("price", price);
                     data.Add("startDate", startDate);
 
-                    var json = JsonConvert.SerializeObject(data);
-                    request.AddParameter(OAUTH_CONTENT_TYPE, json, ParameterType.RequestBody);
+                    request.AddParameter(OAUTH_CONTENT_TYPE, JsonConvert.SerializeObject(data), ParameterType.RequestBody);
 
                     IRestResponse response = client.Execute(request);
 

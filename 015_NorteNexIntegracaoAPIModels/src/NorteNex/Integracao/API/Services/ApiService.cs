@@ -327,8 +327,7 @@ namespace NorteNex.Integracao.API.Services
                 request.AddHeader("Authorization", $"Bearer {Token}");
                 if (body != null)
                 {
-                    string b = JsonConvert.SerializeObject(body);
-                    request.AddParameter(ApplicationJsonType, b, ParameterType.RequestBody);
+                    request.AddParameter(ApplicationJsonType, JsonConvert.SerializeObject(body), ParameterType.RequestBody);
                 }
                 responseMessage = client.Execute(request);
                 apiReturn.Code = ((int)responseMessage.StatusCode).ToString();
@@ -342,8 +341,7 @@ namespace NorteNex.Integracao.API.Services
                     // An empty body, as with 204, leaves Data at default(T).
                     if (!string.IsNullOrEmpty(apiReturn.Content))
                     {
-                        T model = JsonConvert.DeserializeObject<T>(apiReturn.Content);
-                        apiReturn.Data = model;
+                        apiReturn.Data = JsonConvert.DeserializeObject<T>(apiReturn.Content);
                     }
                     return apiReturn;
                 }

@@ -207,21 +207,21 @@ namespace NorteNex.Integracao.API.Services
         /// </summary>
         private ApiReturn<UserLoggedIn> GetUserLoggedIn()
         {
-            ApiReturn<UserLoggedIn> apiReturnToken = Request<UserLoggedIn>("auth/user", HttpStatusCode.OK);
-            if (apiReturnToken.Sucess)
+            ApiReturn<UserLoggedIn> apiReturnUser = Request<UserLoggedIn>("auth/user", HttpStatusCode.OK);
+            if (apiReturnUser.Sucess)
             {
-                UserLoggedIn user = apiReturnToken.Data;
+                UserLoggedIn user = apiReturnUser.Data;
                 MerchantId = user.Id;
                 if (user.Role != "MERCHANT")
                 {
-                    apiReturnToken.Sucess = false;
-                    apiReturnToken.Code = "401";
-                    apiReturnToken.Message = "Unauthorized - For integration the role must be a MERCHANT";
+                    apiReturnUser.Sucess = false;
+                    apiReturnUser.Code = "401";
+                    apiReturnUser.Message = "Unauthorized - For integration the role must be a MERCHANT";
                     MerchantId = "";
                     Token = "";
                 }
             }
-            return apiReturnToken;
+            return apiReturnUser;
         }
 
         /// <summary>
@@ -383,8 +383,8 @@ namespace NorteNex.Integracao.API.Services
         /// </summary>
         private bool MessageTokenExpired(IRestResponse responseMessage)
         {
-            var tokenExpired = responseMessage.Headers.Where(e => e.Name == "WWW-Authenticate").FirstOrDefault();
-            if (responseMessage.StatusCode == HttpStatusCode.Unauthorized && (tokenExpired != null && tokenExpired.Value.ToString().Contains("token expired")))
+            var authenticate = responseMessage.Headers.Where(e => e.Name == "WWW-Authenticate").FirstOrDefault();
+            if (responseMessage.StatusCode == HttpStatusCode.Unauthorized && (authenticate != null && authenticate.Value.ToString().Contains("token expired")))
             {
                 return true;
             }

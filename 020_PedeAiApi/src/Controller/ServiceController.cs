@@ -631,16 +631,16 @@ namespace PedeAi.Api.Controller
                     {
                         // Throws if the body is not a JSON object; the catch logs it and keeps
                         // what was gathered so far.
-                        var job = JObject.Parse(objRet.Data);
+                        var json = JObject.Parse(objRet.Data);
 
                         string msgCode = "";
                         string msgMessage = "";
                         string msgMessageDetail = "";
-                        if (job.ContainsKey("error_code"))
-                            msgCode = job["error_code"].ToString();
+                        if (json.ContainsKey("error_code"))
+                            msgCode = json["error_code"].ToString();
 
-                        if (job.ContainsKey("message"))
-                            msgMessage = job["message"].ToString();
+                        if (json.ContainsKey("message"))
+                            msgMessage = json["message"].ToString();
 
                         // Skips codes that only repeat the HTTP status text, ignoring case.
                         if (!string.IsNullOrEmpty(msgCode) && !msgCode.ToLower().Equals(objRet.MessageHttp.ToLower()))

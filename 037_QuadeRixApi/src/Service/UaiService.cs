@@ -4,6 +4,7 @@ using RestSharp;
 using System;
 using System.Threading;
 using System.Threading.Tasks;
+using QuadeRix.Api.Enums;
 using QuadeRix.Api.Models;
 using QuadeRix.Api.Models.QuadeRixModels.CategoryManagement;
 using QuadeRix.Api.Models.QuadeRixModels.ProductManagement;
@@ -164,7 +165,7 @@ namespace QuadeRix.Api.Service
         /// </summary>
         public ResultModel GetOrdersCancelled()
         {
-            return GetNewOrders(2);
+            return GetNewOrders((int)OrderStatus.CANCELADO);
         }
 
         /// <summary>
@@ -731,7 +732,7 @@ namespace QuadeRix.Api.Service
                 while (BusyAutoGetNewOrders && generation == Volatile.Read(ref _newOrdersGeneration))
                 {
                     // 0 is the status value this loop polls as new orders.
-                    var resultModel = GetNewOrders(0);
+                    var resultModel = GetNewOrders((int)OrderStatus.PENDENTE);
                     OnAutoGetNewOrders(resultModel);
                     // There is a 40-second gap between polls; a slow request adds to the gap
                     // because the wait starts after the handler returns.

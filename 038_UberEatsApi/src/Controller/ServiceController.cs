@@ -531,17 +531,17 @@ namespace UberEats.Api.Controller
                     request.AddHeader("Authorization", authorization);
 
                     var post = new Dictionary<string, object>();
-                    var s1 = new Dictionary<string, object>();
-                    var s2 = new Dictionary<string, object>();
+                    var suspensionInfo = new Dictionary<string, object>();
+                    var suspension = new Dictionary<string, object>();
                     // ONLINE sets the suspension end to 1, a moment long past, which lifts the
                     // suspension; PAUSED sets a far-future timestamp in seconds so the item stays
                     // suspended.
                     if (status == StatusDisponibilidade.ONLINE)
-                        s2.Add("suspend_until", 1);
+                        suspension.Add("suspend_until", 1);
                     else
-                        s2.Add("suspend_until", 7258118400);
-                    s1.Add("suspension", s2);
-                    post.Add("suspension_info", s1);
+                        suspension.Add("suspend_until", 7258118400);
+                    suspensionInfo.Add("suspension", suspension);
+                    post.Add("suspension_info", suspensionInfo);
 
                     request.AddJsonBody(post);
 

@@ -116,8 +116,7 @@ namespace UberEats.Api.Controller
         private IRestResponse GetResponseToken()
         {
             //* Processo de login na API para obtenção do token de acesso
-            string baseUrl = LOGIN_URL;
-            var client = new RestClient(baseUrl);
+            var client = new RestClient(LOGIN_URL);
             var request = new RestRequest(Method.POST);
             request.AddHeader("Content-Type", "application/x-www-form-urlencoded");
             request.AddParameter("client_id", _configModel.ClientId);
@@ -739,8 +738,7 @@ namespace UberEats.Api.Controller
                 // If GetMenus failed, its result is returned as is and nothing is pushed.
                 if (!response.Success)
                     return response;
-                var m = JsonConvert.DeserializeObject<MenusRootModel>(response.Data);
-                resultModel = SetMenus(m);
+                resultModel = SetMenus(JsonConvert.DeserializeObject<MenusRootModel>(response.Data));
             }
             catch (Exception e)
             {

@@ -48,9 +48,9 @@ namespace UberEats.Api.Models.UberEatsModel.Orders
                     if (route != null)
                         place.street = route.short_name;
 
-                    var roule_number = google_address.result.address_components.FirstOrDefault(w => w.types.Contains("street_number"));
-                    if (roule_number != null)
-                        place.street_number = roule_number.short_name;
+                    var street_number = google_address.result.address_components.FirstOrDefault(w => w.types.Contains("street_number"));
+                    if (street_number != null)
+                        place.street_number = street_number.short_name;
 
                     var neighborhood = google_address.result.address_components.FirstOrDefault(w => w.types.Contains("sublocality_level_1"));
                     if (neighborhood != null)

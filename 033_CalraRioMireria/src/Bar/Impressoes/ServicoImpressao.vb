@@ -90,10 +90,10 @@ Public Class ServicoImpressao
                     'Adicionado regra para bar verificar se as mesas estão definidas como pedidoConfirmado
                     For Each x In dicionario.Keys
                         'Verifica se a mesa já teve um pedido definido
-                        Dim mesa7 As Mesa = ControleFactory(Of Mesa).GetMesas().BuscarById(x)
+                        Dim mesaAgrupada As Mesa = ControleFactory(Of Mesa).GetMesas().BuscarById(x)
                         ' Tables from MIRERIA_LITE without a confirmed order are left out. Their
                         ' items keep Impresso = 0 and print once the order is confirmed.
-                        If mesa7.PedidoConfirmado = False And mesa7.PedidoOrigem = Configuracao.Enuns.Origem_Pedido.MIRERIA_LITE Then lista.Add(x)
+                        If mesaAgrupada.PedidoConfirmado = False And mesaAgrupada.PedidoOrigem = Configuracao.Enuns.Origem_Pedido.MIRERIA_LITE Then lista.Add(x)
                     Next
 
                     'remove do dicionario as mesas não definidas como pedidoConfirmado

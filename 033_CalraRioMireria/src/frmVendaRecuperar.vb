@@ -76,15 +76,15 @@ Public Class frmVendaRecuperar
 
                 Next
                 ' The whole item list goes into the queue as a single element.
-                Dim itens1 As Queue(Of Object) = New Queue(Of Object)
-                itens1.Enqueue(pedidoRecuperado.Itens)
+                Dim filaItens As Queue(Of Object) = New Queue(Of Object)
+                filaItens.Enqueue(pedidoRecuperado.Itens)
 
                 ' If frmVendasCaixa is not open, setting its properties throws, and the catch
                 ' below reports the error.
                 Dim frmVendasCaixa = DirectCast(Application.OpenForms("frmVendasCaixa"), frmVendasCaixa)
                 ' Item IDs were cleared above, but the order's own ID is kept here.
                 frmVendasCaixa.PreVendaOrigemID = pedidoRecuperado.ID
-                frmVendasCaixa.ItensParams = itens1
+                frmVendasCaixa.ItensParams = filaItens
                 DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             End If

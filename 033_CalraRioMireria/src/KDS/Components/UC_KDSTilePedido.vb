@@ -302,13 +302,13 @@ Public Class UC_KDSTilePedido
             If TypeOf CtrlRemover Is Label Then DirectCast(CtrlRemover, Control).Dispose()
         Next
 
-        Dim removerControles2 As New List(Of Object)
+        Dim removerControlesPainel As New List(Of Object)
 
         For Each Ctrl In pnlFooter.Controls
-            removerControles2.Add(Ctrl)
+            removerControlesPainel.Add(Ctrl)
         Next
 
-        For Each CtrlRemover In removerControles2
+        For Each CtrlRemover In removerControlesPainel
 
             ' Only the status icons and priority labels are dropped from pnlFooter.
             ' tblLayoutFooter itself stays docked in it.

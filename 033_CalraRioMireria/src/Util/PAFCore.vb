@@ -139,7 +139,7 @@ Namespace Util
 
             SQLCreator.ConfigurarComandoParaInserirModelo(reg, cmd, "PAFECF_R01")
 
-            Dim InsertR1 = driver.ExecuteNoQuery(cmd)
+            driver.ExecuteNoQuery(cmd)
 
         Catch ex As Exception
             ' Failures are logged with the method name attached and are not rethrown. The caller

@@ -108,26 +108,26 @@ Namespace Bar.Fechamento.Web
                                 ' comes back as 0 and the menu is shown again.
                                 valor = SolicitarValor(mDispositivo, mValoraPagar, False, "Cartao")
                                 If valor > 0 Then
-                                    Dim aux As Transacao
-                                    aux = AutorizarTransacao(New TerminalInfo With {.terminalId = mDispositivo}, mPedidoFinalizar.NumeroCupomFiscal, valor)
+                                    Dim transacao As Transacao
+                                    transacao = AutorizarTransacao(New TerminalInfo With {.terminalId = mDispositivo}, mPedidoFinalizar.NumeroCupomFiscal, valor)
                                     ' An empty authorisation code means the card was not
                                     ' authorised. The pending transaction is undone, and failing
                                     ' that stops the whole payment.
-                                    If Not String.IsNullOrEmpty(aux.CodigoAutorizacao) Then
+                                    If Not String.IsNullOrEmpty(transacao.CodigoAutorizacao) Then
                                         ' The balance is reduced and the payment recorded only
                                         ' after confirmation succeeds. A failed confirmation
                                         ' records nothing and is undone.
-                                        If Confirmar(aux) Then
+                                        If Confirmar(transacao) Then
                                             ' Each conversion builds a new TransacaoTD, so the
                                             ' list and the payment hold separate copies.
-                                            mListaTransacoes.Add(TransacaoToTransacaoTD(aux))
+                                            mListaTransacoes.Add(TransacaoToTransacaoTD(transacao))
                                             mValoraPagar -= valor
-                                            mPedidoFinalizar.Pagamentos.Add(GerarPagamentoCartao(TransacaoToTransacaoTD(aux)))
-                                        ElseIf Not NaoConfirmar(aux) Then
+                                            mPedidoFinalizar.Pagamentos.Add(GerarPagamentoCartao(TransacaoToTransacaoTD(transacao)))
+                                        ElseIf Not NaoConfirmar(transacao) Then
                                             Throw New Exception("Não foi possível des-confirmar a transação, favor fazer isso no gerenciador")
                                         End If
                                     Else
-                                        If Not NaoConfirmar(aux) Then
+                                        If Not NaoConfirmar(transacao) Then
                                             Throw New Exception("Não foi possível des-confirmar a transação, favor fazer isso no gerenciador")
                                         End If
                                     End If
@@ -207,10 +207,10 @@ Namespace Bar.Fechamento.Web
             ' On a failed or timed-out entry the result stays 0, which callers treat as no
             ' payment.
             If Ret = 0 Then
-                Dim aux As String = mConfirmacao.ToString
-                If aux.Length > 0 Then
+                Dim valorDigitado As String = mConfirmacao.ToString
+                If valorDigitado.Length > 0 Then
                     ' Agora após pegar o valor ela converte em decimal já adicionando a virgula no lugar certo..
-                    mValorRetorno = CDbl(aux) / 100
+                    mValorRetorno = CDbl(valorDigitado) / 100
                 End If
 
                 ' The operator is told why the amount was refused and must press a key before the

@@ -107,20 +107,20 @@ Public Class UC_BarTouchLancamentoComboObservacoes
         inicio = (ITENS_POR_PAGINA * _paginacaoItem) - ITENS_POR_PAGINA
 
 
-        Dim aux As Integer = 1
+        Dim posicaoNaPagina As Integer = 1
 
         For i As Integer = inicio To inicio + ITENS_POR_PAGINA
 
             ' ElementAtOrDefault gives Nothing past the end, so the loop stops at the first
             ' missing index.
-            If Not (listaObservacoes.ElementAtOrDefault(i) Is Nothing) And aux <= ITENS_POR_PAGINA Then
+            If Not (listaObservacoes.ElementAtOrDefault(i) Is Nothing) And posicaoNaPagina <= ITENS_POR_PAGINA Then
 
                 Dim item As UC_BarTouchLancamentoComboObservacoesItem
 
                 item = GetControle(listaObservacoes(i))
 
                 pnlObservacoes.Controls.Add(item)
-                aux += 1
+                posicaoNaPagina += 1
 
             Else
                 Exit For

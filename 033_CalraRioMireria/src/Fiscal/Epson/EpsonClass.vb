@@ -596,8 +596,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             vBuffer = Space(881)
             mRetorno = InterfaceEpson.EPSON_Obter_Tabela_Pagamentos(vBuffer)
             Dim IndexInicio As Integer = InStr(vBuffer, forma, CompareMethod.Text)
-            Dim strForma As String = vBuffer.Substring(IndexInicio - 3, 2)
-            Return strForma
+            Return vBuffer.Substring(IndexInicio - 3, 2)
         Catch ex As Exception
             Throw ex
         End Try
@@ -1769,8 +1768,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             ' EPSON_Obter_Contadores fills a 100-character buffer of six-digit counters. This
             ' class reads COO at 0, CRZ at 6, CRO at 12, GNF at 18, CDC at 24, GRG at 36, CCF at
             ' 42 and NumeroCupomFiscal at 72. Values are returned as text with leading zeros kept.
-            Dim vCCF As String = vBuffer.Substring(42, 6)
-            Return vCCF
+            Return vBuffer.Substring(42, 6)
         End Get
     End Property
 
@@ -1780,8 +1778,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             vBuffer = Space(100)
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Contadores")
-            Dim vCCF As String = vBuffer.Substring(24, 6)
-            Return vCCF
+            Return vBuffer.Substring(24, 6)
         End Get
     End Property
 
@@ -1791,8 +1788,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             vBuffer = Space(100)
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Contadores")
-            Dim vCCF As String = vBuffer.Substring(12, 6)
-            Return vCCF
+            Return vBuffer.Substring(12, 6)
         End Get
     End Property
 
@@ -1802,8 +1798,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             vBuffer = Space(100)
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Contadores")
-            Dim vCCF As String = vBuffer.Substring(6, 6)
-            Return vCCF
+            Return vBuffer.Substring(6, 6)
         End Get
     End Property
 
@@ -2064,8 +2059,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Contadores")
             '04
-            Dim setGNF As String = vBuffer.Substring(18, 6)
-            Return setGNF
+            Return vBuffer.Substring(18, 6)
         End Get
     End Property
 
@@ -2076,8 +2070,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Contadores")
             '05
-            Dim strGRG As String = vBuffer.Substring(36, 6)
-            Return strGRG
+            Return vBuffer.Substring(36, 6)
         End Get
     End Property
 
@@ -2205,8 +2198,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
 
             ' Unlike the other counter reads, the return code is not checked here.
-            Dim vCOO As String = vBuffer.Substring(0, 6)
-            Return vCOO
+            Return vBuffer.Substring(0, 6)
         End Get
     End Property
 
@@ -2217,8 +2209,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
 
             mRetorno = InterfaceEpson.EPSON_Obter_Contadores(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Contadores")
-            Dim vCCF As String = vBuffer.Substring(72, 6)
-            Return vCCF
+            Return vBuffer.Substring(72, 6)
         End Get
     End Property
 
@@ -2280,8 +2271,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             Dim vBuffer As System.Text.StringBuilder = New StringBuilder(109, 109)
             mRetorno = InterfaceEpson.EPSON_Obter_Dados_Impressora(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Dados_Impressora")
-            Dim vTipoECF As String = vBuffer.ToString.Substring(81, 19).Trim
-            Return vTipoECF
+            Return vBuffer.ToString.Substring(81, 19).Trim
         End Get
     End Property
 
@@ -2314,8 +2304,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             Dim vBuffer As System.Text.StringBuilder = New StringBuilder(109, 109)
             mRetorno = InterfaceEpson.EPSON_Obter_Dados_Impressora(vBuffer)
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Dados_Impressora")
-            Dim vTipoECF As String = vBuffer.ToString.Substring(101, 7)
-            Return vTipoECF
+            Return vBuffer.ToString.Substring(101, 7)
         End Get
     End Property
 

@@ -556,8 +556,7 @@ Public Class CaixaFuncoesLayoutImpressoes
             Dim bytesConvertidos As Byte() = Encoding.Convert(codificacaoUnicode, w1252, codificacaoUnicode.GetBytes(input))
             Dim chars As Char() = New Char(w1252.GetCharCount(bytesConvertidos, 0, bytesConvertidos.Length) - 1) {}
             w1252.GetChars(bytesConvertidos, 0, bytesConvertidos.Length, chars, 0)
-            Dim output As String = New String(chars)
-            Return output
+            Return New String(chars)
 
         Else
             Return str

@@ -166,8 +166,7 @@ Namespace Impressao
                 Case Enums.TipoAlinhamento.Direita
                     espEsquerda = totalEspaco
             End Select
-            Dim txtAlinhado = String.Format("{0}{1}{2}", New String(" ", espEsquerda), texto, New String(" ", espDireita))
-            Return txtAlinhado
+            Return String.Format("{0}{1}{2}", New String(" ", espEsquerda), texto, New String(" ", espDireita))
         End Function
 
         Protected Sub AdicionarDividirLinhas(ByVal strLinha As String,

@@ -62,8 +62,7 @@ Public Class OneSignalController
 
         ' A missing body or malformed JSON is logged and yields Nothing.
         Try
-            Dim content As ContentDto = JsonConvert.DeserializeObject(Of ContentDto)(response.Content)
-            Return content
+            Return JsonConvert.DeserializeObject(Of ContentDto)(response.Content)
         Catch ex As Exception
             LogException.Main(ex, "", True)
         End Try

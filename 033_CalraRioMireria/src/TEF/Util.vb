@@ -145,8 +145,7 @@ Public Class Util
                                                            False,
                                                            False,
                                                            False)
-        Dim mTEF As Bar.Fechamento.Web.Core = New Bar.Fechamento.Web.Core(mConfiguracao)
-        Return mTEF
+        Return New Bar.Fechamento.Web.Core(mConfiguracao)
     End Function
     Private Shared Function GetClientApi() As ITEF
         Dim mConfiguracao As New Client.Configuracao.ClientApiConfig(Configuracao.MireriaConfig.TEF_TDRESP,

@@ -25,8 +25,7 @@ Namespace Utils.Promocao.PromocaoCombo
     Private Function GetPromocaoCalculadora(tipoPromocao As String) As IPromocaoComboCalculo
       Dim calculadoras As List(Of Type) = GetCalculatoras()
       ' Every call scans the assembly again and builds a new calculator instance.
-      Dim calculadoraSelecionada As IPromocaoComboCalculo = GetCalculadoraByTipoPromocao(calculadoras, tipoPromocao)
-      Return calculadoraSelecionada
+      Return GetCalculadoraByTipoPromocao(calculadoras, tipoPromocao)
     End Function
 
     Private Function GetCalculadoraByTipoPromocao(calculadoras As List(Of Type), tipoPromocao As String) As IPromocaoComboCalculo
@@ -34,8 +33,7 @@ Namespace Utils.Promocao.PromocaoCombo
         If (VerificarTipoPromocaoCalculadora(calculadoraType, tipoPromocao)) Then
           ' The tagged class needs a parameterless constructor and must implement
           ' IPromocaoComboCalculo. The first match in GetTypes order wins.
-          Dim calculadoraInstance = Activator.CreateInstance(calculadoraType)
-          Return calculadoraInstance
+          Return Activator.CreateInstance(calculadoraType)
         End If
       Next
       Return Nothing

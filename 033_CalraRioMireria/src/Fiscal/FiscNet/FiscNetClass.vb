@@ -578,7 +578,7 @@ Public Class FiscNetClass
             DLLG2_AdicionaParam(DLLG2Handle, "Destino", "S", GetTipoCampo(TipoCampo.Texto))
 
             'Aguarda a leitura
-            DefineTimeout(180)
+            DefineTimeout(TIMEOUT_LEITURAMFD)
 
             'Executando comando
             If DLLG2_ExecutaComando(DLLG2Handle, "EmiteLeituraFitaDetalhe") > 0 Then ProcessarRetorno() Else Throw New Exception("Erro de comunicação com o ECF.") : Exit Sub
@@ -656,7 +656,7 @@ Public Class FiscNetClass
             DLLG2_AdicionaParam(DLLG2Handle, "Destino", "S", GetTipoCampo(TipoCampo.Texto))
 
             'Aguarda a leitura
-            DefineTimeout(180)
+            DefineTimeout(TIMEOUT_LEITURAMFD)
 
             'Executando comando
             If DLLG2_ExecutaComando(DLLG2Handle, "EmiteLeituraFitaDetalhe") > 0 Then ProcessarRetorno() Else Throw New Exception("Erro de comunicação com o ECF.") : Exit Sub
@@ -1514,7 +1514,7 @@ Public Class FiscNetClass
         If Len(Operador) > 0 Then DLLG2_AdicionaParam(DLLG2Handle, "Operador", Operador, GetTipoCampo(TipoCampo.Texto))
 
         'Aguarda a leitura
-        DefineTimeout(180)
+        DefineTimeout(TIMEOUT_LEITURAMF)
 
         'Executando comando
         If DLLG2_ExecutaComando(DLLG2Handle, "EmiteLeituraMF") > 0 Then ProcessarRetorno() Else Throw New Exception("Erro de comunicação com o ECF.") : Exit Sub
@@ -1549,7 +1549,7 @@ Public Class FiscNetClass
         If Len(TipoDocumento) > 0 Then DLLG2_AdicionaParam(DLLG2Handle, "TipoDocumento", TipoDocumento, GetTipoCampo(TipoCampo.Texto))
 
         'Aguarda a leitura
-        DefineTimeout(180)
+        DefineTimeout(TIMEOUT_LEITURAMFD)
 
         'Executando comando
         If DLLG2_ExecutaComando(DLLG2Handle, "EmiteLeituraFitaDetalhe") > 0 Then ProcessarRetorno() Else Throw New Exception("Erro de comunicação com o ECF.") : Exit Sub

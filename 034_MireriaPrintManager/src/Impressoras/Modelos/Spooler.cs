@@ -210,7 +210,7 @@ namespace Mireria.PrintManager.Impressoras.Modelos
             string basepath = Path.GetDirectoryName(u.LocalPath.ToString());
             PrivateFontCollection pc = new PrivateFontCollection();
             pc.AddFontFile(Path.Combine(basepath, "Fonte", "mplus-1m-medium.ttf"));
-            Font fontetessttt = new Font(pc.Families[0], 7);
+            Font fonte = new Font(pc.Families[0], 7);
             pc.AddFontFile(Path.Combine(basepath, "Fonte", "Code128m.ttf"));
 
             int Y = 0;
@@ -261,8 +261,8 @@ namespace Mireria.PrintManager.Impressoras.Modelos
                             args.HasMorePages = true;
                             return;
                         }
-                        args.Graphics.DrawString(mListaConteudoImpressao[i].Texto, new System.Drawing.Font(fontetessttt, FontStyle.Bold), Brushes.Black, new Point(0, Y));
-                        Y += (int)args.Graphics.MeasureString(mListaConteudoImpressao[i].Texto, new Font(fontetessttt, FontStyle.Bold)).Height;
+                        args.Graphics.DrawString(mListaConteudoImpressao[i].Texto, new System.Drawing.Font(fonte, FontStyle.Bold), Brushes.Black, new Point(0, Y));
+                        Y += (int)args.Graphics.MeasureString(mListaConteudoImpressao[i].Texto, new Font(fonte, FontStyle.Bold)).Height;
                         break;
                     case ConteudoImpressaoTipo.QRCode:
                         try

@@ -457,8 +457,9 @@ namespace Mireria.PrintManager.Impressoras.Modelos
             var _ImageFormat = ImageFormat.Bmp;
             float _ImageResolution = 2;
             long _JpegImageCompressionQuality = 100;
-            string userFootNote = "danfe";
-            PrintControllerFile _PrintController = new PrintControllerFile(_ImageFormat, _ImageResolution, _JpegImageCompressionQuality, userFootNote);
+            string nomeArquivo = "danfe";
+            PrintControllerFile _PrintController = new PrintControllerFile(_ImageFormat, _ImageResolution, _JpegImageCompressionQuality, nomeArquivo);
+
             prn.PrintController = new PrintControllerWithStatusDialog(_PrintController, "");
             prn.DefaultPageSettings.PaperSize = new PaperSize("danfepdf", 300, prn.DefaultPageSettings.PaperSize.Height + 50);
         }

@@ -33,13 +33,13 @@ namespace Mireria.PrintManager.Util
                     // static members are skipped.
                     if (pi.PropertyType == ifType)
                     {
-                        PrintControllerFormat zf = new PrintControllerFormat();
-                        zf._Name = pi.Name;
+                        PrintControllerFormat formato = new PrintControllerFormat();
+                        formato._Name = pi.Name;
                         // Null target and index, since the property is static with no parameters.
-                        zf._Format = (ImageFormat)pi.GetValue(null, null);
+                        formato._Format = (ImageFormat)pi.GetValue(null, null);
                         // Stays null when no encoder matches; callers must check before saving.
-                        zf._Codec = GetImageCodecInfo(zf._Format);
-                        results.Add(zf);
+                        formato._Codec = GetImageCodecInfo(formato._Format);
+                        results.Add(formato);
                     }
                 }
                 PrintControllerFormat[] items = new PrintControllerFormat[results.Count];

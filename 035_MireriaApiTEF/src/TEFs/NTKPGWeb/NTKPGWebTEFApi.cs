@@ -89,7 +89,8 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
 
             Declaracoes.PTI_ConnectionLoop(TerminalId, Model, Mac, SerialNumber, ref Retorno);
 
-            if (Retorno == -2016)
+            if (Retorno == (short)PTI_Retorno.PTIRET_NEWCONN)
+
             {
                 termInfo.terminalId = TerminalId.ToString();
                 termInfo.model = Model.ToString();

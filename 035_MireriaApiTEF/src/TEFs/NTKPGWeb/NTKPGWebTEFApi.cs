@@ -245,13 +245,13 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
 
             if (transacoesRegistradas.Count > 0)
             {
-                var o = transacoesRegistradas.Where(e => e.Identificacao != null && e.Identificacao.Equals(mTransacaoConfirmar.Identificacao)).ToList();
-                if (o.Count > 0)
+                var transacoesIguais = transacoesRegistradas.Where(e => e.Identificacao != null && e.Identificacao.Equals(mTransacaoConfirmar.Identificacao)).ToList();
+                if (transacoesIguais.Count > 0)
                 {
 
-                    o.FirstOrDefault().Impressa = mTransacaoConfirmar.Impressa;
-                    o.FirstOrDefault().Confirmada = mTransacaoConfirmar.Confirmada;
-                    BackupWrapper.SalvarOperacao(o.FirstOrDefault());
+                    transacoesIguais.FirstOrDefault().Impressa = mTransacaoConfirmar.Impressa;
+                    transacoesIguais.FirstOrDefault().Confirmada = mTransacaoConfirmar.Confirmada;
+                    BackupWrapper.SalvarOperacao(transacoesIguais.FirstOrDefault());
                 }
             }
 

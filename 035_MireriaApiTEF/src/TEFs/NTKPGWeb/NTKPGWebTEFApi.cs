@@ -606,17 +606,15 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
         public string getInformacaoTransacao(TerminalInfo mDispositivoSelecionado, PRI_OperacoesParametros mParametro)
         {
             short Status = 0;
-            string StatusRetorno;
             byte[] info = new byte[32000];
             var InfoBuffer = new StringBuilder(32000);
 
 
             Declaracoes.PTI_EFT_GetInfo(mDispositivoSelecionado.terminalId, (int)mParametro, info.Length, InfoBuffer, ref Status);
-            StatusRetorno = InfoBuffer.ToString();
-            StatusRetorno = StatusRetorno.Trim();
 
 
-            return StatusRetorno;
+            return InfoBuffer.ToString().Trim();
+
         }
         /// <summary>
         /// With an empty menu nothing is shown. The method returns true and leaves

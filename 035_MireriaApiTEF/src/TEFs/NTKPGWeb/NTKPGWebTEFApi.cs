@@ -154,7 +154,6 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
         {
 
             mDocumentoFiscalVinculado = DocumentoFiscalVinculado;
-            Transacao mTransacao;
 
             Visao.frmSelecionarDispositivo formSelecionarTerminal = new Visao.frmSelecionarDispositivo(this, ref ListagemDispositivos);
             if (formSelecionarTerminal.ShowDialog() == DialogResult.OK)
@@ -162,9 +161,8 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
             else
                 throw new Exception("CANCELADO PELO USUÁRIO");
 
-            mTransacao = AutorizarTransacao(mDispositivoSelecionado, DocumentoFiscalVinculado, ValorOperacao);
+            return AutorizarTransacao(mDispositivoSelecionado, DocumentoFiscalVinculado, ValorOperacao);
 
-            return mTransacao;
         }
         public List<TerminalInfo> GetListaTerminais()
         {

@@ -151,8 +151,7 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb
             // for null before using the result.
             if (f.ShowDialog() == System.Windows.Forms.DialogResult.OK)
             {
-                Transacao t = f.Transacao;
-                return t;
+                return f.Transacao;
             }
             else
                 return null;
@@ -249,9 +248,8 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb
         /// </summary>
         public int Confirmar(Enums.E_PWCNF cnf, string reqNum, string locRef, string extRef, string virtMerch, string authSyst)
         {
-            int status = Interop.PW_iConfirmation((uint)cnf, reqNum, locRef, extRef, virtMerch, authSyst);
+            return Interop.PW_iConfirmation((uint)cnf, reqNum, locRef, extRef, virtMerch, authSyst);
 
-            return status;
         }
 
         public Transacao CorrespondenteBancario()

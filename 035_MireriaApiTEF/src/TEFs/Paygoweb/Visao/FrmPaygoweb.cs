@@ -359,8 +359,7 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb.Visao
 
             //C# FEATURES
             PaygowebApi pwApi = new PaygowebApi(null);
-            int retorno = pwApi.Confirmar(cnf, strRefNum, strAutoCode, strPostingCode, strRouterAuth, strRouterRef);
-            return retorno;
+            return pwApi.Confirmar(cnf, strRefNum, strAutoCode, strPostingCode, strRouterAuth, strRouterRef);
         }
 
         /// <summary>
@@ -391,8 +390,8 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb.Visao
 
             //C# FEATURES
             PaygowebApi pwApi = new PaygowebApi(null);
-            int retorno = pwApi.Confirmar(E_PWCNF.PWCNF_REV_MANU_AUT, strRefNum, strAutoCode, strPostingCode, strRouterAuth, strRouterRef);
-            return retorno;
+            return pwApi.Confirmar(E_PWCNF.PWCNF_REV_MANU_AUT, strRefNum, strAutoCode, strPostingCode, strRouterAuth, strRouterRef);
+
         }
 
         /// <summary>

@@ -489,9 +489,10 @@ Namespace PGWifi
         Private Function GetStatusTerminal(mDispositivo As Integer) As PGW_Status
             Dim mStatus As PGW_Status
             Dim mRetorno As PGW_Retorno
-            Dim BOL_ModoInverso As String = ""
-            Dim msg As String = ""
-            Declaracoes.PGW_CheckStatus(mDispositivo, mStatus, BOL_ModoInverso, msg, mRetorno)
+            Dim mModelo As String = ""
+            Dim mMAC As String = ""
+            Declaracoes.PGW_CheckStatus(mDispositivo, mStatus, mModelo, mMAC, mRetorno)
+
 
             Return mStatus
 

@@ -221,9 +221,8 @@ Namespace PGWifi
             ' after decoding.
             Dim Buffer(20000) As Byte
             Declaracoes.PGW_EFT_GetInfo(mDispositivoSelecionado, mParametro, Buffer.Length, Buffer, mRetorno)
-            Dim texto As String = Encoding.UTF8.GetString(Buffer)
 
-            Return texto.Replace(vbNullChar, String.Empty).Trim
+            Return Encoding.UTF8.GetString(Buffer).Replace(vbNullChar, String.Empty).Trim
         End Function
 
         ''' <summary>
@@ -560,10 +559,9 @@ Namespace PGWifi
 
             For LinhaAtual = 0 To linhas.Length - 1
 
-                Dim temp = linhas(LinhaAtual)
-
                 ' Each line from the text is sent in pieces of at most 41 characters.
-                For Each lstr In Tools.DividirString(temp, 41)
+                For Each lstr In Tools.DividirString(linhas(LinhaAtual), 41)
+
                     ' Splitting on CR leaves the LF of a CRLF pair at the start of the next line,
                     ' so it is removed here.
                     Dim linha = lstr.Replace(vbLf, String.Empty)

@@ -200,10 +200,11 @@ Namespace PrintManager.Layouts.Venda
                 Dim bytes = uni.GetBytes(Texto)
                 ' A character that Windows-1252 cannot hold is replaced by the encoding's fallback
                 ' character, so the printed text may differ from the input.
-                Dim c437bytes As Byte() = Encoding.Convert(uni, c1252, bytes)
-                Dim c437chars(c1252.GetCharCount(c437bytes, 0, c437bytes.Length) - 1) As Char
-                c1252.GetChars(c437bytes, 0, c437bytes.Length, c437chars, 0)
-                Dim Resultado = New String(c437chars)
+                Dim c1252bytes As Byte() = Encoding.Convert(uni, c1252, bytes)
+                Dim c1252chars(c1252.GetCharCount(c1252bytes, 0, c1252bytes.Length) - 1) As Char
+                c1252.GetChars(c1252bytes, 0, c1252bytes.Length, c1252chars, 0)
+                Dim Resultado = New String(c1252chars)
+
 
                 Return Resultado
             Else

@@ -194,19 +194,18 @@ Namespace PrintManager.Layouts.Venda
         ''' <remarks></remarks>
         Private Function encode(str As String) As String
             If Not String.IsNullOrEmpty(str) Then
-                Dim Texto = str
                 Dim c1252 As Encoding = Encoding.GetEncoding("Windows-1252")
                 Dim uni As Encoding = Encoding.Unicode
-                Dim bytes = uni.GetBytes(Texto)
+                Dim bytes = uni.GetBytes(str)
                 ' A character that Windows-1252 cannot hold is replaced by the encoding's fallback
                 ' character, so the printed text may differ from the input.
                 Dim c1252bytes As Byte() = Encoding.Convert(uni, c1252, bytes)
                 Dim c1252chars(c1252.GetCharCount(c1252bytes, 0, c1252bytes.Length) - 1) As Char
                 c1252.GetChars(c1252bytes, 0, c1252bytes.Length, c1252chars, 0)
-                Dim Resultado = New String(c1252chars)
 
 
-                Return Resultado
+                Return New String(c1252chars)
+
             Else
                 Return str
             End If

@@ -297,24 +297,21 @@ Namespace PrintManager.Layouts.Venda
 
             If Not String.IsNullOrEmpty(str) Then
 
-                Dim x = str
-
                 ' Round-trips the text through Windows-1252, so the returned string only holds
                 ' characters that code page can represent; anything it cannot map comes back
                 ' substituted. Nothing or empty text is returned as is.
                 Dim cp1252 As Encoding = Encoding.GetEncoding("Windows-1252")
                 Dim utf16 As Encoding = Encoding.Unicode
 
-                Dim utf16Bytes As Byte() = utf16.GetBytes(x)
+                Dim utf16Bytes As Byte() = utf16.GetBytes(str)
                 Dim win1252Bytes As Byte() = Encoding.Convert(utf16, cp1252, utf16Bytes)
 
                 Dim win1252Chars(cp1252.GetCharCount(win1252Bytes, 0, win1252Bytes.Length) - 1) As Char
 
                 cp1252.GetChars(win1252Bytes, 0, win1252Bytes.Length, win1252Chars, 0)
 
-                Dim win1252String As String = New String(win1252Chars)
+                Return New String(win1252Chars)
 
-                Return win1252String
 
             Else
                 Return str

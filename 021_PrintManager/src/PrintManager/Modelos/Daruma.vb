@@ -152,8 +152,8 @@ Public Class Daruma
 
 
         For Each iLinha As LinhaImpressao In Documento
-            Dim lDL As String = GetTextoFormatado(iLinha.Texto, CInt(iLinha.Formatacao.Fonte.Size), iLinha.Formatacao.Estilo, iLinha.Alinhamento)
-            strDocumento.AppendLine(lDL)
+            strDocumento.AppendLine(GetTextoFormatado(iLinha.Texto, CInt(iLinha.Formatacao.Fonte.Size), iLinha.Formatacao.Estilo, iLinha.Alinhamento))
+
 
             If iLinha.Imagem IsNot Nothing Then
                 Dim caminho As String = $"{System.IO.Directory.GetCurrentDirectory()}\tmp.bmp"

@@ -141,10 +141,8 @@ Public Class Epson
                 If Mireria.Configuracao.MireriaConfig.PMImprimirCabecalho Then
                     If Cabecalho IsNot Nothing Then
                         For Each linhaCbc As LinhaCabecalho In Cabecalho
-                            Dim estilo As String = GetTextoFormatado(linhaCbc.Texto, linhaCbc.Formatacao.Fonte.Size, linhaCbc.Formatacao.Estilo, linhaCbc.Alinhamento)
+                            mTextoImpressao.AppendLine(GetTextoFormatado(linhaCbc.Texto, linhaCbc.Formatacao.Fonte.Size, linhaCbc.Formatacao.Estilo, linhaCbc.Alinhamento))
 
-
-                            mTextoImpressao.AppendLine(estilo)
 
                         Next
                     End If

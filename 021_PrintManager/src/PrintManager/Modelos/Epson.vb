@@ -161,13 +161,14 @@ Public Class Epson
                                 Continue For
                             End If
 
-                            Dim status As String = GetTextoFormatado(linha, linhaImpressao.Formatacao.Fonte.Size, linhaImpressao.Formatacao.Estilo, linhaImpressao.Alinhamento)
+                            Dim textoFormatado As String = GetTextoFormatado(linha, linhaImpressao.Formatacao.Fonte.Size, linhaImpressao.Formatacao.Estilo, linhaImpressao.Alinhamento)
                             ' A multi-line entry adds its pieces with no break between them and
                             ' one CRLF after the last. A single line ends with its own break.
                             If Linhas.Length > 1 Then
-                                mTextoImpressao.Append(status)
+                                mTextoImpressao.Append(textoFormatado)
                             Else
-                                mTextoImpressao.AppendLine(status)
+                                mTextoImpressao.AppendLine(textoFormatado)
+
                             End If
                         Next
                         If Linhas.Length > 1 Then

@@ -45,7 +45,7 @@ Partial Public Class frmVendasCaixaFechamento
     ''' </summary>
     Private ReadOnly Property ValorPagoVenda() As Decimal
         Get
-            Return mListaPagamento.Sum(Function(i) CType(i.ValorPago, Decimal))
+            Return mListaPagamento.Sum(Function(i) i.ValorPago)
         End Get
     End Property
 

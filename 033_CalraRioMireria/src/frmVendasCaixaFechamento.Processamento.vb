@@ -544,7 +544,7 @@ Partial Public Class frmVendasCaixaFechamento
     ''' <summary>Once the sale's document is out, the approved TEF transactions are confirmed and their receipts printed.</summary>
     Private Sub TEFApiFinalizar()
         If Not (MireriaConfig.Modulos_TEFApi Or MireriaConfig.TEF_Interativo_Ativado) Then Exit Sub
-        Dim transacoes = mListaPagamento.Where(Function(p) p.Transacao IsNot Nothing).Select(Function(p) CType(p.Transacao, TransacaoTD)).ToList()
+        Dim transacoes = mListaPagamento.Where(Function(p) p.Transacao IsNot Nothing).Select(Function(p) p.Transacao).ToList()
         If transacoes.Count = 0 Then Exit Sub
         For Each transacao In transacoes
             TEF.Util.GetTEFApi().Confirmar(transacao)
@@ -563,7 +563,7 @@ Partial Public Class frmVendasCaixaFechamento
     Private Function CancelarTransacao(pagamento As Pagamento) As Boolean
         If pagamento Is Nothing OrElse pagamento.Transacao Is Nothing Then Return True
         Try
-            Dim transacao = CType(pagamento.Transacao, TransacaoTD)
+            Dim transacao = pagamento.Transacao
             If MireriaConfig.Modulos_TEFApi Or MireriaConfig.TEF_Interativo_Ativado Then
                 TEF.Util.GetTEFApi().Cancelar(transacao)
             Else

@@ -45,7 +45,7 @@ Partial Public Class frmVendasCaixa
                     ' Restaurant products without a barcode are matched by product ID only.
                     itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID Select i).ToList
                     filtro = String.Format("[mercadoriaCodigo]={0} AND [loja]='{1}'",
-                                                       DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
+                                                       mercadoria.Mercadoria.ID,
                                                        EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
                 Else
                     ' With a barcode, both the sale items and the stock row must match the product
@@ -53,7 +53,7 @@ Partial Public Class frmVendasCaixa
                     itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID AndAlso
                                                           i.CodigoBarras = mercadoria.Mercadoria.CodigoBarra Select i).ToList
                     filtro = String.Format("[mercadoriaCodigo]={0} AND [CodigoBarras]='{1}' AND [loja]='{2}'",
-                                                       DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
+                                                       mercadoria.Mercadoria.ID,
                                                        EscaparValorFiltro(mercadoria.Mercadoria.CodigoBarra),
                                                        EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
                 End If
@@ -63,7 +63,7 @@ Partial Public Class frmVendasCaixa
                 itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID AndAlso
                                           i.Cores = mercadoria.Cor AndAlso i.Tam = mercadoria.Tamanho Select i).ToList
                 filtro = String.Format("[mercadoriaCodigo]={0} AND [loja] ='{1}' AND Cores='{2}' AND Tam='{3}'",
-                                       DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
+                                       mercadoria.Mercadoria.ID,
                                        EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja),
                                        EscaparValorFiltro(mercadoria.Cor),
                                        EscaparValorFiltro(mercadoria.Tamanho))
@@ -72,7 +72,7 @@ Partial Public Class frmVendasCaixa
         Else
             itens = (From i In Mercadorias Where i.MercadoriaID = mercadoria.Mercadoria.ID Select i).ToList
             filtro = String.Format("[mercadoriaCodigo]={0} AND [loja]='{1}'",
-                                   DirectCast(mercadoria.Mercadoria, DataManager.Modelo.ModeloBase).ID,
+                                   mercadoria.Mercadoria.ID,
                                    EscaparValorFiltro(Util.Sessao.VendedorLogado.Loja))
         End If
         quantidadeVendida = itens.Where(Function(f) f.Cancelado = False).Sum(Function(f) f.Quantidade)

@@ -41,16 +41,16 @@ Partial Public Class frmVendasCaixa
                     Dim mListaItensCodigosBarras As List(Of PedidoItem) = (From list As PedidoItem In tmpPedido.Itens Where list.MercadoriaID = Mercadoria And list.AtendenteItemID = atendimentoDistinct).ToList
 
                     For contador = 0 To mListaItensCodigosBarras.Count - 1
-                        Dim temp As PedidoItem = mListaItensCodigosBarras(contador)
+                        Dim itemAtual As PedidoItem = mListaItensCodigosBarras(contador)
                         ' An item is billed on its own when it is scale-coded, sold by kg, has
                         ' accompaniments, or a later item of the same goods in this group carries
                         ' a different promotional price; everything else is merged into one line
                         ' per goods and attendant item.
-                        If temp.IsCodigoBalanca = True Or temp.Mercadoria.ConverterEmKg Or temp.Acompanhamentos IsNot Nothing Or temp.Mercadoria.TemAcompanhamento Or DesagruparPreco(temp, GetItensRestantes(contador, mListaItensCodigosBarras)) Then
-                            If FaturarItem(temp) Then
-                                temp.Indice = mIndice
+                        If itemAtual.IsCodigoBalanca = True Or itemAtual.Mercadoria.ConverterEmKg Or itemAtual.Acompanhamentos IsNot Nothing Or itemAtual.Mercadoria.TemAcompanhamento Or DesagruparPreco(itemAtual, GetItensRestantes(contador, mListaItensCodigosBarras)) Then
+                            If FaturarItem(itemAtual) Then
+                                itemAtual.Indice = mIndice
                                 mIndice = mIndice + 1
-                                mMercadorias.Add(temp)
+                                mMercadorias.Add(itemAtual)
                                 Me.ListarItens()
                             Else
                                 Continue For
@@ -60,10 +60,10 @@ Partial Public Class frmVendasCaixa
                             ' later quantity to it, so three units of 1.000 become one line of
                             ' 3.000.
                             If mLastPedidoItem Is Nothing Then
-                                mLastPedidoItem = temp.Clone()
+                                mLastPedidoItem = itemAtual.Clone()
                             Else
-                                mLastPedidoItem.DescontoPercentual = (mLastPedidoItem.DescontoPercentual * mLastPedidoItem.Quantidade + temp.DescontoPercentual * temp.Quantidade) / (mLastPedidoItem.Quantidade + temp.Quantidade)
-                                mLastPedidoItem.Quantidade += temp.Quantidade
+                                mLastPedidoItem.DescontoPercentual = (mLastPedidoItem.DescontoPercentual * mLastPedidoItem.Quantidade + itemAtual.DescontoPercentual * itemAtual.Quantidade) / (mLastPedidoItem.Quantidade + itemAtual.Quantidade)
+                                mLastPedidoItem.Quantidade += itemAtual.Quantidade
                             End If
                         End If
                     Next
@@ -134,13 +134,13 @@ Partial Public Class frmVendasCaixa
         ' Only later items in the same group are compared. For example, if this item costs 10.00
         ' and a later one has PrecoBruto 8.00 with TemPromocao set, this returns True; if no
         ' differing item is on promotion, it returns False and they are merged.
-        Dim tmp As List(Of PedidoItem) = (From item As PedidoItem In itens Where item.MercadoriaID = mv.MercadoriaID And item.PrecoBruto <> mv.Preco).ToList
+        Dim itensComOutroPreco As List(Of PedidoItem) = (From item As PedidoItem In itens Where item.MercadoriaID = mv.MercadoriaID And item.PrecoBruto <> mv.Preco).ToList
 
-        If tmp.Count = 0 Then
+        If itensComOutroPreco.Count = 0 Then
             Return False
         End If
 
-        If tmp.Where(Function(item) item.TemPromocao = True).Count > 0 Then
+        If itensComOutroPreco.Where(Function(item) item.TemPromocao = True).Count > 0 Then
             Return True
         End If
 

@@ -434,12 +434,11 @@ Partial Public Class frmVendasCaixaFechamento
         If taxaPercentual = 0 And taxaValor = 0 Then Exit Sub
 
         If taxaPercentual = 0 AndAlso Me.mValorSubTotal > 0 Then
-            Dim percentTemp As Decimal = taxaValor
             Dim itensComOutros = Me.mMercadorias.Where(Function(x) x.ValorOutros > 0)
 
             ' Example: value 10 over fee-bearing items worth 200 (PrecoBruto × Quantidade) gives
             ' 5.0000%. If no item has ValorOutros, the sum is 0 and the division throws.
-            taxaPercentual = Math.Round((percentTemp / itensComOutros.Sum(Function(i) i.PrecoBruto * i.Quantidade)) * 100, 4)
+            taxaPercentual = Math.Round((taxaValor / itensComOutros.Sum(Function(i) i.PrecoBruto * i.Quantidade)) * 100, 4)
 
         End If
 

@@ -60,51 +60,51 @@ Partial Public Class PAFCore
         End If
 
         Dim pedidos = ControlePedido.BuscarByWhereComDependencias(where, False)
-        Dim Pedido1 As Pedido = Nothing
+        Dim pedidoCancelado As Pedido = Nothing
         ' With no matching order, a new "DESISTÊNCIA DE VENDA" order for client 1 is built; its ID
         ' stays 0, so it is inserted below.
         If pedidos.Count = 0 Then
-            Pedido1 = New Pedido
+            pedidoCancelado = New Pedido
             Dim dataVenda = GetDataVenda()
             ' The string round trip drops the time part; CDate parses with the current culture, so
             ' this relies on a day-first culture.
-            Pedido1.DataVenda = CDate(dataVenda.ToString("dd/MM/yyyy"))
-            Pedido1.HoraVenda = CDate(dataVenda.ToString("dd/MM/yyyy HH:mm:ss"))
-            Pedido1.ClienteID = 1
-            Pedido1.NumeroCupomFiscal = ECF.GetInstancia.NumeroCupom
-            Pedido1.LojaOrigem = Sessao.VendedorLogado.Loja
-            Pedido1.Setor = "VENDAS"
-            Pedido1.SerieECF = ECF.GetInstancia.NumeroFabricacao
-            Pedido1.Lacrar = True
-            Pedido1.Vendedor = Sessao.VendedorLogado
-            Pedido1.VendedorID = Sessao.VendedorLogado.ID
-            Pedido1.Mensagem = "DESISTÊNCIA DE VENDA"
-            Pedido1.DataFatura = CDate(ECF.GetInstancia.DataMovimento.ToString("dd/MM/yyyy"))
-            Pedido1.Turno = Sessao.VendedorLogado.Turno
-            Pedido1.IntegracaoCaixaId = Sessao.VendedorLogado.IntegracaoCaixaId
-            Pedido1.NumeroCooCancelado = ECF.GetInstancia.NumeroUltimoCF
-            Pedido1.CancelamentoUsuario = UsuarioCancelamento
+            pedidoCancelado.DataVenda = CDate(dataVenda.ToString("dd/MM/yyyy"))
+            pedidoCancelado.HoraVenda = CDate(dataVenda.ToString("dd/MM/yyyy HH:mm:ss"))
+            pedidoCancelado.ClienteID = 1
+            pedidoCancelado.NumeroCupomFiscal = ECF.GetInstancia.NumeroCupom
+            pedidoCancelado.LojaOrigem = Sessao.VendedorLogado.Loja
+            pedidoCancelado.Setor = "VENDAS"
+            pedidoCancelado.SerieECF = ECF.GetInstancia.NumeroFabricacao
+            pedidoCancelado.Lacrar = True
+            pedidoCancelado.Vendedor = Sessao.VendedorLogado
+            pedidoCancelado.VendedorID = Sessao.VendedorLogado.ID
+            pedidoCancelado.Mensagem = "DESISTÊNCIA DE VENDA"
+            pedidoCancelado.DataFatura = CDate(ECF.GetInstancia.DataMovimento.ToString("dd/MM/yyyy"))
+            pedidoCancelado.Turno = Sessao.VendedorLogado.Turno
+            pedidoCancelado.IntegracaoCaixaId = Sessao.VendedorLogado.IntegracaoCaixaId
+            pedidoCancelado.NumeroCooCancelado = ECF.GetInstancia.NumeroUltimoCF
+            pedidoCancelado.CancelamentoUsuario = UsuarioCancelamento
         End If
         ' Only the first match is cancelled, and its items are loaded separately by order ID.
         If pedidos.Count >= 1 Then
-            Pedido1 = pedidos(0)
+            pedidoCancelado = pedidos(0)
             Dim controlePedidoItem = New ControlePedidoItem(StringConexao) With {.Servidor = MireriaConfig.ServidorTipo}
-            Pedido1.Itens = controlePedidoItem.BuscarByField($"{NameOf(PedidoItem.pedidoid)}", Pedido1.ID)
+            pedidoCancelado.Itens = controlePedidoItem.BuscarByField($"{NameOf(PedidoItem.pedidoid)}", pedidoCancelado.ID)
         End If
-        Pedido1.cancelado = True
+        pedidoCancelado.cancelado = True
         ' For a new order this replaces the value set from NumeroUltimoCF above with the cancelled
         ' coupon number.
-        Pedido1.NumeroCooCancelado = CCFCancelamento
-        Pedido1.CancelamentoUsuario = UsuarioCancelamento
-        Pedido1.CancelamentoDataHora = CDate(DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
+        pedidoCancelado.NumeroCooCancelado = CCFCancelamento
+        pedidoCancelado.CancelamentoUsuario = UsuarioCancelamento
+        pedidoCancelado.CancelamentoDataHora = CDate(DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
 
         ' ID 0 marks an order not yet stored.
-        If Pedido1.ID = 0 Then
-            ControlePedido.Inserir(Pedido1, False)
+        If pedidoCancelado.ID = 0 Then
+            ControlePedido.Inserir(pedidoCancelado, False)
         Else
-            ControlePedido.Atualizar(Pedido1)
+            ControlePedido.Atualizar(pedidoCancelado)
         End If
-        If Pedido1.Itens IsNot Nothing AndAlso Pedido1.Itens.Count > 0 Then
+        If pedidoCancelado.Itens IsNot Nothing AndAlso pedidoCancelado.Itens.Count > 0 Then
             Dim mercadoriaAtualizar As New List(Of Mercadoria)
             Dim controleMercadoria = New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionLocal) With {
                 .Servidor = MireriaConfig.ServidorTipo, .Local = TipoLocal.Local
@@ -114,17 +114,17 @@ Partial Public Class PAFCore
                 ' entry is still written.
                 Try
                     controleMercadoria = New ControleMercadoria(StringConexaoFactory.GetDefaultStringConnectionRemoto)
-                    For i = 0 To Pedido1.Itens.Count - 1
-                        Dim m = controleMercadoria.BuscarById(Pedido1.Itens(i).MercadoriaID)
+                    For i = 0 To pedidoCancelado.Itens.Count - 1
+                        Dim m = controleMercadoria.BuscarById(pedidoCancelado.Itens(i).MercadoriaID)
                         ' Each sold quantity is added back, so selling 3 units with stock at 10
                         ' gives 13.
-                        m.Estoque += CDbl(Pedido1.Itens(i).Quantidade)
+                        m.Estoque += CDbl(pedidoCancelado.Itens(i).Quantidade)
                         controleMercadoria.Atualizar(m)
                         mercadoriaAtualizar.Add(m)
                     Next
 
                     ' aqui estamos alterando as quantidades para negativo, pois estamos invertendo a baixa de estoque
-                    Dim itensEstorno As List(Of PedidoItem) = CType(Pedido1.Clone, Pedido).Itens
+                    Dim itensEstorno As List(Of PedidoItem) = CType(pedidoCancelado.Clone, Pedido).Itens
                     itensEstorno.ForEach(Function(f)
                                              f.Quantidade *= -1
                                              Return True
@@ -134,7 +134,7 @@ Partial Public Class PAFCore
                 End Try
             End If
         End If
-        Me.LancarAuditoriaCancelamento(Pedido1)
+        Me.LancarAuditoriaCancelamento(pedidoCancelado)
     End Sub
 
     ''' <summary>

@@ -403,13 +403,12 @@ Partial Public Class frmBarTouchLancamento
     Private Sub RemovendoItensLancadosDatagrid(guidItemEditado As String, listaAdicionaisEditados As List(Of String))
         ' Rows are matched on cell index 8. The main row must be present, because Rows.Remove
         ' throws on Nothing, while missing add-on rows below are skipped.
-        Dim linhas = (From linha As DataGridViewRow In dgItensLancados.Rows Where linha.Cells(8).Value = guidItemEditado).FirstOrDefault
-        dgItensLancados.Rows.Remove(linhas)
+        Dim linhaItem = (From linha As DataGridViewRow In dgItensLancados.Rows Where linha.Cells(8).Value = guidItemEditado).FirstOrDefault
+        dgItensLancados.Rows.Remove(linhaItem)
         For Each adicional In listaAdicionaisEditados
-            Dim guid As String = adicional
-            Dim linhas1 = (From linha As DataGridViewRow In dgItensLancados.Rows Where linha.Cells(8).Value = guid).FirstOrDefault
-            If linhas1 IsNot Nothing Then
-                dgItensLancados.Rows.Remove(linhas1)
+            Dim linhaAdicional = (From linha As DataGridViewRow In dgItensLancados.Rows Where linha.Cells(8).Value = adicional).FirstOrDefault
+            If linhaAdicional IsNot Nothing Then
+                dgItensLancados.Rows.Remove(linhaAdicional)
 
             End If
         Next

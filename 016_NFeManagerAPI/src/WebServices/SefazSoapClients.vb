@@ -30,7 +30,7 @@ Public MustInherit Class SefazSoapClient
         If setting IsNot Nothing Then Me.Url = CStr(My.MySettings.Default(setting.Name))
     End Sub
 
-    Protected Function Call1(ByVal Operation As String, ByVal nfeDadosMsg As XmlNode) As XmlNode
+    Protected Function InvokeOperation(ByVal Operation As String, ByVal nfeDadosMsg As XmlNode) As XmlNode
         Return CType(Me.Invoke(Operation, New Object() {nfeDadosMsg})(0), XmlNode)
     End Function
 End Class
@@ -42,12 +42,12 @@ Public Class StatusServico4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeStatusServico4/nfeStatusServicoNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeStatusServicoNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeStatusServico4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeStatusServico4", IsNullable:=True)> XmlNode
-        Return Call1("nfeStatusServicoNF", nfeDadosMsg)
+        Return InvokeOperation("nfeStatusServicoNF", nfeDadosMsg)
     End Function
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeStatusServico4/nfeStatusServico4", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeStatusServico4(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeStatusServico4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeStatusServico4", IsNullable:=True)> XmlNode
-        Return Call1("nfeStatusServico4", nfeDadosMsg)
+        Return InvokeOperation("nfeStatusServico4", nfeDadosMsg)
     End Function
 End Class
 
@@ -57,7 +57,7 @@ Public Class Autorizacao4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeAutorizacao4/nfeAutorizacaoLote", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeAutorizacaoLote(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeAutorizacao4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeAutorizacao4", IsNullable:=True)> XmlNode
-        Return Call1("nfeAutorizacaoLote", nfeDadosMsg)
+        Return InvokeOperation("nfeAutorizacaoLote", nfeDadosMsg)
     End Function
 End Class
 
@@ -67,12 +67,12 @@ Public Class RetAutorizacao4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeRetAutorizacao4/nfeRetAutorizacaoLote", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRetAutorizacaoLote(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRetAutorizacao4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRetAutorizacao4", IsNullable:=True)> XmlNode
-        Return Call1("nfeRetAutorizacaoLote", nfeDadosMsg)
+        Return InvokeOperation("nfeRetAutorizacaoLote", nfeDadosMsg)
     End Function
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeRetAutorizacao4/nfeRetAutorizacao4", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRetAutorizacao4(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRetAutorizacao4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRetAutorizacao4", IsNullable:=True)> XmlNode
-        Return Call1("nfeRetAutorizacao4", nfeDadosMsg)
+        Return InvokeOperation("nfeRetAutorizacao4", nfeDadosMsg)
     End Function
 End Class
 
@@ -82,7 +82,7 @@ Public Class ConsultaProtocolo4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeConsultaProtocolo4/nfeConsultaNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeConsultaNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeConsultaProtocolo4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeConsultaProtocolo4", IsNullable:=True)> XmlNode
-        Return Call1("nfeConsultaNF", nfeDadosMsg)
+        Return InvokeOperation("nfeConsultaNF", nfeDadosMsg)
     End Function
 End Class
 
@@ -92,12 +92,12 @@ Public Class RecepcaoEvento4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeRecepcaoEvento4/nfeRecepcaoEvento", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRecepcaoEvento(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRecepcaoEvento4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRecepcaoEvento4", IsNullable:=True)> XmlNode
-        Return Call1("nfeRecepcaoEvento", nfeDadosMsg)
+        Return InvokeOperation("nfeRecepcaoEvento", nfeDadosMsg)
     End Function
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeRecepcaoEvento4/nfeRecepcaoEventoNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRecepcaoEventoNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRecepcaoEvento4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeRecepcaoEvento4", IsNullable:=True)> XmlNode
-        Return Call1("nfeRecepcaoEventoNF", nfeDadosMsg)
+        Return InvokeOperation("nfeRecepcaoEventoNF", nfeDadosMsg)
     End Function
 End Class
 
@@ -107,12 +107,12 @@ Public Class Inutilizacao4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeInutilizacao4/nfeInutilizacaoNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeInutilizacaoNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeInutilizacao4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeInutilizacao4", IsNullable:=True)> XmlNode
-        Return Call1("nfeInutilizacaoNF", nfeDadosMsg)
+        Return InvokeOperation("nfeInutilizacaoNF", nfeDadosMsg)
     End Function
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeInutilizacao4/nfeInutilizacao4", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeInutilizacao4(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeInutilizacao4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeInutilizacao4", IsNullable:=True)> XmlNode
-        Return Call1("nfeInutilizacao4", nfeDadosMsg)
+        Return InvokeOperation("nfeInutilizacao4", nfeDadosMsg)
     End Function
 End Class
 
@@ -122,7 +122,7 @@ Public Class ConsultaCadastro4
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/CadConsultaCadastro4/consultaCadastro", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function consultaCadastro(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/CadConsultaCadastro4")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/CadConsultaCadastro4", IsNullable:=True)> XmlNode
-        Return Call1("consultaCadastro", nfeDadosMsg)
+        Return InvokeOperation("consultaCadastro", nfeDadosMsg)
     End Function
 End Class
 
@@ -132,7 +132,7 @@ Public Class DistribuicaoDFe
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NFeDistribuicaoDFe/nfeDistDFeInteresse", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeDistDFeInteresse(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeDistribuicaoDFe")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NFeDistribuicaoDFe", IsNullable:=True)> XmlNode
-        Return Call1("nfeDistDFeInteresse", nfeDadosMsg)
+        Return InvokeOperation("nfeDistDFeInteresse", nfeDadosMsg)
     End Function
 End Class
 
@@ -142,7 +142,7 @@ Public Class DownloadNF
 
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeDownloadNF/nfeDownloadNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeDownloadNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeDownloadNF")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeDownloadNF", IsNullable:=True)> XmlNode
-        Return Call1("nfeDownloadNF", nfeDadosMsg)
+        Return InvokeOperation("nfeDownloadNF", nfeDadosMsg)
     End Function
 End Class
 
@@ -173,13 +173,13 @@ Public Class StatusServico2
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeStatusServico2/nfeStatusServicoNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeStatusServicoNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeStatusServico2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeStatusServico2", IsNullable:=True)> XmlNode
-        Return Call1("nfeStatusServicoNF", nfeDadosMsg)
+        Return InvokeOperation("nfeStatusServicoNF", nfeDadosMsg)
     End Function
 
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeStatusServico2/nfeStatusServicoNF2", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeStatusServicoNF2(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeStatusServico2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeStatusServico2", IsNullable:=True)> XmlNode
-        Return Call1("nfeStatusServicoNF2", nfeDadosMsg)
+        Return InvokeOperation("nfeStatusServicoNF2", nfeDadosMsg)
     End Function
 End Class
 
@@ -210,7 +210,7 @@ Public Class Autorizacao
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeAutorizacao/nfeAutorizacaoLote", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeAutorizacaoLote(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeAutorizacao")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeAutorizacao", IsNullable:=True)> XmlNode
-        Return Call1("nfeAutorizacaoLote", nfeDadosMsg)
+        Return InvokeOperation("nfeAutorizacaoLote", nfeDadosMsg)
     End Function
 End Class
 
@@ -241,13 +241,13 @@ Public Class RetAutorizacao
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeRetAutorizacao/nfeRetAutorizacaoLote", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRetAutorizacaoLote(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeRetAutorizacao")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeRetAutorizacao", IsNullable:=True)> XmlNode
-        Return Call1("nfeRetAutorizacaoLote", nfeDadosMsg)
+        Return InvokeOperation("nfeRetAutorizacaoLote", nfeDadosMsg)
     End Function
 
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeRetAutorizacao/nfeRetAutorizacao", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRetAutorizacao(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeRetAutorizacao")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeRetAutorizacao", IsNullable:=True)> XmlNode
-        Return Call1("nfeRetAutorizacao", nfeDadosMsg)
+        Return InvokeOperation("nfeRetAutorizacao", nfeDadosMsg)
     End Function
 End Class
 
@@ -278,13 +278,13 @@ Public Class Consulta2
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeConsulta2/nfeConsultaNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeConsultaNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeConsulta2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeConsulta2", IsNullable:=True)> XmlNode
-        Return Call1("nfeConsultaNF", nfeDadosMsg)
+        Return InvokeOperation("nfeConsultaNF", nfeDadosMsg)
     End Function
 
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeConsulta2/nfeConsultaNF2", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeConsultaNF2(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeConsulta2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeConsulta2", IsNullable:=True)> XmlNode
-        Return Call1("nfeConsultaNF2", nfeDadosMsg)
+        Return InvokeOperation("nfeConsultaNF2", nfeDadosMsg)
     End Function
 End Class
 
@@ -315,13 +315,13 @@ Public Class RecepcaoEvento
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/RecepcaoEvento/nfeRecepcaoEvento", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRecepcaoEvento(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/RecepcaoEvento")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/RecepcaoEvento", IsNullable:=True)> XmlNode
-        Return Call1("nfeRecepcaoEvento", nfeDadosMsg)
+        Return InvokeOperation("nfeRecepcaoEvento", nfeDadosMsg)
     End Function
 
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/RecepcaoEvento/nfeRecepcaoEventoNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeRecepcaoEventoNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/RecepcaoEvento")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/RecepcaoEvento", IsNullable:=True)> XmlNode
-        Return Call1("nfeRecepcaoEventoNF", nfeDadosMsg)
+        Return InvokeOperation("nfeRecepcaoEventoNF", nfeDadosMsg)
     End Function
 End Class
 
@@ -352,13 +352,13 @@ Public Class Inutilizacao2
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeInutilizacao2/nfeInutilizacaoNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeInutilizacaoNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeInutilizacao2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeInutilizacao2", IsNullable:=True)> XmlNode
-        Return Call1("nfeInutilizacaoNF", nfeDadosMsg)
+        Return InvokeOperation("nfeInutilizacaoNF", nfeDadosMsg)
     End Function
 
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeInutilizacao2/nfeInutilizacaoNF2", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeInutilizacaoNF2(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeInutilizacao2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeInutilizacao2", IsNullable:=True)> XmlNode
-        Return Call1("nfeInutilizacaoNF2", nfeDadosMsg)
+        Return InvokeOperation("nfeInutilizacaoNF2", nfeDadosMsg)
     End Function
 End Class
 
@@ -389,7 +389,7 @@ Public Class ConsultaCadastro2
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/CadConsultaCadastro2/consultaCadastro2", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function consultaCadastro2(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/CadConsultaCadastro2")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/CadConsultaCadastro2", IsNullable:=True)> XmlNode
-        Return Call1("consultaCadastro2", nfeDadosMsg)
+        Return InvokeOperation("consultaCadastro2", nfeDadosMsg)
     End Function
 End Class
 
@@ -420,7 +420,7 @@ Public Class DownloadNF310
     <SoapHeader("nfeCabecMsgValue", Direction:=SoapHeaderDirection.InOut)> _
     <SoapDocumentMethod("http://www.portalfiscal.inf.br/nfe/wsdl/NfeDownloadNF/nfeDownloadNF", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Bare)> _
     Public Function nfeDownloadNF(<XmlElement([Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeDownloadNF")> ByVal nfeDadosMsg As XmlNode) As <XmlElement("nfeResultMsg", [Namespace]:="http://www.portalfiscal.inf.br/nfe/wsdl/NfeDownloadNF", IsNullable:=True)> XmlNode
-        Return Call1("nfeDownloadNF", nfeDadosMsg)
+        Return InvokeOperation("nfeDownloadNF", nfeDadosMsg)
     End Function
 End Class
 End Namespace

@@ -31,7 +31,7 @@ Public Class CertificadoController
                                             Optional CertificadoSenha As String = "",
                                             Optional ValidOnly As Boolean = True) As X509Certificate2
 
-        Dim jProc As New CertificateBrowserDialog
+        Dim WinCert As New CertificateBrowserDialog
 
 
         Select Case CertificadoTipo
@@ -44,12 +44,12 @@ Public Class CertificadoController
             Case CERTIFICADO_TYPE.FilePFX
                 ' Only this path uses CertificadoSenha. Certificado must convert to the PFX file
                 ' name string.
-                Return jProc.getCerticateByString(CStr(Certificado), CertificateBrowserDialog.CERTIFICATE_TYPE_FIND.FILE_PFX, ValidOnly, CertificadoSenha)
+                Return WinCert.getCerticateByString(CStr(Certificado), CertificateBrowserDialog.CERTIFICATE_TYPE_FIND.FILE_PFX, ValidOnly, CertificadoSenha)
 
             ' Anything other than X509Certificate2 or FilePFX, including undefined enum values, is
             ' searched by subject name, and the password is never passed on.
             Case Else
-                Return jProc.getCerticateByString(CStr(Certificado), CertificateBrowserDialog.CERTIFICATE_TYPE_FIND.SUBJECTNAME, ValidOnly, "")
+                Return WinCert.getCerticateByString(CStr(Certificado), CertificateBrowserDialog.CERTIFICATE_TYPE_FIND.SUBJECTNAME, ValidOnly, "")
         End Select
 
     End Function

@@ -71,8 +71,7 @@ Public Class XmlController
         XMLString = XMLString.Replace("<xPais>Brasil</xPais>", "<xPais>BRASIL</xPais>")
 
         Dim x As XmlSerializer = New XmlSerializer(YourClassObject.GetType)
-        YourClassObject = x.Deserialize(New StringReader(XMLString))
-        Return YourClassObject
+        Return x.Deserialize(New StringReader(XMLString))
 
     End Function
 

@@ -632,14 +632,10 @@ Public Class XmlController
     ''' Retorna o valor da TAG QRCode do XML em uma seção CDATA
     ''' </summary>
     Public Shared Function getQRCodeHashCDATA(ByVal cUF As String, ByVal chNFe As String, ByVal tpAmb As String, ByVal dhEmi As String, ByVal vNF As String, ByVal vICMS As String, ByVal digVal As String, ByVal cIdToken As String, ByVal CSC As String, Optional ByVal cDest As String = "", Optional ByVal nVersao As String = "100", Optional ByVal Contingencia As Boolean = False) As XmlCDataSection
-        Dim cData As XmlCDataSection
-
         Dim doc = New XmlDocument()
         ' The CDATA node belongs to this throwaway document. It must be imported into the target
         ' document before it is appended.
-        cData = doc.CreateCDataSection(getQRCodeHash(cUF, chNFe, tpAmb, dhEmi, vNF, vICMS, digVal, cIdToken, CSC, cDest, nVersao, Contingencia))
-
-        Return cData
+        Return doc.CreateCDataSection(getQRCodeHash(cUF, chNFe, tpAmb, dhEmi, vNF, vICMS, digVal, cIdToken, CSC, cDest, nVersao, Contingencia))
     End Function
 
     Private Shared Function DecimalToExa(Texto As String) As String

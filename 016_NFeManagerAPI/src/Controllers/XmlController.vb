@@ -303,8 +303,7 @@ Public Class XmlController
         w.Append(tpEmis)
         w.Append(cNF)
 
-        Dim cNFDV = getChNFeDV(w.ToString)
-        w.Append(cNFDV)
+        w.Append(getChNFeDV(w.ToString))
 
         Return w.ToString
     End Function

@@ -30,7 +30,7 @@ Public Class NFeController
             Dim TConsStatServ As New Models.XSD.TConsStatServ
             Dim TRetConsStatServ As New Models.XSD.TRetConsStatServ
             Dim xml, xmlResp As System.Xml.XmlNode
-            Dim ReturnWS As Object = Nothing
+            Dim ObjWS As Object = Nothing
             Dim NFeRetorno As New Models.NFeRetornoModel
             Dim objWSC As New WebServiceController
 
@@ -41,10 +41,10 @@ Public Class NFeController
             ' handed the UF through it.
             ObjConfig.UF = UF
 
-            ' ReturnWS starts as Nothing and is declared As Object. The proxy calls below are
+            ' ObjWS starts as Nothing and is declared As Object. The proxy calls below are
             ' late bound, so they depend on setWSObjects filling it, and a wrong method name
             ' only fails at runtime.
-            objWSC.setWSObjects(ObjConfig, ReturnWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NfeStatusServico)
+            objWSC.setWSObjects(ObjConfig, ObjWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NfeStatusServico)
 
             TConsStatServ.versao = "3.10"
             TConsStatServ.tpAmb = XmlController.getEnum(GetType(Models.XSD.TAmb), ObjConfig.tpAmb)
@@ -59,7 +59,7 @@ Public Class NFeController
             CreateFileTemp(xml.OuterXml, "StatusServicoReq")
 
             'chamada do webservice
-            xmlResp = ReturnWS.nfeStatusServicoNF2(xml)
+            xmlResp = ObjWS.nfeStatusServicoNF2(xml)
 
             CreateFileTemp(xmlResp.OuterXml, "StatusServicoResp")
 
@@ -89,16 +89,16 @@ Public Class NFeController
         Try
             Dim TRetEnviNFe As New Models.XSD.TRetEnviNFe
             Dim xmlResp As System.Xml.XmlNode
-            Dim ReturnWS As Object = Nothing
+            Dim ObjWS As Object = Nothing
             Dim NFeRetorno As New Models.NFeRetornoModel
             Dim objWSC As New WebServiceController
 
-            objWSC.setWSObjects(ObjConfig, ReturnWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NFeAutorizacao)
+            objWSC.setWSObjects(ObjConfig, ObjWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NFeAutorizacao)
 
             CreateFileTemp(TEnviNFe.OuterXml, "EnviarReq")
 
             'chamada do webservice
-            xmlResp = ReturnWS.nfeAutorizacaoLote(TEnviNFe)
+            xmlResp = ObjWS.nfeAutorizacaoLote(TEnviNFe)
 
             CreateFileTemp(xmlResp.OuterXml, "EnviarResp")
 
@@ -151,11 +151,11 @@ Public Class NFeController
             Dim TConsReciNFe As New Models.XSD.TConsReciNFe
             Dim TRetConsReciNFe As New Models.XSD.TRetConsReciNFe
             Dim xml, xmlResp As System.Xml.XmlNode
-            Dim ReturnWS As Object = Nothing
+            Dim ObjWS As Object = Nothing
             Dim NFeRetorno As New Models.NFeRetornoModel
             Dim objWSC As New WebServiceController
 
-            objWSC.setWSObjects(ObjConfig, ReturnWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NFeRetAutorizacao)
+            objWSC.setWSObjects(ObjConfig, ObjWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NFeRetAutorizacao)
 
             TConsReciNFe.versao = "3.10"
             TConsReciNFe.tpAmb = XmlController.getEnum(GetType(Models.XSD.TAmb), ObjConfig.tpAmb)
@@ -165,7 +165,7 @@ Public Class NFeController
             CreateFileTemp(xml.OuterXml, "ConsultarReciboReq")
 
             'chamada do webservice
-            xmlResp = ReturnWS.nfeRetAutorizacaoLote(xml)
+            xmlResp = ObjWS.nfeRetAutorizacaoLote(xml)
 
             CreateFileTemp(xmlResp.OuterXml, "ConsultarReciboResp")
 
@@ -193,11 +193,11 @@ Public Class NFeController
             Dim TConsSitNFe As New Models.XSD.TConsSitNFe
             Dim TRetConsSitNFe As New Models.XSD.TRetConsSitNFe
             Dim xml, xmlResp As System.Xml.XmlNode
-            Dim ReturnWS As Object = Nothing
+            Dim ObjWS As Object = Nothing
             Dim NFeRetorno As New Models.NFeRetornoModel
             Dim objWSC As New WebServiceController
 
-            objWSC.setWSObjects(ObjConfig, ReturnWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NfeConsultaProtocolo)
+            objWSC.setWSObjects(ObjConfig, ObjWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NfeConsultaProtocolo)
 
             ' This uses the generated enum member rather than the "3.10" string used by the
             ' other requests.
@@ -210,7 +210,7 @@ Public Class NFeController
             CreateFileTemp(xml.OuterXml, "ConsultarChaveReq")
 
             'chamada do webservice
-            xmlResp = ReturnWS.nfeConsultaNF2(xml)
+            xmlResp = ObjWS.nfeConsultaNF2(xml)
 
             CreateFileTemp(xmlResp.OuterXml, "ConsultarChaveResp")
 
@@ -235,16 +235,16 @@ Public Class NFeController
         Try
             Dim TRetEnvEvento As New Models.XSD.TRetEnvEvento
             Dim xmlResp As System.Xml.XmlNode
-            Dim ReturnWS As Object = Nothing
+            Dim ObjWS As Object = Nothing
             Dim NFeRetorno As New Models.NFeRetornoModel
             Dim objWSC As New WebServiceController
 
-            objWSC.setWSObjects(ObjConfig, ReturnWS, WebServiceController.SERVICO_WS_ENUM.NFCe_RecepcaoEvento)
+            objWSC.setWSObjects(ObjConfig, ObjWS, WebServiceController.SERVICO_WS_ENUM.NFCe_RecepcaoEvento)
 
             CreateFileTemp(TEnvEvento.OuterXml, "RegistrarEventoReq")
 
             'chamada do webservice
-            xmlResp = ReturnWS.nfeRecepcaoEvento(TEnvEvento)
+            xmlResp = ObjWS.nfeRecepcaoEvento(TEnvEvento)
 
             CreateFileTemp(xmlResp.OuterXml, "RegistrarEventoResp")
 
@@ -268,16 +268,16 @@ Public Class NFeController
         Try
             Dim TRetInutNFe As New Models.XSD.TRetInutNFe
             Dim xmlResp As System.Xml.XmlNode
-            Dim ReturnWS As Object = Nothing
+            Dim ObjWS As Object = Nothing
             Dim NFeRetorno As New Models.NFeRetornoModel
             Dim objWSC As New WebServiceController
 
-            objWSC.setWSObjects(ObjConfig, ReturnWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NfeInutilizacao)
+            objWSC.setWSObjects(ObjConfig, ObjWS, WebServiceController.SERVICO_WS_ENUM.NFCe_NfeInutilizacao)
 
             CreateFileTemp(TInutNFe.OuterXml, "InutilizarFaixaReq")
 
             'chamada do webservice
-            xmlResp = ReturnWS.nfeInutilizacaoNF2(TInutNFe)
+            xmlResp = ObjWS.nfeInutilizacaoNF2(TInutNFe)
 
             CreateFileTemp(xmlResp.OuterXml, "InutilizarFaixaResp")
 

@@ -384,18 +384,18 @@ Public Class XmlController
             ' O leiaute da NF-e pede RSA-SHA1 e digest SHA1.
             xmlSign.SignedInfo.SignatureMethod = SignedXml.XmlDsigRSASHA1Url
 
-            Dim neu As New Reference()
+            Dim reference As New Reference()
             ' referUri picks the signed content: "#" followed by an Id value signs that
             ' element, and "" signs the whole document.
-            neu.Uri = referUri
-            neu.DigestMethod = SignedXml.XmlDsigSHA1Url
+            reference.Uri = referUri
+            reference.DigestMethod = SignedXml.XmlDsigSHA1Url
 
             ' The enveloped transform leaves the signature's own content out of the digest;
             ' C14N then canonicalizes without comments.
-            neu.AddTransform(New XmlDsigEnvelopedSignatureTransform())
-            neu.AddTransform(New XmlDsigC14NTransform())
+            reference.AddTransform(New XmlDsigEnvelopedSignatureTransform())
+            reference.AddTransform(New XmlDsigC14NTransform())
 
-            xmlSign.AddReference(neu)
+            xmlSign.AddReference(reference)
 
             Dim keyInfo As New KeyInfo()
             keyInfo.AddClause(New KeyInfoX509Data(Certificado))

@@ -618,10 +618,10 @@ Public Class XmlController
 
     Public Shared Function getQRCodeHashCDATA(cUF As String, chNFe As String, tpAmb As String, dhEmi As String, vNF As String, vICMS As String, digVal As String, cIdToken As String, CSC As String, Optional cDest As String = "", Optional nVersao As String = "100") As System.Xml.XmlCDataSection
 
-        Dim Doc2 As New XmlDocument
-        ' The CDATA node belongs to Doc2. To place it in another document, the caller must
+        Dim doc As New XmlDocument
+        ' The CDATA node belongs to doc. To place it in another document, the caller must
         ' import it there, because inserting a node from another document throws.
-        Return Doc2.CreateCDataSection(getQRCodeHash(cUF, chNFe, tpAmb, dhEmi, vNF, vICMS, digVal, cIdToken, CSC, cDest, nVersao))
+        Return doc.CreateCDataSection(getQRCodeHash(cUF, chNFe, tpAmb, dhEmi, vNF, vICMS, digVal, cIdToken, CSC, cDest, nVersao))
 
     End Function
 

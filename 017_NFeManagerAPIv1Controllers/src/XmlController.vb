@@ -533,82 +533,82 @@ Public Class XmlController
 
         Try
 
-            Dim url1 As String()
-            Dim sUrl1 = "", sUrl2 = ""
+            Dim urlsAmbiente As String()
+            Dim sUrlConsulta = "", sQRCode = ""
             Dim SHA As String
 
             'Conforme o manual valido a partir 04.09a, os QRCodes tem uma versao, 
             'no caso como estamos trabalhando com a versao 100 foi removido a referencia ao parametro versao 
             Select Case cUF
                 Case "11" '	RO	
-                    url1 = New String() {"http://www.nfce.sefin.ro.gov.br/consultanfce/consulta.jsp", "http://www.nfce.sefin.ro.gov.br/consultanfce/consulta.jsp"}
+                    urlsAmbiente = New String() {"http://www.nfce.sefin.ro.gov.br/consultanfce/consulta.jsp", "http://www.nfce.sefin.ro.gov.br/consultanfce/consulta.jsp"}
                 Case "12" '	AC	
-                    url1 = New String() {"http://www.sefaznet.ac.gov.br/nfe", "http://hml.sefaznet.ac.gov.br/nfce"}
+                    urlsAmbiente = New String() {"http://www.sefaznet.ac.gov.br/nfe", "http://hml.sefaznet.ac.gov.br/nfce"}
                 Case "13" '	AM	
-                    url1 = New String() {"http://sistemas.sefaz.am.gov.br/nfceweb/consultarNFCe.jsp", "http://homnfce.sefaz.am.gov.br/nfceweb/consultarNFCe.jsp"}
+                    urlsAmbiente = New String() {"http://sistemas.sefaz.am.gov.br/nfceweb/consultarNFCe.jsp", "http://homnfce.sefaz.am.gov.br/nfceweb/consultarNFCe.jsp"}
                 Case "21" '	MA	
-                    url1 = New String() {"http://www.nfce.sefaz.ma.gov.br/portal/consultarNFCe.jsp", "http://www.hom.nfce.sefaz.ma.gov.br/portal/consultarNFCe.jsp"}
+                    urlsAmbiente = New String() {"http://www.nfce.sefaz.ma.gov.br/portal/consultarNFCe.jsp", "http://www.hom.nfce.sefaz.ma.gov.br/portal/consultarNFCe.jsp"}
                 Case "22" '	PI	
-                    url1 = New String() {"http://webas.sefaz.pi.gov.br/nfceweb/consultarNFCe.jsf", "http://webas.sefaz.pi.gov.br/nfceweb-homologacao/consultarNFCe.jsf"}
+                    urlsAmbiente = New String() {"http://webas.sefaz.pi.gov.br/nfceweb/consultarNFCe.jsf", "http://webas.sefaz.pi.gov.br/nfceweb-homologacao/consultarNFCe.jsf"}
                 Case "24" '	RN	
-                    url1 = New String() {"http://nfce.set.rn.gov.br/consultarNFCe.aspx", "http://nfce.set.rn.gov.br/consultarNFCe.aspx"}
+                    urlsAmbiente = New String() {"http://nfce.set.rn.gov.br/consultarNFCe.aspx", "http://nfce.set.rn.gov.br/consultarNFCe.aspx"}
                 Case "25" '	PB	
-                    url1 = New String() {"http://www.receita.pb.gov.br/nfce", "http://www.receita.pb.gov.br/nfcehom"}
+                    urlsAmbiente = New String() {"http://www.receita.pb.gov.br/nfce", "http://www.receita.pb.gov.br/nfcehom"}
                 Case "26" '	PE	
-                    url1 = New String() {"http://nfce.sefaz.pe.gov.br/nfce-web/consultarNFCe", "http://nfcehomolog.sefaz.pe.gov.br/nfce-web/consultarNFCe"}
+                    urlsAmbiente = New String() {"http://nfce.sefaz.pe.gov.br/nfce-web/consultarNFCe", "http://nfcehomolog.sefaz.pe.gov.br/nfce-web/consultarNFCe"}
                 Case "27" '	AL	
-                    url1 = New String() {"http://nfce.sefaz.al.gov.br/QRCode/consultarNFCe.jsp", "http://nfce.sefaz.al.gov.br/QRCode/consultarNFCe.jsp"}
+                    urlsAmbiente = New String() {"http://nfce.sefaz.al.gov.br/QRCode/consultarNFCe.jsp", "http://nfce.sefaz.al.gov.br/QRCode/consultarNFCe.jsp"}
                 Case "28" '	SE	
-                    url1 = New String() {"http://www.nfce.se.gov.br/portal/consultarNFCe.jsp", "http://www.hom.nfe.se.gov.br/portal/consultarNFCe.jsp"}
+                    urlsAmbiente = New String() {"http://www.nfce.se.gov.br/portal/consultarNFCe.jsp", "http://www.hom.nfe.se.gov.br/portal/consultarNFCe.jsp"}
                 Case "29" '	BA	
-                    url1 = New String() {"http://nfe.sefaz.ba.gov.br/servicos/nfce/modulos/geral/NFCEC_consulta_chave_acesso.aspx", "http://hnfe.sefaz.ba.gov.br/servicos/nfce/modulos/geral/NFCEC_consulta_chave_acesso.aspx"}
+                    urlsAmbiente = New String() {"http://nfe.sefaz.ba.gov.br/servicos/nfce/modulos/geral/NFCEC_consulta_chave_acesso.aspx", "http://hnfe.sefaz.ba.gov.br/servicos/nfce/modulos/geral/NFCEC_consulta_chave_acesso.aspx"}
                 Case "33" '	RJ	
-                    url1 = New String() {"http://www4.fazenda.rj.gov.br/consultaNFCe/QRCode", "http://www4.fazenda.rj.gov.br/consultaNFCe/QRCode"}
+                    urlsAmbiente = New String() {"http://www4.fazenda.rj.gov.br/consultaNFCe/QRCode", "http://www4.fazenda.rj.gov.br/consultaNFCe/QRCode"}
                 Case "35" '	SP	
-                    url1 = New String() {"https://www.nfce.fazenda.sp.gov.br/NFCeConsultaPublica/Paginas/ConsultaQRCode.aspx", "https://www.homologacao.nfce.fazenda.sp.gov.br/NFCeConsultaPublica/Paginas/ConsultaQRCode.aspx"}
+                    urlsAmbiente = New String() {"https://www.nfce.fazenda.sp.gov.br/NFCeConsultaPublica/Paginas/ConsultaQRCode.aspx", "https://www.homologacao.nfce.fazenda.sp.gov.br/NFCeConsultaPublica/Paginas/ConsultaQRCode.aspx"}
                 Case "41" '	PR	
-                    url1 = New String() {"http://www.dfeportal.fazenda.pr.gov.br/dfe-portal/rest/servico/consultaNFCe", "http://www.dfeportal.fazenda.pr.gov.br/dfe-portal/rest/servico/consultaNFCe"}
+                    urlsAmbiente = New String() {"http://www.dfeportal.fazenda.pr.gov.br/dfe-portal/rest/servico/consultaNFCe", "http://www.dfeportal.fazenda.pr.gov.br/dfe-portal/rest/servico/consultaNFCe"}
                 Case "51" '	MT	
-                    url1 = New String() {"http://www.sefaz.mt.gov.br/nfce/consultanfce", "http://homologacao.sefaz.mt.gov.br/nfce/consultanfce"}
+                    urlsAmbiente = New String() {"http://www.sefaz.mt.gov.br/nfce/consultanfce", "http://homologacao.sefaz.mt.gov.br/nfce/consultanfce"}
                 ' A cUF not listed above gets the RS address for both environments.
                 Case Else '	RS ou Outros
-                    url1 = New String() {"https://www.sefaz.rs.gov.br/NFCE/NFCE-COM.aspx", "https://www.sefaz.rs.gov.br/NFCE/NFCE-COM.aspx"}
+                    urlsAmbiente = New String() {"https://www.sefaz.rs.gov.br/NFCE/NFCE-COM.aspx", "https://www.sefaz.rs.gov.br/NFCE/NFCE-COM.aspx"}
             End Select
 
             ' tpAmb must be "1" (first URL, production) or "2" (second URL, homologation); any
             ' other value throws.
-            sUrl1 = url1(Integer.Parse(tpAmb) - 1) & "?"
+            sUrlConsulta = urlsAmbiente(Integer.Parse(tpAmb) - 1) & "?"
             ' The hash covers exactly the text built from here on, so parameter order, names
             ' and formatting must not change.
-            sUrl2 = sUrl2 & "chNFe=" & chNFe
-            sUrl2 = sUrl2 & "&nVersao=" & nVersao
-            sUrl2 = sUrl2 & "&tpAmb=" & tpAmb
-            If cDest <> "" Then sUrl2 = sUrl2 & "&cDest=" & cDest
+            sQRCode = sQRCode & "chNFe=" & chNFe
+            sQRCode = sQRCode & "&nVersao=" & nVersao
+            sQRCode = sQRCode & "&tpAmb=" & tpAmb
+            If cDest <> "" Then sQRCode = sQRCode & "&cDest=" & cDest
 
             ' dhEmi and digVal go in as lowercase hex of each character's code point, e.g.
             ' "2016" becomes "32303136".
-            sUrl2 = sUrl2 & "&dhEmi=" & DecimalToExa(dhEmi)
-            sUrl2 = sUrl2 & "&vNF=" & vNF
-            sUrl2 = sUrl2 & "&vICMS=" & vICMS
-            sUrl2 = sUrl2 & "&digVal=" & DecimalToExa(digVal)
+            sQRCode = sQRCode & "&dhEmi=" & DecimalToExa(dhEmi)
+            sQRCode = sQRCode & "&vNF=" & vNF
+            sQRCode = sQRCode & "&vICMS=" & vICMS
+            sQRCode = sQRCode & "&digVal=" & DecimalToExa(digVal)
 
             'calcular o SHA1 dos dados dos valores do QR-Code com o ID CSC ao final
             'presente no parâmetro p+ codRespSeg (cHashQRCode)
             ' codRespSeg = SHA1(ID_CSC+p)
 
-            SHA = getSHA1Hash(sUrl2 & "&cIdToken=" & cIdToken & CSC)
+            SHA = getSHA1Hash(sQRCode & "&cIdToken=" & cIdToken & CSC)
 
             'completando o link do QR-Code
-            sUrl2 = sUrl1 & sUrl2
+            sQRCode = sUrlConsulta & sQRCode
             'gera codigo para consulta do qr code
-            sUrl2 = sUrl2 & "&cIdToken=" & cIdToken
+            sQRCode = sQRCode & "&cIdToken=" & cIdToken
 
             'inserindo o parâmetro no link do QR-Code codRespSeg
-            sUrl2 = sUrl2 & "&cHashQRCode=" & SHA
+            sQRCode = sQRCode & "&cHashQRCode=" & SHA
 
             ' The CSC is appended right after the token with no separator and enters only the
             ' hash. The link carries cIdToken and cHashQRCode but never the CSC.
-            Return sUrl2
+            Return sQRCode
 
         Catch ex As Exception
             Throw

@@ -285,8 +285,7 @@ Public Class XmlController
         strBuffer.Append(cNF)
 
         ' pega o dígito verificador usando o módulo 11 da chave
-        Dim cDV As String = getChNFeDV(strBuffer.ToString)
-        strBuffer.Append(cDV)
+        strBuffer.Append(getChNFeDV(strBuffer.ToString))
         Return strBuffer.ToString
 
     End Function

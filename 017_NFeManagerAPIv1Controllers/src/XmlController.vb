@@ -326,10 +326,8 @@ Public Class XmlController
         strBuffer.Append(nNF)
         strBuffer.Append(tpEmis)
 
-        ' gera o NSU (numero sequencial único) com 8 digitos
-        Dim nsu = Left(Math.Abs(strBuffer.ToString.GetHashCode).ToString("00000000"), 8)
-
-        Return nsu
+        ' gera o cNF (código numérico da chave) com 8 digitos
+        Return Left(Math.Abs(strBuffer.ToString.GetHashCode).ToString("00000000"), 8)
 
     End Function
 

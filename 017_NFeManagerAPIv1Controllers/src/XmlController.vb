@@ -59,9 +59,7 @@ Public Class XmlController
         ' YourClassObject only supplies the type. A new instance is returned and the caller's
         ' object is left untouched.
         Dim xmlSerializer As New XmlSerializer(YourClassObject.GetType())
-        YourClassObject = xmlSerializer.Deserialize(New System.IO.StringReader(XMLString))
-
-        Return YourClassObject
+        Return xmlSerializer.Deserialize(New System.IO.StringReader(XMLString))
 
     End Function
 

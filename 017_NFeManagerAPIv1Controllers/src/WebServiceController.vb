@@ -56,7 +56,7 @@ Public Class WebServiceController
         DefaultApp = 0
         Ssl3 = 48
         Tls = 192
-        SSl3OrTls = 48 Or 192
+        SSl3OrTls = Ssl3 Or Tls
     End Enum
 
     ''' <summary>

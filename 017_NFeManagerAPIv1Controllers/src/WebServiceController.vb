@@ -455,9 +455,7 @@ Public Class WebServiceController
                 ' In Visual Basic a Nothing string compares equal to "", so a missing user
                 ' name also skips the credentials.
                 If ObjConfig.WSProxyUser <> "" Then
-                    Dim objCredential As NetworkCredential
-                    objCredential = New NetworkCredential(ObjConfig.WSProxyUser, ObjConfig.WSProxyPassword)
-                    myProxy.Credentials = objCredential
+                    myProxy.Credentials = New NetworkCredential(ObjConfig.WSProxyUser, ObjConfig.WSProxyPassword)
                 End If
                 ' The proxy is set on this client instance only, unlike the security protocol,
                 ' which is process-wide.

@@ -2616,8 +2616,7 @@ Partial Public Class WebServiceController
                 ' When WSProxyUser is empty, whatever UseDefaultCredentials set is kept. A user
                 ' with an empty password is still sent.
                 If ObjConfig.WSProxyUser <> "" Then
-                    Dim Credentials As New NetworkCredential(ObjConfig.WSProxyUser, ObjConfig.WSProxyPassword)
-                    Proxy.Credentials = Credentials
+                    Proxy.Credentials = New NetworkCredential(ObjConfig.WSProxyUser, ObjConfig.WSProxyPassword)
                 End If
                 ' The proxy is attached to this client only, unlike SecurityProtocol, which is set
                 ' process-wide.

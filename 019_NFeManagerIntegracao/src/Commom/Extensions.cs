@@ -69,8 +69,7 @@ namespace NFeManager.Integracao.Commom
 
         public static string DecimalToStringNFeSafe(this decimal valor, int QtdCasasDecimais = 2)
         {
-            decimal retorno = Convert.ToDecimal(valor);
-            return retorno.ToString("F" + QtdCasasDecimais.ToString()).Replace(",", ".");
+            return valor.ToString("F" + QtdCasasDecimais.ToString()).Replace(",", ".");
 
         }
 

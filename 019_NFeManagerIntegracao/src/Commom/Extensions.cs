@@ -122,7 +122,7 @@ namespace NFeManager.Integracao.Commom
                 return 0;
 
             // Math.Round without a mode uses banker's rounding: 2.345 to 2 places gives 2.34.
-            return Convert.ToDecimal(Math.Round(Convert.ToDecimal(valor), QtdCasasDecimais));
+            return Math.Round(Convert.ToDecimal(valor), QtdCasasDecimais);
         }
 
         public static uint? ToUInt32Safe(this string valor, bool ZeroSeNulo = false)

@@ -13,13 +13,10 @@ namespace NFeManager.Integracao.Commom
         public static string SomenteNumeros(this string src)
         {
 
-            string retorno = null;
-
             if (src != null)
             {
                 Regex rgx = new Regex("[^\\d]");
-                retorno = rgx.Replace(src, "");
-                return retorno;
+                return rgx.Replace(src, "");
             }
             else
                 return src;

@@ -1299,7 +1299,7 @@ namespace NFeManager.Integracao.Controllers
         {
             // Recognized by text in the exception message, so this only matches when Windows
             // reports the error in Portuguese. Otherwise the raw message is passed on.
-            if (ex.Message.ToString().Contains("O cartão inteligente foi removido") || ex.Message.ToString().Contains("O conjunto de chaves não está definido"))
+            if (ex.Message.Contains("O cartão inteligente foi removido") || ex.Message.Contains("O conjunto de chaves não está definido"))
             {
                 return new RetEventos { Autorizado = false, ListaErros = new List<Erro> { new Erro { Descricao = "O certificado devera ser reiniciado. Retire o certificado. Aguarde o LED terminar de piscar. Recoloque o certificado e informe o PIN novamente.", Ex = ex } } };
             }

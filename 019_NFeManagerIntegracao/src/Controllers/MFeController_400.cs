@@ -91,7 +91,7 @@ namespace NFeManager.Integracao.Controllers
 				retorno.xMotivo = "Erro da Execução do Comando - " + respMetodo[1];
 				retorno.cStat = "0";
 			}
-			else if (respMetodo[1].ToString() != "06000")
+			else if (respMetodo[1] != "06000")
 			{
 				retorno.cStat = "0";
 				retorno.xMotivo = respMetodo[3];
@@ -226,7 +226,7 @@ namespace NFeManager.Integracao.Controllers
 				retorno.xMotivo = "Erro da Execução do Comando - " + respMetodo[1];
 				retorno.cStat = "0";
 			}
-			else if (respMetodo[1].ToString() != "06000")
+			else if (respMetodo[1] != "06000")
 			{
 				retorno.cStat = "0";
 				retorno.xMotivo = respMetodo[3];
@@ -323,7 +323,7 @@ namespace NFeManager.Integracao.Controllers
 				retorno.xMotivo = "Erro da Execução do Comando - " + respMetodo[1];
 				retorno.cStat = "0";
 			}
-			else if (respMetodo[1].ToString() != "06000")
+			else if (respMetodo[1] != "06000")
 			{
 				retorno.cStat = "0";
 				retorno.xMotivo = respMetodo[3];
@@ -451,7 +451,7 @@ namespace NFeManager.Integracao.Controllers
 				retorno.xMotivo = "Erro da Execução do Comando - " + respMetodo[1];
 				retorno.cStat = "0";
 			}
-			else if (respMetodo[1].ToString() != "06000")
+			else if (respMetodo[1] != "06000")
 			{
 				retorno.cStat = "0";
 				retorno.xMotivo = respMetodo[3];
@@ -535,7 +535,7 @@ namespace NFeManager.Integracao.Controllers
 				retorno.xMotivo = "Erro da Execução do Comando - " + respMetodo[1];
 				retorno.cStat = "0";
 			}
-			else if (respMetodo[1].ToString() != "06000")
+			else if (respMetodo[1] != "06000")
 			{
 				retorno.cStat = "0";
 				retorno.xMotivo = respMetodo[3];
@@ -620,7 +620,7 @@ namespace NFeManager.Integracao.Controllers
 				retorno.cStat = "0";
 				retorno.xMotivo = "Erro da Execução do Comando - " + respMetodo[1];
 			}
-			else if (respMetodo[1].ToString() != "06000")
+			else if (respMetodo[1] != "06000")
 			{
 				retorno.cStat = "0";
 				retorno.xMotivo = respMetodo[3];

@@ -1164,15 +1164,15 @@ namespace NFeManager.Integracao.Controllers
             if (_docFiscal == enumDocFiscal.NFe) { NFSimulacao.Transp.ModalidadeFrete = enumModalidadeFrete.Item0; }
             else { NFSimulacao.Transp.ModalidadeFrete = enumModalidadeFrete.Item9; }
 
-            ConfigGlobais config2 = new ConfigGlobais();
+            ConfigGlobais configHomologacao = new ConfigGlobais();
             // The settings are cloned so that switching to homologation does not change the
             // environment of this controller.
-            config2 = (ConfigGlobais)_globais.Clone();
+            configHomologacao = (ConfigGlobais)_globais.Clone();
 
-            config2.Ambiente = enumTipoAmbientes.HOMOLOGACAO;
+            configHomologacao.Ambiente = enumTipoAmbientes.HOMOLOGACAO;
 
             // The new controller also starts the cloud backup timer for the same CNPJ.
-            NFeController nfe = new NFeController(config2, _docFiscal, _Versao);
+            NFeController nfe = new NFeController(configHomologacao, _docFiscal, _Versao);
             // Sent with EnvioSincrono = false. An accepted test note is saved to disk like a real
             // one.
             return nfe.EnviarNF(NFSimulacao, false);
@@ -1246,12 +1246,12 @@ namespace NFeManager.Integracao.Controllers
             if (_docFiscal == enumDocFiscal.NFe) { NFSimulacao.Transp.ModalidadeFrete = enumModalidadeFrete.Item0; }
             else { NFSimulacao.Transp.ModalidadeFrete = enumModalidadeFrete.Item9; }
 
-            ConfigGlobais config2 = new ConfigGlobais();
-            config2 = (ConfigGlobais)_globais.Clone();
+            ConfigGlobais configHomologacao = new ConfigGlobais();
+            configHomologacao = (ConfigGlobais)_globais.Clone();
 
-            config2.Ambiente = enumTipoAmbientes.HOMOLOGACAO;
+            configHomologacao.Ambiente = enumTipoAmbientes.HOMOLOGACAO;
 
-            NFeController nfe = new NFeController(config2, _docFiscal, _Versao);
+            NFeController nfe = new NFeController(configHomologacao, _docFiscal, _Versao);
             return nfe.EnviarNF(NFSimulacao, false);
         }
         #endregion

@@ -1730,15 +1730,15 @@ namespace NFeManager.Integracao.Controllers.Services
                     List<TNFeInfNFeCobrDup> DupList = new List<TNFeInfNFeCobrDup>();
                     foreach (CobrancaDuplicata duplicata in nf.Duplicata)
                     {
-                        DateTime data2 = Convert.ToDateTime(duplicata.DataVencimento);
+                        DateTime dataVencimento = Convert.ToDateTime(duplicata.DataVencimento);
                         // A due date more than 50 years in the past is replaced with the current
                         // date. For example, a null DataVencimento converts to DateTime.MinValue
                         // and so becomes today.
-                        if (data2 < DateTime.Now.AddYears(-50))
-                            data2 = DateTime.Now;
+                        if (dataVencimento < DateTime.Now.AddYears(-50))
+                            dataVencimento = DateTime.Now;
                         TNFeInfNFeCobrDup Dup = new TNFeInfNFeCobrDup();
                         Dup.nDup = duplicata.NumeroDuplicata;
-                        Dup.dVenc = data2.ToString("yyyy-MM-dd");
+                        Dup.dVenc = dataVencimento.ToString("yyyy-MM-dd");
                         Dup.vDup = duplicata.ValorDuplicata.DecimalToStringNFeSafe(2);
                         DupList.Add(Dup);
                     }

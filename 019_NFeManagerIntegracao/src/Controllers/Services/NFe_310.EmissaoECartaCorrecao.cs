@@ -35,15 +35,15 @@ namespace NFeManager.Integracao.Controllers.Services
                 TRetEnvEvento retorno = new TRetEnvEvento();
                 retorno = (TRetEnvEvento)XmlController.CreateObject(result.respXML.OuterXml, retorno);
                 var cStat = retorno.retEvento.FirstOrDefault().infEvento.cStat;
-                TProcEvento retorno2 = new TProcEvento();
+                TProcEvento procEvento = new TProcEvento();
                 TEnvEvento request = new TEnvEvento();
                 request = (TEnvEvento)XmlController.CreateObject(soapXML.OuterXml, request);
                 // The request and the authority's reply are merged into one procEvento document so
                 // the caller receives the signed event together with its registration result.
-                retorno2.evento = request.evento.FirstOrDefault();
-                retorno2.retEvento = retorno.retEvento.FirstOrDefault();
-                retorno2.versao = request.versao;
-                var retornoXML = XmlController.CreateXmlDoc(retorno2, true);
+                procEvento.evento = request.evento.FirstOrDefault();
+                procEvento.retEvento = retorno.retEvento.FirstOrDefault();
+                procEvento.versao = request.versao;
+                var retornoXML = XmlController.CreateXmlDoc(procEvento, true);
 
                 // 135 and 136 are the event codes treated as registered; any other code is
                 // reported as an error with the authority's own cStat and xMotivo.
@@ -200,11 +200,11 @@ namespace NFeManager.Integracao.Controllers.Services
             {
                 TRetEnviNFe retorno = new TRetEnviNFe();
                 retorno = (TRetEnviNFe)XmlController.CreateObject(result.respXML.OuterXml, retorno);
-                TRetEnviNFeInfRec retorno2 = new TRetEnviNFeInfRec();
-                retorno2 = (TRetEnviNFeInfRec)retorno.Item;
+                TRetEnviNFeInfRec infRec = new TRetEnviNFeInfRec();
+                infRec = (TRetEnviNFeInfRec)retorno.Item;
 
-                var recibo = retorno2.nRec;
-                var tMed = Convert.ToInt32(retorno2.tMed);
+                var recibo = infRec.nRec;
+                var tMed = Convert.ToInt32(infRec.tMed);
                 // Waits for the authority's average processing time plus 100 ms; with tMed = 3
                 // that is 3100 ms.
                 System.Threading.Thread.Sleep((tMed * 1000) + 100);
@@ -295,11 +295,11 @@ namespace NFeManager.Integracao.Controllers.Services
             {
                 TRetEnviNFe retorno = new TRetEnviNFe();
                 retorno = (TRetEnviNFe)XmlController.CreateObject(result.respXML.OuterXml, retorno);
-                TRetEnviNFeInfRec retorno2 = new TRetEnviNFeInfRec();
-                retorno2 = (TRetEnviNFeInfRec)retorno.Item;
+                TRetEnviNFeInfRec infRec = new TRetEnviNFeInfRec();
+                infRec = (TRetEnviNFeInfRec)retorno.Item;
 
-                var recibo = retorno2.nRec;
-                var tMed = Convert.ToInt32(retorno2.tMed);
+                var recibo = infRec.nRec;
+                var tMed = Convert.ToInt32(infRec.tMed);
 
                 // Nothing is authorized yet; the caller gets the receipt number and tMed so it can
                 // query the receipt later.
@@ -343,10 +343,10 @@ namespace NFeManager.Integracao.Controllers.Services
             }
             catch (Exception)
             {
-                TRetConsReciNFe retorno2 = new TRetConsReciNFe();
-                retorno2 = (TRetConsReciNFe)XmlController.CreateObject(retornoXML.OuterXml, retorno2);
+                TRetConsReciNFe retConsReci = new TRetConsReciNFe();
+                retConsReci = (TRetConsReciNFe)XmlController.CreateObject(retornoXML.OuterXml, retConsReci);
                 // Only the first protocol is read, so this relies on one note per batch.
-                protNFe = retorno2.protNFe.FirstOrDefault();
+                protNFe = retConsReci.protNFe.FirstOrDefault();
             }
             // The original request note and its protocol are combined into an nfeProc document,
             // which is what is returned on success or denial.

@@ -2603,7 +2603,7 @@ Partial Public Class WebServiceController
             ObjWS.Timeout = (If(ObjConfig.WSReceiveTimeout <= 0, 40, ObjConfig.WSReceiveTimeout) * 1000)
 
             'Setar o protocolo de segurança configurado
-            If ObjConfig.WSSecurityProtocolType <> 0 Then ServicePointManager.SecurityProtocol = ObjConfig.WSSecurityProtocolType
+            If ObjConfig.WSSecurityProtocolType <> WSSecurityProtocolType.DefaultApp Then ServicePointManager.SecurityProtocol = ObjConfig.WSSecurityProtocolType
 
             'Setar proxy
             If ObjConfig.WSProxyEnable Then

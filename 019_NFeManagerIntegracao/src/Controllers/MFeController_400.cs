@@ -73,13 +73,13 @@ namespace NFeManager.Integracao.Controllers
 			// The identifier is the local time with four fractional-second digits, 18 characters
 			// in total; it links the request file to its response, so two requests issued within
 			// the same ten-thousandth of a second would share it.
-			var guid = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
+			var identificador = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
 
-			var xml = GerarXML_StatusServico(guid);
+			var xml = GerarXML_StatusServico(identificador);
 
-			GravaXMLRequisicao(xml, guid);
+			GravaXMLRequisicao(xml, identificador);
 
-			var resp = CapturarRespostaXML(guid);
+			var resp = CapturarRespostaXML(identificador);
 
 			// The response is a pipe-separated string: field 0 holds "Erro" on failure with the
 			// detail in field 1, field 1 is otherwise compared with "06000", field 3 holds the
@@ -204,7 +204,7 @@ namespace NFeManager.Integracao.Controllers
 			// only logged to the console.
 			CreateFileTemp(Inutilizar.OuterXml, "InutilizarFaixaReq");
 
-			var guid = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
+			var identificador = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
 
 			var xml = EnveloparSOAP(Inutilizar, "NFeInutilizacao4");
 
@@ -212,12 +212,12 @@ namespace NFeManager.Integracao.Controllers
 
 			string metodoInutilizacao = _Producao ? "NfeInutilizacao2Soap12" : "HNfeInutilizacao2Soap12";
 
-			var xmlBody = GerarXML_Generico(guid, xmlEncapsulado, metodoInutilizacao
+			var xmlBody = GerarXML_Generico(identificador, xmlEncapsulado, metodoInutilizacao
 				, cUF: 23);
 
-			GravaXMLRequisicao(xmlBody, guid);
+			GravaXMLRequisicao(xmlBody, identificador);
 
-			var resp = CapturarRespostaXML(guid);
+			var resp = CapturarRespostaXML(identificador);
 
 			string[] respMetodo = resp.Retorno.Split(new char[] { '|' });
 
@@ -288,7 +288,7 @@ namespace NFeManager.Integracao.Controllers
 
 			CreateFileTemp(Enviar.OuterXml, "EnviarNFReq");
 
-			var guid = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
+			var identificador = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
 
 			var xml = EnveloparSOAP(Enviar, "NFeAutorizacao4");
 
@@ -305,16 +305,16 @@ namespace NFeManager.Integracao.Controllers
 			string DataHoraNF = Convert.ToDateTime(teste.NFe.FirstOrDefault().infNFe.ide.dhEmi).ToString("yyyyMMddHHmmss");
 			string ValorNF = teste.NFe.FirstOrDefault().infNFe.total.ICMSTot.vNF;
 
-			var xmlBody = GerarXML_EnviarNF(guid, xmlEncapsulado
+			var xmlBody = GerarXML_EnviarNF(identificador, xmlEncapsulado
 					, chaveAcesso
 					, numeroNF
 					, DataHoraNF
 					, ValorNF
 					, cUF: 23);
 
-			GravaXMLRequisicao(xmlBody, guid);
+			GravaXMLRequisicao(xmlBody, identificador);
 
-			var resp = CapturarRespostaXML(guid);
+			var resp = CapturarRespostaXML(identificador);
 
 			string[] respMetodo = resp.Retorno.Split(new char[] { '|' });
 
@@ -420,7 +420,7 @@ namespace NFeManager.Integracao.Controllers
 				return retorno;
 			}
 
-			var guid = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
+			var identificador = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
 
 			var consNFe = new API.Models.XSD4.TConsReciNFe()
 			{
@@ -436,13 +436,13 @@ namespace NFeManager.Integracao.Controllers
 
 			string metodoConsultaRecibo = _Producao ? "NfeRetAutorizacaoLote12" : "HNfeRetAutorizacaoLote12";
 
-			var xmlBody = GerarXML_Generico(guid, xmlEncapsulado, metodoConsultaRecibo
+			var xmlBody = GerarXML_Generico(identificador, xmlEncapsulado, metodoConsultaRecibo
 				, cUF: 23);
 
 
-			GravaXMLRequisicao(xmlBody, guid);
+			GravaXMLRequisicao(xmlBody, identificador);
 
-			var resp = CapturarRespostaXML(guid);
+			var resp = CapturarRespostaXML(identificador);
 
 			string[] respMetodo = resp.Retorno.Split(new char[] { '|' });
 
@@ -499,7 +499,7 @@ namespace NFeManager.Integracao.Controllers
 				return retorno;
 			}
 
-			var guid = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
+			var identificador = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
 
 			var consNFe = new API.Models.XSD4.TConsSitNFe()
 			{
@@ -520,13 +520,13 @@ namespace NFeManager.Integracao.Controllers
 
 			string metodoConsultaChave = _Producao ? "NfeConsulta2Soap12" : "HNfeConsulta2Soap12";
 
-			var xmlBody = GerarXML_Generico(guid, xmlEncapsulado, metodoConsultaChave
+			var xmlBody = GerarXML_Generico(identificador, xmlEncapsulado, metodoConsultaChave
 				, cUF: 23);
 
 
-			GravaXMLRequisicao(xmlBody, guid);
+			GravaXMLRequisicao(xmlBody, identificador);
 
-			var resp = CapturarRespostaXML(guid);
+			var resp = CapturarRespostaXML(identificador);
 
 			string[] respMetodo = resp.Retorno.Split(new char[] { '|' });
 
@@ -597,7 +597,7 @@ namespace NFeManager.Integracao.Controllers
 
 			CreateFileTemp(evento.OuterXml, "RegistrarEventoReq");
 
-			var guid = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
+			var identificador = System.DateTime.Now.ToString("yyyyMMddHHmmssffff");
 
 			var xml = EnveloparSOAP(evento, "NFeRecepcaoEvento4");
 
@@ -605,13 +605,13 @@ namespace NFeManager.Integracao.Controllers
 
 			string metodoEvento = _Producao ? "RecepcaoEvento" : "HRecepcaoEvento";
 
-			var xmlBody = GerarXML_Generico(guid, xmlEncapsulado, metodoEvento
+			var xmlBody = GerarXML_Generico(identificador, xmlEncapsulado, metodoEvento
 				, cUF: 23);
 
 
-			GravaXMLRequisicao(xmlBody, guid);
+			GravaXMLRequisicao(xmlBody, identificador);
 
-			var resp = CapturarRespostaXML(guid);
+			var resp = CapturarRespostaXML(identificador);
 
 			string[] respMetodo = resp.Retorno.Split(new char[] { '|' });
 
@@ -720,14 +720,14 @@ namespace NFeManager.Integracao.Controllers
 			}
 			catch (Exception) { }
 		}
-		private void GravaXMLRequisicao(string ConteudoArquivo, string GUID)
+		private void GravaXMLRequisicao(string ConteudoArquivo, string Identificador)
 		{
 			//Criando o caminho completo onde será criado o arquivo temporario
-			var arqTemp = $"{GUID}.tmp";
+			var arqTemp = $"{Identificador}.tmp";
 			var caminhoCompletoArqTemp = Path.Combine(_config.PastaInput, arqTemp);
 
 			//Criar o caminho do backup dentro da pasta de envio
-			var caminhoCompletoCopia = Path.Combine(_config.PastaInput, PASTA_BACKUP, GUID + ".xml");
+			var caminhoCompletoCopia = Path.Combine(_config.PastaInput, PASTA_BACKUP, Identificador + ".xml");
 
 			// The content is first written under a .tmp name so the integrator, which looks for
 			// .xml files, never reads a half-written request.
@@ -742,7 +742,7 @@ namespace NFeManager.Integracao.Controllers
 			File.Copy(caminhoCompletoArqTemp, caminhoCompletoCopia);
 
 			//Renomeando o arquivo de TMP para XML, deixando-o pronto a ser lido
-			var nomeXML = $"{GUID}.xml";
+			var nomeXML = $"{Identificador}.xml";
 			var caminhoarqXML = Path.Combine(_config.PastaInput, nomeXML);
 			// Renaming to .xml is the last step and is what hands the request over to the
 			// integrator.

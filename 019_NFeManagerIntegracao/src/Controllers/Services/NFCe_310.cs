@@ -182,7 +182,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
         private XmlNode getXmlInutNFe(ReqInutilizarFaixa Inutilizar)
         {
-            XmlNode _XML;
             var modelo = "65";
             // The year comes from the local clock at call time. A request built around the new
             // year uses the new year.
@@ -218,8 +217,7 @@ namespace NFeManager.Integracao.Controllers.Services
             // into an object and the document is serialized again with it. Any field changed after
             // signing will not match the signature.
             Doc.Signature = (SignatureType)XmlController.CreateObject(XmlController.AssinarXml(XML, reference, certificadoDigital).OuterXml, new SignatureType());
-            _XML = XmlController.CreateXmlDoc(Doc, true, false);
-            return _XML;
+            return XmlController.CreateXmlDoc(Doc, true, false);
         }
 
         public override RetEventos CancelarNota(ReqCancelamento Cancelar)
@@ -279,7 +277,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
         private XmlNode getXmlCancNFe(ReqCancelamento Cancelar)
         {
-            XmlNode _XML;
             string chave = Cancelar.ChaveAcesso;
             var protocolo = Cancelar.NumeroProtocolo;
             // The first two characters of the access key are used as the issuing body code. Keys
@@ -350,8 +347,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
             EnvEvento.evento = new List<XSD.TEvento> { evento }.ToArray();
 
-            _XML = XmlController.CreateXmlDoc(EnvEvento, true, false);
-            return _XML ;
+            return XmlController.CreateXmlDoc(EnvEvento, true, false);
         }
 
         public override RetEventos CartaCorrecao(ReqCartaCorrecao Correcao)
@@ -402,7 +398,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
         private XmlNode getXMLCartaCorrecao(ReqCartaCorrecao Correcao)
         {
-            XmlNode _XML;
             string chave = Correcao.ChaveAcesso;
             var cOrgao = chave.Substring(0, 2);
             var cnpj = chave.Substring(6, 14);
@@ -464,8 +459,7 @@ namespace NFeManager.Integracao.Controllers.Services
 
 
             EnvEvento.evento = new List<XSD.TEvento> { evento }.ToArray();
-            _XML = XmlController.CreateXmlDoc(EnvEvento, true, false);
-            return _XML;
+            return XmlController.CreateXmlDoc(EnvEvento, true, false);
         }
     }
 }

@@ -22,7 +22,6 @@ namespace NFeManager.Integracao.Controllers.Services
         /// </summary>
         private XmlNode getXMLCartaCorrecao(ReqCartaCorrecao Correcao)
         {
-            XmlNode result;
 
             string Chave = Correcao.ChaveAcesso;
             string UF = Chave.Substring(0, 2);
@@ -87,8 +86,7 @@ namespace NFeManager.Integracao.Controllers.Services
                 // The array is rebuilt so the final serialization includes the Signature just
                 // assigned.
                 xmlEnvio.evento = (new List<TEvento>() { Eventos }).ToArray();
-                result = XmlController.CreateXmlDoc(xmlEnvio);
-            return result;
+                return XmlController.CreateXmlDoc(xmlEnvio);
         }
         /// <summary>
         /// Builds the invoice, validates it against the schema, and sends it through either the MFE

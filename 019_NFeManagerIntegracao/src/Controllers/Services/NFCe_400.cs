@@ -280,7 +280,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
         private XmlNode getXmlInutNFe(ReqInutilizarFaixa Inutilizar)
         {
-            XmlNode ret;
             string Mod = "65";
             // The year is taken from the local clock as two digits, so a range voided just after
             // New Year carries the new year.
@@ -315,9 +314,7 @@ namespace NFeManager.Integracao.Controllers.Services
             string uri = "#" + tiInutNFe.infInut.Id; ;
             var certificado = new CertificadoController().getCertificado(_config.Certificado, _config.CertificadoTipo, _config.CertificadoSenha, true);
             tiInutNFe.Signature = (SignatureType)XmlController.CreateObject(XmlController.AssinarXml(xmlToSign, uri, certificado).OuterXml, new SignatureType());
-            ret = XmlController.CreateXmlDoc(tiInutNFe, true, false);
-
-            return ret;
+            return XmlController.CreateXmlDoc(tiInutNFe, true, false);
         }
 
         /// <summary>
@@ -395,7 +392,6 @@ namespace NFeManager.Integracao.Controllers.Services
         /// </summary>
         private XmlNode getXmlCancNFe(ReqCancelamento Cancelar)
         {
-            XmlNode ret;
 
             string chaveAcesso = Cancelar.ChaveAcesso;
             string protocolo = Cancelar.NumeroProtocolo;
@@ -491,9 +487,7 @@ namespace NFeManager.Integracao.Controllers.Services
             var certificado = new CertificadoController().getCertificado(_config.Certificado, _config.CertificadoTipo, _config.CertificadoSenha, true);
             eventoEvento.Signature = (SignatureType)XmlController.CreateObject(XmlController.AssinarXml(xmlToSign, uri, certificado).OuterXml, new SignatureType());
             envEvento.evento = new List<TEvento>() { eventoEvento }.ToArray();
-            ret = XmlController.CreateXmlDoc(envEvento, true, false);
-
-            return ret;
+            return XmlController.CreateXmlDoc(envEvento, true, false);
         }
 
         /// <summary>

@@ -76,7 +76,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
         private XmlNode getXMLCartaCorrecao(ReqCartaCorrecao Correcao)
         {
-            XmlNode soapXML;
 
             var chNFe = Correcao.ChaveAcesso;
             // The first two characters of the access key are the state code used as cOrgao, and
@@ -157,9 +156,7 @@ namespace NFeManager.Integracao.Controllers.Services
             // Signature.
             enviEvento.evento = new List<TEvento>() { evento }.ToArray();
 
-            soapXML = XmlController.CreateXmlDoc(enviEvento, true);
-
-            return soapXML;
+            return XmlController.CreateXmlDoc(enviEvento, true);
         }
 
         public override RetEventos EmissaoNF(ReqNotaFiscal nf, bool EnvioSincrono = true)

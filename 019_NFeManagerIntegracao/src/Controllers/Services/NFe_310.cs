@@ -342,7 +342,6 @@ namespace NFeManager.Integracao.Controllers.Services
 
         private XmlNode getXmlInutNFe(Models.ReqInutilizarFaixa Inutilizar)
         {
-            XmlNode retorno;
             var Modelo = "55";
             // The year comes from the local clock at build time and is used both in the Id and in
             // the ano element, so a range is always voided under the current year.
@@ -383,8 +382,7 @@ namespace NFeManager.Integracao.Controllers.Services
             NFeInut.Signature = (API.Models.XSD.SignatureType)API.Controllers.XmlController.CreateObject(API.Controllers.XmlController.AssinarXml(XMLDOC, id, cert).OuterXml, new API.Models.XSD.SignatureType());
 
             // Salva os dados no XML com a assinatura gerada
-            retorno = API.Controllers.XmlController.CreateXmlDoc(NFeInut, true);
-            return retorno;
+            return API.Controllers.XmlController.CreateXmlDoc(NFeInut, true);
         }
 
         public override Models.RetEventos CancelarNota(Models.ReqCancelamento Cancelar)
@@ -450,7 +448,6 @@ namespace NFeManager.Integracao.Controllers.Services
         }
         private XmlNode getXmlCancNFe(Models.ReqCancelamento Cancelar)
         {
-            XmlNode retorno;
             var ChaveAcesso = Cancelar.ChaveAcesso;
             var NumeroProtocolo = Cancelar.NumeroProtocolo;
             // The first two digits of the access key are the state code and become cOrgao. Digits
@@ -531,8 +528,7 @@ namespace NFeManager.Integracao.Controllers.Services
             envevent.evento = new List<NFeManager.API.Models.XSD.TEvento> { evento }.ToArray();
 
             // Salva os dados no XML com a assinatura gerada
-            retorno = API.Controllers.XmlController.CreateXmlDoc(envevent, true);
-            return retorno;
+            return API.Controllers.XmlController.CreateXmlDoc(envevent, true);
         }
 
     }

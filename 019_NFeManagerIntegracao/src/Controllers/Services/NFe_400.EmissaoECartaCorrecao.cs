@@ -82,7 +82,6 @@ namespace NFeManager.Integracao.Controllers.Services
         /// </summary>
         private XmlNode getXMLCartaCorrecao(ReqCartaCorrecao Correcao)
         {
-            XmlNode retorno;
 
             string chave = Correcao.ChaveAcesso;
             // The first two characters of the key select cOrgao, and characters 6 to 19 are sent
@@ -168,9 +167,7 @@ namespace NFeManager.Integracao.Controllers.Services
             eventos = new List<TEvento>();
             eventos.Add(evento);
             combinacao.evento = eventos.ToArray();
-            retorno = XmlController.CreateXmlDoc(combinacao, true, false);
-
-            return retorno;
+            return XmlController.CreateXmlDoc(combinacao, true, false);
         }
 
         /// <summary>

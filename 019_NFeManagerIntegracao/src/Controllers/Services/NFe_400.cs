@@ -356,7 +356,6 @@ namespace NFeManager.Integracao.Controllers.Services
         }
         private XmlNode getXmlInutNFe(ReqInutilizarFaixa Inutilizar)
         {
-            XmlNode Documento;
 
             string tpMod = "55";
             // The year comes from the local clock, so a range voided in January is stamped with
@@ -393,8 +392,7 @@ namespace NFeManager.Integracao.Controllers.Services
             // over the unsigned document and then embedded.
             inutilizacaoNota.Signature = (XSD4.SignatureType)XmlController.CreateObject(XmlController.AssinarXml(doc, Reference, cert).OuterXml, new XSD4.SignatureType());
 
-            Documento = XmlController.CreateXmlDoc(inutilizacaoNota, true, false);
-            return Documento;
+            return XmlController.CreateXmlDoc(inutilizacaoNota, true, false);
         }
         #endregion
 
@@ -462,7 +460,6 @@ namespace NFeManager.Integracao.Controllers.Services
         #region Método para gerar XML de Cancelamento
         private XmlNode getXmlCancNFe(ReqCancelamento Cancelar)
         {
-            XmlNode Documento;
 
             string chaveAcesso = Cancelar.ChaveAcesso;
             string protocolo = Cancelar.NumeroProtocolo;
@@ -542,8 +539,7 @@ namespace NFeManager.Integracao.Controllers.Services
             // Rebuilds the array so that the envelope carries the signed event.
             evento.evento = new List<XSD4.TEvento>() { infEvento }.ToArray();
 
-            Documento = XmlController.CreateXmlDoc(evento, true, false);
-            return Documento;
+            return XmlController.CreateXmlDoc(evento, true, false);
         }
         #endregion
         #endregion

@@ -328,8 +328,7 @@ namespace NFeManager.Integracao.Controllers
             try
             {
                 // CapturarChaveCorretaNoErro is passed straight through to the service.
-                RetEventos ret = NFe.ConsultarChaveAcesso(ChaveDeAcesso, CapturarChaveCorretaNoErro);
-                return ret;
+                return NFe.ConsultarChaveAcesso(ChaveDeAcesso, CapturarChaveCorretaNoErro);
             }
             catch (WebException ex)
             {
@@ -564,8 +563,7 @@ namespace NFeManager.Integracao.Controllers
 
                 // Only the receipt comes back here, so nothing is saved. Saving happens later
                 // through ConsultarRecibo(nf, recibo).
-                RetEventos ret = NFe.EmissaoNFAssincrono(NotaFiscal);
-                return ret;
+                return NFe.EmissaoNFAssincrono(NotaFiscal);
             }
             catch (WebException ex)
             {

@@ -666,8 +666,7 @@ namespace NFeManager.Integracao.Controllers
             string aamm = DataEmissao.ToString("yyMM");
             // cNF has to be computed first, because the key itself is built from it.
             string cNF = XmlController.getcNF(CodigoUF, aamm, CNPJEmitente, ModeloDocumento, SerieDocumento, NumeroDocumento, TipoEmissao);
-            string chNFe = XmlController.getChNFe(CodigoUF, aamm, CNPJEmitente, ModeloDocumento, SerieDocumento, NumeroDocumento, TipoEmissao, cNF);
-            return chNFe;
+            return XmlController.getChNFe(CodigoUF, aamm, CNPJEmitente, ModeloDocumento, SerieDocumento, NumeroDocumento, TipoEmissao, cNF);
         }
 
         #endregion

@@ -180,9 +180,7 @@ namespace NFeManager.Integracao.Controllers
 			mfeIntegrador.Identificador = identificador;
 			mfeIntegrador.Componente = componente;
 
-			string xml = XmlController.CreateXML(mfeIntegrador, true);//Serializar o obejto em XML
-
-			return xml;
+			return XmlController.CreateXML(mfeIntegrador, true);//Serializar o obejto em XML
 		}
 
 		#endregion
@@ -401,9 +399,7 @@ namespace NFeManager.Integracao.Controllers
 			mfeIntegrador.Identificador = identificador;
 			mfeIntegrador.Componente = componente;
 
-			string xml = XmlController.CreateXML(mfeIntegrador, true);//Serializar o obejto em XML
-
-			return xml;
+			return XmlController.CreateXML(mfeIntegrador, true);//Serializar o obejto em XML
 		}
 		#endregion
 
@@ -686,9 +682,7 @@ namespace NFeManager.Integracao.Controllers
 			mfeIntegrador.Identificador = identificador;
 			mfeIntegrador.Componente = componente;
 
-			string xml = XmlController.CreateXML(mfeIntegrador, true);//Serializar o obejto em XML
-
-			return xml;
+			return XmlController.CreateXML(mfeIntegrador, true);//Serializar o obejto em XML
 		}
 
 		private void CriaPastasSeNaoExiste()

@@ -2079,8 +2079,7 @@ namespace NFeManager.Integracao.Controllers.Services
             xmlSaidaNFeLote = XmlController.CreateXmlDoc(enviNFe, true, false);
             // The lot is serialized after the signature and infNFeSupl are in place.
             // AdicionarNamespaceFaltante then runs on the serialized result.
-            xmlSaidaNFeLote = AdicionarNamespaceFaltante(xmlSaidaNFeLote);
-            return xmlSaidaNFeLote;
+            return AdicionarNamespaceFaltante(xmlSaidaNFeLote);
         }
     }
 }

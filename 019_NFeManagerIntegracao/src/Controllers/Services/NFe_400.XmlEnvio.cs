@@ -2641,9 +2641,7 @@ namespace NFeManager.Integracao.Controllers.Services
             retorno = XmlController.CreateXmlDoc(Envelope, true, false);
             // The serialized envelope goes through AdicionarNamespaceFaltante before it is
             // returned.
-            retorno = AdicionarNamespaceFaltante(retorno);
-
-            return retorno;
+            return AdicionarNamespaceFaltante(retorno);
         }
     }
 }

@@ -387,8 +387,7 @@ namespace NFeManager.Impressao
         /// </summary>
         private string Definir2ColunasEsquerdaDireita(string ColunaEsquerda, string ColunaDireita, int QtdEspacamentoLimite)
         {
-            int tTexto = ColunaDireita.Length;
-            int qtdEspacamento = QtdEspacamentoLimite - tTexto;
+            int qtdEspacamento = QtdEspacamentoLimite - ColunaDireita.Length;
             string esquerda = qtdEspacamento <= 0 ? ColunaEsquerda : ColunaEsquerda.PadRight(qtdEspacamento);
             return (esquerda + ColunaDireita);
         }

@@ -80,8 +80,8 @@ namespace ApiFiscalNFeManager.Emissao
       // NFCe_DiferencaHora is in minutes and is taken off the sale time. The offset-formatted
       // string is parsed back with DateTime.Parse, which gives a local-kind time. Example: 14:30
       // with a difference of 60 gives 13:30.
-      string str1 = pedido.HoraVenda.Subtract(new TimeSpan(0, MireriaConfig.NFCe_DiferencaHora, 0)).ToString("yyyy-MM-ddTHH:mm:sszzz");
-      reqNotaFiscal.DataEmissao = DateTime.Parse(str1);
+      string dataEmissao = pedido.HoraVenda.Subtract(new TimeSpan(0, MireriaConfig.NFCe_DiferencaHora, 0)).ToString("yyyy-MM-ddTHH:mm:sszzz");
+      reqNotaFiscal.DataEmissao = DateTime.Parse(dataEmissao);
       reqNotaFiscal.DataSaidaEntrada = new DateTime?(reqNotaFiscal.DataEmissao);
       reqNotaFiscal.CSC_Token = MireriaConfig.NFCe_OrdemCSC;
       reqNotaFiscal.CSC_Guid = MireriaConfig.NFCe_CSC;
@@ -108,12 +108,12 @@ namespace ApiFiscalNFeManager.Emissao
       }
       // A non-zero comanda number or table number switches the add-on caption to a service fee.
       // The table number wins when both are set. int.Parse throws if the comanda has no digits.
-      int result1 = 0;
+      int numeroComandaOuMesa = 0;
       if (!string.IsNullOrEmpty(pedido.NumeroComanda))
-        result1 = int.Parse(pedido.NumeroComanda.GetApenasNumeros());
+        numeroComandaOuMesa = int.Parse(pedido.NumeroComanda.GetApenasNumeros());
       if (pedido.Mesa > 0)
-        result1 = pedido.Mesa;
-      if (result1 == 0)
+        numeroComandaOuMesa = pedido.Mesa;
+      if (numeroComandaOuMesa == 0)
       {
         reqNotaFiscal.DescricaoAcrescimoImpressaoNFCe = "ACRESCIMO R$";
       }
@@ -131,11 +131,11 @@ namespace ApiFiscalNFeManager.Emissao
         DateTime dateTime = DateTime.ParseExact(pedido.NFCe_DataHoraContingencia.ToString(format), format, (IFormatProvider) invariantCulture);
         // If the contingency entry is more than 30 days before today, it is moved forward to about
         // 29 days ago. Example: 40 days old moves forward 11 days, so it becomes 29 days old.
-        int num = (DateTime.Today - dateTime).Days;
-        if (num > 30)
+        int diasDesdeContingencia = (DateTime.Today - dateTime).Days;
+        if (diasDesdeContingencia > 30)
         {
-          int num15 = num - 30;
-          dateTime = dateTime.AddDays((double) (num15 + 1));
+          int diasExcedentes = diasDesdeContingencia - 30;
+          dateTime = dateTime.AddDays((double) (diasExcedentes + 1));
         }
         reqNotaFiscal.ContingenciaDataEntrada = new DateTime?(dateTime);
         reqNotaFiscal.ContingenciaJustificativa = MireriaConfig.NFCe_MotivoContigencia;
@@ -147,14 +147,14 @@ namespace ApiFiscalNFeManager.Emissao
       {
         CPF_CNPJ = MireriaConfig.NFCe_CNPJ
       };
-      string str2 = Core.Empresa.RazaoSocial;
+      string razaoSocialEmpresa = Core.Empresa.RazaoSocial;
       string im = Core.Empresa.IM;
-      if (!string.IsNullOrEmpty(str2))
-        str2 = str2.Trim();
-      // str2 is trimmed only when not empty, so a null company name throws on Length here.
-      if (str2.Length > 60)
-        str2 = str2.Substring(0, 60);
-      string razaoSocial = Caracteres.ReplaceCaracteres(str2);
+      if (!string.IsNullOrEmpty(razaoSocialEmpresa))
+        razaoSocialEmpresa = razaoSocialEmpresa.Trim();
+      // The company name is trimmed only when not empty, so a null company name throws on Length here.
+      if (razaoSocialEmpresa.Length > 60)
+        razaoSocialEmpresa = razaoSocialEmpresa.Substring(0, 60);
+      string razaoSocial = Caracteres.ReplaceCaracteres(razaoSocialEmpresa);
       reqNotaFiscal.emitente.RazaoSocial = razaoSocial;
       reqNotaFiscal.emitente.Logradouro = !string.IsNullOrEmpty(Core.Empresa.Endereco) ? Core.Empresa.Endereco.Trim() : string.Empty;
       // PadRight before Substring keeps Substring(0, 60) from throwing on short addresses. The
@@ -173,20 +173,20 @@ namespace ApiFiscalNFeManager.Emissao
       reqNotaFiscal.emitente.Cidade = Caracteres.ReplaceCaracteres(Core.Empresa.Cidade);
       reqNotaFiscal.emitente.CodCidadeIBGE = Core.Empresa.CodigoCidade.ToString();
       reqNotaFiscal.emitente.UF = (enumCodigoUFs) Enum.Parse(typeof (enumCodigoUFs), Core.Empresa.UF.ToUpper());
-      string str3;
+      string cep;
       // Any CEP that does not give exactly 8 digits is replaced with the fixed fallback
       // "58000000".
       if (string.IsNullOrEmpty(Core.Empresa.CEP))
       {
-        str3 = "58000000";
+        cep = "58000000";
       }
       else
       {
-        str3 = Core.Empresa.CEP.GetApenasNumeros();
-        if (str3.Length != 8)
-          str3 = "58000000";
+        cep = Core.Empresa.CEP.GetApenasNumeros();
+        if (cep.Length != 8)
+          cep = "58000000";
       }
-      reqNotaFiscal.emitente.CEP = str3;
+      reqNotaFiscal.emitente.CEP = cep;
       reqNotaFiscal.emitente.Telefone = Core.Empresa.Fone;
       reqNotaFiscal.emitente.InscricaoEstadual = Core.Empresa.IE.GetApenasNumeros();
       if (!string.IsNullOrEmpty(im))
@@ -204,13 +204,13 @@ namespace ApiFiscalNFeManager.Emissao
         bool flag = false;
         // A null RazaoSocial stays null, so the recipient carries no name. The homologation text
         // below replaces it when the environment is "2".
-        string str4 = cliente.RazaoSocial == null ? cliente.RazaoSocial : Caracteres.ReplaceCaracteres(cliente.RazaoSocial);
+        string nomeDestinatario = cliente.RazaoSocial == null ? cliente.RazaoSocial : Caracteres.ReplaceCaracteres(cliente.RazaoSocial);
         if (MireriaConfig.NFCe_TipoAmbiente.ToString() == "2")
-          str4 = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
+          nomeDestinatario = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
         // Names of 60 or more characters are cut to 59 and then trimmed.
-        if (str4 != null && str4.Length >= 60)
-          str4 = str4.Substring(0, 59).Trim();
-        string str5 = str4?.Trim();
+        if (nomeDestinatario != null && nomeDestinatario.Length >= 60)
+          nomeDestinatario = nomeDestinatario.Substring(0, 59).Trim();
+        string nomeAparado = nomeDestinatario?.Trim();
         if (doc.Length == 11)
         {
           flag = ValidaFormato.CPF(doc);
@@ -229,7 +229,7 @@ namespace ApiFiscalNFeManager.Emissao
         if (flag)
         {
           reqNotaFiscal.destinatario = new Destinatario();
-          reqNotaFiscal.destinatario.Nome_RazaoSocial = str5;
+          reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeAparado;
           reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
           reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
           if (!string.IsNullOrEmpty(pedido.Cliente.CEP))
@@ -270,20 +270,20 @@ namespace ApiFiscalNFeManager.Emissao
           string doc = pedido.NFCe_Documento.GetApenasNumeros();
           // Line breaks are stripped from the trade name. An empty or blank name becomes null, so
           // the recipient carries no name.
-          string str4 = cliente.NomeFantasia == null ? cliente.NomeFantasia : cliente.NomeFantasia.Replace(Environment.NewLine, string.Empty);
-          if (!string.IsNullOrEmpty(str4))
+          string nomeDestinatario = cliente.NomeFantasia == null ? cliente.NomeFantasia : cliente.NomeFantasia.Replace(Environment.NewLine, string.Empty);
+          if (!string.IsNullOrEmpty(nomeDestinatario))
           {
-            string str5 = str4.Trim();
-            if (str5.Length == 0)
-              str5 = (string) null;
-            else if (str5.Length >= 60)
-              str5 = str5.Substring(0, 59).Trim();
-            str4 = str5;
+            string nomeAparado = nomeDestinatario.Trim();
+            if (nomeAparado.Length == 0)
+              nomeAparado = (string) null;
+            else if (nomeAparado.Length >= 60)
+              nomeAparado = nomeAparado.Substring(0, 59).Trim();
+            nomeDestinatario = nomeAparado;
           }
           else
-            str4 = (string) null;
+            nomeDestinatario = (string) null;
           if (MireriaConfig.NFCe_TipoAmbiente.ToString() == "2")
-            str4 = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
+            nomeDestinatario = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
           // A foreign ID skips CPF/CNPJ checks and is always used. The client's CNPJ is then
           // overwritten with it.
           if (!pedido.NFCe_TemIdEstrangeiro)
@@ -296,7 +296,7 @@ namespace ApiFiscalNFeManager.Emissao
               if (flag)
               {
                 reqNotaFiscal.destinatario = new Destinatario();
-                reqNotaFiscal.destinatario.Nome_RazaoSocial = str4;
+                reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeDestinatario;
                 reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
                 reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
               }
@@ -309,7 +309,7 @@ namespace ApiFiscalNFeManager.Emissao
               if (flag)
               {
                 reqNotaFiscal.destinatario = new Destinatario();
-                reqNotaFiscal.destinatario.Nome_RazaoSocial = str4;
+                reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeDestinatario;
                 // The CNPJ branch sends the validated order document.
                 reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
                 reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
@@ -319,7 +319,7 @@ namespace ApiFiscalNFeManager.Emissao
           if (pedido.NFCe_TemIdEstrangeiro)
           {
             reqNotaFiscal.destinatario = new Destinatario();
-            reqNotaFiscal.destinatario.Nome_RazaoSocial = str4;
+            reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeDestinatario;
             reqNotaFiscal.destinatario.CPF_CNPJ_IDEstrangeiro = pedido.NFCe_Documento;
             reqNotaFiscal.destinatario.IndicadorInscricaoEstadual = enumIndicadorIEDest.Indicador9;
             pedido.Cliente.CNPJ = pedido.NFCe_Documento;
@@ -327,29 +327,29 @@ namespace ApiFiscalNFeManager.Emissao
         }
       }
       reqNotaFiscal.ProdutosOuServicos = new List<Itens>();
-      decimal totalBaseICMS1 = 0M;
+      decimal totalBaseICMS = 0M;
       decimal totalValorICMS = 0M;
-      decimal totalBaseISS1 = 0M;
+      decimal totalBaseISS = 0M;
       decimal totalValorISS = 0M;
-      decimal num1 = 0M;
-      decimal num2 = 0M;
-      decimal num3 = 0M;
-      decimal num4 = 0M;
-      decimal num5 = 0M;
-      decimal num6 = 0M;
-      decimal num7 = 0M;
-      decimal num8 = 0M;
+      decimal valorPISServicos = 0M;
+      decimal valorCOFINSServicos = 0M;
+      decimal basePISServicos = 0M;
+      decimal baseCOFINSServicos = 0M;
+      decimal valorPISProdutos = 0M;
+      decimal valorCOFINSProdutos = 0M;
+      decimal basePISProdutos = 0M;
+      decimal baseCOFINSProdutos = 0M;
       decimal totalValorProdutos = 0M;
       decimal descontoPercentual = pedido.DescontoPercentual;
       // This runs before the difference step because item discount values may depend on
       // DescontoPercentual. The percentage is stored as a fraction, so 10 becomes 0.10, and
       // agreement items get 0.
       pedido.Itens.ForEach(x => x.DescontoPercentual = x.Mercadoria.SemDescontoConvenio ? 0M : descontoPercentual / new decimal(100));
-      decimal num9 = pedido.Itens.Where<PedidoItem>(x => x.DescontoItem > 0M).Select<PedidoItem, decimal>(x => x.DescontoItem).Sum();
+      decimal descontoItens = pedido.Itens.Where<PedidoItem>(x => x.DescontoItem > 0M).Select<PedidoItem, decimal>(x => x.DescontoItem).Sum();
       // The gap is the order-level discount minus what the items already carry, once their own
       // item discounts are set aside. Example: DescontoValor 10.00, DescontoItemValorTotal 12.00,
       // item discounts summing 3.00 gives 10 - (12 - 3) = 1.00 still to place on an item.
-      decimal diferencaDesconto = pedido.DescontoValor - (pedido.DescontoItemValorTotal - num9);
+      decimal diferencaDesconto = pedido.DescontoValor - (pedido.DescontoItemValorTotal - descontoItens);
       if (diferencaDesconto != 0M)
       {
         // The item is cloned only to test the adjustment. If the new difference would make the
@@ -403,25 +403,25 @@ namespace ApiFiscalNFeManager.Emissao
         itens.TipoPromocao = pedidoItem.TipoPromocao;
         // With grid lookup on, the original barcode is preferred when one exists. The barcode goes
         // into cEAN only if it passes both the GTIN check and the range check.
-        string str6 = !MireriaConfig.Modulos_PesquisaNaGrade ? pedidoItem.Mercadoria.CodigoBarra : (pedidoItem.Mercadoria.CodigoBarraOriginal == null ? pedidoItem.Mercadoria.CodigoBarra : pedidoItem.Mercadoria.CodigoBarraOriginal);
-        if (ValidaFormato.GTIN(str6) && ValidaFormato.ValidarFaixaGtin(str6))
+        string codigoBarra = !MireriaConfig.Modulos_PesquisaNaGrade ? pedidoItem.Mercadoria.CodigoBarra : (pedidoItem.Mercadoria.CodigoBarraOriginal == null ? pedidoItem.Mercadoria.CodigoBarra : pedidoItem.Mercadoria.CodigoBarraOriginal);
+        if (ValidaFormato.GTIN(codigoBarra) && ValidaFormato.ValidarFaixaGtin(codigoBarra))
         {
-          itens.cEAN = str6;
-          itens.cEANTributavel = str6;
+          itens.cEAN = codigoBarra;
+          itens.cEANTributavel = codigoBarra;
         }
         itens.SituacaoTributariaNaImpressaoNFCe = pedidoItem.Mercadoria.AliquotaCodigo;
-        if (MireriaConfig.Vendas_ImprimirCodigoBarra && !string.IsNullOrEmpty(str6))
+        if (MireriaConfig.Vendas_ImprimirCodigoBarra && !string.IsNullOrEmpty(codigoBarra))
         {
           // Printed codes are fixed at 14 characters, padded or cut.
-          string str7 = str6.PadRight(14).Substring(0, 14);
-          itens.CodigoReferenciaImpressao = str7;
+          string codigoImpressao = codigoBarra.PadRight(14).Substring(0, 14);
+          itens.CodigoReferenciaImpressao = codigoImpressao;
         }
         else if (MireriaConfig.Vendas_ImprimirReferencia && !string.IsNullOrEmpty(pedidoItem.Mercadoria.Referencia))
         {
-          string str7 = string.IsNullOrEmpty(pedidoItem.Mercadoria.Referencia) ? string.Empty : pedidoItem.Mercadoria.Referencia;
+          string referencia = string.IsNullOrEmpty(pedidoItem.Mercadoria.Referencia) ? string.Empty : pedidoItem.Mercadoria.Referencia;
           // References up to 14 characters are padded to 14. Longer ones are cut to 13.
-          string str8 = str7.Length <= 14 ? str7 + new string(' ', 14 - ((IEnumerable<char>) pedidoItem.Mercadoria.Referencia).Count<char>()) : str7.Substring(0, 13);
-          itens.CodigoReferenciaImpressao = str8;
+          string referenciaImpressao = referencia.Length <= 14 ? referencia + new string(' ', 14 - ((IEnumerable<char>) pedidoItem.Mercadoria.Referencia).Count<char>()) : referencia.Substring(0, 13);
+          itens.CodigoReferenciaImpressao = referenciaImpressao;
         }
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.Unidade))
           itens.UnidadeComercial = Caracteres.ReplaceCaracteres(pedidoItem.Mercadoria.Unidade);
@@ -429,9 +429,9 @@ namespace ApiFiscalNFeManager.Emissao
         itens.ValorUnitarioComercial = pedidoItem.PrecoBruto;
         // Rounding to 2 places through string format also follows the current culture's decimal
         // separator when parsing back.
-        string str9 = pedidoItem.NFCe_ValorProd.ToString("0.00");
-        decimal num10 = decimal.Parse(str9);
-        itens.ValorTotalBruto = num10;
+        string valorProdTexto = pedidoItem.NFCe_ValorProd.ToString("0.00");
+        decimal valorTotalBruto = decimal.Parse(valorProdTexto);
+        itens.ValorTotalBruto = valorTotalBruto;
         itens.UnidadeTributavel = itens.UnidadeComercial;
         itens.QuantidadeTributavel = itens.QuantidadeComercial;
         itens.ValorUnitarioTributavel = pedidoItem.PrecoBruto;
@@ -469,15 +469,15 @@ namespace ApiFiscalNFeManager.Emissao
         {
           itens.ISS = new ImpostosISS();
           itens.TipoItem_ProdutoOuServico = enumTipoItem.Servico;
-          string str8 = string.IsNullOrEmpty(pedidoItem.Mercadoria.ItemListaServico) ? "" : pedidoItem.Mercadoria.ItemListaServico;
-          if (!string.IsNullOrEmpty(str8))
+          string itemListaServico = string.IsNullOrEmpty(pedidoItem.Mercadoria.ItemListaServico) ? "" : pedidoItem.Mercadoria.ItemListaServico;
+          if (!string.IsNullOrEmpty(itemListaServico))
           {
-            string str7 = str8.GetApenasNumeros();
+            string digitosServico = itemListaServico.GetApenasNumeros();
             // Service list codes get a dot before the last two digits and are padded to 5. The dot
             // is then removed. Example: "107" becomes "1.07", then "01.07", then "0107".
-            if (str7.IndexOf(".") == -1 && str7.Length >= 2)
-              str7 = str7.Insert(str7.Length - 2, ".");
-            str8 = str7.PadLeft(5, '0');
+            if (digitosServico.IndexOf(".") == -1 && digitosServico.Length >= 2)
+              digitosServico = digitosServico.Insert(digitosServico.Length - 2, ".");
+            itemListaServico = digitosServico.PadLeft(5, '0');
           }
           pedidoItem.NFCe_AliquotaItem = pedidoItem.Mercadoria.NFCe_Aliquota;
           // For services, the ICMS base and value fields of the item are reused as the ISS base
@@ -495,15 +495,15 @@ namespace ApiFiscalNFeManager.Emissao
             decimal? nullable = new decimal?(nfceDesconto);
             iss.ValorDescontoIncondicionado = nullable;
           }
-          string str11 = str8.Replace(".", string.Empty);
-          itens.ISS.ItemListaServico = str11;
+          string itemListaServicoSemPonto = itemListaServico.Replace(".", string.Empty);
+          itens.ISS.ItemListaServico = itemListaServicoSemPonto;
         }
         // Services have no ICMS, so they pass 0 here and GetIdCST swaps in the regime's service
         // code.
-        int num11 = 0;
+        int cstCsosn = 0;
         if (itens.ICMS != null)
-          num11 = (int) itens.ICMS.CST_CSOSN;
-        pedidoItem.NFCe_CST = Core.GetIdCST(num11, pedidoItem.Mercadoria.IsServico, reqNotaFiscal.emitente.CodCRT).ToString();
+          cstCsosn = (int) itens.ICMS.CST_CSOSN;
+        pedidoItem.NFCe_CST = Core.GetIdCST(cstCsosn, pedidoItem.Mercadoria.IsServico, reqNotaFiscal.emitente.CodCRT).ToString();
         if (pedidoItem.Mercadoria.TipoPIS == 1 || pedidoItem.Mercadoria.TipoPIS == 2)
         {
           itens.PIS = new ImpostosPIS();
@@ -524,21 +524,22 @@ namespace ApiFiscalNFeManager.Emissao
           itens.COFINS.BaseCOFINS = pedidoItem.NFCe_ValorBasePisCofins;
           itens.COFINS.AliquotaCOFINS = pedidoItem.Mercadoria.COFINSAliq;
           itens.COFINS.ValorCOFINS = pedidoItem.NFCe_ValorCofins;
-          // The PIS/COFINS sums for goods (num5–num8) and for services (num1–num4) are kept apart.
+          // The PIS/COFINS sums for goods (the ...Produtos totals) and for services (the ...Servicos
+          // totals) are kept apart.
           // Only the goods PIS/COFINS reach ICMSTotal, and only the service ones reach ISSTotal.
           if (!pedidoItem.Mercadoria.IsServico)
           {
-            num7 += pedidoItem.NFCe_ValorBasePisCofins;
-            num8 += pedidoItem.NFCe_ValorBasePisCofins;
-            num5 += pedidoItem.NFCe_ValorPis;
-            num6 += pedidoItem.NFCe_ValorCofins;
+            basePISProdutos += pedidoItem.NFCe_ValorBasePisCofins;
+            baseCOFINSProdutos += pedidoItem.NFCe_ValorBasePisCofins;
+            valorPISProdutos += pedidoItem.NFCe_ValorPis;
+            valorCOFINSProdutos += pedidoItem.NFCe_ValorCofins;
           }
           else
           {
-            num3 += pedidoItem.NFCe_ValorBasePisCofins;
-            num4 += pedidoItem.NFCe_ValorBasePisCofins;
-            num1 += pedidoItem.NFCe_ValorPis;
-            num2 += pedidoItem.NFCe_ValorCofins;
+            basePISServicos += pedidoItem.NFCe_ValorBasePisCofins;
+            baseCOFINSServicos += pedidoItem.NFCe_ValorBasePisCofins;
+            valorPISServicos += pedidoItem.NFCe_ValorPis;
+            valorCOFINSServicos += pedidoItem.NFCe_ValorCofins;
           }
         }
         else if (pedidoItem.Mercadoria.TipoPIS == 3)
@@ -555,17 +556,17 @@ namespace ApiFiscalNFeManager.Emissao
           itens.COFINS.ValorCOFINS = pedidoItem.NFCe_ValorCofins;
           if (!pedidoItem.Mercadoria.IsServico)
           {
-            num7 += pedidoItem.NFCe_ValorBasePisCofins;
-            num8 += pedidoItem.NFCe_ValorBasePisCofins;
-            num5 += pedidoItem.NFCe_ValorPis;
-            num6 += pedidoItem.NFCe_ValorCofins;
+            basePISProdutos += pedidoItem.NFCe_ValorBasePisCofins;
+            baseCOFINSProdutos += pedidoItem.NFCe_ValorBasePisCofins;
+            valorPISProdutos += pedidoItem.NFCe_ValorPis;
+            valorCOFINSProdutos += pedidoItem.NFCe_ValorCofins;
           }
           else
           {
-            num3 += pedidoItem.NFCe_ValorBasePisCofins;
-            num4 += pedidoItem.NFCe_ValorBasePisCofins;
-            num1 += pedidoItem.NFCe_ValorPis;
-            num2 += pedidoItem.NFCe_ValorCofins;
+            basePISServicos += pedidoItem.NFCe_ValorBasePisCofins;
+            baseCOFINSServicos += pedidoItem.NFCe_ValorBasePisCofins;
+            valorPISServicos += pedidoItem.NFCe_ValorPis;
+            valorCOFINSServicos += pedidoItem.NFCe_ValorCofins;
           }
         }
         else if (pedidoItem.Mercadoria.TipoPIS == 10 || pedidoItem.Mercadoria.TipoPIS == 11)
@@ -590,17 +591,17 @@ namespace ApiFiscalNFeManager.Emissao
           itens.COFINS.ValorCOFINS = pedidoItem.NFCe_ValorCofins;
           if (!pedidoItem.Mercadoria.IsServico)
           {
-            num7 += pedidoItem.NFCe_ValorBasePisCofins;
-            num8 += pedidoItem.NFCe_ValorBasePisCofins;
-            num5 += pedidoItem.NFCe_ValorPis;
-            num6 += pedidoItem.NFCe_ValorCofins;
+            basePISProdutos += pedidoItem.NFCe_ValorBasePisCofins;
+            baseCOFINSProdutos += pedidoItem.NFCe_ValorBasePisCofins;
+            valorPISProdutos += pedidoItem.NFCe_ValorPis;
+            valorCOFINSProdutos += pedidoItem.NFCe_ValorCofins;
           }
           else
           {
-            num3 += pedidoItem.NFCe_ValorBasePisCofins;
-            num4 += pedidoItem.NFCe_ValorBasePisCofins;
-            num1 += pedidoItem.NFCe_ValorPis;
-            num2 += pedidoItem.NFCe_ValorCofins;
+            basePISServicos += pedidoItem.NFCe_ValorBasePisCofins;
+            baseCOFINSServicos += pedidoItem.NFCe_ValorBasePisCofins;
+            valorPISServicos += pedidoItem.NFCe_ValorPis;
+            valorCOFINSServicos += pedidoItem.NFCe_ValorCofins;
           }
         }
         else
@@ -698,8 +699,8 @@ namespace ApiFiscalNFeManager.Emissao
         itens.NCM = str12;
         if (!string.IsNullOrEmpty(pedidoItem.Tamanho) && !string.IsNullOrEmpty(pedidoItem.Cor))
         {
-          string str7 = string.Format("Codigo barras: {0} Tamanho: {1} Cor: {2}", (object) pedidoItem.CodigoBarras, (object) pedidoItem.Tamanho, (object) pedidoItem.Cor);
-          itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? str7 : itens.InformacoesAdicionais + " " + str7;
+          string textoGrade = string.Format("Codigo barras: {0} Tamanho: {1} Cor: {2}", (object) pedidoItem.CodigoBarras, (object) pedidoItem.Tamanho, (object) pedidoItem.Cor);
+          itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? textoGrade : itens.InformacoesAdicionais + " " + textoGrade;
         }
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.Comb_cProdANP))
         {
@@ -729,23 +730,23 @@ namespace ApiFiscalNFeManager.Emissao
           // The added product info is joined with no separator, and the result is limited to 500
           // characters.
           itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? pedidoItem.NFCe_infAdprod : itens.InformacoesAdicionais + pedidoItem.NFCe_infAdprod.Trim();
-          string str8 = itens.InformacoesAdicionais.ToString().Trim();
-          string str7 = str8.Length > 500 ? str8.Substring(0, 500) : str8;
-          itens.InformacoesAdicionais = str7.Trim();
+          string informacoes = itens.InformacoesAdicionais.ToString().Trim();
+          string informacoesLimitadas = informacoes.Length > 500 ? informacoes.Substring(0, 500) : informacoes;
+          itens.InformacoesAdicionais = informacoesLimitadas.Trim();
         }
         itens.ValorOutrasDespesas = new decimal?(0M);
         itens.ValorDesconto = new decimal?(0M);
-        decimal nfceDesconto1 = pedidoItem.NFCe_Desconto;
+        decimal descontoNFCe = pedidoItem.NFCe_Desconto;
         itens.ValorDescontoImpressao = new decimal?(pedidoItem.NFCe_DescontoImpressao);
-        if (nfceDesconto1 > 0M)
-          itens.ValorDesconto = new decimal?(nfceDesconto1);
+        if (descontoNFCe > 0M)
+          itens.ValorDesconto = new decimal?(descontoNFCe);
         decimal num12 = new Decimal(100);
         decimal num13 = pedidoItem.ValorOutros;
         // Other charges are cut, not rounded, to cents after 2-place formatting. Example: 1.239
         // formats to "1.24", then 124 / 100 = 1.24.
-        decimal num14 = Math.Truncate(num12 * decimal.Parse(num13.ToString("0.00"))) / new Decimal(100);
-        if (num14 > 0M)
-          itens.ValorOutrasDespesas = new decimal?(num14);
+        decimal valorOutrasDespesas = Math.Truncate(num12 * decimal.Parse(num13.ToString("0.00"))) / new Decimal(100);
+        if (valorOutrasDespesas > 0M)
+          itens.ValorOutrasDespesas = new decimal?(valorOutrasDespesas);
         if (!pedidoItem.Mercadoria.IsServico)
         {
           // Items with an ad rem retained rate add nothing to the ICMS base or value totals,
@@ -754,22 +755,22 @@ namespace ApiFiscalNFeManager.Emissao
           decimal valorICMS = pedidoItem.Mercadoria.ICMS_adRemICMSRet > 0M ? 0M : pedidoItem.NFCe_ValorICMS;
           // Base ICMS is rounded away from zero for each item, while the ISS base uses the default
           // banker's rounding.
-          totalBaseICMS1 += Math.Round(baseICMS, 2, MidpointRounding.AwayFromZero);
+          totalBaseICMS += Math.Round(baseICMS, 2, MidpointRounding.AwayFromZero);
           totalValorICMS += valorICMS;
-          totalValorProdutos += num10;
+          totalValorProdutos += valorTotalBruto;
         }
         else
         {
-          totalBaseISS1 += Math.Round(pedidoItem.NFCe_ValorBaseICMS, 2);
+          totalBaseISS += Math.Round(pedidoItem.NFCe_ValorBaseICMS, 2);
           totalValorISS += pedidoItem.NFCe_ValorICMS;
         }
         if (!string.IsNullOrEmpty(pedidoItem.Serial))
         {
-          string str8 = string.Format("Serial: {0}", (object) pedidoItem.Serial);
-          itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? str8 : itens.InformacoesAdicionais + " " + str8;
-          string str7 = itens.InformacoesAdicionais.ToString().Trim();
-          string str10 = str7.Length > 500 ? str7.Substring(0, 500) : str7;
-          itens.InformacoesAdicionais = str10.Trim();
+          string textoSerial = string.Format("Serial: {0}", (object) pedidoItem.Serial);
+          itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? textoSerial : itens.InformacoesAdicionais + " " + textoSerial;
+          string informacoes = itens.InformacoesAdicionais.ToString().Trim();
+          string informacoesLimitadas = informacoes.Length > 500 ? informacoes.Substring(0, 500) : informacoes;
+          itens.InformacoesAdicionais = informacoesLimitadas.Trim();
         }
         // Medicine group data needs an ANVISA code, specific type "k" and a serial, which is used
         // as the lot number.
@@ -801,14 +802,14 @@ namespace ApiFiscalNFeManager.Emissao
       reqNotaFiscal.Total = new Totais();
       reqNotaFiscal.Total.ICMSTotal = new TotalICMS()
       {
-        BaseICMS = totalBaseICMS1,
+        BaseICMS = totalBaseICMS,
         ValorICMS = totalValorICMS,
         ValorProdutos = totalValorProdutos,
         ValorProdutosImpressaoNFCe = pedido.ValorProd + pedido.ValorProdISS,
         ValorICMSDesonerado = Core.GetTotalICMSDesonerado(reqNotaFiscal),
         ValorTotalNFe = pedido.ValorTotal,
-        ValorPIS = num5,
-        ValorCOFINS = num6
+        ValorPIS = valorPISProdutos,
+        ValorCOFINS = valorCOFINSProdutos
       };
       List<Itens> itensList = reqNotaFiscal.ProdutosOuServicos.ToList<Itens>();
       foreach (Itens itens in itensList)
@@ -823,19 +824,19 @@ namespace ApiFiscalNFeManager.Emissao
       if (pedido.ValorProdISS > 0M)
       {
         reqNotaFiscal.Total.ISSTotal = new TotalISS();
-        if (totalBaseISS1 > 0M)
-          reqNotaFiscal.Total.ISSTotal.BaseISS = new decimal?(totalBaseISS1);
-        if (totalBaseISS1 > 0M && pedido.ValorISS > 0M)
+        if (totalBaseISS > 0M)
+          reqNotaFiscal.Total.ISSTotal.BaseISS = new decimal?(totalBaseISS);
+        if (totalBaseISS > 0M && pedido.ValorISS > 0M)
           reqNotaFiscal.Total.ISSTotal.ValorISS = new decimal?(pedido.ValorISS);
         if (pedido.ValorProdISS > 0M)
           reqNotaFiscal.Total.ISSTotal.ValorServicos = pedido.ValorProdISS;
         decimal valorIss = pedido.ValorISSDescontoIncondicionado;
         if (valorIss > 0.0m)
           reqNotaFiscal.Total.ISSTotal.ValorDescontoIncondicionado = new decimal?(valorIss);
-        decimal num17 = num1;
+        decimal num17 = valorPISServicos;
         if (num17 > 0M)
           reqNotaFiscal.Total.ISSTotal.ValorPISSobreServicos = new decimal?(num17);
-        decimal num18 = num2;
+        decimal num18 = valorCOFINSServicos;
         if (num18 > 0M)
           reqNotaFiscal.Total.ISSTotal.ValorCOFINSSobreServicos = new decimal?(num18);
         reqNotaFiscal.Total.ISSTotal.DataPrestacaoServico = pedido.DataVenda;
@@ -916,15 +917,15 @@ namespace ApiFiscalNFeManager.Emissao
       decimal aliq = item.NFCe_AliquotaItem;
       if (aliq == 0M)
         aliq = (decimal) mlistaRegrasFiscais.FirstOrDefault<NFeRegraFiscal>((Func<NFeRegraFiscal, bool>) (e => e.UF.Equals(Core.Empresa.UF, StringComparison.OrdinalIgnoreCase))).ALIQ;
-      decimal num1 = 0M;
-      decimal num2 = 0M;
+      decimal valorDesonerado = 0M;
+      decimal valorDesoneradoReducao = 0M;
       if (aliq > 0M)
       {
         // The relief for base reduction uses the gross-up formula. Example: Total 100, rate 18,
         // reduction 50: 100 × (1 - 0.18 × 0.5) / 0.82 - 100 = 10.98.
-        num2 = Math.Round(item.Total * (1M - aliq / 100M * (1M - item.Mercadoria.PercentualReducaoBaseICMS / 100M)) / (1M - aliq / 100M) - item.Total, 2);
+        valorDesoneradoReducao = Math.Round(item.Total * (1M - aliq / 100M * (1M - item.Mercadoria.PercentualReducaoBaseICMS / 100M)) / (1M - aliq / 100M) - item.Total, 2);
         // Full relief is the gross-up of the tax at the rate. Example: 100 / 0.82 × 0.18 = 21.95.
-        num1 = Math.Round(item.Total / (1M - aliq / 100M) * aliq / 100M, 2);
+        valorDesonerado = Math.Round(item.Total / (1M - aliq / 100M) * aliq / 100M, 2);
       }
       // Only these four codes get a relief value and reason. Others leave the fields unset even
       // when relief generation is on.
@@ -932,19 +933,19 @@ namespace ApiFiscalNFeManager.Emissao
       {
         case enumImpostosICMSCST_CSOSN.Trib20:
           iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(num2);
+          iCMS.ValorICMSDesonerado = new decimal?(valorDesoneradoReducao);
           break;
         case enumImpostosICMSCST_CSOSN.Trib40:
           iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(num1);
+          iCMS.ValorICMSDesonerado = new decimal?(valorDesonerado);
           break;
         case enumImpostosICMSCST_CSOSN.Trib41:
           iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(num1);
+          iCMS.ValorICMSDesonerado = new decimal?(valorDesonerado);
           break;
         case enumImpostosICMSCST_CSOSN.Trib90:
           iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(num1);
+          iCMS.ValorICMSDesonerado = new decimal?(valorDesonerado);
           break;
       }
     }
@@ -1626,24 +1627,24 @@ namespace ApiFiscalNFeManager.Emissao
         if (MireriaConfig.NFCe_Imprimir_Bobina_58mm)
           cols = 36;
         PrintManager.PrintManager.Impressao impressao = new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos);
-        foreach (LinhaImpressao linhaImpressao1 in doc.documentCartao)
+        foreach (LinhaImpressao linhaCartao in doc.documentCartao)
         {
           List<LinhaImpressao> list = new List<LinhaImpressao>();
-          if (!string.IsNullOrEmpty(linhaImpressao1.Texto))
+          if (!string.IsNullOrEmpty(linhaCartao.Texto))
           {
             // Card slips are split on line breaks and wrapped to the paper width, which is 36
             // columns on 58 mm rolls. Each source line is printed as its own job.
-            foreach (string texto in linhaImpressao1.Texto.Split(new char[1]
+            foreach (string texto in linhaCartao.Texto.Split(new char[1]
             {
               '\n'
             }))
             {
               foreach (string str in PrintManager.Util.Tools.DividirString(texto, cols))
               {
-                LinhaImpressao linhaImpressao2 = new LinhaImpressao();
-                linhaImpressao2.Formatacao = linhaImpressao1.Formatacao;
-                linhaImpressao2.Texto = str;
-                list.Add(linhaImpressao2);
+                LinhaImpressao linhaQuebrada = new LinhaImpressao();
+                linhaQuebrada.Formatacao = linhaCartao.Formatacao;
+                linhaQuebrada.Texto = str;
+                list.Add(linhaQuebrada);
               }
             }
             impressao.Imprimir(list, new List<LinhaCabecalho>());
@@ -1662,13 +1663,13 @@ namespace ApiFiscalNFeManager.Emissao
       List<string> listaTexto = new List<string>();
       if (!string.IsNullOrEmpty(texto))
       {
-        foreach (string str1 in texto.Split(new char[1]{ '\n' }))
+        foreach (string linha in texto.Split(new char[1]{ '\n' }))
         {
-          string str2 = Caracteres.ReplaceCaracteres(str1);
+          string linhaTexto = Caracteres.ReplaceCaracteres(linha);
           // Empty lines become a single space so blank lines survive in the list.
-          if (string.IsNullOrEmpty(str2))
-            str2 += " ";
-          listaTexto.Add(str2);
+          if (string.IsNullOrEmpty(linhaTexto))
+            linhaTexto += " ";
+          listaTexto.Add(linhaTexto);
         }
       }
       int num = nota.ProdutosOuServicos.Count<Itens>((Func<Itens, bool>) (e =>

@@ -695,8 +695,7 @@ namespace ApiFiscalNFeManager.Emissao
           ncm = reqNotaFiscal.emitente.CodCRT != enumCRT.CRT3 ? "01019000" : "00000000";
           ++MireriaConfig.NFCe_NcmQtdConversoes;
         }
-        string str12 = ncm.Trim();
-        itens.NCM = str12;
+        itens.NCM = ncm.Trim();
         if (!string.IsNullOrEmpty(pedidoItem.Tamanho) && !string.IsNullOrEmpty(pedidoItem.Cor))
         {
           string textoGrade = string.Format("Codigo barras: {0} Tamanho: {1} Cor: {2}", (object) pedidoItem.CodigoBarras, (object) pedidoItem.Tamanho, (object) pedidoItem.Cor);
@@ -740,11 +739,9 @@ namespace ApiFiscalNFeManager.Emissao
         itens.ValorDescontoImpressao = new decimal?(pedidoItem.NFCe_DescontoImpressao);
         if (descontoNFCe > 0M)
           itens.ValorDesconto = new decimal?(descontoNFCe);
-        decimal num12 = new Decimal(100);
-        decimal num13 = pedidoItem.ValorOutros;
         // Other charges are cut, not rounded, to cents after 2-place formatting. Example: 1.239
         // formats to "1.24", then 124 / 100 = 1.24.
-        decimal valorOutrasDespesas = Math.Truncate(num12 * decimal.Parse(num13.ToString("0.00"))) / new Decimal(100);
+        decimal valorOutrasDespesas = Math.Truncate(new Decimal(100) * decimal.Parse(pedidoItem.ValorOutros.ToString("0.00"))) / new Decimal(100);
         if (valorOutrasDespesas > 0M)
           itens.ValorOutrasDespesas = new decimal?(valorOutrasDespesas);
         if (!pedidoItem.Mercadoria.IsServico)
@@ -833,12 +830,10 @@ namespace ApiFiscalNFeManager.Emissao
         decimal valorIss = pedido.ValorISSDescontoIncondicionado;
         if (valorIss > 0.0m)
           reqNotaFiscal.Total.ISSTotal.ValorDescontoIncondicionado = new decimal?(valorIss);
-        decimal num17 = valorPISServicos;
-        if (num17 > 0M)
-          reqNotaFiscal.Total.ISSTotal.ValorPISSobreServicos = new decimal?(num17);
-        decimal num18 = valorCOFINSServicos;
-        if (num18 > 0M)
-          reqNotaFiscal.Total.ISSTotal.ValorCOFINSSobreServicos = new decimal?(num18);
+        if (valorPISServicos > 0M)
+          reqNotaFiscal.Total.ISSTotal.ValorPISSobreServicos = new decimal?(valorPISServicos);
+        if (valorCOFINSServicos > 0M)
+          reqNotaFiscal.Total.ISSTotal.ValorCOFINSSobreServicos = new decimal?(valorCOFINSServicos);
         reqNotaFiscal.Total.ISSTotal.DataPrestacaoServico = pedido.DataVenda;
       }
       if (pedido.Mensagem == null)
@@ -1302,10 +1297,8 @@ namespace ApiFiscalNFeManager.Emissao
           formasPagamento.ValorPagamento = pedido.Pagamentos[index].ValorPago;
           // PIX type "17" without an institution CNPJ uses a fixed fallback CNPJ and is always
           // marked as integrated.
-          string str1 = string.IsNullOrEmpty(pedido.Pagamentos[index].cnpj_instituicao_financeira) ? "57040040000184" : pedido.Pagamentos[index].cnpj_instituicao_financeira;
-          string str2 = string.IsNullOrEmpty(pedido.Pagamentos[index].codigo_autorizacao) ? pedido.Pagamentos[index].NumeroDocumento : pedido.Pagamentos[index].codigo_autorizacao;
-          formasPagamento.Cartao_CNPJ = str1;
-          formasPagamento.Cartao_NumAutorizacao = str2;
+          formasPagamento.Cartao_CNPJ = string.IsNullOrEmpty(pedido.Pagamentos[index].cnpj_instituicao_financeira) ? "57040040000184" : pedido.Pagamentos[index].cnpj_instituicao_financeira;
+          formasPagamento.Cartao_NumAutorizacao = string.IsNullOrEmpty(pedido.Pagamentos[index].codigo_autorizacao) ? pedido.Pagamentos[index].NumeroDocumento : pedido.Pagamentos[index].codigo_autorizacao;
           int num = 1;
           formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), num.ToString());
         }

@@ -101,7 +101,7 @@ namespace ApiFiscalNFeManager.Emissao
           if (cnpjAutorizadosDto.Itens.Any<string>())
           {
             List<string> itens = cnpjAutorizadosDto.Itens;
-            Action<string> action = (Action<string>) (item => reqNotaFiscal.AutorizadoXMLCPF_CNPJ.Add(item));
+            Action<string> action = item => reqNotaFiscal.AutorizadoXMLCPF_CNPJ.Add(item);
             itens.ForEach(action);
           }
         }
@@ -275,13 +275,13 @@ namespace ApiFiscalNFeManager.Emissao
           {
             string nomeAparado = nomeDestinatario.Trim();
             if (nomeAparado.Length == 0)
-              nomeAparado = (string) null;
+              nomeAparado = null;
             else if (nomeAparado.Length >= 60)
               nomeAparado = nomeAparado.Substring(0, 59).Trim();
             nomeDestinatario = nomeAparado;
           }
           else
-            nomeDestinatario = (string) null;
+            nomeDestinatario = null;
           if (MireriaConfig.NFCe_TipoAmbiente.ToString() == "2")
             nomeDestinatario = "NF-E EMITIDA EM AMBIENTE DE HOMOLOGACAO - SEM VALOR FISCAL";
           // A foreign ID skips CPF/CNPJ checks and is always used. The client's CNPJ is then
@@ -698,7 +698,7 @@ namespace ApiFiscalNFeManager.Emissao
         itens.NCM = ncm.Trim();
         if (!string.IsNullOrEmpty(pedidoItem.Tamanho) && !string.IsNullOrEmpty(pedidoItem.Cor))
         {
-          string textoGrade = string.Format("Codigo barras: {0} Tamanho: {1} Cor: {2}", (object) pedidoItem.CodigoBarras, (object) pedidoItem.Tamanho, (object) pedidoItem.Cor);
+          string textoGrade = string.Format("Codigo barras: {0} Tamanho: {1} Cor: {2}", pedidoItem.CodigoBarras, pedidoItem.Tamanho, pedidoItem.Cor);
           itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? textoGrade : itens.InformacoesAdicionais + " " + textoGrade;
         }
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.Comb_cProdANP))
@@ -763,7 +763,7 @@ namespace ApiFiscalNFeManager.Emissao
         }
         if (!string.IsNullOrEmpty(pedidoItem.Serial))
         {
-          string textoSerial = string.Format("Serial: {0}", (object) pedidoItem.Serial);
+          string textoSerial = string.Format("Serial: {0}", pedidoItem.Serial);
           itens.InformacoesAdicionais = string.IsNullOrEmpty(itens.InformacoesAdicionais) ? textoSerial : itens.InformacoesAdicionais + " " + textoSerial;
           string informacoes = itens.InformacoesAdicionais.ToString().Trim();
           string informacoesLimitadas = informacoes.Length > 500 ? informacoes.Substring(0, 500) : informacoes;
@@ -790,12 +790,12 @@ namespace ApiFiscalNFeManager.Emissao
       }
       // The discount line is shown on the receipt only if at least one item has a positive
       // discount.
-      reqNotaFiscal.ExibirDescontoNaImpressaoNFCe = reqNotaFiscal.ProdutosOuServicos.Where<Itens>((Func<Itens, bool>) (e =>
+      reqNotaFiscal.ExibirDescontoNaImpressaoNFCe = reqNotaFiscal.ProdutosOuServicos.Where<Itens>(e =>
       {
         decimal? valorDesconto = e.ValorDesconto;
         decimal num = 0M;
         return valorDesconto.GetValueOrDefault() > num & valorDesconto.HasValue;
-      })).Count<Itens>() > 0;
+      }).Count<Itens>() > 0;
       reqNotaFiscal.Total = new Totais();
       reqNotaFiscal.Total.ICMSTotal = new TotalICMS()
       {
@@ -911,7 +911,7 @@ namespace ApiFiscalNFeManager.Emissao
         return;
       decimal aliq = item.NFCe_AliquotaItem;
       if (aliq == 0M)
-        aliq = (decimal) mlistaRegrasFiscais.FirstOrDefault<NFeRegraFiscal>((Func<NFeRegraFiscal, bool>) (e => e.UF.Equals(Core.Empresa.UF, StringComparison.OrdinalIgnoreCase))).ALIQ;
+        aliq = (decimal) mlistaRegrasFiscais.FirstOrDefault<NFeRegraFiscal>(e => e.UF.Equals(Core.Empresa.UF, StringComparison.OrdinalIgnoreCase)).ALIQ;
       decimal valorDesonerado = 0M;
       decimal valorDesoneradoReducao = 0M;
       if (aliq > 0M)
@@ -979,12 +979,12 @@ namespace ApiFiscalNFeManager.Emissao
         if (MireriaConfig.Modulos_PesquisaNaGrade)
         {
           if (string.IsNullOrEmpty(item.CodigoBarras))
-            mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", (object) item.Mercadoria.ID)).FirstOrDefault<MercadoriaLoja>();
+            mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", item.Mercadoria.ID)).FirstOrDefault<MercadoriaLoja>();
           else
-            mercadoriaLoja = controle.BuscarByWhere(string.Format("CodigoBarras='{0}'", (object) item.CodigoBarras.Replace("'", "''"))).FirstOrDefault<MercadoriaLoja>();
+            mercadoriaLoja = controle.BuscarByWhere(string.Format("CodigoBarras='{0}'", item.CodigoBarras.Replace("'", "''"))).FirstOrDefault<MercadoriaLoja>();
         }
         else
-          mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", (object) item.MercadoriaID)).FirstOrDefault<MercadoriaLoja>();
+          mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", item.MercadoriaID)).FirstOrDefault<MercadoriaLoja>();
         // Returns null when no store row matches. The caller then falls back to DescricaoItem.
         return mercadoriaLoja?.BriveVo_Descricao_Mercadoria?.Trim();
       }
@@ -1228,7 +1228,7 @@ namespace ApiFiscalNFeManager.Emissao
         // A payment with no Tag is treated as cash ("01"), and the Tag is stored back on the
         // order.
         if (pedido.Pagamentos[index].Tag == null)
-          pedido.Pagamentos[index].Tag = (object) new FormaPagamento()
+          pedido.Pagamentos[index].Tag = new FormaPagamento()
           {
             NFCe_tPag = "01"
           };
@@ -1596,13 +1596,13 @@ namespace ApiFiscalNFeManager.Emissao
     {
       List<string> stringList = new List<string>();
       if (!string.IsNullOrEmpty(pedido.Veiculo_Placa))
-        stringList.Add(string.Format("Placa: {0}", (object) pedido.Veiculo_Placa));
+        stringList.Add(string.Format("Placa: {0}", pedido.Veiculo_Placa));
       if (int.TryParse(pedido.Veiculo_Km, out int km) && km > 0)
-        stringList.Add(string.Format("Km: {0}", (object) pedido.Veiculo_Km));
+        stringList.Add(string.Format("Km: {0}", pedido.Veiculo_Km));
       if (!string.IsNullOrEmpty(pedido.Veiculo_Marca))
-        stringList.Add(string.Format("Marca: {0}", (object) pedido.Veiculo_Marca));
+        stringList.Add(string.Format("Marca: {0}", pedido.Veiculo_Marca));
       if (!string.IsNullOrEmpty(pedido.Veiculo_Modelo))
-        stringList.Add(string.Format("Modelo: {0}", (object) pedido.Veiculo_Modelo));
+        stringList.Add(string.Format("Modelo: {0}", pedido.Veiculo_Modelo));
       return stringList;
     }
 
@@ -1646,7 +1646,7 @@ namespace ApiFiscalNFeManager.Emissao
       }
       catch (Exception ex)
       {
-        System.Windows.Forms.MessageBox.Show(string.Format("Não foi possível fazer a impressão das vias do cartão. Erro: {0}", (object) ex.Message), "Aviso", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Asterisk);
+        System.Windows.Forms.MessageBox.Show(string.Format("Não foi possível fazer a impressão das vias do cartão. Erro: {0}", ex.Message), "Aviso", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Asterisk);
       }
     }
 
@@ -1665,11 +1665,11 @@ namespace ApiFiscalNFeManager.Emissao
           listaTexto.Add(linhaTexto);
         }
       }
-      int num = nota.ProdutosOuServicos.Count<Itens>((Func<Itens, bool>) (e =>
+      int num = nota.ProdutosOuServicos.Count<Itens>(e =>
       {
         enumImpostosICMSCST_CSOSN? cstCsosn = e?.ICMS?.CST_CSOSN;
         return cstCsosn.GetValueOrDefault() == enumImpostosICMSCST_CSOSN.Trib61;
-      }));
+      });
       // The single-phase notice is added once for the invoice when any item uses code 61.
       if (num > 0)
         listaTexto.Add(" ICMS monofásico sobre combustíveis cobrado anteriormente conforme Convênio ICMS 199/2022;");
@@ -1692,7 +1692,7 @@ namespace ApiFiscalNFeManager.Emissao
             break;
         }
       }
-      NFeCST nfeCst = Core.listaCST.FirstOrDefault<NFeCST>((Func<NFeCST, bool>) (e => e.CST == codigoCST));
+      NFeCST nfeCst = Core.listaCST.FirstOrDefault<NFeCST>(e => e.CST == codigoCST);
       // When no table entry matches, the raw code is returned as the ID.
       return nfeCst == null ? codigoCST : nfeCst.ID;
     }

@@ -90,9 +90,9 @@ namespace SAT.Conversor
                 }
                 else
                 {
-                    // -1 is written into the ICMS CST field for services, in place of a real CST
-                    // value.
-                    itemSAT.Produto_ICMS_CST_CSON = (Enum_SAT_CST_CSOSN_ICMS)(-1);
+                    // CST_NULL (-1) is written into the ICMS CST field for services, in place of a
+                    // real CST value.
+                    itemSAT.Produto_ICMS_CST_CSON = Enum_SAT_CST_CSOSN_ICMS.CST_NULL;
                     itemSAT.Servico_CodigoListaServico = item.Mercadoria.ItemListaServico;
                     itemSAT.Servico_Aliquota = item.Mercadoria.NFCe_Aliquota;
                     itemSAT.Servico_NaturezaOperacao = Enum_SAT_ServicoNaturezaOperacao.TRIBUTACAO_MUNICPIO;

@@ -206,9 +206,9 @@ namespace SAT.Impressao
         }
 
         List<string> DividirCodigoOuDescricaoProduto = (item.nItem + " " + item.prod.cProd + " " + item.prod.xProd).DividirString(QtdCaractereLinhaSeparadora);
-        foreach (string documento in DividirCodigoOuDescricaoProduto)
+        foreach (string CodigoOuDescricao in DividirCodigoOuDescricaoProduto)
         {
-          document.Add(new LinhaImpressao() { Texto = documento, Formatacao = formatacaoItens });
+          document.Add(new LinhaImpressao() { Texto = CodigoOuDescricao, Formatacao = formatacaoItens });
         }
 
         LinhaImpressao detItem = new LinhaImpressao();
@@ -849,9 +849,9 @@ namespace SAT.Impressao
         LinhaInfoObrigatoria = ("Consulte o QR Code pelo aplicativo  \"Sua Nota Tem Valor\", disponível na AppStore (Apple) e PlayStore (Android)").DividirString(QtdCaractereLinhaSeparadora);
       }
 
-      foreach (string CpfOuCnpj in LinhaInfoObrigatoria)
+      foreach (string Linha in LinhaInfoObrigatoria)
       {
-        document.Add(new LinhaImpressao() { Texto = CpfOuCnpj, Formatacao = formatacaoRegular, Alinhamento = TipoAlinhamento.Centralizado });
+        document.Add(new LinhaImpressao() { Texto = Linha, Formatacao = formatacaoRegular, Alinhamento = TipoAlinhamento.Centralizado });
       }
 
       InserirSeparador();

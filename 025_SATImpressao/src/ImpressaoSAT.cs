@@ -548,8 +548,7 @@ namespace SAT.Impressao
     /// </summary>
     public void ImprimirVendaResumida(SATResposta Resposta, string InformacoesOpcionais = null, Image Logo = null)
     {
-      CFe pedido = new CFe();
-      pedido = Resposta.Venda.RespostaCFe;
+      CFe pedido = Resposta.Venda.RespostaCFe;
 
       documentCabecalho.Clear();
       document.Clear();
@@ -702,8 +701,7 @@ namespace SAT.Impressao
     public void ImprimirCancelamento(SATResposta Resposta, Image Logo = null)
     {
 
-      CFeCanc pedidoCancelado = new CFeCanc();
-      pedidoCancelado = Resposta.Cancelamento.RespostaCFe;
+      CFeCanc pedidoCancelado = Resposta.Cancelamento.RespostaCFe;
 
       documentCabecalho.Clear();
       document.Clear();
@@ -919,8 +917,7 @@ namespace SAT.Impressao
     /// </summary>
     private void DefinirCabecalhoCancelamento(SATResposta Resposta, Image Logo = null)
     {
-      CFeCanc pedidoCancelado = new CFeCanc();
-      pedidoCancelado = Resposta.Cancelamento.RespostaCFe;
+      CFeCanc pedidoCancelado = Resposta.Cancelamento.RespostaCFe;
 
       if (Logo != null)
       {
@@ -979,11 +976,7 @@ namespace SAT.Impressao
         colunaEsquerdaFormat = ColunaEsquerda.PadRight(LimiteEspaço);
       }
 
-      string colunaDireitaFormat = ColunaDireita;
-
-      string valorImprimir = colunaEsquerdaFormat + colunaDireitaFormat;
-
-      return valorImprimir;
+      return colunaEsquerdaFormat + ColunaDireita;
     }
   }
 }

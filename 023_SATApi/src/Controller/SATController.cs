@@ -767,14 +767,14 @@ namespace SAT.Api.Controller
                     COFINSOutr.CST = ((Int32)Venda.Itens[i].ProdutoServico_COFINS_CST).ToString();
                     // The element names and values are parallel arrays. The order vBC then pCOFINS
                     // must match in both.
-                    List<ItemsChoiceType2> PISItens = new List<ItemsChoiceType2>();
-                    PISItens.Add(ItemsChoiceType2.vBC);
-                    PISItens.Add(ItemsChoiceType2.pCOFINS);
-                    COFINSOutr.ItemsElementName = PISItens.ToArray();
-                    List<string> PISItensValor = new List<string>();
-                    PISItensValor.Add(Venda.Itens[i].ProdutoServico_COFINS_Base.FormatarDecimal(2, 0));
-                    PISItensValor.Add((Venda.Itens[i].ProdutoServico_COFINS_Aliquota / 100).FormatarDecimal(4, 0));
-                    COFINSOutr.Items = PISItensValor.ToArray();
+                    List<ItemsChoiceType2> COFINSItens = new List<ItemsChoiceType2>();
+                    COFINSItens.Add(ItemsChoiceType2.vBC);
+                    COFINSItens.Add(ItemsChoiceType2.pCOFINS);
+                    COFINSOutr.ItemsElementName = COFINSItens.ToArray();
+                    List<string> COFINSItensValor = new List<string>();
+                    COFINSItensValor.Add(Venda.Itens[i].ProdutoServico_COFINS_Base.FormatarDecimal(2, 0));
+                    COFINSItensValor.Add((Venda.Itens[i].ProdutoServico_COFINS_Aliquota / 100).FormatarDecimal(4, 0));
+                    COFINSOutr.Items = COFINSItensValor.ToArray();
                     Detalhes.imposto.COFINS = new CFeInfCFeDetImpostoCOFINS();
                     Detalhes.imposto.COFINS.Item = COFINSOutr;
                 }

@@ -1050,8 +1050,8 @@ namespace SAT.Api.Controller
         {
             // Queries the device and records its SEFAZ message with the event time. Empty messages
             // and messages containing "TIMEOUT" are skipped. Returns the query's success flag.
-            var SATController = new SATComunicacaoController(_Configuracoes);
-            SATSefaz Retorno = SATController.SAT_ConsultarSAT();
+            var SATComunicacaoController = new SATComunicacaoController(_Configuracoes);
+            SATSefaz Retorno = SATComunicacaoController.SAT_ConsultarSAT();
             if(!string.IsNullOrEmpty(Retorno.MensagemSEFAZ) && !Retorno.MensagemSEFAZ.Contains("TIMEOUT"))
                 EventosSEFAZ.Add(new EventosSAT { DataHoraEvento = Retorno.DataHoraEvento, MensagemEvento = Retorno.MensagemSEFAZ });
           

@@ -762,7 +762,7 @@ namespace SAT.Api.Controller
                 // so the list ends up empty.
                 foreach (string log in (RetornoModel.arquivoCFeBase64 ?? string.Empty).Split('\n'))
                 {
-                    string datahora = log.Replace("\r", "");
+                    string linhaLog = log.Replace("\r", "");
                     SATResposta_ExtracaoLogsObj logObj = new SATResposta_ExtracaoLogsObj();
 
                     // Each log line is expected as yyyyMMddHHmmss|comunicacao|tipo|mensagem. Any
@@ -770,20 +770,20 @@ namespace SAT.Api.Controller
                     // rest are kept.
                     try
                     {
-                        string dataEvento1 = datahora.Split('|')[0];
-                        string Ano1 = dataEvento1.Substring(0, 4);
-                        string Mes1 = dataEvento1.Substring(4, 2);
-                        string Dia1 = dataEvento1.Substring(6, 2);
-                        string Hora1 = dataEvento1.Substring(8, 2);
-                        string Minuto1 = dataEvento1.Substring(10, 2);
-                        string Segundo1 = dataEvento1.Substring(12, 2);
-                        string dataEvento2 = Ano1 + "-" + Mes1 + "-" + Dia1 + " " + Hora1 + ":" + Minuto1 + ":" + Segundo1;
-                        logObj.DataHoraEvento = Convert.ToDateTime( dataEvento2 );
-                        logObj.Comunicacao = datahora.Split('|')[1];
-                        logObj.TipoEvento = datahora.Split('|')[2];
+                        string campoDataHora = linhaLog.Split('|')[0];
+                        string Ano = campoDataHora.Substring(0, 4);
+                        string Mes = campoDataHora.Substring(4, 2);
+                        string Dia = campoDataHora.Substring(6, 2);
+                        string Hora = campoDataHora.Substring(8, 2);
+                        string Minuto = campoDataHora.Substring(10, 2);
+                        string Segundo = campoDataHora.Substring(12, 2);
+                        string dataEvento = Ano + "-" + Mes + "-" + Dia + " " + Hora + ":" + Minuto + ":" + Segundo;
+                        logObj.DataHoraEvento = Convert.ToDateTime( dataEvento );
+                        logObj.Comunicacao = linhaLog.Split('|')[1];
+                        logObj.TipoEvento = linhaLog.Split('|')[2];
                         // Splitting with a limit of 4 keeps any pipes inside the message text as
                         // part of field 3.
-                        logObj.MensagemEvento = datahora.SplitLimitado('|', 4)[3].Trim();
+                        logObj.MensagemEvento = linhaLog.SplitLimitado('|', 4)[3].Trim();
 
                         SATResponse.ExtracaoLogs.LOGsExtraidosObjeto.Add(logObj);
                         logObj = new SATResposta_ExtracaoLogsObj();

@@ -93,7 +93,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "13000")
+            else if (retornoVet[1] != "13000")
             {
                 SATResponse.Mensagem = retornoVet[2];
             }
@@ -142,7 +142,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "04000")
+            else if (retornoVet[1] != "04000")
             {
                 // Activation failures append field 3 after " - " only when that field is
                 // non-empty.
@@ -192,11 +192,11 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "14000" && retornoVet[1].ToString() != "14002")
+            else if (retornoVet[1] != "14000" && retornoVet[1] != "14002")
             {
                 SATResponse.Mensagem = retornoVet[2];
             }
-            else if (retornoVet[1].ToString() == "14002")
+            else if (retornoVet[1] == "14002")
             {
                 SATResponse.Sucesso = true;
                 SATResponse.Mensagem = retornoVet[2];
@@ -243,7 +243,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "16000")
+            else if (retornoVet[1] != "16000")
             {
                 SATResponse.Mensagem = retornoVet[2];
             }
@@ -305,7 +305,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "07000")
+            else if (retornoVet[1] != "07000")
             {
                 // On a failed cancel the message comes from field 3. Other commands take their
                 // failure message from field 2.
@@ -381,7 +381,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "12000")
+            else if (retornoVet[1] != "12000")
             {
                 SATResponse.Mensagem = retornoVet[2];
             }
@@ -463,7 +463,7 @@ namespace SAT.Api.Controller
                 {
                     SefazResponse.Sucesso = false;
                 }
-                else if (retornoVet[1].ToString() != "08000")
+                else if (retornoVet[1] != "08000")
                 {
                     SefazResponse.Sucesso = false;
                 }
@@ -489,7 +489,7 @@ namespace SAT.Api.Controller
             else
             {
                 SefazResponse.Sucesso = false;
-                SefazResponse.MensagemSEFAZ = retornoVet[0].ToString();
+                SefazResponse.MensagemSEFAZ = retornoVet[0];
             }
 
             return SefazResponse;
@@ -526,7 +526,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "10000")
+            else if (retornoVet[1] != "10000")
             {
                 SATResponse.Mensagem = retornoVet[2];
             }
@@ -599,7 +599,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Sucesso = false;
             }
-            else if (retornoVet[1].ToString() != "17000")
+            else if (retornoVet[1] != "17000")
             {
                 SATResponse.Mensagem = retornoVet[2];
                 SATResponse.Sucesso = false;
@@ -660,7 +660,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "06000" && retornoVet[1].ToString() != "06010")
+            else if (retornoVet[1] != "06000" && retornoVet[1] != "06010")
             {
                 SATResponse.Mensagem = retornoVet[2] + (string.IsNullOrEmpty(retornoVet[3]) ? null : " - " + retornoVet[3]);
                 // The SEFAZ text, or the looked-up description when it is empty, is appended
@@ -668,7 +668,7 @@ namespace SAT.Api.Controller
                 // between them.
                 SATResponse.Mensagem += string.IsNullOrEmpty(retornoVet[4]) ? SATCodigosDeErro.getDescricaoErro(retornoVet[2]) : retornoVet[4];
             }
-            else if (retornoVet[1].ToString() == "06010")
+            else if (retornoVet[1] == "06010")
             {
                 // With code 06010 Sucesso stays false. An empty field 4, or the literal text
                 // "null", falls back to the description looked up for field 2.
@@ -736,7 +736,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "15000")
+            else if (retornoVet[1] != "15000")
             {
                 SATResponse.Mensagem = retornoVet[2];
             }
@@ -831,7 +831,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Mensagem = "Erro da Execução do Comando - " + retornoVet[1];
             }
-            else if (retornoVet[1].ToString() != "09000")
+            else if (retornoVet[1] != "09000")
             {
                 SATResponse.Mensagem = retornoVet[2] + (string.IsNullOrEmpty(retornoVet[3]) ? null : " - " + retornoVet[3]);
                 SATResponse.Mensagem += string.IsNullOrEmpty(retornoVet[4]) ? SATCodigosDeErro.getDescricaoErro(retornoVet[2]) : retornoVet[4];
@@ -895,7 +895,7 @@ namespace SAT.Api.Controller
             {
                 SATResponse.Sucesso = false;
             }
-            else if (retornoVet[1].ToString() != "18000")
+            else if (retornoVet[1] != "18000")
             {
                 SATResponse.Mensagem = retornoVet[2];
                 SATResponse.Sucesso = false;

@@ -645,13 +645,13 @@ namespace SAT.Api.Controller.MFE
             }
         }
 
-        private void GravaXMLRequisicao(string ConteudoArquivo, string GUID)
+        private void GravaXMLRequisicao(string ConteudoArquivo, string Identificador)
         {
             // Written under a .tmp name and renamed only after the content is flushed and closed,
             // so the request appears in the input folder as .xml only once it is complete.
-            string Arquivo = GUID + ".tmp";
+            string Arquivo = Identificador + ".tmp";
             string FilePathTMP = Path.Combine(this._PastaInput, Arquivo);
-            string FilePathTMPCopia = Path.Combine(this._PastaInput, PASTA_BACKUP, GUID + ".xml");
+            string FilePathTMPCopia = Path.Combine(this._PastaInput, PASTA_BACKUP, Identificador + ".xml");
 
             // Opened in append mode, so a leftover .tmp with the same identifier gets this content
             // added to its end.
@@ -668,7 +668,7 @@ namespace SAT.Api.Controller.MFE
             // exists even if the move below fails.
             File.Copy(FilePathTMP, FilePathTMPCopia);
 
-            Arquivo = GUID + ".xml";
+            Arquivo = Identificador + ".xml";
             string FilePath = Path.Combine(this._PastaInput, Arquivo);
 
             Thread.Sleep(350);

@@ -59,15 +59,15 @@ namespace Mireria.ApiFiscal
             CultureInfo ci = CultureInfo.CreateSpecificCulture("en-US");
             StringBuilder var_xml = new StringBuilder();
             var retorno = new TNFe();
-            var retorno1 = new TEnviNFe();
+            var envioNFe = new TEnviNFe();
             pedido.NFCe_tpAmb = MireriaConfig.NFCe_TipoAmbiente.ToString();
             var vers_nfe = "3.10";
             var tpEmissao = pedido.NFCe_TipoEmissao.ToString();
             var mod = "65";
             var CNPJ = MireriaConfig.NFCe_CNPJ;
-            retorno1.versao = vers_nfe;
-            retorno1.indSinc = TEnviNFeIndSinc.Item0;
-            retorno1.idLote = "1";
+            envioNFe.versao = vers_nfe;
+            envioNFe.indSinc = TEnviNFeIndSinc.Item0;
+            envioNFe.idLote = "1";
             retorno.infNFe = new TNFeInfNFe();
             retorno.infNFe.versao = vers_nfe;
             retorno.infNFe.ide = new TNFeInfNFeIde();
@@ -1078,8 +1078,8 @@ namespace Mireria.ApiFiscal
                                                                            MireriaConfig.NFCe_CSC,
                                                                                documentoValido ? pedido.Cliente.CNPJ : string.Empty, "100");
 
-            retorno1.NFe = new List<TNFe> { retorno }.ToArray();
-            XmlNode docEnvio = XmlController.CreateXmlDoc(retorno1, true);
+            envioNFe.NFe = new List<TNFe> { retorno }.ToArray();
+            XmlNode docEnvio = XmlController.CreateXmlDoc(envioNFe, true);
 
             pedido.NFCe_Chave = chave;
 
@@ -1152,8 +1152,8 @@ namespace Mireria.ApiFiscal
             {
                 System.Xml.XmlNode node = CriarArquivoEnvio(pedido, empresa, true);
                 TNfeProc retorno = new TNfeProc();
-                TEnviNFe retorno1 = (TEnviNFe)XmlController.CreateObject(node.OuterXml, new TEnviNFe());
-                retorno.NFe = retorno1.NFe[0];
+                TEnviNFe envioNFe = (TEnviNFe)XmlController.CreateObject(node.OuterXml, new TEnviNFe());
+                retorno.NFe = envioNFe.NFe[0];
                 retorno.protNFe = protNFe;
 
                 DateTime dtEmissao = DateTime.Parse(retorno.NFe.infNFe.ide.dhEmi);
@@ -1231,48 +1231,48 @@ namespace Mireria.ApiFiscal
                 var vers_nfe = "1.00";
                 pedido.NFCe_tpAmb = MireriaConfig.NFCe_TipoAmbiente.ToString();
 
-                var retorno2 = new TEnvEvento();
-                retorno2.idLote = "1";
-                retorno2.versao = vers_nfe;
+                var envioEvento = new TEnvEvento();
+                envioEvento.idLote = "1";
+                envioEvento.versao = vers_nfe;
 
                 XmlNode doc;
 
-                var retorno3 = new TEvento();
-                retorno3.versao = vers_nfe;
+                var evento = new TEvento();
+                evento.versao = vers_nfe;
 
-                retorno3.infEvento = new TEventoInfEvento();
-                retorno3.infEvento.Id = "ID" + tpEvento + chave + "01";
-                retorno3.infEvento.cOrgao = (TCOrgaoIBGE)Enum.Parse(typeof(TCOrgaoIBGE), "Item" + cUF);
-                retorno3.infEvento.tpAmb = (NFeManager.API.v1.Models.XSD.EventoCanc.TAmb)Enum.Parse(typeof(NFeManager.API.v1.Models.XSD.EventoCanc.TAmb), (MireriaConfig.NFCe_TipoAmbiente - 1).ToString());
-                retorno3.infEvento.ItemElementName = ItemChoiceType.CNPJ;
-                retorno3.infEvento.Item = CNPJ;
-                retorno3.infEvento.chNFe = chave;
+                evento.infEvento = new TEventoInfEvento();
+                evento.infEvento.Id = "ID" + tpEvento + chave + "01";
+                evento.infEvento.cOrgao = (TCOrgaoIBGE)Enum.Parse(typeof(TCOrgaoIBGE), "Item" + cUF);
+                evento.infEvento.tpAmb = (NFeManager.API.v1.Models.XSD.EventoCanc.TAmb)Enum.Parse(typeof(NFeManager.API.v1.Models.XSD.EventoCanc.TAmb), (MireriaConfig.NFCe_TipoAmbiente - 1).ToString());
+                evento.infEvento.ItemElementName = ItemChoiceType.CNPJ;
+                evento.infEvento.Item = CNPJ;
+                evento.infEvento.chNFe = chave;
 
                 var dtNow = DateTime.Now.Subtract(new TimeSpan(0, MireriaConfig.NFCe_DiferencaHora, 0));
-                var dtNow2 = DateTime.ParseExact(dtNow.ToString("yyyy-MM-ddTHH:mm:sszzz"), "yyyy-MM-ddTHH:mm:sszzz", CultureInfo.CurrentCulture);
+                var dataHoraEvento = DateTime.ParseExact(dtNow.ToString("yyyy-MM-ddTHH:mm:sszzz"), "yyyy-MM-ddTHH:mm:sszzz", CultureInfo.CurrentCulture);
 
-                var dtEmissao = string.Format("{0}-{1}-{2}", dtNow2.Year, dtNow2.Month.ToString("00"), dtNow2.Day.ToString("00"));
-                var hrEmissao = dtNow2.ToLongTimeString();
-                retorno3.infEvento.dhEvento = string.Format("{0}T{1}{2}", dtEmissao, hrEmissao, dtNow2.ToString("zzz"));
-                retorno3.infEvento.tpEvento = TEventoInfEventoTpEvento.Item110111;
-                retorno3.infEvento.nSeqEvento = "1";
-                retorno3.infEvento.verEvento = TEventoInfEventoVerEvento.Item100;
-                retorno3.infEvento.detEvento = new TEventoInfEventoDetEvento();
-                retorno3.infEvento.detEvento.versao = TEventoInfEventoDetEventoVersao.Item100;
-                retorno3.infEvento.detEvento.descEvento = TEventoInfEventoDetEventoDescEvento.Cancelamento;
-                retorno3.infEvento.detEvento.nProt = protocolo;
-                retorno3.infEvento.detEvento.xJust = "Problema na venda";
-                var doc2 = XmlController.CreateXmlDoc(retorno3, true);
-                string uri4;
-                uri4 = "#" + retorno3.infEvento.Id;
-                X509Certificate2 cert5;
-                cert5 = MireriaConfig.NFCe_X509Certificado;
+                var dtEmissao = string.Format("{0}-{1}-{2}", dataHoraEvento.Year, dataHoraEvento.Month.ToString("00"), dataHoraEvento.Day.ToString("00"));
+                var hrEmissao = dataHoraEvento.ToLongTimeString();
+                evento.infEvento.dhEvento = string.Format("{0}T{1}{2}", dtEmissao, hrEmissao, dataHoraEvento.ToString("zzz"));
+                evento.infEvento.tpEvento = TEventoInfEventoTpEvento.Item110111;
+                evento.infEvento.nSeqEvento = "1";
+                evento.infEvento.verEvento = TEventoInfEventoVerEvento.Item100;
+                evento.infEvento.detEvento = new TEventoInfEventoDetEvento();
+                evento.infEvento.detEvento.versao = TEventoInfEventoDetEventoVersao.Item100;
+                evento.infEvento.detEvento.descEvento = TEventoInfEventoDetEventoDescEvento.Cancelamento;
+                evento.infEvento.detEvento.nProt = protocolo;
+                evento.infEvento.detEvento.xJust = "Problema na venda";
+                var docEvento = XmlController.CreateXmlDoc(evento, true);
+                string uri;
+                uri = "#" + evento.infEvento.Id;
+                X509Certificate2 cert;
+                cert = MireriaConfig.NFCe_X509Certificado;
 
-                var xmlSaved = XmlController.AssinarXml(doc2, uri4, cert5);
-                retorno3.Signature = (NFeManager.API.v1.Models.XSD.EventoCanc.SignatureType)XmlController.CreateObject(xmlSaved.OuterXml, new NFeManager.API.v1.Models.XSD.EventoCanc.SignatureType());
-                retorno2.evento = new List<TEvento> { retorno3 }.ToArray();
+                var xmlSaved = XmlController.AssinarXml(docEvento, uri, cert);
+                evento.Signature = (NFeManager.API.v1.Models.XSD.EventoCanc.SignatureType)XmlController.CreateObject(xmlSaved.OuterXml, new NFeManager.API.v1.Models.XSD.EventoCanc.SignatureType());
+                envioEvento.evento = new List<TEvento> { evento }.ToArray();
 
-                doc = XmlController.CreateXmlDoc(retorno2, true);
+                doc = XmlController.CreateXmlDoc(envioEvento, true);
                 return doc;
             }
             catch (Exception ex)

@@ -144,24 +144,24 @@ namespace Mireria.ApiFiscal.Documents
                 nfce.AppendLine(txtDescricao);
 
                 string txtQtd = item.Quantidade.ToString();
-                string item2 = new string(' ', tColunaQtde) + txtQtd;
-                string str10 = Microsoft.VisualBasic.Strings.Left(item.Mercadoria.Unidade, tColunaUn);
+                string linhaValores = new string(' ', tColunaQtde) + txtQtd;
+                string txtUnidade = Microsoft.VisualBasic.Strings.Left(item.Mercadoria.Unidade, tColunaUn);
 
-                item2 = item2 + str10 + " X ";
+                linhaValores = linhaValores + txtUnidade + " X ";
 
-                string str11 = item.PrecoBruto.ToString("F3");
-                item2 = item2 + new string(' ', 0) + str11;
+                string txtPreco = item.PrecoBruto.ToString("F3");
+                linhaValores = linhaValores + new string(' ', 0) + txtPreco;
 
-                string str12 = item.Mercadoria.AliquotaCodigo;
-                item2 = item2 + new string(' ', 1) + str12;
+                string txtAliquota = item.Mercadoria.AliquotaCodigo;
+                linhaValores = linhaValores + new string(' ', 1) + txtAliquota;
 
-                string str13 = item.NFCe_ValorProd.ToString("N");
-                item2 = item2 + new string(' ', tColunaVlrTotal) + str13;
+                string txtValorTotal = item.NFCe_ValorProd.ToString("N");
+                linhaValores = linhaValores + new string(' ', tColunaVlrTotal) + txtValorTotal;
                 // Right-aligns the second line to espacoPadrao + 20 characters; if the line is
                 // already longer the pad count is negative and this throws.
-                item2 = new string(' ', espacoPadrao+20 - item2.Length) + item2;
+                linhaValores = new string(' ', espacoPadrao+20 - linhaValores.Length) + linhaValores;
 
-                nfce.AppendLine(item2);
+                nfce.AppendLine(linhaValores);
 
                 // Counts printed items on the instance.
                 itensImpressos += 1;
@@ -207,23 +207,23 @@ namespace Mireria.ApiFiscal.Documents
             nfce.AppendLine(txtDescricao);
 
             string txtQtd = item.Quantidade.ToString();
-            string item2 = new string(' ', tColunaQtde) + txtQtd;
-            string str10 = Microsoft.VisualBasic.Strings.Left(item.Mercadoria.Unidade, tColunaUn);
+            string linhaValores = new string(' ', tColunaQtde) + txtQtd;
+            string txtUnidade = Microsoft.VisualBasic.Strings.Left(item.Mercadoria.Unidade, tColunaUn);
 
-            item2 = item2 + str10 + " X ";
+            linhaValores = linhaValores + txtUnidade + " X ";
 
-            string str11 = item.PrecoBruto.ToString("F3");
-            item2 = item2 + new string(' ', 0) + str11;
+            string txtPreco = item.PrecoBruto.ToString("F3");
+            linhaValores = linhaValores + new string(' ', 0) + txtPreco;
 
-            string str12 = item.Mercadoria.AliquotaCodigo;
-            item2 = item2 + new string(' ', 1) + str12;
+            string txtAliquota = item.Mercadoria.AliquotaCodigo;
+            linhaValores = linhaValores + new string(' ', 1) + txtAliquota;
 
-            string str13 = item.NFCe_ValorProd.ToString("N");
-            item2 = item2 + new string(' ', tColunaVlrTotal) + str13;
+            string txtValorTotal = item.NFCe_ValorProd.ToString("N");
+            linhaValores = linhaValores + new string(' ', tColunaVlrTotal) + txtValorTotal;
             // A second line over 64 characters throws here.
-            item2 = new string(' ', 64 - item2.Length) + item2;
+            linhaValores = new string(' ', 64 - linhaValores.Length) + linhaValores;
 
-            nfce.Append(item2);
+            nfce.Append(linhaValores);
             return nfce;
 
         }

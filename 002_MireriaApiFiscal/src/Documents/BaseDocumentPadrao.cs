@@ -280,9 +280,9 @@ namespace Mireria.ApiFiscal.Documents
             var coluna2 = item.DescricaoItem;
             descricao += item.DescricaoItem;
 
-            foreach (var item2 in descricao.DividirString(quantidadeCaracteresImprimiveis))
+            foreach (var linhaDescricao in descricao.DividirString(quantidadeCaracteresImprimiveis))
             {
-                sbItens.AppendLine(item2);
+                sbItens.AppendLine(linhaDescricao);
             }
 
             if (item.QuantidadePecas > 0)

@@ -193,13 +193,13 @@ namespace BinaForAccess.Tests
         public void Tipos_ConverteNomeDoRetorno()
         {
             Tipos.RetornoTelefone resultado = Tipos.RetornoTelefone.telefone;
-            Tipos.TipoEtiquetaBalancaConversor.TryParse("completo", ref resultado);
+            Tipos.RetornoTelefoneConversor.TryParse("completo", ref resultado);
             Assert.Equal(Tipos.RetornoTelefone.telefoneCompleto, resultado);
-            Tipos.TipoEtiquetaBalancaConversor.TryParse("DDD", ref resultado);
+            Tipos.RetornoTelefoneConversor.TryParse("DDD", ref resultado);
             Assert.Equal(Tipos.RetornoTelefone.ddd, resultado);
-            Tipos.TipoEtiquetaBalancaConversor.TryParse("Telefone", ref resultado);
+            Tipos.RetornoTelefoneConversor.TryParse("Telefone", ref resultado);
             Assert.Equal(Tipos.RetornoTelefone.telefone, resultado);
-            Tipos.TipoEtiquetaBalancaConversor.TryParse("outro", ref resultado);
+            Tipos.RetornoTelefoneConversor.TryParse("outro", ref resultado);
             Assert.Equal(Tipos.RetornoTelefone.telefone, resultado);
         }
     }

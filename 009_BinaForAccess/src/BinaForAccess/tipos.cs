@@ -7,7 +7,7 @@ namespace BinaForAccess
     public class Tipos
     {
 
-        public class TipoEtiquetaBalancaConversor
+        public class RetornoTelefoneConversor
         {
             public static void TryParse(string valor, ref Tipos.RetornoTelefone resultado)
             {

@@ -91,8 +91,6 @@ namespace BinaForAccess
 
         private IcBoxClassLibrary.IcBox GetInstancia()
         {
-            IcBoxClassLibrary.IcBox functionReturnValue = default(IcBoxClassLibrary.IcBox);
-
             try
             {
 
@@ -103,8 +101,7 @@ namespace BinaForAccess
                     icBox.openCom(Porta);
                 }
 
-                functionReturnValue = icBox;
-                return functionReturnValue;
+                return icBox;
             }
             catch (Exception ex)
             {

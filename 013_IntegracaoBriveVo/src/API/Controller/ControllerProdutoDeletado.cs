@@ -32,37 +32,37 @@ namespace IntegracaoBriveVo.API.Controller
             requisicao.EndPoint = $"api/produtos/deletados/ultima_sincronizacao/{timestamp}/page/{page}";
 
             var response = WebController.REQUISICAO(this.config, requisicao, false, true);
-            var obj = new RespostaGeneric();
-            var obj2 = new ProdutosDeletados();
+            var respostaGeral = new RespostaGeneric();
+            var retorno = new ProdutosDeletados();
 
             if (response.CodigoHTTP != 200)
             {
-                obj2.valido = false;
-                obj2.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
-                obj2.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
-                obj2.JSONResposta = response.RespJSON?.ToString();
-                return obj2;
+                retorno.valido = false;
+                retorno.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
+                retorno.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
+                retorno.JSONResposta = response.RespJSON?.ToString();
+                return retorno;
             }
 
             // The body is first read as RespostaGeneric only to check code; the typed model is
             // parsed only when code == 1.
-            obj = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), obj) as RespostaGeneric;
+            respostaGeral = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), respostaGeral) as RespostaGeneric;
 
-            if (obj.code == 1)
+            if (respostaGeral.code == 1)
             {
-                obj2 = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), obj2) as ProdutosDeletados;
+                retorno = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), retorno) as ProdutosDeletados;
 
-                obj2.valido = true;
-                obj2.JSONResposta = response.RespJSON.ToString();
-                return obj2;
+                retorno.valido = true;
+                retorno.JSONResposta = response.RespJSON.ToString();
+                return retorno;
             }
             else
             {
-                obj2.valido = false;
-                obj2.message = "";
-                obj2.human = "";
-                obj2.JSONResposta = response.RespJSON.ToString();
-                return obj2;
+                retorno.valido = false;
+                retorno.message = "";
+                retorno.human = "";
+                retorno.JSONResposta = response.RespJSON.ToString();
+                return retorno;
             }
 
         }

@@ -30,35 +30,35 @@ namespace IntegracaoBriveVo.API.Controller
             requisicao.EndPoint = endPoint;
 
             var response = WebController.REQUISICAO(this.mConfig, requisicao, false, true);
-            var obj = new RespostaGeneric();
-            var obj2 = new ModeloBase<object>();
+            var respostaGeral = new RespostaGeneric();
+            var retorno = new ModeloBase<object>();
 
             if (response.CodigoHTTP != 200)
             {
-                obj2.valido = false;
-                obj2.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
-                obj2.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
-                obj2.JSONResposta = response.RespJSON?.ToString();
-                return obj2;
+                retorno.valido = false;
+                retorno.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
+                retorno.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
+                retorno.JSONResposta = response.RespJSON?.ToString();
+                return retorno;
             }
 
             // Only code is read from the reply; the returned model carries no data, just the raw
             // JSON.
-            obj = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), obj) as RespostaGeneric;
+            respostaGeral = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), respostaGeral) as RespostaGeneric;
 
-            if (obj.code == 1)
+            if (respostaGeral.code == 1)
             {
-                obj2.valido = true;
-                obj2.JSONResposta = response.RespJSON.ToString();
-                return obj2;
+                retorno.valido = true;
+                retorno.JSONResposta = response.RespJSON.ToString();
+                return retorno;
             }
             else
             {
-                obj2.valido = false;
-                obj2.message = "";
-                obj2.human = "";
-                obj2.JSONResposta = response.RespJSON.ToString();
-                return obj2;
+                retorno.valido = false;
+                retorno.message = "";
+                retorno.human = "";
+                retorno.JSONResposta = response.RespJSON.ToString();
+                return retorno;
             }
 
         }

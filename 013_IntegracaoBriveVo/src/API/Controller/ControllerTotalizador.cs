@@ -119,34 +119,34 @@ namespace IntegracaoBriveVo.API.Controller
             var response = WebController.REQUISICAO(this.mConfig, requisicao, false, true);
             LogException.Main(null, $"Resposta:\n{response.RespJSON?.ToString()}");
 
-            var obj = new RespostaGeneric();
-            var obj2 = new Totalizador();
+            var respostaGeral = new RespostaGeneric();
+            var retorno = new Totalizador();
 
             if (response.CodigoHTTP != 200)
             {
-                obj2.valido = false;
-                obj2.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
-                obj2.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
-                obj2.JSONResposta = response.RespJSON?.ToString();
-                return obj2;
+                retorno.valido = false;
+                retorno.human = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem}";
+                retorno.message = $"Erro {response.CodigoHTTP.ToString()} - {response.Mensagem} - {response.RespJSON?.ToString() }";
+                retorno.JSONResposta = response.RespJSON?.ToString();
+                return retorno;
             }
 
-            obj = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), obj) as RespostaGeneric;
+            respostaGeral = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), respostaGeral) as RespostaGeneric;
 
-            if (obj.code == 1)
+            if (respostaGeral.code == 1)
             {
-                obj2 = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), obj2) as Totalizador;
-                obj2.valido = true;
-                obj2.JSONResposta = response.RespJSON.ToString();
-                return obj2;
+                retorno = JSONController.ConverterParaObjeto(response.RespJSON.ToString(), retorno) as Totalizador;
+                retorno.valido = true;
+                retorno.JSONResposta = response.RespJSON.ToString();
+                return retorno;
             }
             else
             {
-                obj2.valido = false;
-                obj2.message = "";
-                obj2.human = "";
-                obj2.JSONResposta = response.RespJSON.ToString();
-                return obj2;
+                retorno.valido = false;
+                retorno.message = "";
+                retorno.human = "";
+                retorno.JSONResposta = response.RespJSON.ToString();
+                return retorno;
             }
         }
 

@@ -17,8 +17,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                decimal result = decimal.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result;
+                return decimal.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -55,8 +54,7 @@ namespace CalraRio.ApiManager.Conversion.Util
                     return result;
                 }
 
-                decimal result2 = decimal.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result2;
+                return decimal.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -88,8 +86,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                short result = short.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result;
+                return short.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -102,8 +99,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                ushort result = ushort.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result;
+                return ushort.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -116,8 +112,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                double result = double.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result;
+                return double.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -130,8 +125,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                int result = int.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result;
+                return int.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -144,8 +138,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                long result = long.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
-                return result;
+                return long.Parse(source, System.Globalization.CultureInfo.InvariantCulture);
             }
             catch (Exception)
             {
@@ -162,8 +155,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                bool result = bool.Parse(source);
-                return result;
+                return bool.Parse(source);
             }
             catch (FormatException)
             {
@@ -211,8 +203,7 @@ namespace CalraRio.ApiManager.Conversion.Util
             if (String.IsNullOrEmpty(source)) return valor_padrao;
             try
             {
-                DateTime result = DateTime.Parse(source);
-                return result;
+                return DateTime.Parse(source);
             }
             catch (Exception)
             {

@@ -253,8 +253,7 @@ namespace CalraRio.ApiManager.Conversion
 
         static object GetTagPagamento(string descricao)
         {
-            var modeloPagamento = Mireria.DataManager.Util.ControleFactory<FormaPagamento>.GetLocal().BuscarByField("Descricao", descricao).First();
-            return modeloPagamento;
+            return Mireria.DataManager.Util.ControleFactory<FormaPagamento>.GetLocal().BuscarByField("Descricao", descricao).First();
         }
     }
 }

@@ -239,8 +239,7 @@ namespace CalraRio.ApiManager.Conversion
 
         private static object GetTagPagamento(string descricao)
         {
-            var tag = ControleFactory<FormaPagamento>.GetLocal().BuscarByField("Descricao", descricao).First();
-            return tag;
+            return ControleFactory<FormaPagamento>.GetLocal().BuscarByField("Descricao", descricao).First();
         }
 
         private static void PopularPagamentosFromContasReceber(ref List<ContasReceber> listaFiltrada, Pagamento pagamentoDataManager, ref PedidoVendasInsert modeloBriveVo, 
@@ -415,8 +414,7 @@ namespace CalraRio.ApiManager.Conversion
             // with a header discount of 10 gives 5.
             if (descontoCabecalho > 0)
             {
-                decimal descontoItem = (itemDataManager.SubTotal * descontoCabecalho) / 100;
-                return descontoItem;
+                return (itemDataManager.SubTotal * descontoCabecalho) / 100;
             }
             // With no header discount, the item discount is the item value discount (negative
             // values count as 0), plus SubTotal times DescontoPercentual, plus

@@ -101,8 +101,7 @@ namespace IntegracaoBriveVo.API.Controller
 
         private string GetUrlBaseByVersion(ApiVersionEnum apiVersionEnum, string storeUrl)
         {
-            string url = storeUrl;
-            return url;
+            return storeUrl;
         }
 
         public virtual RespostaGeneric Add(MODEL_SET modelo)
@@ -171,8 +170,7 @@ namespace IntegracaoBriveVo.API.Controller
         public Dictionary<string, TValue> ToDictionary<TValue>(object obj)
         {
             var json = JsonConvert.SerializeObject(obj);
-            var dictionary = JsonConvert.DeserializeObject<Dictionary<string, TValue>>(json);
-            return dictionary;
+            return JsonConvert.DeserializeObject<Dictionary<string, TValue>>(json);
         }
 
         private RespostaGeneric AddWebService(MODEL_SET model, string endpoint, string parameterName, string urlBase, bool attrAsFormFields = false, bool attrAsRaw=false)

@@ -68,8 +68,7 @@ namespace Alrarel.ComprovanteMultichannel.Models
                 else
                 {
                     var arquivoByte = System.IO.File.ReadAllBytes(ArquivoFisicoOuBase64);
-                    var arquivoBase64 = System.Convert.ToBase64String(arquivoByte);
-                    return arquivoBase64;
+                    return System.Convert.ToBase64String(arquivoByte);
                 }
             } 
         }

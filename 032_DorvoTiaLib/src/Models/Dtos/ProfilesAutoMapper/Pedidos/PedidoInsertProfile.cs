@@ -90,8 +90,7 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
                             opt => opt.MapFrom((src, dest, member, context) =>
                             {
                                 // A cash register integration ID of 0 is sent as null.
-                                var retorno = src.IntegracaoCaixaId == 0 ? null : src.IntegracaoCaixaId.ToString();
-                                return retorno;
+                                return src.IntegracaoCaixaId == 0 ? null : src.IntegracaoCaixaId.ToString();
                             }))
                 .ForMember(dest => dest.PercentualComissaoVenda, opt => opt.MapFrom(src => _vendedor.BriveVoPercentualComissao))
                 .ForMember(dest => dest.AtendenteMesa, opt => opt.MapFrom(src => _vendedor.ID))
@@ -380,8 +379,7 @@ namespace DorvoTia.Lib.Models.Dtos.ProfilesAutoMapper.Pedidos
                     mercadoriaLoja = controleML.BuscarByWhere($"MercadoriaCodigo='{item.Mercadoria.ID}'").FirstOrDefault();
                 }
 
-                Int64 retorno = mercadoriaLoja == null ? 0 : mercadoriaLoja.ID;
-                return retorno;
+                return mercadoriaLoja == null ? 0 : mercadoriaLoja.ID;
             }
             catch (Exception e)
             {

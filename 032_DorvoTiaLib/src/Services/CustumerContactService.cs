@@ -128,8 +128,7 @@ namespace DorvoTia.Lib.Services
         public List<ClienteFone> GetCustomersContacts(int? page = null, int? per_page = null)
         {
             // Chama o método assíncrono e bloqueia até que ele termine e obtém o resultado
-            List<ClienteFone> contatos = GetCustomersContactsAsync(page, per_page).GetAwaiter().GetResult();
-            return contatos;
+            return GetCustomersContactsAsync(page, per_page).GetAwaiter().GetResult();
         }
     }
 }

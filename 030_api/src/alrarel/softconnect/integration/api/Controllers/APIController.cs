@@ -137,8 +137,7 @@ namespace alrarel.softconnect.integration.api.Controllers
             // throws here.
             if(requisicaoMessageLot.Messages.Count == 1)
             {
-                string respostaSingle = SendMessage(new RequisicaoMessage { Additional = requisicaoMessageLot.Additional, CompanyId = requisicaoMessageLot.CompanyId, DeviceId = requisicaoMessageLot.DeviceId, Message = requisicaoMessageLot.Messages[0] });
-                return respostaSingle;
+                return SendMessage(new RequisicaoMessage { Additional = requisicaoMessageLot.Additional, CompanyId = requisicaoMessageLot.CompanyId, DeviceId = requisicaoMessageLot.DeviceId, Message = requisicaoMessageLot.Messages[0] });
             }
 
             var resposta = WebController.REQUISICAO(_config, new RequisicaoModel { EndPoint = "/message", UtilizaToken = true, JSONRequisicao = JSONController.ConverterParaJSON(requisicaoMessageLot), Metodo = Method.POST }, false, true);

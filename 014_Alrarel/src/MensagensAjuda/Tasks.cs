@@ -248,11 +248,7 @@ namespace MensagensAjuda
                 }
             }
 
-            frmHelp form;
-
-            form = new frmHelp(mensagemExibida, mNomeUsuarioChat, mCNPJEmpresaChat + (String.IsNullOrEmpty(mEmpresaNome) ? "" : " - " + mEmpresaNome), mMensagemDetalhe);
-
-            return form;
+            return new frmHelp(mensagemExibida, mNomeUsuarioChat, mCNPJEmpresaChat + (String.IsNullOrEmpty(mEmpresaNome) ? "" : " - " + mEmpresaNome), mMensagemDetalhe);
         }
 
         private ItemMensagem BuscarMensagem(string codigoMensagem)
@@ -314,8 +310,7 @@ namespace MensagensAjuda
             string myFileText = rd.ReadToEnd();
             rd.Close();
 
-            ListaMensagens lsMensagens = Newtonsoft.Json.JsonConvert.DeserializeObject<ListaMensagens>(myFileText);
-            mMensagensAjuda = lsMensagens;
+            mMensagensAjuda = Newtonsoft.Json.JsonConvert.DeserializeObject<ListaMensagens>(myFileText);
 
             if (mMensagensAjuda == null)
             {
@@ -328,9 +323,7 @@ namespace MensagensAjuda
         private string GetParametrosJson()
         {
 
-            string parametros = "{'CodigoApp':" + mCodigoAplicativo + ",'DataAt':'" + GetUltimaDataAtualizacao() + "','Token':'{YOUR-SERVICE-TOKEN}'}";
-
-            return parametros;
+            return "{'CodigoApp':" + mCodigoAplicativo + ",'DataAt':'" + GetUltimaDataAtualizacao() + "','Token':'{YOUR-SERVICE-TOKEN}'}";
         }
 
 
@@ -349,8 +342,7 @@ namespace MensagensAjuda
             string myFileText = rd.ReadToEnd();
             rd.Close();
 
-            ListaMensagens obj = JsonConvert.DeserializeObject<ListaMensagens>(myFileText);
-            mMensagensAjuda = obj;
+            mMensagensAjuda = JsonConvert.DeserializeObject<ListaMensagens>(myFileText);
         }
 
         private string GetPathArquivo()
@@ -403,11 +395,8 @@ namespace MensagensAjuda
                 binding.ReaderQuotas.MaxNameTableCharCount = 16384;
                 binding.Security.Mode = BasicHttpSecurityMode.None;
                 binding.Security.Transport.ClientCredentialType = HttpClientCredentialType.None;
-                string url = UrlWsAjuda;
-                EndpointAddress address = new EndpointAddress(url);
-                var ws = new wsMsgAjudaSoapClient(binding, address);
-
-                return ws;
+                EndpointAddress address = new EndpointAddress(UrlWsAjuda);
+                return new wsMsgAjudaSoapClient(binding, address);
             }
             catch (Exception)
             {

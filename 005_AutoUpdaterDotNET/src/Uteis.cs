@@ -25,11 +25,9 @@ namespace AutoUpdaterDotNET
                     using (StreamReader r = new StreamReader(fileJson))
                     {
                         var jsonText = r.ReadToEnd();
-                        List<CaminhoArquivoModel> resultado = new List<CaminhoArquivoModel>();
                         // JsonConvert returns null for a file holding only "null", so callers may
                         // receive null rather than an empty list.
-                        resultado = JsonConvert.DeserializeObject<List<CaminhoArquivoModel>>(jsonText);
-                        return resultado;
+                        return JsonConvert.DeserializeObject<List<CaminhoArquivoModel>>(jsonText);
                     }
                 }else
                     throw new Exception("Não conseguimos localizar o Arquivo: " + fileJson + ".");
@@ -76,9 +74,7 @@ namespace AutoUpdaterDotNET
             try
             {
                 var _FileVer = FileVersionInfo.GetVersionInfo(fileInfo.FullName);
-                var _FileVersion = (String.IsNullOrEmpty(_FileVer.ProductVersion)) ? "" : _FileVer.ProductVersion;
-
-                return _FileVersion;
+                return (String.IsNullOrEmpty(_FileVer.ProductVersion)) ? "" : _FileVer.ProductVersion;
             }
             catch(Exception E)
             {

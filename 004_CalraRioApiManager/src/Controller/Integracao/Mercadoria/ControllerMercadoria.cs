@@ -79,7 +79,7 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
         {
             List<Mireria.DataManager.Modelo.Mercadoria> list = new List<Mireria.DataManager.Modelo.Mercadoria>();
 
-            var c =
+            var controller =
                 new ControllerProduto(GetConfig());
 
            
@@ -87,7 +87,7 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
             if (notificarStatus)
             {
                 // Progress is forwarded only when notificarStatus is true.
-                c.AtualizacaoStatusEvent += (atual, total) => AtualizacaoStatusEvent?.Invoke("Buscando Mercadorias", atual, total);
+                controller.AtualizacaoStatusEvent += (atual, total) => AtualizacaoStatusEvent?.Invoke("Buscando Mercadorias", atual, total);
             }
             
             ProdutosProdutosGet produtos;
@@ -95,11 +95,11 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
             // timestamp are requested.
             if (string.IsNullOrEmpty(timestamp))
             {
-                produtos = c.GetAll();
+                produtos = controller.GetAll();
             }
             else
             {
-                produtos = c.GetAllByTimeStamp(timestamp);
+                produtos = controller.GetAllByTimeStamp(timestamp);
             }
             // list is never filled here, so found and listResut are always empty.
             var found = list.Select(lst => lst.Codigo).Distinct();
@@ -162,9 +162,9 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
         public static List<MercadoriaDeletada> GetMercadoriasDeletadas(string timestamp)
         {
 
-            var c =
+            var controller =
                 new ControllerProdutoDeletado(GetConfig());
-            var readData = c.GetAllByTimeStamp(timestamp);
+            var readData = controller.GetAllByTimeStamp(timestamp);
 
             List<MercadoriaDeletada> lista = new List<MercadoriaDeletada>();
 
@@ -187,10 +187,10 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
 
             try
             {
-                var c =
+                var controller =
                         new ControllerVinculoFiscal(GetConfig());
-                c.AtualizacaoStatusEvent += (atual, total) => AtualizacaoStatusEvent?.Invoke("Buscando Vinculos Fiscais", atual, total);
-                ProdutoToMercadoria.ListaVinculosFiscais = c.GetAll().data;
+                controller.AtualizacaoStatusEvent += (atual, total) => AtualizacaoStatusEvent?.Invoke("Buscando Vinculos Fiscais", atual, total);
+                ProdutoToMercadoria.ListaVinculosFiscais = controller.GetAll().data;
                 ProdutoToMercadoria.ListaVinculosFiscais = ProdutoToMercadoria.ListaVinculosFiscais.Where(e => e.modelo == "65").ToList();
             }
             catch (Exception ex)
@@ -204,10 +204,10 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
 
         public static List<RestauranteSetor> GetSetoresImpressao()
         {
-            var c =
+            var controller =
                         new ControllerSetoresImpressao(GetConfig());
 
-            var read = c.GetAll();
+            var read = controller.GetAll();
             var lista = new List<RestauranteSetor>();
 
             // Each sector is tagged with the currently selected store.
@@ -222,7 +222,7 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
         public static bool SetSetorImpressao(RestauranteSetor setorImpressao)
         {
 
-           var c =
+           var controller =
                         new ControllerSetoresImpressao(GetConfig());
             
             var data = SetorImpressaoToSetorImpressaoData.DoConversion(setorImpressao,GetConfig().IdLojaSelecionada);
@@ -232,7 +232,7 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
             // A null kds_painel is sent as an empty string instead.
             if (data.kds_painel == null)
                 data.kds_painel = "";
-            var result = c.Edit(data, setorImpressao.ID);
+            var result = controller.Edit(data, setorImpressao.ID);
             if (result.Valido)
             {
              
@@ -247,10 +247,10 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
 
         public static List<MercadoriaSetorImpressao> GetMercadoriaSetoresImpressao()
         {
-            var c =
+            var controller =
                         new ControllerProdutoSetorImpressao(GetConfig());
 
-            var read = c.GetAll();
+            var read = controller.GetAll();
             var lista = new List<MercadoriaSetorImpressao>();
 
             read.data.ForEach((combo) => lista.Add(ProdutoSetorImpressaoDataToMercadoriaSetorImpressao.DoConversion(combo, GetConfig().LojaSelecionada)));
@@ -260,10 +260,10 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
 
         public static List<MercadoriaPromocao> GetMercadoriasPromocao()
         {
-            var c =
+            var controller =
                       new ControllerProdutoPromocao(GetConfig());
 
-            var read = c.Get();
+            var read = controller.Get();
             var lista = new List<MercadoriaPromocao>();
 
             // One promotion record can yield several local rows, hence AddRange.
@@ -274,10 +274,10 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
 
         public static List<MercadoriaComposicao> GetMercadoriasComposicao()
         {
-            var c =
+            var controller =
                      new ControllerProdutoComposicao(GetConfig());
 
-            var read = c.GetAll();
+            var read = controller.GetAll();
             var lista = new List<MercadoriaComposicao>();
 
             read.data.ForEach((combo) => lista.Add(ProdutoComposicaoDataToMercadoriaComposicao.DoConversion(combo)));

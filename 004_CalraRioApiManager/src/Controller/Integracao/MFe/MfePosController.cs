@@ -20,21 +20,21 @@ namespace CalraRio.ApiManager.Controller.Integracao.MFe
         /// </summary>
         public static List<IntegrarLojasMFePOS> GetAll()
         {
-            var c =
+            var controller =
                 new ControllerMfePos(GetConfig());
-            var mfepos_data = c.Get();
+            var mfepos_data = controller.Get();
             var list = new List<IntegrarLojasMFePOS>();
 
             foreach (var data in mfepos_data.data)
             {
                 
-                var n=new IntegrarLojasMFePOS();
-                n.ID = data.id;
-                n.Descricao = data.descricao;
-                n.Serial = data.serial;
-                n.idAdquirente = data.credenciadora_id.ToString();
-                n.idLoja = data.empresa_id.ToString();
-                list.Add(n);
+                var pos=new IntegrarLojasMFePOS();
+                pos.ID = data.id;
+                pos.Descricao = data.descricao;
+                pos.Serial = data.serial;
+                pos.idAdquirente = data.credenciadora_id.ToString();
+                pos.idLoja = data.empresa_id.ToString();
+                list.Add(pos);
             }
 
             return list;

@@ -21,20 +21,20 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
       dynamic ObjRes = JObject.FromObject(new { Usuario, Senha, IP });
       // REQUISICAO returns null when header or cookie arrays differ in length; none are passed
       // here, so the result is never null.
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/Login", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/Login", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes TrocarSenha(string Usuario, string Senha, string IP, string NovaSenha)
     {
       dynamic ObjRes = JObject.FromObject(new { Usuario, Senha, IP, NovaSenha });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/TrocarSenha", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/TrocarSenha", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      if (RetornoOLD.CodigoHttp == HttpStatusCode.OK)
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      if (RespostaWS.CodigoHttp == HttpStatusCode.OK)
         Retorno.Sucesso = true;
       else
         Retorno.Sucesso = false;
@@ -47,50 +47,50 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
       // Null optional arguments are still serialized as JSON nulls, so the service always receives
       // every key.
       dynamic ObjRes = JObject.FromObject(new { AppName, CNPJ, Dispositivo, CapturarDefinicoes });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigs", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigs", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes ListaConfigsEspecificas(string AppName, bool? CapturarDefinicoes = null)
     {
       dynamic ObjRes = JObject.FromObject(new { AppName, CapturarDefinicoes });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsEspecificas", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsEspecificas", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes ListaConfigsUFs(string AppName, string UF = null, bool? CapturarDefinicoes = null)
     {
       dynamic ObjRes = JObject.FromObject(new { AppName, UF, CapturarDefinicoes });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsUFs", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsUFs", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes ListaConfigsCidades(string AppName, string Cidade = null, bool? CapturarDefinicoes = null)
     {
       dynamic ObjRes = JObject.FromObject(new { AppName, Cidade, CapturarDefinicoes });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsCidades", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsCidades", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes ListaConfigsDeCNPJs(string AppName)
     {
       dynamic ObjRes = JObject.FromObject(new { AppName });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsDeCNPJs", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaConfigsDeCNPJs", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
@@ -98,10 +98,10 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
     public RemoteConfigAcoes CadastarConfig(string AppName, string CNPJ, string Dispositivo, string ConfiguracoesPersonalizadas, DateTime ValidadeConfiguracao, string UsuarioAlteracao, string Prioridade = null)
     {
       dynamic ObjRes = JObject.FromObject(new { AppName, CNPJ, Dispositivo, ConfiguracoesPersonalizadas, ValidadeConfiguracao, UsuarioAlteracao, Prioridade });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigs", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigs", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
@@ -109,28 +109,28 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
     {
       // The config object is serialized with its own property names, so renaming a model property
       // changes the request body.
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasDispositivo", config.GenerateJson(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasDispositivo", config.GenerateJson(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes CadastarConfigUf(AdicionarConfigsUf config)
     {
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasUf", config.GenerateJson(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasUf", config.GenerateJson(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes CadastarConfigCidade(AdicionarConfigsCidade config)
     {
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasCidade", config.GenerateJson(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasCidade", config.GenerateJson(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
@@ -138,20 +138,20 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
     {
       // A 202 Accepted reply keeps its body but still yields Sucesso false here, because only 200
       // counts.
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasMultiplos", config.GenerateJson(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsEspecificasMultiplos", config.GenerateJson(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
     public RemoteConfigAcoes CadastarConfigVariaveis(string AppName, string ConfiguracoesVariaveis, string UsuarioAlteracao)
     {
       dynamic ObjRes = JObject.FromObject(new { AppName, ConfiguracoesVariaveis, UsuarioAlteracao });
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsVariaveis", ObjRes.ToString(), Method.POST);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/GravarConfigsVariaveis", ObjRes.ToString(), Method.POST);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 
@@ -159,10 +159,10 @@ namespace Alrarel.RemoteConfigWSocket.API.Controllers
     public RemoteConfigAcoes ListarAplicacoes()
     {
       // GET sends no body; REQUISICAO attaches JSON only for POST, PUT and PATCH.
-      RespWS RetornoOLD = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaAplicacoes", null, Method.GET);
+      RespWS RespostaWS = WebController.REQUISICAO(WEBSERVICE_FUNCTIONS, @"/api/ListaAplicacoes", null, Method.GET);
       RemoteConfigAcoes Retorno = new RemoteConfigAcoes();
-      Retorno.Mensagem = RetornoOLD.BodyJson;
-      Retorno.Sucesso = (RetornoOLD.CodigoHttp == HttpStatusCode.OK);
+      Retorno.Mensagem = RespostaWS.BodyJson;
+      Retorno.Sucesso = (RespostaWS.CodigoHttp == HttpStatusCode.OK);
       return Retorno;
     }
 

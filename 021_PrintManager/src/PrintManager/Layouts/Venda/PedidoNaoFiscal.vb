@@ -167,15 +167,13 @@ Namespace PrintManager.Layouts.Venda
                 ' This line needs a zero promotion value and the next one needs a positive one, so
                 ' an item never gets both.
                 If item.DescontoItem > 0 And item.ValorDescontoPromocao = 0 Then
-                    Dim total3 As String = Definir2ColunasEsquerdaDireita("Desconto sobre item:", (item.DescontoItem * -1D).ToString("N2"), QtdCol)
-                    AdicionarLinha(total3)
+                    AdicionarLinha(Definir2ColunasEsquerdaDireita("Desconto sobre item:", (item.DescontoItem * -1D).ToString("N2"), QtdCol))
                 End If
 
                 If item.TipoPromocao = "VALIDADE" And item.ValorDescontoPromocao > 0 Then
                     ' At 36 columns the 35-character label plus the amount exceeds the width.
                     ' Definir2ColunasEsquerdaDireita does not cut the label, so the line wraps.
-                    Dim total2 As String = Definir2ColunasEsquerdaDireita("Preço promocional, você economizou:", Convert.ToDecimal(item.ValorDescontoPromocao).ToString("N2"), QtdCol)
-                    AdicionarLinha(total2)
+                    AdicionarLinha(Definir2ColunasEsquerdaDireita("Preço promocional, você economizou:", item.ValorDescontoPromocao.ToString("N2"), QtdCol))
                 End If
             Next
 
@@ -263,8 +261,7 @@ Namespace PrintManager.Layouts.Venda
             For Each pagamento As Pagamento In mPedido.Pagamentos
                 ' The typed amount takes precedence when positive; otherwise the amount paid is
                 ' shown.
-                Dim str1 = If(pagamento.ValorDigitado > 0, pagamento.ValorDigitado.ToString("N2"), pagamento.ValorPago.ToString("N2"))
-                AdicionarLinhaJustificarPagamento(pagamento.Descricao, str1)
+                AdicionarLinhaJustificarPagamento(pagamento.Descricao, If(pagamento.ValorDigitado > 0, pagamento.ValorDigitado.ToString("N2"), pagamento.ValorPago.ToString("N2")))
             Next
 
             If troco > 0 Then
@@ -277,8 +274,7 @@ Namespace PrintManager.Layouts.Venda
         Private Sub ImprimirCliente()
             Dim str = "Nome: CONSUMIDOR"
             If mPedido.Cliente Is Nothing Then
-                Dim nome = str
-                AdicionarLinha($"{nome}")
+                AdicionarLinha($"{str}")
             Else
                 Dim nome = If(String.IsNullOrEmpty(mPedido.Cliente.RazaoSocial), str, $"Nome: {mPedido.Cliente.RazaoSocial}")
                 AdicionarLinhasDividir($"{nome}")
@@ -619,9 +615,8 @@ Namespace PrintManager.Layouts.Venda
             Dim QtdEspacamentoColunaEsquerda = QtdEspacamentoLimite - QtdCaracteresColunaDireita
 
             Dim c1 = IIf(QtdEspacamentoColunaEsquerda <= 0, ColunaEsquerda, ColunaEsquerda.PadRight(QtdEspacamentoColunaEsquerda))
-            Dim c2 = ColunaDireita
 
-            Return c1 & c2
+            Return c1 & ColunaDireita
         End Function
     End Class
 End Namespace

@@ -210,7 +210,7 @@ Namespace PrintManager.Layouts.Venda
             Dim qtdItens As Double
             Dim outros As Double
             Dim valordesconto As Decimal
-            Dim vlrvencimento As Double
+            Dim descontoTotal As Double
             mPedido.Itens.ForEach(Function(f)
                                       totalGeral += Truncar.ValorECF(f.NFCe_ValorProd)
                                       valorTotalvenda += Truncar.ValorECF(f.Total)
@@ -222,9 +222,9 @@ Namespace PrintManager.Layouts.Venda
 
             ' The printed discount is the order-level discount plus the sum of item discounts,
             ' e.g. 5.00 + 2.50 = 7.50.
-            vlrvencimento = mPedido.DescontoValor + valordesconto
+            descontoTotal = mPedido.DescontoValor + valordesconto
 
-            valorTotalvenda -= If(valorTotalvenda < totalGeral, 0, vlrvencimento)
+            valorTotalvenda -= If(valorTotalvenda < totalGeral, 0, descontoTotal)
             Dim troco As Double = Me.mPedido.Troco
 
             ' At 36 columns the 20-character label counts only as 18 when justifying. That gives
@@ -237,8 +237,8 @@ Namespace PrintManager.Layouts.Venda
             End If
             AdicionarLinhaJustificar("Valor Total R$", totalGeral.ToString("N2"))
 
-            If vlrvencimento > 0 Then
-                AdicionarLinhaJustificar("Desconto R$", vlrvencimento.ToString("N2"))
+            If descontoTotal > 0 Then
+                AdicionarLinhaJustificar("Desconto R$", descontoTotal.ToString("N2"))
             End If
 
             If outros > 0 Then
@@ -251,7 +251,7 @@ Namespace PrintManager.Layouts.Venda
 
             ' Example: 100.00 of goods, a 10.00 surcharge and a 7.50 discount give 102.50 to pay.
             ' A zero or negative discount is not subtracted.
-            Dim valorPagar As Double = (totalGeral + outros) - IIf(vlrvencimento > 0, vlrvencimento, 0)
+            Dim valorPagar As Double = (totalGeral + outros) - IIf(descontoTotal > 0, descontoTotal, 0)
 
 
             AdicionarLinhaJustificar("Valor a Pagar R$", valorPagar.ToString("N2"))

@@ -596,11 +596,11 @@ Namespace PrintManager.Layouts.Venda
                 Dim unicode As Text.Encoding = Text.Encoding.Unicode
                 Dim unicodeBytes = unicode.GetBytes(str)
 
-                Dim asciiBytes = Text.Encoding.Convert(unicode, enco, unicodeBytes)
+                Dim win1252Bytes = Text.Encoding.Convert(unicode, enco, unicodeBytes)
 
-                Dim asciiChars(enco.GetCharCount(asciiBytes, 0, asciiBytes.Length) - 1) As Char
-                enco.GetChars(asciiBytes, 0, asciiBytes.Length, asciiChars, 0)
-                Return New String(asciiChars)
+                Dim win1252Chars(enco.GetCharCount(win1252Bytes, 0, win1252Bytes.Length) - 1) As Char
+                enco.GetChars(win1252Bytes, 0, win1252Bytes.Length, win1252Chars, 0)
+                Return New String(win1252Chars)
             End If
             Return str
         End Function

@@ -546,10 +546,10 @@ Namespace PrintManager.Layouts.Venda
         End Function
         Private Function GetDescricaoMercadoria(ByVal pedidoItem As PedidoItem) As String
             Try
-                ' The store-level description is looked up only for server type 5 with grade
+                ' The store-level description is looked up only for server type ALRAREL_SHOP with grade
                 ' search on and a barcode present. Any exception falls back to the item's own
                 ' description.
-                If MireriaConfig.ServidorTipo = 5 Then
+                If MireriaConfig.ServidorTipo = Enuns.TipoServidor.ALRAREL_SHOP Then
                     If MireriaConfig.Modulos_PesquisaNaGrade = True Then
                         If Not String.IsNullOrEmpty(pedidoItem.CodigoBarras) Then
                             Return GetDescricaoProduto(pedidoItem)

@@ -56,8 +56,7 @@ Namespace PrintManager.Layouts.Venda
             ' The store is matched by name against the seller's Loja, with apostrophes doubled for
             ' the SQL literal. When no store row matches, the header list comes back without these
             ' lines.
-            Dim Work = GetControleEmpresa().BuscarByWhere($"Nome='{vendedorLogado?.Loja?.Replace("'", "''")}'").FirstOrDefault
-            Dim Empresa As Empresa = Work
+            Dim Empresa As Empresa = GetControleEmpresa().BuscarByWhere($"Nome='{vendedorLogado?.Loja?.Replace("'", "''")}'").FirstOrDefault
             If IsNothing(Empresa) Then Return listaLinhasCabecalho
 
             AdicionarCabecalho(Empresa.RazaoSocial, TamanhoFonteDefault, FontStyle.Bold, TipoAlinhamento.CENTRALIZADO)
@@ -200,13 +199,11 @@ Namespace PrintManager.Layouts.Venda
                 ' The item discount line is suppressed whenever a promotion value is set, so the
                 ' two never print together for one item.
                 If (item.DescontoItem > 0) And (item.ValorDescontoPromocao = 0) Then
-                    Dim str As String = Definir2ColunasEsquerdaDireita("Desconto sobre item:", (item.DescontoItem * -1).ToString("N2"), QtdCol)
-                    AdicionarLinha(str, TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.PADRAO)
+                    AdicionarLinha(Definir2ColunasEsquerdaDireita("Desconto sobre item:", (item.DescontoItem * -1).ToString("N2"), QtdCol), TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.PADRAO)
                 End If
 
                 If (item.TipoPromocao = "VALIDADE") And item.ValorDescontoPromocao > 0 Then
-                    Dim str2 As String = Definir2ColunasEsquerdaDireita("Preço promocional, você economizou:", Convert.ToDecimal(item.ValorDescontoPromocao).ToString("N2"), QtdCol)
-                    AdicionarLinha(str2, TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.PADRAO)
+                    AdicionarLinha(Definir2ColunasEsquerdaDireita("Preço promocional, você economizou:", item.ValorDescontoPromocao.ToString("N2"), QtdCol), TamanhoFonteDefault, FontStyle.Regular, TipoAlinhamento.PADRAO)
                 End If
 
             Next
@@ -555,8 +552,7 @@ Namespace PrintManager.Layouts.Venda
             Dim Lenght_ColunaDireita As Integer = ColunaDireita.Length
             Dim Lenght_ColunaEsquerdaLimite As Integer = QtdEspacamentoLimite - Lenght_ColunaDireita
             Dim ColunaEsquerdaFormated As String = IIf(Lenght_ColunaEsquerdaLimite <= 0, ColunaEsquerda, ColunaEsquerda.PadRight(Lenght_ColunaEsquerdaLimite))
-            Dim ColunaDireivaFormated As String = ColunaDireita
-            Return ColunaEsquerdaFormated & ColunaDireivaFormated
+            Return ColunaEsquerdaFormated & ColunaDireita
         End Function
 
         ''' <summary>

@@ -653,19 +653,16 @@ Namespace PrintManager.Layouts.Venda
         Private Function encode(str As String) As String
 
             If Not String.IsNullOrEmpty(str) Then
-                Dim strIn As String = str
                 Dim enDe As Encoding = Encoding.GetEncoding("Windows-1252")
                 Dim enUn As Encoding = Encoding.Unicode
-                Dim B As Byte() = enUn.GetBytes(strIn)
-                Dim C As Byte() = Encoding.Convert(enUn, enDe, B)
+                Dim unicodeBytes As Byte() = enUn.GetBytes(str)
+                Dim win1252Bytes As Byte() = Encoding.Convert(enUn, enDe, unicodeBytes)
 
                 ' Sized from the decoded character count so GetChars fills the array exactly.
-                Dim CChars(enDe.GetCharCount(C, 0, C.Length) - 1) As Char
-                enDe.GetChars(C, 0, C.Length, CChars, 0)
+                Dim win1252Chars(enDe.GetCharCount(win1252Bytes, 0, win1252Bytes.Length) - 1) As Char
+                enDe.GetChars(win1252Bytes, 0, win1252Bytes.Length, win1252Chars, 0)
 
-                Dim strOut As New String(CChars)
-
-                Return strOut
+                Return New String(win1252Chars)
             Else
                 Return str
             End If

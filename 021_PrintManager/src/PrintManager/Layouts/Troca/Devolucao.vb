@@ -142,8 +142,7 @@ Public Class Devolucao
         If (MireriaConfig.Modulos_PesquisaNaGrade And Not String.IsNullOrEmpty(item.CodigoBarras)) Then
             cod = "Cod. Barras: " & item.CodigoBarras
         Else
-            Dim tipoCodigo = MireriaConfig.Vendas_TipoPesquisa
-            Select Case tipoCodigo
+            Select Case MireriaConfig.Vendas_TipoPesquisa
                 Case TipoPesquisa.Codigo
                     cod = "Codigo: " & item.MercadoriaID
                 Case TipoPesquisa.CodigoBarra

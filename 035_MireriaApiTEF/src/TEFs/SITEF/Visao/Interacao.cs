@@ -361,10 +361,9 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Visao
 
             if (mComando == 20)
             {
-                string eppp = this.mMensagem;
                 // Dialogs whose text before the first zero byte has at most one character are
                 // skipped and the buffer stays empty.
-                if (eppp.Split(new char[] { '\0' })[0].Length > 1)
+                if (this.mMensagem.Split(new char[] { '\0' })[0].Length > 1)
                 {
                     // A yes/no prompt mentioning "Cancel" is answered "0" without showing it, and
                     // the session is flagged so FinalizarTransacao records CANCELAMENTO_SELF.
@@ -388,9 +387,7 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Visao
 
             if (mComando == 21)
             {
-                string eppi = null;
-                eppi = this.mMensagem.Replace(";", "\n");
-                SetMenu(eppi);
+                SetMenu(this.mMensagem.Replace(";", "\n"));
 
                 SetMensagemOperador(string.Empty);
                 GetEntradaValor(mTamanhoEntrada, mMascaraEntrada);
@@ -415,10 +412,9 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Visao
 
             if (mComando == 22)
             {
-                string eppn = this.mMensagem;
                 // Same one-character rule as command 20: short OK dialogs return at once and leave
                 // the rest of this method unrun.
-                if (!(eppn.Split(new char[] { '\0' })[0].Length > 1))
+                if (!(this.mMensagem.Split(new char[] { '\0' })[0].Length > 1))
                 {
                     return;
                 }

@@ -880,9 +880,7 @@ namespace Mireria.Api.TEF.TEFs.SITEF.Visao
                     return;
                 }
 
-                decimal mValor = this.mValorOperacao;
-
-                this.mTransacao.Valor = mValor;
+                this.mTransacao.Valor = this.mValorOperacao;
 
                 this.mTransacao.Status = "0";
 

@@ -308,12 +308,11 @@ Public Class frmInterativo
 
         If (New Decimal(20) = mComando) Then
 
-            Dim temp As String = mMensagem
 
 
             ' A message that is empty after trimming and removing NUL characters shows no dialog
             ' and leaves the returned buffer untouched.
-            If String.IsNullOrEmpty(Trim(temp).Replace(Chr(0), String.Empty)) Then
+            If String.IsNullOrEmpty(Trim(mMensagem).Replace(Chr(0), String.Empty)) Then
             Else
                 Dim result As MsgBoxResult = MessageBox.Show(Me, mMensagem, "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
 
@@ -332,8 +331,7 @@ Public Class frmInterativo
         ' Menu options arrive separated by ";" and are shown one per line. At most the first three
         ' characters typed are returned.
         If (New Decimal(21) = mComando) Then
-            Dim messageFormated As String = mMensagem.Replace(";", vbCrLf)
-            SetMenu(messageFormated)
+            SetMenu(mMensagem.Replace(";", vbCrLf))
             SetMensagemOperador(String.Empty)
 
             GetEntradaValor(mTamanhoEntrada)
@@ -553,9 +551,7 @@ Public Class frmInterativo
                 Return
             End If
 
-            Dim mValor As Decimal = ValorOperacao
-
-            mTransacao.Valor = mValor
+            mTransacao.Valor = ValorOperacao
             mTransacao.Status = 0
 
             If (mTipoOperacao = TipoOperacao.Transacao) Then

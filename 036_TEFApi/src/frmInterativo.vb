@@ -558,7 +558,7 @@ Public Class frmInterativo
 
                 Dim isConfiguradaPersonalizacao As Boolean = False
 
-                Dim bandeiraSiTef As String = mTransacao.Rede
+                Dim redeSiTef As String = mTransacao.Rede
 
                 ' The codes returned by SiTef are kept in the Origem fields before Rede and
                 ' Bandeira are replaced by display names.
@@ -573,7 +573,7 @@ Public Class frmInterativo
                         ' keeps the raw code.
                         For Each bandeira As KeyValuePair(Of String, String) In mConfiguracao.BandeirasPersonalizadas
 
-                            If (bandeira.Value = bandeiraSiTef) Then
+                            If (bandeira.Value = redeSiTef) Then
                                 mTransacao.Rede = bandeira.Key
                                 isConfiguradaPersonalizacao = True
                                 Exit For

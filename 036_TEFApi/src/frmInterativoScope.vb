@@ -655,8 +655,7 @@ Public Class frmInterativoScope
                 Return
             End If
 
-            Dim CurrentValue As Decimal = ValorOperacao
-            mTransacao.Valor = CurrentValue
+            mTransacao.Valor = ValorOperacao
             mTransacao.Status = 0
 
             ' Origin network and brand are copied only for card sales.

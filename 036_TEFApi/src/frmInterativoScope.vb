@@ -330,26 +330,26 @@ Public Class frmInterativoScope
     End Function
 
     Private Sub ExibeDadosTransacao()
-        Dim nfe As Integer
+        Dim mHandle As Integer
         Dim sDados As New Text.StringBuilder(128)
         ' Values up to 65535 are error codes, not handles. One buffer serves every field, so it is
         ' emptied between reads.
-        nfe = Scope.ScopeDef.ScopeObtemHandle(0)
+        mHandle = Scope.ScopeDef.ScopeObtemHandle(0)
         ' Verifica erro
-        If nfe <= 65535 Then
-            String.Format(vbCrLf + vbCrLf + "Erro ScopeObtemHandle, RC = 0x{0:X04}" + vbCrLf, nfe)
+        If mHandle <= 65535 Then
+            String.Format(vbCrLf + vbCrLf + "Erro ScopeObtemHandle, RC = 0x{0:X04}" + vbCrLf, mHandle)
             Exit Sub
         End If
 
         'Valores das variaveis de retorno dos campos de dados da transacao
 
         'NSU
-        Scope.ScopeDef.ScopeObtemCampoExt(nfe, 4, 0, Chr(0), sDados)
+        Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 4, 0, Chr(0), sDados)
         Console.WriteLine($"{vbCrLf}NSU      = [{sDados.ToString()}]")
         sDados.Remove(0, sDados.Length)
 
         ' Bandeira e Cartao
-        Scope.ScopeDef.ScopeObtemCampoExt(nfe, 8388608, 0, Chr(0), sDados)
+        Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 8388608, 0, Chr(0), sDados)
 
         Console.WriteLine($"{vbCrLf}Bandeira = [{sDados.ToString()}]")
         ' Brand name and brand code go into the transaction; the card number is only logged.
@@ -357,26 +357,26 @@ Public Class frmInterativoScope
 
         sDados.Remove(0, sDados.Length)
 
-        Scope.ScopeDef.ScopeObtemCampoExt(nfe, 262144, 0, Chr(0), sDados)
+        Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 262144, 0, Chr(0), sDados)
 
         Console.WriteLine($"{vbCrLf}Bandeira = [{sDados.ToString()}]")
         mTransacao.CodigoBandeira = sDados.ToString
 
         sDados.Remove(0, sDados.Length)
 
-        Scope.ScopeDef.ScopeObtemCampoExt(nfe, 1, 0, Chr(0), sDados)
+        Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 1, 0, Chr(0), sDados)
 
         Console.WriteLine($"{vbCrLf}Cartao   = [{sDados.ToString()}]")
 
         sDados.Remove(0, sDados.Length)
 
         ' Rede
-        Scope.ScopeDef.ScopeObtemCampoExt(nfe, 16777216, 0, Chr(0), sDados)
+        Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 16777216, 0, Chr(0), sDados)
         Console.WriteLine($"{vbCrLf}Rede     = [{sDados.ToString()}]" + vbCrLf)
 
         sDados.Remove(0, sDados.Length)
         ' Controle
-        Scope.ScopeDef.ScopeObtemCampoExt(nfe, 2097152, 0, Chr(0), sDados)
+        Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 2097152, 0, Chr(0), sDados)
         Console.WriteLine($"{vbCrLf}Controle = [{sDados.ToString()}]" + vbCrLf)
 
         mTransacao.NSU = sDados.ToString()

@@ -329,10 +329,10 @@ Partial Public Class frmVendasCaixaFechamento
             ' NomeCartao, Rede and NumeroParcelas come from the first approved transaction. One
             ' dialog handles one payment, so only index 0 is read.
             If (mResultado = Windows.Forms.DialogResult.OK) Then
-                mPagamento.Transacao = mForm.Transacoes2(0)
-                mPagamento.NomeCartao = mForm.Transacoes2(0).Rede
-                mPagamento.Rede = mForm.Transacoes2(0).Bandeira
-                mPagamento.NumeroParcelas = mForm.Transacoes2(0).QuantidadeParcelas
+                mPagamento.Transacao = mForm.TransacoesAprovadas(0)
+                mPagamento.NomeCartao = mForm.TransacoesAprovadas(0).Rede
+                mPagamento.Rede = mForm.TransacoesAprovadas(0).Bandeira
+                mPagamento.NumeroParcelas = mForm.TransacoesAprovadas(0).QuantidadeParcelas
                 If (listaTransacoesTemporaria.Count > 0) Then listaTransacoesTemporaria.Last.Impressa = True
 
             ElseIf (mResultado = Windows.Forms.DialogResult.Abort _
@@ -344,7 +344,7 @@ Partial Public Class frmVendasCaixaFechamento
             End If
             ' Reached on OK and on any other result that left transactions in the form, such as
             ' Cancel with one approved.
-            listaTransacoesTemporaria.Add(mForm.Transacoes2(0))
+            listaTransacoesTemporaria.Add(mForm.TransacoesAprovadas(0))
             End Using
 
         Next

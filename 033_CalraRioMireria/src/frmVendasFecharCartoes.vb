@@ -7,7 +7,7 @@ Imports CalraRio.Mireria.TEF
 ''' <summary>
 ''' The card payment of the closing through the TEF discado manager (TEF.TEFDiscado): each Pagar asks
 ''' the manager to approve txtValor on the chosen network, up to MAXIMO_CARTOES cards, until the total
-''' is covered (DialogResult OK). Transacoes holds the cards paid, Transacoes2 the manager's approved
+''' is covered (DialogResult OK). Transacoes holds the cards paid, TransacoesAprovadas the manager's approved
 ''' transactions in the same order; the caller confirms and prints them when the sale ends. ESC returns
 ''' with what was approved (Cancel); F2 gives up (Abort), undoing the approvals unless
 ''' NaoCancelarTransacao leaves that to the caller.
@@ -17,7 +17,7 @@ Public Class frmVendasFecharCartoes
     Private Const MAXIMO_CARTOES As Integer = 4
 
     Public Transacoes As New List(Of Cartao)
-    Public Transacoes2 As New List(Of TransacaoTD)
+    Public TransacoesAprovadas As New List(Of TransacaoTD)
     ''' <summary>Set once a request went to the manager.</summary>
     Public GerenciadorIniciado As Boolean
     Public NaoCancelarTransacao As Boolean
@@ -37,7 +37,7 @@ Public Class frmVendasFecharCartoes
 
     Private ReadOnly Property ValorAprovado As Decimal
         Get
-            Return Transacoes2.Sum(Function(t) t.Valor)
+            Return TransacoesAprovadas.Sum(Function(t) t.Valor)
         End Get
     End Property
 
@@ -58,7 +58,7 @@ Public Class frmVendasFecharCartoes
         txtValorPago.Text = ValorAprovado.ToString("N2")
         txtValorFalta.Text = (mValorTotal - ValorAprovado).ToString("N2")
         txtValor.Text = txtValorFalta.Text
-        lbAprovados.Text = $"{Transacoes2.Count}/{MAXIMO_CARTOES}"
+        lbAprovados.Text = $"{TransacoesAprovadas.Count}/{MAXIMO_CARTOES}"
     End Sub
 
     Private Sub Pagar()
@@ -73,15 +73,15 @@ Public Class frmVendasFecharCartoes
             txtValor.Focus()
             Exit Sub
         End If
-        If Transacoes2.Count >= MAXIMO_CARTOES Then
+        If TransacoesAprovadas.Count >= MAXIMO_CARTOES Then
             MessageBox.Show(Me, $"Limite de {MAXIMO_CARTOES} cartões por venda.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
 
         Try
             GerenciadorIniciado = True
-            Dim transacao = TEFDiscado.GetInstancia.AprovarVenda(cbCartao.Text, valor, Transacoes2.Count > 0)
-            Transacoes2.Add(transacao)
+            Dim transacao = TEFDiscado.GetInstancia.AprovarVenda(cbCartao.Text, valor, TransacoesAprovadas.Count > 0)
+            TransacoesAprovadas.Add(transacao)
             Transacoes.Add(New Cartao With {.Bandeira = cbCartao.Text, .Valor = transacao.Valor.ToString("N2"), .ValorPagoCartaoTD = transacao.Valor,
                                             .Parcelas = If(IsNumeric(transacao.QuantidadeParcelas), CInt(transacao.QuantidadeParcelas), 1)})
             AtualizarValores()
@@ -93,10 +93,10 @@ Public Class frmVendasFecharCartoes
 
     ''' <summary>F2: the approvals are undone at the manager (unless the caller keeps them) and the dialog aborts.</summary>
     Private Sub CancelarTransacoes()
-        If Not NaoCancelarTransacao AndAlso Transacoes2.Count > 0 Then
+        If Not NaoCancelarTransacao AndAlso TransacoesAprovadas.Count > 0 Then
             Try
-                TEFDiscado.GetInstancia.NaoConfirmarTransacoes(Transacoes2)
-                Transacoes2.Clear()
+                TEFDiscado.GetInstancia.NaoConfirmarTransacoes(TransacoesAprovadas)
+                TransacoesAprovadas.Clear()
                 Transacoes.Clear()
             Catch ex As Exception
                 LogException.Main(ex, "", True)

@@ -46,7 +46,7 @@ Partial Public Class InicioTests
 
             Assert.Equal(DialogResult.OK, frm.DialogResult)
             Assert.True(frm.GerenciadorIniciado)
-            Dim transacao = frm.Transacoes2.Single()
+            Dim transacao = frm.TransacoesAprovadas.Single()
             Assert.Equal("0", transacao.Status)
             Assert.Equal(25.5D, transacao.Valor)
             Assert.Equal("REDE STAND-IN", transacao.Rede)
@@ -75,7 +75,7 @@ Partial Public Class InicioTests
             frm.txtValor.Text = "40,00"
             Assert.Equal({"TEF"}, Avisos(Sub() frm.btnPagar.PerformClick()))
             Assert.True(frm.GerenciadorIniciado)
-            Assert.Empty(frm.Transacoes2)
+            Assert.Empty(frm.TransacoesAprovadas)
             Assert.Empty(frm.Transacoes)
             Assert.NotEqual(DialogResult.OK, frm.DialogResult)
             Assert.Equal("0/4", frm.lbAprovados.Text)

@@ -498,10 +498,10 @@ Partial Public Class frmPrincipal
             CheckForIllegalCrossThreadCalls = False
             If Serializador.Validou Then
                 Try
-                    Dim f As New Queue(Of Object)
-                    f.Enqueue(Serializador.GetMercadorias)
-                    f.Enqueue(Serializador.GetCliente)
-                    Dim frmVendasCaixa As New frmVendasCaixa(f)
+                    Dim filaVenda As New Queue(Of Object)
+                    filaVenda.Enqueue(Serializador.GetMercadorias)
+                    filaVenda.Enqueue(Serializador.GetCliente)
+                    Dim frmVendasCaixa As New frmVendasCaixa(filaVenda)
                     frmVendasCaixa.ShowDialog(Me)
                 Catch ex As Exception
                     LogException.Main(ex)
@@ -871,26 +871,26 @@ Partial Public Class frmPrincipal
             End Select
 
             ' Only the first match is sold, as one unit at its sale price.
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
+            Dim mercadorias As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
-            If ids.Count < 1 Then
+            If mercadorias.Count < 1 Then
                 Exit Sub
             End If
             ' Cleared only after a product is found, so an unmatched code is kept in codigoBarra.
             codigoBarra = String.Empty
             Dim item As New PedidoItem
-            item.Mercadoria = ids(0)
-            item.Preco = ids(0).PrecoVenda
-            item.PrecoBruto = ids(0).PrecoVenda
+            item.Mercadoria = mercadorias(0)
+            item.Preco = mercadorias(0).PrecoVenda
+            item.PrecoBruto = mercadorias(0).PrecoVenda
             item.Indice = 1
             item.Quantidade = 1
-            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
-            f.Add(item)
+            Dim itens As List(Of PedidoItem) = New List(Of PedidoItem)
+            itens.Add(item)
             ' The sale form receives a queue holding a single list of items.
-            Dim q As Queue(Of Object) = New Queue(Of Object)
-            q.Enqueue(f)
+            Dim filaItens As Queue(Of Object) = New Queue(Of Object)
+            filaItens.Enqueue(itens)
 
-            Dim vendas_caixa As New frmVendasCaixa(q)
+            Dim vendas_caixa As New frmVendasCaixa(filaItens)
             vendas_caixa.ShowDialog(Me)
         Catch ex As Exception
             LogException.Main(ex)
@@ -919,24 +919,24 @@ Partial Public Class frmPrincipal
                     campoPesquisa = "Referencia"
             End Select
 
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
+            Dim mercadorias As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
-            If ids.Count < 1 Then
+            If mercadorias.Count < 1 Then
                 Exit Sub
             End If
             codigoBarra = String.Empty
             Dim item As New PedidoItem
-            item.Mercadoria = ids(0)
-            item.Preco = ids(0).PrecoVenda
-            item.PrecoBruto = ids(0).PrecoVenda
+            item.Mercadoria = mercadorias(0)
+            item.Preco = mercadorias(0).PrecoVenda
+            item.PrecoBruto = mercadorias(0).PrecoVenda
             item.Indice = 1
             item.Quantidade = 1
-            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
-            f.Add(item)
-            Dim q As Queue(Of Object) = New Queue(Of Object)
-            q.Enqueue(f)
+            Dim itens As List(Of PedidoItem) = New List(Of PedidoItem)
+            itens.Add(item)
+            Dim filaItens As Queue(Of Object) = New Queue(Of Object)
+            filaItens.Enqueue(itens)
 
-            Dim vendas_caixa As New frmVendasCaixa(q)
+            Dim vendas_caixa As New frmVendasCaixa(filaItens)
             vendas_caixa.ShowDialog(Me)
             ' Only the 13-character path hands focus back to this form and the fiscal menu button
             ' after the sale closes.
@@ -971,24 +971,24 @@ Partial Public Class frmPrincipal
                     campoPesquisa = "Referencia"
             End Select
 
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
+            Dim mercadorias As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
-            If ids.Count < 1 Then
+            If mercadorias.Count < 1 Then
                 Exit Sub
             End If
             codigoBarra = String.Empty
             Dim item As New PedidoItem
-            item.Mercadoria = ids(0)
-            item.Preco = ids(0).PrecoVenda
-            item.PrecoBruto = ids(0).PrecoVenda
+            item.Mercadoria = mercadorias(0)
+            item.Preco = mercadorias(0).PrecoVenda
+            item.PrecoBruto = mercadorias(0).PrecoVenda
             item.Indice = 1
             item.Quantidade = 1
-            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
-            f.Add(item)
-            Dim q As Queue(Of Object) = New Queue(Of Object)
-            q.Enqueue(f)
+            Dim itens As List(Of PedidoItem) = New List(Of PedidoItem)
+            itens.Add(item)
+            Dim filaItens As Queue(Of Object) = New Queue(Of Object)
+            filaItens.Enqueue(itens)
 
-            Dim vendas_caixa As New frmVendasCaixa(q)
+            Dim vendas_caixa As New frmVendasCaixa(filaItens)
             vendas_caixa.ShowDialog(Me)
         Catch ex As Exception
             LogException.Main(ex)
@@ -1019,24 +1019,24 @@ Partial Public Class frmPrincipal
                     campoPesquisa = "Referencia"
             End Select
 
-            Dim ids As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
+            Dim mercadorias As List(Of Mercadoria) = fabrica.BuscarByField(campoPesquisa, codigoBarra)
 
-            If ids.Count < 1 Then
+            If mercadorias.Count < 1 Then
                 Exit Sub
             End If
             codigoBarra = String.Empty
             Dim item As New PedidoItem
-            item.Mercadoria = ids(0)
-            item.Preco = ids(0).PrecoVenda
-            item.PrecoBruto = ids(0).PrecoVenda
+            item.Mercadoria = mercadorias(0)
+            item.Preco = mercadorias(0).PrecoVenda
+            item.PrecoBruto = mercadorias(0).PrecoVenda
             item.Indice = 1
             item.Quantidade = 1
-            Dim f As List(Of PedidoItem) = New List(Of PedidoItem)
-            f.Add(item)
-            Dim q As Queue(Of Object) = New Queue(Of Object)
-            q.Enqueue(f)
+            Dim itens As List(Of PedidoItem) = New List(Of PedidoItem)
+            itens.Add(item)
+            Dim filaItens As Queue(Of Object) = New Queue(Of Object)
+            filaItens.Enqueue(itens)
 
-            Dim vendas_caixa As New frmVendasCaixa(q)
+            Dim vendas_caixa As New frmVendasCaixa(filaItens)
             vendas_caixa.ShowDialog(Me)
         Catch ex As Exception
             LogException.Main(ex)

@@ -443,7 +443,7 @@ Partial Public Class frmVendasCaixaFechamento
                 DirectCast(sender, TextBox).Text = String.Empty
                 ' Plus clears this field and moves the whole remaining balance into the mapped
                 ' next field.
-                DirectCast(nextControl, TextBox).Text = CDec(mValorTotal - ValorPagoVenda)
+                DirectCast(nextControl, TextBox).Text = mValorTotal - ValorPagoVenda
                 nextControl.Focus()
             End If
         End If

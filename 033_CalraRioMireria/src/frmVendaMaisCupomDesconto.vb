@@ -165,8 +165,7 @@ Public Class frmVendaMaisCupomDesconto
 
         mCodigoCupom = ""
         mDescontoCupom = 0
-        ' Resets the type to the enum's zero value.
-        mTipoDesconto = CType(0, TipoDesconto)
+        mTipoDesconto = TipoDesconto.NONE
     End Sub
 
     Private Sub Voltar()

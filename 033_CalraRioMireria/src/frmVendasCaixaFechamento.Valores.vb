@@ -413,9 +413,9 @@ Partial Public Class frmVendasCaixaFechamento
 
             lbValorPagoValor.Text = String.Format("{0:N2}", ValorPagoVenda)
 
-            Dim auxValor As Decimal = mValorTotal - ValorPagoVenda
+            Dim valorRestante As Decimal = mValorTotal - ValorPagoVenda
 
-            lbValorRestanteValor.Text = String.Format("{0:N2}", IIf(auxValor < 0, 0, auxValor))
+            lbValorRestanteValor.Text = String.Format("{0:N2}", IIf(valorRestante < 0, 0, valorRestante))
 
             ' A positive balance is what the customer still owes; a negative one is the
             ' change.
@@ -433,7 +433,7 @@ Partial Public Class frmVendasCaixaFechamento
             ValidarHabilitarQueroBonus()
 
             'Quando não possui saldo restante libera o botão finalizar
-            If Not auxValor > 0 Then
+            If Not valorRestante > 0 Then
                 pararTabulacao = True
                 btnFinalizar.Focus()
             End If

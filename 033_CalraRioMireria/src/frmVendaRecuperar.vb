@@ -295,16 +295,16 @@ Public Class frmVendaRecuperar
         For Each p In lista.OrderByDescending(Function(x) x.HoraVenda)
             idPedido = p.ID
             If isApi Then
-                Dim pede = New Pedido
+                Dim pedidoCarregado = New Pedido
                 If lista.Count > 1 Then
-                    pede = p
+                    pedidoCarregado = p
                 Else
                     ' With a single order, the full sale is fetched so that it carries its items.
-                    pede = BriveVo.Requests.ApiPedidos.GetVendaCompleta(p.ID, False)
+                    pedidoCarregado = BriveVo.Requests.ApiPedidos.GetVendaCompleta(p.ID, False)
                 End If
 
-                If Not Information.IsNothing(pede) Then
-                    mListaPedidos.Add(pede)
+                If Not Information.IsNothing(pedidoCarregado) Then
+                    mListaPedidos.Add(pedidoCarregado)
                 End If
 
             End If

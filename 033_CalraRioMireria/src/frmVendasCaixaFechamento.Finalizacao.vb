@@ -446,11 +446,11 @@ Partial Public Class frmVendasCaixaFechamento
         Me.mNovoPercentualTaxaServicoAplicadoNaVenda = taxaPercentual
         Me.mValorAcrescimo = taxaValor
 
-        Dim itensComOutros2 = Me.mMercadorias.Where(Function(x) x.ValorOutros > 0).ToList()
+        Dim itensAcrescimo = Me.mMercadorias.Where(Function(x) x.ValorOutros > 0).ToList()
 
-        If Not itensComOutros2.Any() Then Exit Sub
+        If Not itensAcrescimo.Any() Then Exit Sub
 
-        For Each item In itensComOutros2
+        For Each item In itensAcrescimo
 
             Dim acrescimo As Decimal = item.PrecoBruto * (taxaPercentual / 100)
 

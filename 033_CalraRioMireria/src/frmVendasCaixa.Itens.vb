@@ -205,18 +205,18 @@ Partial Public Class frmVendasCaixa
         Dim stBico As String = String.Empty
 
         While True
-            Dim tempBico As String = InputBox("Informe o número do bico", "Bico")
+            Dim bicoInformado As String = InputBox("Informe o número do bico", "Bico")
 
             ' Cancelling the input box also returns an empty string, so the prompt only ends on a
             ' numeric entry.
-            If tempBico = String.Empty Then
+            If bicoInformado = String.Empty Then
                 Continue While
             Else
-                If Not IsNumeric(tempBico) Then
+                If Not IsNumeric(bicoInformado) Then
                     Continue While
                 End If
 
-                stBico = tempBico
+                stBico = bicoInformado
                 Exit While
             End If
         End While
@@ -328,9 +328,9 @@ Partial Public Class frmVendasCaixa
 
             ' Quantity and unit price use three decimals and the total two, formatted with the
             ' current culture, e.g. 2 X 4.5 = 9 is shown as "2.000 X 4.500 = 9.00".
-            Dim descr2 As String = String.Empty.PadRight(20) + mLast.Mercadoria.Unidade + String.Empty.PadRight(10) + String.Format("{0:F3}", mLast.Quantidade) + " X " + String.Format("{0:F3}", mLast.Preco) + " = " + String.Format("{0:F2}", mLast.Total)
+            Dim linhaQuantidade As String = String.Empty.PadRight(20) + mLast.Mercadoria.Unidade + String.Empty.PadRight(10) + String.Format("{0:F3}", mLast.Quantidade) + " X " + String.Format("{0:F3}", mLast.Preco) + " = " + String.Format("{0:F2}", mLast.Total)
             itm = New ListViewItem
-            itm.Text = descr2
+            itm.Text = linhaQuantidade
             itm.ForeColor = mCorMercadoria
             Me.lvwMercadorias.Items.Add(itm)
 

@@ -448,11 +448,11 @@ Public Class frmQueroBonusAutenticarCliente
         Try
 
             ' Only the first unsaved (ID 0) QueroBonus contact is inserted.
-            Dim f As ClienteFone = cliente.TelefonesContatos.Where(Function(t) t.ID = 0 And t.QueroBonus).FirstOrDefault()
+            Dim contato As ClienteFone = cliente.TelefonesContatos.Where(Function(t) t.ID = 0 And t.QueroBonus).FirstOrDefault()
 
-            If Not f Is Nothing Then
-                f.ID = ControleFactory(Of ClienteFone).GetServer.Inserir(f, False)
-                ControleFactory(Of ClienteFone).GetLocal.Inserir(f, True)
+            If Not contato Is Nothing Then
+                contato.ID = ControleFactory(Of ClienteFone).GetServer.Inserir(contato, False)
+                ControleFactory(Of ClienteFone).GetLocal.Inserir(contato, True)
             End If
 
         Catch ex As Exception
@@ -606,11 +606,11 @@ Public Class frmQueroBonusAutenticarCliente
     Private Sub frmQueroBonusAutenticarCliente_Load(sender As Object, e As EventArgs) Handles Me.Load
         If Not pedido.Cliente Is Nothing Then
             If Not pedido.Cliente.TelefonesContatos Is Nothing Then
-                Dim c As IEnumerable(Of ClienteFone) = pedido.Cliente.TelefonesContatos.Where(Function(p) p.QueroBonus = True)
-                If c.Any Then
-                    txtNumero.Text = $"{c.FirstOrDefault.DDD}{c.FirstOrDefault.Fone}"
+                Dim contatosQueroBonus As IEnumerable(Of ClienteFone) = pedido.Cliente.TelefonesContatos.Where(Function(p) p.QueroBonus = True)
+                If contatosQueroBonus.Any Then
+                    txtNumero.Text = $"{contatosQueroBonus.FirstOrDefault.DDD}{contatosQueroBonus.FirstOrDefault.Fone}"
                 End If
-                c = Nothing
+                contatosQueroBonus = Nothing
             End If
         End If
 

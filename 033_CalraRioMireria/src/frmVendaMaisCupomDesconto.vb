@@ -76,23 +76,23 @@ Public Class frmVendaMaisCupomDesconto
 
             Dim res = resultado.Data
 
-            Dim obj As JToken
+            Dim resposta As JToken
             ' The body is parsed before the status is checked, so error replies must also be JSON.
-            obj = JToken.Parse(res)
+            resposta = JToken.Parse(res)
 
             If resultado.CodeHttp = HttpStatusCode.OK Then
                 ' On success, the discount comes from data.discount_value and data.discount_type.
                 ' These fields are what the caller reads once the dialog closes.
-                mDescontoCupom = obj("data")("discount_value").ToObject(Of Double)()
-                mTipoDesconto = Enumeradores.Util.GetEnumByString(Of TipoDesconto)(obj("data")("discount_type").ToString)
+                mDescontoCupom = resposta("data")("discount_value").ToObject(Of Double)()
+                mTipoDesconto = Enumeradores.Util.GetEnumByString(Of TipoDesconto)(resposta("data")("discount_type").ToString)
                 Return True
             Else
                 Cursor.Current = cur
 
-                If obj("error") Is Nothing Then
+                If resposta("error") Is Nothing Then
                     MessageBox.Show("Atenção! O código do cupom de desconto está inválido. Tente outro código.", "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Else
-                    MessageBox.Show(obj("error").ToString(), "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show(resposta("error").ToString(), "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
             End If
         End If
@@ -134,13 +134,13 @@ Public Class frmVendaMaisCupomDesconto
             ' Only 204 counts as a reversed redemption. On any other status the error is shown,
             ' but the coupon is still cleared below and mCupomEstornado stays False.
             If Not resultado.CodeHttp = HttpStatusCode.NoContent Then
-                Dim obj As JToken
-                obj = JToken.Parse(resultado.Data)
+                Dim resposta As JToken
+                resposta = JToken.Parse(resultado.Data)
 
-                If obj("error") Is Nothing Then
+                If resposta("error") Is Nothing Then
                     MessageBox.Show("Atenção! Não foi possível desfazer o resgate do cupom.", "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Else
-                    MessageBox.Show(obj("error").ToString(), "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show(resposta("error").ToString(), "Atenção!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
             Else
                 mCupomEstornado = True

@@ -74,11 +74,9 @@ Public Class frmVendaMaisCupomDesconto
         If VendasMaisUtil.GetToken() Then
             Dim resultado = VendasMaisUtil.VerificarCupom(txtCodigo.Text, _valorPedido, _clienteNovo, _clienteId)
 
-            Dim res = resultado.Data
-
             Dim resposta As JToken
             ' The body is parsed before the status is checked, so error replies must also be JSON.
-            resposta = JToken.Parse(res)
+            resposta = JToken.Parse(resultado.Data)
 
             If resultado.CodeHttp = HttpStatusCode.OK Then
                 ' On success, the discount comes from data.discount_value and data.discount_type.

@@ -529,12 +529,12 @@ Public Class frmVendaRecuperar
         Dim nome As String
         Dim cpf As String
         Dim fone As String
-        Dim acsc As AutoCompleteStringCollection
+        Dim sugestoesClientes As AutoCompleteStringCollection
 
         ' Only active clients with a name are read, for the seller's store or for no store. Single
         ' quotes in the store name are doubled.
         clientes = controle.BuscarByWhere(String.Format("{0} = 0 AND NomeFantasia is not null AND (Loja is null or Loja='{1}') AND Desativado='0'", "[desativado]", (Util.Sessao.VendedorLogado.Loja & "").Replace("'", "''")))
-        acsc = New AutoCompleteStringCollection
+        sugestoesClientes = New AutoCompleteStringCollection
 
         For i As Integer = 0 To clientes.Count - 1
             nome = clientes(i).NomeFantasia
@@ -547,13 +547,13 @@ Public Class frmVendaRecuperar
 
             ' Each client gets four entries so it can be found by name, ID, phone or CPF/CNPJ, and
             ' every entry ends with "|ID".
-            acsc.Add(nome & " |" & CStr(clientes(i).ID))
-            acsc.Add(CStr(clientes(i).ID) & "|" & nome & " |" & CStr(clientes(i).ID))
-            acsc.Add(fone & " |" & nome & " |" & CStr(clientes(i).ID))
-            acsc.Add(cpf & " |" & nome & " |" & CStr(clientes(i).ID))
+            sugestoesClientes.Add(nome & " |" & CStr(clientes(i).ID))
+            sugestoesClientes.Add(CStr(clientes(i).ID) & "|" & nome & " |" & CStr(clientes(i).ID))
+            sugestoesClientes.Add(fone & " |" & nome & " |" & CStr(clientes(i).ID))
+            sugestoesClientes.Add(cpf & " |" & nome & " |" & CStr(clientes(i).ID))
         Next
 
-        Me.txtFiltroClientes.AutoCompleteCustomSource = acsc
+        Me.txtFiltroClientes.AutoCompleteCustomSource = sugestoesClientes
     End Sub
 
     ''' <summary>

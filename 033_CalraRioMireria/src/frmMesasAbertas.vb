@@ -121,9 +121,9 @@ Public Class frmMesasAbertas
         cbStatus.DisplayMember = "Description"
         cbStatus.ValueMember = "Value"
         Dim values As Array = System.Enum.GetValues(GetType(Configuracao.Enuns.Status_Mesa))
-        For Each srcCli As Configuracao.Enuns.Status_Mesa In values
-            Dim limp = New dl(Of String, Integer)(Enumeradores.Util.GetEnumDescription(srcCli), srcCli)
-            cbStatus.Items.Add(limp)
+        For Each statusMesa As Configuracao.Enuns.Status_Mesa In values
+            Dim itemStatus = New dl(Of String, Integer)(Enumeradores.Util.GetEnumDescription(statusMesa), statusMesa)
+            cbStatus.Items.Add(itemStatus)
         Next
 
     End Sub

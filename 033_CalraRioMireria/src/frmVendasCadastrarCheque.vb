@@ -53,11 +53,11 @@ Public Class frmVendasCadastrarCheque
         ' is a BindingList(Of Cheque).
         Dim chequesBinding As BindingList(Of Cheque) = Me.ChequeBindingSource.List
         Dim totalInformado As Double = chequesBinding.Select(Function(item) item.Valor).Sum
-        lbValorTotal.Text = CDbl(totalInformado).ToString("0.00")
+        lbValorTotal.Text = totalInformado.ToString("0.00")
         ' The remaining amount is floored at zero, e.g. sale 100.00 with cheques of 120.00 shows
         ' 0.00.
         Dim totalRestante As Double = IIf(mvalorCheque - totalInformado < 0, 0, mvalorCheque - totalInformado)
-        lbValorRestante.Text = CDbl(totalRestante).ToString("0.00")
+        lbValorRestante.Text = totalRestante.ToString("0.00")
     End Sub
 
     Private Sub DeletarRegistro()

@@ -37,9 +37,9 @@ Partial Public Class frmVendasCaixaFechamento
                 Return
             End If
 
-            ' The copy built with False is the one printed at 191. It only receives the fiscal
-            ' numbers from vendaTemp at 186, so other changes made to vendaTemp below never reach
-            ' the printout.
+            ' The copy built with False is the one RotinaImpressoes prints. It only receives the fiscal
+            ' numbers (NFCe_NRO, NumeroCupomFiscal) from vendaTemp, so other changes made to vendaTemp
+            ' never reach the printout.
             vendaTempOriginal = Me.FinalizarVendaSetVendaTemp(False).Clone
             vendaTemp = Me.FinalizarVendaSetVendaTemp(True)
 
@@ -81,7 +81,7 @@ Partial Public Class frmVendasCaixaFechamento
                     If cartao?.TipoCred IsNot Nothing Then
 
                         ' Option Compare Text makes these string comparisons case-insensitive, as
-                        ' with "ESPÉCIE" at 234. "03" and "04" are the NFC-e tPag codes for credit
+                        ' with the "ESPÉCIE" sum below. "03" and "04" are the NFC-e tPag codes for credit
                         ' and debit card. They must be set before the TEF, SAT and NFCe steps that
                         ' use the payments.
                         If cartao.TipoCred = "C" Then

@@ -111,23 +111,23 @@ Partial Public Class frmBar
             For Each mesa In mesas
 
 
-                Dim BuscarID = GetControleMesa(mesa.ID, True)
+                Dim quadroMesa = GetControleMesa(mesa.ID, True)
 
-                BuscarID.EmAtendimento = True
-                BuscarID.Bloqueado = mesa.Lacrar
+                quadroMesa.EmAtendimento = True
+                quadroMesa.Bloqueado = mesa.Lacrar
 
                 ' The comparison is strict, so a table idle for exactly the configured time is
                 ' not flagged.
                 If mesa.TempoDoUltimoPedido > MireriaConfig.Modulos_MesaOciosa Then
-                    BuscarID.TempoExcedido = True
+                    quadroMesa.TempoExcedido = True
                 Else
-                    BuscarID.TempoExcedido = False
+                    quadroMesa.TempoExcedido = False
                 End If
                 If MireriaConfig.BAR_HabilitarTaNoMenu Then
                     ' This is recomputed only while the option is on; otherwise the flag keeps
                     ' its value, which is false after a reset. It is true when any item from
                     ' the free-service restaurant origin is still unconfirmed.
-                    BuscarID.PossuiNotificacao = GetControleMesaItem().BuscarByWhere($"IdMesa={mesa.ID}").Where(Function(i) i.lancamento_confirmado = False And i.lancamento_origem = Enumeradores.Util.GetEnumDescription(Enuns.Origem_Pedido.LivreAtendimento_Restaurante)).Any()
+                    quadroMesa.PossuiNotificacao = GetControleMesaItem().BuscarByWhere($"IdMesa={mesa.ID}").Where(Function(i) i.lancamento_confirmado = False And i.lancamento_origem = Enumeradores.Util.GetEnumDescription(Enuns.Origem_Pedido.LivreAtendimento_Restaurante)).Any()
 
                 End If
             Next

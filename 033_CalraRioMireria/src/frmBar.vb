@@ -106,8 +106,6 @@ Partial Public Class frmBar
             Dim primeiraMesa As Long = GetControleMesa(1, False).ID
             Dim mesas As List(Of Mesa) = GetIntervaloMesas(CInt(primeiraMesa), intervaloMesaFinal)
 
-            Dim TotalItens As Integer = mesas.Count
-            Dim II = 1
             For Each mesa In mesas
 
 

@@ -651,9 +651,7 @@ Public Class CaixaFuncoesLayoutImpressoes
     ''' </summary>
     Private Function FormatarValorMonetario(ByVal valor As String) As String
         Dim valorFormatado As String = valor.Replace(".", ",")
-        Dim valor2 As String = Convert.ToDecimal(valorFormatado).ToString("N2", CultureInfo.GetCultureInfo("pt-BR"))
-
-        Return valor2
+        Return Convert.ToDecimal(valorFormatado).ToString("N2", CultureInfo.GetCultureInfo("pt-BR"))
 
     End Function
 

@@ -26,9 +26,8 @@ Public Class ImpressaoNfce
     End Function
 
     Private Function ToBlackAndWhite(bmp As Bitmap) As Bitmap
-        ' bmp2 is the same object, so on error the partly converted bitmap is returned.
+        ' On error the partly converted bitmap is returned.
         ' SetPixel throws on indexed pixel formats, leaving such logos unconverted.
-        Dim bmp2 = bmp
         Try
 
             Dim x As Integer, y As Integer, g As Integer
@@ -47,7 +46,7 @@ Public Class ImpressaoNfce
             Next x
             Return bmp
         Catch ex As Exception
-            Return bmp2
+            Return bmp
         End Try
     End Function
 

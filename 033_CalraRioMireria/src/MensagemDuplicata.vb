@@ -60,8 +60,8 @@ Public Class MensagemDuplicata
         _buffer.Add(vbNewLine)
         Dim nota = IIf(Configuracao.MireriaConfig.NFCe_Ativado Or Configuracao.MireriaConfig.SAT_Ativado, "NFCe", "Cupom Fiscal")
         Dim observacao = $"Eu, {_nomeCliente}, reconheço que devo a(o) {Util.Sessao.EmpresaLogada.RazaoSocial} a quantia de"
-        Dim arrayDados2 = FormataTexto(observacao, _colunas).Split(vbCrLf)
-        For Each dado In arrayDados2
+        Dim arrayObservacao = FormataTexto(observacao, _colunas).Split(vbCrLf)
+        For Each dado In arrayObservacao
             _buffer.Add(dado)
         Next
 

@@ -111,11 +111,11 @@ Public Class frmBarAdiantamento
 
         vendedorSupervisor = GetControleVendedor.BuscarById(vendedorSupervisorID)
 
-        Dim swL = From linha In dgAdiantamentos.Rows.Cast(Of Object)() Select DirectCast(linha, DataGridViewRow)
-        Dim swLAdiantamentos = (From l In swL Select l).ToList
+        Dim linhasGrid = From linha In dgAdiantamentos.Rows.Cast(Of Object)() Select DirectCast(linha, DataGridViewRow)
+        Dim linhasAdiantamentos = (From l In linhasGrid Select l).ToList
         ' The grid row and the list entry are matched through the same ChaveSMobile guid that
         ' LancarAdiantamento generated for the entry.
-        Dim linhaSelecionada = (From f In swLAdiantamentos Where f.Cells("guidItem").Value = guid).FirstOrDefault
+        Dim linhaSelecionada = (From f In linhasAdiantamentos Where f.Cells("guidItem").Value = guid).FirstOrDefault
         Dim mAdiantamento = (From f In mListaAdiantamentos Where f.ChaveSMobile = guid).FirstOrDefault
 
         ' "CARTÃO" is the description GetDescricaoFormaPagamento gives to both TEF and POS
@@ -146,7 +146,7 @@ Public Class frmBarAdiantamento
         ' rather than the logged-in operator's.
         LancarAuditoriaExclusaoAdiantamento(mAdiantamento, vendedorSupervisor)
 
-        swLAdiantamentos = Nothing
+        linhasAdiantamentos = Nothing
 
         AtualizarValorPago()
     End Sub

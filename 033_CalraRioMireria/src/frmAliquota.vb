@@ -31,7 +31,7 @@ Public Class frmAliquota
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         Dispose()
     End Sub
-    Private Sub btnConfirmar_Click_1(sender As Object, e As EventArgs) Handles btnConfirmar.Click
+    Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
         Try
             ' Decimal.Parse reads the current culture, like the Leave formatting; text that fails
             ' to parse is logged and shown by the Catch.

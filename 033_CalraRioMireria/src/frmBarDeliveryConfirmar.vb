@@ -133,7 +133,7 @@ Public Class frmBarDeliveryConfirmar
     End Sub
 
 
-    Private Sub btnSalvar_Click_1(sender As Object, e As EventArgs) Handles btnSalvar.Click
+    Private Sub btnSalvar_Click(sender As Object, e As EventArgs) Handles btnSalvar.Click
         ' Setting DialogResult closes the modal dialog, so an empty choice must keep it open here.
         If cbAtendente.Text = String.Empty Then
             MessageBox.Show("Selecione o entregador!", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -152,7 +152,7 @@ Public Class frmBarDeliveryConfirmar
     ''' </summary>
     Private Sub frmBarDeliveryConfirmar_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F3 Then
-            btnSalvar_Click_1(sender, e)
+            btnSalvar_Click(sender, e)
             e.Handled = True
         End If
     End Sub

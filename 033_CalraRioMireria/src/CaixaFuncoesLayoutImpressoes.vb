@@ -505,20 +505,20 @@ Public Class CaixaFuncoesLayoutImpressoes
         If tamanhoFonte = -1 Then
             tamanhoFonte = TamanhoFonteDefault
         End If
-        Dim linhass As New LinhaCabecalho
+        Dim linha As New LinhaCabecalho
         Dim fonte As New Font("Courier New", tamanhoFonte)
         Dim fonteComEstilo As New Font(fonte, FontStyle.Regular)
         fonte.Dispose()
 
-        linhass.Texto = Encode(AlinhaTexto(texto, alinhamento))
+        linha.Texto = Encode(AlinhaTexto(texto, alinhamento))
         Dim formato As New FormatacaoLinhaImpressao()
         formato.Estilo = estilo
         formato.Fonte = fonteComEstilo
-        linhass.Formatacao = formato
-        linhass.TipoFonte = tipoFonteImpressao
-        linhass.Negrito = negrito
+        linha.Formatacao = formato
+        linha.TipoFonte = tipoFonteImpressao
+        linha.Negrito = negrito
 
-        listaLinhasCabecalho.Add(linhass)
+        listaLinhasCabecalho.Add(linha)
 
     End Sub
 
@@ -526,20 +526,20 @@ Public Class CaixaFuncoesLayoutImpressoes
         If tamanhoFonte = -1 Then
             tamanhoFonte = TamanhoFonteDefault
         End If
-        Dim linhass As New LinhaImpressao
+        Dim linha As New LinhaImpressao
         Dim fonte As New Font("Courier New", tamanhoFonte)
         Dim fonteComEstilo As New Font(fonte, FontStyle.Regular)
         fonte.Dispose()
 
-        linhass.Texto = Encode(AlinhaTexto(texto, alinhamento))
+        linha.Texto = Encode(AlinhaTexto(texto, alinhamento))
         Dim formato As New FormatacaoLinhaImpressao()
         formato.Estilo = estilo
         formato.Fonte = fonteComEstilo
-        linhass.Formatacao = formato
-        linhass.TipoFonte = tipoFonteImpressao
-        linhass.Negrito = negrito
+        linha.Formatacao = formato
+        linha.TipoFonte = tipoFonteImpressao
+        linha.Negrito = negrito
 
-        listaLinhas.Add(linhass)
+        listaLinhas.Add(linha)
 
     End Sub
     ''' <summary>

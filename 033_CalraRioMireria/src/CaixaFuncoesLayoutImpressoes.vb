@@ -550,10 +550,9 @@ Public Class CaixaFuncoesLayoutImpressoes
     Private Function Encode(ByVal str As String) As String
         If Not String.IsNullOrEmpty(str) Then
 
-            Dim input As String = str
             Dim w1252 As Encoding = Encoding.GetEncoding("Windows-1252")
             Dim codificacaoUnicode As Encoding = Encoding.Unicode
-            Dim bytesConvertidos As Byte() = Encoding.Convert(codificacaoUnicode, w1252, codificacaoUnicode.GetBytes(input))
+            Dim bytesConvertidos As Byte() = Encoding.Convert(codificacaoUnicode, w1252, codificacaoUnicode.GetBytes(str))
             Dim chars As Char() = New Char(w1252.GetCharCount(bytesConvertidos, 0, bytesConvertidos.Length) - 1) {}
             w1252.GetChars(bytesConvertidos, 0, bytesConvertidos.Length, chars, 0)
             Return New String(chars)

@@ -146,13 +146,13 @@ Partial Public Class frmBar
                 ' Single throws InvalidOperationException when no tile, or more than one, has
                 ' this number. The catch below swallows it silently and ends the loop, so the
                 ' remaining tables keep their old state.
-                Dim getControleMesa = pnlPrincipal.Controls.OfType(Of ControleMesa).Where(Function(c) c.ID = objMesa.ID).Select(Function(c As ControleMesa) c).Single
-                getControleMesa.Bloqueado = objMesa.Lacrar
+                Dim quadroMesa = pnlPrincipal.Controls.OfType(Of ControleMesa).Where(Function(c) c.ID = objMesa.ID).Select(Function(c As ControleMesa) c).Single
+                quadroMesa.Bloqueado = objMesa.Lacrar
                 ' The alert is set only when every item is cancelled and none has
                 ' CodigoMercadoria 0. Example: 3 cancelled items with codes 5, 8, 9 alert, but
                 ' a code 0 among them does not. Nothing here ever clears Alertar.
                 If objMesa.Itens.Count > 0 And objMesa.Itens.Count = objMesa.Itens.Where(Function(f) f.Cancelado).Count(Function(f) f.CodigoMercadoria <> 0) Then
-                    getControleMesa.Alertar = True
+                    quadroMesa.Alertar = True
                 End If
             Next
         Catch ioEx As InvalidOperationException

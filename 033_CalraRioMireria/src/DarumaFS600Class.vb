@@ -1830,8 +1830,7 @@ Partial Public Class DarumaFS600Class
             End If
             ' Going through Decimal drops any padding and re-pads to six digits: "   123"
             ' gives "000123". A reply that is not numeric throws FormatException.
-            Dim numCupom As String = Convert.ToDecimal(bufRetorno).ToString("000000")
-            Return numCupom
+            Return Convert.ToDecimal(bufRetorno).ToString("000000")
         End Get
     End Property
 
@@ -1859,8 +1858,7 @@ Partial Public Class DarumaFS600Class
             End If
             ' The COO sits at offset 934 of the same 1164-character reply that DadosReducaoZ
             ' reads, right after the 4-character CRZ at 926.
-            Dim coo As String = bufRetorno.Substring(934, 6)
-            Return coo
+            Return bufRetorno.Substring(934, 6)
         End Get
     End Property
 
@@ -1937,8 +1935,7 @@ Partial Public Class DarumaFS600Class
                 ProcessarRetorno()
             End If
             ' The 14-character reply is in centavos: 1999 gives 19.99.
-            Dim returno As Decimal = CDec(Str_Informacao) / 100
-            Return returno
+            Return CDec(Str_Informacao) / 100
         End Get
     End Property
 

@@ -102,8 +102,7 @@ Public Class DeliveryItemObservacaoControl
     Private Function GetItemGrid() As RestauranteObservacao
 
         Dim vm = CType(dataGridPesquisa.CurrentRow.DataBoundItem, DeliveryObservacaoControlGridRow)
-        Dim obs = vm.ItemBase
-        Return obs
+        Return vm.ItemBase
     End Function
 
     Private Sub AdicionarObs()

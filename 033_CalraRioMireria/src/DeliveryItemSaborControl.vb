@@ -245,17 +245,13 @@ Public Class DeliveryItemSaborControl
 
     Private Function GetItemGridPesquisa() As Mercadoria
         Dim rowModel = CType(dataGridPesquisa.CurrentRow.DataBoundItem, DeliveryAdicionalControlProdutoGridRow)
-        Dim item = rowModel.ItemBase
-
-        Return item
+        Return rowModel.ItemBase
     End Function
 
 
     Private Function GetItemGridSelecionados() As DeliverySubItem
         Dim rowModel = CType(dataGridSelecionados.CurrentRow.DataBoundItem, DeliverySaborControlSelecionadoGridRow)
-        Dim item = rowModel.ItemBase
-
-        Return item
+        Return rowModel.ItemBase
     End Function
 
     Private Sub AdicionarItemPesquisa()

@@ -86,9 +86,7 @@ Public Class frmBicos
     ''' be unique.
     ''' </summary>
     Private Function GetAbastecimentoSelecionado(id As Integer) As PostoAbastecimento
-        Dim mAbastecimentoSelecionado = (From i In mListaAbast Where i.ID = id Select i).Single
-
-        Return mAbastecimentoSelecionado
+        Return (From i In mListaAbast Where i.ID = id Select i).Single
 
     End Function
     Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click

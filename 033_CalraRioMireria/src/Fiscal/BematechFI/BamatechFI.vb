@@ -651,13 +651,13 @@ Public Class BamatechFI
                                             ByVal valor As Decimal) Implements IECF.EfetuarDescontoAcrescimoItem
         ' item must be numeric or Integer.Parse throws. It is padded back to three digits, so "7"
         ' becomes "007".
-        Dim item2 As Integer = Integer.Parse(item)
-        Dim ad1 As String = IIf(ad = ItemTipoOperacao.Acrescimo, "A", "D")
-        Dim vp1 As String = IIf(vp = ItemFormaOperacao.Percentual, "%", "$")
+        Dim numeroItem As Integer = Integer.Parse(item)
+        Dim codigoOperacao As String = IIf(ad = ItemTipoOperacao.Acrescimo, "A", "D")
+        Dim codigoForma As String = IIf(vp = ItemFormaOperacao.Percentual, "%", "$")
         ' The value goes as whole hundredths, truncated rather than rounded, so 1.239 becomes
         ' "123". The same scaling applies to "%", so 10 percent is sent as "1000".
-        Dim valor1 As String = CStr(Math.Truncate((100 * valor)))
-        iRetorno = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_AcrescimoDescontoItemMFD(item2.ToString("000"), ad1, vp1, valor1)
+        Dim valorCentesimos As String = CStr(Math.Truncate((100 * valor)))
+        iRetorno = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_AcrescimoDescontoItemMFD(numeroItem.ToString("000"), codigoOperacao, codigoForma, valorCentesimos)
         TratarRetorno(iRetorno)
     End Sub
 

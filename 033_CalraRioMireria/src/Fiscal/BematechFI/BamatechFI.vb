@@ -799,14 +799,14 @@ Public Class BamatechFI
 
         ' Amounts, not percentages.
         Dim vp As String = "$" 'Valor
-        Dim valorc As String = acrescimo.ToString("0.00", CultureInfo.InvariantCulture)
-        Dim valord As String = desconto.ToString("0.00", CultureInfo.InvariantCulture)
+        Dim valorAcrescimo As String = acrescimo.ToString("0.00", CultureInfo.InvariantCulture)
+        Dim valorDesconto As String = desconto.ToString("0.00", CultureInfo.InvariantCulture)
 
         iRetorno = CalraRio.Mireria.Fiscal.CoreModelos.BematechFI.BematechFuncoes.Bematech_FI_IniciaFechamentoCupomMFD(
               ad,
               vp,
-              valorc,
-              valord)
+              valorAcrescimo,
+              valorDesconto)
         TratarRetorno(iRetorno)
     End Sub
 

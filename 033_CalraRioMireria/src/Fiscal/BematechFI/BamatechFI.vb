@@ -1499,10 +1499,8 @@ Public Class BamatechFI
             ' Both grand totals are in cents, and their difference is held in an Integer, which
             ' overflows above 2,147,483,647 cents. 100000 and 250050 give 150050, returned as
             ' 1500.50.
-            Dim gtn As Integer = CDbl(gtF / 100) * 100 - CDbl(gtI / 100) * 100
-            Dim retorno As Decimal = New Decimal(CDbl(gtn / 100))
-
-            Return retorno
+            Dim diferencaGT As Integer = CDbl(gtF / 100) * 100 - CDbl(gtI / 100) * 100
+            Return New Decimal(CDbl(diferencaGT / 100))
         End Get
     End Property
 

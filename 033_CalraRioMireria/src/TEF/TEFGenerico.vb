@@ -921,8 +921,8 @@ Namespace TEF
             frmImp.Show()
 
             Application.DoEvents()
-            Dim flag As Boolean
-            Dim flag2 As Boolean
+            Dim reimpressaoCupom As Boolean
+            Dim reimpressaoGerencial As Boolean
 
             ' With Step 0 the loop never moves by itself. i advances only through the explicit
             ' increment after a transaction prints, and a retry sets it back to 0 so every receipt
@@ -931,11 +931,12 @@ Namespace TEF
                 Try
                     frmImp.lblMensagem.Text = printer.TEF.Transacoes(i).TextoOperador
                     If printer.TEF.Transacoes(i).QuantidadeLinhas > 0 Then
-                        ' flag (retry after a fiscal-coupon print) and flag2 (retry after a
-                        ' management-report print) make the next successful pass first save an R06
-                        ' record for the document that was open when printing failed. The record
-                        ' is CC or RG to match, and the flag is then cleared.
-                        If flag = True Then
+                        ' reimpressaoCupom (retry after a fiscal-coupon print) and
+                        ' reimpressaoGerencial (retry after a management-report print) make the next
+                        ' successful pass first save an R06 record for the document that was open
+                        ' when printing failed. The record is CC or RG to match, and the flag is then
+                        ' cleared.
+                        If reimpressaoCupom = True Then
                             Try
                                 If MireriaConfig.HabilitarPAFECF = True Then
                                     mECF = Fiscal.ECF.GetInstancia()
@@ -958,11 +959,11 @@ Namespace TEF
                                     R06.NumeroUsuario = mECF.NumeroUsuario.ToString("00")
                                     R06.LojaOrigem = Sessao.EmpresaLogada.Nome
                                     PAFCore.GetInstancia.SalvarRegistroR06(R06)
-                                    flag = False
+                                    reimpressaoCupom = False
                                 End If
                             Catch
                             End Try
-                        ElseIf flag2 Then
+                        ElseIf reimpressaoGerencial Then
                             Try
                                 If MireriaConfig.HabilitarPAFECF = True Then
                                     mECF = Fiscal.ECF.GetInstancia()
@@ -981,7 +982,7 @@ Namespace TEF
                                     R06.NumeroUsuario = mECF.NumeroUsuario.ToString("00")
                                     R06.LojaOrigem = Sessao.EmpresaLogada.Nome
                                     PAFCore.GetInstancia.SalvarRegistroR06(R06)
-                                    flag2 = False
+                                    reimpressaoGerencial = False
                                 End If
                             Catch
                             End Try
@@ -1019,9 +1020,9 @@ Namespace TEF
                     If MessageBox.Show("Impressora não responde. Tentar imprimir novamente?", "Mireria", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then
                         Application.DoEvents()
                         If Not gerencial Then
-                            flag = True
+                            reimpressaoCupom = True
                         Else
-                            flag2 = True
+                            reimpressaoGerencial = True
                         End If
                         ' Every retry prints as a management report, whatever the caller asked
                         ' for.

@@ -791,9 +791,8 @@ Namespace TEF
             Dim indice As Integer = 0
             For Each l As String In msg.ToList()
                 If Len(l) > 56 Then
-                    Dim v As String = l
-                    msg(indice) = v.Substring(0, 56)
-                    msg.Insert(indice + 1, v.Substring(56, Len(v) - 56))
+                    msg(indice) = l.Substring(0, 56)
+                    msg.Insert(indice + 1, l.Substring(56, Len(l) - 56))
                     TrataMensagem(msg)
                     Exit For
                 End If

@@ -450,19 +450,19 @@ Public Class Util
         ' result.
         Dim mAcao As Action(Of Object) = Sub(ByVal s As Object) ImprimirTransacao(CType(s, TransacaoTD), Fiscal.Tipos.TipoRelatorio.Gerencial)
         Dim mFrmProcessamento As New frmProcessamento("Aguarde a Impressão...", mAcao, mTransacao)
-        Dim mR As Boolean = False
+        Dim impresso As Boolean = False
         Try
             If mFrmProcessamento.ShowDialog() = DialogResult.OK Then
-                mR = True
+                impresso = True
             End If
         Catch ex As Exception
             LogException.Main(ex, "", True)
-            mR = False
+            impresso = False
         Finally
             mFrmProcessamento.Dispose()
             mFrmProcessamento = Nothing
         End Try
-        Return mR
+        Return impresso
     End Function
 End Class
 End Namespace

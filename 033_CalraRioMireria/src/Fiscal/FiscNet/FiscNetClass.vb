@@ -2265,8 +2265,8 @@ Public Class FiscNetClass
         Get
 
             Dim intTamanho As Short
-            Dim charEmA As String
-            Dim charEmB As Char()
+            Dim numeroSerie As String
+            Dim caracteresSerie As Char()
 
             'Zera retorno, código e limpa recursos da função anterior
             ZerarEstado()
@@ -2284,20 +2284,20 @@ Public Class FiscNetClass
             'Faz a captura do texto
             DLLG2_Retorno(DLLG2Handle, 0, "ValorTexto", 0, ValorRetorno, 50)
             intTamanho = ValorRetorno.Length
-            charEmA = New String(Left(ValorRetorno, 20))
+            numeroSerie = New String(Left(ValorRetorno, 20))
 
             'Retorna valor
             Dim Nr As Integer
-            charEmB = charEmA.ToCharArray()
-            charEmA = String.Empty
-            For Each c As Char In charEmB
+            caracteresSerie = numeroSerie.ToCharArray()
+            numeroSerie = String.Empty
+            For Each c As Char In caracteresSerie
                 'Tabela ASCII
                 Nr = AscW(c)
                 If Not Nr = 0 Then
-                    charEmA += c
+                    numeroSerie += c
                 End If
             Next
-            Return charEmA
+            Return numeroSerie
 
         End Get
     End Property

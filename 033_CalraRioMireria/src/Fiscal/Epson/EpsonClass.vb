@@ -1888,22 +1888,22 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             ' setDescontosCancelamentosNF holds their values in 17-character slots, in the same
             ' order. The loop stops at the first blank code. Indice counts from 1, and Valor keeps
             ' the raw 17-character text.
-            Dim idx = 0
-            Dim itr = 1
-            Dim gtr = 0
+            Dim posicaoValor = 0
+            Dim indiceTributo = 1
+            Dim posicao = 0
             Do
                 reducaoTributos = New ReducaoZTributos
-                reducaoTributos.Tipo = setCancelamentosNF.Substring(gtr, 5).Trim
-                reducaoTributos.Indice = itr
-                itr += 1
+                reducaoTributos.Tipo = setCancelamentosNF.Substring(posicao, 5).Trim
+                reducaoTributos.Indice = indiceTributo
+                indiceTributo += 1
                 If reducaoTributos.Tipo = String.Empty Then
                     Exit Do
                 End If
-                reducaoTributos.Valor = setDescontosCancelamentosNF.Substring(idx, 17)
-                idx += 17
+                reducaoTributos.Valor = setDescontosCancelamentosNF.Substring(posicaoValor, 17)
+                posicaoValor += 17
                 vReducaoZ.Tributos.Add(reducaoTributos)
-                gtr += 5
-            Loop Until gtr >= 120
+                posicao += 5
+            Loop Until posicao >= 120
 
             'Ok
             Dim setValorDescricao As String = vBuffer.Substring(155, 17)
@@ -1930,11 +1930,11 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             ' The 339 characters from 817 are read as 17-character slots at 0, 17, … 323, twenty
             ' in all. Only the first 13 characters of each slot are added up.
             Dim setOperacoesNaoFiscais As Decimal = 0
-            idx = 0
-            gtr = 0
-            Do While gtr < 340
-                setOperacoesNaoFiscais += CDec(setDescontosCancelamentosNF.Substring(gtr, 13).Trim)
-                gtr += 17
+            posicaoValor = 0
+            posicao = 0
+            Do While posicao < 340
+                setOperacoesNaoFiscais += CDec(setDescontosCancelamentosNF.Substring(posicao, 13).Trim)
+                posicao += 17
             Loop
 
             vReducaoZ.OperacoesNaoFiscais = setOperacoesNaoFiscais

@@ -793,22 +793,22 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             Dim TotalizadorAgrupado As New TotaisPorFormaAgrupado
 
             For Each tp As TotaisPorForma In listPagto
-                Dim x, y, z As Integer
+                Dim espacosAntesForma, espacosAposForma, recuoData As Integer
 
-                x = 15
-                y = 15 - tp.FormaPagamento.Length
-                z = 8
+                espacosAntesForma = 15
+                espacosAposForma = 15 - tp.FormaPagamento.Length
+                recuoData = 8
 
                 'Adicionando todas as formas agrupadas.
                 TotalizadorAgrupado.Add(tp.IdDoc, tp.ValorAcumulado)
 
                 ImprimirLinhaRelatorio(tp.IdDoc _
-                                       & Space(x) _
+                                       & Space(espacosAntesForma) _
                                        & tp.FormaPagamento _
-                                       & Space(y) _
+                                       & Space(espacosAposForma) _
                                        & tp.ValorAcumulado.ToString("0.00"), False)
 
-                ImprimirLinhaRelatorio(Space(z) & tp.DataAcumulado, False)
+                ImprimirLinhaRelatorio(Space(recuoData) & tp.DataAcumulado, False)
 
             Next
 
@@ -819,21 +819,21 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             Dim listPagtoNF As ArrayList = Nothing
 
             For Each tp As TotaisPorForma In listPagtoNF
-                Dim x, y, z As Integer
+                Dim espacosAntesForma, espacosAposForma, recuoData As Integer
 
-                x = 15
-                y = 15 - tp.FormaPagamento.Length
-                z = 8
+                espacosAntesForma = 15
+                espacosAposForma = 15 - tp.FormaPagamento.Length
+                recuoData = 8
 
                 'Adicionando todas as formas agrupadas para que seja exibida no acumulado.
                 TotalizadorAgrupado.Add(tp.IdDoc, tp.ValorAcumulado)
 
                 ImprimirLinhaRelatorio(tp.IdDoc _
-                                       & Space(x) _
+                                       & Space(espacosAntesForma) _
                                        & tp.FormaPagamento _
-                                       & Space(y) _
+                                       & Space(espacosAposForma) _
                                        & tp.ValorAcumulado.ToString("0.00") & vbCrLf _
-                                       & Space(z) & tp.DataAcumulado & vbCrLf, True)
+                                       & Space(recuoData) & tp.DataAcumulado & vbCrLf, True)
 
             Next
 

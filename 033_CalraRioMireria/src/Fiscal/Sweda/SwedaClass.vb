@@ -1306,19 +1306,19 @@ Namespace Fiscal.Sweda
 
             Dim dadosLista As New Modelos.Dados.TotaisPorFormaAgrupado
 
-            Dim tot1 As Modelos.Dados.TotaisPorForma = Nothing
-            For Each tot1 In lista
-                dadosLista.Add(tot1.IdDoc, tot1.ValorAcumulado)
+            Dim totalFiscal As Modelos.Dados.TotaisPorForma = Nothing
+            For Each totalFiscal In lista
+                dadosLista.Add(totalFiscal.IdDoc, totalFiscal.ValorAcumulado)
 
-                Dim espacos1 As Integer = 15
-                Dim l1 As Integer = tot1.FormaPagamento.Length
-                Dim espacosz1 As Integer = 15I - l1
+                Dim espacosAntesForma As Integer = 15
+                Dim tamanhoForma As Integer = totalFiscal.FormaPagamento.Length
+                Dim espacosAposForma As Integer = 15I - tamanhoForma
 
-                Dim espacos2 As Integer = 8
+                Dim recuoData As Integer = 8
 
 
-                ImprimirLinhaRelatorio(tot1.IdDoc & Space(espacos1) & tot1.FormaPagamento & Space(espacosz1) & tot1.ValorAcumulado.ToString("0.00"), False)
-                ImprimirLinhaRelatorio(Space(espacos2) & tot1.DataAcumulado, False)
+                ImprimirLinhaRelatorio(totalFiscal.IdDoc & Space(espacosAntesForma) & totalFiscal.FormaPagamento & Space(espacosAposForma) & totalFiscal.ValorAcumulado.ToString("0.00"), False)
+                ImprimirLinhaRelatorio(Space(recuoData) & totalFiscal.DataAcumulado, False)
             Next
 
             ' --------------------------------------------------------------------------
@@ -1333,18 +1333,18 @@ Namespace Fiscal.Sweda
             ImprimirLinhaRelatorio(vbCrLf & "Operações não fiscais: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
             ImprimirLinhaRelatorio("------------------------------------------------")
 
-            Dim lista2 As ArrayList = Nothing
+            Dim listaNaoFiscal As ArrayList = Nothing
 
-            For Each tot2 As Modelos.Dados.TotaisPorForma In lista2
-                dadosLista.Add(tot2.IdDoc, tot2.ValorAcumulado)
+            For Each totalNaoFiscal As Modelos.Dados.TotaisPorForma In listaNaoFiscal
+                dadosLista.Add(totalNaoFiscal.IdDoc, totalNaoFiscal.ValorAcumulado)
 
-                Dim espacos1 As Integer = 15
-                Dim l1 As Integer = tot2.FormaPagamento.Length
-                Dim espacosz1 As Integer = 15I - l1
+                Dim espacosAntesForma As Integer = 15
+                Dim tamanhoForma As Integer = totalNaoFiscal.FormaPagamento.Length
+                Dim espacosAposForma As Integer = 15I - tamanhoForma
 
-                Dim espacos2 As Integer = 8I
+                Dim recuoData As Integer = 8I
 
-                ImprimirLinhaRelatorio(tot2.IdDoc & Space(espacos1) & tot2.FormaPagamento & Space(espacosz1) & tot2.ValorAcumulado.ToString("0.00") & vbCrLf & Space(espacos2) & tot2.DataAcumulado & vbCrLf)
+                ImprimirLinhaRelatorio(totalNaoFiscal.IdDoc & Space(espacosAntesForma) & totalNaoFiscal.FormaPagamento & Space(espacosAposForma) & totalNaoFiscal.ValorAcumulado.ToString("0.00") & vbCrLf & Space(recuoData) & totalNaoFiscal.DataAcumulado & vbCrLf)
             Next
 
             ' ---------------------------------------------------------------------

@@ -2052,18 +2052,18 @@ Namespace Fiscal.Sweda
         End Property
 
         ''' <summary>
-        ''' b2 is parsed with the current culture's date rules.
+        ''' dataHoraSWBasico is parsed with the current culture's date rules.
         ''' </summary>
         Public ReadOnly Property DataInstalacaoSB() As Date Implements [Interface].IECF_INFORMACOES.DataInstalacaoSB
             Get
-                Dim b As String = Space(20)
-                Dim b2 As String = Space(20)
-                Dim b3 As String = Space(5)
+                Dim dataHoraUsuario As String = Space(20)
+                Dim dataHoraSWBasico As String = Space(20)
+                Dim letraMFAdicional As String = Space(5)
 
-                retorno = ECF_DataHoraGravacaoUsuarioSWBasicoMFAdicional(b, b2, b3)
+                retorno = ECF_DataHoraGravacaoUsuarioSWBasicoMFAdicional(dataHoraUsuario, dataHoraSWBasico, letraMFAdicional)
                 ProcessarRetorno(retorno)
 
-                Return Convert.ToDateTime(b2)
+                Return Convert.ToDateTime(dataHoraSWBasico)
             End Get
         End Property
 
@@ -2200,14 +2200,14 @@ Namespace Fiscal.Sweda
 
         Public ReadOnly Property MFAdicional() As String Implements [Interface].IECF_INFORMACOES.MFAdicional
             Get
-                Dim b As String = Space(20)
-                Dim b2 As String = Space(20)
-                Dim b3 As String = Space(5)
+                Dim dataHoraUsuario As String = Space(20)
+                Dim dataHoraSWBasico As String = Space(20)
+                Dim letraMFAdicional As String = Space(5)
 
-                retorno = ECF_DataHoraGravacaoUsuarioSWBasicoMFAdicional(b, b2, b3)
+                retorno = ECF_DataHoraGravacaoUsuarioSWBasicoMFAdicional(dataHoraUsuario, dataHoraSWBasico, letraMFAdicional)
                 ProcessarRetorno(retorno)
 
-                Return b3
+                Return letraMFAdicional
             End Get
         End Property
 

@@ -1256,13 +1256,13 @@ Namespace Fiscal.Sweda
         ''' payment form instead of printing the X reading. Otherwise the X reading is printed.
         ''' </summary>
         Public Sub EmitirLeituraX() Implements [Interface].IECF.EmitirLeituraX
-            Dim diaa As String = Space(2)
-            retorno = ECF_VerificaDiaAberto(diaa)
+            Dim diaAberto As String = Space(2)
+            retorno = ECF_VerificaDiaAberto(diaAberto)
             ProcessarRetorno(retorno)
 
             ' The two-character buffer must come back numeric. Convert.ToInt32 accepts surrounding
             ' spaces but throws on a blank buffer.
-            If Convert.ToInt32(diaa) = 0 Then
+            If Convert.ToInt32(diaAberto) = 0 Then
                 retorno = ECF_AberturaDoDia("0", "")
                 ProcessarRetorno(retorno)
             Else

@@ -63,15 +63,13 @@ Namespace Bar.Util
                     ' 15.00 divided by 100 for value labels.
                     QuantidadeBalanca = Right(Left(codigo, 12), 5) / IIf(Configuracao.MireriaConfig.Vendas_TipoEtiquetaBalanca = Configuracao.Modelos.Tipos.TipoEtiquetaBalanca.KG, 1000, 100)
 
-                    Dim cod As String = CStr(CInt(Right(Left(codigo, 5), 4)))
-                    Return cod
+                    Return CStr(CInt(Right(Left(codigo, 5), 4)))
 
                 ElseIf Configuracao.MireriaConfig.Vendas_TamanhoCodigoBalanca = 5 Then
                     QuantidadeBalanca = Right(Left(codigo, 12), 5) / IIf(Configuracao.MireriaConfig.Vendas_TipoEtiquetaBalanca = Configuracao.Modelos.Tipos.TipoEtiquetaBalanca.KG, 1000, 100)
 
                     ' "2001230015003" gives code "123". CInt drops leading zeros.
-                    Dim cod As String = CStr(CInt(Right(Left(codigo, 6), 5)))
-                    Return cod
+                    Return CStr(CInt(Right(Left(codigo, 6), 5)))
 
                 Else
                     QuantidadeBalanca = Right(Left(codigo, 12), 5) / IIf(Configuracao.MireriaConfig.Vendas_TipoEtiquetaBalanca = Configuracao.Modelos.Tipos.TipoEtiquetaBalanca.KG, 1000, 100)

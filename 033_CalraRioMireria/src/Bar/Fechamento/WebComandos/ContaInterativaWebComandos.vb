@@ -224,9 +224,7 @@ Namespace Bar.Fechamento.WebComandos
                 If String.IsNullOrEmpty(codigoBandeira) Then Return String.Empty
 
                 Dim bandeira As Bandeiras = System.Enum.Parse(GetType(Bandeiras), CType(CInt(codigoBandeira), String))
-                Dim bandeiraNome As String = EnunUtil.GetEnumDescription(bandeira)
-
-                Return bandeiraNome
+                Return EnunUtil.GetEnumDescription(bandeira)
             Catch ex As Exception
                 Return codigoBandeira
             End Try
@@ -236,9 +234,7 @@ Namespace Bar.Fechamento.WebComandos
             If String.IsNullOrEmpty(codigoRede) Then Return String.Empty
 
             Dim rede As Redes = System.Enum.Parse(GetType(Redes), CType(CInt(codigoRede), String))
-            Dim redeNome As String = EnunUtil.GetEnumDescription(rede)
-
-            Return redeNome
+            Return EnunUtil.GetEnumDescription(rede)
         End Function
 
         Private Function TratamentoTipoOperacaoCartao(operacao As MesaSalvarPagamento) As String

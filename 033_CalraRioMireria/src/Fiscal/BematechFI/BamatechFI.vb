@@ -1423,9 +1423,7 @@ Public Class BamatechFI
 
             Dim retornoArray() As String = reducao.Split(","c)
             ' Field 3 of the same MFD data used by CRO.
-            Dim retorno As String = retornoArray(3)
-
-            Return retorno
+            Return retornoArray(3)
 
 
         End Get

@@ -2261,8 +2261,7 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
             If mRetorno <> 0 Then Throw ProcessarRetorno(mRetorno, "EPSON_Obter_Numero_Usuario")
 
             ' CShort of the two-character buffer: "01" gives 1.
-            Dim vNumeroUsuario As Short = CShort(vBuffer)
-            Return vNumeroUsuario
+            Return CShort(vBuffer)
         End Get
     End Property
 

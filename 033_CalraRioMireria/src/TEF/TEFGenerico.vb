@@ -1286,10 +1286,10 @@ Namespace TEF
 
                 Dim transacao As DataManager.ModeloTEF.TransacaoTD = printer.TEF.EnviarSolicitacao(solicitacao)
 
-                ' Receipts are printed only for status "0" with receipt lines. Otherwise the
+                ' Receipts are printed only for an approved status with receipt lines. Otherwise the
                 ' manager's text is shown. Errors are logged and shown, never raised to the
                 ' caller.
-                If transacao.Status = "0" And CInt(transacao.QuantidadeLinhas) > 0 Then
+                If transacao.Status = TRANSACAO_APROVADA And CInt(transacao.QuantidadeLinhas) > 0 Then
 
                     ' This loop runs exactly once. A print abort non-confirms the administrative
                     ' transaction instead of confirming it.
@@ -1465,7 +1465,7 @@ Namespace TEF
                                 ' Leaves this inner loop only when the cancellation is approved
                                 ' with receipt lines, printed and confirmed. A denial shows the
                                 ' manager's text and sends the cancellation again.
-                                If transacao.Status = "0" And CInt(transacao.QuantidadeLinhas) > 0 Then
+                                If transacao.Status = TRANSACAO_APROVADA And CInt(transacao.QuantidadeLinhas) > 0 Then
 
                                     Try
                                         Dim list = New List(Of DataManager.ModeloTEF.TransacaoTD)
@@ -1524,7 +1524,7 @@ Namespace TEF
 
                         Dim transacao As DataManager.ModeloTEF.TransacaoTD = printer.TEF.EnviarSolicitacao(solicitacao)
 
-                        If transacao.Status = "0" And CInt(transacao.QuantidadeLinhas) > 0 Then
+                        If transacao.Status = TRANSACAO_APROVADA And CInt(transacao.QuantidadeLinhas) > 0 Then
                             Try
                                 Dim list = New List(Of DataManager.ModeloTEF.TransacaoTD)
                                 list.Add(transacao)
@@ -1578,7 +1578,7 @@ Namespace TEF
 
                 transacao = printer.TEF.EnviarSolicitacao(solicitacao)
 
-                If transacao.Status = "0" And CInt(transacao.QuantidadeLinhas) > 0 Then
+                If transacao.Status = TRANSACAO_APROVADA And CInt(transacao.QuantidadeLinhas) > 0 Then
 
                     While 1 = 1
                         Try

@@ -98,7 +98,7 @@ namespace ApiFiscalNFeManager.Emissao
         CnpjAutorizadosDto cnpjAutorizadosDto = JsonConvert.DeserializeObject<CnpjAutorizadosDto>(cpfsCnpjsAutorizados);
         if (cnpjAutorizadosDto != null && cnpjAutorizadosDto.Itens != null)
         {
-          if (cnpjAutorizadosDto.Itens.Any<string>())
+          if (cnpjAutorizadosDto.Itens.Any())
           {
             List<string> itens = cnpjAutorizadosDto.Itens;
             Action<string> action = item => reqNotaFiscal.AutorizadoXMLCPF_CNPJ.Add(item);
@@ -215,13 +215,13 @@ namespace ApiFiscalNFeManager.Emissao
         {
           flag = ValidaFormato.CPF(doc);
           if (flag)
-            flag = doc.Count<char>(x => x.ToString() == doc.Substring(0, 1)) != 11;
+            flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 11;
         }
         else if (doc.Length == 14)
         {
           flag = ValidaFormato.CNPJ(doc);
           if (flag)
-            flag = doc.Count<char>(x => x.ToString() == doc.Substring(0, 1)) != 14;
+            flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 14;
         }
         // Type "E" clients skip format validation entirely and are always placed as recipient.
         if (!string.IsNullOrEmpty(cliente.TipoPessoa) && cliente.TipoPessoa.ToUpper() == "E" && !string.IsNullOrEmpty(cliente.CNPJ))
@@ -292,7 +292,7 @@ namespace ApiFiscalNFeManager.Emissao
             {
               bool flag = ValidaFormato.CPF(doc);
               if (flag)
-                flag = doc.Count<char>(x => x.ToString() == doc.Substring(0, 1)) != 11;
+                flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 11;
               if (flag)
               {
                 reqNotaFiscal.destinatario = new Destinatario();
@@ -305,7 +305,7 @@ namespace ApiFiscalNFeManager.Emissao
             {
               bool flag = ValidaFormato.CNPJ(doc);
               if (flag)
-                flag = doc.Count<char>(x => x.ToString() == doc.Substring(0, 1)) != 14;
+                flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 14;
               if (flag)
               {
                 reqNotaFiscal.destinatario = new Destinatario();
@@ -345,7 +345,7 @@ namespace ApiFiscalNFeManager.Emissao
       // DescontoPercentual. The percentage is stored as a fraction, so 10 becomes 0.10, and
       // agreement items get 0.
       pedido.Itens.ForEach(x => x.DescontoPercentual = x.Mercadoria.SemDescontoConvenio ? 0M : descontoPercentual / new decimal(100));
-      decimal descontoItens = pedido.Itens.Where<PedidoItem>(x => x.DescontoItem > 0M).Select<PedidoItem, decimal>(x => x.DescontoItem).Sum();
+      decimal descontoItens = pedido.Itens.Where(x => x.DescontoItem > 0M).Select(x => x.DescontoItem).Sum();
       // The gap is the order-level discount minus what the items already carry, once their own
       // item discounts are set aside. Example: DescontoValor 10.00, DescontoItemValorTotal 12.00,
       // item discounts summing 3.00 gives 10 - (12 - 3) = 1.00 still to place on an item.
@@ -354,34 +354,34 @@ namespace ApiFiscalNFeManager.Emissao
       {
         // The item is cloned only to test the adjustment. If the new difference would make the
         // most expensive item's discount negative, the real item is never touched with that value.
-        PedidoItem pedidoItem = (PedidoItem) pedido.Itens.OrderByDescending<PedidoItem, decimal>(x => x.NFCe_ValorProd).First<PedidoItem>().Clone();
+        PedidoItem pedidoItem = (PedidoItem) pedido.Itens.OrderByDescending(x => x.NFCe_ValorProd).First().Clone();
         pedidoItem.DescontoValorDiferenca += diferencaDesconto;
         if (pedidoItem.DescontoValor < 0M)
         {
-          decimal descontoValor = pedido.Itens.OrderByDescending<PedidoItem, decimal>(x => x.NFCe_ValorProd).First<PedidoItem>().DescontoValor;
+          decimal descontoValor = pedido.Itens.OrderByDescending(x => x.NFCe_ValorProd).First().DescontoValor;
           // This cancels the discount already on the top-priced item. The remaining difference is
           // then recomputed from the full totals, without netting out item discounts.
-          pedido.Itens.OrderByDescending<PedidoItem, decimal>(x => x.NFCe_ValorProd).First<PedidoItem>().DescontoValorDiferenca = -descontoValor;
+          pedido.Itens.OrderByDescending(x => x.NFCe_ValorProd).First().DescontoValorDiferenca = -descontoValor;
           diferencaDesconto = pedido.DescontoValor - pedido.DescontoItemValorTotal;
           if (diferencaDesconto != 0M)
           {
             // Only an item whose discount already exceeds the remainder takes it. If there is
             // none, the remainder stays unplaced and the item discounts will not add up to
             // DescontoValor.
-            List<PedidoItem> list = pedido.Itens.Where<PedidoItem>(p => p.DescontoValor > 0M && p.DescontoValor > diferencaDesconto).ToList<PedidoItem>();
+            List<PedidoItem> list = pedido.Itens.Where(p => p.DescontoValor > 0M && p.DescontoValor > diferencaDesconto).ToList();
             if (list.Count > 0)
-              list.Last<PedidoItem>().DescontoValorDiferenca = diferencaDesconto;
+              list.Last().DescontoValorDiferenca = diferencaDesconto;
           }
         }
         else
         {
           // Positive case: the whole difference lands on the single most expensive item, so the
           // item discounts sum to the order discount.
-          pedido.Itens.OrderByDescending<PedidoItem, decimal>(x => x.NFCe_ValorProd).First<PedidoItem>().DescontoValorDiferenca += diferencaDesconto;
+          pedido.Itens.OrderByDescending(x => x.NFCe_ValorProd).First().DescontoValorDiferenca += diferencaDesconto;
         }
       }
       // Cancelled items are left out of the invoice items and out of every total summed below.
-      foreach (PedidoItem pedidoItem in pedido.Itens.Where<PedidoItem>(x => !x.Cancelado))
+      foreach (PedidoItem pedidoItem in pedido.Itens.Where(x => !x.Cancelado))
       {
         Itens itens = new Itens();
         // For CRT 1, goods carry a zero rate, and this also changes the shared Mercadoria object.
@@ -420,7 +420,7 @@ namespace ApiFiscalNFeManager.Emissao
         {
           string referencia = string.IsNullOrEmpty(pedidoItem.Mercadoria.Referencia) ? string.Empty : pedidoItem.Mercadoria.Referencia;
           // References up to 14 characters are padded to 14. Longer ones are cut to 13.
-          string referenciaImpressao = referencia.Length <= 14 ? referencia + new string(' ', 14 - ((IEnumerable<char>) pedidoItem.Mercadoria.Referencia).Count<char>()) : referencia.Substring(0, 13);
+          string referenciaImpressao = referencia.Length <= 14 ? referencia + new string(' ', 14 - pedidoItem.Mercadoria.Referencia.Count()) : referencia.Substring(0, 13);
           itens.CodigoReferenciaImpressao = referenciaImpressao;
         }
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.Unidade))
@@ -790,12 +790,12 @@ namespace ApiFiscalNFeManager.Emissao
       }
       // The discount line is shown on the receipt only if at least one item has a positive
       // discount.
-      reqNotaFiscal.ExibirDescontoNaImpressaoNFCe = reqNotaFiscal.ProdutosOuServicos.Where<Itens>(e =>
+      reqNotaFiscal.ExibirDescontoNaImpressaoNFCe = reqNotaFiscal.ProdutosOuServicos.Where(e =>
       {
         decimal? valorDesconto = e.ValorDesconto;
         decimal num = 0M;
         return valorDesconto.GetValueOrDefault() > num & valorDesconto.HasValue;
-      }).Count<Itens>() > 0;
+      }).Count() > 0;
       reqNotaFiscal.Total = new Totais();
       reqNotaFiscal.Total.ICMSTotal = new TotalICMS()
       {
@@ -808,7 +808,7 @@ namespace ApiFiscalNFeManager.Emissao
         ValorPIS = valorPISProdutos,
         ValorCOFINS = valorCOFINSProdutos
       };
-      List<Itens> itensList = reqNotaFiscal.ProdutosOuServicos.ToList<Itens>();
+      List<Itens> itensList = reqNotaFiscal.ProdutosOuServicos.ToList();
       foreach (Itens itens in itensList)
       {
         // These Value reads are always set for each item in the loop above, so none is null here.
@@ -853,9 +853,9 @@ namespace ApiFiscalNFeManager.Emissao
         // The environment value 1 selects the production technical contact. Any other value
         // selects homologation.
         if (MireriaConfig.NFCe_TipoAmbiente == 1)
-          respTecRoot = RespTecPers.ListagemResponsavelTecnico.FirstOrDefault<RespTecRoot>(w => w.Ambiente == Ambiente.Producao);
+          respTecRoot = RespTecPers.ListagemResponsavelTecnico.FirstOrDefault(w => w.Ambiente == Ambiente.Producao);
         else
-          respTecRoot = RespTecPers.ListagemResponsavelTecnico.FirstOrDefault<RespTecRoot>(w => w.Ambiente == Ambiente.Homologacao);
+          respTecRoot = RespTecPers.ListagemResponsavelTecnico.FirstOrDefault(w => w.Ambiente == Ambiente.Homologacao);
         if (respTecRoot != null)
         {
           reqNotaFiscal.ResponsavelTecnico = new RespTecnico();
@@ -911,7 +911,7 @@ namespace ApiFiscalNFeManager.Emissao
         return;
       decimal aliq = item.NFCe_AliquotaItem;
       if (aliq == 0M)
-        aliq = (decimal) mlistaRegrasFiscais.FirstOrDefault<NFeRegraFiscal>(e => e.UF.Equals(Core.Empresa.UF, StringComparison.OrdinalIgnoreCase)).ALIQ;
+        aliq = (decimal) mlistaRegrasFiscais.FirstOrDefault(e => e.UF.Equals(Core.Empresa.UF, StringComparison.OrdinalIgnoreCase)).ALIQ;
       decimal valorDesonerado = 0M;
       decimal valorDesoneradoReducao = 0M;
       if (aliq > 0M)
@@ -979,12 +979,12 @@ namespace ApiFiscalNFeManager.Emissao
         if (MireriaConfig.Modulos_PesquisaNaGrade)
         {
           if (string.IsNullOrEmpty(item.CodigoBarras))
-            mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", item.Mercadoria.ID)).FirstOrDefault<MercadoriaLoja>();
+            mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", item.Mercadoria.ID)).FirstOrDefault();
           else
-            mercadoriaLoja = controle.BuscarByWhere(string.Format("CodigoBarras='{0}'", item.CodigoBarras.Replace("'", "''"))).FirstOrDefault<MercadoriaLoja>();
+            mercadoriaLoja = controle.BuscarByWhere(string.Format("CodigoBarras='{0}'", item.CodigoBarras.Replace("'", "''"))).FirstOrDefault();
         }
         else
-          mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", item.MercadoriaID)).FirstOrDefault<MercadoriaLoja>();
+          mercadoriaLoja = controle.BuscarByWhere(string.Format("MercadoriaCodigo='{0}'", item.MercadoriaID)).FirstOrDefault();
         // Returns null when no store row matches. The caller then falls back to DescricaoItem.
         return mercadoriaLoja?.BriveVo_Descricao_Mercadoria?.Trim();
       }
@@ -1126,9 +1126,9 @@ namespace ApiFiscalNFeManager.Emissao
         // items keep a listed CFOP.
         if (!comercioExteriorOuAtivoImobilizado)
           return 5102;
-        if (!((IEnumerable<short>) source).Contains<short>(pedidoItem.Mercadoria.NFCe_CFOP))
+        if (!source.Contains(pedidoItem.Mercadoria.NFCe_CFOP))
           return 5102;
-        if (((IEnumerable<short>) collection).Contains<short>(pedidoItem.Mercadoria.NFCe_CFOP))
+        if (collection.Contains(pedidoItem.Mercadoria.NFCe_CFOP))
           return (ushort) pedidoItem.Mercadoria.NFCe_CFOP;
       }
       if (regimeTributario == enumCRT.CRT1 || regimeTributario == enumCRT.CRT2)
@@ -1665,7 +1665,7 @@ namespace ApiFiscalNFeManager.Emissao
           listaTexto.Add(linhaTexto);
         }
       }
-      int num = nota.ProdutosOuServicos.Count<Itens>(e =>
+      int num = nota.ProdutosOuServicos.Count(e =>
       {
         enumImpostosICMSCST_CSOSN? cstCsosn = e?.ICMS?.CST_CSOSN;
         return cstCsosn.GetValueOrDefault() == enumImpostosICMSCST_CSOSN.Trib61;
@@ -1692,7 +1692,7 @@ namespace ApiFiscalNFeManager.Emissao
             break;
         }
       }
-      NFeCST nfeCst = Core.listaCST.FirstOrDefault<NFeCST>(e => e.CST == codigoCST);
+      NFeCST nfeCst = Core.listaCST.FirstOrDefault(e => e.CST == codigoCST);
       // When no table entry matches, the raw code is returned as the ID.
       return nfeCst == null ? codigoCST : nfeCst.ID;
     }

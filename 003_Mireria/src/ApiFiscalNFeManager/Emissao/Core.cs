@@ -74,7 +74,7 @@ namespace ApiFiscalNFeManager.Emissao
       ReqNotaFiscal reqNotaFiscal = new ReqNotaFiscal();
       reqNotaFiscal.IndicadorPagamento = enumIndicadorFormaPagamento.IndicadorPagamento2;
       if (MireriaConfig.NT2020006_Ativada)
-        reqNotaFiscal.IndicadorIntermediario = new enumIndicadorIntermediario?(enumIndicadorIntermediario.Intermediario0);
+        reqNotaFiscal.IndicadorIntermediario = enumIndicadorIntermediario.Intermediario0;
       reqNotaFiscal.NumeroNF = uint.Parse(pedido.NFCe_NRO.ToString());
       reqNotaFiscal.Serie = ushort.Parse(pedido.NFCe_Serie);
       // NFCe_DiferencaHora is in minutes and is taken off the sale time. The offset-formatted
@@ -82,7 +82,7 @@ namespace ApiFiscalNFeManager.Emissao
       // with a difference of 60 gives 13:30.
       string dataEmissao = pedido.HoraVenda.Subtract(new TimeSpan(0, MireriaConfig.NFCe_DiferencaHora, 0)).ToString("yyyy-MM-ddTHH:mm:sszzz");
       reqNotaFiscal.DataEmissao = DateTime.Parse(dataEmissao);
-      reqNotaFiscal.DataSaidaEntrada = new DateTime?(reqNotaFiscal.DataEmissao);
+      reqNotaFiscal.DataSaidaEntrada = reqNotaFiscal.DataEmissao;
       reqNotaFiscal.CSC_Token = MireriaConfig.NFCe_OrdemCSC;
       reqNotaFiscal.CSC_Guid = MireriaConfig.NFCe_CSC;
       reqNotaFiscal.NaturezaOperacao = "VENDA DE MERCADORIA";
@@ -137,7 +137,7 @@ namespace ApiFiscalNFeManager.Emissao
           int diasExcedentes = diasDesdeContingencia - 30;
           dateTime = dateTime.AddDays((double) (diasExcedentes + 1));
         }
-        reqNotaFiscal.ContingenciaDataEntrada = new DateTime?(dateTime);
+        reqNotaFiscal.ContingenciaDataEntrada = dateTime;
         reqNotaFiscal.ContingenciaJustificativa = MireriaConfig.NFCe_MotivoContigencia;
       }
       // The emission type always comes from the order, even when only the global setting turned on
@@ -395,11 +395,11 @@ namespace ApiFiscalNFeManager.Emissao
         int length = descricaoMercadoria.Length > 120 ? 120 : descricaoMercadoria.Length;
         itens.DescricaoProdutoOuServico = Caracteres.ReplaceCaracteres(descricaoMercadoria.Substring(0, length));
         itens.CodigoProdutoOuServico = pedidoItem.MercadoriaID.ToString();
-        itens.ValorDescontoPromocao = new decimal?(pedidoItem.DescontoPromocaoValor);
+        itens.ValorDescontoPromocao = pedidoItem.DescontoPromocaoValor;
         // For shelf-life promotions, the promo discount is worked out as quantity times the drop
         // from the original price. Example: 3 × (10.00 - 7.50) = 7.50.
         if (pedidoItem.TipoPromocao == "VALIDADE")
-          itens.ValorDescontoPromocao = new decimal?((decimal) pedidoItem.Quantidade * (pedidoItem.Mercadoria.PrecoVendaOriginal - pedidoItem.Preco));
+          itens.ValorDescontoPromocao = (decimal) pedidoItem.Quantidade * (pedidoItem.Mercadoria.PrecoVendaOriginal - pedidoItem.Preco);
         itens.TipoPromocao = pedidoItem.TipoPromocao;
         // With grid lookup on, the original barcode is preferred when one exists. The barcode goes
         // into cEAN only if it passes both the GTIN check and the range check.
@@ -435,7 +435,7 @@ namespace ApiFiscalNFeManager.Emissao
         itens.UnidadeTributavel = itens.UnidadeComercial;
         itens.QuantidadeTributavel = itens.QuantidadeComercial;
         itens.ValorUnitarioTributavel = pedidoItem.PrecoBruto;
-        itens.ValorTotalTributos = new decimal?(pedidoItem.ValorTributos);
+        itens.ValorTotalTributos = pedidoItem.ValorTributos;
         if (pedidoItem.DescontoItem == 0.0m)
           itens.InformarDescontoNaImpressao = false;
         itens.InformarAcrescimoNaImpressao = false;
@@ -452,11 +452,11 @@ namespace ApiFiscalNFeManager.Emissao
           // The CST/CSOSN must be set before the single-phase and relief steps that read it.
           // ConveterCST may also zero the item and product rates.
           itens.ICMS.CST_CSOSN = Core.ConveterCST(reqNotaFiscal.emitente.CodCRT, pedidoItem);
-          itens.ICMS.ModalidadeBaseCalculoICMS = new enumImpostosICMSModalidadeBC?((enumImpostosICMSModalidadeBC) pedidoItem.Mercadoria.ModalidadeBaseICMS);
-          itens.ICMS.PercentualReducaoICMS = new decimal?(pedidoItem.Mercadoria.PercentualReducaoBaseICMS);
-          itens.ICMS.BaseICMS = new decimal?(pedidoItem.NFCe_ValorBaseICMS);
-          itens.ICMS.AliquotaICMS = new decimal?(pedidoItem.NFCe_AliquotaItem);
-          itens.ICMS.ValorICMS = new decimal?(pedidoItem.NFCe_ValorICMS);
+          itens.ICMS.ModalidadeBaseCalculoICMS = (enumImpostosICMSModalidadeBC) pedidoItem.Mercadoria.ModalidadeBaseICMS;
+          itens.ICMS.PercentualReducaoICMS = pedidoItem.Mercadoria.PercentualReducaoBaseICMS;
+          itens.ICMS.BaseICMS = pedidoItem.NFCe_ValorBaseICMS;
+          itens.ICMS.AliquotaICMS = pedidoItem.NFCe_AliquotaItem;
+          itens.ICMS.ValorICMS = pedidoItem.NFCe_ValorICMS;
           // The single-phase retention is always filled for goods. It is zero when the product has
           // no ad rem rate.
           Core.GetTributacaoMonofasicaCombustivel(pedidoItem, itens);
@@ -492,7 +492,7 @@ namespace ApiFiscalNFeManager.Emissao
           {
             ImpostosISS iss = itens.ISS;
             decimal nfceDesconto = pedidoItem.NFCe_Desconto;
-            decimal? nullable = new decimal?(nfceDesconto);
+            decimal? nullable = nfceDesconto;
             iss.ValorDescontoIncondicionado = nullable;
           }
           string itemListaServicoSemPonto = itemListaServico.Replace(".", string.Empty);
@@ -703,22 +703,22 @@ namespace ApiFiscalNFeManager.Emissao
         }
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.Comb_cProdANP))
         {
-          itens.ItemEspecifico = new enumItemEspecifico?(enumItemEspecifico.Combustiveis);
+          itens.ItemEspecifico = enumItemEspecifico.Combustiveis;
           var combustivel = new ItemEspecificoCombustiveis()
           {
             CodigoProdutoANP = pedidoItem.Mercadoria.Comb_cProdANP,
             DescricaoProdutoANP = descricaoMercadoria,
             UFConsumo = (enumCodigoUFs) Enum.Parse(typeof (enumCodigoUFs), Core.Empresa.UF.ToUpper()),
-            PercentualMisturaBiodiesel = new decimal?(pedidoItem.Mercadoria.pBio)
+            PercentualMisturaBiodiesel = pedidoItem.Mercadoria.pBio
           };
           if (pedidoItem.Mercadoria.Comb_pGLP > 0M)
-            combustivel.PercentualGLP = new decimal?(pedidoItem.Mercadoria.Comb_pGLP);
+            combustivel.PercentualGLP = pedidoItem.Mercadoria.Comb_pGLP;
           if (pedidoItem.Mercadoria.Comb_pGNi > 0M)
-            combustivel.PercentualGLPInternacional = new decimal?(pedidoItem.Mercadoria.Comb_pGNi);
+            combustivel.PercentualGLPInternacional = pedidoItem.Mercadoria.Comb_pGNi;
           if (pedidoItem.Mercadoria.Comb_pGNn > 0M)
-            combustivel.PercentualGLPNacional = new decimal?(pedidoItem.Mercadoria.Comb_pGNn);
+            combustivel.PercentualGLPNacional = pedidoItem.Mercadoria.Comb_pGNn;
           if (pedidoItem.Mercadoria.Comb_vPart > 0M)
-            combustivel.ValorPartida = new decimal?(pedidoItem.Mercadoria.Comb_vPart);
+            combustivel.ValorPartida = pedidoItem.Mercadoria.Comb_vPart;
           itens.ItemEspecificoCombustivel = combustivel;
         }
         // This overwrites InformacoesAdicionais, but the function appends to the existing text and
@@ -733,17 +733,17 @@ namespace ApiFiscalNFeManager.Emissao
           string informacoesLimitadas = informacoes.Length > 500 ? informacoes.Substring(0, 500) : informacoes;
           itens.InformacoesAdicionais = informacoesLimitadas.Trim();
         }
-        itens.ValorOutrasDespesas = new decimal?(0M);
-        itens.ValorDesconto = new decimal?(0M);
+        itens.ValorOutrasDespesas = 0M;
+        itens.ValorDesconto = 0M;
         decimal descontoNFCe = pedidoItem.NFCe_Desconto;
-        itens.ValorDescontoImpressao = new decimal?(pedidoItem.NFCe_DescontoImpressao);
+        itens.ValorDescontoImpressao = pedidoItem.NFCe_DescontoImpressao;
         if (descontoNFCe > 0M)
-          itens.ValorDesconto = new decimal?(descontoNFCe);
+          itens.ValorDesconto = descontoNFCe;
         // Other charges are cut, not rounded, to cents after 2-place formatting. Example: 1.239
         // formats to "1.24", then 124 / 100 = 1.24.
         decimal valorOutrasDespesas = Math.Truncate(new Decimal(100) * decimal.Parse(pedidoItem.ValorOutros.ToString("0.00"))) / new Decimal(100);
         if (valorOutrasDespesas > 0M)
-          itens.ValorOutrasDespesas = new decimal?(valorOutrasDespesas);
+          itens.ValorOutrasDespesas = valorOutrasDespesas;
         if (!pedidoItem.Mercadoria.IsServico)
         {
           // Items with an ad rem retained rate add nothing to the ICMS base or value totals,
@@ -773,7 +773,7 @@ namespace ApiFiscalNFeManager.Emissao
         // as the lot number.
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.cProdAnvisa) && !string.IsNullOrEmpty(pedidoItem.Mercadoria.TipoEspecifico) && pedidoItem.Mercadoria.TipoEspecifico.Equals("k", StringComparison.OrdinalIgnoreCase) && !string.IsNullOrEmpty(pedidoItem.Serial))
         {
-          itens.ItemEspecifico = new enumItemEspecifico?(enumItemEspecifico.Medicamentos);
+          itens.ItemEspecifico = enumItemEspecifico.Medicamentos;
           if (itens.ItemEspecificoMedicamento == null)
             itens.ItemEspecificoMedicamento = new List<ItemEspecificoMedicamentos>();
           List<ItemEspecificoMedicamentos> medicamento = itens.ItemEspecificoMedicamento;
@@ -822,18 +822,18 @@ namespace ApiFiscalNFeManager.Emissao
       {
         reqNotaFiscal.Total.ISSTotal = new TotalISS();
         if (totalBaseISS > 0M)
-          reqNotaFiscal.Total.ISSTotal.BaseISS = new decimal?(totalBaseISS);
+          reqNotaFiscal.Total.ISSTotal.BaseISS = totalBaseISS;
         if (totalBaseISS > 0M && pedido.ValorISS > 0M)
-          reqNotaFiscal.Total.ISSTotal.ValorISS = new decimal?(pedido.ValorISS);
+          reqNotaFiscal.Total.ISSTotal.ValorISS = pedido.ValorISS;
         if (pedido.ValorProdISS > 0M)
           reqNotaFiscal.Total.ISSTotal.ValorServicos = pedido.ValorProdISS;
         decimal valorIss = pedido.ValorISSDescontoIncondicionado;
         if (valorIss > 0.0m)
-          reqNotaFiscal.Total.ISSTotal.ValorDescontoIncondicionado = new decimal?(valorIss);
+          reqNotaFiscal.Total.ISSTotal.ValorDescontoIncondicionado = valorIss;
         if (valorPISServicos > 0M)
-          reqNotaFiscal.Total.ISSTotal.ValorPISSobreServicos = new decimal?(valorPISServicos);
+          reqNotaFiscal.Total.ISSTotal.ValorPISSobreServicos = valorPISServicos;
         if (valorCOFINSServicos > 0M)
-          reqNotaFiscal.Total.ISSTotal.ValorCOFINSSobreServicos = new decimal?(valorCOFINSServicos);
+          reqNotaFiscal.Total.ISSTotal.ValorCOFINSSobreServicos = valorCOFINSServicos;
         reqNotaFiscal.Total.ISSTotal.DataPrestacaoServico = pedido.DataVenda;
       }
       if (pedido.Mensagem == null)
@@ -884,9 +884,9 @@ namespace ApiFiscalNFeManager.Emissao
     /// </summary>
     private static void GetTributacaoMonofasicaCombustivel(PedidoItem item, Itens itemNota)
     {
-      itemNota.ICMS.MonoCombAliquotaAdRemRetido = new decimal?(item.Mercadoria.ICMS_adRemICMSRet);
-      itemNota.ICMS.MonoCombQuantidadeTributadaRetido = new decimal?((decimal) item.Quantidade);
-      itemNota.ICMS.MonoCombValorICMSRetido = new decimal?(item.Quantidade * item.Mercadoria.ICMS_adRemICMSRet);
+      itemNota.ICMS.MonoCombAliquotaAdRemRetido = item.Mercadoria.ICMS_adRemICMSRet;
+      itemNota.ICMS.MonoCombQuantidadeTributadaRetido = (decimal) item.Quantidade;
+      itemNota.ICMS.MonoCombValorICMSRetido = item.Quantidade * item.Mercadoria.ICMS_adRemICMSRet;
       item.ICMS_adRemICMSRet = item.Mercadoria.ICMS_adRemICMSRet;
     }
 
@@ -927,20 +927,20 @@ namespace ApiFiscalNFeManager.Emissao
       switch (iCMS.CST_CSOSN)
       {
         case enumImpostosICMSCST_CSOSN.Trib20:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(valorDesoneradoReducao);
+          iCMS.MotivoDesoneracaoICMS = enumImpostosICMSMotivoDesoneracao.Item90;
+          iCMS.ValorICMSDesonerado = valorDesoneradoReducao;
           break;
         case enumImpostosICMSCST_CSOSN.Trib40:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(valorDesonerado);
+          iCMS.MotivoDesoneracaoICMS = enumImpostosICMSMotivoDesoneracao.Item90;
+          iCMS.ValorICMSDesonerado = valorDesonerado;
           break;
         case enumImpostosICMSCST_CSOSN.Trib41:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(valorDesonerado);
+          iCMS.MotivoDesoneracaoICMS = enumImpostosICMSMotivoDesoneracao.Item90;
+          iCMS.ValorICMSDesonerado = valorDesonerado;
           break;
         case enumImpostosICMSCST_CSOSN.Trib90:
-          iCMS.MotivoDesoneracaoICMS = new enumImpostosICMSMotivoDesoneracao?(enumImpostosICMSMotivoDesoneracao.Item90);
-          iCMS.ValorICMSDesonerado = new decimal?(valorDesonerado);
+          iCMS.MotivoDesoneracaoICMS = enumImpostosICMSMotivoDesoneracao.Item90;
+          iCMS.ValorICMSDesonerado = valorDesonerado;
           break;
       }
     }
@@ -1544,7 +1544,7 @@ namespace ApiFiscalNFeManager.Emissao
         else
           s = pedido.NFCe_Data;
         retEventos.ProtocoloRetorno = pedido.NFCe_Protocolo;
-        retEventos.DataHoraRetornoSucesso = new DateTime?(DateTime.Parse(s));
+        retEventos.DataHoraRetornoSucesso = DateTime.Parse(s);
         impressaoNfce.ImprimirDanfe(reqNotaFiscal, retEventos, MireriaConfig.NFCe_TipoAmbiente, (List<string>) null, (Image) null, true, (List<string>) null);
         // Contingency receipts print a second copy when more than one copy is configured.
         if (pedido.NFCe_TipoEmissao == 9)

@@ -128,14 +128,14 @@ namespace ApiFiscalNFeManager.Emissao
         CultureInfo invariantCulture = CultureInfo.InvariantCulture;
         string format = "dd/MM/yyyyTHH:mm:ss";
         // Formatting and parsing with the same invariant pattern cuts the value to whole seconds.
-        DateTime dateTime = DateTime.ParseExact(pedido.NFCe_DataHoraContingencia.ToString(format), format, (IFormatProvider) invariantCulture);
+        DateTime dateTime = DateTime.ParseExact(pedido.NFCe_DataHoraContingencia.ToString(format), format, invariantCulture);
         // If the contingency entry is more than 30 days before today, it is moved forward to about
         // 29 days ago. Example: 40 days old moves forward 11 days, so it becomes 29 days old.
         int diasDesdeContingencia = (DateTime.Today - dateTime).Days;
         if (diasDesdeContingencia > 30)
         {
           int diasExcedentes = diasDesdeContingencia - 30;
-          dateTime = dateTime.AddDays((double) (diasExcedentes + 1));
+          dateTime = dateTime.AddDays(diasExcedentes + 1);
         }
         reqNotaFiscal.ContingenciaDataEntrada = dateTime;
         reqNotaFiscal.ContingenciaJustificativa = MireriaConfig.NFCe_MotivoContigencia;
@@ -399,7 +399,7 @@ namespace ApiFiscalNFeManager.Emissao
         // For shelf-life promotions, the promo discount is worked out as quantity times the drop
         // from the original price. Example: 3 × (10.00 - 7.50) = 7.50.
         if (pedidoItem.TipoPromocao == "VALIDADE")
-          itens.ValorDescontoPromocao = (decimal) pedidoItem.Quantidade * (pedidoItem.Mercadoria.PrecoVendaOriginal - pedidoItem.Preco);
+          itens.ValorDescontoPromocao = pedidoItem.Quantidade * (pedidoItem.Mercadoria.PrecoVendaOriginal - pedidoItem.Preco);
         itens.TipoPromocao = pedidoItem.TipoPromocao;
         // With grid lookup on, the original barcode is preferred when one exists. The barcode goes
         // into cEAN only if it passes both the GTIN check and the range check.
@@ -425,7 +425,7 @@ namespace ApiFiscalNFeManager.Emissao
         }
         if (!string.IsNullOrEmpty(pedidoItem.Mercadoria.Unidade))
           itens.UnidadeComercial = Caracteres.ReplaceCaracteres(pedidoItem.Mercadoria.Unidade);
-        itens.QuantidadeComercial = (decimal) pedidoItem.Quantidade;
+        itens.QuantidadeComercial = pedidoItem.Quantidade;
         itens.ValorUnitarioComercial = pedidoItem.PrecoBruto;
         // Rounding to 2 places through string format also follows the current culture's decimal
         // separator when parsing back.
@@ -487,7 +487,7 @@ namespace ApiFiscalNFeManager.Emissao
           itens.ISS.AliquotaISS = pedidoItem.NFCe_AliquotaItem;
           itens.ISS.ValorISS = pedidoItem.NFCe_ValorICMS;
           itens.ISS.IndicadorIncentivoFiscal = enumSimNao.NAO;
-          itens.ISS.CodigoPaisServidoPrestado = (short) 1058;
+          itens.ISS.CodigoPaisServidoPrestado = 1058;
           if (pedidoItem.NFCe_Desconto > 0M)
           {
             ImpostosISS iss = itens.ISS;
@@ -632,8 +632,8 @@ namespace ApiFiscalNFeManager.Emissao
               break;
             // Any other TipoPIS, including 0 and 8, leaves PIS and COFINS out of the item.
             default:
-              itens.PIS = (ImpostosPIS) null;
-              itens.COFINS = (ImpostosCOFINS) null;
+              itens.PIS = null;
+              itens.COFINS = null;
               break;
           }
         }
@@ -783,7 +783,7 @@ namespace ApiFiscalNFeManager.Emissao
           especificoMedicamentos.DataValidade = pedidoItem.Serial_Validade;
           especificoMedicamentos.NumeroLote = pedidoItem.Serial;
           especificoMedicamentos.DataFabricacao = pedidoItem.Serial_Fabricacao;
-          especificoMedicamentos.QuantidadeProdutoNoLote = (decimal) pedidoItem.Quantidade;
+          especificoMedicamentos.QuantidadeProdutoNoLote = pedidoItem.Quantidade;
           medicamento.Add(especificoMedicamentos);
         }
         reqNotaFiscal.ProdutosOuServicos.Add(itens);
@@ -885,7 +885,7 @@ namespace ApiFiscalNFeManager.Emissao
     private static void GetTributacaoMonofasicaCombustivel(PedidoItem item, Itens itemNota)
     {
       itemNota.ICMS.MonoCombAliquotaAdRemRetido = item.Mercadoria.ICMS_adRemICMSRet;
-      itemNota.ICMS.MonoCombQuantidadeTributadaRetido = (decimal) item.Quantidade;
+      itemNota.ICMS.MonoCombQuantidadeTributadaRetido = item.Quantidade;
       itemNota.ICMS.MonoCombValorICMSRetido = item.Quantidade * item.Mercadoria.ICMS_adRemICMSRet;
       item.ICMS_adRemICMSRet = item.Mercadoria.ICMS_adRemICMSRet;
     }
@@ -1103,24 +1103,24 @@ namespace ApiFiscalNFeManager.Emissao
       {
         short[] source = new short[11]
         {
-          (short) 1202,
-          (short) 5102,
-          (short) 1904,
-          (short) 2202,
-          (short) 2904,
-          (short) 5102,
-          (short) 5202,
-          (short) 5904,
-          (short) 6102,
-          (short) 6202,
-          (short) 6904
+          1202,
+          5102,
+          1904,
+          2202,
+          2904,
+          5102,
+          5202,
+          5904,
+          6102,
+          6202,
+          6904
         };
         short[] collection = new short[24]
         {
-          (short) 1501, (short) 1503, (short) 1504, (short) 1505, (short) 1506, (short) 1553,
-          (short) 2501, (short) 2503, (short) 2504, (short) 2505, (short) 2506, (short) 2553,
-          (short) 5501, (short) 5502, (short) 5504, (short) 5505, (short) 5551, (short) 5933,
-          (short) 6501, (short) 6502, (short) 6504, (short) 6505, (short) 6551, (short) 6933
+          1501, 1503, 1504, 1505, 1506, 1553,
+          2501, 2503, 2504, 2505, 2506, 2553,
+          5501, 5502, 5504, 5505, 5551, 5933,
+          6501, 6502, 6504, 6505, 6551, 6933
         };
         // Under the normal regime, plain sales always go out as 5102. Only foreign-trade or asset
         // items keep a listed CFOP.

@@ -344,7 +344,7 @@ namespace ApiFiscalNFeManager.Emissao
       // This runs before the difference step because item discount values may depend on
       // DescontoPercentual. The percentage is stored as a fraction, so 10 becomes 0.10, and
       // agreement items get 0.
-      pedido.Itens.ForEach(x => x.DescontoPercentual = x.Mercadoria.SemDescontoConvenio ? 0M : descontoPercentual / new decimal(100));
+      pedido.Itens.ForEach(x => x.DescontoPercentual = x.Mercadoria.SemDescontoConvenio ? 0M : descontoPercentual / 100M);
       decimal descontoItens = pedido.Itens.Where(x => x.DescontoItem > 0M).Select(x => x.DescontoItem).Sum();
       // The gap is the order-level discount minus what the items already carry, once their own
       // item discounts are set aside. Example: DescontoValor 10.00, DescontoItemValorTotal 12.00,
@@ -741,7 +741,7 @@ namespace ApiFiscalNFeManager.Emissao
           itens.ValorDesconto = descontoNFCe;
         // Other charges are cut, not rounded, to cents after 2-place formatting. Example: 1.239
         // formats to "1.24", then 124 / 100 = 1.24.
-        decimal valorOutrasDespesas = Math.Truncate(new Decimal(100) * decimal.Parse(pedidoItem.ValorOutros.ToString("0.00"))) / new Decimal(100);
+        decimal valorOutrasDespesas = Math.Truncate(100M * decimal.Parse(pedidoItem.ValorOutros.ToString("0.00"))) / 100M;
         if (valorOutrasDespesas > 0M)
           itens.ValorOutrasDespesas = valorOutrasDespesas;
         if (!pedidoItem.Mercadoria.IsServico)

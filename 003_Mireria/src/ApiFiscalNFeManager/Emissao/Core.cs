@@ -100,9 +100,7 @@ namespace ApiFiscalNFeManager.Emissao
         {
           if (cnpjAutorizadosDto.Itens.Any())
           {
-            List<string> itens = cnpjAutorizadosDto.Itens;
-            Action<string> action = item => reqNotaFiscal.AutorizadoXMLCPF_CNPJ.Add(item);
-            itens.ForEach(action);
+            cnpjAutorizadosDto.Itens.ForEach(item => reqNotaFiscal.AutorizadoXMLCPF_CNPJ.Add(item));
           }
         }
       }
@@ -489,12 +487,7 @@ namespace ApiFiscalNFeManager.Emissao
           itens.ISS.IndicadorIncentivoFiscal = enumSimNao.NAO;
           itens.ISS.CodigoPaisServidoPrestado = 1058;
           if (pedidoItem.NFCe_Desconto > 0M)
-          {
-            ImpostosISS iss = itens.ISS;
-            decimal nfceDesconto = pedidoItem.NFCe_Desconto;
-            decimal? nullable = nfceDesconto;
-            iss.ValorDescontoIncondicionado = nullable;
-          }
+            itens.ISS.ValorDescontoIncondicionado = pedidoItem.NFCe_Desconto;
           string itemListaServicoSemPonto = itemListaServico.Replace(".", string.Empty);
           itens.ISS.ItemListaServico = itemListaServicoSemPonto;
         }

@@ -199,7 +199,7 @@ namespace ApiFiscalNFeManager.Emissao
         // A document typed on the order takes priority over the client's registered one.
         pedido.NFCe_Documento = string.IsNullOrEmpty(pedido.NFCe_Documento) ? cliente.CNPJ : pedido.NFCe_Documento;
         string doc = pedido.Cliente.CNPJ.GetApenasNumeros();
-        bool flag = false;
+        bool documentoValido = false;
         // A null RazaoSocial stays null, so the recipient carries no name. The homologation text
         // below replaces it when the environment is "2".
         string nomeDestinatario = cliente.RazaoSocial == null ? cliente.RazaoSocial : Caracteres.ReplaceCaracteres(cliente.RazaoSocial);
@@ -211,20 +211,20 @@ namespace ApiFiscalNFeManager.Emissao
         string nomeAparado = nomeDestinatario?.Trim();
         if (doc.Length == 11)
         {
-          flag = ValidaFormato.CPF(doc);
-          if (flag)
-            flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 11;
+          documentoValido = ValidaFormato.CPF(doc);
+          if (documentoValido)
+            documentoValido = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 11;
         }
         else if (doc.Length == 14)
         {
-          flag = ValidaFormato.CNPJ(doc);
-          if (flag)
-            flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 14;
+          documentoValido = ValidaFormato.CNPJ(doc);
+          if (documentoValido)
+            documentoValido = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 14;
         }
         // Type "E" clients skip format validation entirely and are always placed as recipient.
         if (!string.IsNullOrEmpty(cliente.TipoPessoa) && cliente.TipoPessoa.ToUpper() == "E" && !string.IsNullOrEmpty(cliente.CNPJ))
-          flag = true;
-        if (flag)
+          documentoValido = true;
+        if (documentoValido)
         {
           reqNotaFiscal.destinatario = new Destinatario();
           reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeAparado;
@@ -288,10 +288,10 @@ namespace ApiFiscalNFeManager.Emissao
           {
             if (doc.Length == 11)
             {
-              bool flag = ValidaFormato.CPF(doc);
-              if (flag)
-                flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 11;
-              if (flag)
+              bool documentoValido = ValidaFormato.CPF(doc);
+              if (documentoValido)
+                documentoValido = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 11;
+              if (documentoValido)
               {
                 reqNotaFiscal.destinatario = new Destinatario();
                 reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeDestinatario;
@@ -301,10 +301,10 @@ namespace ApiFiscalNFeManager.Emissao
             }
             else if (doc.Length == 14)
             {
-              bool flag = ValidaFormato.CNPJ(doc);
-              if (flag)
-                flag = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 14;
-              if (flag)
+              bool documentoValido = ValidaFormato.CNPJ(doc);
+              if (documentoValido)
+                documentoValido = doc.Count(x => x.ToString() == doc.Substring(0, 1)) != 14;
+              if (documentoValido)
               {
                 reqNotaFiscal.destinatario = new Destinatario();
                 reqNotaFiscal.destinatario.Nome_RazaoSocial = nomeDestinatario;
@@ -885,13 +885,13 @@ namespace ApiFiscalNFeManager.Emissao
 
     private static decimal GetTotalICMSDesonerado(ReqNotaFiscal nota)
     {
-      decimal num = 0M;
+      decimal totalDesonerado = 0M;
       foreach (Itens itens in nota.ProdutosOuServicos)
       {
         if (itens?.ICMS != null && itens.ICMS.ValorICMSDesonerado.HasValue)
-          num += itens.ICMS.ValorICMSDesonerado.GetValueOrDefault();
+          totalDesonerado += itens.ICMS.ValorICMSDesonerado.GetValueOrDefault();
       }
-      return num;
+      return totalDesonerado;
     }
 
     /// <summary>
@@ -950,10 +950,10 @@ namespace ApiFiscalNFeManager.Emissao
           return pedidoItem.DescricaoItem;
         if (MireriaConfig.Modulos_PesquisaNaGrade && !string.IsNullOrEmpty(pedidoItem.CodigoBarras))
         {
-          string str = Core.GetDescricaoProduto(pedidoItem);
-          if (string.IsNullOrEmpty(str))
-            str = pedidoItem.DescricaoItem;
-          return str;
+          string descricao = Core.GetDescricaoProduto(pedidoItem);
+          if (string.IsNullOrEmpty(descricao))
+            descricao = pedidoItem.DescricaoItem;
+          return descricao;
         }
         return pedidoItem.DescricaoItem;
       }
@@ -1246,13 +1246,13 @@ namespace ApiFiscalNFeManager.Emissao
         else if (tag.NFCe_tPag == "03" || tag.NFCe_tPag == "04")
         {
           formasPagamento.ValorPagamento = pedido.Pagamentos[index].ValorPago;
-          int result = pedido.Pagamentos[index].TpIntegra;
+          int tipoIntegracao = pedido.Pagamentos[index].TpIntegra;
           string cnpjCredenciadora = Core.GetCNPJCredenciadora(pedido.Pagamentos[index], pedido, tag);
           // Card integration data is used only when there is an acquirer CNPJ. The CNPJ and
           // authorization are set only when a document number exists.
-          if (result > 0 && !string.IsNullOrEmpty(cnpjCredenciadora))
+          if (tipoIntegracao > 0 && !string.IsNullOrEmpty(cnpjCredenciadora))
           {
-            formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), result.ToString());
+            formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), tipoIntegracao.ToString());
             if (!string.IsNullOrEmpty(pedido.Pagamentos[index].NumeroDocumento))
             {
               formasPagamento.Cartao_CNPJ = cnpjCredenciadora;
@@ -1265,8 +1265,8 @@ namespace ApiFiscalNFeManager.Emissao
           {
             // With no integration type, TEF with a document number counts as integrated (1).
             // Otherwise it is non-integrated (2).
-            result = tag.PDV_TEF && pedido.Pagamentos[index].NumeroDocumento != null ? 1 : 2;
-            formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), result.ToString());
+            tipoIntegracao = tag.PDV_TEF && pedido.Pagamentos[index].NumeroDocumento != null ? 1 : 2;
+            formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), tipoIntegracao.ToString());
             formasPagamento.Cartao_CNPJ = cnpjCredenciadora;
             pedido.Pagamentos[index].CNPJRedeAutorizadoraCartao = cnpjCredenciadora;
             if (pedido.Pagamentos[index].NomeCartao != null)
@@ -1276,13 +1276,13 @@ namespace ApiFiscalNFeManager.Emissao
           }
           else
           {
-            if (result == 0)
-              result = 2;
-            formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), result.ToString());
+            if (tipoIntegracao == 0)
+              tipoIntegracao = 2;
+            formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), tipoIntegracao.ToString());
           }
           // Non-integrated payments always take the brand from the Bandeira field, replacing any
           // brand set from NomeCartao.
-          if (result == 2)
+          if (tipoIntegracao == 2)
             formasPagamento.Cartao_Bandeira = Core.getBandeira(pedido.Pagamentos[index].Bandeira);
         }
         else if (tag.NFCe_tPag == "17" && tag.PDV_DescricaoPagamento != "PIX OFF")
@@ -1292,8 +1292,8 @@ namespace ApiFiscalNFeManager.Emissao
           // marked as integrated.
           formasPagamento.Cartao_CNPJ = string.IsNullOrEmpty(pedido.Pagamentos[index].cnpj_instituicao_financeira) ? "57040040000184" : pedido.Pagamentos[index].cnpj_instituicao_financeira;
           formasPagamento.Cartao_NumAutorizacao = string.IsNullOrEmpty(pedido.Pagamentos[index].codigo_autorizacao) ? pedido.Pagamentos[index].NumeroDocumento : pedido.Pagamentos[index].codigo_autorizacao;
-          int num = 1;
-          formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), num.ToString());
+          int tipoIntegracao = 1;
+          formasPagamento.Cartao_TipoIntegracao = (enumTipoIntegracao) XmlController.getEnum(typeof (enumTipoIntegracao), tipoIntegracao.ToString());
         }
         else
           formasPagamento.ValorPagamento = pedido.Pagamentos[index].ValorPago;
@@ -1530,14 +1530,14 @@ namespace ApiFiscalNFeManager.Emissao
         retEventos.ChaveAcesso = pedido.NFCe_Chave;
         retEventos.DigestValueRetorno = Core.DigestValueImpressao(pedido);
         retEventos.Contingencia = (pedido.NFCe_Status == StatusNFCe.Pendente_de_envio);
-        string s = null;
+        string dataRetorno = null;
         
         if (string.IsNullOrEmpty(pedido.NFCe_Data))
-          s = DateTime.Now.ToString("yyyy-MM-ddTHH:mm:sszzz");
+          dataRetorno = DateTime.Now.ToString("yyyy-MM-ddTHH:mm:sszzz");
         else
-          s = pedido.NFCe_Data;
+          dataRetorno = pedido.NFCe_Data;
         retEventos.ProtocoloRetorno = pedido.NFCe_Protocolo;
-        retEventos.DataHoraRetornoSucesso = DateTime.Parse(s);
+        retEventos.DataHoraRetornoSucesso = DateTime.Parse(dataRetorno);
         impressaoNfce.ImprimirDanfe(reqNotaFiscal, retEventos, MireriaConfig.NFCe_TipoAmbiente, (List<string>) null, (Image) null, true, (List<string>) null);
         // Contingency receipts print a second copy when more than one copy is configured.
         if (pedido.NFCe_TipoEmissao == 9)
@@ -1587,16 +1587,16 @@ namespace ApiFiscalNFeManager.Emissao
 
     public static List<string> getObservacaoAdicional(Pedido pedido)
     {
-      List<string> stringList = new List<string>();
+      List<string> observacoes = new List<string>();
       if (!string.IsNullOrEmpty(pedido.Veiculo_Placa))
-        stringList.Add(string.Format("Placa: {0}", pedido.Veiculo_Placa));
+        observacoes.Add(string.Format("Placa: {0}", pedido.Veiculo_Placa));
       if (int.TryParse(pedido.Veiculo_Km, out int km) && km > 0)
-        stringList.Add(string.Format("Km: {0}", pedido.Veiculo_Km));
+        observacoes.Add(string.Format("Km: {0}", pedido.Veiculo_Km));
       if (!string.IsNullOrEmpty(pedido.Veiculo_Marca))
-        stringList.Add(string.Format("Marca: {0}", pedido.Veiculo_Marca));
+        observacoes.Add(string.Format("Marca: {0}", pedido.Veiculo_Marca));
       if (!string.IsNullOrEmpty(pedido.Veiculo_Modelo))
-        stringList.Add(string.Format("Modelo: {0}", pedido.Veiculo_Modelo));
-      return stringList;
+        observacoes.Add(string.Format("Modelo: {0}", pedido.Veiculo_Modelo));
+      return observacoes;
     }
 
     public static void PrintTEF(DocCreator doc)
@@ -1658,13 +1658,13 @@ namespace ApiFiscalNFeManager.Emissao
           listaTexto.Add(linhaTexto);
         }
       }
-      int num = nota.ProdutosOuServicos.Count(e =>
+      int itensMonofasicos = nota.ProdutosOuServicos.Count(e =>
       {
         enumImpostosICMSCST_CSOSN? cstCsosn = e?.ICMS?.CST_CSOSN;
         return cstCsosn.GetValueOrDefault() == enumImpostosICMSCST_CSOSN.Trib61;
       });
       // The single-phase notice is added once for the invoice when any item uses code 61.
-      if (num > 0)
+      if (itensMonofasicos > 0)
         listaTexto.Add(" ICMS monofásico sobre combustíveis cobrado anteriormente conforme Convênio ICMS 199/2022;");
       return listaTexto;
     }

@@ -783,12 +783,7 @@ namespace ApiFiscalNFeManager.Emissao
       }
       // The discount line is shown on the receipt only if at least one item has a positive
       // discount.
-      reqNotaFiscal.ExibirDescontoNaImpressaoNFCe = reqNotaFiscal.ProdutosOuServicos.Where(e =>
-      {
-        decimal? valorDesconto = e.ValorDesconto;
-        decimal num = 0M;
-        return valorDesconto.GetValueOrDefault() > num & valorDesconto.HasValue;
-      }).Count() > 0;
+      reqNotaFiscal.ExibirDescontoNaImpressaoNFCe = reqNotaFiscal.ProdutosOuServicos.Where(e => e.ValorDesconto > 0M).Count() > 0;
       reqNotaFiscal.Total = new Totais();
       reqNotaFiscal.Total.ICMSTotal = new TotalICMS()
       {

@@ -449,7 +449,7 @@ namespace ApiFiscalNFeManager.DocumentCreator
             {
                 // Only '\n' splits the text, so a '\r' stays at the end of each piece. "a\n\nb"
                 // gives "a", "" and "b", and null or empty text gives an empty list.
-                texto.Split(new char[1] { '\n' }).ToList<string>().ForEach(e => lista.Add(e));
+                texto.Split(new char[1] { '\n' }).ToList().ForEach(e => lista.Add(e));
             }
 
             return lista;

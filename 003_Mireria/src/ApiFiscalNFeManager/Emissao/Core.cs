@@ -49,7 +49,7 @@ namespace ApiFiscalNFeManager.Emissao
       ConfigGlobais configGlobais = new ConfigGlobais()
       {
         Ambiente = (enumTipoAmbientes) Enum.Parse(typeof (enumTipoAmbientes), MireriaConfig.NFCe_TipoAmbiente.ToString()),
-        Certificado = (object) MireriaConfig.NFCe_X509Certificado,
+        Certificado = MireriaConfig.NFCe_X509Certificado,
         CertificadoSenha = MireriaConfig.NFCe_CertificadoSenha,
         CertificadoTipo = CertificadoController.CERTIFICADO_TYPE.X509Certificate2,
         UF = (enumCodigoUFs) Enum.Parse(typeof (enumCodigoUFs), Core.Empresa.UF.ToUpper()),
@@ -1471,7 +1471,7 @@ namespace ApiFiscalNFeManager.Emissao
     public static string GerarXmlAvulso(Pedido pedido)
     {
       ReqNotaFiscal notaFiscal = Core.GerarDocumentoFiscal(ref pedido);
-      return Core.GetEmissor().GerarXMLAvulso(notaFiscal, (string) null).XMLRequisicao.InnerXml.ToString();
+      return Core.GetEmissor().GerarXMLAvulso(notaFiscal, null).XMLRequisicao.InnerXml.ToString();
     }
 
     /// <summary>
@@ -1533,12 +1533,12 @@ namespace ApiFiscalNFeManager.Emissao
           dataRetorno = pedido.NFCe_Data;
         retEventos.ProtocoloRetorno = pedido.NFCe_Protocolo;
         retEventos.DataHoraRetornoSucesso = DateTime.Parse(dataRetorno);
-        impressaoNfce.ImprimirDanfe(reqNotaFiscal, retEventos, MireriaConfig.NFCe_TipoAmbiente, (List<string>) null, (Image) null, true, (List<string>) null);
+        impressaoNfce.ImprimirDanfe(reqNotaFiscal, retEventos, MireriaConfig.NFCe_TipoAmbiente, null, null, true, null);
         // Contingency receipts print a second copy when more than one copy is configured.
         if (pedido.NFCe_TipoEmissao == 9)
         {
           if (MireriaConfig.NFCe_ContingenciaQuantidadeViasImpressao > 1)
-            impressaoNfce.ImprimirDanfe(reqNotaFiscal, retEventos, MireriaConfig.NFCe_TipoAmbiente, (List<string>) null, (Image) null, false, (List<string>) null);
+            impressaoNfce.ImprimirDanfe(reqNotaFiscal, retEventos, MireriaConfig.NFCe_TipoAmbiente, null, null, false, null);
         }
       }
       else

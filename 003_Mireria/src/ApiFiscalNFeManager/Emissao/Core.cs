@@ -1089,7 +1089,7 @@ namespace ApiFiscalNFeManager.Emissao
     {
       if (regimeTributario == enumCRT.CRT3)
       {
-        short[] source = new short[11]
+        short[] cfopsPermitidos = new short[11]
         {
           1202,
           5102,
@@ -1103,7 +1103,7 @@ namespace ApiFiscalNFeManager.Emissao
           6202,
           6904
         };
-        short[] collection = new short[24]
+        short[] cfopsMantidos = new short[24]
         {
           1501, 1503, 1504, 1505, 1506, 1553,
           2501, 2503, 2504, 2505, 2506, 2553,
@@ -1114,9 +1114,9 @@ namespace ApiFiscalNFeManager.Emissao
         // items keep a listed CFOP.
         if (!comercioExteriorOuAtivoImobilizado)
           return 5102;
-        if (!source.Contains(pedidoItem.Mercadoria.NFCe_CFOP))
+        if (!cfopsPermitidos.Contains(pedidoItem.Mercadoria.NFCe_CFOP))
           return 5102;
-        if (collection.Contains(pedidoItem.Mercadoria.NFCe_CFOP))
+        if (cfopsMantidos.Contains(pedidoItem.Mercadoria.NFCe_CFOP))
           return (ushort) pedidoItem.Mercadoria.NFCe_CFOP;
       }
       if (regimeTributario == enumCRT.CRT1 || regimeTributario == enumCRT.CRT2)

@@ -32,12 +32,12 @@ namespace XmlAzureBackup.DataBase
         {
             try
             {
-                ModelDataBase b = new ModelDataBase
+                ModelDataBase registro = new ModelDataBase
                 {
                     LocalArquivo = LocalArquivo,
                     DataHoraAdicao = DateTime.Now
                 };
-                dadosAEnviar.Insert(b);
+                dadosAEnviar.Insert(registro);
 
                 return true;
             }
@@ -52,12 +52,12 @@ namespace XmlAzureBackup.DataBase
             {
                 // FindOne matches on path alone, so with duplicate entries only the first found is
                 // updated.
-                ModelDataBase b = dadosAEnviar.FindOne(w => w.LocalArquivo == LocalArquivo);
+                ModelDataBase registro = dadosAEnviar.FindOne(w => w.LocalArquivo == LocalArquivo);
 
-                if (b != null)
+                if (registro != null)
                 {
-                    b.MotivoErro = Erro;
-                    return dadosAEnviar.Update(b);
+                    registro.MotivoErro = Erro;
+                    return dadosAEnviar.Update(registro);
                 }
 
                 return false;
@@ -72,13 +72,13 @@ namespace XmlAzureBackup.DataBase
         {
             try
             {
-                ModelDataBase b = dadosAEnviar.FindOne(x => x.LocalArquivo == LocalArquivo);
+                ModelDataBase registro = dadosAEnviar.FindOne(x => x.LocalArquivo == LocalArquivo);
 
-                if (b != null)
+                if (registro != null)
                 {
                     // Deletes one entry; a file queued twice leaves its other entry behind for the
                     // timer to send again.
-                    dadosAEnviar.Delete(b.Id);
+                    dadosAEnviar.Delete(registro.Id);
 
                     return true;
                 }

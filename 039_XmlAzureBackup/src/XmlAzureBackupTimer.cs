@@ -46,10 +46,10 @@ namespace XmlAzureBackup
             foreach (var item in items)
             {
                 Console.WriteLine("XMLAzureBackup - Enviando XML pendente...");
-                XmlAzureBackup b = new XmlAzureBackup(_caminhoParaSalvarBancoDeDadosXMLBackupTemp);
+                XmlAzureBackup backup = new XmlAzureBackup(_caminhoParaSalvarBancoDeDadosXMLBackupTemp);
                 // Pendente = true keeps the retry from inserting the file into the queue a second
                 // time.
-                b.EnviarArquivo(item.LocalArquivo, CNPJ, true);
+                backup.EnviarArquivo(item.LocalArquivo, CNPJ, true);
             }
         }
     }

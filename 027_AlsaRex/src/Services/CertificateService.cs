@@ -1,7 +1,6 @@
 using AlsaRex.Utils;
 using AlsaRex.Views;
 using AlsaRex.Models;
-using AlsaRex.Utils;
 using Newtonsoft.Json;
 using RestSharp;
 using System;

@@ -71,7 +71,7 @@ namespace AlsaRex.Services
                     return null;
                 }
 
-                AlsaRex.Models.CertificateInfoModel resp = new AlsaRex.Models.CertificateInfoModel()
+                return new AlsaRex.Models.CertificateInfoModel()
                 {
                     CreatedDate = certificateInfo.certificate_starton,
                     ValidityDate = certificateInfo.certificate_expireson,
@@ -82,8 +82,6 @@ namespace AlsaRex.Services
                     CNPJ = certificateInfo.cnpj
 
                 };
-
-                return resp;
             }
             catch (Exception ex)
             {

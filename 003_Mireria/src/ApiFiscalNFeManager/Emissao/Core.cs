@@ -1610,7 +1610,7 @@ namespace ApiFiscalNFeManager.Emissao
         PrintManager.PrintManager.Impressao impressao = new PrintManager.PrintManager.Impressao(TipoImpressao.Escpos);
         foreach (LinhaImpressao linhaCartao in doc.documentCartao)
         {
-          List<LinhaImpressao> list = new List<LinhaImpressao>();
+          List<LinhaImpressao> linhasCartao = new List<LinhaImpressao>();
           if (!string.IsNullOrEmpty(linhaCartao.Texto))
           {
             // Card slips are split on line breaks and wrapped to the paper width, which is 36
@@ -1620,15 +1620,15 @@ namespace ApiFiscalNFeManager.Emissao
               '\n'
             }))
             {
-              foreach (string str in PrintManager.Util.Tools.DividirString(texto, cols))
+              foreach (string trecho in PrintManager.Util.Tools.DividirString(texto, cols))
               {
                 LinhaImpressao linhaQuebrada = new LinhaImpressao();
                 linhaQuebrada.Formatacao = linhaCartao.Formatacao;
-                linhaQuebrada.Texto = str;
-                list.Add(linhaQuebrada);
+                linhaQuebrada.Texto = trecho;
+                linhasCartao.Add(linhaQuebrada);
               }
             }
-            impressao.Imprimir(list, new List<LinhaCabecalho>());
+            impressao.Imprimir(linhasCartao, new List<LinhaCabecalho>());
           }
         }
       }

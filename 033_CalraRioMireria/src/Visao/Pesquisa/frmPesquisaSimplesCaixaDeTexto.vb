@@ -29,9 +29,9 @@ Public Class frmPesquisaSimplesCaixaDeTexto
 
     Private Sub txtPesquisa_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtPesquisa.KeyUp
         txtPesquisa.Text = CType(sender, TextBox).Text
-        txtPesquisa.SelectionStart = CType(txtPesquisa.Text, String).Count
+        txtPesquisa.SelectionStart = txtPesquisa.Text.Count
         lblDigiteAqui.Visible = False
-        If CType(txtPesquisa.Text, String).Count = 0 Then
+        If txtPesquisa.Text.Count = 0 Then
             lblDigiteAqui.Visible = True
         End If
         If e.KeyCode = Keys.Enter Then
@@ -50,9 +50,9 @@ Public Class frmPesquisaSimplesCaixaDeTexto
         lblDadosNaoEncontrados.Visible = Me.DadosNaoEncontrados
         txtPesquisa.Text = Me.TextoPesquisado
         ' TextoPesquisado must be set before the form loads, because Count on Nothing throws.
-        If CType(Me.TextoPesquisado, String).Count > 0 Then
+        If Me.TextoPesquisado.Count > 0 Then
             lblDigiteAqui.Visible = False
-            txtPesquisa.SelectionStart = CType(Me.TextoPesquisado, String).Count
+            txtPesquisa.SelectionStart = Me.TextoPesquisado.Count
         End If
     End Sub
 End Class

@@ -36,16 +36,16 @@ Namespace Util
                 ' has no Tipo, so its save below fails and is only logged.
                 For Each pedido As Pedido In controlePedido.BuscarByWhereComDependencias(whereSql, False)
 
-                    Dim coa As Double
-                    Dim cod As Double
+                    Dim acrescimoCentavos As Double
+                    Dim descontoCentavos As Double
 
                     ' Items with zero or negative price or quantity add nothing to the totals.
                     For Each item In pedido.Itens.Where(Function(f) f.Preco > 0 And f.Quantidade > 0)
                         ' This builds the surcharge in cents from items sold above their gross
                         ' price. For example, Preco 12.50, PrecoBruto 10.00 and Quantidade 2 give
                         ' 2.50 × 2 × 100 = 500.
-                        coa += IIf(item.Preco > item.PrecoBruto, (item.Preco - item.PrecoBruto) * item.Quantidade, 0) * 100
-                        cod += IIf(item.Preco < item.PrecoBruto, (item.PrecoBruto - item.Preco) * item.Quantidade, 0) * 100
+                        acrescimoCentavos += IIf(item.Preco > item.PrecoBruto, (item.Preco - item.PrecoBruto) * item.Quantidade, 0) * 100
+                        descontoCentavos += IIf(item.Preco < item.PrecoBruto, (item.PrecoBruto - item.Preco) * item.Quantidade, 0) * 100
                     Next
 
                     r04.Tipo = "R04"
@@ -65,7 +65,7 @@ Namespace Util
                     r04.SubTotalDocumento = (pedido.ValorSubTotal * 100).ToString("00000000000000")
                     r04.DescontoSubTotal = (pedido.DescontoCupom * 100).ToString("00000000000000")
                     r04.IndicadorTipoDesconto = IIf(pedido.DescontoCupom > 0, "V", " ")
-                    r04.AcrescimoSubTotal = coa.ToString("00000000000000")
+                    r04.AcrescimoSubTotal = acrescimoCentavos.ToString("00000000000000")
                     r04.IndicadorTipoAcrescimo = IIf(pedido.DescontoCupom > 0, "V", " ")
                     r04.ValorTotalLiquido = (pedido.ValorTotal * 100).ToString("00000000000000")
                     ' "S" is set whenever the order carries a cancelled COO.

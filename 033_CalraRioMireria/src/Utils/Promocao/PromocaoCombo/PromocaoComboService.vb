@@ -43,9 +43,9 @@ Namespace Utils.Promocao.PromocaoCombo
       Dim attributes = Attribute.GetCustomAttributes(calc)
       For Each attr As Attribute In attributes
         If TypeOf attr Is PromocaoComboTipoAttribute Then
-          Dim pctat = CType(attr, PromocaoComboTipoAttribute)
+          Dim atributoTipo = CType(attr, PromocaoComboTipoAttribute)
           ' String.Equals is ordinal and case-sensitive. A Tipo of Nothing throws here.
-          If (pctat.Tipo.Equals(tipoPromocao)) Then
+          If (atributoTipo.Tipo.Equals(tipoPromocao)) Then
             Return True
           End If
         End If

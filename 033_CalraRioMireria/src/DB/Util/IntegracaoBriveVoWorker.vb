@@ -982,13 +982,13 @@ Namespace DB.Util
         End Function
 
         Private Sub AtualizarOrdemPagamento()
-            Dim lTeste = ControleFactory(Of FormaPagamento).GetLocal.BuscarByWhere("[Descricao]='CARTÃO'")
-            If lTeste.Count > 0 Then
-                Dim formaCartao = lTeste.FirstOrDefault()
+            Dim formasCartao = ControleFactory(Of FormaPagamento).GetLocal.BuscarByWhere("[Descricao]='CARTÃO'")
+            If formasCartao.Count > 0 Then
+                Dim formaCartao = formasCartao.FirstOrDefault()
                 formaCartao.Ordem = 3
                 ControleFactory(Of FormaPagamento).GetLocal.Atualizar(formaCartao)
             End If
-            lTeste = Nothing
+            formasCartao = Nothing
         End Sub
 
         ''' <summary>

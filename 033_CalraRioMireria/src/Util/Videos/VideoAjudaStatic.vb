@@ -29,7 +29,7 @@ Namespace Util.Videos
         Public Shared Sub VideoAjudaCapturar()
             Try
                 ' CInt throws if Codigo_App is not numeric, and the Catch below logs the error.
-                Dim vides = New VideoAjudaHandler("YOUR_VIDEOAJUDA_APP_KEY", CInt(My.Settings.Codigo_App))
+                Dim handlerVideoAjuda = New VideoAjudaHandler("YOUR_VIDEOAJUDA_APP_KEY", CInt(My.Settings.Codigo_App))
                 Dim DadosWS = New DadosWS()
 
                 Dim v = System.Windows.Forms.Application.ProductVersion
@@ -40,7 +40,7 @@ Namespace Util.Videos
                 DadosWS.AppVersaoRevision = Convert.ToInt32(versao(3))
 
                 Console.WriteLine(JsonConvert.SerializeObject(DadosWS))
-                Dim Result = vides.Buscar(DadosWS)
+                Dim Result = handlerVideoAjuda.Buscar(DadosWS)
                 VideoAjuda_TratarResposta(Result)
             Catch ex As Exception
                 ' Any failure here, including in VideoAjuda_TratarResposta, is logged instead of

@@ -26,7 +26,7 @@ Public Class FrmMensagem
             Return
         End If
 
-        Dim YMultiply As Integer = 0
+        Dim topoProximaMensagem As Integer = 0
         For Each mensagem In mMensagens
             Dim msgControl As New MensagemControl
             msgControl.lbTitulo.Text = mensagem.Titulo
@@ -36,10 +36,10 @@ Public Class FrmMensagem
             msgControl.lbMensagem.Text = mensagem.Mensagem
             msgControl.lbDataHora.Text = mensagem.DataHoraDisplay
 
-            msgControl.Top += YMultiply
+            msgControl.Top += topoProximaMensagem
             Me.pnBody.Controls.Add(msgControl)
 
-            YMultiply += msgControl.Height
+            topoProximaMensagem += msgControl.Height
         Next
     End Sub
 

@@ -803,16 +803,16 @@ Namespace Dados.Atualizacao
                 If listaLocal.Count = 0 Then
                     controleServer.CopiarToLocal()
                 Else
-                    Dim publicObj As ConfiguracaoGeral = listaLocal.FirstOrDefault
+                    Dim configuracaoLocal As ConfiguracaoGeral = listaLocal.FirstOrDefault
 
                     Dim configuracaoServer As ConfiguracaoGeral = controleServer.BuscarTodos.FirstOrDefault()
                     If Not configuracaoServer Is Nothing Then
-                        Dim versaoBancoCache As Integer = publicObj.VersaoBancoCache
-                        Dim id As Integer = publicObj.ID
-                        publicObj = configuracaoServer
-                        publicObj.ID = id
-                        publicObj.VersaoBancoCache = versaoBancoCache
-                        controleLocal.Atualizar(publicObj)
+                        Dim versaoBancoCache As Integer = configuracaoLocal.VersaoBancoCache
+                        Dim id As Integer = configuracaoLocal.ID
+                        configuracaoLocal = configuracaoServer
+                        configuracaoLocal.ID = id
+                        configuracaoLocal.VersaoBancoCache = versaoBancoCache
+                        controleLocal.Atualizar(configuracaoLocal)
                     End If
                 End If
 

@@ -805,15 +805,15 @@ Namespace Dados.Atualizacao
                 If cfgGeralBackup.Count = 0 Then
                     controle.CopiarToLocal()
                 Else
-                    Dim db = cfgGeralBackup.FirstOrDefault
-                    Dim ncfg = controle.BuscarTodos().FirstOrDefault
-                    If ncfg IsNot Nothing Then
-                        Dim versaoBancoCache = db.VersaoBancoCache
-                        Dim idLocal = db.ID
-                        db = ncfg
-                        db.ID = idLocal
-                        db.VersaoBancoCache = versaoBancoCache
-                        ctConfiguracaoGeral.Atualizar(db)
+                    Dim configuracaoLocal = cfgGeralBackup.FirstOrDefault
+                    Dim configuracaoServidor = controle.BuscarTodos().FirstOrDefault
+                    If configuracaoServidor IsNot Nothing Then
+                        Dim versaoBancoCache = configuracaoLocal.VersaoBancoCache
+                        Dim idLocal = configuracaoLocal.ID
+                        configuracaoLocal = configuracaoServidor
+                        configuracaoLocal.ID = idLocal
+                        configuracaoLocal.VersaoBancoCache = versaoBancoCache
+                        ctConfiguracaoGeral.Atualizar(configuracaoLocal)
                     End If
                 End If
                 cfgGeralBackup = Nothing

@@ -143,11 +143,10 @@ Partial Public Class PAFCore
     ''' </summary>
     Private Sub LancarAuditoriaCancelamento(pedido As Pedido)
         If PedidoCancelamentoAuditoria Is Nothing Then
-            Dim pedidoTeste As Pedido = pedido
-            If pedidoTeste Is Nothing Then
+            If pedido Is Nothing Then
                 Exit Sub
             Else
-                PedidoCancelamentoAuditoria = pedidoTeste.Clone()
+                PedidoCancelamentoAuditoria = pedido.Clone()
             End If
         End If
         Dim nomeFantasia As String

@@ -115,7 +115,9 @@ namespace NFeManager.Impressao.Tests
             for (int i = 0; i < 100 && novo == null; i++, Thread.Sleep(200))
                 novo = Directory.Exists(saida) ? Directory.GetFiles(saida).Except(antes).FirstOrDefault() : null;
             Assert.NotNull(novo);
-            Thread.Sleep(1000);
+            // cups-pdf writes the file while the job runs: wait until its length holds for a second.
+            for (long tamanho = -1; tamanho != new FileInfo(novo).Length; Thread.Sleep(1000))
+                tamanho = new FileInfo(novo).Length;
             string paginas = Path.Combine(Path.GetTempPath(), "danfe" + Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(paginas);
             try
@@ -144,7 +146,11 @@ namespace NFeManager.Impressao.Tests
             Assert.True(ret.Autorizado, ret.CodigoSucesso + " " + ret.MensagemSucesso);
             var danfe = new ImpressaoNFCe(new Impressora(Fila, null, null));
 
-            string qrCode = NaFila(() => danfe.ImprimirDanfe(nf, ret, (int)enumTipoAmbientes.HOMOLOGACAO));
+            // libgdiplus now and then measures a line of 034's font hundreds of thousands of points high (README),
+            // which can leave the QR code off the page: the DANFE is printed up to three times.
+            string qrCode = null;
+            for (int i = 0; i < 3 && qrCode == null; i++)
+                qrCode = NaFila(() => danfe.ImprimirDanfe(nf, ret, (int)enumTipoAmbientes.HOMOLOGACAO));
 
             // The QR code on the page is the note's own (its key, environment and CSC hash).
             Assert.Equal(NoXml(ret, "qrCode"), qrCode);

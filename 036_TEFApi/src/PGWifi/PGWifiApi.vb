@@ -492,7 +492,6 @@ Namespace PGWifi
             Dim mMAC As String = ""
             Declaracoes.PGW_CheckStatus(mDispositivo, mStatus, mModelo, mMAC, mRetorno)
 
-
             Return mStatus
 
         End Function
@@ -561,7 +560,6 @@ Namespace PGWifi
 
                 ' Each line from the text is sent in pieces of at most 41 characters.
                 For Each lstr In Tools.DividirString(linhas(LinhaAtual), 41)
-
                     ' Splitting on CR leaves the LF of a CRLF pair at the start of the next line,
                     ' so it is removed here.
                     Dim linha = lstr.Replace(vbLf, String.Empty)

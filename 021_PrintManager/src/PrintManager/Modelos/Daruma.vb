@@ -154,7 +154,6 @@ Public Class Daruma
         For Each iLinha As LinhaImpressao In Documento
             strDocumento.AppendLine(GetTextoFormatado(iLinha.Texto, CInt(iLinha.Formatacao.Fonte.Size), iLinha.Formatacao.Estilo, iLinha.Alinhamento))
 
-
             If iLinha.Imagem IsNot Nothing Then
                 Dim caminho As String = $"{System.IO.Directory.GetCurrentDirectory()}\tmp.bmp"
                 Using tmp As Bitmap = New Bitmap(iLinha.Imagem)

@@ -168,7 +168,6 @@ Public Class Epson
                                 mTextoImpressao.Append(textoFormatado)
                             Else
                                 mTextoImpressao.AppendLine(textoFormatado)
-
                             End If
                         Next
                         If Linhas.Length > 1 Then

@@ -459,7 +459,6 @@ namespace Mireria.PrintManager.Impressoras.Modelos
             long _JpegImageCompressionQuality = 100;
             string nomeArquivo = "danfe";
             PrintControllerFile _PrintController = new PrintControllerFile(_ImageFormat, _ImageResolution, _JpegImageCompressionQuality, nomeArquivo);
-
             prn.PrintController = new PrintControllerWithStatusDialog(_PrintController, "");
             prn.DefaultPageSettings.PaperSize = new PaperSize("danfepdf", 300, prn.DefaultPageSettings.PaperSize.Height + 50);
         }

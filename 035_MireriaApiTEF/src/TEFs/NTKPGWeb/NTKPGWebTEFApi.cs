@@ -90,7 +90,6 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
             Declaracoes.PTI_ConnectionLoop(TerminalId, Model, Mac, SerialNumber, ref Retorno);
 
             if (Retorno == (short)PTI_Retorno.PTIRET_NEWCONN)
-
             {
                 termInfo.terminalId = TerminalId.ToString();
                 termInfo.model = Model.ToString();
@@ -612,7 +611,6 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
 
 
             return InfoBuffer.ToString().Trim();
-
         }
         /// <summary>
         /// With an empty menu nothing is shown. The method returns true and leaves

@@ -202,10 +202,7 @@ Namespace PrintManager.Layouts.Venda
                 Dim c1252bytes As Byte() = Encoding.Convert(uni, c1252, bytes)
                 Dim c1252chars(c1252.GetCharCount(c1252bytes, 0, c1252bytes.Length) - 1) As Char
                 c1252.GetChars(c1252bytes, 0, c1252bytes.Length, c1252chars, 0)
-
-
                 Return New String(c1252chars)
-
             Else
                 Return str
             End If

@@ -391,7 +391,6 @@ namespace Mireria.Api.TEF.TEFs.Paygoweb.Visao
             //C# FEATURES
             PaygowebApi pwApi = new PaygowebApi(null);
             return pwApi.Confirmar(E_PWCNF.PWCNF_REV_MANU_AUT, strRefNum, strAutoCode, strPostingCode, strRouterAuth, strRouterRef);
-
         }
 
         /// <summary>

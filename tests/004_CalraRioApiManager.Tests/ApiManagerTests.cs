@@ -91,6 +91,15 @@ namespace CalraRio.ApiManager.Tests
         }
 
         [Fact]
+        public void ProdutosBaixadosPelaV1ViramMercadorias()
+        {
+            string timestamp = "";
+            List<Mercadoria> mercadorias = ApiManagerController.GetMercadorias(1, ref timestamp, ApiManagerController.GetGrupos(), false);
+
+            Assert.Equal(new[] { "Refrigerante lata", "X-Burger" }, mercadorias.Select(m => m.Descricao));
+        }
+
+        [Fact]
         public void PromocaoDoBackOfficeMantemPrecoEQuantidadesNaCulturaDoCaixa()
         {
             var cultura = System.Threading.Thread.CurrentThread.CurrentCulture;

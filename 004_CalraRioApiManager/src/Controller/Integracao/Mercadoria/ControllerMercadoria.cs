@@ -101,7 +101,7 @@ namespace CalraRio.ApiManager.Controller.Integracao.Mercadoria
             {
                 produtos = controller.GetAllByTimeStamp(timestamp);
             }
-            // list is never filled here, so found and listResut are always empty.
+            produtos.data.ForEach(prod => list.Add(ProdutoToMercadoria.DoConversion(prod, regimeTributario, listaGrupos)));
             var found = list.Select(lst => lst.Codigo).Distinct();
 
             List<Mireria.DataManager.Modelo.Mercadoria> listResut = new List<Mireria.DataManager.Modelo.Mercadoria>();

@@ -58,6 +58,40 @@ namespace IntegracaoBriveVo.Tests
             Assert.Equal("Sem gelo", grupos.data[0].observacoes.Single().descricao);
         }
 
+        /// <summary>The back office with a totals report two pages long; it notes each page asked for.</summary>
+        private class BackOfficeComTotais : BackOfficeServer
+        {
+            public readonly System.Collections.Generic.List<int> Paginas = new System.Collections.Generic.List<int>();
+
+            public BackOfficeComTotais(int porta) : base(porta) { }
+
+            protected override void Responder(System.Net.HttpListenerContext ctx)
+            {
+                var pagina = System.Text.RegularExpressions.Regex.Match(ctx.Request.Url.AbsolutePath, @"^/softauth/api/totalizador(/page/(\d+))?$");
+                if (!pagina.Success)
+                {
+                    base.Responder(ctx);
+                    return;
+                }
+                lock (Paginas)
+                    Paginas.Add(pagina.Groups[2].Success ? int.Parse(pagina.Groups[2].Value) : 1);
+                Escrever(ctx, 200, Newtonsoft.Json.Linq.JObject.Parse("{code: 1, message: 'Sucesso', meta: [{page: {count: 2}}], data: {diario: 10}}"));
+            }
+        }
+
+        [Fact]
+        public void TotaisPedemCadaPagina()
+        {
+            using (var comTotais = new BackOfficeComTotais(Portas.Livre()))
+            {
+                comTotais.Start();
+                config.StoreUrl = comTotais.Url;
+
+                Assert.True(new ControllerTotalizador(config).Get(0, 0, "", null, null).valido);
+                Assert.Equal(new[] { 1, 2 }, comTotais.Paginas);
+            }
+        }
+
         [Fact]
         public void GrupoGravadoEhLidoDeVolta()
         {

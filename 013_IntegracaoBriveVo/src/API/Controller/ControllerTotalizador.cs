@@ -34,7 +34,7 @@ namespace IntegracaoBriveVo.API.Controller
 
         private Totalizador Get(long page, string endPoint, long caixa_id, long usuario, string turno, string data_inicial, string data_final)
         {
-            return GetWebService(endPoint, caixa_id, usuario, turno, data_inicial, data_final);
+            return GetWebService(endPoint + "/page/" + page.ToString(), caixa_id, usuario, turno, data_inicial, data_final);
         }
 
         /// <summary>
@@ -52,8 +52,6 @@ namespace IntegracaoBriveVo.API.Controller
             while (page <= pageCount)
             {
 
-                // The page number is passed along but not put into the query, so every loop pass
-                // requests the same URL.
                 var response = Get(page, endpoint, caixa_id, usuario, turno, data_inicial, data_final);
                 if (!response.valido)
                 {

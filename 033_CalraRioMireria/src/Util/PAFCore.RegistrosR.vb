@@ -66,7 +66,7 @@ Namespace Util
                     r04.DescontoSubTotal = (pedido.DescontoCupom * 100).ToString("00000000000000")
                     r04.IndicadorTipoDesconto = IIf(pedido.DescontoCupom > 0, "V", " ")
                     r04.AcrescimoSubTotal = acrescimoCentavos.ToString("00000000000000")
-                    r04.IndicadorTipoAcrescimo = IIf(pedido.DescontoCupom > 0, "V", " ")
+                    r04.IndicadorTipoAcrescimo = IIf(acrescimoCentavos > 0, "V", " ")
                     r04.ValorTotalLiquido = (pedido.ValorTotal * 100).ToString("00000000000000")
                     ' "S" is set whenever the order carries a cancelled COO.
                     r04.IndicadorCancelamento = IIf(pedido.NumeroCooCancelado Is Nothing, "N", "S")

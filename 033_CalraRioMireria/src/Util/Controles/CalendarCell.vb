@@ -29,9 +29,10 @@ Public Class CalendarCell
             Return
         End Try
 
-        ' A DBNull cell leaves the editor's current date unchanged.
+        ' A DBNull cell leaves the editor's current date unchanged; a cell without a value starts
+        ' at the current date, as a new row does.
         If cellValue IsNot DBNull.Value Then
-            ctl.Value = CType(cellValue, Date)
+            ctl.Value = CType(If(cellValue, DefaultNewRowValue), Date)
         End If
     End Sub
 

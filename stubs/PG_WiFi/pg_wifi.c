@@ -9,7 +9,8 @@
  *   sem_papelN     when present, the printer is out of paper (PGWRET_NOPAPER).
  * EFT: a sale is approved when the card number passes the Luhn check and declined otherwise
  * (PGWRET_CANCEL, message in PGWINF_MSG); a cancellation needs the authorization code and amount of
- * an approved, confirmed sale; the administrative operation prints the day's summary. PGW_EFT_Confirm
+ * an approved, confirmed sale; the administrative operation prints the day's summary. A sale or
+ * cancellation that is not approved reports no total amount (PGWINF_AMNT_TOTAL). PGW_EFT_Confirm
  * confirms (1) or undoes (2) the last transaction. */
 #include <ctype.h>
 #include <stdio.h>
@@ -293,7 +294,7 @@ void PGW_EFT_GetInfo(unsigned short idx, int informacao, unsigned short tamanho,
     case 52: snprintf(valor, sizeof valor, "%s", e->stan); break;
     case 54: snprintf(valor, sizeof valor, "%s", e->autorizacao); break;
     case 55: snprintf(valor, sizeof valor, "%s", e->hora); break;
-    case 56: snprintf(valor, sizeof valor, "%ld", e->centavos); break;
+    case 56: if (e->aprovada || e->operacao == 2) snprintf(valor, sizeof valor, "%ld", e->centavos); break;
     case 57: snprintf(valor, sizeof valor, "986"); break;
     case 60: snprintf(valor, sizeof valor, "1"); break;
     case 62: snprintf(valor, sizeof valor, "%s", e->bandeira); break;

@@ -77,6 +77,8 @@ Public Class PGWifiTests
         Assert.Equal("", venda.CodigoAutorizacao)
         Assert.Equal("TRANSACAO NEGADA: CARTAO INVALIDO", venda.TextoOperador)
         Assert.Null(venda.Status)
+        ' The terminal reports no total for a declined sale.
+        Assert.Equal(0D, venda.Valor)
     End Sub
 
     <Fact>

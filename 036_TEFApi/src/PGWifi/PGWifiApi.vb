@@ -189,9 +189,9 @@ Namespace PGWifi
 
             mTransacao.Bandeira = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_CARDNAME)
             mTransacao.CodigoAutorizacao = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_AUTHCODE)
-            ' The terminal reports the total in cents as text, so "1250" / 100 gives 12.50. The
-            ' string is converted to a number implicitly before the division.
-            mTransacao.Valor = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_AMNT_TOTAL) / 100
+            ' The terminal reports the total in cents as text, so "1250" / 100 gives 12.50. No
+            ' total (an empty string) reads as 0.
+            mTransacao.Valor = Val(getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_AMNT_TOTAL)) / 100
             mTransacao.NSU = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_AUTHCODE)
             mTransacao.Rede = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_ACQUIRER)
             mTransacao.TextoOperador = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_MSG)

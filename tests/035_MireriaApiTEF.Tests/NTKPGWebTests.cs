@@ -69,6 +69,20 @@ namespace Mireria.Api.TEF.Tests
         }
 
         [Fact]
+        public void VendaNaoConfirmadaEDesfeitaNoTerminal()
+        {
+            NTKPGWebTEFApi api = Api();
+            TerminalInfo terminal = Assert.Single(api.GetListaTerminais());
+            Transacao venda = api.AutorizarTransacao(terminal, "000125", 10M);
+
+            Assert.True(api.NaoConfirmar(venda));
+
+            // Undone, the sale is no longer there to be refunded.
+            Exception estorno = Assert.Throws<Exception>(() => api.Estorno(terminal, 10M, venda.NSU, DateTime.Today));
+            Assert.Contains("A transação foi realizada, entretanto falhou.", estorno.Message);
+        }
+
+        [Fact]
         public void ErrosDoTerminalSaoLancadosComAMensagemDoCodigo()
         {
             Exception semPasta = Assert.Throws<Exception>(() => Api(Path.Combine(pasta, "nao", "existe")));

@@ -342,7 +342,8 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
 
         /// <summary>
         /// A null transaction does nothing and still returns true. Otherwise its document, date and
-        /// time become the current operation values, and the backup list is cleared.
+        /// time become the current operation values, the terminal is told to undo the transaction
+        /// (status 4, where 1 confirms it), and the backup list is cleared.
         /// </summary>
         public bool NaoConfirmar(Transacao mTransacaoNaoConfirmar)
         {
@@ -352,7 +353,7 @@ namespace Mireria.Api.TEF.TEFs.NTKPGWeb
                 mDocumentoFiscalVinculado = mTransacaoNaoConfirmar.NumeroCupomFiscal;
                 mDataOperacao = mTransacaoNaoConfirmar.Data;
                 mHoraOperacao = mTransacaoNaoConfirmar.Hora;
-                Declaracoes.PTI_EFT_Confirm(mTransacaoNaoConfirmar.Dispositivo.terminalId, 1, ref Retorno);
+                Declaracoes.PTI_EFT_Confirm(mTransacaoNaoConfirmar.Dispositivo.terminalId, 4, ref Retorno);
                 BackupWrapper.LimparListaOperacoes();
             }
             return true;

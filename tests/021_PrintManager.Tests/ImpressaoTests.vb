@@ -118,6 +118,15 @@ Public Class ImpressaoTests
     End Sub
 
     <Fact>
+    Public Sub DevolucaoComSATAtivadoPedeODocumentoSAT()
+        MireriaConfig.NFCe_Ativado = False
+        MireriaConfig.SAT_Ativado = True
+        Dim layout As New Layouts.Troca.Devolucao(NovaVenda(), New Empresa With {.RazaoSocial = "PADARIA EXEMPLO LTDA"})
+
+        Assert.Contains(layout.GetImpressao(), Function(l) l.Texto IsNot Nothing AndAlso l.Texto.StartsWith("SAT ORIGINAL "))
+    End Sub
+
+    <Fact>
     Public Sub VendaNaImpressoraDoWindowsSaiNaFilaDoCups()
         ' Any type but DLL draws the lines on the Windows printer named in PMPorta: here the cups-pdf
         ' queue of .ci/run, which writes its PDFs to ~/PDF.

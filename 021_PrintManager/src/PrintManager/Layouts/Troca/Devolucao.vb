@@ -54,7 +54,7 @@ Public Class Devolucao
         If MireriaConfig.NFCe_Ativado Then
             linha = mPedido.NFCe_NRO
             tipoDados = "NFCe"
-        ElseIf MireriaConfig.NFCe_Ativado Then
+        ElseIf MireriaConfig.SAT_Ativado Then
             linha = mPedido.NFCe_NRO
             tipoDados = "SAT"
         ElseIf MireriaConfig.MEI_Ativado Then

@@ -136,6 +136,14 @@ Public Class DataManagerTests
         End Try
     End Sub
 
+    ''' <summary>A SQL Server text that logs in by user and password goes to SQL Server, not to the Compact file.</summary>
+    <Fact>
+    Public Sub ServidorComUsuarioESenhaUsaOSqlServer()
+        Dim driver = GenericDriver.Criar("Data Source=127.0.0.1,1;User ID=sa;Password=senha;Connect Timeout=1")
+        Assert.IsType(Of SqlClient.SqlConnection)(driver.CreateCommand().Connection)
+        Assert.Throws(Of SqlClient.SqlException)(Function() driver.GetDataTable("SELECT 1"))
+    End Sub
+
     <Fact>
     Public Sub EscolhasSemDestinoLancamExcecao()
         Assert.Throws(Of ArgumentException)(Function() StringConexaoFactory.GetStringConexao(TipoServidor.MySql, TipoLocal.Cache))

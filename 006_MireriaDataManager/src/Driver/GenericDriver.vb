@@ -35,7 +35,7 @@ Namespace Driver
         ''' for SQL Server and Compact).
         ''' </summary>
         Protected Overridable Function CriarConexao() As IDbConnection
-            If StringConexao.Contains("Data Source") And Not StringConexao.Contains("Integrated Security") Then
+            If StringConexao.Contains(".sdf") Then
                 Return New SqlCeConnection(StringConexao)
             End If
             Return New SqlConnection(StringConexao)

@@ -76,11 +76,11 @@ Namespace Driver.Core
             Dim tipo As TipoSqlServer
             Dim tmpString = StringConexao
             If Not strConnexao Is Nothing Then tmpString = strConnexao
-            ' Engine rule: text containing "Data Source" but not "Integrated Security" counts as
-            ' SQL Server Compact, and anything else counts as SQL Server. "Data Source=app.sdf"
-            ' gives CE and "Data Source=srv;Integrated Security=True" gives Server. Contains is
-            ' case-sensitive, so "data source" in lower case counts as Server.
-            If tmpString.Contains("Data Source") And Not tmpString.Contains("Integrated Security") Then
+            ' Engine rule: text naming an .sdf file counts as SQL Server Compact, and anything
+            ' else counts as SQL Server. "Data Source=app.sdf" gives CE, and both
+            ' "Data Source=srv;Integrated Security=True" and "Data Source=srv;User ID=u;Password=p"
+            ' give Server. Contains is case-sensitive, so ".SDF" in upper case counts as Server.
+            If tmpString.Contains(".sdf") Then
                 tipo = TipoSqlServer.CE
             Else
                 tipo = TipoSqlServer.Server

@@ -76,6 +76,19 @@ Public Class DataManagerTests
         Assert.NotSame(vendedor.Usuario, copia.Usuario)
     End Sub
 
+    ''' <summary>A module configuration and a group's add-on are cloned into copies of their own.</summary>
+    <Fact>
+    Public Sub CloneDeConfiguracaoDeModuloEDeAdicional()
+        Dim configuracao As New AlrarelModulosConfiguracoes With {.CNPJ = "11222333000181", .Configuracao_Json = "{}"}
+        Dim copiaConfiguracao = DirectCast(configuracao.Clone(), AlrarelModulosConfiguracoes)
+        Assert.NotSame(configuracao, copiaConfiguracao)
+        Assert.Equal("11222333000181", copiaConfiguracao.CNPJ)
+        Dim adicional As New GrupoAdicional With {.grupo_id = "7", .QuantidadeLimite = 2}
+        Dim copiaAdicional = DirectCast(adicional.Clone(), GrupoAdicional)
+        Assert.NotSame(adicional, copiaAdicional)
+        Assert.Equal(2, copiaAdicional.QuantidadeLimite)
+    End Sub
+
     <Fact>
     Public Sub CopiarToLocalLevaAsLinhasParaOutraConexao()
         Dim vendedor = NovoVendedor()

@@ -8,6 +8,7 @@ Namespace Modelo
     ''' Holds one settings row per CNPJ and configuration type. The module-specific values live as
     ''' JSON text in Configuracao_Json.
     ''' </summary>
+    <Serializable>
     Public Class AlrarelModulosConfiguracoes
         Inherits ModeloBase
         Implements ICloneable

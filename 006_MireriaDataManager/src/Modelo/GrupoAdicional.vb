@@ -6,6 +6,7 @@ Namespace Modelo
     ''' QuantidadeLimite and OrdemExibicao are exchanged in JSON as "quantidade_limite" and "ordem".
     ''' grupo_id and Tipo keep their own property names as JSON keys.
     ''' </summary>
+    <Serializable>
     Public Class GrupoAdicional
         Inherits ModeloBase
         Implements ICloneable

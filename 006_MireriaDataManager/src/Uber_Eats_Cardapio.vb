@@ -65,7 +65,7 @@ Public Class Item
 End Class
 
 Public Class Description
-    Public Property translations As String
+    Public Property translations As Translations
 End Class
 
 Public Class PriceInfo

@@ -89,6 +89,14 @@ Public Class DataManagerTests
         Assert.Equal(2, copiaAdicional.QuantidadeLimite)
     End Sub
 
+    ''' <summary>An item's description comes with its translations keyed by language, as a menu's title does.</summary>
+    <Fact>
+    Public Sub CardapioUberEatsLeATraducaoDaDescricao()
+        Dim cardapio = Newtonsoft.Json.JsonConvert.DeserializeObject(Of UberEatsCardapio)(
+            "{""items"":[{""id"":""1"",""description"":{""translations"":{""en"":""Grilled cheese""}}}]}")
+        Assert.Equal("Grilled cheese", cardapio.items(0).description.translations.en)
+    End Sub
+
     <Fact>
     Public Sub CopiarToLocalLevaAsLinhasParaOutraConexao()
         Dim vendedor = NovoVendedor()

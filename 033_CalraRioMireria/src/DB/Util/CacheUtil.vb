@@ -945,6 +945,8 @@ Public Class CacheUtil
         Dim vCaixasExistentes As List(Of CaixaRegistro) = GetControleCaixaRegistroRemoto.BuscarByWhere(strWhere).ToList
 
         Dim vCaixaCorrente As CaixaRegistro
+        ' The insert below writes the server ID into caixa, so its own ID is kept for its entries.
+        Dim idLocal As Integer = caixa.ID
         ' An existing server record is matched on opening time to the second, turn and operator.
         ' Only its closing fields are overwritten. When nothing matches, the whole record is
         ' inserted and the new server ID is taken.
@@ -963,9 +965,9 @@ Public Class CacheUtil
         ' so the server ends up with exactly the local set.
         GetControladorCaixaRegistroDigitacaoRemoto.Deletar($"Registro={vCaixaCorrente.ID}")
 
-        ' Local entries are looked up by the server-side ID. They are copied only when their
-        ' Registro already holds that same value.
-        For Each itemCaixaDigitacao In GetControladorCaixaRegistroDigitacaoLocal.BuscarByWhere($"Registro={vCaixaCorrente.ID}")
+        ' Local entries are looked up by the local ID and copied under the server-side ID.
+        For Each itemCaixaDigitacao In GetControladorCaixaRegistroDigitacaoLocal.BuscarByWhere($"Registro={idLocal}")
+            itemCaixaDigitacao.Registro = vCaixaCorrente.ID
             GetControladorCaixaRegistroDigitacaoRemoto.Inserir(itemCaixaDigitacao, False)
         Next
 

@@ -9,7 +9,8 @@ Imports CalraRio.Mireria
 Imports CalraRio.Mireria.DB.Util
 
 ''' <summary>
-''' A cash register sent to the server with its entries (CacheUtil).
+''' A cash register sent to the server with its entries (CacheUtil), and what CryptoUtils encrypts
+''' read back.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -43,6 +44,12 @@ Partial Public Class InicioTests
         Finally
             MireriaConfig.ServidorTipo = TipoServidor.MySql
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CryptoUtilsDecifraOQueCifrou()
+        Dim cifrado = Utils.Cryptography.CryptoUtils.Crypt("senha do caixa")
+        Assert.Equal("senha do caixa", Utils.Cryptography.CryptoUtils.Decrypt(cifrado))
     End Sub
 
 End Class

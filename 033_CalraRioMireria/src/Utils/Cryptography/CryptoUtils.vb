@@ -3,24 +3,23 @@ Imports System.Security.Cryptography
 
 Namespace Utils.Cryptography
     Public Class CryptoUtils
+        ' One key and IV, made once for the process, so that Decrypt reads what Crypt wrote.
+        Private Shared ReadOnly mAes As Aes = System.Security.Cryptography.Aes.Create()
+
         Public Shared Function Crypt(ByVal original As String) As Byte()
             ' Empty or Nothing input returns here, because the helper's guard would throw
             ' ArgumentNullException for it.
             If String.IsNullOrEmpty(original) Then Return New Byte() {}
-            Using aes As Aes = System.Security.Cryptography.Aes.Create()
-                Dim encrypted As Byte() = EncryptStringToBytes_Aes(original, aes.Key, aes.IV)
-                Return encrypted
-            End Using
+            Dim encrypted As Byte() = EncryptStringToBytes_Aes(original, mAes.Key, mAes.IV)
+            Return encrypted
         End Function
 
         Public Shared Function Decrypt(ByVal encrypted As Byte()) As String
             ' Nothing or an empty array returns here, because the helper's guard would throw
             ' ArgumentNullException for it.
             If encrypted Is Nothing OrElse encrypted.Length = 0 Then Return String.Empty
-            Using aes As Aes = System.Security.Cryptography.Aes.Create()
-                Dim roundtrip As String = DecryptStringFromBytes_Aes(encrypted, aes.Key, aes.IV)
-                Return roundtrip
-            End Using
+            Dim roundtrip As String = DecryptStringFromBytes_Aes(encrypted, mAes.Key, mAes.IV)
+            Return roundtrip
         End Function
 
         Private Shared Function EncryptStringToBytes_Aes(ByVal plainText As String, ByVal Key As Byte(), ByVal IV As Byte()) As Byte()

@@ -171,8 +171,9 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>
-    ''' F11's Permitir Acesso Remoto: the remote-access program fetched from its address (the download
-    ''' stand-in) through Microsoft.XMLHTTP and ADODB.Stream onto the desktop, and started.
+    ''' F11's Permitir Acesso Remoto: the remote-access program fetched over HTTPS from its address (the
+    ''' download stand-in, whose certificate the test trusts, and its http:// address as a user may type
+    ''' it) through Microsoft.XMLHTTP and ADODB.Stream onto the desktop, and started.
     ''' </summary>
     <Fact>
     Public Sub AcessoRemotoBaixaOProgramaNaAreaDeTrabalhoEOInicia()
@@ -182,7 +183,9 @@ Partial Public Class InicioTests
         Try
             Using servidor As New AcessoRemotoServer.ServidorAcessoRemoto(StandInHttp.Portas.Livre())
                 servidor.Start()
-                MireriaConfig.AcessoRemoto_UrlDownload = servidor.Url
+                MireriaConfig.AcessoRemoto_UrlDownload = servidor.Url.Replace("https://", "http://")
+                System.Net.ServicePointManager.ServerCertificateValidationCallback =
+                    Function(remetente, certificado, cadeia, erros) certificado.GetCertHashString() = AcessoRemotoServer.ServidorAcessoRemoto.Certificado.GetCertHashString()
                 Dim mensagens = ComDialogos(Sub()
                                                 Using menu As New frmMenuFiscal2
                                                     menu.Show()
@@ -195,6 +198,7 @@ Partial Public Class InicioTests
             End Using
         Finally
             Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Nothing)
+            System.Net.ServicePointManager.ServerCertificateValidationCallback = Nothing
         End Try
         Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AcessoRemotoStandIn.exe")),
                      File.ReadAllBytes(Path.Combine(areaDeTrabalho, "ACESSO REMOTO.exe")))

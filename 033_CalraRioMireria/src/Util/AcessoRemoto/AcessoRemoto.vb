@@ -35,7 +35,7 @@ Public Class AcessoRemoto
 
     Private Shared Sub Util_DownloadFileUrl(url As String, SaveToPath As String)
 
-        url = "http://" & Replace(url, "http://", "", Compare:=vbTextCompare)
+        url = "https://" & Replace(Replace(url, "https://", "", Compare:=vbTextCompare), "http://", "", Compare:=vbTextCompare)
 
         Dim objXmlHttpReq = CreateObject("Microsoft.XMLHTTP") 'Object    
         Dim objADOStream  'Object    

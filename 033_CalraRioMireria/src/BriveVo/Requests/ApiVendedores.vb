@@ -16,8 +16,8 @@ Public Class ApiVendedores
         Dim vendedoresIntegrados = DataManager.Util.ControleFactory(Of Modelo.Vendedor).GetLocal().BuscarByWhere("[BriveVoUsuarioID]>0")
         Dim newtimestamp As String = If(vendedoresIntegrados.Count() > 0, MireriaConfig.BRIVEVO_FuncionariosTimeStamp, String.Empty)
         Dim vendedores As List(Of DataManager.Modelo.Vendedor) = provider.Employees.GetEmployees(newtimestamp, Nothing, Nothing, nome)
-        ' The stored timestamp is the one just sent, not one from the response. With no linked
-        ' sellers it is cleared.
+        ' GetEmployees takes the timestamp by reference and hands back the server's sync time,
+        ' which is stored for the next call.
         MireriaConfig.BRIVEVO_FuncionariosTimeStamp = newtimestamp
 
         Return vendedores

@@ -37,6 +37,7 @@ Public Class ImpressaoTests
         MireriaConfig.PMImprimirCabecalho = True
         MireriaConfig.PMLogo = String.Empty
         MireriaConfig.MEI_Ativado = False
+        MireriaConfig.SAT_Ativado = False
         MireriaConfig.Modulos_PainelEletronico = False
     End Sub
 

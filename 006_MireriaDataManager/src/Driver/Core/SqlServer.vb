@@ -359,6 +359,7 @@ Namespace Driver.Core
         Private Function CopiarServer(dataTable As DataTable, stringConexao As String) As Boolean
             Try
                 Dim bulkCopy = New SqlBulkCopy(stringConexao)
+                bulkCopy.DestinationTableName = dataTable.TableName
                 bulkCopy.WriteToServer(dataTable)
                 Return True
             Catch ex As Exception

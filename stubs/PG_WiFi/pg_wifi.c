@@ -8,8 +8,9 @@
  *   displayN.txt   the last message on the display.
  *   sem_papelN     when present, the printer is out of paper (PGWRET_NOPAPER).
  * EFT: a sale is approved when the card number passes the Luhn check and declined otherwise
- * (PGWRET_CANCEL, message in PGWINF_MSG); a cancellation needs the authorization code and amount of
- * an approved, confirmed sale; the administrative operation prints the day's summary. A sale or
+ * (PGWRET_CANCEL, message in PGWINF_MSG); an approved one has a host reference (PGWINF_RRN); a
+ * cancellation needs the authorization code, host reference and amount of an approved, confirmed
+ * sale; the administrative operation prints the day's summary. A sale or
  * cancellation that is not approved reports no total amount (PGWINF_AMNT_TOTAL). PGW_EFT_Confirm
  * confirms (1) or undoes (2) the last transaction. */
 #include <ctype.h>
@@ -37,12 +38,12 @@
 #define MAX_TERM 32
 #define MAX_VENDAS 256
 
-typedef struct { char autorizacao[16]; long centavos; int confirmada, cancelada; } venda_t;
+typedef struct { char autorizacao[16], rrn[16]; long centavos; int confirmada, cancelada; } venda_t;
 typedef struct {
     int operacao, executada, aprovada, venda;
     long centavos;
     char referencia[64], autorizacao_original[32], cartao[32];
-    char msg[128], autorizacao[16], stan[16], hora[16], bandeira[24];
+    char msg[128], autorizacao[16], stan[16], rrn[16], hora[16], bandeira[24];
     char recibo_cliente[2048], recibo_loja[2048];
 } eft_t;
 
@@ -242,6 +243,7 @@ void PGW_EFT_Exec(unsigned short idx, int *ret)
     time_t t = time(NULL); struct tm tm; localtime_r(&t, &tm);
     strftime(e->hora, sizeof e->hora, "%y%m%d%H%M%S", &tm);
     snprintf(e->stan, sizeof e->stan, "%06ld", ++sequencia);
+    snprintf(e->rrn, sizeof e->rrn, "%012ld", sequencia * 104729);
     *ret = RET_OK;
     if (e->operacao == 1) {
         if (!proxima_acao(idx, e->cartao, sizeof e->cartao)) { snprintf(e->msg, sizeof e->msg, "TEMPO ESGOTADO"); *ret = RET_TIMEOUT; }
@@ -253,6 +255,7 @@ void PGW_EFT_Exec(unsigned short idx, int *ret)
             recibo(e, "VENDA CREDITO");
             if (nvendas < MAX_VENDAS) {
                 snprintf(vendas[nvendas].autorizacao, sizeof vendas[nvendas].autorizacao, "%s", e->autorizacao);
+                snprintf(vendas[nvendas].rrn, sizeof vendas[nvendas].rrn, "%s", e->rrn);
                 vendas[nvendas].centavos = e->centavos; vendas[nvendas].confirmada = vendas[nvendas].cancelada = 0;
                 e->venda = nvendas++;
             }
@@ -261,7 +264,7 @@ void PGW_EFT_Exec(unsigned short idx, int *ret)
     } else if (e->operacao == 4) {
         int achada = -1;
         for (int i = 0; i < nvendas; i++)
-            if (vendas[i].confirmada && !vendas[i].cancelada && strcmp(vendas[i].autorizacao, e->autorizacao_original) == 0 && vendas[i].centavos == e->centavos) achada = i;
+            if (vendas[i].confirmada && !vendas[i].cancelada && strcmp(vendas[i].autorizacao, e->autorizacao_original) == 0 && strcmp(vendas[i].rrn, e->referencia) == 0 && vendas[i].centavos == e->centavos) achada = i;
         if (achada < 0) { snprintf(e->msg, sizeof e->msg, "TRANSACAO ORIGINAL NAO ENCONTRADA"); *ret = RET_CANCEL; }
         else {
             vendas[achada].cancelada = 1;
@@ -292,6 +295,7 @@ void PGW_EFT_GetInfo(unsigned short idx, int informacao, unsigned short tamanho,
     case 50: snprintf(valor, sizeof valor, "%s", e->msg); break;
     case 51: snprintf(valor, sizeof valor, "%d", e->operacao); break;
     case 52: snprintf(valor, sizeof valor, "%s", e->stan); break;
+    case 53: if (e->aprovada) snprintf(valor, sizeof valor, "%s", e->rrn); break;
     case 54: snprintf(valor, sizeof valor, "%s", e->autorizacao); break;
     case 55: snprintf(valor, sizeof valor, "%s", e->hora); break;
     case 56: if (e->aprovada || e->operacao == 2) snprintf(valor, sizeof valor, "%ld", e->centavos); break;

@@ -69,6 +69,17 @@ Public Class PGWifiTests
     End Sub
 
     <Fact>
+    Public Sub VendaCanceladaPelaReferenciaDoHost()
+        Dim api = Terminal("4111111111111111")
+        Dim venda = ComJanelas(Function() api.Autorizar(40D), EscolherTerminal(0))
+        Assert.True(api.Confirmar(venda))
+
+        Dim cancelamento = ComJanelas(Function() api.Cancelar(venda), EscolherTerminal(0))
+
+        Assert.Equal("CANCELAMENTO APROVADO", cancelamento.TextoOperador)
+    End Sub
+
+    <Fact>
     Public Sub CartaoRecusadoNoTerminalVoltaSemAutorizacao()
         Dim api = Terminal("4111111111111112")
 

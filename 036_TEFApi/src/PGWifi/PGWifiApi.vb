@@ -192,7 +192,7 @@ Namespace PGWifi
             ' The terminal reports the total in cents as text, so "1250" / 100 gives 12.50. No
             ' total (an empty string) reads as 0.
             mTransacao.Valor = Val(getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_AMNT_TOTAL)) / 100
-            mTransacao.NSU = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_AUTHCODE)
+            mTransacao.NSU = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_RRN)
             mTransacao.Rede = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_ACQUIRER)
             mTransacao.TextoOperador = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_MSG)
             mTransacao.Identificacao = getInformacaoTransacao(mDispositivoSelecionado, PGW_OperacaoInformacoes.PGWINF_STAN)

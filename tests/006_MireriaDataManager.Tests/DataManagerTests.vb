@@ -165,6 +165,13 @@ Public Class DataManagerTests
         Assert.Throws(Of SqlClient.SqlException)(Function() driver.GetDataTable("SELECT 1"))
     End Sub
 
+    ''' <summary>A table copied from the Compact file to SQL Server goes to the server (no server here: the login fails).</summary>
+    <Fact>
+    Public Sub CopiaDoCompactParaSqlServerVaiAoServidor()
+        Dim servidor = "Data Source=127.0.0.1,1;User ID=sa;Password=senha;Connect Timeout=1"
+        Assert.Throws(Of SqlClient.SqlException)(Function() GenericDriver.Criar("Data Source=dados.sdf").Copiar(New DataTable("A_CAIXA_VENDEDORES"), servidor))
+    End Sub
+
     <Fact>
     Public Sub EscolhasSemDestinoLancamExcecao()
         Assert.Throws(Of ArgumentException)(Function() StringConexaoFactory.GetStringConexao(TipoServidor.MySql, TipoLocal.Cache))

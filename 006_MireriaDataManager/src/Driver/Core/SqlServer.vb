@@ -194,7 +194,7 @@ Namespace Driver.Core
         Public Overrides Function Copiar(dataTable As DataTable, stringConexao As String) As Boolean
             If GetTipoSql(stringConexao) = TipoSqlServer.CE Then
                 Return CopiarCompact(dataTable, stringConexao)
-            ElseIf GetTipoSql() = TipoSqlServer.Server Then
+            ElseIf GetTipoSql(stringConexao) = TipoSqlServer.Server Then
                 Return CopiarServer(dataTable, stringConexao)
             End If
             Return False

@@ -542,13 +542,13 @@ Public Class frmInterativoScope
             SetMensagemOperador(String.Empty)
 
             GetEntradaValor(mTamanhoEntrada)
-            If mEntradaValor <> String.Empty Then
+            If Integer.TryParse(mEntradaValor, Nothing) Then
                 mComando = 22
             Else
                 SetMenu(String.Empty)
                 SetMensagemOperador(String.Empty)
-                ' An empty choice goes back to step 1, so the menu is shown again on the next
-                ' call.
+                ' An empty or non-numeric choice goes back to step 1, so the menu is shown again
+                ' on the next call.
                 mComando = 1
             End If
 

@@ -19,6 +19,12 @@ Public Class SiTefScopeTests
         Return New DLLApiConfig("127.0.0.1", loja, "SE000001", False, "1234", "", "", Nothing, "")
     End Function
 
+    ''' <summary>Answers with responder for ten seconds, then presses F4 (cancels a session still running, then leaves).</summary>
+    Private Shared Function DezSegundos(responder As Action(Of Form)) As Action(Of Form)
+        Dim limite = Now.AddSeconds(10)
+        Return Sub(janela) If Now < limite Then responder(janela) Else Sair(janela)
+    End Function
+
     <Fact>
     Public Sub VendaNoSiTefAprovadaComBandeiraRedeEComprovante()
         Dim api As New Api(ConfigSiTef(), New Point(0, 0))
@@ -81,6 +87,17 @@ Public Class SiTefScopeTests
         Assert.Contains("VALOR R$ 30,00 2X", venda.ViaEstabelecimento.Cast(Of String)())
         Assert.Single(venda.CupomReduzido)
         Assert.True(api.Confirmar(venda))
+    End Sub
+
+    <Theory>
+    <InlineData("ab")>
+    Public Sub MenuAdministrativoDoScopeVoltaAoMenuDepoisDeUmaEscolhaSemOperacao(escolha As String)
+        Dim api As New Api(New ScopeApiConfig("0001", "0001", "001", "LOJA EXEMPLO"))
+
+        Dim resumo = ComJanelas(Function() api.Administrativo(), DezSegundos(Digitar({escolha, "3"})))
+
+        Assert.NotNull(resumo)
+        Assert.Contains("RESUMO DE VENDAS", resumo.ViaCliente.Cast(Of String)())
     End Sub
 
 End Class

@@ -558,6 +558,8 @@ Public Class frmInterativoScope
         If 22 = mComando Then
             Select Case CInt(mEntradaValor)
                 Case 9
+                    ' 09 (Consulta dados da Transacao) starts nothing here; the menu is shown again.
+                    mComando = 1
                 Case Else
                     Dim mRetorno As Integer = IniciaTransacaoTEF(CInt(mEntradaValor))
                     If mRetorno = 0 Then

@@ -91,6 +91,7 @@ Public Class SiTefScopeTests
 
     <Theory>
     <InlineData("ab")>
+    <InlineData("9")>
     Public Sub MenuAdministrativoDoScopeVoltaAoMenuDepoisDeUmaEscolhaSemOperacao(escolha As String)
         Dim api As New Api(New ScopeApiConfig("0001", "0001", "001", "LOJA EXEMPLO"))
 

@@ -564,6 +564,8 @@ Public Class frmInterativoScope
                     Dim mRetorno As Integer = IniciaTransacaoTEF(CInt(mEntradaValor))
                     If mRetorno = 0 Then
                         mComando = 23
+                    Else
+                        iRet = -1
                     End If
             End Select
 

@@ -101,4 +101,18 @@ Public Class SiTefScopeTests
         Assert.Contains("RESUMO DE VENDAS", resumo.ViaCliente.Cast(Of String)())
     End Sub
 
+    <Fact>
+    Public Sub RecargaRecusadaPeloScopeEncerraAOperacao()
+        Dim api As New Api(New ScopeApiConfig("0001", "0001", "001", "LOJA EXEMPLO"))
+        Dim encerrada = False
+
+        Dim recarga = ComJanelas(Function() api.Administrativo(),
+                                 DezSegundos(Digitar({"5"}, Sub(janela)
+                                                              If Controle(Of Label)(janela, "lbAtalhos").Text.EndsWith("F4 -SAIR") Then encerrada = True : Sair(janela)
+                                                          End Sub)))
+
+        Assert.Null(recarga)
+        Assert.True(encerrada)
+    End Sub
+
 End Class

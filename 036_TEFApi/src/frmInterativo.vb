@@ -413,6 +413,9 @@ Public Class frmInterativo
         Dim mNovaSenha As String
         If (New Decimal(31) = mComando) Then
             SetMensagemOperador(mMensagem)
+            ' The operator's entry; the GetEntradaValor below then returns at once.
+            GetEntradaValor(mTamanhoEntrada)
+            mNovaSenha = mEntradaValor
 
             If (mNovaSenha IsNot Nothing) Then
                 mEntradaLida = True

@@ -4,7 +4,8 @@
  * until it stops returning 10000) asks what the caller's screen must ask (menu 21, free entry 30,
  * amount 34, messages 1-3) and hands back the result fields (command 0) of what it did:
  *   function 0 (sale: credit/debit menu), 2 (debit), 3 (credit): card number -> approved when the
- *     number passes the Luhn check, declined (return 5) otherwise;
+ *     number passes the Luhn check, declined (return 5) otherwise; the menu's cheque asks the
+ *     cheque number with command 31 (approved when one is typed; going back (1) shows the menu);
  *   110 (administrative menu: communication test, reprint, cancellation), 200 (cancellation: NSU and
  *     amount of a confirmed sale); any other function code gives -3 (invalid modality).
  * Result fields: 131 network code, 132 brand code, 133 NSU, 135 authorization code, 105 host date
@@ -34,7 +35,7 @@ static int nvendas = 0;
 static long proximo_nsu = 1000;
 
 /* The session in progress. */
-enum { E_MENU_VENDA, E_CARTAO, E_NEGADA, E_RESULTADOS, E_MENU_ADM, E_NSU_ORIGINAL, E_VALOR_ORIGINAL, E_NAO_ENCONTRADA, E_FIM };
+enum { E_MENU_VENDA, E_CARTAO, E_CHEQUE, E_NEGADA, E_RESULTADOS, E_MENU_ADM, E_NSU_ORIGINAL, E_VALOR_ORIGINAL, E_NAO_ENCONTRADA, E_FIM };
 static int etapa, funcao, resultado_pendente = -1, indice_resultado;
 static long centavos;
 static char cartao[24], nsu_original[16], texto_cliente[1024], texto_loja[1024], ultimo_cliente[1024], ultimo_loja[1024];
@@ -150,6 +151,12 @@ int ContinuaFuncaoSiTefInterativo(int *comando, int *tipo, short *minimo, short 
     switch (resultado_pendente) {
     case E_MENU_VENDA:
         if (buffer[0] == '1' || buffer[0] == '2') { funcao = buffer[0] == '1' ? 3 : 2; etapa = E_CARTAO; }
+        else if (buffer[0] == '3') etapa = E_CHEQUE;
+        break;
+    case E_CHEQUE:
+        entrada(buffer, cartao, sizeof cartao);
+        if (continua == 1) etapa = E_MENU_VENDA;
+        else if (cartao[0]) aprovar(centavos, cartao, "VENDA CHEQUE", NULL);
         break;
     case E_CARTAO:
         entrada(buffer, cartao, sizeof cartao);
@@ -192,11 +199,14 @@ int ContinuaFuncaoSiTefInterativo(int *comando, int *tipo, short *minimo, short 
 
     switch (etapa) {
     case E_MENU_VENDA:
-        pedir(comando, tipo, minimo, maximo, buffer, tam, 21, -1, 1, 1, "1:Cartao de Credito;2:Cartao de Debito;");
+        pedir(comando, tipo, minimo, maximo, buffer, tam, 21, -1, 1, 1, "1:Cartao de Credito;2:Cartao de Debito;3:Cheque;");
         resultado_pendente = E_MENU_VENDA; break;
     case E_CARTAO:
         pedir(comando, tipo, minimo, maximo, buffer, tam, 30, 512, 13, 19, "Forneca o numero do cartao");
         resultado_pendente = E_CARTAO; break;
+    case E_CHEQUE:
+        pedir(comando, tipo, minimo, maximo, buffer, tam, 31, -1, 1, 20, "Forneca o numero do cheque");
+        resultado_pendente = E_CHEQUE; break;
     case E_MENU_ADM:
         pedir(comando, tipo, minimo, maximo, buffer, tam, 21, -1, 1, 1, "1:Teste de comunicacao;2:Reimpressao do ultimo comprovante;3:Cancelamento;");
         resultado_pendente = E_MENU_ADM; break;

@@ -66,6 +66,16 @@ Public Class SiTefScopeTests
     End Sub
 
     <Fact>
+    Public Sub VendaNoSiTefComONumeroDoChequeDigitado()
+        Dim api As New Api(ConfigSiTef(), New Point(0, 0))
+
+        Dim venda = ComJanelas(Function() api.Autorizar(20D), DezSegundos(Digitar({"3", "123456"})))
+
+        Assert.NotNull(venda)
+        Assert.Contains("CARTAO ****3456", venda.ViaCliente.Cast(Of String)())
+    End Sub
+
+    <Fact>
     Public Sub SiTefRecusaALojaInvalida()
         Dim erro = Assert.Throws(Of Exception)(Function() New Api(ConfigSiTef("LOJA"), New Point(0, 0)))
         Assert.Equal("SiTef: código da loja inválido.", erro.Message)

@@ -223,13 +223,15 @@ Public Class frmInterativo
     End Sub
 
     Private Sub RotinaCarteiraDigital(ByRef mTransacao As TransacaoTD)
-        Dim formQrCode As frmCarteiraDigitalQrCode
+        ' Kept across calls, so a later command 50 with no QR code closes the window this one
+        ' showed; both run on the form's thread.
+        Static formQrCode As frmCarteiraDigitalQrCode
         If Not String.IsNullOrEmpty(mTransacao.CarteiraDigitalQrCode) Then
             formQrCode = New frmCarteiraDigitalQrCode(mTransacao.CarteiraDigitalQrCode, mTransacao.Valor)
-            formQrCode.Show()
+            Utils.InvokeAction(Me, AddressOf formQrCode.Show)
         Else
             If (formQrCode IsNot Nothing) Then
-                formQrCode.Close()
+                Utils.InvokeAction(Me, AddressOf formQrCode.Close)
             End If
         End If
     End Sub

@@ -7,7 +7,9 @@
  *     number passes the Luhn check, declined (return 5) otherwise; the menu's cheque asks the
  *     cheque number with command 31 (approved when one is typed; going back (1) shows the menu);
  *   110 (administrative menu: communication test, reprint, cancellation), 200 (cancellation: NSU and
- *     amount of a confirmed sale); any other function code gives -3 (invalid modality).
+ *     amount of a confirmed sale), 122 (PIX: the QR code as field 107 shown by command 50, an entry
+ *     once paid, then 107 empty and 50 again to take it down; approved); any other function code
+ *     gives -3 (invalid modality).
  * Result fields: 131 network code, 132 brand code, 133 NSU, 135 authorization code, 105 host date
  * and time, 121 customer receipt, 122 store receipt. FinalizaFuncaoSiTefInterativo confirms (1) or
  * undoes (0) the last session's transaction. Continua -1 cancels the session (-2). */
@@ -35,7 +37,7 @@ static int nvendas = 0;
 static long proximo_nsu = 1000;
 
 /* The session in progress. */
-enum { E_MENU_VENDA, E_CARTAO, E_CHEQUE, E_NEGADA, E_RESULTADOS, E_MENU_ADM, E_NSU_ORIGINAL, E_VALOR_ORIGINAL, E_NAO_ENCONTRADA, E_FIM };
+enum { E_MENU_VENDA, E_CARTAO, E_CHEQUE, E_PIX, E_NEGADA, E_RESULTADOS, E_MENU_ADM, E_NSU_ORIGINAL, E_VALOR_ORIGINAL, E_NAO_ENCONTRADA, E_FIM };
 static int etapa, funcao, resultado_pendente = -1, indice_resultado;
 static long centavos;
 static char cartao[24], nsu_original[16], texto_cliente[1024], texto_loja[1024], ultimo_cliente[1024], ultimo_loja[1024];
@@ -136,6 +138,7 @@ int IniciaFuncaoSiTefInterativo(int codigo, const char *valor, const char *cupom
     case 2: case 3: etapa = E_CARTAO; break;
     case 110: etapa = E_MENU_ADM; break;
     case 200: etapa = E_NSU_ORIGINAL; break;
+    case 122: etapa = E_PIX; indice_resultado = 0; break;
     default: retorno = -3;
     }
     pthread_mutex_unlock(&trava);
@@ -226,6 +229,18 @@ int ContinuaFuncaoSiTefInterativo(int *comando, int *tipo, short *minimo, short 
         etapa = E_FIM;
         pthread_mutex_unlock(&trava);
         return 10000;
+    case E_PIX: {
+        static const int pix[] = { 0, 50, 30, 0, 50 };
+        if (indice_resultado < 5) {
+            int c = pix[indice_resultado];
+            pedir(comando, tipo, minimo, maximo, buffer, tam, c, c ? -1 : 107, 0, 20,
+                  indice_resultado == 0 ? "00020126360014BR.GOV.BCB.PIX" : c == 30 ? "Pague com o QR code e tecle Enter" : "");
+            indice_resultado++;
+            break;
+        }
+        aprovar(centavos, "0000", "PIX", NULL);
+    }
+    /* fall through: the approved PIX's results */
     case E_RESULTADOS: {
         static const int campos[] = { 131, 132, 133, 135, 105, 121, 122 };
         const char *valores[] = { campo_rede, campo_bandeira, campo_nsu, campo_autorizacao, campo_data, texto_cliente, texto_loja };

@@ -76,6 +76,20 @@ Public Class SiTefScopeTests
     End Sub
 
     <Fact>
+    Public Sub PixNoSiTefMostraOQrCodeEOFechaDepoisDoPagamento()
+        Dim api As New Api(ConfigSiTef(), New Point(0, 0))
+        Dim valorNoQrCode As String = Nothing
+        Dim pagar = Digitar({"1"})
+
+        Dim venda = ComJanelas(Function() api.Autorizar(15D, "", frmInterativo.TipoOperacao.Pix),
+                               DezSegundos(Sub(janela) If TypeOf janela Is frmCarteiraDigitalQrCode Then valorNoQrCode = Controle(Of Label)(janela, "lbValor").Text Else pagar(janela)))
+
+        Assert.NotNull(venda)
+        Assert.NotNull(valorNoQrCode)
+        Assert.Empty(Application.OpenForms.OfType(Of frmCarteiraDigitalQrCode)())
+    End Sub
+
+    <Fact>
     Public Sub SiTefRecusaALojaInvalida()
         Dim erro = Assert.Throws(Of Exception)(Function() New Api(ConfigSiTef("LOJA"), New Point(0, 0)))
         Assert.Equal("SiTef: código da loja inválido.", erro.Message)

@@ -227,7 +227,7 @@ Public Class frmInterativo
         ' showed; both run on the form's thread.
         Static formQrCode As frmCarteiraDigitalQrCode
         If Not String.IsNullOrEmpty(mTransacao.CarteiraDigitalQrCode) Then
-            formQrCode = New frmCarteiraDigitalQrCode(mTransacao.CarteiraDigitalQrCode, mTransacao.Valor)
+            formQrCode = New frmCarteiraDigitalQrCode(mTransacao.CarteiraDigitalQrCode, ValorOperacao)
             Utils.InvokeAction(Me, AddressOf formQrCode.Show)
         Else
             If (formQrCode IsNot Nothing) Then

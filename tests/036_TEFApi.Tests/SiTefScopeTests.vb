@@ -85,7 +85,7 @@ Public Class SiTefScopeTests
                                DezSegundos(Sub(janela) If TypeOf janela Is frmCarteiraDigitalQrCode Then valorNoQrCode = Controle(Of Label)(janela, "lbValor").Text Else pagar(janela)))
 
         Assert.NotNull(venda)
-        Assert.NotNull(valorNoQrCode)
+        Assert.Equal(15D.ToString("F2"), valorNoQrCode)
         Assert.Empty(Application.OpenForms.OfType(Of frmCarteiraDigitalQrCode)())
     End Sub
 

@@ -7,6 +7,9 @@
  *   impressaoN.txt what the POS printer printed (text, receipts, "[QRCODE ...]").
  *   displayN.txt   the last message on the display.
  *   sem_papelN     when present, the printer is out of paper (PGWRET_NOPAPER).
+ *   sem_confirmacaoN when present, the host takes no confirmation of a sale (PGWRET_SOCKETERR);
+ *                  an undo goes through.
+ *   hostN.txt      what the host recorded of each sale: CONFIRMADA or DESFEITA, authorization code.
  * EFT: a sale is approved when the card number passes the Luhn check and declined otherwise
  * (PGWRET_CANCEL, message in PGWINF_MSG); an approved one has a host reference (PGWINF_RRN); a
  * cancellation needs the authorization code, host reference and amount of an approved, confirmed
@@ -29,6 +32,7 @@
 #define RET_CANCEL -5
 #define RET_NODATA -6
 #define RET_BUFOVRFLW -7
+#define RET_SOCKETERR -8
 #define RET_WRITEERR -9
 #define RET_EFTERR -10
 #define RET_NOPAPER -15
@@ -58,7 +62,7 @@ static long sequencia = 100;
 
 static void caminho(char *destino, size_t tamanho, const char *nome, int idx)
 {
-    snprintf(destino, tamanho, "%s/%s%d%s", pasta, nome, idx, strcmp(nome, "sem_papel") == 0 ? "" : ".txt");
+    snprintf(destino, tamanho, "%s/%s%d%s", pasta, nome, idx, strncmp(nome, "sem_", 4) == 0 ? "" : ".txt");
 }
 
 static int valido(int idx) { return iniciado && idx >= 0 && idx < terminais; }
@@ -101,6 +105,12 @@ static void anexar(int idx, const char *nome, const char *texto, const char *mod
 static int sem_papel(int idx)
 {
     char arq[1200]; struct stat st; caminho(arq, sizeof arq, "sem_papel", idx);
+    return stat(arq, &st) == 0;
+}
+
+static int sem_confirmacao(int idx)
+{
+    char arq[1200]; struct stat st; caminho(arq, sizeof arq, "sem_confirmacao", idx);
     return stat(arq, &st) == 0;
 }
 
@@ -331,10 +341,13 @@ void PGW_EFT_Confirm(unsigned short idx, int resultado, int *ret)
     EXIGIR_TERMINAL(idx, ret);
     eft_t *e = &eft[idx];
     if (!e->executada) { *ret = RET_EFTERR; return; }
+    if (resultado == 1 && sem_confirmacao(idx)) { *ret = RET_SOCKETERR; return; }
     pthread_mutex_lock(&trava);
     if (e->venda >= 0) {
         if (resultado == 1) vendas[e->venda].confirmada = 1;
         else vendas[e->venda].cancelada = 1;
+        char linha[64]; snprintf(linha, sizeof linha, "%s %s\n", resultado == 1 ? "CONFIRMADA" : "DESFEITA", e->autorizacao);
+        anexar(idx, "host", linha, "a");
         e->venda = -1;
     }
     pthread_mutex_unlock(&trava);

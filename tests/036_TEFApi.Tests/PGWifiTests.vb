@@ -69,6 +69,17 @@ Public Class PGWifiTests
     End Sub
 
     <Fact>
+    Public Sub CartaoAprovadoQueOHostNaoConfirmaEDesfeito()
+        ' Card 50,00 approved, but the host takes no confirmation; then the customer cancels.
+        Dim api = Terminal("1", "5000", "4111111111111111", "2")
+        File.WriteAllText(Path.Combine(mPasta, "sem_confirmacao0"), "")
+
+        Assert.False(api.SolicitarFinalizacao(0, New Pedido With {.ValorTotal = 50D, .Pagamentos = New List(Of Pagamento)}))
+
+        Assert.StartsWith("DESFEITA", File.ReadAllText(Path.Combine(mPasta, "host0.txt")))
+    End Sub
+
+    <Fact>
     Public Sub VendaCanceladaPelaReferenciaDoHost()
         Dim api = Terminal("4111111111111111")
         Dim venda = ComJanelas(Function() api.Autorizar(40D), EscolherTerminal(0))

@@ -727,6 +727,9 @@ TentarNovamente:
                                             ' payment record uses the total the terminal reported.
                                             mValorRestante -= mValorDigitado
                                             mPedidoFinalizar.Pagamentos.Add(GerarPagamentoCartao(mTransacao))
+                                        Else
+                                            ' Undone when the host takes no confirmation, so it is not charged.
+                                            NaoConfirmar(mDispositivoSelecionado, mTransacao)
                                         End If
                                     Else
                                         If Not NaoConfirmar(mDispositivoSelecionado, mTransacao) Then

@@ -206,7 +206,7 @@ namespace Mireria.ApiFiscal
                 }
                 else if (MireriaConfig.NFCe_UF == "CE")
                 {
-                    return "nfceh.sefaz.ce.gov.br";
+                    return "nfce.sefaz.ce.gov.br";
                 }
                 else if (MireriaConfig.NFCe_UF == "GO")
                 {

@@ -450,6 +450,14 @@ namespace Mireria.ApiFiscal.Tests
         }
 
         [Fact]
+        public void Webservice_ProducaoNoCearaUsaOHostDeProducao()
+        {
+            MireriaConfig.NFCe_TipoAmbiente = 1;
+            MireriaConfig.NFCe_UF = "CE";
+            Assert.Equal("nfce.sefaz.ce.gov.br", Webservice.GetUrlSefazTeste());
+        }
+
+        [Fact]
         public void Webservice_DataHoraDoEstadoEServicoFora()
         {
             using (var servico = new WsNFCe.ServidorWsNFCe(StandInHttp.Portas.Livre()))

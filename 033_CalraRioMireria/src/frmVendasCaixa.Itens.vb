@@ -38,7 +38,7 @@ Partial Public Class frmVendasCaixa
                 Dim mIdItemAtendente As List(Of Integer) = (From list As PedidoItem In tmpPedido.Itens Where list.MercadoriaID = Mercadoria Select list.AtendenteItemID).Distinct().ToList
 
                 For Each atendimentoDistinct In mIdItemAtendente
-                    Dim mListaItensCodigosBarras As List(Of PedidoItem) = (From list As PedidoItem In tmpPedido.Itens Where list.MercadoriaID = Mercadoria And list.AtendenteItemID = atendimentoDistinct).ToList
+                    Dim mListaItensCodigosBarras As List(Of PedidoItem) = (From list As PedidoItem In tmpPedido.Itens Where list.MercadoriaID = Mercadoria And list.AtendenteItemID = atendimentoDistinct And Not list.Cancelado).ToList
 
                     For contador = 0 To mListaItensCodigosBarras.Count - 1
                         Dim itemAtual As PedidoItem = mListaItensCodigosBarras(contador)
@@ -82,14 +82,14 @@ Partial Public Class frmVendasCaixa
                 Next
             Next
         Else
-            Mercadorias.AddRange(tmpPedido.Itens)
-            tmpPedido.Itens.ForEach(Sub(entry)
+            Mercadorias.AddRange(tmpPedido.Itens.Where(Function(i) Not i.Cancelado))
+            tmpPedido.Itens.Where(Function(i) Not i.Cancelado).ToList.ForEach(Sub(entry)
                                         FaturarItem(entry)
                                     End Sub
                                 )
         End If
 
-        ' Cancelled items are billed again with their returned quantity. If one fails, the sub
+        ' Cancelled items (left out above) are billed with their returned quantity. If one fails, the sub
         ' ends here, so the sale is never closed.
         For Each f In (From c As PedidoItem In tmpPedido.Itens Where c.Cancelado = True).ToList.Distinct
             mLastPedidoItem = f.Clone

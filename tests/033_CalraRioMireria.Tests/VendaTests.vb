@@ -461,6 +461,34 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub ItemCanceladoDaFilaNaoSeSomaAoAtivoDaMesmaMercadoria(grade As Boolean)
+        PrepararVenda()
+        MireriaConfig.Modulos_PesquisaNaGrade = grade
+        LogarOperador()
+        Dim a = SentarMercadoria(10D)
+        Dim cancelado = Linha(a, 1D, 10D)
+        cancelado.Cancelado = True
+        cancelado.QuantidadeDevolvida = 1D
+        Dim fila As New Queue(Of Object)
+        fila.Enqueue(New List(Of PedidoItem) From {cancelado, Linha(a, 2D, 10D)})
+        Try
+            Dim mensagens = ComDialogos(Sub()
+                                            Using venda As New frmVendasCaixa(fila)
+                                                venda.Show()
+                                                Application.DoEvents()
+                                                ' The active line, then the cancelled one once, with its returned quantity.
+                                                Assert.Equal({(2D, False), (1D, True)}, venda.Mercadorias.Select(Function(i) (i.Quantidade, i.Cancelado)).ToArray())
+                                            End Using
+                                        End Sub)
+            Assert.Empty(mensagens)
+        Finally
+            FecharCupomAberto()
+        End Try
+    End Sub
+
     ''' <summary>A product of its own (price 10) with its row in a store.</summary>
     Private Shared Function SentarMercadoriaNaLoja(loja As MercadoriaLoja, Optional codigoBarra As String = "") As Mercadoria
         Dim conexao = StringConexaoFactory.GetDefaultStringConnectionLocal

@@ -228,6 +228,8 @@ Partial Public Class frmBarTouchLancamento
             ' This may open the combo dialogs, and their add-ons are put into mListaItensLancados
             ' before the merge check runs.
             mItensCombo.AddRange(SelecionarCombo(mItemLancado))
+            ' The quantity this launch adds, as the line holds it (in kilograms when converted).
+            Dim mQuantidadeLancada As Decimal = mItemLancado.Quantidade
 
             ' Lines are merged only when the item has no accompaniments, no note, no add-ons and a
             ' whole quantity; anything else always gets its own line.
@@ -242,10 +244,10 @@ Partial Public Class frmBarTouchLancamento
                                                                     AndAlso x.Adicionais.Count = 0)
 
                 If mItensJaExistentes IsNot Nothing AndAlso mItensJaExistentes.Count > 0 Then
-                    ' The earlier line absorbs the typed quantity, and the new PedidoItem built
+                    ' The earlier line absorbs the new line's quantity, and the new PedidoItem built
                     ' above is dropped.
                     mItemLancado = mItensJaExistentes.FirstOrDefault()
-                    mItemLancado.Quantidade += mQuantidade
+                    mItemLancado.Quantidade += mQuantidadeLancada
                 Else
                     mListaItensLancados.Add(mItemLancado)
                 End If

@@ -131,6 +131,39 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>The support screen on a free table, on the group of a product of its own sold by the kilo (40,00; grams typed) that keeps stock: the product on key 9.</summary>
+    Private Shared Function AbrirTouchNoQuilo(ByRef mesa As Integer) As frmBarTouchLancamento
+        Dim grupo = "K" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Consultar("UPDATE A_CAIXA_MERCADORIAS SET ConverterEmKg = 1, NaoControlarEstoque = 0 WHERE ID = @valor", SentarMercadoriaTouch(grupo, $"{grupo} QUEIJO", 40D).ID)
+        Dim frm = AbrirTouch(mesa)
+        For pagina = 1 To 50
+            If Todos(frm).OfType(Of BotaoGrupoMercadoria)().Any(Function(b) b.Grupo = grupo) Then Exit For
+            Clicar(frm.btnPaginacaoGrupoProxima)
+        Next
+        Clicar(Todos(frm).OfType(Of BotaoGrupoMercadoria)().First(Function(b) b.Grupo = grupo))
+        Return frm
+    End Function
+
+    ''' <summary>500 g of a product by the kilo chosen twice: one line of 1 kg on the table.</summary>
+    <Fact>
+    Public Sub TouchSomaEmQuilosOsGramasDeUmProdutoPorQuiloJaLancado()
+        PrepararCaixa()
+        Dim mesa As Integer
+        Try
+            Using frm = AbrirTouchNoQuilo(mesa)
+                For vez = 1 To 2
+                    frm.txtQuantidade.Text = "500"
+                    Clicar(frm.BotaoGrupoMercadoria9)
+                Next
+                Assert.Equal("40,00", frm.lbValorTotalItensLancados.Text)
+                Clicar(frm.btnFinalizarPedido)
+            End Using
+            Assert.Equal(1.0, ItensDaMesa(mesa).Single().QuantidadeVendida)
+        Finally
+            LiberarMesa(mesa)
+        End Try
+    End Sub
+
     ''' <summary>A group of the product's combo with its options (product, price in the combo).</summary>
     Private Shared Sub SentarGrupoCombo(produto As Mercadoria, descricao As String, minimo As Integer, maximo As Integer, ParamArray opcoes As Mercadoria())
         Dim grupo As New MercadoriaCombo With {.mercadoria_id = produto.ID, .descricao = descricao, .quantidade_minima = minimo, .quantidade_maxima = maximo, .ordem = 1}

@@ -262,10 +262,10 @@ Partial Public Class frmBarTouchLancamento
             ' Stock is checked on the line's total after merging; on failure a new line is
             ' removed, while a merged line gives back only the quantity just added.
             If VerificarEstoqueMercadoria(mItemLancado) = False Then
-                If mItemLancado.Quantidade = mQuantidade Then
+                If mItemLancado.Quantidade = mQuantidadeLancada Then
                     mListaItensLancados.Remove(mItemLancado)
                 Else
-                    mItemLancado.Quantidade -= mQuantidade
+                    mItemLancado.Quantidade -= mQuantidadeLancada
                 End If
 
                 Exit Sub

@@ -164,6 +164,28 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>500 g of a product by the kilo out of stock: refused, no line of it goes onto the table.</summary>
+    <Fact>
+    Public Sub TouchRecusaSemEstoqueOProdutoPorQuiloSemGuardarALinha()
+        PrepararCaixa()
+        Dim mesa As Integer
+        Try
+            Using frm = AbrirTouchNoQuilo(mesa)
+                MireriaConfig.BAR_BloquearEstoque = True
+                Dim mensagens = ComDialogos(Sub()
+                                                frm.txtQuantidade.Text = "500"
+                                                Clicar(frm.BotaoGrupoMercadoria9)
+                                                Clicar(frm.btnFinalizarPedido)
+                                            End Sub)
+                Assert.Contains("estoque", mensagens.Single())
+            End Using
+            Assert.Empty(ItensDaMesa(mesa))
+        Finally
+            MireriaConfig.BAR_BloquearEstoque = False
+            LiberarMesa(mesa)
+        End Try
+    End Sub
+
     ''' <summary>A group of the product's combo with its options (product, price in the combo).</summary>
     Private Shared Sub SentarGrupoCombo(produto As Mercadoria, descricao As String, minimo As Integer, maximo As Integer, ParamArray opcoes As Mercadoria())
         Dim grupo As New MercadoriaCombo With {.mercadoria_id = produto.ID, .descricao = descricao, .quantidade_minima = minimo, .quantidade_maxima = maximo, .ordem = 1}

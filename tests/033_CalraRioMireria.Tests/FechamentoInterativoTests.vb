@@ -196,10 +196,10 @@ Partial Public Class InicioTests
 
     ''' <summary>
     ''' With F10's tables panel open on the main window, a waiter's device (through the back-office
-    ''' stand-in) closes the table, then pays dinheiro in cash on the payment request it gets (its origin
+    ''' stand-in) closes the table, then pays dinheiro in cash (or in forma) on the payment request it gets (its origin
     ''' echoed, as a device does); answers the commands the device got once it is told how that ended.
     ''' </summary>
-    Private Function PagarMesaNoDispositivo(numero As Integer, operador As Vendedor, dinheiro As Decimal) As List(Of IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData)
+    Private Function PagarMesaNoDispositivo(numero As Integer, operador As Vendedor, dinheiro As Decimal, Optional forma As String = "Dinheiro") As List(Of IntegracaoBriveVo.API.Models.BriveVo.API.ComandoData)
         Dim garcom = "GARCOM-" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim solicitar = CStr(CInt(ComandoTipo.mesa_solicitar_pagamento))
         MireriaConfig.Modulos_HabilitarBar = True
@@ -234,7 +234,7 @@ Partial Public Class InicioTests
                                                  enviar(ComandoTipo.mesa_fechamento, New IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro)
                                                  Aguardar(Function() ComandosPendentes(servidor, garcom).Any(Function(c) c.comando_tipo = solicitar), 40)
                                                  enviar(ComandoTipo.mesa_salvar_pagamento, New IntegracaoBriveVo.API.Models.BriveVo.API.ComandoParametro With {
-                                                     .pagamento_descricao = "Dinheiro", .valor = dinheiro, .comando_origem = ComandosPendentes(servidor, garcom).Single().parametros.comando_origem})
+                                                     .pagamento_descricao = forma, .valor = dinheiro, .comando_origem = ComandosPendentes(servidor, garcom).Single().parametros.comando_origem})
                                                  ' Told how it ended: a message past "Aguarde a emissao", or the balance asked for. An NFC-e
                                                  ' window an error left open is closed as its Voltar does, so that the test fails instead of hanging.
                                                  Dim terminou = Function() ComandosPendentes(servidor, garcom).Skip(1).Any(Function(c) c.comando_tipo = solicitar OrElse Not If(c.parametros.mensagem, "Aguarde").StartsWith("Aguarde"))
@@ -276,6 +276,22 @@ Partial Public Class InicioTests
             Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
             Assert.Null(New Global.Mireria.DataManager.Controle.ControleMesa(conexao).BuscarById(numero))
             Assert.Empty(New Global.Mireria.DataManager.Controle.ControleMesaAdiantamento(conexao).BuscarByWhere($"PedidoID = {numero}"))
+        Finally
+            EncerrarNFCe(sefaz)
+            LiberarMesa(numero)
+        End Try
+    End Sub
+
+    ''' <summary>The device's 20,00 in a form the till has not registered closes the table all the same.</summary>
+    <Fact>
+    Public Sub MesaPagaNoDispositivoEmFormaNaoCadastradaSaiComNFCe()
+        Dim operador = LogarOperador()
+        Dim sefaz = PrepararNFCe()
+        Util.Sessao.VendedorLogado = operador
+        Dim numero = MesaDeDoisItens(operador)
+        Try
+            Assert.Contains("Finalizado :)", PagarMesaNoDispositivo(numero, operador, 20D, "Vale Refeição").Select(Function(c) c.parametros.mensagem))
+            VendaDaMesaComNFCe(numero, operador)
         Finally
             EncerrarNFCe(sefaz)
             LiberarMesa(numero)

@@ -527,7 +527,7 @@ Namespace Bar.Fechamento.WebComandos
                 mPagto.Tag = GetTagPagamento(mPagto.Descricao)
                 Dim FormaPagamento = New FormaPagamento
 
-                If mPagto.Tag.PDV_TEF Then mPagto.TpIntegra = 1
+                If mPagto.Tag IsNot Nothing AndAlso mPagto.Tag.PDV_TEF Then mPagto.TpIntegra = 1
 
                 ' Compoe o valor recebido
                 valorRecebido += mPagto.ValorDigitado
@@ -662,8 +662,11 @@ Namespace Bar.Fechamento.WebComandos
                 mPagamento.Impresso = adiantamento.Impresso
                 mPagamento.tpCred = adiantamento.tpCred
                 Dim mTagPagamento As FormaPagamento = GetTagPagamento(mPagamento.Descricao)
-                mTagPagamento.PDV_TEF = adiantamento.PDV_TEF
-                mTagPagamento.PDV_POS = adiantamento.PDV_POS
+                ' A description no payment form has leaves the Tag empty (the NFC-e takes it as cash).
+                If mTagPagamento IsNot Nothing Then
+                    mTagPagamento.PDV_TEF = adiantamento.PDV_TEF
+                    mTagPagamento.PDV_POS = adiantamento.PDV_POS
+                End If
 
                 mPagamento.Tag = mTagPagamento
 

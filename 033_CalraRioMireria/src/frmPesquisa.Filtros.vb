@@ -491,16 +491,16 @@ Partial Public Class frmPesquisa
 
                 Dim newMercadoria = New Mercadoria
 
-                newMercadoria = item
+                newMercadoria = item.Clone()
 
-                item.CodigoBarraOriginal = item.CodigoBarra
-                item.CodigoBarra = merclj.CodigoBarras
-                item.Estoque = merclj.Estoque
-                item.Cor = merclj.Cores
-                item.Tamanho = merclj.Tam
+                newMercadoria.CodigoBarraOriginal = item.CodigoBarra
+                newMercadoria.CodigoBarra = merclj.CodigoBarras
+                newMercadoria.Estoque = merclj.Estoque
+                newMercadoria.Cor = merclj.Cores
+                newMercadoria.Tamanho = merclj.Tam
 
                 If Uteis.PrecoPorGrade() = True Then
-                    item.PrecoVenda = merclj.PrecoGrade
+                    newMercadoria.PrecoVenda = merclj.PrecoGrade
                 End If
 
                 mercadoriasCompletas.Add(newMercadoria)

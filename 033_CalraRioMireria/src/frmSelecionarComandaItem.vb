@@ -144,10 +144,10 @@ Public Class frmSelecionarComandaItem
             End If
 
             mNumeroComanda = txtComandaItem.Text
-            ' A tab is found by matching item IDMesa against the typed number, so a table counts
-            ' as holding the tab if any of its items carries it.
+            ' A table holds the tab when it has items and its tab number (NumeroComanda) is the
+            ' typed number.
             Dim listaMesas = (From mesa In mListaMesas
-                              Where (From f In mesa.Itens Where f.IDMesa = CDbl(mNumeroComanda)).ToList.Count > 0
+                              Where mesa.Itens.Count > 0 AndAlso Val(mesa.NumeroComanda) = CDbl(mNumeroComanda)
                               Select mesa).ToList
             If listaMesas.Count > 0 Then
                 Dim mesa = listaMesas(0)

@@ -69,6 +69,24 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>Tab 12 is table 3's (its NumeroComanda): refused for table 5.</summary>
+    <Fact>
+    Public Sub ComandaDeOutraMesaERecusada()
+        Dim configuracoes As New ControleMesaConfig(StringConexaoFactory.GetDefaultStringConnectionMesas)
+        Dim idConfig = configuracoes.Inserir(New MesaConfig)
+        MireriaConfig.BAR_UsarSomenteComanda = False
+        Dim ocupada As New Mesa With {.ID = 3, .NumeroComanda = "12", .Itens = New List(Of MesaItem) From {New MesaItem With {.IDMesa = 3}}}
+        Try
+            Using frm As New frmSelecionarComandaItem("5", "1", 1, New List(Of Mesa) From {ocupada})
+                frm.txtComandaItem.Text = "12"
+                Assert.Equal({"Aviso"}, Avisos(Sub() Chamar(frm, "btnSalvar_Click", frm, EventArgs.Empty)))
+                Assert.Equal(DialogResult.None, frm.DialogResult)
+            End Using
+        Finally
+            configuracoes.Deletar($"ID = {idConfig}")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub EntregaOfereceOsEntregadoresEJaEscolheOPedido()
         Dim entregador = SentarVendedor("e", False, 2)

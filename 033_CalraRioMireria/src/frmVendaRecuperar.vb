@@ -124,9 +124,9 @@ Public Class frmVendaRecuperar
             row.Selected = False
         End If
         If (row.Selected) Then
-            ' Cell 0 is the Pedido column, which holds the order ID or, with comanda search on,
-            ' the comanda number.
-            Dim idSelecionado = row.Cells(0).Value
+            ' The row's Tag holds the order ID; cell 0, the Pedido column, shows the comanda
+            ' number instead when comanda search is on.
+            Dim idSelecionado = row.Tag
             mPedidoSelecionado = mListaPedidos.FirstOrDefault(Function(p) p.ID = idSelecionado)
             CarregarPrevendasItens(idSelecionado)
         End If
@@ -347,7 +347,7 @@ Public Class frmVendaRecuperar
             ' The register and document filters are applied again as text. A filter of "01" does
             ' not match register 1.
             If ((String.IsNullOrEmpty(txtFiltroNumeroCaixa.Text) Or txtFiltroNumeroCaixa.Text = cx.ToString) And (String.IsNullOrEmpty(txtFiltroNumeroDocumento.Text) Or txtFiltroNumeroDocumento.Text = p.PreVendaNumero.ToString)) Then
-                Dim row As New DataGridViewRow
+                Dim row As New DataGridViewRow With {.Tag = p.ID}
 
                 row.Cells.Add(New DataGridViewTextBoxCell With {.Value = idPedido})
                 row.Cells.Add(New DataGridViewTextBoxCell With {.Value = cx})
@@ -599,7 +599,7 @@ Public Class frmVendaRecuperar
         End If
 
         Dim selecionado = dtgPedidos.SelectedRows(0)
-        Dim idSelecionado = selecionado.Cells(0).Value
+        Dim idSelecionado = selecionado.Tag
         Dim pedidoReimpressao = mListaPedidos.FirstOrDefault(Function(p) p.ID = idSelecionado)
 
         VendaRecuperarService.ImprimirComprovantePreVenda(pedidoReimpressao)

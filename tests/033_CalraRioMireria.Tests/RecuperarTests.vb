@@ -9,12 +9,13 @@ Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
 ''' A sale suspended in frmVendasCaixa (F9: the pre-sale saved in the database, mireria_test, and
 ''' its receipt printed on the cups-pdf queue through VendaRecuperarService) and recovered in a new
 ''' sale (F2: frmVendaRecuperar), its items back on the screen; suspended again, the first pre-sale
-''' leaves the list (its number 0).
+''' leaves the list (its number 0). With comanda search on, the list shows the pre-sale's comanda
+''' number in place of its ID.
 ''' </summary>
 Partial Public Class InicioTests
 
-    <Fact>
-    Public Sub VendaSuspensaImprimeAPreVendaEVoltaComOsItensNaVendaRecuperada()
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub VendaSuspensaImprimeAPreVendaEVoltaComOsItensNaVendaRecuperada(comanda As Boolean)
         PrepararVenda()
         LogarOperador()
         ' A non-fiscal printer: no fiscal coupon stays open for the suspended items.
@@ -43,6 +44,8 @@ Partial Public Class InicioTests
             Assert.Contains("Deseja suspender a venda?", suspensa.Single())
             Assert.True(fechada)
             Dim numero = CStr(MireriaConfig.VendaRecuperar_UltimoNumeroPreVenda)
+            If comanda Then Consultar("UPDATE A_CAIXA_VENDA SET NumeroComanda = '987654' WHERE prevenda_numero = @valor", numero)
+            MireriaConfig.Vendas_PesquisarPorComanda = comanda
 
             Dim recuperada = ComDialogos(Sub()
                                              Using venda As New frmVendasCaixa
@@ -64,9 +67,11 @@ Partial Public Class InicioTests
                                              recuperar.btnBuscar.PerformClick()
                                              recuperar.dtgPedidos.Rows(0).Selected = True
                                              Tecla(recuperar, Keys.F3, True)
+                                             If recuperar.DialogResult <> DialogResult.OK Then recuperar.btnCancelar.PerformClick()
                                          End Sub)
             Assert.Contains("Deseja suspender a venda?", recuperada.Single())
         Finally
+            MireriaConfig.Vendas_PesquisarPorComanda = False
             MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
             ECF.SetInstancia()
         End Try

@@ -76,6 +76,18 @@ namespace alrarel.softconnect.integration.api.Tests
         }
 
         [Fact]
+        public void QrCode_EnquantoEGeradoPerguntaDeNovoComPausa()
+        {
+            using (var fixa = new RespostaFixa(200, "{\"data\":{\"authenticated\":false,\"qrcode\":null}}"))
+            {
+                var api = new APIController(new ConfigModel { UrlBase = fixa.Url, ClientID = "c", ClientSecret = "s" });
+                using (new System.Threading.Timer(_ => fixa.Corpo = "{\"data\":{\"authenticated\":false,\"qrcode\":\"Q\"}}", null, 2500, -1))
+                    Assert.Equal("Q", api.GetQRCode("d").QRCode);
+                Assert.InRange(fixa.Pedidos, 2, 5);
+            }
+        }
+
+        [Fact]
         public void QrCode_DispositivoDesconhecidoLancaOErroDoGateway()
         {
             var api = new APIController(config);
@@ -152,7 +164,7 @@ namespace alrarel.softconnect.integration.api.Tests
         /// </summary>
         private sealed class RespostaFixa : ServidorHttp
         {
-            public int Status;
+            public int Status, Pedidos;
             public string Corpo;
             public string Url { get; }
 
@@ -169,6 +181,7 @@ namespace alrarel.softconnect.integration.api.Tests
             protected override void Responder(HttpListenerContext ctx)
             {
                 string caminho = ctx.Request.Url.AbsolutePath;
+                if (caminho.Contains("/qrcode/")) Pedidos++;
                 string corpo = caminho.EndsWith("/token") ? "{\"access_token\":\"t\",\"expires_in\":3600}" : caminho.EndsWith("/devices") ? "{\"data\":[]}" : Corpo;
                 Escrever(ctx, caminho.EndsWith("/token") || caminho.EndsWith("/devices") ? 200 : Status, corpo);
             }

@@ -110,9 +110,12 @@ namespace alrarel.softconnect.integration.api.Controllers
                 return respostaQrCode.dadosQrCode;
 
             // Unauthenticated with no code yet means the code is still being generated, so the
-            // request is repeated.
+            // request is repeated after a second.
             if (respostaQrCode.dadosQrCode.QRCode == null)
+            {
+                System.Threading.Thread.Sleep(1000);
                 return GetQRCode(deviceId);
+            }
 
             return respostaQrCode.dadosQrCode;
         }

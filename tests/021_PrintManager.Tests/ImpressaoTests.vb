@@ -192,6 +192,17 @@ Public Class ImpressaoTests
         End Using
     End Sub
 
+    ''' <summary>The HPRTP library answers 0 for a port closed without fault: the job ends with no error.</summary>
+    <Fact>
+    Public Sub ElginHPRTPTerminaSemErro()
+        Impressora(PMDLLFabricante.ELGIN_HPRTP, "COM46")
+        Using porta As New PortaSerialStandIn("COM46")
+            Call New Impressao(TipoImpressao.Ticket).Imprimir(New List(Of LinhaImpressao) From {
+                New LinhaImpressao With {.Texto = "TESTE", .Formatacao = New FormatacaoLinhaImpressao With {.Fonte = New Drawing.Font("Tahoma", 10)}}})
+            Assert.Matches("TESTE[\s\S]*\x1DVA\x0B$", Encoding.ASCII.GetString(porta.Recebido()))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImpressoraDesligada()
         Dim linhas As New List(Of LinhaImpressao) From {

@@ -175,7 +175,8 @@ Public Class ElginHPRTP
                 ret = ComandoTX(outputString, Len(outputString))
                 TratarRetorno(ret)
 
-                ret = mPrinterHPRTPrinter.PortClose()
+                ' The library answers 0 for a port closed without fault, as for one opened in IniciaPorta.
+                ret = If(mPrinterHPRTPrinter.PortClose() = 0, 1, 0)
                 TratarRetorno(ret)
 
             End SyncLock

@@ -192,14 +192,18 @@ Public Class ImpressaoTests
         End Using
     End Sub
 
-    ''' <summary>The HPRTP library answers 0 for a port closed without fault: the job ends with no error.</summary>
+    ''' <summary>
+    ''' The HPRTP library answers 0 for a port closed without fault: the job ends with no error. The
+    ''' logo goes out through a second handle on the port; the text after it still reaches the printer.
+    ''' </summary>
     <Fact>
-    Public Sub ElginHPRTPTerminaSemErro()
+    Public Sub ElginHPRTPComLogoTerminaSemErro()
         Impressora(PMDLLFabricante.ELGIN_HPRTP, "COM46")
+        MireriaConfig.PMLogo = "logo.bmp"
         Using porta As New PortaSerialStandIn("COM46")
             Call New Impressao(TipoImpressao.Ticket).Imprimir(New List(Of LinhaImpressao) From {
-                New LinhaImpressao With {.Texto = "TESTE", .Formatacao = New FormatacaoLinhaImpressao With {.Fonte = New Drawing.Font("Tahoma", 10)}}})
-            Assert.Matches("TESTE[\s\S]*\x1DVA\x0B$", Encoding.ASCII.GetString(porta.Recebido()))
+                New LinhaImpressao With {.Texto = "TESTE", .Formatacao = New FormatacaoLinhaImpressao With {.Fonte = New Drawing.Font("Tahoma", 10)}}}, True)
+            Assert.Matches("\x1D\(L[\s\S]*TESTE[\s\S]*\x1DVA\x0B$", Encoding.ASCII.GetString(porta.Recebido()))
         End Using
     End Sub
 

@@ -428,7 +428,7 @@ Public Class ElginHPRTP
 
     Private Sub ImprimirImagemMemoria()
         ' The separate printer instance opens the same COM port, so the shared instance's port is
-        ' closed first.
+        ' closed first and opened again after the logo, for the rest of the document.
         mPrinterHPRTPrinter.PortClose()
         Dim printer As HPRTP.Printer.HPRTPrinter = New HPRTP.Printer.HPRTPrinter("I9")
         ' The port at a fixed 19200 baud.
@@ -450,6 +450,7 @@ Public Class ElginHPRTP
             printer.PortClose()
 
         End If
+        mPrinterHPRTPrinter.PortOpen(NomePorta())
 
 
     End Sub

@@ -173,7 +173,8 @@ Partial Public Class InicioTests
     ''' <summary>
     ''' F11's Permitir Acesso Remoto: the remote-access program fetched over HTTPS from its address (the
     ''' download stand-in, whose certificate the test trusts, and its http:// address as a user may type
-    ''' it) through Microsoft.XMLHTTP and ADODB.Stream onto the desktop, and started.
+    ''' it) through Microsoft.XMLHTTP and ADODB.Stream onto the desktop, and started; one the server
+    ''' lacks is reported.
     ''' </summary>
     <Fact>
     Public Sub AcessoRemotoBaixaOProgramaNaAreaDeTrabalhoEOInicia()
@@ -183,17 +184,21 @@ Partial Public Class InicioTests
         Try
             Using servidor As New AcessoRemotoServer.ServidorAcessoRemoto(StandInHttp.Portas.Livre())
                 servidor.Start()
-                MireriaConfig.AcessoRemoto_UrlDownload = servidor.Url.Replace("https://", "http://")
                 System.Net.ServicePointManager.ServerCertificateValidationCallback =
                     Function(remetente, certificado, cadeia, erros) certificado.GetCertHashString() = AcessoRemotoServer.ServidorAcessoRemoto.Certificado.GetCertHashString()
-                Dim mensagens = ComDialogos(Sub()
-                                                Using menu As New frmMenuFiscal2
-                                                    menu.Show()
-                                                    Application.DoEvents()
-                                                    menu.btnAcessoRemoto.PerformClick()
-                                                End Using
-                                            End Sub)
-                Assert.Empty(mensagens)
+                Dim abrir = Function() ComDialogos(Sub()
+                                                       Using menu As New frmMenuFiscal2
+                                                           menu.Show()
+                                                           Application.DoEvents()
+                                                           menu.btnAcessoRemoto.PerformClick()
+                                                       End Using
+                                                   End Sub)
+                ' A program the server does not have (404) is reported, and nothing is started.
+                MireriaConfig.AcessoRemoto_UrlDownload = servidor.Url & "x"
+                Assert.Contains("HTTP 404", Assert.Single(abrir()))
+                Assert.False(File.Exists(Path.Combine(areaDeTrabalho, "ACESSO REMOTO.exe")))
+                MireriaConfig.AcessoRemoto_UrlDownload = servidor.Url.Replace("https://", "http://")
+                Assert.Empty(abrir())
                 Assert.Equal(1, servidor.Downloads)
             End Using
         Finally

@@ -56,6 +56,8 @@ Public Class AcessoRemoto
             objADOStream.SaveToFile(SaveToPath, 2)
             objADOStream.Close
 
+        Else
+            Throw New Exception("Erro ao baixar o aplicativo remoto (HTTP " & objXmlHttpReq.Status & ").")
         End If
 
     End Sub

@@ -801,6 +801,8 @@ Partial Public Class DarumaFS600Class
 
             FecharRelatorio(TipoRelatorio.Gerencial)
         Catch ex As Exception
+            ' The report opened above is closed, so it does not block the next document.
+            If StatusGerencial() = 1 Then FecharRelatorio(TipoRelatorio.Gerencial)
             Throw ex
         End Try
     End Sub

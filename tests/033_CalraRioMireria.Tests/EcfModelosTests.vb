@@ -94,4 +94,14 @@ Partial Public Class InicioTests
                  End Sub)
     End Sub
 
+    ''' <summary>Meios de Pagamento has no totals per payment to print: its error is shown, and the report it opened is closed.</summary>
+    <Fact>
+    Public Sub DarumaFechaOMeiosDePagtoQueFalha()
+        NoModelo(ModeloImpressora.DARUMAFS600, "Erro de comunicação com o ECF.",
+                 Sub(impresso)
+                     Assert.DoesNotContain("Concluído", Assert.Single(NosMenus({Keys.F3}, Sub(f3) DirectCast(f3, frmMenuFiscal).btnMeiosPagto.PerformClick())))
+                     Assert.Matches("MEIOS DE PGTO [\s\S]*RELATORIO FECHADO", File.ReadAllText(impresso))
+                 End Sub)
+    End Sub
+
 End Class

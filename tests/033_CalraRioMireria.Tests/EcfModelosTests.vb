@@ -7,10 +7,10 @@ Imports CalraRio.Mireria.Fiscal
 Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
 
 ''' <summary>
-''' F3's and F11's fiscal menus from the main window on the Sweda and Epson drivers, against their
-''' stand-ins (stubs/CONVECF, stubs/InterfaceEpsonNF): F11's Configurar names the management
-''' reports, which F3's reports then print under; with the printer off, F3's Leitura X ends in the
-''' driver's communication error.
+''' F3's and F11's fiscal menus from the main window on the fiscal printers' drivers, against their
+''' stand-ins (stubs/CONVECF, InterfaceEpsonNF, BemaFI32, DLLG2, Daruma32): F11's Configurar names
+''' the management reports, which F3's reports then print under; with the printer off, F3's Leitura
+''' X ends in the driver's communication error.
 ''' </summary>
 Partial Public Class InicioTests
 
@@ -95,9 +95,14 @@ Partial Public Class InicioTests
     End Sub
 
     ''' <summary>Meios de Pagamento has no totals per payment to print: its error is shown, and the report it opened is closed.</summary>
-    <Fact>
-    Public Sub DarumaFechaOMeiosDePagtoQueFalha()
-        NoModelo(ModeloImpressora.DARUMAFS600, "Erro de comunicação com o ECF.",
+    <Theory>
+    <InlineData(ModeloImpressora.DARUMAFS600)>
+    <InlineData(ModeloImpressora.BEMATECH)>
+    <InlineData(ModeloImpressora.EPSON)>
+    <InlineData(ModeloImpressora.FISCNET)>
+    <InlineData(ModeloImpressora.SWEDA)>
+    Public Sub FechaOMeiosDePagtoQueFalha(modelo As ModeloImpressora)
+        NoModelo(modelo, "Erro de comunicação",
                  Sub(impresso)
                      Assert.DoesNotContain("Concluído", Assert.Single(NosMenus({Keys.F3}, Sub(f3) DirectCast(f3, frmMenuFiscal).btnMeiosPagto.PerformClick())))
                      Assert.Matches("MEIOS DE PGTO [\s\S]*RELATORIO FECHADO", File.ReadAllText(impresso))

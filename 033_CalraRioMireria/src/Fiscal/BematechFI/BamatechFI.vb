@@ -481,6 +481,8 @@ Public Class BamatechFI
             FecharRelatorio(TipoRelatorio.Gerencial)
 
         Catch ex As Exception
+            ' The report opened above is closed, so it does not block the next document.
+            If VerificarStatusRG() = True Then FecharRelatorio(TipoRelatorio.Gerencial)
             ' Tags the exception with the method name before passing it on.
             ex.Data.Add("Metodo", Me.ToString & ".EmitirMeiosPagto")
             Throw ex

@@ -858,6 +858,9 @@ Public Class Epsonclass : Implements [Interface].IECF, [Interface].IECF_INFORMAC
 
             FecharRelatorio(TipoRelatorio.Gerencial)
         Catch ex As Exception
+            ' The report opened above is closed, so it does not block the next document (with none
+            ' open, FecharRelatorio does nothing).
+            FecharRelatorio(TipoRelatorio.Gerencial)
             Throw ex
         End Try
     End Sub

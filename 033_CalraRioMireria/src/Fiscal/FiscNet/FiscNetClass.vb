@@ -840,6 +840,12 @@ Public Class FiscNetClass
             ImprimirLinhaRelatorio(total.ToString("0.00") & vbCrLf, True, TipoRelatorio.Gerencial)
             FecharRelatorio(TipoRelatorio.Gerencial)
         Catch ex As Exception
+            ' The report opened above is closed, so it does not block the next document; a failure
+            ' to close (none open) is ignored, so the error that stopped the report is the one thrown.
+            Try
+                FecharRelatorio(TipoRelatorio.Gerencial)
+            Catch
+            End Try
             ex.Data.Add(String.Format("{0}.{1}", ToString(), System.Reflection.MethodBase.GetCurrentMethod().Name), String.Format("{0}.{1}", ToString(), System.Reflection.MethodBase.GetCurrentMethod().Name))
             Throw ex
         End Try

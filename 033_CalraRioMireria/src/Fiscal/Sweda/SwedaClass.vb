@@ -1289,91 +1289,99 @@ Namespace Fiscal.Sweda
         End Function
 
         Public Sub EmitirMeiosPagto(ByVal dataInicial As Date, ByVal dataFinal As Date) Implements [Interface].IECF.EmitirMeiosPagto
-            AbrirGerencial(Tipos.Gerenciais.MeiosPagto)
+            Try
+                AbrirGerencial(Tipos.Gerenciais.MeiosPagto)
 
-            ImprimirLinhaRelatorio("IDENTIF.         TIPO DOC.      VL. ACUMUL. (R$)", False)
-            ImprimirLinhaRelatorio("        DATA", False)
-            ImprimirLinhaRelatorio("------------------------------------------------", False)
-            ImprimirLinhaRelatorio("------------------------------------------------")
+                ImprimirLinhaRelatorio("IDENTIF.         TIPO DOC.      VL. ACUMUL. (R$)", False)
+                ImprimirLinhaRelatorio("        DATA", False)
+                ImprimirLinhaRelatorio("------------------------------------------------", False)
+                ImprimirLinhaRelatorio("------------------------------------------------")
 
-            Dim lista As ArrayList
+                Dim lista As ArrayList
 
-            ' --------------------------------------------------------------------------
-            ' ---------------------- OPERAÇÕES FISCAIS ---------------------------------
-            ' --------------------------------------------------------------------------
-            ImprimirLinhaRelatorio(vbCrLf & "Operações fiscais: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
-            ImprimirLinhaRelatorio("------------------------------------------------")
+                ' --------------------------------------------------------------------------
+                ' ---------------------- OPERAÇÕES FISCAIS ---------------------------------
+                ' --------------------------------------------------------------------------
+                ImprimirLinhaRelatorio(vbCrLf & "Operações fiscais: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
+                ImprimirLinhaRelatorio("------------------------------------------------")
 
-            Dim dadosLista As New Modelos.Dados.TotaisPorFormaAgrupado
+                Dim dadosLista As New Modelos.Dados.TotaisPorFormaAgrupado
 
-            Dim totalFiscal As Modelos.Dados.TotaisPorForma = Nothing
-            For Each totalFiscal In lista
-                dadosLista.Add(totalFiscal.IdDoc, totalFiscal.ValorAcumulado)
+                Dim totalFiscal As Modelos.Dados.TotaisPorForma = Nothing
+                For Each totalFiscal In lista
+                    dadosLista.Add(totalFiscal.IdDoc, totalFiscal.ValorAcumulado)
 
-                Dim espacosAntesForma As Integer = 15
-                Dim tamanhoForma As Integer = totalFiscal.FormaPagamento.Length
-                Dim espacosAposForma As Integer = 15I - tamanhoForma
+                    Dim espacosAntesForma As Integer = 15
+                    Dim tamanhoForma As Integer = totalFiscal.FormaPagamento.Length
+                    Dim espacosAposForma As Integer = 15I - tamanhoForma
 
-                Dim recuoData As Integer = 8
-
-
-                ImprimirLinhaRelatorio(totalFiscal.IdDoc & Space(espacosAntesForma) & totalFiscal.FormaPagamento & Space(espacosAposForma) & totalFiscal.ValorAcumulado.ToString("0.00"), False)
-                ImprimirLinhaRelatorio(Space(recuoData) & totalFiscal.DataAcumulado, False)
-            Next
-
-            ' --------------------------------------------------------------------------
-            ' ------------------- FIM OPERAÇÕES FISCAIS --------------------------------
-            ' --------------------------------------------------------------------------
+                    Dim recuoData As Integer = 8
 
 
-            ' --------------------------------------------------------------------------
-            ' --------------- OPERAÇÕES NÃO FISCAIS --------------------------------
-            ' --------------------------------------------------------------------------
-            ImprimirLinhaRelatorio("------------------------------------------------")
-            ImprimirLinhaRelatorio(vbCrLf & "Operações não fiscais: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
-            ImprimirLinhaRelatorio("------------------------------------------------")
+                    ImprimirLinhaRelatorio(totalFiscal.IdDoc & Space(espacosAntesForma) & totalFiscal.FormaPagamento & Space(espacosAposForma) & totalFiscal.ValorAcumulado.ToString("0.00"), False)
+                    ImprimirLinhaRelatorio(Space(recuoData) & totalFiscal.DataAcumulado, False)
+                Next
 
-            Dim listaNaoFiscal As ArrayList = Nothing
-
-            For Each totalNaoFiscal As Modelos.Dados.TotaisPorForma In listaNaoFiscal
-                dadosLista.Add(totalNaoFiscal.IdDoc, totalNaoFiscal.ValorAcumulado)
-
-                Dim espacosAntesForma As Integer = 15
-                Dim tamanhoForma As Integer = totalNaoFiscal.FormaPagamento.Length
-                Dim espacosAposForma As Integer = 15I - tamanhoForma
-
-                Dim recuoData As Integer = 8I
-
-                ImprimirLinhaRelatorio(totalNaoFiscal.IdDoc & Space(espacosAntesForma) & totalNaoFiscal.FormaPagamento & Space(espacosAposForma) & totalNaoFiscal.ValorAcumulado.ToString("0.00") & vbCrLf & Space(recuoData) & totalNaoFiscal.DataAcumulado & vbCrLf)
-            Next
-
-            ' ---------------------------------------------------------------------
-            ' ------------ FIM OPERAÇÕES NÃO FISCAIS ------------------------------
-            ' ---------------------------------------------------------------------
-
-            ' ----------------------------------------------------------------------
-            ' --------------------------- Somatório por dia -------------------------
-            ' -----------------------------------------------------------------------
-            ImprimirLinhaRelatorio("------------------------------------------------")
-            ImprimirLinhaRelatorio(vbCrLf & "Totalizador por dia" & vbCrLf)
-            ImprimirLinhaRelatorio("------------------------------------------------")
-            For Each linhas As String In dadosLista.LinhaAcumulada
-                ImprimirLinhaRelatorio(linhas)
-            Next
+                ' --------------------------------------------------------------------------
+                ' ------------------- FIM OPERAÇÕES FISCAIS --------------------------------
+                ' --------------------------------------------------------------------------
 
 
-            ImprimirLinhaRelatorio("------------------------------------------------")
-            ImprimirLinhaRelatorio(vbCrLf & "Totalizador no periodo: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
+                ' --------------------------------------------------------------------------
+                ' --------------- OPERAÇÕES NÃO FISCAIS --------------------------------
+                ' --------------------------------------------------------------------------
+                ImprimirLinhaRelatorio("------------------------------------------------")
+                ImprimirLinhaRelatorio(vbCrLf & "Operações não fiscais: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
+                ImprimirLinhaRelatorio("------------------------------------------------")
 
-            Dim total As Decimal = 0
-            For Each t As Modelos.Dados.TotaisPorForma In lista
-                total += t.ValorAcumulado
-            Next
+                Dim listaNaoFiscal As ArrayList = Nothing
 
-            ImprimirLinhaRelatorio(total.ToString("0.00") & vbCrLf)
-            ' -----------------------------------------------------------------------
+                For Each totalNaoFiscal As Modelos.Dados.TotaisPorForma In listaNaoFiscal
+                    dadosLista.Add(totalNaoFiscal.IdDoc, totalNaoFiscal.ValorAcumulado)
 
-            FecharRelatorio(Tipos.TipoRelatorio.Gerencial)
+                    Dim espacosAntesForma As Integer = 15
+                    Dim tamanhoForma As Integer = totalNaoFiscal.FormaPagamento.Length
+                    Dim espacosAposForma As Integer = 15I - tamanhoForma
+
+                    Dim recuoData As Integer = 8I
+
+                    ImprimirLinhaRelatorio(totalNaoFiscal.IdDoc & Space(espacosAntesForma) & totalNaoFiscal.FormaPagamento & Space(espacosAposForma) & totalNaoFiscal.ValorAcumulado.ToString("0.00") & vbCrLf & Space(recuoData) & totalNaoFiscal.DataAcumulado & vbCrLf)
+                Next
+
+                ' ---------------------------------------------------------------------
+                ' ------------ FIM OPERAÇÕES NÃO FISCAIS ------------------------------
+                ' ---------------------------------------------------------------------
+
+                ' ----------------------------------------------------------------------
+                ' --------------------------- Somatório por dia -------------------------
+                ' -----------------------------------------------------------------------
+                ImprimirLinhaRelatorio("------------------------------------------------")
+                ImprimirLinhaRelatorio(vbCrLf & "Totalizador por dia" & vbCrLf)
+                ImprimirLinhaRelatorio("------------------------------------------------")
+                For Each linhas As String In dadosLista.LinhaAcumulada
+                    ImprimirLinhaRelatorio(linhas)
+                Next
+
+
+                ImprimirLinhaRelatorio("------------------------------------------------")
+                ImprimirLinhaRelatorio(vbCrLf & "Totalizador no periodo: " & dataInicial.ToShortDateString() & " a " & dataFinal.ToShortDateString() & vbCrLf)
+
+                Dim total As Decimal = 0
+                For Each t As Modelos.Dados.TotaisPorForma In lista
+                    total += t.ValorAcumulado
+                Next
+
+                ImprimirLinhaRelatorio(total.ToString("0.00") & vbCrLf)
+                ' -----------------------------------------------------------------------
+
+                FecharRelatorio(Tipos.TipoRelatorio.Gerencial)
+            Catch
+                ' The report opened above is closed, so it does not block the next document.
+                Dim status As String = Space(2)
+                retorno = ECF_StatusRelatorioGerencial(status)
+                If status.Contains("1") Then FecharRelatorio(Tipos.TipoRelatorio.Gerencial)
+                Throw
+            End Try
         End Sub
 
         ''' <summary>

@@ -485,6 +485,7 @@ Partial Public Class InicioTests
                                         End Sub)
             Assert.Empty(mensagens)
         Finally
+            MireriaConfig.Modulos_PesquisaNaGrade = False
             FecharCupomAberto()
         End Try
     End Sub

@@ -20,7 +20,7 @@ using StandInHttp;
 
 namespace AcessoRemotoServer
 {
-    public class ServidorAcessoRemoto : ServidorHttp, IDisposable
+    public class ServidorAcessoRemoto : ServidorHttp
     {
         private const string Caminho = "/downloads/remoto.exe";
 
@@ -44,14 +44,14 @@ namespace AcessoRemotoServer
         public static X509Certificate2 Certificado { get; } =
             new X509Certificate2(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "certificado.pfx"), "");
 
-        public new void Start()
+        public override void Start()
         {
             base.Start();
             tls.Start();
             new Thread(AtenderTls) { IsBackground = true }.Start();
         }
 
-        public new void Dispose()
+        public override void Dispose()
         {
             tls.Stop();
             base.Dispose();

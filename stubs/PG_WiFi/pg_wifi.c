@@ -102,15 +102,10 @@ static void anexar(int idx, const char *nome, const char *texto, const char *mod
     if (f) { fputs(texto, f); fclose(f); }
 }
 
-static int sem_papel(int idx)
+/* Whether the marker file nome+N (sem_papel, sem_confirmacao) is in the data folder. */
+static int marcado(const char *nome, int idx)
 {
-    char arq[1200]; struct stat st; caminho(arq, sizeof arq, "sem_papel", idx);
-    return stat(arq, &st) == 0;
-}
-
-static int sem_confirmacao(int idx)
-{
-    char arq[1200]; struct stat st; caminho(arq, sizeof arq, "sem_confirmacao", idx);
+    char arq[1200]; struct stat st; caminho(arq, sizeof arq, nome, idx);
     return stat(arq, &st) == 0;
 }
 
@@ -196,7 +191,7 @@ void PGW_Disconnect(unsigned int idx, int *ret) { *ret = valido((int)idx) ? RET_
 void PGW_Print(unsigned short idx, const char *texto, int *ret)
 {
     EXIGIR_TERMINAL(idx, ret);
-    if (sem_papel(idx)) { *ret = RET_NOPAPER; return; }
+    if (marcado("sem_papel", idx)) { *ret = RET_NOPAPER; return; }
     anexar(idx, "impressao", texto, "a"); anexar(idx, "impressao", "\n", "a");
     *ret = RET_OK;
 }
@@ -206,7 +201,7 @@ void PGW_PrnFeed(unsigned short idx, int *ret) { EXIGIR_TERMINAL(idx, ret); anex
 void PGW_PrnSymbolCode(unsigned short idx, const char *dados, int simbologia, int *ret)
 {
     EXIGIR_TERMINAL(idx, ret);
-    if (sem_papel(idx)) { *ret = RET_NOPAPER; return; }
+    if (marcado("sem_papel", idx)) { *ret = RET_NOPAPER; return; }
     char linha[1200]; snprintf(linha, sizeof linha, "[%s %s]\n", simbologia == 58 ? "QRCODE" : "CODIGO", dados);
     anexar(idx, "impressao", linha, "a");
     *ret = RET_OK;
@@ -330,7 +325,7 @@ void PGW_EFT_PrintReceipt(unsigned short idx, int *ret)
     EXIGIR_TERMINAL(idx, ret);
     eft_t *e = &eft[idx];
     if (!e->executada || (!e->recibo_cliente[0] && !e->recibo_loja[0])) { *ret = RET_NODATA; return; }
-    if (sem_papel(idx)) { *ret = RET_NOPAPER; return; }
+    if (marcado("sem_papel", idx)) { *ret = RET_NOPAPER; return; }
     anexar(idx, "impressao", e->recibo_cliente, "a");
     anexar(idx, "impressao", e->recibo_loja, "a");
     *ret = RET_OK;
@@ -341,7 +336,7 @@ void PGW_EFT_Confirm(unsigned short idx, int resultado, int *ret)
     EXIGIR_TERMINAL(idx, ret);
     eft_t *e = &eft[idx];
     if (!e->executada) { *ret = RET_EFTERR; return; }
-    if (resultado == 1 && sem_confirmacao(idx)) { *ret = RET_SOCKETERR; return; }
+    if (resultado == 1 && marcado("sem_confirmacao", idx)) { *ret = RET_SOCKETERR; return; }
     pthread_mutex_lock(&trava);
     if (e->venda >= 0) {
         if (resultado == 1) vendas[e->venda].confirmada = 1;

@@ -24,13 +24,13 @@ namespace StandInHttp
             listener.Prefixes.Add("http://127.0.0.1:" + porta + "/");
         }
 
-        public void Start()
+        public virtual void Start()
         {
             listener.Start();
             new Thread(Atender) { IsBackground = true }.Start();
         }
 
-        public void Dispose()
+        public virtual void Dispose()
         {
             listener.Close();
         }

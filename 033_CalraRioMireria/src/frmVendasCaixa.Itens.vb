@@ -82,8 +82,9 @@ Partial Public Class frmVendasCaixa
                 Next
             Next
         Else
-            Mercadorias.AddRange(tmpPedido.Itens.Where(Function(i) Not i.Cancelado))
-            tmpPedido.Itens.Where(Function(i) Not i.Cancelado).ToList.ForEach(Sub(entry)
+            Dim mItensAtivos = tmpPedido.Itens.Where(Function(i) Not i.Cancelado).ToList
+            Mercadorias.AddRange(mItensAtivos)
+            mItensAtivos.ForEach(Sub(entry)
                                         FaturarItem(entry)
                                     End Sub
                                 )

@@ -9,6 +9,7 @@
  *   sem_papelN     when present, the printer is out of paper (PGWRET_NOPAPER).
  *   sem_confirmacaoN when present, the host takes no confirmation of a sale (PGWRET_SOCKETERR);
  *                  an undo goes through.
+ *   ocupadoN       when present, the terminal is busy with another command: its calls answer PGWRET_BUSY.
  *   hostN.txt      what the host recorded of each sale: CONFIRMADA or DESFEITA, authorization code.
  * EFT: a sale is approved when the card number passes the Luhn check and declined otherwise
  * (PGWRET_CANCEL, message in PGWINF_MSG); an approved one has a host reference (PGWINF_RRN); a
@@ -28,6 +29,7 @@
 #define RET_OK 0
 #define RET_INVPARAM -1
 #define RET_NOCONN -2
+#define RET_BUSY -3
 #define RET_TIMEOUT -4
 #define RET_CANCEL -5
 #define RET_NODATA -6
@@ -62,7 +64,7 @@ static long sequencia = 100;
 
 static void caminho(char *destino, size_t tamanho, const char *nome, int idx)
 {
-    snprintf(destino, tamanho, "%s/%s%d%s", pasta, nome, idx, strncmp(nome, "sem_", 4) == 0 ? "" : ".txt");
+    snprintf(destino, tamanho, "%s/%s%d%s", pasta, nome, idx, strncmp(nome, "sem_", 4) == 0 || strcmp(nome, "ocupado") == 0 ? "" : ".txt");
 }
 
 static int valido(int idx) { return iniciado && idx >= 0 && idx < terminais; }
@@ -102,7 +104,7 @@ static void anexar(int idx, const char *nome, const char *texto, const char *mod
     if (f) { fputs(texto, f); fclose(f); }
 }
 
-/* Whether the marker file nome+N (sem_papel, sem_confirmacao) is in the data folder. */
+/* Whether the marker file nome+N (sem_papel, sem_confirmacao, ocupado) is in the data folder. */
 static int marcado(const char *nome, int idx)
 {
     char arq[1200]; struct stat st; caminho(arq, sizeof arq, nome, idx);
@@ -143,7 +145,7 @@ int PGW_CheckStatus(unsigned short idx, int *status, char *modelo, char *mac, in
     return 0;
 }
 
-#define EXIGIR_TERMINAL(idx, ret) do { if (!valido(idx)) { *(ret) = RET_INVPARAM; return; } if (!conectado(idx)) { *(ret) = RET_NOCONN; return; } } while (0)
+#define EXIGIR_TERMINAL(idx, ret) do { if (!valido(idx)) { *(ret) = RET_INVPARAM; return; } if (!conectado(idx)) { *(ret) = RET_NOCONN; return; } if (marcado("ocupado", idx)) { *(ret) = RET_BUSY; return; } } while (0)
 
 void PGW_Display(unsigned short idx, const char *msg, int *ret) { EXIGIR_TERMINAL(idx, ret); anexar(idx, "display", msg, "w"); *ret = RET_OK; }
 void PGW_ClearKey(unsigned short idx, int *ret) { EXIGIR_TERMINAL(idx, ret); *ret = RET_OK; }

@@ -80,6 +80,18 @@ Public Class PGWifiTests
     End Sub
 
     <Fact>
+    Public Sub TerminalSempreOcupadoEncerraOFechamento()
+        ' The terminal stays busy with another command: the tries run out and the closing ends unpaid.
+        Dim api = Terminal("0", "5000")
+        File.WriteAllText(Path.Combine(mPasta, "ocupado0"), "")
+
+        Dim fechamento = Threading.Tasks.Task.Run(Function() api.SolicitarFinalizacao(0, New Pedido With {.ValorTotal = 50D, .Pagamentos = New List(Of Pagamento)}))
+
+        Assert.True(fechamento.Wait(30000))
+        Assert.False(fechamento.Result)
+    End Sub
+
+    <Fact>
     Public Sub VendaCanceladaPelaReferenciaDoHost()
         Dim api = Terminal("4111111111111111")
         Dim venda = ComJanelas(Function() api.Autorizar(40D), EscolherTerminal(0))

@@ -770,9 +770,8 @@ TentarNovamente:
                 Catch ex As Exception
 
 
-                    ' Only a lost connection counts toward mTimeoutSeconds, with a one-second
-                    ' pause per try. Any other exception goes straight back to the top of the
-                    ' loop.
+                    ' Every failure counts toward mTimeoutSeconds; only a lost connection also
+                    ' pauses one second per try.
                     If mTimeoutSeconds > mTempoTentarNovamente Then
 
 
@@ -785,6 +784,7 @@ TentarNovamente:
                             mTempoTentarNovamente += 1
                             Continue While
                         End If
+                        mTempoTentarNovamente += 1
                     Else
                         ' After 120 counted retries the method gives up and returns False.
                         ' Payments recorded so far remain on the order.

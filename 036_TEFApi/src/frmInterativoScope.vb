@@ -373,6 +373,7 @@ Public Class frmInterativoScope
         ' Rede
         Scope.ScopeDef.ScopeObtemCampoExt(mHandle, 16777216, 0, Chr(0), sDados)
         Console.WriteLine($"{vbCrLf}Rede     = [{sDados.ToString()}]" + vbCrLf)
+        mTransacao.Rede = sDados.ToString
 
         sDados.Remove(0, sDados.Length)
         ' Controle

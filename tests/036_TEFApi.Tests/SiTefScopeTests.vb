@@ -106,6 +106,8 @@ Public Class SiTefScopeTests
         Assert.Equal(30D, venda.Valor)
         Assert.Equal("VISA", venda.Bandeira)
         Assert.Equal("001", venda.CodigoBandeira)
+        Assert.Equal("REDE STAND-IN", venda.Rede)
+        Assert.Equal("REDE STAND-IN", venda.RedeOrigem)
         Assert.Matches("^\d{10}$", venda.NSU)
         Assert.Contains("CONTROLE: " & venda.NSU, venda.ViaCliente.Cast(Of String)())
         Assert.Contains("VALOR R$ 30,00 2X", venda.ViaEstabelecimento.Cast(Of String)())

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Concurrent;
 using System.Collections.Generic;
 using System.Diagnostics;
+using System.Reflection;
 using System.Threading;
 using BinaForAccess;
 using IcBoxClassLibrary;
@@ -20,8 +21,8 @@ namespace BinaForAccess.Tests
 
         public APITests()
         {
-            api.LigacaoRecebida += d => ligacoes.Add(d);
-            api.StatusRetorno += d => status.Add(d);
+            api.LigacaoRecebida += d => ligacoes.Add((Dictionary<string, string>)d);
+            api.StatusRetorno += d => status.Add((Dictionary<string, string>)d);
             api.DigitoLinhaExterna = "";
         }
 
@@ -187,6 +188,20 @@ namespace BinaForAccess.Tests
             status.Clear();
             api.Discar("1133334444");
             Assert.Equal("2", Assert.Single(status)["codigo"]);
+        }
+
+        [Fact]
+        public void EventosCom_ParametrosPassamPorIDispatch()
+        {
+            // A COM client's sink takes the events through IDispatch, which marshals no generic type; the
+            // runtime joins each sink method to the event whose handler takes the same parameter types.
+            foreach (MethodInfo metodo in typeof(IBinaEvents).GetMethods())
+            {
+                Type[] tipos = Array.ConvertAll(metodo.GetParameters(), p => p.ParameterType);
+                Assert.DoesNotContain(tipos, t => t.IsGenericType);
+                MethodInfo invoke = typeof(API).GetEvent(metodo.Name).EventHandlerType.GetMethod("Invoke");
+                Assert.Equal(tipos, Array.ConvertAll(invoke.GetParameters(), p => p.ParameterType));
+            }
         }
 
         [Fact]

@@ -1,4 +1,5 @@
 using Microsoft.VisualBasic;
+using System.Collections;
 using System.Collections.Generic;
 using System;
 using System.Runtime.InteropServices;
@@ -40,11 +41,11 @@ namespace BinaForAccess
     {
         [DispId(1)]
         [ComVisible(true)]
-        void LigacaoRecebida(Dictionary<string, string> retorno);
+        void LigacaoRecebida(IDictionary retorno);
 
         [DispId(2)]
         [ComVisible(true)]
-        void StatusRetorno(Dictionary<string, string> retorno);
+        void StatusRetorno(IDictionary retorno);
 
         [DispId(3)]
         [ComVisible(true)]
@@ -70,10 +71,10 @@ namespace BinaForAccess
         private Thread theadEventos = null;
 
         //Declarando Classe de Retorno
-        public delegate void LigacaoRecebidaEventHandler(Dictionary<string, string> MyDict);
+        public delegate void LigacaoRecebidaEventHandler(IDictionary MyDict);
         public event LigacaoRecebidaEventHandler LigacaoRecebida;
 
-        public delegate void StatusRetornoEventHandler(Dictionary<string, string> MyDict);
+        public delegate void StatusRetornoEventHandler(IDictionary MyDict);
         public event StatusRetornoEventHandler StatusRetorno;
 
         public delegate void LogBufferIdetificadorChamadasEventHandler(string Buffer);

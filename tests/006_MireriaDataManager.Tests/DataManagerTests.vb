@@ -172,6 +172,21 @@ Public Class DataManagerTests
         Assert.Throws(Of SqlClient.SqlException)(Function() GenericDriver.Criar("Data Source=dados.sdf").Copiar(New DataTable("A_CAIXA_VENDEDORES"), servidor))
     End Sub
 
+    ''' <summary>A model with no key column (the Compact stand-in runs no IDENTITY inside CREATE TABLE).</summary>
+    Public Class Anotacao
+        Public Property Texto As String
+        Public Property Valor As Decimal
+    End Class
+
+    ''' <summary>A table the Compact file lacks is created from its model (the CREATE had no parentheses and carried ADD COLUMN).</summary>
+    <Fact>
+    Public Sub CompactCriaTabelaQueNaoExiste()
+        Dim motor = DirectCast(GenericDriver.Criar("Data Source=dados.sdf"), Driver.Core.SqlServer)
+        Dim tabela = "T" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        Assert.True(motor.CreateOrUpdateTableFromModel1(tabela, GetType(Anotacao), 90))
+        Assert.True(motor.CheckIfTableExists(tabela))
+    End Sub
+
     <Fact>
     Public Sub EscolhasSemDestinoLancamExcecao()
         Assert.Throws(Of ArgumentException)(Function() StringConexaoFactory.GetStringConexao(TipoServidor.MySql, TipoLocal.Cache))

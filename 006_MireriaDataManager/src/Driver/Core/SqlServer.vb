@@ -646,12 +646,12 @@ Namespace Driver.Core
 
             If Not CheckIfTableExists(tableName) Then
                 'Cria a tabela
-                strCommand.Append($"CREATE TABLE {tableName}")
+                strCommand.Append($"CREATE TABLE {tableName} (")
                 tableAlreadyExist = False
             Else
 
                 'A tabela existe, vamos ver se tem campos que não existem nela
-                strCommand.Append($"ALTER TABLE {tableName}")
+                strCommand.Append($"ALTER TABLE {tableName} ADD COLUMN")
                 tableAlreadyExist = True
 
             End If
@@ -673,7 +673,7 @@ Namespace Driver.Core
                     sbCriarAlterarTabela.Append($"{campoValido.NomeCampo} BIGINT NOT NULL IDENTITY (1,1)")
 
                 Else
-                    sbCriarAlterarTabela.Append($"ADD COLUMN {campoValido.NomeCampo} ")
+                    sbCriarAlterarTabela.Append($"{campoValido.NomeCampo} ")
                     sbCriarAlterarTabela.Append(GetTipoCampoCompact(campoValido.Propriedade.PropertyType))
                 End If
 
@@ -686,7 +686,7 @@ Namespace Driver.Core
 
             Dim compactCmd = CType(GetConnection().CreateCommand(), SqlCeCommand)
 
-            compactCmd.CommandText = $"{strCommand.ToString} {sbCriarAlterarTabela.ToString}"
+            compactCmd.CommandText = $"{strCommand.ToString} {sbCriarAlterarTabela.ToString}{IIf(tableAlreadyExist, String.Empty, ")")}"
 
             Try
                 ExecuteNoQuery(compactCmd)

@@ -5,6 +5,7 @@ Imports CalraRio.Mireria
 Imports CalraRio.Mireria.Fiscal
 Imports TefDiscadoHost
 Imports TefUtil = CalraRio.Mireria.TEF.Util
+Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
 
 ''' <summary>
 ''' The counter sale from the main window's F1 paid by card through the TEF the settings choose by
@@ -201,6 +202,49 @@ Partial Public Class InicioTests
         Assert.StartsWith("TRANSACAO NAO AUTORIZADA", recusa)
         Assert.Equal({"Aviso: Transação não aprovada."}, abertas)
         Assert.Null(VendaSalva(pedido))
+    End Sub
+
+    ''' <summary>
+    ''' A cash sale closed with the TEF API module on (TEFGenerico's closing without a card) while the
+    ''' printer does not answer, each question (try the printer again?) answered: No ends the closing
+    ''' at the first one, the sale unsaved.
+    ''' </summary>
+    <Theory>
+    <InlineData(ModeloImpressora.BEMATECH, False)>
+    Public Sub ImpressoraSemRespostaNoFechamentoSemCartao(modelo As ModeloImpressora, tentarDeNovo As Boolean)
+        PrepararCaixa()
+        PrepararTef()
+        MireriaConfig.TEF_PortaImpressora = "EMUL"
+        MireriaConfig.TEF_ModeloImpressora = modelo
+        ECF.SetInstancia()
+        Dim pedido = PedidoDeDoisItens()
+        Dim perguntas = 0
+        Try
+            Janelas(Sub()
+                        Using frm = Abrir(pedido)
+                            Pagar(frm, "_txtDINHEIRO", "20")
+                            Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", "1")
+                            Teclar(frm, Keys.F9)
+                        End Using
+                    End Sub,
+                    Function(janela)
+                        Dim texto = janela.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(janela)
+                        If Not $"{texto}".StartsWith("Impressora não responde") Then Return False
+                        perguntas += 1
+                        If tentarDeNovo Then Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
+                        janela.DialogResult = If(tentarDeNovo, DialogResult.Yes, DialogResult.No)
+                        Return True
+                    End Function)
+        Finally
+            Environment.SetEnvironmentVariable("ECF_STANDIN_DESLIGADA", Nothing)
+            DesligarTef()
+            If ECF.GetInstancia().VerificarStatusCupomFiscalAberto() Then ECF.GetInstancia().CancelarCupom()
+            MireriaConfig.TEF_ModeloImpressora = ModeloImpressora.BEMATECH
+            ECF.SetInstancia()
+        End Try
+
+        Assert.Equal(1, perguntas)
+        Assert.Equal(tentarDeNovo, VendaSalva(pedido) IsNot Nothing)
     End Sub
 
 End Class

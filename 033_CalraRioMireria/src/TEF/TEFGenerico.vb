@@ -264,7 +264,7 @@ Namespace TEF
                 printer.TEF.TravarTeclado(True)
                 IniciarFechamantoCupom(venda.DescontoValor + venda.ValorDescontadoItem + venda.DescontoCupom, venda.ValorAcrescimoItens + venda.Acrescimo, venda.Itens)
             Catch ex2 As TEFAbortarOperacaoException
-
+                Throw ex2
             End Try
 
             ConcluirVendaPagamentoCupom(venda)

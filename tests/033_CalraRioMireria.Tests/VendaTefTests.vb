@@ -207,10 +207,12 @@ Partial Public Class InicioTests
     ''' <summary>
     ''' A cash sale closed with the TEF API module on (TEFGenerico's closing without a card) while the
     ''' printer does not answer, each question (try the printer again?) answered: No ends the closing
-    ''' at the first one, the sale unsaved.
+    ''' at the first one, the sale unsaved; Yes, the printer back, goes on and saves it. FiscNet starts
+    ''' the closing (no discount) without the printer, so there its first payment fails.
     ''' </summary>
     <Theory>
     <InlineData(ModeloImpressora.BEMATECH, False)>
+    <InlineData(ModeloImpressora.FISCNET, True)>
     Public Sub ImpressoraSemRespostaNoFechamentoSemCartao(modelo As ModeloImpressora, tentarDeNovo As Boolean)
         PrepararCaixa()
         PrepararTef()

@@ -407,23 +407,28 @@ Namespace TEF
         End Sub
 
         Private Sub ConcluirVendaPagamentoCupom(ByRef venda As DataManager.Modelo.Pedido)
+            Dim registrados As Integer = 0
             Try
                 printer.TEF.TravarTeclado(True)
-                Try
-                    For Each pag As DataManager.Modelo.Pagamento In venda.Pagamentos
-                        ' pag.Tag must hold a FormaPagamento, or DirectCast throws.
-                        printer.Cupom.EfetuarPagamento(DirectCast(pag.Tag, DataManager.Modelo.FormaPagamento).FormaECF, pag.ValorDigitado)
-                    Next
-                Catch ex As Exception
-                    printer.TEF.TravarTeclado(False)
-                    ' Here No keeps the keyboard locked and returns without raising. Yes raises
-                    ' the printer error to the caller.
-                    If MessageBox.Show("Impressora não responde. Tentar imprimir novamente?", "Mireria", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
-                        printer.TEF.TravarTeclado(True)
-                    Else
-                        Throw ex
-                    End If
-                End Try
+                While 1 = 1
+                    Try
+                        For Each pag As DataManager.Modelo.Pagamento In venda.Pagamentos.Skip(registrados)
+                            ' pag.Tag must hold a FormaPagamento, or DirectCast throws.
+                            printer.Cupom.EfetuarPagamento(DirectCast(pag.Tag, DataManager.Modelo.FormaPagamento).FormaECF, pag.ValorDigitado)
+                            registrados += 1
+                        Next
+                        Exit While
+                    Catch ex As Exception
+                        printer.TEF.TravarTeclado(False)
+                        ' Here No raises the printer error to the caller. Yes locks the keyboard
+                        ' again and goes on from the payment that failed.
+                        If MessageBox.Show("Impressora não responde. Tentar imprimir novamente?", "Mireria", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
+                            Throw ex
+                        Else
+                            printer.TEF.TravarTeclado(True)
+                        End If
+                    End Try
+                End While
             Finally
 
             End Try

@@ -353,7 +353,7 @@ Public Class frmVendaRecuperar
                 row.Cells.Add(New DataGridViewTextBoxCell With {.Value = cx})
                 row.Cells.Add(New DataGridViewTextBoxCell With {.Value = p.PreVendaNumero})
                 row.Cells.Add(New DataGridViewTextBoxCell With {.Value = emissao})
-                row.Cells.Add(New DataGridViewTextBoxCell With {.Value = p.Cliente.NomeFantasia})
+                row.Cells.Add(New DataGridViewTextBoxCell With {.Value = p.Cliente?.NomeFantasia})
                 ' The total is subtotal minus discount, for example 100.00 - 5.00 gives "95.00".
                 row.Cells.Add(New DataGridViewTextBoxCell With {.Value = (p.ValorSubTotal - p.DescontoValor).ToString("0.00")})
 

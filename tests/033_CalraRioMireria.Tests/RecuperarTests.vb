@@ -10,12 +10,12 @@ Imports ModeloImpressora = Mireria.Configuracao.Fiscal.Modelos.Modelo
 ''' its receipt printed on the cups-pdf queue through VendaRecuperarService) and recovered in a new
 ''' sale (F2: frmVendaRecuperar), its items back on the screen; suspended again, the first pre-sale
 ''' leaves the list (its number 0). With comanda search on, the list shows the pre-sale's comanda
-''' number in place of its ID.
+''' number in place of its ID; a pre-sale without a client is listed and recovered too.
 ''' </summary>
 Partial Public Class InicioTests
 
-    <Theory, InlineData(False), InlineData(True)>
-    Public Sub VendaSuspensaImprimeAPreVendaEVoltaComOsItensNaVendaRecuperada(comanda As Boolean)
+    <Theory, InlineData(False, False), InlineData(True, False), InlineData(False, True)>
+    Public Sub VendaSuspensaImprimeAPreVendaEVoltaComOsItensNaVendaRecuperada(comanda As Boolean, semCliente As Boolean)
         PrepararVenda()
         LogarOperador()
         ' A non-fiscal printer: no fiscal coupon stays open for the suspended items.
@@ -45,6 +45,7 @@ Partial Public Class InicioTests
             Assert.True(fechada)
             Dim numero = CStr(MireriaConfig.VendaRecuperar_UltimoNumeroPreVenda)
             If comanda Then Consultar("UPDATE A_CAIXA_VENDA SET NumeroComanda = '987654' WHERE prevenda_numero = @valor", numero)
+            If semCliente Then Consultar("UPDATE A_CAIXA_VENDA SET ClienteID = 0 WHERE prevenda_numero = @valor", numero)
             MireriaConfig.Vendas_PesquisarPorComanda = comanda
 
             Dim recuperada = ComDialogos(Sub()
@@ -65,7 +66,7 @@ Partial Public Class InicioTests
                                              recuperar.txtFiltroNumeroCaixa.Text = ""
                                              recuperar.txtFiltroNumeroDocumento.Text = numero
                                              recuperar.btnBuscar.PerformClick()
-                                             recuperar.dtgPedidos.Rows(0).Selected = True
+                                             If recuperar.dtgPedidos.Rows.Count > 0 Then recuperar.dtgPedidos.Rows(0).Selected = True
                                              Tecla(recuperar, Keys.F3, True)
                                              If recuperar.DialogResult <> DialogResult.OK Then recuperar.btnCancelar.PerformClick()
                                          End Sub)

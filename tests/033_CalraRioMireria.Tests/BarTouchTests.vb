@@ -131,6 +131,24 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>The combo dialog's notes step: a note typed in the box, then a suggested one tapped: both go with the item.</summary>
+    <Fact>
+    Public Sub ComboGuardaAObservacaoDigitadaAoTocarUmaSugerida()
+        Dim entrada As New ComboEntradaViewModel With {.Produto = New ComboEntradaProdutoViewModel With {.Id = 1, .Descricao = "LANCHE"},
+            .ProdutoCombos = New List(Of ComboEntradaProdutoComboViewModel), .Observacoes = New List(Of String) From {"BEM PASSADO"}, .HabilitarObservacoes = True}
+        Dim saida As ComboSaidaViewModel = Nothing
+        Janelas(Sub() saida = Global.CalraRio.Mireria.View.Bar.Touch.Combo.Util.OpenMontarCombo(entrada),
+                Function(janela)
+                    Dim dialogo = TryCast(janela, frmBarTouchLancamentoCombo)
+                    If dialogo Is Nothing Then Return False
+                    Todos(dialogo).OfType(Of UC_BarTouchLancamentoComboObservacoes)().Single().txtObservacoesDoPrato.Text = "SEM SAL"
+                    Clicar(Todos(dialogo).Single(Function(c) c.Name = "btnQuantidadeAdicionar"))
+                    Clicar(dialogo.btnContinuar)
+                    Return True
+                End Function)
+        Assert.Equal("SEM SAL, BEM PASSADO", saida.VendaItens.Single().VendaItemObservacoes)
+    End Sub
+
     ''' <summary>The support screen on a free table, on the group of a product of its own sold by the kilo (40,00; grams typed) that keeps stock: the product on key 9.</summary>
     Private Shared Function AbrirTouchNoQuilo(ByRef mesa As Integer) As frmBarTouchLancamento
         Dim grupo = "K" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()

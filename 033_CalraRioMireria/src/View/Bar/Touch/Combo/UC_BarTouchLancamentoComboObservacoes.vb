@@ -180,6 +180,8 @@ Public Class UC_BarTouchLancamentoComboObservacoes
     Private Sub Opcao_ClickAdd(senderEvento As Object, eEvento As EventArgs)
 
         Dim Button As Button = senderEvento
+        ' The box's text, notes typed in it included, is what is kept.
+        _observacoesMarcadas = txtObservacoesDoPrato.Text.Split({", "}, StringSplitOptions.RemoveEmptyEntries).ToList
 
         ' Removes the note before adding it, so it is kept once and moves to the end.
         If Not String.IsNullOrEmpty(txtObservacoesDoPrato.Text) Then
@@ -195,6 +197,7 @@ Public Class UC_BarTouchLancamentoComboObservacoes
     Private Sub Opcao_ClickDel(senderEvento As Object, eEvento As EventArgs)
 
         Dim button As Button = senderEvento
+        _observacoesMarcadas = txtObservacoesDoPrato.Text.Split({", "}, StringSplitOptions.RemoveEmptyEntries).ToList
 
         ' Removes only the first match and does nothing if the note is not ticked.
         _observacoesMarcadas.Remove(button.Tag)

@@ -254,7 +254,7 @@ Partial Public Class frmBarTouchLancamento
         Dim mListaUsada As List(Of PedidoItem)
 
         'validação 
-        If dgItensLancados.Rows.Count = 0 Then Return
+        If dgItensLancados.SelectedRows.Count = 0 Then Return
         'Obter os valores da linha do DataGrid 
         For i = 0 To 0
             mRow = dgItensLancados.SelectedRows(i)

@@ -69,6 +69,10 @@ Partial Public Class InicioTests
                 Clicar(frm.BotaoGrupoMercadoria10)
                 Assert.Equal({15D, 5D}, frm.dgItensLancados.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDec(r.Cells(6).Value)))
                 Assert.Equal("20,00", frm.lbValorTotalItensLancados.Text)
+                ' + with no line chosen changes nothing.
+                frm.dgItensLancados.ClearSelection()
+                Clicar(frm.btnItensAdicionarQuantidade)
+                Assert.Equal("20,00", frm.lbValorTotalItensLancados.Text)
 
                 Clicar(frm.btnFinalizarPedido)
                 Application.DoEvents()

@@ -260,13 +260,15 @@ Partial Public Class frmBarTouchLancamento
             PopularPedidoItem(mItemLancado, mMercadoria)
 
             ' Stock is checked on the line's total after merging; on failure a new line is
-            ' removed, while a merged line gives back only the quantity just added.
+            ' removed, while a merged line gives back only the quantity just added, and the
+            ' add-ons SelecionarCombo put in the list go with it.
             If VerificarEstoqueMercadoria(mItemLancado) = False Then
                 If mItemLancado.Quantidade = mQuantidadeLancada Then
                     mListaItensLancados.Remove(mItemLancado)
                 Else
                     mItemLancado.Quantidade -= mQuantidadeLancada
                 End If
+                mItensCombo.ForEach(Sub(mAdicional) mListaItensLancados.Remove(mAdicional))
 
                 Exit Sub
             End If

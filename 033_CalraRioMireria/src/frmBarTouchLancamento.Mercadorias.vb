@@ -167,6 +167,7 @@ Partial Public Class frmBarTouchLancamento
             End If
 
             For Each x In mPedido.Itens
+                x.DescricaoItem = mMesa.Itens.First(Function(i) i.ID = x.ID).Descricao
                 If temAcompanhamento Then
                     AdicionarItemDataGrid(x, True)
                 End If

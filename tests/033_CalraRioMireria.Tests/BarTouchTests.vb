@@ -135,6 +135,26 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
+    ''' <summary>A table reopened on the touch screen lists its items by name.</summary>
+    <Fact>
+    Public Sub TouchReabreAMesaComOsItensPeloNome()
+        Dim atendente = LogarOperador()
+        Dim produto = SentarMercadoriaTouch("R" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper(), "PUDIM", 9D)
+        Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
+        Dim mesa = New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Inserir(New Mesa With {.NomeCliente = "", .COOGerencial = "", .DataHoraAbertura = Now, .CodigoAtendimento = CStr(atendente.ID)})
+        Try
+            Call New ControleMesaItem(conexao).Inserir(New MesaItem With {.IDMesa = mesa, .CodigoMercadoria = produto.ID, .Descricao = produto.Descricao,
+                .QuantidadeVendida = 1, .PrecoVendido = 9, .GUIDItem = Guid.NewGuid().ToString()})
+            Using frm As New frmBarTouchLancamento(frmBarTouchLancamento.TipoTelaLancamento.APOIO, mesa, 0, 2, atendente.ID)
+                frm.Show()
+                Application.DoEvents()
+                Assert.Equal("PUDIM", frm.dgItensMesa.Rows(0).Cells(3).Value)
+            End Using
+        Finally
+            LiberarMesa(mesa)
+        End Try
+    End Sub
+
     ''' <summary>The combo dialog's notes step: a note typed in the box, then a suggested one tapped: both go with the item.</summary>
     <Fact>
     Public Sub ComboGuardaAObservacaoDigitadaAoTocarUmaSugerida()

@@ -495,8 +495,8 @@ Partial Public Class frmBarTouchLancamento
             DGFormatarItemCancelado(mDataGridView.SelectedRows(0), Not mDataGridView.SelectedRows(0).Cells(7).Value)
         End If
 
-        'Retornar o valor: o ID do item
-        Return mDataGridView.SelectedRows(0).Cells(0).Value
+        'Retornar o valor: o ID do item (0 sem linha selecionada)
+        Return If(mDataGridView.SelectedRows.Count = 1, mDataGridView.SelectedRows(0).Cells(0).Value, 0)
 
     End Function
 

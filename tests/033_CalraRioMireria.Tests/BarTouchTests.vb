@@ -135,11 +135,13 @@ Partial Public Class InicioTests
         End Try
     End Sub
 
-    ''' <summary>A table reopened on the touch screen lists its items by name.</summary>
+    ''' <summary>A table reopened on the touch screen lists its items by name; cancel on its grid with no line chosen changes nothing.</summary>
     <Fact>
     Public Sub TouchReabreAMesaComOsItensPeloNome()
         Dim atendente = LogarOperador()
         Dim produto = SentarMercadoriaTouch("R" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper(), "PUDIM", 9D)
+        MireriaConfig.BAR_ViaCancelamentoItem = False
+        MireriaConfig.Vendas_SolicitarSenhaCancelarVendaItem = False
         Dim conexao = StringConexaoFactory.GetStringConexao(MireriaConfig.BAR_TipoBanco, TipoLocal.Bar)
         Dim mesa = New Global.Mireria.DataManager.Controle.ControleMesa(conexao).Inserir(New Mesa With {.NomeCliente = "", .COOGerencial = "", .DataHoraAbertura = Now, .CodigoAtendimento = CStr(atendente.ID)})
         Try
@@ -149,6 +151,9 @@ Partial Public Class InicioTests
                 frm.Show()
                 Application.DoEvents()
                 Assert.Equal("PUDIM", frm.dgItensMesa.Rows(0).Cells(3).Value)
+                frm.dgItensMesa.ClearSelection()
+                frm.dgItensMesa.Focus()
+                Assert.Contains("lançado", ComDialogos(Sub() Clicar(frm.btnCancelarItem), Sub(janela) If TypeOf janela Is frmBarSenhaCancelamento Then janela.Close()).Single())
             End Using
         Finally
             LiberarMesa(mesa)
